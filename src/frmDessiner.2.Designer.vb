@@ -1,0 +1,56 @@
+Partial Class frmDessiner
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnuBarreDeMenus As MenuStrip
+    Friend WithEvents mnuFichier As ToolStripMenuItem
+    Friend WithEvents mnuFermer As ToolStripMenuItem
+    Friend WithEvents mnuCadran As ToolStripMenuItem
+    Friend WithEvents mnuCoorHorizontales As ToolStripMenuItem
+    Friend WithEvents mnuSidérales As ToolStripMenuItem
+    Friend WithEvents mnuHiverPrintemps As ToolStripMenuItem
+    Friend WithEvents mnuEtéAutomne As ToolStripMenuItem
+    Friend WithEvents mnuAnnée As ToolStripMenuItem
+    Friend WithEvents lblDéclinaison As Label
+    Friend WithEvents lblLongitude As Label
+    Friend WithEvents lblLatitude As Label
+    Friend WithEvents lblTable As Label
+    Friend WithEvents lblStyle As Label
+    Friend WithEvents lblDistances As Label
+    Friend WithEvents mnuEffacerCadre As ToolStripMenuItem
+    Friend WithEvents mnuEffacerMéridienne As ToolStripMenuItem
+    Private WithEvents picHS As PictureBox
+    Private WithEvents picCH As PictureBox
+    Friend WithEvents mnuAzimut As ToolStripMenuItem
+    Friend WithEvents mnuHauteur As ToolStripMenuItem
+    Friend WithEvents mnuAzimutHauteur As ToolStripMenuItem
+    Friend WithEvents mnuEffacerMéridien As ToolStripMenuItem
+    Friend WithEvents mnuTracerAxes As ToolStripMenuItem
+    Friend WithEvents mnuDonnéesBrutes As ToolStripMenuItem
+    Private WithEvents picBase As PictureBox
+    Friend WithEvents mnuRappoteur As ToolStripMenuItem
+    Friend WithEvents mnuMéridien As ToolStripMenuItem
+    Friend WithEvents mnuRemplacerCercles As ToolStripMenuItem
+    Friend WithEvents mnuTrait01 As ToolStripMenuItem
+    Friend WithEvents mnuEffacerMéridienneTM As ToolStripMenuItem
+    Friend WithEvents mnuInformations As ToolStripMenuItem
+    Friend WithEvents mnuInfo As ToolStripMenuItem
+    Friend WithEvents mnuAnniversaire As ToolStripMenuItem
+    Friend WithEvents mnuTable As ToolStripMenuItem
+    Friend WithEvents mnuFocusMéri As ToolStripMenuItem
+    Private WithEvents picFocus As PictureBox
+    Friend WithEvents mnuTrait02 As ToolStripMenuItem
+    Friend WithEvents mnuDessinerLégale As ToolStripMenuItem
+    Friend WithEvents mnuFocusHeureLégale As ToolStripMenuItem
+    Friend WithEvents mnuTrait03 As ToolStripMenuItem
+    Friend WithEvents mnuTemporaires As ToolStripMenuItem
+    Friend WithEvents mnuBabyloniques As ToolStripMenuItem
+    Friend WithEvents mnuItaliques As ToolStripMenuItem
+    Friend WithEvents mnuLégalHiverPrintemps As ToolStripMenuItem
+    Friend WithEvents mnuLégalEtéAutomne As ToolStripMenuItem
+    Friend WithEvents mnuTableParamètres As ToolStripMenuItem
+    Friend WithEvents mnuTableDessiner As ToolStripMenuItem
+    Friend WithEvents mnuTableFocus As ToolStripMenuItem
+    Private WithEvents picTable As PictureBox
+    Friend WithEvents mnuInfoEpures As ToolStripMenuItem
+    Friend WithEvents mnuStyle As ToolStripMenuItem
+End Class

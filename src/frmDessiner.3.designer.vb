@@ -1,0 +1,50 @@
+Partial Class frmDessiner
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnuStyleDessiner As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLigne As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents picStyle As System.Windows.Forms.PictureBox
+    Friend WithEvents mnuTopTemporaires As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTopBabyloniques As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTopItaliques As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents picTemporaires As System.Windows.Forms.PictureBox
+    Private WithEvents picBabyloniques As System.Windows.Forms.PictureBox
+    Private WithEvents picItaliques As System.Windows.Forms.PictureBox
+    Private WithEvents picAAA As System.Windows.Forms.PictureBox
+    Friend WithEvents mnuDessinerTemporaires As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTrameTemporaires As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDessinerBabyloniques As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTrameBabyloniques As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDessinerItaliques As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTrameItaliques As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblCadranType As System.Windows.Forms.Label
+    Friend WithEvents mnuEffacerSolsticesSidérales As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEffacerSolsticesHorizontales As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEffacerSolsticesTemporaires As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEffacerCadranTemporaires As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEffacerSolsticesBabyloniques As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEffacerCadranBabyloniques As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEffacerSolsticesItaliques As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEffacerCadranItaliques As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEffacerSidérales As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEffacerCooHorizon As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuImprimeEpure As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pd_printPage As Printing.PrintDocument
+    Friend WithEvents cdlImprimer As System.Windows.Forms.PrintDialog
+    Private WithEvents picMéridienne As System.Windows.Forms.PictureBox
+    Friend WithEvents mnuStyleConique As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPastilles As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents PicStyleConique As System.Windows.Forms.PictureBox
+    Friend WithEvents mnuDessinerMinutes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDécliColor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents picHTU_HML As System.Windows.Forms.PictureBox
+    Friend WithEvents mnuTopHTU_HTM As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents mnuHTU_HTMAnnéeTable As ToolStripMenuItem
+    Friend WithEvents mnuHTU_HTMHiverPrintempsTable As ToolStripMenuItem
+    Friend WithEvents mnuHTM_HTUEtéAutomneTable As ToolStripMenuItem
+    Friend WithEvents mnuHTU_HTMDessinerDroites As ToolStripMenuItem
+    Friend WithEvents mnuHTU_HTMEffacerHeures As ToolStripMenuItem
+    Friend WithEvents mnuHTU_HTMSolstices As ToolStripMenuItem
+    Friend WithEvents mnuTraitTa As ToolStripMenuItem
+End Class
