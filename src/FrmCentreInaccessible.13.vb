@@ -75,7 +75,7 @@ Partial Public Class FrmCentreInaccessible
             ' LGminhhRDF 12000 with i = 1 gives 8 hours, 120 degrees.
             HeureDemandée = ((LGminhhRDF + (1500 * (i - 1))) / 1500) * 15
 
-            LgCorDegrés = LgCor * (180 / PI)
+            LgCorDegrés = LgCor * (180 / JP_Pi)
             nréel = 1
 
             Do
@@ -118,7 +118,7 @@ Partial Public Class FrmCentreInaccessible
                 End If
 
                 'correction en temps si longitude <10°
-                If Math.Abs(Longitude) <= 10 / 180 * PI Then
+                If Math.Abs(Longitude) <= 10 / 180 * JP_Pi Then
                     ' Longitude is in radians here. Only within 10 degrees, bound included, is
                     ' LgCor added; beyond that the correction is Dsst alone.
                     AtHoSst = Dsst + LgCorDegrés
@@ -127,7 +127,7 @@ Partial Public Class FrmCentreInaccessible
                 End If
 
                 'heure si longitude >10°
-                If Math.Abs(Longitude) > 10 / 180 * PI Then
+                If Math.Abs(Longitude) > 10 / 180 * JP_Pi Then
                     'conversion en heures du temps faux
                     heurehh = HeureDemandée - Dsst
                 End If
@@ -160,7 +160,7 @@ Partial Public Class FrmCentreInaccessible
                 DECdoubleNORMALEheureEtéminutes *= cMaE
 
                 'calcul de l'angle d'incidence du rayon solaire i avec le style
-                CotAnHo = 1 / Math.Tan(heurehh * (PI / 180))
+                CotAnHo = 1 / Math.Tan(heurehh * (JP_Pi / 180))
                 ' When heurehh is a multiple of 180, the tangent is 0 or nearly 0 and CotAnHo
                 ' becomes infinite or very large. Double arithmetic does not throw, and TanAtab
                 ' then tends to 0.
@@ -170,7 +170,7 @@ Partial Public Class FrmCentreInaccessible
                 Atab = Math.Atan(TanAtab)
 
                 'calcul de l'azimuth du soleil Az
-                Azimuth = PI - Atab
+                Azimuth = JP_Pi - Atab
 
                 'calcul de l'angle entre la sous-style Atab et le sstAtSst
                 Dim DifferenceAzimuth As Double = AtSst - Atab
@@ -190,8 +190,8 @@ Partial Public Class FrmCentreInaccessible
                 'recherche du signe de l'angle Beta en cas de Z > 90° donc Beta négatif
                 Dim Différence As Double = PosStyleRécup - Azimuth
                 ' A difference of exactly PI/2 also counts as the far side and flips beta.
-                If Math.Abs(Différence) >= PI / 2 Then
-                    BetabisEnRadiansINAC = PI - BetabisEnRadiansINAC
+                If Math.Abs(Différence) >= JP_Pi / 2 Then
+                    BetabisEnRadiansINAC = JP_Pi - BetabisEnRadiansINAC
                 End If
 
                 ' Only values 2 to 8 run a routine. Any other CentrePosition calls nothing, and
@@ -212,7 +212,7 @@ Partial Public Class FrmCentreInaccessible
                 Dim De As Double = Math.Sqrt((Math.Abs(XcentreINAC - xPA)) ^ 2 + (Math.Abs(YcentreINAC - yPA)) ^ 2)
 
                 'calcul des coordonnées du point L'
-                Dim ALionINACSvers As Double = BetabisEnRadiansINAC + DECdoubleNORMALEheureEtéminutes * (PI / 180)
+                Dim ALionINACSvers As Double = BetabisEnRadiansINAC + DECdoubleNORMALEheureEtéminutes * (JP_Pi / 180)
                 Dim xPLbis As Double
                 ' An ALionINACSvers near PI/2 sends Math.Tan, and so xPLbis, towards infinity. The
                 ' frame test below is what removes those points.
@@ -290,7 +290,7 @@ Partial Public Class FrmCentreInaccessible
 
             HeureDemandée = ((LGminhhRDF + (1500 * (i - 1))) / 1500) * 15
 
-            LgCorDegrés = LgCor * (180 / PI)
+            LgCorDegrés = LgCor * (180 / JP_Pi)
             ' Entry 48 is read here again; it was also the last point of each hour line above.
             ' EqTpHL must reach index 96.
             nréel = 48
@@ -329,14 +329,14 @@ Partial Public Class FrmCentreInaccessible
                 End If
 
                 'correction en temps si longitude <10°
-                If Math.Abs(Longitude) <= 10 / 180 * PI Then
+                If Math.Abs(Longitude) <= 10 / 180 * JP_Pi Then
                     AtHoSst = Dsst + LgCorDegrés
                     'conversion en heures du temps faux
                     heurehh = HeureDemandée - AtHoSst
                 End If
 
                 'heure si longitude >10°
-                If Math.Abs(Longitude) > 10 / 180 * PI Then
+                If Math.Abs(Longitude) > 10 / 180 * JP_Pi Then
                     'conversion en heures du temps faux
                     heurehh = HeureDemandée - Dsst
                 End If
@@ -365,12 +365,12 @@ Partial Public Class FrmCentreInaccessible
                 DECdoubleNORMALEheureEtéminutes *= cMaE
 
                 'calcul de l'angle d'incidence du rayon solaire i avec le style
-                CotAnHo = 1 / Math.Tan(heurehh * (PI / 180))
+                CotAnHo = 1 / Math.Tan(heurehh * (JP_Pi / 180))
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                 Atab = Math.Atan(TanAtab)
 
                 'calcul de l'azimuth du soleil Az
-                Azimuth = PI - Atab
+                Azimuth = JP_Pi - Atab
 
                 'calcul de l'angle entre la sous-style Atab et le sstAtSst
                 Dim DifferenceAzimuth As Double = AtSst - Atab
@@ -387,8 +387,8 @@ Partial Public Class FrmCentreInaccessible
 
                 'recherche du signe de l'angle Beta en cas de Z > 90° donc Beta négatif
                 Dim Différence As Double = PosStyleRécup - Azimuth
-                If Math.Abs(Différence) >= PI / 2 Then
-                    BetabisEnRadiansINAC = PI - BetabisEnRadiansINAC
+                If Math.Abs(Différence) >= JP_Pi / 2 Then
+                    BetabisEnRadiansINAC = JP_Pi - BetabisEnRadiansINAC
                 End If
 
                 If CentrePosition = 2 Then abCENTREposition2()
@@ -405,7 +405,7 @@ Partial Public Class FrmCentreInaccessible
                 Dim De As Double = Math.Sqrt((Math.Abs(XcentreINAC - xPA)) ^ 2 + (Math.Abs(YcentreINAC - yPA)) ^ 2)
 
                 'calcul des coordonnées du point L'
-                Dim ALionINACSvers As Double = BetabisEnRadiansINAC + DECdoubleNORMALEheureEtéminutes * (PI / 180)
+                Dim ALionINACSvers As Double = BetabisEnRadiansINAC + DECdoubleNORMALEheureEtéminutes * (JP_Pi / 180)
                 Dim xPLbis As Double
                 xPLbis = lgTS * Math.Tan(ALionINACSvers) + yST
                 Dim xL As Double
@@ -478,23 +478,23 @@ Partial Public Class FrmCentreInaccessible
         For i = 1 To NbHeures
             HeureDemandée = ((LGminhhRDF + (1500 * (i - 1))) / 1500) * 15
 
-            LgCorDegrés = LgCor * (180 / PI)
+            LgCorDegrés = LgCor * (180 / JP_Pi)
 
-            If Math.Abs(Longitude) <= 10 / 180 * PI Then
+            If Math.Abs(Longitude) <= 10 / 180 * JP_Pi Then
                 AtHoSst = Dsst + LgCorDegrés
                 heurehh = HeureDemandée - AtHoSst
             End If
-            If Math.Abs(Longitude) > 10 / 180 * PI Then
+            If Math.Abs(Longitude) > 10 / 180 * JP_Pi Then
                 heurehh = HeureDemandée - Dsst
             End If
 
             'calcul de l'angle d'incidence du rayon solaire i avec le style
-            CotAnHo = 1 / Math.Tan(heurehh * (PI / 180))
+            CotAnHo = 1 / Math.Tan(heurehh * (JP_Pi / 180))
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             Atab = Math.Atan(TanAtab)
 
             'calcul de l'azimuth du soleil Az
-            Azimuth = PI - Atab
+            Azimuth = JP_Pi - Atab
 
             'calcul de l'angle entre la sous-style Atab et le sstAtSst
             Dim DifferenceAzimuth As Double = AtSst - Atab
@@ -511,8 +511,8 @@ Partial Public Class FrmCentreInaccessible
 
             'recherche du signe de l'angle Beta en cas de Z > 90° donc Beta négatif
             Dim Différence As Double = PosStyleRécup - Azimuth
-            If Math.Abs(Différence) >= PI / 2 Then
-                BetabisEnRadiansINAC = PI - BetabisEnRadiansINAC
+            If Math.Abs(Différence) >= JP_Pi / 2 Then
+                BetabisEnRadiansINAC = JP_Pi - BetabisEnRadiansINAC
             End If
 
             If CentrePosition = 2 Then abCENTREposition2()
@@ -529,7 +529,7 @@ Partial Public Class FrmCentreInaccessible
             Dim De As Double = Math.Sqrt((Math.Abs(XcentreINAC - xPA)) ^ 2 + (Math.Abs(YcentreINAC - yPA)) ^ 2)
 
             'calcul des coordonnées du point L'
-            Dim ALionINACSvers As Double = BetabisEnRadiansINAC + DECdoubleNORMALEheureEtéminutes * (PI / 180)
+            Dim ALionINACSvers As Double = BetabisEnRadiansINAC + DECdoubleNORMALEheureEtéminutes * (JP_Pi / 180)
             Dim xPLbis As Double
             xPLbis = lgTS * Math.Tan(ALionINACSvers) + yST
             Dim xL As Double

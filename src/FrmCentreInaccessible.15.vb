@@ -80,7 +80,7 @@ Partial Public Class FrmCentreInaccessible
 
             HeureDemandée = ((DLH + 1500 * (c - 1)) / 1500) * 15
             '        Correction du Temps Moyen en longitude reelle
-            Cor = LgCor * (180 / PI)
+            Cor = LgCor * (180 / JP_Pi)
             For b = 1 To 48
 
                 '        Calcul de l'Hauteur d'Heures
@@ -162,7 +162,7 @@ Partial Public Class FrmCentreInaccessible
                 ' 5.7832.
                 If Atab > 0 Then
                     Atab = -(3.14159265358979 - Atab)
-                    Azimuth = PI - Atab
+                    Azimuth = JP_Pi - Atab
                 End If
                 If Atab > 0 Then Azimuth = Atab
 
@@ -178,7 +178,7 @@ Partial Public Class FrmCentreInaccessible
 
                 ' ATots lies in [0, π/2] after Abs. When Azimuth is a quarter turn or more from
                 ' PosStyleRécup, it is reflected to π - ATots.
-                If Math.Abs(PosStyleRécup - Azimuth) >= PI / 2 Then ATots = PI - ATots
+                If Math.Abs(PosStyleRécup - Azimuth) >= JP_Pi / 2 Then ATots = JP_Pi - ATots
                 '        Calculs du Nouveau Centre du Cartouche
                 '         dans la Nouvelle Position
 
@@ -201,7 +201,7 @@ Partial Public Class FrmCentreInaccessible
 
                 ' 2 * (PI / 360) turns the scaled declination from degrees into radians before it
                 ' is taken from ATots.
-                ATRbr = ATots - (Dcl) * (2 * (PI / 360))
+                ATRbr = ATots - (Dcl) * (2 * (JP_Pi / 360))
 
                 '        Calcul long de l'ombre du Style sur la ligne
                 '        en fonction de l'heure de l'iteration(r et z)
@@ -294,7 +294,7 @@ Partial Public Class FrmCentreInaccessible
             HeureDemandée = ((DLH + 1500 * (c - 1)) / 1500) * 15
 
             '        Correction du Temps Moyen en longitude reelle
-            Cor = LgCor * (180 / PI)
+            Cor = LgCor * (180 / JP_Pi)
             ' EqTpHL must reach index 96.
             For b = 48 To 96
 
@@ -372,7 +372,7 @@ Partial Public Class FrmCentreInaccessible
 
                 If Atab > 0 Then
                     Atab = -(3.14159265358979 - Atab)
-                    Azimuth = PI - Atab
+                    Azimuth = JP_Pi - Atab
                 End If
                 If Atab > 0 Then Azimuth = Atab
 
@@ -384,7 +384,7 @@ Partial Public Class FrmCentreInaccessible
                 ssom = CDbl(Math.Sqrt(Math.Pow(Math.Abs(XCSs), 2) + Math.Pow(StyleDroitinac, 2)))
                 ATots = Math.Abs(Math.Atan(ssom / YCSs))
 
-                If Math.Abs(PosStyleRécup - Azimuth) >= PI / 2 Then ATots = PI - ATots
+                If Math.Abs(PosStyleRécup - Azimuth) >= JP_Pi / 2 Then ATots = JP_Pi - ATots
 
                 If CentrePosition = 2 Then Call abCENTREposition2() 'uniquement si le style est valide
                 If CentrePosition = 3 Then Call abCENTREposition3() 'uniquement si le style est valide
@@ -401,7 +401,7 @@ Partial Public Class FrmCentreInaccessible
 
                 KCsAg = Math.Sqrt(Math.Pow(Math.Abs(XcentreINAC - xPA), 2) + Math.Pow(Math.Abs(YcentreINAC - yPA), 2))
 
-                ATRbr = ATots - (Dcl) * (2 * (PI / 360))
+                ATRbr = ATots - (Dcl) * (2 * (JP_Pi / 360))
 
                 '        Calcul long de l'ombre du Style sur la ligne
                 '        en fonction de l'heure de l'iteration(r et z)
@@ -494,7 +494,7 @@ Partial Public Class FrmCentreInaccessible
             '        (Lg)
             HeureDemandée = ((DLH + 1500 * (c - 1)) / 1500) * 15
 
-            Cor = LgCor * (180 / PI)
+            Cor = LgCor * (180 / JP_Pi)
 
             If Math.Abs(Longitude) <= 0.17453292519943278 Then
 
@@ -517,7 +517,7 @@ Partial Public Class FrmCentreInaccessible
 
             If Atab > 0 Then
                 Atab = -(3.14159265358979 - Atab)
-                Azimuth = PI - Atab
+                Azimuth = JP_Pi - Atab
             End If
             If Atab > 0 Then Azimuth = Atab
 
@@ -529,7 +529,7 @@ Partial Public Class FrmCentreInaccessible
             ssom = CDbl(Math.Sqrt(Math.Pow(Math.Abs(XCSs), 2) + Math.Pow(StyleDroitinac, 2)))
             ATots = Math.Abs(Math.Atan(ssom / YCSs))
 
-            If Math.Abs(PosStyleRécup - Azimuth) >= PI / 2 Then ATots = PI - ATots
+            If Math.Abs(PosStyleRécup - Azimuth) >= JP_Pi / 2 Then ATots = JP_Pi - ATots
 
             If CentrePosition = 2 Then Call abCENTREposition2() 'uniquement si le style est valide
             If CentrePosition = 3 Then Call abCENTREposition3() 'uniquement si le style est valide
@@ -543,7 +543,7 @@ Partial Public Class FrmCentreInaccessible
 
             KCsAg = CDbl(Math.Sqrt(Math.Pow(Math.Abs(XcentreINAC - xPA), 2) + (Math.Pow(Math.Abs(YcentreINAC - yPA), 2))))
 
-            ATRbr = ATots - (Dcl) * (2 * (PI / 360))
+            ATRbr = ATots - (Dcl) * (2 * (JP_Pi / 360))
 
             rrrSommet = (ssom * Math.Tan(ATRbr)) + (YCSs)
 

@@ -23,7 +23,7 @@ Partial Public Class FrmCentreInaccessible
         DecliAvrAou = JP_AVR_AOU * 0.01570796326794895
         DecliMaiJuil = JP_MAI_JUIL * 0.01570796326794895
         DecliJuin = JP_JUIN * 0.01570796326794895
-        Dim LongitudeDeg As Double = Longitude * PI180INV
+        Dim LongitudeDeg As Double = Longitude * JP_RDD
 
         TanLat = System.Math.Tan(RécupLat)
 
@@ -39,8 +39,8 @@ Partial Public Class FrmCentreInaccessible
         ' If |tan(lat)·tan(decl)| exceeds 1, Math.Acos returns NaN and every rise, set and hour
         ' value for that date becomes NaN.
         CosAnho = (TanLat) * Math.Tan(DecliDec)  'E.E.1.
-        HeureLever = Math.Acos(CosAnho) * PI180INV 'E.E.2.
-        HeureCoucher = 360 - (Math.Acos(CosAnho) * PI180INV) 'E.E.3.
+        HeureLever = Math.Acos(CosAnho) * JP_RDD 'E.E.2.
+        HeureCoucher = 360 - (Math.Acos(CosAnho) * JP_RDD) 'E.E.3.
 
         CooTbi(0).LeverDEG = HeureLever
         CooTbi(0).CoucherDEG = HeureCoucher
@@ -49,8 +49,8 @@ Partial Public Class FrmCentreInaccessible
         ' Radian fields are hour angles centred on noon. At the equinox, acos(0) = 90°, so Lever =
         ' -π/2 and Coucher = 270° - 180° = +π/2. They are set before the longitude shift, so they
         ' never include it.
-        CooTbi(0).Lever = -(PI - HeureLever * PI180)
-        CooTbi(0).Coucher = HeureCoucher * PI180 - PI
+        CooTbi(0).Lever = -(JP_Pi - HeureLever * JP_DDR)
+        CooTbi(0).Coucher = HeureCoucher * JP_DDR - JP_Pi
         ' Only the degree fields take the longitude; both ends move by the same amount, so the day
         ' length below is unchanged.
         If flagGreenwich Then
@@ -94,14 +94,14 @@ Partial Public Class FrmCentreInaccessible
         TBi(14).TeDate = "21Jan./22Nov."
         TBi(14).TeDeclinaison = "-20°04'44''"
         CosAnho = (TanLat) * Math.Tan(DecliJanNov) 'E.E.1.
-        HeureLever = Math.Acos(CosAnho) * PI180INV 'E.E.2.
-        HeureCoucher = 360 - (Math.Acos(CosAnho) * PI180INV) 'E.E.3.
+        HeureLever = Math.Acos(CosAnho) * JP_RDD 'E.E.2.
+        HeureCoucher = 360 - (Math.Acos(CosAnho) * JP_RDD) 'E.E.3.
         CooTbi(1).LeverDEG = HeureLever
         CooTbi(1).CoucherDEG = HeureCoucher
 
         CooTbi(1).Décli = DecliJanNov
-        CooTbi(1).Lever = -(PI - HeureLever * PI180)
-        CooTbi(1).Coucher = HeureCoucher * PI180 - PI
+        CooTbi(1).Lever = -(JP_Pi - HeureLever * JP_DDR)
+        CooTbi(1).Coucher = HeureCoucher * JP_DDR - JP_Pi
         If flagGreenwich Then
             HeureLever = HeureLever + LongitudeDeg
             HeureCoucher = HeureCoucher + LongitudeDeg
@@ -131,14 +131,14 @@ Partial Public Class FrmCentreInaccessible
         TBi(28).TeDate = "21Fev./21Oct."
         TBi(28).TeDeclinaison = "-10°48'16''"
         CosAnho = (TanLat) * Math.Tan(DecliFevOct) 'E.E.1.
-        HeureLever = Math.Acos(CosAnho) * PI180INV 'E.E.2.
-        HeureCoucher = 360 - (Math.Acos(CosAnho) * PI180INV) 'E.E.3.
+        HeureLever = Math.Acos(CosAnho) * JP_RDD 'E.E.2.
+        HeureCoucher = 360 - (Math.Acos(CosAnho) * JP_RDD) 'E.E.3.
         CooTbi(2).LeverDEG = HeureLever
         CooTbi(2).CoucherDEG = HeureCoucher
 
         CooTbi(2).Décli = DecliFevOct
-        CooTbi(2).Lever = -(PI - HeureLever * PI180)
-        CooTbi(2).Coucher = HeureCoucher * PI180 - PI
+        CooTbi(2).Lever = -(JP_Pi - HeureLever * JP_DDR)
+        CooTbi(2).Coucher = HeureCoucher * JP_DDR - JP_Pi
         If flagGreenwich Then
             HeureLever = HeureLever + LongitudeDeg
             HeureCoucher = HeureCoucher + LongitudeDeg
@@ -167,15 +167,15 @@ Partial Public Class FrmCentreInaccessible
         TBi(42).TeDate = "20Mars/22Sept."
         TBi(42).TeDeclinaison = "0°00'00''"
         CosAnho = (TanLat) * Math.Tan(DecliMarSep) 'E.E.1.
-        HeureLever = Math.Acos(CosAnho) * PI180INV 'E.E.2.
-        HeureCoucher = 360 - (Math.Acos(CosAnho) * PI180INV) 'E.E.3.
+        HeureLever = Math.Acos(CosAnho) * JP_RDD 'E.E.2.
+        HeureCoucher = 360 - (Math.Acos(CosAnho) * JP_RDD) 'E.E.3.
 
         CooTbi(3).LeverDEG = HeureLever
         CooTbi(3).CoucherDEG = HeureCoucher
 
         CooTbi(3).Décli = DecliMarSep
-        CooTbi(3).Lever = -(PI - HeureLever * PI180)
-        CooTbi(3).Coucher = HeureCoucher * PI180 - PI
+        CooTbi(3).Lever = -(JP_Pi - HeureLever * JP_DDR)
+        CooTbi(3).Coucher = HeureCoucher * JP_DDR - JP_Pi
         If flagGreenwich Then
             HeureLever = HeureLever + LongitudeDeg
             HeureCoucher = HeureCoucher + LongitudeDeg
@@ -204,14 +204,14 @@ Partial Public Class FrmCentreInaccessible
         TBi(56).TeDate = "21Avr./22Août"
         TBi(56).TeDeclinaison = "+11°59'04''"
         CosAnho = (TanLat) * Math.Tan(DecliAvrAou) 'E.E.1.
-        HeureLever = Math.Acos(CosAnho) * PI180INV 'E.E.2.
-        HeureCoucher = 360 - (Math.Acos(CosAnho) * PI180INV) 'E.E.3.
+        HeureLever = Math.Acos(CosAnho) * JP_RDD 'E.E.2.
+        HeureCoucher = 360 - (Math.Acos(CosAnho) * JP_RDD) 'E.E.3.
         CooTbi(4).LeverDEG = HeureLever
         CooTbi(4).CoucherDEG = HeureCoucher
 
         CooTbi(4).Décli = DecliAvrAou
-        CooTbi(4).Lever = -(PI - HeureLever * PI180)
-        CooTbi(4).Coucher = HeureCoucher * PI180 - PI
+        CooTbi(4).Lever = -(JP_Pi - HeureLever * JP_DDR)
+        CooTbi(4).Coucher = HeureCoucher * JP_DDR - JP_Pi
         If flagGreenwich Then
             HeureLever = HeureLever + LongitudeDeg
             HeureCoucher = HeureCoucher + LongitudeDeg
@@ -239,15 +239,15 @@ Partial Public Class FrmCentreInaccessible
         TBi(70).TeDate = "22Mai/22Juil."
         TBi(70).TeDeclinaison = "+20°19'29''"
         CosAnho = (TanLat) * Math.Tan(DecliMaiJuil) 'E.E.1.
-        HeureLever = Math.Acos(CosAnho) * PI180INV 'E.E.2.
-        HeureCoucher = 360 - (Math.Acos(CosAnho) * PI180INV) 'E.E.3.
+        HeureLever = Math.Acos(CosAnho) * JP_RDD 'E.E.2.
+        HeureCoucher = 360 - (Math.Acos(CosAnho) * JP_RDD) 'E.E.3.
 
         CooTbi(5).LeverDEG = HeureLever
         CooTbi(5).CoucherDEG = HeureCoucher
 
         CooTbi(5).Décli = DecliMaiJuil
-        CooTbi(5).Lever = -(PI - HeureLever * PI180)
-        CooTbi(5).Coucher = HeureCoucher * PI180 - PI
+        CooTbi(5).Lever = -(JP_Pi - HeureLever * JP_DDR)
+        CooTbi(5).Coucher = HeureCoucher * JP_DDR - JP_Pi
         If flagGreenwich Then
             HeureLever = HeureLever + LongitudeDeg
             HeureCoucher = HeureCoucher + LongitudeDeg
@@ -275,14 +275,14 @@ Partial Public Class FrmCentreInaccessible
         TBi(84).TeDate = "21Juin"
         TBi(84).TeDeclinaison = "+23°26'03''"
         CosAnho = (TanLat) * Math.Tan(DecliJuin) 'E.E.1.
-        HeureLever = Math.Acos(CosAnho) * PI180INV 'E.E.2.
-        HeureCoucher = 360 - (Math.Acos(CosAnho) * PI180INV) 'E.E.3.
+        HeureLever = Math.Acos(CosAnho) * JP_RDD 'E.E.2.
+        HeureCoucher = 360 - (Math.Acos(CosAnho) * JP_RDD) 'E.E.3.
         CooTbi(6).LeverDEG = HeureLever
         CooTbi(6).CoucherDEG = HeureCoucher
 
         CooTbi(6).Décli = DecliJuin
-        CooTbi(6).Lever = -(PI - HeureLever * PI180)
-        CooTbi(6).Coucher = HeureCoucher * PI180 - PI
+        CooTbi(6).Lever = -(JP_Pi - HeureLever * JP_DDR)
+        CooTbi(6).Coucher = HeureCoucher * JP_DDR - JP_Pi
         If flagGreenwich Then
             HeureLever = HeureLever + LongitudeDeg
             HeureCoucher = HeureCoucher + LongitudeDeg
@@ -367,19 +367,19 @@ Partial Public Class FrmCentreInaccessible
                     ' The last sample is pinned to +Epsilon instead of using the accumulated step.
                     If i = 188 Then DecliTempo = Epsilon * 0.01570796326794895
                     CosAnho = TanLat * Math.Tan(DecliTempo) 'E.E.1.
-                    AuxLever = Math.Acos(CosAnho) * PI180INV 'E.E.2.
-                    AuxCoucher = 360 - (Math.Acos(CosAnho) * PI180INV) 'E.E.3.
+                    AuxLever = Math.Acos(CosAnho) * JP_RDD 'E.E.2.
+                    AuxCoucher = 360 - (Math.Acos(CosAnho) * JP_RDD) 'E.E.3.
                     DeltaHeure = (Math.Abs(AuxCoucher - AuxLever)) / 12 'E.E.4.
                     ' Hour j lies j twelfths of the day after sunrise. At the equinox, hour 6
                     ' gives 90° + 6 × 15° = 180°.
-                    HeureTournante = ((AuxLever * PI180) + ((DeltaHeure * j) * PI180)) 'E.E.5.
+                    HeureTournante = ((AuxLever * JP_DDR) + ((DeltaHeure * j) * JP_DDR)) 'E.E.5.
                     If HeureTournante > LGmaxRad Then Exit For
                     CotAnHo = 1 / Math.Tan(HeureTournante) 'E.E.6.
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat) 'E.E.7.
                     ' Math.Atan returns only -π/2..π/2, so Atab never reaches the opposite
                     ' half-plane.
                     Atab = Math.Atan(TanAtab) 'E.E.8.
-                    Gisement = (Origine - (Atab * PI180INV)) * PI180 'E.E.9.
+                    Gisement = (Origine - (Atab * JP_RDD)) * JP_DDR 'E.E.9.
                     ' The 0.01 margin keeps points lying exactly on the horizon limit.
                     LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab)) - 0.01 'E.E.17.
                     AngGiso = AtSst - Atab
@@ -392,8 +392,8 @@ Partial Public Class FrmCentreInaccessible
                     AngGi2 = Math.Abs(Math.Atan(DHyt / DHxt))
 
                     'cas azimut negativo
-                    If Math.Abs((RécupPosStyle * PI180) - Gisement) >= PI / 2 Then
-                        AngGi2 = PI - AngGi2
+                    If Math.Abs((RécupPosStyle * JP_DDR) - Gisement) >= JP_Pi / 2 Then
+                        AngGi2 = JP_Pi - AngGi2
                     End If
                     AngSolHo = AngGi2 + DecliTempo
 
@@ -504,24 +504,24 @@ Partial Public Class FrmCentreInaccessible
                     DecliTempo = DecliInitiale + i * 0.0043633231299858195
                     If i = 188 Then DecliTempo = Epsilon * 0.01570796326794895
                     CosAnho = TanLat * Math.Tan(DecliTempo) 'E.E.1.
-                    AuxLever = Math.Acos(CosAnho) * PI180INV 'E.E.2.
-                    AuxCoucher = 360 - (Math.Acos(CosAnho) * PI180INV) 'E.E.3.
+                    AuxLever = Math.Acos(CosAnho) * JP_RDD 'E.E.2.
+                    AuxCoucher = 360 - (Math.Acos(CosAnho) * JP_RDD) 'E.E.3.
                     DeltaHeure = (Math.Abs(AuxCoucher - AuxLever)) / 12 'E.E.4.
-                    HeureTournante = (AuxLever * PI180) + ((DeltaHeure * j) * PI180)  'E.E.5.
+                    HeureTournante = (AuxLever * JP_DDR) + ((DeltaHeure * j) * JP_DDR)  'E.E.5.
 
                     If HeureTournante > LGmaxRad Then Exit For
                     CotAnHo = 1 / Math.Tan(HeureTournante) 'E.E.6.
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat) 'E.E.7.
                     Atab = Math.Atan(TanAtab) 'E.E.8.
-                    Gisement = (Origine - (Atab * PI180INV)) * PI180 'E.E.9.
+                    Gisement = (Origine - (Atab * JP_RDD)) * JP_DDR 'E.E.9.
                     LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab)) - 0.01 'E.E.17.
                     AngGiso = AtSst - Atab
                     DGt = SousStyleinac * Math.Sin(AngGiso)
                     DHxt = SousStyleinac * Math.Cos(AngGiso)
                     DHyt = Math.Sqrt((Math.Abs(DGt)) ^ 2 + StyleDroitinac ^ 2)
                     AngGi2 = Math.Abs(Math.Atan(DHyt / DHxt))
-                    If Math.Abs((RécupPosStyle * PI180) - Gisement) >= PI / 2 Then
-                        AngGi2 = PI - AngGi2
+                    If Math.Abs((RécupPosStyle * JP_DDR) - Gisement) >= JP_Pi / 2 Then
+                        AngGi2 = JP_Pi - AngGi2
                     End If
                     AngSolHo = AngGi2 + DecliTempo
 

@@ -45,7 +45,7 @@ Partial Public Class FrmCentreInaccessible
 
                 For H = 0 To 188
 
-                    Ht = DecliRad + (HOEnt / 60) * RAD * H
+                    Ht = DecliRad + (HOEnt / 60) * JP_DDR * H
                     ' The last step is pinned to +Epsilon, so the sweep ends there however far 188
                     ' steps of HOEnt would reach.
                     If H = 188 Then
@@ -59,14 +59,14 @@ Partial Public Class FrmCentreInaccessible
                     ' Hmax lies in [0, 180], so Diff is (360 - 2·Hmax)/12. For example, CosAnho =
                     ' 0 gives Hmax 90, Hmin 270 and Diff 15, which puts Dec 0, 6 and 12 at 90°,
                     ' 180° and 270°.
-                    Hmax = Math.Acos(CosAnho) * DEG
-                    Hmin = 360 - Math.Acos(CosAnho) * DEG
+                    Hmax = Math.Acos(CosAnho) * JP_RDD
+                    Hmin = 360 - Math.Acos(CosAnho) * JP_RDD
 
                     Diff = (Math.Abs(Hmin - Hmax) / 12)
 
                     ' Hmin = 360 - Hmax, so Dec 6 always lands on 180°. There Math.Tan is near
                     ' zero, and CotAnHo becomes very large rather than infinite.
-                    Lt = (Hmax * RAD + Diff * Dec * RAD)
+                    Lt = (Hmax * JP_DDR + Diff * Dec * JP_DDR)
 
                     ' Leaving the H loop keeps whatever this line has stored so far.
                     If Lt > LGmaxRad Then Exit For
@@ -99,7 +99,7 @@ Partial Public Class FrmCentreInaccessible
 
                     ' Beyond a quarter turn from the style position, ChainE is reflected to π -
                     ' ChainE, which lies in [π/2, π].
-                    If Math.Abs(RécupPosStyle * RAD - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
+                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
 
                     L6 = ChainE - Ht
 
@@ -194,19 +194,19 @@ Partial Public Class FrmCentreInaccessible
 
                 For H = 0 To 188
 
-                    Ht = DecliRad + (HOEnt / 60) * RAD * H
+                    Ht = DecliRad + (HOEnt / 60) * JP_DDR * H
                     If H = 188 Then
                         Ht = Epsilon * (3.14159265358979 / 200)
                     End If
 
                     CosAnho = TanLat * Math.Tan(Ht)
 
-                    Hmax = Math.Acos(CosAnho) * DEG
-                    Hmin = 360 - Math.Acos(CosAnho) * DEG
+                    Hmax = Math.Acos(CosAnho) * JP_RDD
+                    Hmin = 360 - Math.Acos(CosAnho) * JP_RDD
 
                     Diff = (Math.Abs(Hmin - Hmax) / 12)
 
-                    Lt = (Hmax * RAD + Diff * Dec * RAD)
+                    Lt = (Hmax * JP_DDR + Diff * Dec * JP_DDR)
 
                     CotAnHo = 1 / Math.Tan(Lt)
 
@@ -227,7 +227,7 @@ Partial Public Class FrmCentreInaccessible
                     ChainC = Math.Sqrt(Math.Abs(ChainB) ^ 2 + StyleDroitinac ^ 2)
                     ChainE = Math.Abs(Math.Atan(ChainC / ChainD))
 
-                    If Math.Abs(RécupPosStyle * RAD - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
+                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
 
                     L6 = ChainE - Ht
 
@@ -312,19 +312,19 @@ Partial Public Class FrmCentreInaccessible
 
                 For H = 0 To 188
 
-                    Ht = DecliRad + (HOEnt / 60) * RAD * H
+                    Ht = DecliRad + (HOEnt / 60) * JP_DDR * H
                     If H = 188 Then
                         Ht = Epsilon * (3.14159265358979 / 200)
                     End If
 
                     CosAnho = TanLat * Math.Tan(Ht)
 
-                    Hmax = Math.Acos(CosAnho) * DEG
-                    Hmin = 360 - Math.Acos(CosAnho) * DEG
+                    Hmax = Math.Acos(CosAnho) * JP_RDD
+                    Hmin = 360 - Math.Acos(CosAnho) * JP_RDD
 
                     Diff = (Math.Abs(Hmin - Hmax) / 12)
 
-                    Lt = (Hmax * RAD + Diff * Dec * RAD)
+                    Lt = (Hmax * JP_DDR + Diff * Dec * JP_DDR)
 
                     ' Lt below LGminRad ends the line before this step stores anything.
                     If Lt < LGminRad Then Exit For
@@ -334,7 +334,7 @@ Partial Public Class FrmCentreInaccessible
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                     Atab = Math.Atan(TanAtab)
 
-                    Gisement = (Origine - (Atab * DEG)) * RAD
+                    Gisement = (Origine - (Atab * JP_RDD)) * JP_DDR
                     ' As Atab nears ±π/2 the limit grows without bound, so Pas < LimiteHorizon
                     ' rejects the sample.
                     LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab)) - BordBas
@@ -345,7 +345,7 @@ Partial Public Class FrmCentreInaccessible
                     ChainC = Math.Sqrt(Math.Abs(ChainB) ^ 2 + StyleDroitinac ^ 2)
                     ChainE = Math.Abs(Math.Atan(ChainC / ChainD))
 
-                    If Math.Abs(RécupPosStyle * RAD - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
+                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
 
                     L6 = ChainE + Ht
 
@@ -449,19 +449,19 @@ Partial Public Class FrmCentreInaccessible
 
                 For H = 0 To 188
 
-                    Ht = DecliRad + (HOEnt / 60) * RAD * H
+                    Ht = DecliRad + (HOEnt / 60) * JP_DDR * H
                     If H = 188 Then
                         Ht = Epsilon * (3.14159265358979 / 200)
                     End If
 
                     CosAnho = TanLat * Math.Tan(Ht)
 
-                    Hmax = Math.Acos(CosAnho) * DEG
-                    Hmin = 360 - Math.Acos(CosAnho) * DEG
+                    Hmax = Math.Acos(CosAnho) * JP_RDD
+                    Hmin = 360 - Math.Acos(CosAnho) * JP_RDD
 
                     Diff = (Math.Abs(Hmin - Hmax) / 12)
 
-                    Lt = (Hmax * RAD + Diff * Dec * RAD)
+                    Lt = (Hmax * JP_DDR + Diff * Dec * JP_DDR)
 
                     If Lt < LGminRad Then Exit For
 
@@ -470,7 +470,7 @@ Partial Public Class FrmCentreInaccessible
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                     Atab = Math.Atan(TanAtab)
 
-                    Gisement = (Origine - (Atab * DEG)) * RAD
+                    Gisement = (Origine - (Atab * JP_RDD)) * JP_DDR
                     LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab)) - BordBas
 
                     ChainA = AtSst - Atab
@@ -479,7 +479,7 @@ Partial Public Class FrmCentreInaccessible
                     ChainC = Math.Sqrt(Math.Abs(ChainB) ^ 2 + StyleDroitinac ^ 2)
                     ChainE = Math.Abs(Math.Atan(ChainC / ChainD))
 
-                    If Math.Abs(RécupPosStyle * RAD - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
+                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
 
                     L6 = ChainE + Ht
 
@@ -570,7 +570,7 @@ Partial Public Class FrmCentreInaccessible
         ' NaN; in those cases the previous value stays.
         Origine = 3.14159265358979
         '***************************************************************************************************
-        If Lat * DEG <= 58 Then
+        If Lat * JP_RDD <= 58 Then
 
             ReDim HTempo(13, 2)
 
@@ -580,19 +580,19 @@ Partial Public Class FrmCentreInaccessible
 
                 For H = 0 To 188
 
-                    Ht = DecliRad + (HOEnt / 60) * RAD * H
+                    Ht = DecliRad + (HOEnt / 60) * JP_DDR * H
                     If H = 188 Then
                         Ht = Epsilon * (3.14159265358979 / 200)
                     End If
 
                     CosAnho = TanLat * Math.Tan(Ht)
 
-                    Hmax = Math.Acos(CosAnho) * DEG
-                    Hmin = 360 - Math.Acos(CosAnho) * DEG
+                    Hmax = Math.Acos(CosAnho) * JP_RDD
+                    Hmin = 360 - Math.Acos(CosAnho) * JP_RDD
 
                     Diff = (Math.Abs(Hmin - Hmax) / 12)
 
-                    Lt = (Hmax * RAD + Diff * Dec * RAD)
+                    Lt = (Hmax * JP_DDR + Diff * Dec * JP_DDR)
 
                     If Dec = 6 Then Lt = Lt + 0.00001
 
@@ -612,7 +612,7 @@ Partial Public Class FrmCentreInaccessible
                     If Atab > 0 Then Atab = -(3.14159265358979 - Atab)
                     If Lt <= 3.14159265358979 And Atab < 0 Then Atab += 3.14159265358979
 
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement * RAD))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement * JP_DDR))
 
                     ChainA = AtSst - Atab
                     ChainB = SousStyleinac * Math.Sin(ChainA)
@@ -620,7 +620,7 @@ Partial Public Class FrmCentreInaccessible
                     ChainC = Math.Sqrt(Math.Abs(ChainB) ^ 2 + StyleDroitinac ^ 2)
                     ChainE = Math.Abs(Math.Atan(ChainC / ChainD))
 
-                    If Math.Abs(RécupPosStyle * RAD - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
+                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
 
                     L6 = ChainE - Ht
 
@@ -708,7 +708,7 @@ Partial Public Class FrmCentreInaccessible
         '** NON ET Lat > 58*******************************************************************************
         '**********************************************************************************************
 
-        If Lat * DEG > 58 Then ' mode Polaire mais pas de soleil à minuit
+        If Lat * JP_RDD > 58 Then ' mode Polaire mais pas de soleil à minuit
 
             ReDim HTempo(13, 189)
 
@@ -718,19 +718,19 @@ Partial Public Class FrmCentreInaccessible
 
                 For H = 0 To 188
 
-                    Ht = DecliRad + (HOEnt / 60) * RAD * H
+                    Ht = DecliRad + (HOEnt / 60) * JP_DDR * H
                     If H = 188 Then
                         Ht = Epsilon * (3.14159265358979 / 200)
                     End If
 
                     CosAnho = TanLat * Math.Tan(Ht)
 
-                    Hmax = Math.Acos(CosAnho) * DEG
-                    Hmin = 360 - Math.Acos(CosAnho) * DEG
+                    Hmax = Math.Acos(CosAnho) * JP_RDD
+                    Hmin = 360 - Math.Acos(CosAnho) * JP_RDD
 
                     Diff = (Math.Abs(Hmin - Hmax) / 12)
 
-                    Lt = (Hmax * RAD + Diff * Dec * RAD)
+                    Lt = (Hmax * JP_DDR + Diff * Dec * JP_DDR)
 
                     CotAnHo = 1 / Math.Tan(Lt)
 
@@ -746,7 +746,7 @@ Partial Public Class FrmCentreInaccessible
                     If Atab > 0 Then Atab = -(3.14159265358979 - Atab)
                     If Lt <= 3.14159265358979 And Atab < 0 Then Atab += 3.14159265358979
 
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement * RAD))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement * JP_DDR))
 
                     ChainA = AtSst - Atab
                     ChainB = SousStyleinac * Math.Sin(ChainA)
@@ -754,7 +754,7 @@ Partial Public Class FrmCentreInaccessible
                     ChainC = Math.Sqrt(Math.Abs(ChainB) ^ 2 + StyleDroitinac ^ 2)
                     ChainE = Math.Abs(Math.Atan(ChainC / ChainD))
 
-                    If Math.Abs(RécupPosStyle * RAD - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
+                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
 
                     L6 = ChainE - Ht
 

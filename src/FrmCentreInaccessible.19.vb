@@ -3,14 +3,14 @@ Partial Public Class FrmCentreInaccessible
 
     Private Sub NORDestHeuresITALIQUES()
 
-        Dim ConvRADdeg As Double = 180 / PI 'Coefficient de conversion radians -> degrés
-        Dim ConvdegRAD As Double = PI / 180 'Coefficient de conversion degrés -> radians
+        Dim ConvRADdeg As Double = 180 / JP_Pi 'Coefficient de conversion radians -> degrés
+        Dim ConvdegRAD As Double = JP_Pi / 180 'Coefficient de conversion degrés -> radians
 
         Dim AtfLat As Double = RécupLat
         Dim TanFiLat As Double = Math.Tan(AtfLat)
         ' PI / 200 reads Epsilon in grads, where 200 grads make PI radians. The sweep starts at
         ' -Epsilon.
-        Dim Declinaison As Double = -Epsilon * (PI / 200)
+        Dim Declinaison As Double = -Epsilon * (JP_Pi / 200)
         Dim DecReduite As Double = Declinaison
         Dim DTrav As Double
         Dim ArcL As Double
@@ -35,7 +35,7 @@ Partial Public Class FrmCentreInaccessible
                 DecReduite = Declinaison + PasRad * i2
                 ' The last step is pinned to +Epsilon, so the sweep always ends on the far extreme
                 ' whatever the 0.25° grid reaches. 187 steps cover only 46.75°.
-                If i2 = 188 Then DecReduite = Epsilon * (PI / 200)
+                If i2 = 188 Then DecReduite = Epsilon * (JP_Pi / 200)
                 ' Math.Acos returns NaN when this exceeds 1 in magnitude. NaN then runs through
                 ' every later value, and every comparison with it is False, so no point is taken.
                 CosAnho = TanFiLat * Math.Tan(DecReduite)
@@ -70,7 +70,7 @@ Partial Public Class FrmCentreInaccessible
                 ' infinity and Atan gives PI/2; the next line moves the angle past a right angle
                 ' when the bearing is that far from the style.
                 Dim NewAlpha As Double = Math.Abs(Math.Atan(NewHypo / SmallV))
-                If Math.Abs(RécupPosStyle * ConvdegRAD - Gisement) >= PI / 2 Then NewAlpha = PI - NewAlpha
+                If Math.Abs(RécupPosStyle * ConvdegRAD - Gisement) >= JP_Pi / 2 Then NewAlpha = JP_Pi - NewAlpha
                 Dim AtObs As Double = NewAlpha + DecReduite
                 ' LatInterRad is the distance along the hour line from the centre. Hginac is its
                 ' vertical part and is compared with Horizon.
@@ -104,7 +104,7 @@ Partial Public Class FrmCentreInaccessible
 
 
                     ' Hours past the twelfth are dropped on this side of the half turn.
-                    If i1 > 12 And Gisement < PI Then
+                    If i1 > 12 And Gisement < JP_Pi Then
                         HItaliq(i1, 0).NH = Nothing
                         HItaliq(i1, 0).x1 = 0
                         HItaliq(i1, 0).y1 = 0
@@ -156,12 +156,12 @@ Partial Public Class FrmCentreInaccessible
     Private Sub NORDestHeuresITALIQUESest()
 
         'HORIZON
-        Dim ConvRADdeg As Double = 180 / PI 'Coefficient de conversion radians -> degrés
-        Dim ConvdegRAD As Double = PI / 180 'Coefficient de conversion degrés -> radians
+        Dim ConvRADdeg As Double = 180 / JP_Pi 'Coefficient de conversion radians -> degrés
+        Dim ConvdegRAD As Double = JP_Pi / 180 'Coefficient de conversion degrés -> radians
 
         Dim AtfLat As Double = RécupLat
         Dim TanFiLat As Double = Math.Tan(AtfLat)
-        Dim Declinaison As Double = -Epsilon * (PI / 200)
+        Dim Declinaison As Double = -Epsilon * (JP_Pi / 200)
         Dim DecReduite As Double
         Dim DTrav As Double
         Dim Pas As Double
@@ -183,7 +183,7 @@ Partial Public Class FrmCentreInaccessible
 
             For i2 As Integer = 0 To 188
                 DecReduite = Declinaison + PasRad * i2
-                If i2 = 188 Then DecReduite = Epsilon * (PI / 200)
+                If i2 = 188 Then DecReduite = Epsilon * (JP_Pi / 200)
                 CosAnho = TanFiLat * Math.Tan(DecReduite)
                 DTrav = Math.Acos(CosAnho) * ConvRADdeg
                 Dim ArcsinL As Double = (360 - Math.Acos(CosAnho) * ConvRADdeg)
@@ -197,19 +197,19 @@ Partial Public Class FrmCentreInaccessible
                 ' missing half-turn. For example, Atab = -0.3 gives Origine = PI and Gisement =
                 ' 2.84.
                 If Atab >= 0 Then Origine = 0
-                If Atab < 0 Then Origine = PI
-                If TempRad > PI And Atab > 0 Then Origine = PI
+                If Atab < 0 Then Origine = JP_Pi
+                If TempRad > JP_Pi And Atab > 0 Then Origine = JP_Pi
                 ' Gisement must take Atab before the next two lines shift Atab into the far
                 ' half-turn; swapping the order moves the line's bearing too.
                 Gisement = Origine + Atab
-                If Atab < 0 Then Atab += PI
-                If TempRad > PI And Atab > 0 Then Atab += PI
+                If Atab < 0 Then Atab += JP_Pi
+                If TempRad > JP_Pi And Atab > 0 Then Atab += JP_Pi
                 Dim DeltaVert As Double = AtSst - Atab
                 Dim GrandV As Double = SousStyleinac * Math.Sin(DeltaVert)
                 Dim SmallV As Double = SousStyleinac * Math.Cos(DeltaVert)
                 Dim NewHypo As Double = Math.Sqrt(Math.Pow(Math.Abs(GrandV), 2) + Math.Pow(StyleDroitinac, 2))
                 Dim NewAlpha As Double = Math.Abs(Math.Atan(NewHypo / SmallV))
-                If Math.Abs(RécupPosStyle * ConvdegRAD - Gisement) >= PI / 2 Then NewAlpha = PI - NewAlpha
+                If Math.Abs(RécupPosStyle * ConvdegRAD - Gisement) >= JP_Pi / 2 Then NewAlpha = JP_Pi - NewAlpha
                 Dim AtObs As Double = NewAlpha - DecReduite
                 LatInterRad = NewHypo * Math.Tan(AtObs) + SmallV
                 Hginac = CSng(LatInterRad * Math.Cos(Gisement))
@@ -279,11 +279,11 @@ Partial Public Class FrmCentreInaccessible
 
     Private Sub NORDouestHeuresITALIQUES()
         'HORIZON
-        Dim ConvRADdeg As Double = 180 / PI 'Coefficient de conversion radians -> degrés
-        Dim ConvdegRAD As Double = PI / 180 'Coefficient de conversion degrés -> radians
+        Dim ConvRADdeg As Double = 180 / JP_Pi 'Coefficient de conversion radians -> degrés
+        Dim ConvdegRAD As Double = JP_Pi / 180 'Coefficient de conversion degrés -> radians
         Dim AtfLat As Double = RécupLat
         Dim TanFiLat As Double = Math.Tan(AtfLat)
-        Dim Declinaison As Double = Epsilon * (PI / 200)
+        Dim Declinaison As Double = Epsilon * (JP_Pi / 200)
         Dim DecReduite As Double = Declinaison
         Dim PasRad As Double = 0.25 * ConvdegRAD
         Dim DTrav As Double
@@ -309,7 +309,7 @@ Partial Public Class FrmCentreInaccessible
 
             For i2 As Integer = 0 To 188
                 DecReduite = Declinaison - PasRad * i2
-                If i2 = 188 Then DecReduite = -Epsilon * (PI / 200)
+                If i2 = 188 Then DecReduite = -Epsilon * (JP_Pi / 200)
 
                 CosAnho = TanFiLat * Math.Tan(DecReduite)
                 DTrav = Math.Acos(CosAnho) * ConvRADdeg
@@ -331,7 +331,7 @@ Partial Public Class FrmCentreInaccessible
                 Dim SmallV As Double = SousStyleinac * Math.Cos(DeltaVert)
                 Dim NewHypo As Double = Math.Sqrt(Math.Pow(Math.Abs(GrandV), 2) + Math.Pow(StyleDroitinac, 2))
                 Dim NewAlpha As Double = Math.Abs(Math.Atan(NewHypo / SmallV))
-                If Math.Abs(RécupPosStyle * ConvdegRAD - Gisement) >= PI / 2 Then NewAlpha = PI - NewAlpha
+                If Math.Abs(RécupPosStyle * ConvdegRAD - Gisement) >= JP_Pi / 2 Then NewAlpha = JP_Pi - NewAlpha
                 Dim AtObs As Double = NewAlpha + DecReduite
                 LatInterRad = NewHypo * Math.Tan(AtObs) + SmallV
                 Hginac = LatInterRad * Math.Cos(Gisement)
@@ -361,7 +361,7 @@ Partial Public Class FrmCentreInaccessible
                         TrouveH = False
                     End If
                     ' The first six hours are dropped past the half turn.
-                    If i1 < 6 And Gisement > PI Then
+                    If i1 < 6 And Gisement > JP_Pi Then
                         HItaliq(i1, 0).NH = Nothing
                         HItaliq(i1, 0).x1 = 0
                         HItaliq(i1, 0).y1 = 0
@@ -369,7 +369,7 @@ Partial Public Class FrmCentreInaccessible
                     End If
 
                     ' The first five samples, i2 0 to 4, are exempt from the Atab check.
-                    If i2 > 4 And Gisement < PI Then
+                    If i2 > 4 And Gisement < JP_Pi Then
                         If Atab > Phi Then
                             HItaliq(i1, 0).NH = Nothing
                             HItaliq(i1, 0).x1 = 0
@@ -428,11 +428,11 @@ Partial Public Class FrmCentreInaccessible
 
     Private Sub NORDouestHeuresITALIQUESouest()
         'HORIZON
-        Dim ConvRADdeg As Double = 180 / PI 'Coefficient de conversion radians -> degrés
-        Dim ConvdegRAD As Double = PI / 180 'Coefficient de conversion degrés -> radians
+        Dim ConvRADdeg As Double = 180 / JP_Pi 'Coefficient de conversion radians -> degrés
+        Dim ConvdegRAD As Double = JP_Pi / 180 'Coefficient de conversion degrés -> radians
         Dim AtfLat As Double = RécupLat
         Dim TanFiLat As Double = Math.Tan(AtfLat)
-        Dim Declinaison As Double = -Epsilon * (PI / 200)
+        Dim Declinaison As Double = -Epsilon * (JP_Pi / 200)
         Dim DecReduite As Double
         Dim PasRad As Double = 0.25 * ConvdegRAD
         Dim DTrav As Double
@@ -441,7 +441,7 @@ Partial Public Class FrmCentreInaccessible
         Dim Hginac As Single
         Dim LatInterRad As Double
 
-        Origine = PI
+        Origine = JP_Pi
 
         Pas = 15.0#
         ReDim HItaliq(25, 2)
@@ -451,7 +451,7 @@ Partial Public Class FrmCentreInaccessible
 
             For i2 As Integer = 0 To 188
                 DecReduite = Declinaison + PasRad * i2
-                If i2 = 188 Then DecReduite = Epsilon * (PI / 200)
+                If i2 = 188 Then DecReduite = Epsilon * (JP_Pi / 200)
                 CosAnho = TanFiLat * Math.Tan(DecReduite)
 
                 DTrav = Math.Acos(CosAnho) * ConvRADdeg
@@ -462,24 +462,24 @@ Partial Public Class FrmCentreInaccessible
                 CotAnHo = 1.0# / Math.Tan(TempRad)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                 Atab = Math.Atan(TanAtab)
-                If TempRad = PI Then
+                If TempRad = JP_Pi Then
                     Atab += 0.0003
-                    Origine = PI
+                    Origine = JP_Pi
                 End If
-                If TempRad < PI And Atab < 0 Then Origine = PI
-                If TempRad > PI And Atab < 0 Then Origine = PI * 2
-                If Atab >= 0 Then Origine = PI
+                If TempRad < JP_Pi And Atab < 0 Then Origine = JP_Pi
+                If TempRad > JP_Pi And Atab < 0 Then Origine = JP_Pi * 2
+                If Atab >= 0 Then Origine = JP_Pi
                 Gisement = Origine + Atab
-                If Atab > 0 Then Atab = -(PI - Atab)
-                If TempRad <= PI And Atab < 0 Then Atab += PI
-                If TempRad = PI Then Atab += PI
+                If Atab > 0 Then Atab = -(JP_Pi - Atab)
+                If TempRad <= JP_Pi And Atab < 0 Then Atab += JP_Pi
+                If TempRad = JP_Pi Then Atab += JP_Pi
                 LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * ConvdegRAD))
                 Dim DeltaVert As Double = AtSst - Atab
                 Dim GrandV As Double = SousStyleinac * Math.Sin(DeltaVert)
                 Dim SmallV As Double = SousStyleinac * Math.Cos(DeltaVert)
                 Dim NewHypo As Double = Math.Sqrt(Math.Pow(Math.Abs(GrandV), 2) + Math.Pow(StyleDroitinac, 2))
                 Dim NewAlpha As Double = Math.Abs(Math.Atan(NewHypo / SmallV))
-                If Math.Abs(RécupPosStyle * ConvdegRAD - Gisement) >= PI / 2 Then NewAlpha = PI - NewAlpha
+                If Math.Abs(RécupPosStyle * ConvdegRAD - Gisement) >= JP_Pi / 2 Then NewAlpha = JP_Pi - NewAlpha
                 Dim AtObs As Double = NewAlpha - DecReduite
                 LatInterRad = NewHypo * Math.Tan(AtObs) + SmallV
                 Hginac = CSng(LatInterRad * Math.Cos(Gisement))

@@ -41,9 +41,9 @@ Partial Public Class FrmCentreInaccessible
             ' example, 91.30 gives 90 + Int(1.30 × 4) × 0.25 = 91.25.
             ANGIH = Int(((iANG - Int(iANG / 15) * 15) * 4)) * 0.25 + Int(iANG / 15) * 15
 
-            CotAnHo = 1 / Math.Tan(ANGIH * Rad)
+            CotAnHo = 1 / Math.Tan(ANGIH * JP_DDR)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(TanAtab) * Deg
+            Atab = Math.Atan(TanAtab) * JP_RDD
 
             ' Atan keeps Atab within ±90, so a change of more than 90 between neighbouring steps
             ' marks a sign flip of the denominator. The step beside it becomes a bound. Because
@@ -154,16 +154,16 @@ Partial Public Class FrmCentreInaccessible
             End If
 
 
-            CotAnHo = 1 / Math.Tan(ANGIH * Rad)
+            CotAnHo = 1 / Math.Tan(ANGIH * JP_DDR)
             If flagGreenwich = True Then
                 ' "Est" adds EpsiGrw here, while the label above subtracts steps for "Est".
-                If frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Math.Tan(ANGIH * Rad + EpsiGrw)
-                If frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Math.Tan(ANGIH * Rad - EpsiGrw)
+                If frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Math.Tan(ANGIH * JP_DDR + EpsiGrw)
+                If frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Math.Tan(ANGIH * JP_DDR - EpsiGrw)
             End If
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             ' In this pass Atab stays in radians and is negated, unlike in the first pass.
             Atab = -Math.Atan(TanAtab)
-            Azimuth = (Pi - Atab)
+            Azimuth = (JP_Pi - Atab)
             Dim Étranglemt, GtÉtranglemt, Htr, DLh, DELT As Double
             Étranglemt = AtSst - Atab
             GtÉtranglemt = SousStyleinac * Math.Sin(Étranglemt)
@@ -173,7 +173,7 @@ Partial Public Class FrmCentreInaccessible
 
             ' When the azimuth lies 90° or more from PosStyleRécup, the supplementary angle is
             ' used.
-            If Math.Abs(PosStyleRécup - Azimuth) >= Pi / 2 Then DELT = Pi - DELT
+            If Math.Abs(PosStyleRécup - Azimuth) >= JP_Pi / 2 Then DELT = JP_Pi - DELT
 
             ' Only values 1 to 8 call a routine. If flagCalculRefusé is set, the sub exits with
             ' the table partly filled, no filters run and flagLigneDeclinaison unchanged.
@@ -216,7 +216,7 @@ Partial Public Class FrmCentreInaccessible
             End If
 
             ' 22 décembre
-            ANGLSTOGNOMON = DELT + JP_DECE * -1 * (Pi / 200)
+            ANGLSTOGNOMON = DELT + JP_DECE * -1 * (JP_Pi / 200)
             ComplmtGn = Htr * Math.Tan(ANGLSTOGNOMON) + DLh
             DROITEHORAIRE = ComplmtGn - Ep
             xP = XcentreINAC + ComplmtGn * Math.Sin(Atab)
@@ -256,7 +256,7 @@ Partial Public Class FrmCentreInaccessible
 
 
             ' 21 novembre
-            ANGLSTOGNOMON = DELT + JP_JAN_NOV * -1 * (Pi / 200)
+            ANGLSTOGNOMON = DELT + JP_JAN_NOV * -1 * (JP_Pi / 200)
             ComplmtGn = Htr * Math.Tan(ANGLSTOGNOMON) + DLh
             DROITEHORAIRE = ComplmtGn - Ep
             xP = XcentreINAC + ComplmtGn * Math.Sin(Atab)
@@ -292,7 +292,7 @@ Partial Public Class FrmCentreInaccessible
 
 
             ' 21 février  21 octobre
-            ANGLSTOGNOMON = DELT + JP_FEV_OCT * -1 * (Pi / 200)
+            ANGLSTOGNOMON = DELT + JP_FEV_OCT * -1 * (JP_Pi / 200)
             ComplmtGn = Htr * Math.Tan(ANGLSTOGNOMON) + DLh
             DROITEHORAIRE = ComplmtGn - Ep
             xP = XcentreINAC + ComplmtGn * Math.Sin(Atab)
@@ -328,7 +328,7 @@ Partial Public Class FrmCentreInaccessible
 
 
             ' 21 mars  21 septembre
-            ANGLSTOGNOMON = DELT + JP_MAR_SEP * -1 * (Pi / 200)
+            ANGLSTOGNOMON = DELT + JP_MAR_SEP * -1 * (JP_Pi / 200)
             ComplmtGn = Htr * Math.Tan(ANGLSTOGNOMON) + DLh
             DROITEHORAIRE = ComplmtGn - Ep
             xP = XcentreINAC + ComplmtGn * Math.Sin(Atab)
@@ -364,7 +364,7 @@ Partial Public Class FrmCentreInaccessible
 
 
             ' 21 avril 21 août
-            ANGLSTOGNOMON = DELT + JP_AVR_AOU * -1 * (Pi / 200)
+            ANGLSTOGNOMON = DELT + JP_AVR_AOU * -1 * (JP_Pi / 200)
             ComplmtGn = Htr * Math.Tan(ANGLSTOGNOMON) + DLh
             DROITEHORAIRE = ComplmtGn - Ep
             xP = XcentreINAC + ComplmtGn * Math.Sin(Atab)
@@ -400,7 +400,7 @@ Partial Public Class FrmCentreInaccessible
 
 
             ' 21 mai  21 juillet
-            ANGLSTOGNOMON = DELT + JP_MAI_JUIL * -1 * (Pi / 200)
+            ANGLSTOGNOMON = DELT + JP_MAI_JUIL * -1 * (JP_Pi / 200)
             ComplmtGn = Htr * Math.Tan(ANGLSTOGNOMON) + DLh
             DROITEHORAIRE = ComplmtGn - Ep
             xP = XcentreINAC + ComplmtGn * Math.Sin(Atab)
@@ -436,7 +436,7 @@ Partial Public Class FrmCentreInaccessible
 
 
             ' 21 juin
-            ANGLSTOGNOMON = DELT + JP_JUIN * -1 * (Pi / 200)
+            ANGLSTOGNOMON = DELT + JP_JUIN * -1 * (JP_Pi / 200)
             ComplmtGn = Htr * Math.Tan(ANGLSTOGNOMON) + DLh
             DROITEHORAIRE = ComplmtGn - Ep
             xP = XcentreINAC + ComplmtGn * Math.Sin(Atab)

@@ -64,8 +64,8 @@ Partial Public Class FrmCentreInaccessible
       EqTpHL(i).EqHeure = Tx1 + "h " + Tx2 + "m " + Tx4 + "s"
       ' Beyond 10 * c180s the longitude offset Décalage is not applied and AngleHoraireCorrigé is
       ' not assigned here.
-      If Math.Abs(Longitude) <= 10 * c180s Then AngleHoraireCorrigé = CorrAngleHoraire + Décalage : AngleHoraire = HeureDemandée - AngleHoraireCorrigé
-      If Math.Abs(Longitude) > 10 * c180s Then AngleHoraire = HeureDemandée - CorrAngleHoraire
+      If Math.Abs(Longitude) <= 10 * JP_DDR Then AngleHoraireCorrigé = CorrAngleHoraire + Décalage : AngleHoraire = HeureDemandée - AngleHoraireCorrigé
+      If Math.Abs(Longitude) > 10 * JP_DDR Then AngleHoraire = HeureDemandée - CorrAngleHoraire
 
       ' Only minutes and seconds are written back, never Tx1. A value of exactly 0 leaves the
       ' table text unchanged.
@@ -91,14 +91,14 @@ Partial Public Class FrmCentreInaccessible
       If Tx1 = "-0" Then CorrAzimut = -((Val(Tx1)) + (Val(Tx2) / 60))
       CorrAzimut *= cMaE
 
-      CotAnHo = 1 / Math.Tan(AngleHoraire * c180s)
+      CotAnHo = 1 / Math.Tan(AngleHoraire * JP_DDR)
       TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
       Atab = -Math.Atan(TanAtab)
       ' Nudges Atab at exactly 180° so the quadrant tests below do not see a boundary value.
-      If AngleHoraire = 180 Then Atab = Atab + 5.0E-06 : Origine = c180
+      If AngleHoraire = 180 Then Atab = Atab + 5.0E-06 : Origine = JP_Pi
       ' Atan only spans ±90°; Origine adds 0° or 180° to place Azimuth in the correct half-turn.
-      If AngleHoraire <= 180 And Atab > 0.0 Then Origine = c180
-      If AngleHoraire > 180 And Atab < 0.0 Then Origine = c180
+      If AngleHoraire <= 180 And Atab > 0.0 Then Origine = JP_Pi
+      If AngleHoraire > 180 And Atab < 0.0 Then Origine = JP_Pi
       If AngleHoraire > 180 And Atab >= 0.0 Then Origine = 0.0
       Azimuth = Origine + Atab ' Correction Septembre 2020
 
@@ -106,9 +106,9 @@ Partial Public Class FrmCentreInaccessible
       ' Azimut du Sst
       AtSSt = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))
       ' Folds Atab so that morning and afternoon hour lines fall on opposite sides.
-      If AngleHoraire = 180 Then Atab = Atab + c180
-      If AngleHoraire > 180 And Atab > 0 Then Atab = -(c180 - Atab) 'Correction Avril 2018
-      If AngleHoraire <= 180 And Atab < 0 Then Atab = Atab + c180   'Correction Avril 2018
+      If AngleHoraire = 180 Then Atab = Atab + JP_Pi
+      If AngleHoraire > 180 And Atab > 0 Then Atab = -(JP_Pi - Atab) 'Correction Avril 2018
+      If AngleHoraire <= 180 And Atab < 0 Then Atab = Atab + JP_Pi   'Correction Avril 2018
       HLeg(i).P = Atab
 
       Tsst = AtSSt - Atab
@@ -118,7 +118,7 @@ Partial Public Class FrmCentreInaccessible
       Gamma = Math.Abs(Math.Atan(Sstyle / Sv))
       ' Gamma from Atan never exceeds 90°, so it is replaced by its supplement when the sun is 90°
       ' or more from the style position.
-      If Math.Abs(PosStyleRécup - Azimuth) >= 90 * c180s Then Gamma = c180 - Gamma ' Correction Septembre 2020
+      If Math.Abs(PosStyleRécup - Azimuth) >= 90 * JP_DDR Then Gamma = JP_Pi - Gamma ' Correction Septembre 2020
 
       ' Values outside 1 to 8 call nothing and keep xPA to yPB from the previous row.
       If CentrePosition = 1 Then abCENTREposition1()
@@ -142,7 +142,7 @@ Partial Public Class FrmCentreInaccessible
         EqTpHL(i).XPi = 0 : EqTpHL(i).YPi = 0
       End If
 
-      PSt = Gamma + (CorrAzimut * c180s)
+      PSt = Gamma + (CorrAzimut * JP_DDR)
       Sint = Sstyle * Math.Tan(PSt) + Sv : SPi = Sint - S
       XI = XcentreINAC + (Sint * Math.Sin(-Atab)) : YI = YcentreINAC + (Sint * Math.Cos(-Atab))
 

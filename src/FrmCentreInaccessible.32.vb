@@ -13,7 +13,7 @@ Partial Public Class FrmCentreInaccessible
         Dim LatTan As Double = Math.Tan(Lat) 'tangente de latitude de SA
         ' The sweep starts at -Epsilon and ends at +Epsilon, both scaled by PI/200, the
         ' grad-to-radian factor.
-        Dim DéclinstartRad As Double = -Epsilon * (PI / 200)
+        Dim DéclinstartRad As Double = -Epsilon * (JP_Pi / 200)
         Dim DeclinSState As Double
         Dim Deltat As Double
         Dim SinSAz, TanSAz As Double
@@ -61,22 +61,22 @@ Partial Public Class FrmCentreInaccessible
         For DeclBabylo = 0 To 24
             TestYHorizon = False
             For i = 0 To 188
-                DeclinSState = DéclinstartRad + (0.25 * dr * i)
+                DeclinSState = DéclinstartRad + (0.25 * JP_DDR * i)
                 ' The last sample is set exactly to the end of the range, so rounding in the 0.25
                 ' steps cannot leave it short of the end or past it.
-                If i = 188 Then DeclinSState = Epsilon * (PI / 200)
+                If i = 188 Then DeclinSState = Epsilon * (JP_Pi / 200)
                 ' Math.Acos returns NaN when this product leaves [-1, 1], and that NaN flows
                 ' through A, B, SX and every coordinate of the sample.
                 CosAnho = LatTan * Math.Tan(DeclinSState)
-                A = Math.Acos(CosAnho) * rd
-                B = 360 - Math.Acos(CosAnho) * rd
+                A = Math.Acos(CosAnho) * JP_RDD
+                B = 360 - Math.Acos(CosAnho) * JP_RDD
                 Deltat = 15
                 ' Fix truncates toward zero. With A = 90 and B = 270, (270 - 90) / 15 gives 12
                 ' lines, and a span of 185 also gives 12.
                 NoHeureS = CInt(Fix((B - A) / Deltat))
 
-                SX2 = ((A + B) / 2) * dr
-                SX = (A * dr) + (Deltat * DeclBabylo * dr)
+                SX2 = ((A + B) / 2) * JP_DDR
+                SX = (A * JP_DDR) + (Deltat * DeclBabylo * JP_DDR)
                 Ssenot = 1 / Math.Tan(SX2)
                 ' Order matters: this uses CotAnHo as left by the previous sample, or as held on
                 ' entry, before it is recomputed for SX below. So TrueAtab trails Atab by one
@@ -86,7 +86,7 @@ Partial Public Class FrmCentreInaccessible
                 CotAnHo = 1 / Math.Tan(SX)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                 Atab = Math.Atan(TanAtab)
-                Gisement = ((Origine - (Atab * rd)) * dr)
+                Gisement = ((Origine - (Atab * JP_RDD)) * JP_DDR)
                 ' The horizon distance is divided by Cos(Atab). As Atab nears ±PI/2 the limit
                 ' grows without bound and no sample passes the check below. Subtracting 0.01 lets
                 ' points just under the limit pass.
@@ -99,7 +99,7 @@ Partial Public Class FrmCentreInaccessible
                 ' Math.Atan returns values in (-PI/2, PI/2), and Abs keeps them in [0, PI/2). So
                 ' when the gisement is at least PI/2 from RAZero, the supplement is taken to reach
                 ' the obtuse side.
-                If Math.Abs((RAZero * dr) - Gisement) >= PI / 2 Then DCosinus = PI - DCosinus
+                If Math.Abs((RAZero * JP_DDR) - Gisement) >= JP_Pi / 2 Then DCosinus = JP_Pi - DCosinus
                 CosHangle = DCosinus + DeclinSState
                 DiffYH = ((Asinus * Math.Tan(CosHangle)) + CosinusDH)
                 Landmarex = DiffYH * Math.Cos(Gisement)
@@ -130,7 +130,7 @@ Partial Public Class FrmCentreInaccessible
                                 Else
                                     ' Lines past index 11 whose gisement is beyond PI are dropped
                                     ' when Atab is below the trailing TrueAtab.
-                                    If DeclBabylo > 11 And Gisement > PI And Atab < TrueAtab Then
+                                    If DeclBabylo > 11 And Gisement > JP_Pi And Atab < TrueAtab Then
                                         HBabylo(DeclBabylo, 0).NH = Nothing
                                         HBabylo(DeclBabylo, 0).x1 = Nothing
                                         HBabylo(DeclBabylo, 0).y1 = Nothing
@@ -186,7 +186,7 @@ Partial Public Class FrmCentreInaccessible
         Dim Lat As Double = RécupLat
         If Lat > 1.16064395257623 And Lat <= 1.16122572899356 Then Lat = 1.16064395257623
         Dim LatTan As Double = Math.Tan(Lat) 'tangente de latitude de SA
-        Dim DéclinstartRad As Double = -Epsilon * (PI / 200)
+        Dim DéclinstartRad As Double = -Epsilon * (JP_Pi / 200)
         Dim DeclinSState As Double
         Dim Deltat As Double
         Dim SinSAz, TanSAz As Double
@@ -230,15 +230,15 @@ Partial Public Class FrmCentreInaccessible
         For DeclBabylo = 0 To 24
             testpos = False
             For i = 0 To 188
-                DeclinSState = DéclinstartRad + (0.25 * dr * i)
-                If i = 188 Then DeclinSState = Epsilon * (PI / 200)
+                DeclinSState = DéclinstartRad + (0.25 * JP_DDR * i)
+                If i = 188 Then DeclinSState = Epsilon * (JP_Pi / 200)
                 CosAnho = LatTan * Math.Tan(DeclinSState)
-                A = Math.Acos(CosAnho) * rd
-                B = 360 - Math.Acos(CosAnho) * rd
+                A = Math.Acos(CosAnho) * JP_RDD
+                B = 360 - Math.Acos(CosAnho) * JP_RDD
                 Deltat = 15
-                NoHeureS = CInt(Fix((LGmaxRad - LGminRad) * rd / Deltat))
+                NoHeureS = CInt(Fix((LGmaxRad - LGminRad) * JP_RDD / Deltat))
 
-                SX = (A * dr) + (Deltat * DeclBabylo * dr)
+                SX = (A * JP_DDR) + (Deltat * DeclBabylo * JP_DDR)
 
                 CotAnHo = 1 / Math.Tan(SX)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
@@ -246,23 +246,23 @@ Partial Public Class FrmCentreInaccessible
                 ' Origine is 0 for non-negative Atab and PI otherwise. An SX past PI with positive
                 ' Atab also gives PI.
                 If Atab >= 0 Then Origine = 0
-                If Atab < 0 Then Origine = PI
-                If SX > PI And Atab > 0 Then Origine = PI
+                If Atab < 0 Then Origine = JP_Pi
+                If SX > JP_Pi And Atab > 0 Then Origine = JP_Pi
 
                 Gisement = Origine + Atab
                 ' Folds Atab from Math.Atan's (-PI/2, PI/2) into [0, PI). The next step adds PI to
                 ' first-quadrant values when SX is past PI. Gisement is already set, so this only
                 ' affects TAZ.
-                If Atab < 0 Then Atab = Atab + PI
+                If Atab < 0 Then Atab = Atab + JP_Pi
 
-                If SX > PI And Atab > 0 And Atab < PI / 2 Then Atab = Atab + PI
+                If SX > JP_Pi And Atab > 0 And Atab < JP_Pi / 2 Then Atab = Atab + JP_Pi
                 TAZ = AtSst - Atab
                 SinusB = SousStyleinac * Math.Sin(TAZ)
                 CosinusDH = SousStyleinac * Math.Cos(TAZ)
 
                 Asinus = Math.Sqrt((Math.Abs(SinusB) ^ 2) + StyleDroitinac ^ 2)
                 DCosinus = Math.Abs(Math.Atan(Asinus / CosinusDH))
-                If Math.Abs((RAZero * dr) - Gisement) >= PI / 2 Then DCosinus = PI - DCosinus
+                If Math.Abs((RAZero * JP_DDR) - Gisement) >= JP_Pi / 2 Then DCosinus = JP_Pi - DCosinus
                 ' Declination is subtracted here, while SUDestHeuresBABYLONIQUES adds it.
                 CosHangle = DCosinus - DeclinSState
                 DiffYH = (Asinus * Math.Tan(CosHangle)) + CosinusDH
@@ -327,7 +327,7 @@ Partial Public Class FrmCentreInaccessible
         'variables de la procedure:
         Dim Lat As Double = RécupLat
         Dim LatTan As Double = Math.Tan(Lat) 'tangente de latitude de SA
-        Dim DéclinstartRad As Double = -Epsilon * (PI / 200)
+        Dim DéclinstartRad As Double = -Epsilon * (JP_Pi / 200)
         Dim DeclinSState As Double
         Dim Deltat As Double
         Dim SinSAz, TanSAz As Double
@@ -378,15 +378,15 @@ Partial Public Class FrmCentreInaccessible
         For DeclBabylo = 0 To 24
             testpos = False
             For i = 0 To 188
-                DeclinSState = DéclinstartRad + (0.25 * dr * i)
-                If i = 188 Then DeclinSState = Epsilon * (PI / 200)
+                DeclinSState = DéclinstartRad + (0.25 * JP_DDR * i)
+                If i = 188 Then DeclinSState = Epsilon * (JP_Pi / 200)
                 CosAnho = LatTan * Math.Tan(DeclinSState)
-                A = Math.Acos(CosAnho) * rd
-                B = 360 - Math.Acos(CosAnho) * rd
+                A = Math.Acos(CosAnho) * JP_RDD
+                B = 360 - Math.Acos(CosAnho) * JP_RDD
                 Deltat = 15
                 NoHeureS = CInt(Fix((B - A) / Deltat))
                 SX2 = 200
-                SX = (A * dr) + (Deltat * DeclBabylo * dr)
+                SX = (A * JP_DDR) + (Deltat * DeclBabylo * JP_DDR)
 
                 Ssenot = 1 / Math.Tan(SX2)
                 ' As in the other routine, CotAnHo is still the previous sample's value here, so
@@ -396,7 +396,7 @@ Partial Public Class FrmCentreInaccessible
                 CotAnHo = 1 / Math.Tan(SX)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                 Atab = Math.Atan(TanAtab)
-                Gisement = ((Origine - (Atab * rd)) * dr)
+                Gisement = ((Origine - (Atab * JP_RDD)) * JP_DDR)
                 TAZ = DécalST - Atab
 
                 SinusB = SousStyleinac * Math.Sin(TAZ)
@@ -404,7 +404,7 @@ Partial Public Class FrmCentreInaccessible
 
                 Asinus = Math.Sqrt((Math.Abs(SinusB) ^ 2) + StyleDroitinac ^ 2)
                 DCosinus = Math.Abs(Math.Atan(Asinus / CosinusDH))
-                If Math.Abs((RAZero * dr) - Gisement) >= PI / 2 Then DCosinus = PI - DCosinus
+                If Math.Abs((RAZero * JP_DDR) - Gisement) >= JP_Pi / 2 Then DCosinus = JP_Pi - DCosinus
                 CosHangle = DCosinus + DeclinSState
 
                 DiffYH = (Asinus * Math.Tan(CosHangle)) + CosinusDH
@@ -425,15 +425,15 @@ Partial Public Class FrmCentreInaccessible
                         HBabylo(DeclBabylo, 0).y1 = Nothing
                         testpos = False
                     End If
-                    If Atab < TrueAtab And Lat * rd <= 56 Then
-                        If Gisement < PI And DeclBabylo < 4 Then
+                    If Atab < TrueAtab And Lat * JP_RDD <= 56 Then
+                        If Gisement < JP_Pi And DeclBabylo < 4 Then
                             HBabylo(DeclBabylo, 0).NH = Nothing
                             HBabylo(DeclBabylo, 0).x1 = Nothing
                             HBabylo(DeclBabylo, 0).y1 = Nothing
                             testpos = False
                         End If
                     End If
-                    If DeclBabylo > 6 And Gisement > PI Then
+                    If DeclBabylo > 6 And Gisement > JP_Pi Then
                         HBabylo(DeclBabylo, 0).NH = Nothing
                         HBabylo(DeclBabylo, 0).x1 = Nothing
                         HBabylo(DeclBabylo, 0).y1 = Nothing
@@ -522,7 +522,7 @@ Partial Public Class FrmCentreInaccessible
         'variables de la procedure:
         Dim Lat As Double = RécupLat
         Dim LatTan As Double = Math.Tan(Lat) 'tangente de latitude de SA
-        Dim DéclinstartRad As Double = -Epsilon * (PI / 200)
+        Dim DéclinstartRad As Double = -Epsilon * (JP_Pi / 200)
         Dim DeclinSState As Double
         Dim Deltat As Double
         Dim SinSAz, TanSAz As Double
@@ -561,19 +561,19 @@ Partial Public Class FrmCentreInaccessible
 
         RAZero = 360 - RécupPosStyle
         Horizon = Math.Abs(SousStyleinac * Math.Cos(AtSst))
-        Origine = PI
+        Origine = JP_Pi
         ReDim HBabylo(25, 2)
         For DeclBabylo = 0 To 24
             testpos = False
             For i = 0 To 188
-                DeclinSState = DéclinstartRad + (0.25 * dr * i)
-                If i = 188 Then DeclinSState = Epsilon * (PI / 200)
+                DeclinSState = DéclinstartRad + (0.25 * JP_DDR * i)
+                If i = 188 Then DeclinSState = Epsilon * (JP_Pi / 200)
                 CosAnho = LatTan * Math.Tan(DeclinSState)
-                A = Math.Acos(CosAnho) * rd
-                B = 360 - Math.Acos(CosAnho) * rd
+                A = Math.Acos(CosAnho) * JP_RDD
+                B = 360 - Math.Acos(CosAnho) * JP_RDD
                 Deltat = 15
-                NoHeureS = CInt(Fix((LGmaxRad - LGminRad) * rd / Deltat))
-                SX = (A * dr) + (Deltat * DeclBabylo * dr)
+                NoHeureS = CInt(Fix((LGmaxRad - LGminRad) * JP_RDD / Deltat))
+                SX = (A * JP_DDR) + (Deltat * DeclBabylo * JP_DDR)
                 CotAnHo = 1 / Math.Tan((SX))
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 
@@ -581,31 +581,31 @@ Partial Public Class FrmCentreInaccessible
                 ' At SX equal to PI, Math.Tan(SX) is near zero and CotAnHo very large, so Atab is
                 ' nudged by 0.0003 rad and Origine fixed at PI. The test is exact equality, so
                 ' only an SX that compares equal to PI takes this path.
-                If SX = PI Then
+                If SX = JP_Pi Then
                     Atab += 0.0003
-                    Origine = PI
+                    Origine = JP_Pi
                 End If
                 ' The last of these three tests runs last and wins. Origine is PI whenever Atab is
                 ' zero or positive, and 2*PI only for SX past PI with a negative Atab.
-                If SX < PI And Atab < 0 Then Origine = PI
-                If SX > PI And Atab < 0 Then Origine = PI + PI
-                If Atab >= 0 Then Origine = PI
+                If SX < JP_Pi And Atab < 0 Then Origine = JP_Pi
+                If SX > JP_Pi And Atab < 0 Then Origine = JP_Pi + JP_Pi
+                If Atab >= 0 Then Origine = JP_Pi
 
                 Gisement = Origine + Atab
                 ' Gisement is taken before this fold, so the fold only changes TAZ. For example,
                 ' with SX below PI, Atab = 0.5 becomes 0.5 - PI and then back to 0.5. With SX
                 ' above PI it stays at 0.5 - PI, about -2.64. At SX equal to PI a further PI is
                 ' added.
-                If Atab > 0 Then Atab = -(PI - Atab)
-                If SX <= PI And Atab < 0 Then Atab = Atab + PI
-                If SX = PI Then Atab = Atab + PI
+                If Atab > 0 Then Atab = -(JP_Pi - Atab)
+                If SX <= JP_Pi And Atab < 0 Then Atab = Atab + JP_Pi
+                If SX = JP_Pi Then Atab = Atab + JP_Pi
 
                 TAZ = AtSst - Atab
                 SinusB = SousStyleinac * Math.Sin(TAZ)
                 CosinusDH = SousStyleinac * Math.Cos(TAZ)
                 Asinus = Math.Sqrt((Math.Abs(SinusB) ^ 2) + StyleDroitinac ^ 2)
                 DCosinus = Math.Abs(Math.Atan(Asinus / CosinusDH))
-                If Math.Abs((RAZero * dr) - Gisement) >= PI / 2 Then DCosinus = PI - DCosinus
+                If Math.Abs((RAZero * JP_DDR) - Gisement) >= JP_Pi / 2 Then DCosinus = JP_Pi - DCosinus
                 CosHangle = DCosinus - DeclinSState
 
                 DiffYH = (Asinus * Math.Tan(CosHangle)) + CosinusDH

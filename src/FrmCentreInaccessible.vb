@@ -6,6 +6,10 @@ Imports System.Security.Cryptography
 
     'Requise par le Concepteur Windows Form
     Private components As System.ComponentModel.IContainer
+    Private Const BordGauche As Double = 0.01
+    Private Const BordDroitCadre As Double = 0.01
+    Private Const BordBas As Double = 0.01
+    Private Const HOEnt As Double = 15
 
     Friend WithEvents txtSDy As TextBox
     Friend WithEvents lblSDy As Label

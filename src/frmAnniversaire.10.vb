@@ -32,9 +32,9 @@ Partial Public Class frmAnniversaire
             HeureBuf = Int((DblAniH - Int(DblAniH / 15) * 15) * 4) * 0.25 + Int(DblAniH / 15) * 15
 
             'Si le signe du déclin a changé on enregistre les heures limites
-            CotAnHo = 1 / Tan(HeureBuf * Rag)
+            CotAnHo = 1 / Tan(HeureBuf * JP_DDR)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(TanAtab) * (1 / Rag)
+            Atab = Math.Atan(TanAtab) * (1 / JP_DDR)
 
 
             ' A jump of more than 90° between neighbouring points means the atan result changed
@@ -125,20 +125,20 @@ Partial Public Class frmAnniversaire
                 End If
 
             End If
-            CotAnHo = 1 / Tan(HeureBuf * Rag)
+            CotAnHo = 1 / Tan(HeureBuf * JP_DDR)
             If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Est" Then
-                CotAnHo = 1 / Tan(HeureBuf * Rag + EpsiGrw)
+                CotAnHo = 1 / Tan(HeureBuf * JP_DDR + EpsiGrw)
             End If
             If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Ouest" Then
-                CotAnHo = 1 / Tan(HeureBuf * Rag - EpsiGrw)
+                CotAnHo = 1 / Tan(HeureBuf * JP_DDR - EpsiGrw)
             End If
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = -Math.Atan(TanAtab) * (1 / Rag)
+            Atab = -Math.Atan(TanAtab) * (1 / JP_DDR)
             Gisement = Origine - Atab
             If Seulement = True And AniH = 125 * 72 Then Gisement = Origine + 90
-            Atab = -Math.Atan(TanAtab) * (1 / Rag)
+            Atab = -Math.Atan(TanAtab) * (1 / JP_DDR)
 
-            TanAtab = Tan(Atab * Rag)
+            TanAtab = Tan(Atab * JP_DDR)
             If Atab >= 0 Then
                 ' Beyond 45° the tangent is inverted, so the offset is measured along the other
                 ' edge. TouC below records whether that edge is H or V.
@@ -167,7 +167,7 @@ Partial Public Class frmAnniversaire
             End If
             If Abs(TanAtab) <= 1 Then Ani(z).TgAhor = Format(TanAtab, "#0.00000")
 
-            Ani(z).P = Gisement * Rag
+            Ani(z).P = Gisement * JP_DDR
             Tx1 = Int(Abs(Gisement))
             minute = Int((Abs(Gisement) - Val(Tx1)) * 60)
             Tx2 = Format(minute, "00")
@@ -190,13 +190,13 @@ Partial Public Class frmAnniversaire
             If Gisement > 315 And Gisement <= 380 Then Ani(z).TouC = "H"
 
             ' The horizon limit grows as 1/|cos| of the hour-line angle.
-            LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * Rag))
-            AtabSst = AtSst - Atab * Rag
+            LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
+            AtabSst = AtSst - Atab * JP_DDR
             X1 = Sst * Sin(AtabSst)
             X2 = Sst * Cos(AtabSst)
             Xt = Sqrt(X1 ^ 2 + Sd ^ 2)
             AngleZ = Abs(Atan(Xt / X2))
-            RotationAxeX = AngleZ + DécliAni * -1 * Rag
+            RotationAxeX = AngleZ + DécliAni * -1 * JP_DDR
             ReportAni = Xt * Tan(RotationAxeX) + X2
 
             ' The first test that matches wins. A marker replaces the value and A is set to 0, so
@@ -237,7 +237,7 @@ suivLimHorizonV:
             HeureBuf = Int((DblAniH - Int(DblAniH / 15) * 15) * 4) * 0.25 + Int(DblAniH / 15) * 15
             'Si le signe du déclin a changé on enregistre les heures limites
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(TanAtab) * (1 / Rag)
+            Atab = Math.Atan(TanAtab) * (1 / JP_DDR)
             ' With the same sign as the declination, the angle is moved by 180° so consecutive
             ' points stay on one side.
             If Déclinaison > 0 And Atab > 0 Then Atab = -(90 + (90 - Atab))
@@ -319,15 +319,15 @@ suivLimHorizonV:
                 End If
             End If
 
-            CotAnHo = 1 / Tan(HeureBuf * Rag)
+            CotAnHo = 1 / Tan(HeureBuf * JP_DDR)
             If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Est" Then
-                CotAnHo = 1 / Tan(HeureBuf * Rag + EpsiGrw)
+                CotAnHo = 1 / Tan(HeureBuf * JP_DDR + EpsiGrw)
             End If
             If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Ouest" Then
-                CotAnHo = 1 / Tan(HeureBuf * Rag - EpsiGrw)
+                CotAnHo = 1 / Tan(HeureBuf * JP_DDR - EpsiGrw)
             End If
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = -Math.Atan(TanAtab) * (1 / Rag)
+            Atab = -Math.Atan(TanAtab) * (1 / JP_DDR)
 
             ' Origine depends on the half of the day and the sign of the angle. With an hour above
             ' 180 and Atab ≥ 0, the previous value is kept.
@@ -369,7 +369,7 @@ suivLimHorizonV:
             End If
             If Abs(TanAtab) <= 1 Then Ani(z).TgAhor = Format(-TanAtab, "#0.00000")
 
-            Ani(z).P = Gisement * Rag
+            Ani(z).P = Gisement * JP_DDR
             Tx1 = Int(Abs(Gisement))
             minute = Int((Abs(Gisement) - Val(Tx1)) * 60)
             Tx2 = Format(minute, "00")
@@ -405,9 +405,9 @@ suivLimHorizonV:
             ' moved past 180°.
             If Atab < 0 Then Atab = 90 + Atab + 90
             If DblAniH > 180 And Atab > 0 Then Atab = Atab + 180
-            LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * Rag))
+            LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
 
-            AtabSst = AtSst - Atab * Rag
+            AtabSst = AtSst - Atab * JP_DDR
             X1 = Sst * Sin(AtabSst)
             X2 = Sst * Cos(AtabSst)
             Xt = Sqrt(X1 ^ 2 + Sd ^ 2)
@@ -416,7 +416,7 @@ suivLimHorizonV:
             ' angle puts the point on the other side.
             If Abs(RécupPosStyle - Gisement) >= 90 Then AngleZ = 3.14159265358979 - AngleZ
             ' The declination rotation is added here, but subtracted in the equator-facing case.
-            RotationAxeX = AngleZ + DécliAni * Rag
+            RotationAxeX = AngleZ + DécliAni * JP_DDR
             ReportAni = Xt * Tan(RotationAxeX) + X2
 
             If ReportAni > LimRDec Then Ani(z).PAni = "    x    " : Ani(z).A = 0 : GoTo suivLimHorizonV

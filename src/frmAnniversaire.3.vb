@@ -57,9 +57,9 @@ Partial Public Class frmAnniversaire
 
             ' At Kh = 0 the tangent is 0 and its reciprocal is infinite, so TanAtab comes out 0
             ' and noon gets azimuth 0.
-            CotAnHo = 1 / Math.Tan(Kh * DegRad)
+            CotAnHo = 1 / Math.Tan(Kh * JP_DDR)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(CDbl(TanAtab)) * RadDeg
+            Atab = Math.Atan(CDbl(TanAtab)) * JP_RDD
 
             ' Atan only returns -90 to +90, so a change of more than 90° between neighbours marks
             ' a sign change in the denominator. The first step compares with 0 and can never pass
@@ -166,16 +166,16 @@ Partial Public Class frmAnniversaire
             End If
 
             'Calcul Azimut tabulaire de soleil
-            CotAnHo = 1 / Math.Tan(Kh * DegRad)
+            CotAnHo = 1 / Math.Tan(Kh * JP_DDR)
             If flagGreenwich And frmParamCadran.lblEstOuest.Text = "Est" Then
-                CotAnHo = 1 / Math.Tan(Kh * DegRad + EpsiGrw)
+                CotAnHo = 1 / Math.Tan(Kh * JP_DDR + EpsiGrw)
             End If
             If flagGreenwich And frmParamCadran.lblEstOuest.Text = "Ouest" Then
-                CotAnHo = 1 / Math.Tan(Kh * DegRad - EpsiGrw)
+                CotAnHo = 1 / Math.Tan(Kh * JP_DDR - EpsiGrw)
             End If
 
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(TanAtab) * RadDeg
+            Atab = Math.Atan(TanAtab) * JP_RDD
 
             Gisement = Origine - Atab
 
@@ -248,7 +248,7 @@ Partial Public Class frmAnniversaire
                 Ani(inv).TgAhor = Format(TanAtab, "#0.00000")
             End If
 
-            Ani(inv).P = Gisement * DegRad
+            Ani(inv).P = Gisement * JP_DDR
 
             'Formatage Gisement
             Tx1 = Int(Math.Abs(Gisement))
@@ -286,11 +286,11 @@ Partial Public Class frmAnniversaire
 
             ' Where Atab is forced to -90 the cosine is nearly zero, and this limit becomes very
             ' large.
-            LimiteHorizon = Math.Abs((DeltaHorizon) / Math.Cos(Atab * DegRad))
+            LimiteHorizon = Math.Abs((DeltaHorizon) / Math.Cos(Atab * JP_DDR))
 
             'Soleil2
             'Calcul coordonnées polaires du stylet Sst
-            TétaArcTg = (AtSst - Atab * DegRad)
+            TétaArcTg = (AtSst - Atab * JP_DDR)
             ' From here on Kh holds the style component along the sun's azimuth, not the hour
             ' angle.
             HdTc = Sst * Math.Sin(TétaArcTg)
@@ -307,12 +307,12 @@ Partial Public Class frmAnniversaire
             ' Atan of the absolute value gives 0 to π/2; Kh = 0 divides to infinity and gives π/2.
             ' When style and bearing are 90° or more apart, the angle is measured from the other
             ' side.
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then PtSst2 = PI - PtSst2
+            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then PtSst2 = JP_Pi - PtSst2
 
             'Appliquer la déclinaison
             '*******************************
 
-            DeltaTx = DécliAni * DegRad
+            DeltaTx = DécliAni * JP_DDR
 
             ' Near 90° the tangent, and with it HauteurGnomon, grows without bound.
             AtSst2 = PtSst2 + DeltaTx
@@ -394,9 +394,9 @@ Partial Public Class frmAnniversaire
             HdAni = i / 100
             Kh = Int((HdAni - Int(HdAni / 15) * 15) * 4) * 0.25 + Int(HdAni / 15) * 15
 
-            CotAnHo = 1 / Math.Tan(Kh * DegRad)
+            CotAnHo = 1 / Math.Tan(Kh * JP_DDR)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(CDbl(TanAtab)) * RadDeg
+            Atab = Math.Atan(CDbl(TanAtab)) * JP_RDD
 
             If Math.Abs(PrécédentAtab - CDbl(Atab)) > 90 Then
                 If i < Milieu Then
@@ -497,16 +497,16 @@ Partial Public Class frmAnniversaire
             End If
 
             'Calcul Azimut tabulaire de soleil
-            CotAnHo = 1 / Math.Tan(Kh * DegRad)
+            CotAnHo = 1 / Math.Tan(Kh * JP_DDR)
             If flagGreenwich And frmParamCadran.lblEstOuest.Text = "Est" Then
-                CotAnHo = 1 / Math.Tan(Kh * DegRad + EpsiGrw)
+                CotAnHo = 1 / Math.Tan(Kh * JP_DDR + EpsiGrw)
             End If
             If flagGreenwich And frmParamCadran.lblEstOuest.Text = "Ouest" Then
-                CotAnHo = 1 / Math.Tan(Kh * DegRad - EpsiGrw)
+                CotAnHo = 1 / Math.Tan(Kh * JP_DDR - EpsiGrw)
             End If
 
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(TanAtab) * RadDeg
+            Atab = Math.Atan(TanAtab) * JP_RDD
 
             Gisement = Origine - Atab
 
@@ -567,7 +567,7 @@ Partial Public Class frmAnniversaire
                 Ani(inv).TgAhor = Format(TanAtab, "#0.00000")
             End If
 
-            Ani(inv).P = Gisement * DegRad
+            Ani(inv).P = Gisement * JP_DDR
 
             'Formatage Gisement
             Tx1 = Int(Math.Abs(Gisement))
@@ -605,11 +605,11 @@ Partial Public Class frmAnniversaire
             End If
 
             ' At the forced Atab of -90 this limit becomes very large.
-            LimiteHorizon = Math.Abs((DeltaHorizon) / Math.Cos(Atab * DegRad))
+            LimiteHorizon = Math.Abs((DeltaHorizon) / Math.Cos(Atab * JP_DDR))
 
             'Soleil2
             'Calcul coordonnées polaires du stylet Sst
-            TétaArcTg = (AtSst - Atab * DegRad)
+            TétaArcTg = (AtSst - Atab * JP_DDR)
             HdTc = Sst * Math.Sin(TétaArcTg)
             ' Kh is reused here and no longer holds the hour angle.
             Kh = Sst * Math.Cos(TétaArcTg)
@@ -625,7 +625,7 @@ Partial Public Class frmAnniversaire
             'Appliquer la déclinaison
             '*******************************
 
-            DeltaTx = DécliAni * DegRad
+            DeltaTx = DécliAni * JP_DDR
 
             AtSst2 = PtSst2 + DeltaTx
             HauteurGnomon = Sst2 * Math.Tan(AtSst2) + Kh

@@ -37,9 +37,9 @@ Partial Public Class frmAnniversaire
 		StyleBas = Math.Tan(KerH)
 		' Wt = Acos(tan(KerH)·tan(DécliAni)), in degrees. DécliAni is converted from degrees,
 		' while KerH is used as given.
-		Wt = StyleBas * Math.Tan(DécliAni * DegToRadial)
+		Wt = StyleBas * Math.Tan(DécliAni * JP_DDR)
 		Wt = Math.Acos(Wt)
-		Wt = Wt * RadialToDeg
+		Wt = Wt * JP_RDD
 		
 		demiHmin1 = AniHmin1
 		demiHMax1 = AniHMax1
@@ -135,17 +135,17 @@ Partial Public Class frmAnniversaire
 			
 			' At jour = 0, Tan returns 0 and the Double division gives Infinity, which makes
 			' TanAtab 0 instead of raising an error.
-			CotAnHo = 1 / Math.Tan(jour * DegToRadial)
+			CotAnHo = 1 / Math.Tan(jour * JP_DDR)
 			If flagGreenwich And frmParamCadran.lblEstOuest.Text = "Est" Then
-				CotAnHo = 1 / Math.Tan(jour * DegToRadial + EpsiGrw)
+				CotAnHo = 1 / Math.Tan(jour * JP_DDR + EpsiGrw)
 			End If
 			If flagGreenwich And frmParamCadran.lblEstOuest.Text = "Ouest" Then
-				CotAnHo = 1 / Math.Tan(jour * DegToRadial - EpsiGrw)
+				CotAnHo = 1 / Math.Tan(jour * JP_DDR - EpsiGrw)
 			End If
 			
 			TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 			Atab = Math.Atan(TanAtab)
-			Atab = Atab * RadialToDeg
+			Atab = Atab * JP_RDD
 			
 			' Origine puts the bearing in the half turn matching the sign of Atab; range two uses
 			' 180 and 360 instead.
@@ -187,7 +187,7 @@ Partial Public Class frmAnniversaire
 			If Math.Abs(TanAtab) > 1 Then Ani(m).TgAhor = Format(1 / TanAtab, "#0.00000")
 			If Math.Abs(TanAtab) <= 1 Then Ani(m).TgAhor = Format(TanAtab, "#0.00000")
 			
-			Ani(m).P = Gisement * DegToRadial
+			Ani(m).P = Gisement * JP_DDR
 			
 			Tx1 = CStr(Int(Math.Abs(Gisement)))
 			Voi = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
@@ -219,10 +219,10 @@ Partial Public Class frmAnniversaire
 			
 			' This is the length along the line at angle Atab needed to reach the offset
 			' DeltaHorizon, and it grows without bound as Atab nears 90°.
-			LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * DegToRadial))
+			LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 			' This splits Sst at angle AtSst into the part across the hour line (P1) and the part
 			' along it (ProjSst). Triangle then combines P1 with Sd in quadrature.
-			AngtQ = (AtSst) - (Atab * DegToRadial)
+			AngtQ = (AtSst) - (Atab * JP_DDR)
 			P1 = Sst * Math.Sin(AngtQ)
 			ProjSst = Sst * Math.Cos(AngtQ)
 			Triangle = Math.Sqrt(Math.Pow(Math.Abs(P1), 2) + Math.Pow(Sd, 2))
@@ -230,9 +230,9 @@ Partial Public Class frmAnniversaire
 			' of failing. The fold below keeps A within [0, π].
 			A = Math.Abs(Math.Atan(Triangle / ProjSst))
 			If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-				A = PI - A
+				A = JP_Pi - A
 			End If
-			P2 = A - (DécliAni * DegToRadial)
+			P2 = A - (DécliAni * JP_DDR)
 			
 			' For example, Triangle = 2, ProjSst = 1 and DécliAni = 20 give A ≈ 63.43°, P2 ≈
 			' 43.43° and P3 ≈ 2·0.947 + 1 ≈ 2.89.
@@ -361,17 +361,17 @@ Partial Public Class frmAnniversaire
 				End If
 			End If
 			
-			CotAnHo = 1 / Math.Tan(jour * DegToRadial)
+			CotAnHo = 1 / Math.Tan(jour * JP_DDR)
 			If flagGreenwich And frmParamCadran.lblEstOuest.Text = "Est" Then
-				CotAnHo = 1 / Math.Tan(jour * DegToRadial + EpsiGrw)
+				CotAnHo = 1 / Math.Tan(jour * JP_DDR + EpsiGrw)
 			End If
 			If flagGreenwich And frmParamCadran.lblEstOuest.Text = "Ouest" Then
-				CotAnHo = 1 / Math.Tan(jour * DegToRadial - EpsiGrw)
+				CotAnHo = 1 / Math.Tan(jour * JP_DDR - EpsiGrw)
 			End If
 			
 			TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 			Atab = Math.Atan(TanAtab)
-			Atab = Atab * RadialToDeg
+			Atab = Atab * JP_RDD
 			
 			If Atab >= 0 Then Origine = 180
 			If Atab < 0 Then Origine = 360
@@ -412,7 +412,7 @@ Partial Public Class frmAnniversaire
 			If Math.Abs(TanAtab) > 1 Then Ani(m).TgAhor = Format(1 / TanAtab, "#0.00000")
 			If Math.Abs(TanAtab) <= 1 Then Ani(m).TgAhor = Format(TanAtab, "#0.00000")
 			
-			Ani(m).P = Gisement * DegToRadial
+			Ani(m).P = Gisement * JP_DDR
 			
 			Tx1 = CStr(Int(Math.Abs(Gisement)))
 			Voi = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
@@ -439,8 +439,8 @@ Partial Public Class frmAnniversaire
 			If Atab < 0 Then Atab = 90 + Atab + 90
 			If Atab > 0 Then Atab = 180 + Atab
 			
-			LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * DegToRadial))
-			AngtQ = (AtSst) - (Atab * DegToRadial)
+			LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+			AngtQ = (AtSst) - (Atab * JP_DDR)
 			P1 = Sst * Math.Sin(AngtQ)
 			ProjSst = Sst * Math.Cos(AngtQ)
 			Triangle = Math.Sqrt(Math.Pow(Math.Abs(P1), 2) + Math.Pow(Sd, 2))
@@ -448,10 +448,10 @@ Partial Public Class frmAnniversaire
 			' A difference of 270° or more spans the 0/360 wrap, so those points are not folded.
 			If Math.Abs(Gisement - RécupPosStyle) < 270 Then
 				If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-					A = PI - A
+					A = JP_Pi - A
 				End If
 			End If
-			P2 = (A) - (DécliAni * DegToRadial)
+			P2 = (A) - (DécliAni * JP_DDR)
 			
 			P3 = (Triangle * Math.Tan(P2)) + ProjSst
 			

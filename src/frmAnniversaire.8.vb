@@ -18,7 +18,7 @@ Partial Public Class frmAnniversaire
         Dim Hn As Double = AniHmin
         Dim HX As Double = AniHMax
 
-        PosStyleRécup = RécupPosStyle * Deg2Rad
+        PosStyleRécup = RécupPosStyle * JP_DDR
         xCST = XcentreINAC
         yCST = YcentreINAC
 
@@ -92,10 +92,10 @@ Partial Public Class frmAnniversaire
             Heure1 = Minute1 / 100
             'Calcul de l'angle horaire en SESSIME
             AnHo = Int(((Heure1 - Int(Heure1 / 15) * 15) * 4)) * 0.25 + Int(Heure1 / 15) * 15
-            CotAnHo = 1 / Tan(AnHo * Deg2Rad)
+            CotAnHo = 1 / Tan(AnHo * JP_DDR)
             ' Atab is in degrees here, unlike the second loop, because the 90 test below compares
             ' degrees.
-            TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat) : Atab = Math.Atan(TanAtab) * Rad2Deg ' Atab est l'Atan (TanAst)
+            TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat) : Atab = Math.Atan(TanAtab) * JP_RDD ' Atab est l'Atan (TanAst)
             ' Atan flips from near +90 to near -90 where the denominator changes sign, and a step
             ' of more than 90 marks that crossing. OldAzimuthAtab starts at 0, and Atan stays
             ' within ±90, so the first step never triggers it.
@@ -180,17 +180,17 @@ Partial Public Class frmAnniversaire
             End If
 
             'Calcul de l'angle horaire pour la latitude
-            CotAnHo = 1 / Tan(AnHo * Deg2Rad)
+            CotAnHo = 1 / Tan(AnHo * JP_DDR)
             If flagGreenwich = True Then
                 ' "Est" adds EpsiGrw to the angle, while the label above subtracts the steps.
-                If frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Tan((AnHo * Deg2Rad) + EpsiGrw)
-                If frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Tan((AnHo * Deg2Rad) - EpsiGrw)
+                If frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Tan((AnHo * JP_DDR) + EpsiGrw)
+                If frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Tan((AnHo * JP_DDR) - EpsiGrw)
             End If
 
             ' Atab stays in radians from here on.
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat) : Atab = Math.Atan(TanAtab)
 
-            Azimuth = HeliV - Atab     'Azimuth en fonction de l'Atan
+            Azimuth = JP_Pi - Atab     'Azimuth en fonction de l'Atan
 
             'A/ calcul des valeurs de h & d à partir du tableau GeoSol 2
             AngleGo = AtSst - Atab
@@ -201,7 +201,7 @@ Partial Public Class frmAnniversaire
             GamaA = Math.Abs(Math.Atan(SinuGama / XsCOS))
 
             'détermination de l'ombre du style sur la table de Jeu
-            If Math.Abs(PosStyleRécup - Azimuth) >= Pis2 Then GamaA = HeliV - GamaA
+            If Math.Abs(PosStyleRécup - Azimuth) >= JP_90 Then GamaA = JP_Pi - GamaA
             If CentrePosition = 1 Then abCENTREposition1()
             If CentrePosition = 2 Then abCENTREposition2()
             If CentrePosition = 3 Then abCENTREposition3()
@@ -229,7 +229,7 @@ Partial Public Class frmAnniversaire
             End If
             ' The south wall adds DécliAni, in degrees, to GamaA, and the north-east routine
             ' subtracts it. Tan(AngB) grows without bound as AngB nears ±pi/2.
-            Dim AngB As Double = GamaA + (DécliAni * Deg2Rad)
+            Dim AngB As Double = GamaA + (DécliAni * JP_DDR)
             Dim DistAxNew As Double = ((SinuGama) * (Math.Tan(AngB))) + XsCOS
             DistAxOld = DistAxNew - DeltaXcenter
 
@@ -300,7 +300,7 @@ Partial Public Class frmAnniversaire
         Dim Hn As Double = AniHmin
         Dim HX As Double = AniHMax
 
-        PosStyleRécup = RécupPosStyle * Deg2Rad
+        PosStyleRécup = RécupPosStyle * JP_DDR
         xCST = XcentreINAC
         yCST = YcentreINAC
 
@@ -421,17 +421,17 @@ Partial Public Class frmAnniversaire
             End If
 
             'Calcul de l'angle horaire pour la latitude
-            CotAnHo = 1 / Tan(AnHo * Deg2Rad)
+            CotAnHo = 1 / Tan(AnHo * JP_DDR)
             If flagGreenwich = True Then
-                If frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Tan((AnHo * Deg2Rad) + EpsiGrw)
-                If frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Tan((AnHo * Deg2Rad) - EpsiGrw)
+                If frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Tan((AnHo * JP_DDR) + EpsiGrw)
+                If frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Tan((AnHo * JP_DDR) - EpsiGrw)
             End If
 
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat) : Atab = Math.Atan(TanAtab)
             'Dans le triangle SHP, fig3   'Deux cas se présentent
             If Atab < 0 Then
-                Atab = Atab + HeliV
-                Azimuth = HeliV + Atab     'Azimuth en fonction de l'Atan  si Atab est Atan
+                Atab = Atab + JP_Pi
+                Azimuth = JP_Pi + Atab     'Azimuth en fonction de l'Atan  si Atab est Atan
             End If
             If Atab > 0 Then
                 Azimuth = Atab
@@ -445,7 +445,7 @@ Partial Public Class frmAnniversaire
             GamaA = Math.Abs(Math.Atan(SinuGama / XsCOS))
 
             'détermination de l'ombre du style sur la table de Jeu
-            If Math.Abs(PosStyleRécup - Azimuth) >= Pis2 Then GamaA = HeliV - GamaA
+            If Math.Abs(PosStyleRécup - Azimuth) >= JP_90 Then GamaA = JP_Pi - GamaA
             If CentrePosition = 1 Then abCENTREposition1()
             If CentrePosition = 2 Then abCENTREposition2()
             If CentrePosition = 3 Then abCENTREposition3()
@@ -470,7 +470,7 @@ Partial Public Class frmAnniversaire
             End If
 
             ' The sign of DécliAni is opposite to the south routine's.
-            Dim AngB As Double = GamaA - (DécliAni * Deg2Rad)
+            Dim AngB As Double = GamaA - (DécliAni * JP_DDR)
             Dim DistAxNew As Double = ((SinuGama) * (Math.Tan(AngB))) + XsCOS
             DistAxOld = DistAxNew - DeltaXcenter
 

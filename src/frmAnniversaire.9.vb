@@ -29,7 +29,7 @@ Partial Public Class frmAnniversaire
         AniHF = AniHMax
 
         ' The style position is kept in radians for the comparison with Azimuth.
-        PosStyleRécup = RécupPosStyle * (1.0# * DegToRad)
+        PosStyleRécup = RécupPosStyle * (1.0# * JP_DDR)
 
         xCST = XcentreINAC
         yCST = YcentreINAC
@@ -185,14 +185,14 @@ Partial Public Class frmAnniversaire
 
 
             'calcul de l'angle horaire
-            CotAnHo = 1.0# / Math.Tan(AjtHe * (1.0# * DegToRad))
+            CotAnHo = 1.0# / Math.Tan(AjtHe * (1.0# * JP_DDR))
             If flagGreenwich = True Then
 
                 If frmParamCadran.lblEstOuest.Text = "Est" Then
-                    CotAnHo = 1.0# / Math.Tan(AjtHe * (1.0# * DegToRad) + EpsiGrw)
+                    CotAnHo = 1.0# / Math.Tan(AjtHe * (1.0# * JP_DDR) + EpsiGrw)
                 End If
                 If frmParamCadran.lblEstOuest.Text = "Ouest" Then
-                    CotAnHo = 1.0# / Math.Tan(AjtHe * (1.0# * DegToRad) - EpsiGrw)
+                    CotAnHo = 1.0# / Math.Tan(AjtHe * (1.0# * JP_DDR) - EpsiGrw)
                 End If
             End If
             ' Math.Atan only returns -π/2..π/2, so the quadrant is fixed by the tests that follow.
@@ -200,18 +200,18 @@ Partial Public Class frmAnniversaire
             Atab = Math.Atan(TanAtab)
 
             If Atab < 0 Then
-                Atab = Atab + PI
-                Azimuth = PI + Atab
+                Atab = Atab + JP_Pi
+                Azimuth = JP_Pi + Atab
 
 
             End If
             If Atab > 0 Then Azimuth = Atab
-            If Atab > 0 Then Atab = -(PI - Atab)
-            If (Hreelle <= PI And Atab < 0) Then Atab = Atab + PI
-            If (Hreelle = PI) Then Atab = Atab + PI
+            If Atab > 0 Then Atab = -(JP_Pi - Atab)
+            If (Hreelle <= JP_Pi And Atab < 0) Then Atab = Atab + JP_Pi
+            If (Hreelle = JP_Pi) Then Atab = Atab + JP_Pi
 
-            If Atab >= 0 Then Origine = PI
-            If Atab < 0 Then Origine = (PI + PI)
+            If Atab >= 0 Then Origine = JP_Pi
+            If Atab < 0 Then Origine = (JP_Pi + JP_Pi)
 
             ' Azimuth is always overwritten here, so the earlier assignments to it have no lasting
             ' effect.
@@ -226,7 +226,7 @@ Partial Public Class frmAnniversaire
 
             ' Angles here are in radians. The second function makes the same test in degrees
             ' against 90.
-            If Math.Abs(PosStyleRécup - Azimuth) >= PI / 2 Then Alpha = PI - Alpha
+            If Math.Abs(PosStyleRécup - Azimuth) >= JP_Pi / 2 Then Alpha = JP_Pi - Alpha
 
 
             If CentrePosition = 1 Then
@@ -273,7 +273,7 @@ Partial Public Class frmAnniversaire
 
 
             ' DécliAni is in degrees and is converted before being subtracted.
-            AlphaDécli = Alpha - DécliAni * (1.0# * DegToRad)
+            AlphaDécli = Alpha - DécliAni * (1.0# * JP_DDR)
 
             Tg_Style = Tan_Hyp * Math.Tan(AlphaDécli) + AjTan
             Report = Tg_Style - DistOmbre
@@ -382,9 +382,9 @@ Partial Public Class frmAnniversaire
             Hcl = H / 100
             AjtHe = Int((Hcl - (Int(Hcl / 15.0#) * 15.0#)) * 4.0#) * (60.0# / 60.0# / 4.0#) + Int(Hcl / 15.0#) * 15.0#
 
-            CotAnHo = 1.0# / (Math.Tan(AjtHe * (1.0# * DegToRad)))
+            CotAnHo = 1.0# / (Math.Tan(AjtHe * (1.0# * JP_DDR)))
             TanAtab = CosLat / (CosDec * (CotAnHo) + SinDec * SinLat)
-            Atab = Math.Atan(TanAtab) * (180.0# / PI)
+            Atab = Math.Atan(TanAtab) * (180.0# / JP_Pi)
 
             ' A jump of more than 90° between steps marks an Atan branch change. Before the
             ' midpoint it moves the start past the jump; after the midpoint it pulls the end back
@@ -484,26 +484,26 @@ Partial Public Class frmAnniversaire
             End If
 
             'calcul de l'angle horaire
-            CotAnHo = 1.0# / Math.Tan(AjtHe * (1.0# * DegToRad))
+            CotAnHo = 1.0# / Math.Tan(AjtHe * (1.0# * JP_DDR))
 
             If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Est" Then
-                CotAnHo = 1.0# / Math.Tan(AjtHe * (1.0# * DegToRad) + EpsiGrw)
+                CotAnHo = 1.0# / Math.Tan(AjtHe * (1.0# * JP_DDR) + EpsiGrw)
             End If
             If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Ouest" Then
-                CotAnHo = 1.0# / Math.Tan(AjtHe * (1.0# * DegToRad) - EpsiGrw)
+                CotAnHo = 1.0# / Math.Tan(AjtHe * (1.0# * JP_DDR) - EpsiGrw)
             End If
 
 
             TanAtab = CosLat / (CosDec * (CotAnHo) + SinDec * SinLat)
 
-            Atab = -Math.Atan(TanAtab) * (180.0# / PI)
+            Atab = -Math.Atan(TanAtab) * (180.0# / JP_Pi)
             Gisement = Origine - Atab
             If flagFiltrerAjt = True And H = 9000 Then
                 Gisement = Origine + 90.0#
             End If
 
-            Atab = -Math.Atan(TanAtab) * (180.0# / PI)       'NORD
-            TanAtab = Math.Tan(Atab * DegToRad)
+            Atab = -Math.Atan(TanAtab) * (180.0# / JP_Pi)       'NORD
+            TanAtab = Math.Tan(Atab * JP_DDR)
 
             ' The tangent is used while |tan| < 1 and the cotangent beyond that, so |Report| never
             ' exceeds AniReport. At exactly ±1 no Rpt is written.
@@ -561,7 +561,7 @@ Partial Public Class frmAnniversaire
                 Ani(HL).TgAhor = Format(TanAtab, "#0.00000")
             End If
 
-            Ani(HL).P = Gisement * (1.0# * DegToRad)
+            Ani(HL).P = Gisement * (1.0# * JP_DDR)
 
             Tx1 = Int(Math.Abs(Gisement))
             Tg_Style = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
@@ -585,10 +585,10 @@ Partial Public Class frmAnniversaire
             If Gisement > 315.0# And Gisement <= 380.0# Then Ani(HL).TouC = "H"
 
             ' The limit grows as Atab nears 90°, where the cosine nears zero.
-            LimiteHorizon = (Math.Abs(DeltaHorizon / Math.Cos(Atab * (1.0# * DegToRad))))
+            LimiteHorizon = (Math.Abs(DeltaHorizon / Math.Cos(Atab * (1.0# * JP_DDR))))
 
             '----------------
-            SSstF = (AtSst - Atab * (1.0# * DegToRad))
+            SSstF = (AtSst - Atab * (1.0# * JP_DDR))
             CoteL = (Sst * Math.Sin(SSstF))
             AjTan = (Sst * Math.Cos(SSstF))
             Tan_Hyp = Math.Sqrt(CoteL ^ 2 + Sd ^ 2)
@@ -597,10 +597,10 @@ Partial Public Class frmAnniversaire
 
             'Retournement du Style ou Réflexion ?
             If Math.Abs(RécupPosStyle - Gisement) >= 90.0# Then
-                Alpha = PI - Alpha
+                Alpha = JP_Pi - Alpha
             End If
 
-            AlphaDécli = (Alpha + DécliAni * -1 * DegToRad)
+            AlphaDécli = (Alpha + DécliAni * -1 * JP_DDR)
             LgOmbre = Tan_Hyp * Math.Tan(AlphaDécli) + AjTan
 
 #Region "Tir"

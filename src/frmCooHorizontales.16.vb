@@ -1,16 +1,6 @@
 Partial Public Class frmCooHorizontales
     Inherits System.Windows.Forms.Form
 
-    Dim XminPlage,
-        XmaxPlage,
-        YminPlage As Single
-    Dim DistBD,
-        DstGauche,
-        DstDroite,
-        aG, aD,
-        azG,
-        azGbis,
-        AzDbis, azD As Double
 
     Private Sub NORDmatin_HAUTEUR_cas7() 'sez. + sez. orientées
         Dim iT, ilig, col, LH1, LH2 As Integer

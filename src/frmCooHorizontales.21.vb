@@ -14,7 +14,7 @@ Partial Public Class frmCooHorizontales
         Dim nW As Integer, nM As Integer, uL As Integer
         ' Latitude is held in radians; Lat is its absolute value in degrees, so the 23° test at
         ' the end does not depend on the hemisphere.
-        Dim Lat As Double = Math.Abs(Latitude) * 180 / PI
+        Dim Lat As Double = Math.Abs(Latitude) * 180 / JP_Pi
         ' Marker sizes are 2, 4 and 5 times uTCx for small, medium and large points.
         Dim r1 As Single = uTCx * 2
         Dim r2 As Single = uTCx * 4
@@ -255,16 +255,16 @@ Partial Public Class frmCooHorizontales
             Exit Sub
         End If
         'JJJ
-        Dim Ls As Double = RécupDécli * 180 / PI
+        Dim Ls As Double = RécupDécli * 180 / JP_Pi
         angleDécli = RécupDécli
         Phi = Math.Abs(RécupLat)
         ' JP_JUIN is stored in hundredths of a degree: 2344 gives 23.44° before the conversion to
         ' radians.
-        DécliSol = (JP_JUIN) * PI / 180 / 100
+        DécliSol = (JP_JUIN) * JP_Pi / 180 / 100
         ' If the Asin argument leaves [-1, 1], Math.Asin returns NaN and azGbis becomes NaN.
         Angle = Math.Asin(Math.Sin(Phi + DécliSol) - Math.Cos(Phi + DécliSol) * Math.Tan(Phi)) 'jour j décembre    
         ' Asin gives at most ±90°, so after +1 and +90 Angle lies between 1° and 181°.
-        Angle = Angle * 180 / PI + 1
+        Angle = Angle * 180 / JP_Pi + 1
         Angle += 90
 
         'ns++++++++++++++++++++
@@ -290,8 +290,8 @@ Partial Public Class frmCooHorizontales
         If Dx2 < -DstGauche Then Dx2 = -DstGauche
         If Dx4 > DstDroite Then Dx4 = DstDroite
         ' Angle of an edge seen from distance Sd: Dx = Sd gives 45°, Dx = -Sd gives -45°.
-        aG2 = Math.Atan(Dx2 / Sd) * 180 / PI
-        aD2 = Math.Atan(Dx4 / Sd) * 180 / PI
+        aG2 = Math.Atan(Dx2 / Sd) * 180 / JP_Pi
+        aD2 = Math.Atan(Dx4 / Sd) * 180 / JP_Pi
         azG2 = Ls + aG2
         azD2 = Ls + aD2
         azG2 = Math.Round(azG2) 'nWG
@@ -305,8 +305,8 @@ Partial Public Class frmCooHorizontales
         Dim Dx3 As Double = XmaxPlage + 0.01 - xSd
         If Dx1 < -DstGauche Then Dx1 = -DstGauche
         If Dx3 > DstDroite Then Dx3 = DstDroite
-        aG = Math.Atan(Dx1 / Sd) * 180 / PI
-        aD = Math.Atan(Dx3 / Sd) * 180 / PI
+        aG = Math.Atan(Dx1 / Sd) * 180 / JP_Pi
+        aD = Math.Atan(Dx3 / Sd) * 180 / JP_Pi
         ' Range 1 azimuths are measured the other way round, as 360 minus the angle, and labelled
         ' East.
         azG = 360 - (Ls + aG)
@@ -380,8 +380,8 @@ Partial Public Class frmCooHorizontales
             TBAzi(j, 1).Azi = aa & txDir1
             TDAzi(j, 1).Titre = aa & txAbr
             ' With Angle minus the declination at 45°, x = Sd and Coté = Sd·√2, about 1.414·Sd.
-            x = Math.Tan(Angle * PI / 180 - angleDécli) * Sd
-            TBAzi(j, 3).Coté = Sd / Math.Cos(Angle * PI / 180 - angleDécli)
+            x = Math.Tan(Angle * JP_Pi / 180 - angleDécli) * Sd
+            TBAzi(j, 3).Coté = Sd / Math.Cos(Angle * JP_Pi / 180 - angleDécli)
             '//Condition flagXYstyleDroit\Centre----------------
             If optXYCentre.Checked = True Then x -= Dltx
             TBAzi(j, 4).CooX = x
@@ -424,8 +424,8 @@ Partial Public Class frmCooHorizontales
             TBAzi(j, 1).Azi = Angle & txDir2
             TDAzi(j, 1).Titre = Angle & txAbr
             ' Mirrors the East azimuth back with 360 - Angle, as range 1 limits were built.
-            x = Math.Tan((360 - Angle) * PI / 180 - angleDécli) * Sd
-            TBAzi(j, 3).Coté = Sd / Math.Cos((360 - Angle) * PI / 180 - angleDécli)
+            x = Math.Tan((360 - Angle) * JP_Pi / 180 - angleDécli) * Sd
+            TBAzi(j, 3).Coté = Sd / Math.Cos((360 - Angle) * JP_Pi / 180 - angleDécli)
             '//Condition flagXYstyleDroit\Centre----------------
             If optXYCentre.Checked = True Then x -= Dltx
             TBAzi(j, 4).CooX = x
@@ -459,7 +459,7 @@ Partial Public Class frmCooHorizontales
             TBAzi(1, L1).Aa = L1
             For j = 1 To NColAzi
                 ' At 45° of height Y = -Coté; at 0° Y = 0.
-                Y = (TBAzi(j, 3).Coté) * (-Math.Tan((L2 - 3) * PI / 180))
+                Y = (TBAzi(j, 3).Coté) * (-Math.Tan((L2 - 3) * JP_Pi / 180))
                 '//Condition flagXYstyleDroit\Centre----------------
                 If optXYCentre.Checked = True Then Y -= Dlty
                 TBAzi(j, L2).CooY = Y

@@ -233,8 +233,8 @@ Partial Public Class frmCooHorizontales
             TBHt(1, L).Aa = CSng(Angle)
             ' angleDécli is added to a value already in radians. X is Sd * tan, and Coté is the
             ' slanted distance Sd / cos used later for the curve heights.
-            AngSoleil = CDbl(Tan((Angle * degToRad) + angleDécli) * ValBase)
-            TBHt(1, L).Coté = ValBase / Cos((Angle * degToRad) + angleDécli)
+            AngSoleil = CDbl(Tan((Angle * JP_DDR) + angleDécli) * ValBase)
+            TBHt(1, L).Coté = ValBase / Cos((Angle * JP_DDR) + angleDécli)
 
             If flagXYStyleDroit = True Then AngSoleil = AngSoleil
             If optXYCentre.Checked = True Then AngSoleil = AngSoleil + Dltx
@@ -283,8 +283,8 @@ Partial Public Class frmCooHorizontales
             TBHt(1, R).Aa = CSng(Angle)
             ' The sign and the sign of angleDécli are both reversed from the east side, so west
             ' points fall on the other side of the axis.
-            AngSoleil = CDbl(-Tan((Angle * degToRad) - angleDécli) * ValBase)
-            TBHt(1, R).Coté = ValBase / Cos((Angle * degToRad) - angleDécli)
+            AngSoleil = CDbl(-Tan((Angle * JP_DDR) - angleDécli) * ValBase)
+            TBHt(1, R).Coté = ValBase / Cos((Angle * JP_DDR) - angleDécli)
 
             If flagXYStyleDroit = True Then AngSoleil = AngSoleil
             If optXYCentre.Checked = True Then AngSoleil = AngSoleil + Dltx
@@ -320,7 +320,7 @@ Partial Public Class frmCooHorizontales
             For R = 1 To c + 1 'periode de dates sans les longeurs
                 ' d equals L - 1 here, so row L is the (L - 1) * 10 degree curve and row 1 lies on
                 ' the axis. With Coté = 100 and d = 2, o = -100 * tan 20° ≈ -36.3970.
-                o = TBHt(1, R).Coté * -System.Math.Tan(d * 10 * degToRad)
+                o = TBHt(1, R).Coté * -System.Math.Tan(d * 10 * JP_DDR)
                 If optXYCentre.Checked = True Then o -= Dlty
                 TBHt(L, R).CooY = CSng(o)
                 Lim = Lim + o
@@ -343,7 +343,7 @@ Partial Public Class frmCooHorizontales
             TBHt(L, R).HtX = "   ***   "
             TBHt(L, R).HtY = "   ***   "
             For R = R + 1 To upTBHt
-                o = TBHt(1, R).Coté * -System.Math.Tan(d * 10 * degToRad)
+                o = TBHt(1, R).Coté * -System.Math.Tan(d * 10 * JP_DDR)
                 If optXYCentre.Checked = True Then o -= Dlty
                 TBHt(L, R).CooY = CSng(o)
                 Lim = Lim + o

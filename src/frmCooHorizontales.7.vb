@@ -47,7 +47,7 @@ Partial Public Class frmCooHorizontales
             ChH = ChH + 1
         Next Te1
         ' MOUVEMENT pour centrer les noms des heures.
-        If Abs(Latitude) > 30 * ToRad Then '-HR1-La5
+        If Abs(Latitude) > 30 * JP_DDR Then '-HR1-La5
             ' Titles shift left by half their length. Left-side ones (X<=0) shift 9 times more.
             ' Example: a 4-character title moves 18·uTCx on the left and 2·uTCx on the right.
             ' Above 30° latitude the drop is 13 units, otherwise 15.
@@ -64,7 +64,7 @@ Partial Public Class frmCooHorizontales
                 End If
             Next Te1
         End If
-        If Abs(Latitude) <= 30 * ToRad Then '-HR1-La5
+        If Abs(Latitude) <= 30 * JP_DDR Then '-HR1-La5
             For Te1 = 1 To upTiDHaut
                 Le1 = Len(TiDHaut(1, Te1).Titre)
                 Dim uu As Single = Le1
@@ -85,7 +85,7 @@ Partial Public Class frmCooHorizontales
         '1- le BD et les Enveloppes solsticiales asymétriques
         Call CourbesENVELOPPESinac()
         Dim RécliD As Double
-        RécliD = RécupDécli * ToDegr
+        RécliD = RécupDécli * JP_RDD
         angleDécli = RécupDécli
         '-----------------------------------
         DistBD = LargeurTable - DistBG
@@ -99,8 +99,8 @@ Partial Public Class frmCooHorizontales
         If xGg < -DstGauche Then xGg = -DstGauche
         If xDr > DstDroite Then xDr = DstDroite
         '-----------------------------------
-        aG = Atan(xGg / StyleDroitinac) * ToDegr
-        aD = Atan(xDr / StyleDroitinac) * ToDegr
+        aG = Atan(xGg / StyleDroitinac) * JP_RDD
+        aD = Atan(xDr / StyleDroitinac) * JP_RDD
         '------------------------------------------------------------------------------
         '2- la Limite à la fonction: azimuth=0° sud avec la hauteur minimale couvrant la plage de variation du Soleil
         '-------------------------------------------------------
@@ -110,7 +110,7 @@ Partial Public Class frmCooHorizontales
         DécliSol = JP_JUIN * 0.01570796326794895
         ' Asin returns NaN if its argument leaves [-1, 1].
         Angle = Asin(Sin(Phi + DécliSol) - Cos(Phi + DécliSol) * Tan(Phi))
-        Angle = Angle * ToDegr + 1 '----10/5/25
+        Angle = Angle * JP_RDD + 1 '----10/5/25
         Angle = 90 + Angle
         azGbis = Math.Round(Angle)
         '-------------------------------------------------------
@@ -177,8 +177,8 @@ Partial Public Class frmCooHorizontales
             End If
             '---------------------------------------Donner la valeur du coté de l'azimuth dans TBAzi(nC,3).Coté
             '-----------attention si Angle est# 0, le coté du triangle rectangle est donné par
-            xg = -(Tan((Angle * ToRad) + angleDécli)) * StyleDroitinac
-            TBAzi(NC, 3).Coté = StyleDroitinac / Cos((Angle * ToRad) + angleDécli)
+            xg = -(Tan((Angle * JP_DDR) + angleDécli)) * StyleDroitinac
+            TBAzi(NC, 3).Coté = StyleDroitinac / Cos((Angle * JP_DDR) + angleDécli)
             '-----------Donner la valeur de X(CI) dans TBAzi(nC,4).CooX
             'attention xg utilisée pour incrémenter DepX pour le dessin
             TBAzi(NC, 4).CooX = xg
@@ -205,7 +205,7 @@ Partial Public Class frmCooHorizontales
             For NC = 1 To NColAzi
                 ' Row hc holds altitude hc-3 degrees, and Y grows downward, so BY is negative
                 ' above the base line. Example: Coté 10 at altitude 45° (hc = 48) gives BY = -10.
-                BY = TBAzi(NC, 3).Coté * -(Tan((hc - 3) * ToRad))
+                BY = TBAzi(NC, 3).Coté * -(Tan((hc - 3) * JP_DDR))
                 TBAzi(NC, hc).CooY = BY
                 TBAzi(NC, hc).AziY = Format(BY, "#0.0000")
                 'Filtrage des valeurs

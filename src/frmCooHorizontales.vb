@@ -81,11 +81,14 @@ Partial Public Class frmCooHorizontales
     Private LimiteHt As Double
     Private Dltx As Double
     Private Dlty As Double
+    Private Const SoulDroite As String = "     --     "
+    Private XminPlage As Single
     Private XmaxPlage As Single
     Private YminPlage As Single
     Private XminPlage2 As Single
     Private XmaxPlage2 As Single
     Private YminPlage2 As Single
+    Private DistBD As Double
     Private DstGauche As Double
     Private DstDroite As Double
     Private DmériD As Double

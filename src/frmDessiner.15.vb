@@ -66,7 +66,7 @@ Partial Public Class frmDessiner
         End If
 
         'Hb temporaires
-        If (RécupLat * (180 / PI)) <= 58 Then
+        If (RécupLat * (180 / JP_Pi)) <= 58 Then
             For i = 0 To upTabTempo
                 Dim x1, y1, x2, y2 As Single
                 Dim JauneT As New Pen(Color.Gold)
@@ -84,7 +84,7 @@ Partial Public Class frmDessiner
         End If
         ' TabHTL holds 13 hour curves (i = 0 to 12). Each curve has points 1 to 188, and index 188
         ' carries the label text and its position (xN, yN).
-        If (RécupLat * (180 / PI)) > 58 Then
+        If (RécupLat * (180 / JP_Pi)) > 58 Then
             ' On these faces each curve runs from j-1 to j and stops at the first point with no
             ' hour text. The rest of that curve is dropped.
             If (flagSud Or flagMéridional) Then

@@ -1,4 +1,3 @@
-Imports System.Drawing.Drawing2D.MatrixOrder
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Text
 Imports System.Drawing.Printing

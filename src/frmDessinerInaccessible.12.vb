@@ -179,9 +179,9 @@ Partial Public Class frmDessinerInaccessible
             ' Longitude is in radians, and 10° is about 0.1745. A non-zero longitude within that
             ' range gives universal time. Exactly 0 or beyond 10° gives local mean time. If none
             ' of the three tests matches, the label keeps its previous text.
-            If Math.Abs(Longitude) <= 10.0 * PI / 180.0 And Longitude <> 0 Then lblCadranType.Text = "Heures en temps universel"
-            If Math.Abs(Longitude) <= 10.0 * PI / 180.0 And Longitude = 0 Then lblCadranType.Text = "Heures moyennes locales"
-            If Math.Abs(Longitude) > 10.0 * PI / 180.0 Then lblCadranType.Text = "Heures moyennes locales"
+            If Math.Abs(Longitude) <= 10.0 * JP_Pi / 180.0 And Longitude <> 0 Then lblCadranType.Text = "Heures en temps universel"
+            If Math.Abs(Longitude) <= 10.0 * JP_Pi / 180.0 And Longitude = 0 Then lblCadranType.Text = "Heures moyennes locales"
+            If Math.Abs(Longitude) > 10.0 * JP_Pi / 180.0 Then lblCadranType.Text = "Heures moyennes locales"
             ' The label is centred on the form's outer width. A width of 800 and a preferred width
             ' of 200 put it at Left = 300.
             lblCadranType.Left = CInt(Size.Width / 2) - lblCadranType.PreferredWidth / 2
@@ -276,9 +276,9 @@ Partial Public Class frmDessinerInaccessible
                 End If
             Next I
             ' Same longitude rule as the raw-data layer, with the season named in front.
-            If Math.Abs(Longitude) <= 10.0 * PI / 180.0 And Longitude <> 0 Then lblCadranType.Text = "Hiver et printemps _ Heures en temps universel"
-            If Math.Abs(Longitude) <= 10.0 * PI / 180.0 And Longitude = 0 Then lblCadranType.Text = "Hiver et printemps _ Heures moyennes locales"
-            If Math.Abs(Longitude) > 10.0 * PI / 180.0 Then lblCadranType.Text = "Hiver et printemps _ Heures moyennes locales"
+            If Math.Abs(Longitude) <= 10.0 * JP_Pi / 180.0 And Longitude <> 0 Then lblCadranType.Text = "Hiver et printemps _ Heures en temps universel"
+            If Math.Abs(Longitude) <= 10.0 * JP_Pi / 180.0 And Longitude = 0 Then lblCadranType.Text = "Hiver et printemps _ Heures moyennes locales"
+            If Math.Abs(Longitude) > 10.0 * JP_Pi / 180.0 Then lblCadranType.Text = "Hiver et printemps _ Heures moyennes locales"
             lblCadranType.Left = CInt(Size.Width / 2) - lblCadranType.PreferredWidth / 2 + K * 10
             lblCadranType.ForeColor = Color.Lime
             lblCadranType.Enabled = True
@@ -370,9 +370,9 @@ Partial Public Class frmDessinerInaccessible
                 End If
             Next I
             ' Same longitude rule as the raw-data layer, with the season named in front.
-            If Math.Abs(Longitude) <= 10.0 * PI / 180.0 And Longitude <> 0 Then lblCadranType.Text = "Eté et automne _ Heures en temps universel"
-            If Math.Abs(Longitude) <= 10.0 * PI / 180.0 And Longitude = 0 Then lblCadranType.Text = "Eté et automne _ Heures moyennes locales"
-            If Math.Abs(Longitude) > 10.0 * PI / 180.0 Then lblCadranType.Text = "Eté et automne _ Heures moyennes locales"
+            If Math.Abs(Longitude) <= 10.0 * JP_Pi / 180.0 And Longitude <> 0 Then lblCadranType.Text = "Eté et automne _ Heures en temps universel"
+            If Math.Abs(Longitude) <= 10.0 * JP_Pi / 180.0 And Longitude = 0 Then lblCadranType.Text = "Eté et automne _ Heures moyennes locales"
+            If Math.Abs(Longitude) > 10.0 * JP_Pi / 180.0 Then lblCadranType.Text = "Eté et automne _ Heures moyennes locales"
             lblCadranType.Left = CInt(Size.Width / 2) - lblCadranType.PreferredWidth / 2 + K * 10
             lblCadranType.ForeColor = Color.Lime
             lblCadranType.Enabled = True

@@ -148,14 +148,14 @@ Partial Public Class frmDessinerInaccessible
             ' the rest.
             xx1 = x1 * A4
             yy1 = y1 * -A4
-            xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-            yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+            xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+            yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
             Dim pt1Table As New PointF(xCor1, yCor1)
             x2 = DssTB(j).x2 : y2 = DssTB(j).y2
             xx2 = x2 * A4
             yy2 = y2 * -A4
-            xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-            yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+            xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+            yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
             Dim pt2Table As New PointF(xCor2, yCor2)
             ' The table outline uses the 2.5-wide black pen and is drawn first, so everything else
             ' lies over it.
@@ -170,14 +170,14 @@ Partial Public Class frmDessinerInaccessible
             For j = 0 To 4 : x1 = DssCad(j).x1 : y1 = DssCad(j).y1
                 xx1 = x1 * A4
                 yy1 = y1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim pt1 As New PointF(xCor1, yCor1)
                 x2 = DssCad(j).x2 : y2 = DssCad(j).y2
                 xx2 = x2 * A4
                 yy2 = y2 * -A4
-                xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim pt2 As New PointF(xCor2, yCor2)
                 g.DrawLine(CrGris05, pt1, pt2)
             Next
@@ -185,14 +185,14 @@ Partial Public Class frmDessinerInaccessible
             For j = 0 To upTrame : x1 = Trame(j).Ax : y1 = Trame(j).Ay
                 xx1 = x1 * A4
                 yy1 = y1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim AA1 As New PointF(xCor1, yCor1)
                 x2 = Trame(j).Bx : y2 = Trame(j).By
                 xx2 = x2 * A4
                 yy2 = y2 * -A4
-                xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim BB1 As New PointF(xCor2, yCor2)
                 g.DrawLine(CrGris05, AA1, BB1)
             Next
@@ -210,8 +210,8 @@ Partial Public Class frmDessinerInaccessible
                     If DcliXY(j, i).X <> 0 Then
                         x1 = DcliXY(j, i).X : y1 = DcliXY(j, i).Y
                         xx1 = x1 * A4 : yy1 = y1 * -A4
-                        xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                        yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                        xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                        yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                         ' Columns 2 … 8 of a DcliXY row hold positions, and column 1 holds the
                         ' size R shared by the whole row. The size goes through the same turn as
                         ' the points: with PI as π the width xx2 works out to −R·A4 and the height
@@ -219,7 +219,7 @@ Partial Public Class frmDessinerInaccessible
                         ' half-size shift applied to the DCMéri circles.
                         x2 = DcliXY(j, 1).R * A4
                         y2 = DcliXY(j, 1).R * A4
-                        xx2 = ((x2 * Math.Cos(-PI / 2) + y2 * Math.Sin(-PI / 2)))
+                        xx2 = ((x2 * Math.Cos(-JP_Pi / 2) + y2 * Math.Sin(-JP_Pi / 2)))
                         yy2 = y2
                         Dim testrect As New RectangleF(xCor1, yCor1, xx2, yy2)
                         ' The two tests do not exclude each other. Black alone comes out only when
@@ -268,11 +268,11 @@ Partial Public Class frmDessinerInaccessible
                     If DcliXY(j, i).X <> 0 Then
                         x1 = DcliXY(j, i).X : y1 = DcliXY(j, i).Y
                         xx1 = x1 * A4 : yy1 = y1 * -A4
-                        xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                        yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                        xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                        yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                         x2 = DcliXY(j, 1).R * A4
                         y2 = DcliXY(j, 1).R * A4
-                        xx2 = ((x2 * Math.Cos(-PI / 2) + y2 * Math.Sin(-PI / 2)))
+                        xx2 = ((x2 * Math.Cos(-JP_Pi / 2) + y2 * Math.Sin(-JP_Pi / 2)))
                         yy2 = y2
 
                         If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then
@@ -318,13 +318,13 @@ Partial Public Class frmDessinerInaccessible
             'Trace des lignes de saisons TA - TB
             For j = 1 To upTA - 1 : x1 = TA(j - 1).X : y1 = TA(j - 1).Y
                 xx1 = x1 * A4 : yy1 = y1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt1 As New PointF(xCor1, yCor1)
                 x2 = TA(j).X : y2 = TA(j).Y
                 xx2 = x2 * A4 : yy2 = y2 * -A4
-                xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt2 As New PointF(xCor2, yCor2)
                 ' The same black-then-colour rule as for the rings applies: both tests can pass at
                 ' once.
@@ -338,13 +338,13 @@ Partial Public Class frmDessinerInaccessible
 
             For j = 1 To upTB - 1 : x1 = TB(j - 1).X : y1 = TB(j - 1).Y
                 xx1 = x1 * A4 : yy1 = y1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt1 As New PointF(xCor1, yCor1)
                 x2 = TB(j).X : y2 = TB(j).Y
                 xx2 = x2 * A4 : yy2 = y2 * -A4
-                xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt2 As New PointF(xCor2, yCor2)
                 If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(CrNoir05, Pt1, Pt2)
                 If flagHeurestemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
@@ -356,13 +356,13 @@ Partial Public Class frmDessinerInaccessible
 
             For j = 1 To upTC - 1 : x1 = TC(j - 1).X : y1 = TC(j - 1).Y
                 xx1 = x1 * A4 : yy1 = y1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt1 As New PointF(xCor1, yCor1)
                 x2 = TC(j).X : y2 = TC(j).Y
                 xx2 = x2 * A4 : yy2 = y2 * -A4
-                xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt2 As New PointF(xCor2, yCor2)
                 If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(CrNoir05, Pt1, Pt2)
                 If flagHeurestemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
@@ -373,13 +373,13 @@ Partial Public Class frmDessinerInaccessible
             Next
             For j = 1 To upTD - 1 : x1 = TD(j - 1).X : y1 = TD(j - 1).Y
                 xx1 = x1 * A4 : yy1 = y1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt1 As New PointF(xCor1, yCor1)
                 x2 = TD(j).X : y2 = TD(j).Y
                 xx2 = x2 * A4 : yy2 = y2 * -A4
-                xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt2 As New PointF(xCor2, yCor2)
                 If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(CrNoir05, Pt1, Pt2)
                 If flagHeurestemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
@@ -390,13 +390,13 @@ Partial Public Class frmDessinerInaccessible
             Next
             For j = 1 To upTE - 1 : x1 = TE(j - 1).X : y1 = TE(j - 1).Y
                 xx1 = x1 * A4 : yy1 = y1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt1 As New PointF(xCor1, yCor1)
                 x2 = TE(j).X : y2 = TE(j).Y
                 xx2 = x2 * A4 : yy2 = y2 * -A4
-                xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt2 As New PointF(xCor2, yCor2)
                 If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(CrNoir05, Pt1, Pt2)
                 If flagHeurestemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
@@ -407,13 +407,13 @@ Partial Public Class frmDessinerInaccessible
             Next
             For j = 1 To upTF - 1 : x1 = TF(j - 1).X : y1 = TF(j - 1).Y
                 xx1 = x1 * A4 : yy1 = y1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt1 As New PointF(xCor1, yCor1)
                 x2 = TF(j).X : y2 = TF(j).Y
                 xx2 = x2 * A4 : yy2 = y2 * -A4
-                xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt2 As New PointF(xCor2, yCor2)
                 If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(CrNoir05, Pt1, Pt2)
                 If flagHeurestemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
@@ -424,13 +424,13 @@ Partial Public Class frmDessinerInaccessible
             Next
             For j = 1 To upTG - 1 : x1 = TG(j - 1).X : y1 = TG(j - 1).Y
                 xx1 = x1 * A4 : yy1 = y1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt1 As New PointF(xCor1, yCor1)
                 x2 = TG(j).X : y2 = TG(j).Y
                 xx2 = x2 * A4 : yy2 = y2 * -A4
-                xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt2 As New PointF(xCor2, yCor2)
                 If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(CrNoir05, Pt1, Pt2)
                 If flagHeurestemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
@@ -449,18 +449,18 @@ Partial Public Class frmDessinerInaccessible
             R3 = -7 * ok
             x1 = HeureXY(j).x1 : y1 = HeureXY(j).y1
             xx1 = x1 * A4 : yy1 = y1 * -A4
-            xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-            yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+            xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+            yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
             Dim pt1 As New PointF(xCor1, yCor1)
             x2 = HeureXY(j).x2 : y2 = HeureXY(j).y2
             xx2 = x2 * A4 : yy2 = y2 * -A4
-            xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-            yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+            xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+            yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
             Dim pt2 As New PointF(xCor2, yCor2)
             HrX = HeureXY(j).x3 : HrY = HeureXY(j).y3
             xx1 = HrX * A4 : yy1 = HrY * -A4
-            HrX = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-            HrY = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+            HrX = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+            HrY = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
             ' From its first execution, On Error Resume Next stays active until the procedure
             ' ends. Any later runtime error, such as a bad index or a colour component out of
             ' range, then skips just that statement and drawing goes on. If upHeureXY is negative
@@ -478,14 +478,14 @@ Partial Public Class frmDessinerInaccessible
                     x1 = HTempo(j, 0).x1 : y1 = HTempo(j, 0).y1
                     xx1 = x1 * A4
                     yy1 = y1 * -A4
-                    xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                    yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                    xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                     Dim pthtempo1 As New PointF(xCor1, yCor1)
                     x2 = HTempo(j, 1).x2 : y2 = HTempo(j, 1).y2
                     xx2 = x2 * A4
                     yy2 = y2 * -A4
-                    xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                    yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                    xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                     Dim pthtempo2 As New PointF(xCor2, yCor2)
                     g.DrawLine(CrOrange05, pthtempo1, pthtempo2)
                 Next
@@ -493,8 +493,8 @@ Partial Public Class frmDessinerInaccessible
                     x1 = HTempo(j, 1).Nx : y1 = HTempo(j, 1).Ny
                     xx1 = x1 * A4
                     yy1 = y1 * -A4
-                    xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                    yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                    xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                     g.DrawString(HTempo(j, 0).NH, New Font("Arial", 8), Brushes.Orange, New PointF(xCor1, yCor1), SF)
                 Next
             End If
@@ -508,14 +508,14 @@ Partial Public Class frmDessinerInaccessible
                                 x1 = HTempo(j, i).x1 : y1 = HTempo(j, i).y1
                                 xx1 = x1 * A4
                                 yy1 = y1 * -A4
-                                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                                 Dim pthtempo1 As New PointF(xCor1, yCor1)
                                 x2 = HTempo(j, i + 1).x1 : y2 = HTempo(j, i + 1).y1
                                 xx2 = x2 * A4
                                 yy2 = y2 * -A4
-                                xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                                yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                                xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                                yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                                 Dim pthtempo2 As New PointF(xCor2, yCor2)
                                 g.DrawLine(CrOrange05, pthtempo1, pthtempo2)
                             End If
@@ -528,8 +528,8 @@ Partial Public Class frmDessinerInaccessible
                         x1 = HTempo(j, 188).Nx : y1 = HTempo(j, 188).Ny
                         xx1 = x1 * A4
                         yy1 = y1 * -A4
-                        xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                        yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                        xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                        yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                         g.DrawString(HTempo(j, 188).NH, New Font("Arial", 8), Brushes.Orange, New PointF(xCor1, yCor1), SF)
                     Else
                         ' When point 188 is empty, a label goes at every point whose successor is
@@ -540,8 +540,8 @@ Partial Public Class frmDessinerInaccessible
                                 x1 = HTempo(j, i - 1).x1 : y1 = HTempo(j, i - 1).y1
                                 xx1 = x1 * A4
                                 yy1 = y1 * -A4
-                                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                                 g.DrawString(HTempo(j, 188).NH, New Font("Arial", 8), Brushes.Orange, New PointF(xCor1, yCor1), SF)
                             End If
                         Next
@@ -557,14 +557,14 @@ Partial Public Class frmDessinerInaccessible
                 x1 = HBabylo(j, 0).x1 : y1 = HBabylo(j, 0).y1
                 xx1 = x1 * A4
                 yy1 = y1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim pt1 As New PointF(xCor1, yCor1)
                 x2 = HBabylo(j, 1).x2 : y2 = HBabylo(j, 1).y2
                 xx2 = x2 * A4
                 yy2 = y2 * -A4
-                xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim pt2 As New PointF(xCor2, yCor2)
                 g.DrawLine(CrTurquoise05, pt1, pt2)
             Next
@@ -572,8 +572,8 @@ Partial Public Class frmDessinerInaccessible
                 x1 = HBabylo(j, 0).Nx : y1 = HBabylo(j, 0).Ny
                 xx1 = x1 * A4
                 yy1 = y1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 g.DrawString(HBabylo(j, 0).NH, New Font("Arial", 8), Brushes.Turquoise, New PointF(xCor1, yCor1), SF)
             Next
         End If
@@ -583,14 +583,14 @@ Partial Public Class frmDessinerInaccessible
                 x1 = HItaliq(j, 0).x1 : y1 = HItaliq(j, 0).y1
                 xx1 = x1 * A4
                 yy1 = y1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim pt1 As New PointF(xCor1, yCor1)
                 x2 = HItaliq(j, 1).x2 : y2 = HItaliq(j, 1).y2
                 xx2 = x2 * A4
                 yy2 = y2 * -A4
-                xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim pt2 As New PointF(xCor2, yCor2)
                 g.DrawLine(CrMagenta05, pt1, pt2)
             Next
@@ -598,8 +598,8 @@ Partial Public Class frmDessinerInaccessible
                 x1 = HItaliq(j, 0).Nx : y1 = HItaliq(j, 0).Ny
                 xx1 = x1 * A4
                 yy1 = y1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 g.DrawString(HItaliq(j, 0).NH, New Font("Arial", 8), Brushes.Magenta, New PointF(xCor1, yCor1), SF)
             Next
         End If
@@ -618,13 +618,13 @@ Partial Public Class frmDessinerInaccessible
                     Dim Crayon As New Pen(Color.FromArgb(R1, R2, R3), 1.5)
                     x1 = MHP(j).X : y1 = MHP(j).Y
                     xx1 = x1 * A4 : yy1 = y1 * -A4
-                    xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                    yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                    xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                     Dim pt1Hp As New PointF(xCor1, yCor1)
                     x2 = MHP(j + 1).X : y2 = MHP(j + 1).Y
                     xx2 = x2 * A4 : yy2 = y2 * -A4
-                    xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                    yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                    xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                     Dim pt2Hp As New PointF(xCor2, yCor2)
                     g.DrawLine(Crayon, pt1Hp, pt2Hp)
                 End If
@@ -638,13 +638,13 @@ Partial Public Class frmDessinerInaccessible
                     Dim crayon As New Pen(Color.FromArgb(R1, R2, R3), 1.5)
                     x1 = MEA(j).X : y1 = MEA(j).Y
                     xx1 = x1 * A4 : yy1 = y1 * -A4
-                    xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                    yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                    xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                     Dim pt1Ea As New PointF(xCor1, yCor1)
                     x2 = MEA(j + 1).X : y2 = MEA(j + 1).Y
                     xx2 = x2 * A4 : yy2 = y2 * -A4
-                    xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                    yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                    xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                     Dim pt2Ea As New PointF(xCor2, yCor2)
                     g.DrawLine(crayon, pt1Ea, pt2Ea)
                 End If
@@ -654,26 +654,26 @@ Partial Public Class frmDessinerInaccessible
                 Dim Crayon As New Pen(Color.FromArgb(0, 0, 255), 1.5)
                 x1 = MEA(upMEA).X : y1 = MEA(upMEA).Y
                 xx1 = x1 * A4 : yy1 = y1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim pt1Hp As New PointF(xCor1, yCor1)
                 x2 = MHP(1).X : y2 = MHP(1).Y
                 xx2 = x2 * A4 : yy2 = y2 * -A4
-                xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim pt2Hp As New PointF(xCor2, yCor2)
                 g.DrawLine(Crayon, pt1Hp, pt2Hp)
                 If MHP(182).Y <> 0 And MEA(182).Y <> 0 Then
                     Dim Crayon03 As New Pen(Color.FromArgb(255, 0, 0), 1.5)
                     x1 = MEA(1).X : y1 = MEA(1).Y
                     xx1 = x1 * A4 : yy1 = y1 * -A4
-                    xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                    yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                    xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                     Dim pt3Hp As New PointF(xCor1, yCor1)
                     x2 = MHP(182).X : y2 = MHP(182).Y
                     xx2 = x2 * A4 : yy2 = y2 * -A4
-                    xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                    yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                    xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                     Dim pt4Hp As New PointF(xCor2, yCor2)
                     g.DrawLine(Crayon03, pt3Hp, pt4Hp)
                 End If
@@ -683,26 +683,26 @@ Partial Public Class frmDessinerInaccessible
                 Dim Crayon As New Pen(Color.FromArgb(0, 0, 255), 1.5)
                 x1 = MEA(1).X : y1 = MEA(1).Y
                 xx1 = x1 * A4 : yy1 = y1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim pt1 As New PointF(xCor1, yCor1)
                 x2 = MHP(upMHP - 1).X : y2 = MHP(upMHP - 1).Y
                 xx2 = x2 * A4 : yy2 = y2 * -A4
-                xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim pt2 As New PointF(xCor2, yCor2)
                 g.DrawLine(Crayon, pt1, pt2)
                 If MHP(182).Y <> 0 And MEA(182).Y <> 0 Then
                     Dim Crayon02 As New Pen(Color.FromArgb(255, 0, 0), 1.5)
                     x1 = MEA(upMEA - 1).X : y1 = MEA(upMEA - 1).Y
                     xx1 = x1 * A4 : yy1 = y1 * -A4
-                    xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                    yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                    xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                     Dim pt1Ea As New PointF(xCor1, yCor1)
                     x2 = MHP(1).X : y2 = MHP(1).Y
                     xx2 = x2 * A4 : yy2 = y2 * -A4
-                    xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                    yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                    xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                     Dim pt2Ea As New PointF(xCor2, yCor2)
                     g.DrawLine(Crayon02, pt1Ea, pt2Ea)
                 End If
@@ -713,15 +713,15 @@ Partial Public Class frmDessinerInaccessible
             For j = 0 To upDCMéri
                 xx1 = DCMéri(j).Xe : yy1 = DCMéri(j).Ye
                 xx1 = xx1 * A4 : yy1 = yy1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 ' P splits the labels: below PI the date is written at the point, and from PI
                 ' upward it is raised two line heights. Every label falls in exactly one branch,
                 ' and each is also moved half a line to the left.
-                If DCMéri(j).P < PI Then
+                If DCMéri(j).P < JP_Pi Then
                     g.DrawString(DCMéri(j).D, New Font("Arial", 8), Brushes.Gray, New PointF(xCor1 - hautligne * 0.5, yCor1), SF) 'Impression date vers hémipshère Inférieur
                 End If
-                If DCMéri(j).P >= PI Then
+                If DCMéri(j).P >= JP_Pi Then
                     g.DrawString(DCMéri(j).D, New Font("Arial", 8), Brushes.Gray, New PointF(xCor1 - hautligne * 0.5, yCor1 - hautligne * 2), SF) 'Impression date vers hémipsphère Supérieur
                 End If
                 ' The point is moved by half of R on each model axis. Together with the width
@@ -729,11 +729,11 @@ Partial Public Class frmDessinerInaccessible
                 ' around the mapped (X, Y), so these circles are centred on their point.
                 x1 = DCMéri(j).X - DCMéri(j).R / 2 : y1 = DCMéri(j).Y + DCMéri(j).R / 2
                 xx1 = x1 * A4 : yy1 = y1 * -A4
-                xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                 x2 = DCMéri(j).R * A4
                 y2 = DCMéri(j).R * A4
-                xx2 = ((x2 * Math.Cos(-PI / 2) + y2 * Math.Sin(-PI / 2)))
+                xx2 = ((x2 * Math.Cos(-JP_Pi / 2) + y2 * Math.Sin(-JP_Pi / 2)))
                 yy2 = y2
                 Dim Rect30Met As New RectangleF(xCor1, yCor1, xx2, yy2)
                 g.DrawEllipse(CrNoir01, Rect30Met)
@@ -749,21 +749,21 @@ Partial Public Class frmDessinerInaccessible
                     Dim CrLgITrame As New Pen(Color.DodgerBlue)
                     x1 = XcentreINAC : y1 = DssCad(1).y1
                     xx1 = x1 * A4 : yy1 = y1 * -A4
-                    xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                    yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                    xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                     Dim pt5 As New PointF(xCor1, yCor1)
                     x2 = XcentreINAC : y2 = DssCad(3).y1
                     xx2 = x2 * A4 : yy2 = y2 * -A4
-                    xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                    yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                    xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                     Dim pt6 As New PointF(xCor2, yCor2)
                     g.DrawLine(CrLgITrame, pt5, pt6)
                     ' The "M" goes beside the DssCad(3) end of the line, 15 units right and 6
                     ' units up.
                     y2 = DssCad(3).y1
                     xx2 = x2 * A4 : yy2 = y2 * -A4
-                    xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                    yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                    xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                     g.DrawString("M", New Font("Arial", 8), Brushes.DodgerBlue, New PointF(xCor2 + 15, yCor2 - 6), SF)
                 End If
             End If
@@ -784,13 +784,13 @@ Partial Public Class frmDessinerInaccessible
                         Dim Cray3Hlh As New Pen(Color.FromArgb(R1, R2, R3), 1.5)
                         x1 = LgHP(j).X : y1 = LgHP(j).Y
                         xx1 = x1 * A4 : yy1 = y1 * -A4
-                        xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                        yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                        xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                        yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                         Dim pt1Hlp As New PointF(xCor1, yCor1)
                         x2 = LgHP(j + 1).X : y2 = LgHP(j + 1).Y
                         xx2 = x2 * A4 : yy2 = y2 * -A4
-                        xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                        yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                        xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                        yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                         Dim pt2Hlp As New PointF(xCor2, yCor2)
                         g.DrawLine(Cray3Hlh, pt1Hlp, pt2Hlp)
                     End If
@@ -805,13 +805,13 @@ Partial Public Class frmDessinerInaccessible
                         Dim cray4er As New Pen(Color.FromArgb(R1, R2, R3), 1.5)
                         x1 = lgEA(j).X : y1 = lgEA(j).Y
                         xx1 = x1 * A4 : yy1 = y1 * -A4
-                        xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                        yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                        xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                        yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                         Dim pt1Ea As New PointF(xCor1, yCor1)
                         x2 = lgEA(j + 1).X : y2 = lgEA(j + 1).Y
                         xx2 = x2 * A4 : yy2 = y2 * -A4
-                        xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                        yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                        xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                        yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                         Dim pt2Ea As New PointF(xCor2, yCor2)
                         g.DrawLine(cray4er, pt1Ea, pt2Ea)
                     End If
@@ -820,11 +820,11 @@ Partial Public Class frmDessinerInaccessible
                 For j = 1 To 6
                     x1 = DCHlegHP(j).X : y1 = DCHlegHP(j).Y
                     xx1 = x1 * A4 : yy1 = y1 * -A4
-                    xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                    yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                    xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                     x2 = DCHlegHP(j).R * A4
                     y2 = DCHlegHP(j).R * A4
-                    xx2 = ((x2 * Math.Cos(-PI / 2) + y2 * Math.Sin(-PI / 2)))
+                    xx2 = ((x2 * Math.Cos(-JP_Pi / 2) + y2 * Math.Sin(-JP_Pi / 2)))
                     yy2 = y2
                     Dim Rect1Met As New RectangleF(xCor1, yCor1, xx2, yy2)
                     g.DrawEllipse(CrNoir1, Rect1Met)
@@ -833,11 +833,11 @@ Partial Public Class frmDessinerInaccessible
                 For j = 1 To 6
                     x1 = DCHlegEA(j).X : y1 = DCHlegEA(j).Y
                     xx1 = x1 * A4 : yy1 = y1 * -A4
-                    xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                    yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                    xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                     x2 = DCHlegEA(j).R * A4
                     y2 = DCHlegEA(j).R * A4
-                    xx2 = ((x2 * Math.Cos(-PI / 2) + y2 * Math.Sin(-PI / 2)))
+                    xx2 = ((x2 * Math.Cos(-JP_Pi / 2) + y2 * Math.Sin(-JP_Pi / 2)))
                     yy2 = y2
                     Dim Rect1Met As New RectangleF(xCor1, yCor1, xx2, yy2)
                     g.DrawEllipse(CrNoir1, Rect1Met)
@@ -854,13 +854,13 @@ Partial Public Class frmDessinerInaccessible
                             Dim cray3Hl As New Pen(Color.FromArgb(R1, R2, R3), 1.5)
                             x1 = LgHP(j).X : y1 = LgHP(j).Y
                             xx1 = x1 * A4 : yy1 = y1 * -A4
-                            xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                            yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                            xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                            yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                             Dim pt1Hlp As New PointF(xCor1, yCor1)
                             x2 = LgHP(j + 1).X : y2 = LgHP(j + 1).Y
                             xx2 = x2 * A4 : yy2 = y2 * -A4
-                            xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                            yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                            xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                            yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                             Dim pt2Hlp As New PointF(xCor2, yCor2)
                             g.DrawLine(cray3Hl, pt1Hlp, pt2Hlp)
                         End If
@@ -869,11 +869,11 @@ Partial Public Class frmDessinerInaccessible
                     For j = 1 To 6
                         x1 = DCHlegHP(j).X : y1 = DCHlegHP(j).Y
                         xx1 = x1 * A4 : yy1 = y1 * -A4
-                        xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                        yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                        xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                        yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                         x2 = DCHlegHP(j).R * A4
                         y2 = DCHlegHP(j).R * A4
-                        xx2 = ((x2 * Math.Cos(-PI / 2) + y2 * Math.Sin(-PI / 2)))
+                        xx2 = ((x2 * Math.Cos(-JP_Pi / 2) + y2 * Math.Sin(-JP_Pi / 2)))
                         yy2 = y2
                         Dim Rect1Met As New RectangleF(xCor1, yCor1, xx2, yy2)
                         g.DrawEllipse(CrNoir1, Rect1Met)
@@ -889,13 +889,13 @@ Partial Public Class frmDessinerInaccessible
                             Dim cray4 As New Pen(Color.FromArgb(R1, R2, R3), 1.5)
                             x1 = lgEA(j).X : y1 = lgEA(j).Y
                             xx1 = x1 * A4 : yy1 = y1 * -A4
-                            xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                            yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                            xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                            yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                             Dim pt1Ea As New PointF(xCor1, yCor1)
                             x2 = lgEA(j + 1).X : y2 = lgEA(j + 1).Y
                             xx2 = x2 * A4 : yy2 = y2 * -A4
-                            xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                            yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                            xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                            yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                             Dim pt2Ea As New PointF(xCor2, yCor2)
                             g.DrawLine(cray4, pt1Ea, pt2Ea)
                         End If
@@ -904,11 +904,11 @@ Partial Public Class frmDessinerInaccessible
                     For j = 1 To 6
                         x1 = DCHlegEA(j).X : y1 = DCHlegEA(j).Y
                         xx1 = x1 * A4 : yy1 = y1 * -A4
-                        xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                        yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                        xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                        yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                         x2 = DCHlegEA(j).R * A4
                         y2 = DCHlegEA(j).R * A4
-                        xx2 = ((x2 * Math.Cos(-PI / 2) + y2 * Math.Sin(-PI / 2)))
+                        xx2 = ((x2 * Math.Cos(-JP_Pi / 2) + y2 * Math.Sin(-JP_Pi / 2)))
                         yy2 = y2
                         Dim Rect1Met As New RectangleF(xCor1, yCor1, xx2, yy2)
                         g.DrawEllipse(CrNoir1, Rect1Met)
@@ -924,11 +924,11 @@ Partial Public Class frmDessinerInaccessible
                 If DCAni(j, 0).R <> 0 Then 'Solstice été
                     x1 = DCAni(j, 1).X : y1 = DCAni(j, 1).Y
                     xx1 = x1 * A4 : yy1 = y1 * -A4
-                    xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                    yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                    xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                    yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                     x2 = DCAni(j, 0).R * A4
                     y2 = DCAni(j, 0).R * A4
-                    xx2 = ((x2 * Math.Cos(-PI / 2) + y2 * Math.Sin(-PI / 2)))
+                    xx2 = ((x2 * Math.Cos(-JP_Pi / 2) + y2 * Math.Sin(-JP_Pi / 2)))
                     yy2 = y2
                     Dim RectEtéAni As New RectangleF(xCor1, yCor1, xx2, yy2)
                     g.DrawEllipse(CrBleuCiel05, RectEtéAni)
@@ -959,13 +959,13 @@ Partial Public Class frmDessinerInaccessible
                         CrayonBA = New Pen(Color.FromArgb(R1, R2, R3), 1.5)
                         x1 = LgHPbr(Jour, j).X : y1 = LgHPbr(Jour, j).Y
                         xx1 = x1 * A4 : yy1 = y1 * -A4
-                        xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                        yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                        xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                        yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                         Dim pt1test As New PointF(xCor1, yCor1)
                         x2 = LgHPbr(Jour, j + 1).X : y2 = LgHPbr(Jour, j + 1).Y
                         xx2 = x2 * A4 : yy2 = y2 * -A4
-                        xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                        yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                        xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                        yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                         Dim pt2test As New PointF(xCor2, yCor2)
                         g.DrawLine(CrayonBA, pt1test, pt2test)
                     End If
@@ -982,13 +982,13 @@ Partial Public Class frmDessinerInaccessible
                         CrayonBA = New Pen(Color.FromArgb(R1, R2, R3), 1.5)
                         x1 = lgEAbr(Jour, j).X : y1 = lgEAbr(Jour, j).Y
                         xx1 = x1 * A4 : yy1 = y1 * -A4
-                        xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                        yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                        xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                        yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                         Dim pt1 As New PointF(xCor1, yCor1)
                         x2 = lgEAbr(Jour, j + 1).X : y2 = lgEAbr(Jour, j + 1).Y
                         xx2 = x2 * A4 : yy2 = y2 * -A4
-                        xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                        yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                        xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                        yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                         Dim pt2 As New PointF(xCor2, yCor2)
                         g.DrawLine(CrayonBA, pt1, pt2)
                     End If
@@ -1014,13 +1014,13 @@ Partial Public Class frmDessinerInaccessible
                             CrayonBA = New Pen(Color.FromArgb(R1, R2, R3), 1)
                             x1 = LgHPbr(Jour, j).X : y1 = LgHPbr(Jour, j).Y
                             xx1 = x1 * A4 : yy1 = y1 * -A4
-                            xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                            yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                            xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                            yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                             Dim pt1test As New PointF(xCor1, yCor1)
                             x2 = LgHPbr(Jour, j + 1).X : y2 = LgHPbr(Jour, j + 1).Y
                             xx2 = x2 * A4 : yy2 = y2 * -A4
-                            xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                            yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                            xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                            yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                             Dim pt2test As New PointF(xCor2, yCor2)
                             g.DrawLine(CrayonBA, pt1test, pt2test)
                         End If
@@ -1035,13 +1035,13 @@ Partial Public Class frmDessinerInaccessible
                             CrayonBA = New Pen(Color.FromArgb(R1, R2, R3), 1)
                             x1 = lgEAbr(Jour, j).X : y1 = lgEAbr(Jour, j).Y
                             xx1 = x1 * A4 : yy1 = y1 * -A4
-                            xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                            yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                            xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                            yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                             Dim pt1 As New PointF(xCor1, yCor1)
                             x2 = lgEAbr(Jour, j + 1).X : y2 = lgEAbr(Jour, j + 1).Y
                             xx2 = x2 * A4 : yy2 = y2 * -A4
-                            xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                            yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                            xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                            yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                             Dim pt2 As New PointF(xCor2, yCor2)
                             g.DrawLine(CrayonBA, pt1, pt2)
                         End If
@@ -1065,13 +1065,13 @@ Partial Public Class frmDessinerInaccessible
                             CrayonBA = New Pen(Color.FromArgb(R1, R2, R3), 1)
                             x1 = lgEAbr(Jour, j).X : y1 = lgEAbr(Jour, j).Y
                             xx1 = x1 * A4 : yy1 = y1 * -A4
-                            xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                            yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                            xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                            yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                             Dim pt1test As New PointF(xCor1, yCor1)
                             x2 = lgEAbr(Jour, j + 1).X : y2 = lgEAbr(Jour, j + 1).Y
                             xx2 = x2 * A4 : yy2 = y2 * -A4
-                            xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                            yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                            xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                            yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                             Dim pt2test As New PointF(xCor2, yCor2)
                             g.DrawLine(CrayonBA, pt1test, pt2test)
                         End If
@@ -1087,13 +1087,13 @@ Partial Public Class frmDessinerInaccessible
                             CrayonBA = New Pen(Color.FromArgb(R1, R2, R3), 1)
                             x1 = LgHPbr(Jour, j).X : y1 = LgHPbr(Jour, j).Y
                             xx1 = x1 * A4 : yy1 = y1 * -A4
-                            xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-                            yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+                            xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+                            yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
                             Dim pt1test As New PointF(xCor1, yCor1)
                             x2 = LgHPbr(Jour, j + 1).X : y2 = LgHPbr(Jour, j + 1).Y
                             xx2 = x2 * A4 : yy2 = y2 * -A4
-                            xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-                            yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+                            xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+                            yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                             Dim pt2test As New PointF(xCor2, yCor2)
                             g.DrawLine(CrayonBA, pt1test, pt2test)
                         End If
@@ -1110,34 +1110,34 @@ Partial Public Class frmDessinerInaccessible
         'tracepoint pour le Style droit 
         x1 = DssSty(0).x1 : y1 = DssSty(0).y1
         xx1 = x1 * A4 : yy1 = y1 * -A4
-        xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-        yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+        xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+        yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
         Dim pt10, pt11 As PointF
         pt10 = New PointF(xCor1, yCor1)
         x2 = DssSty(1).x1 : y2 = DssSty(1).y1
         xx2 = x2 * A4 : yy2 = y2 * -A4
-        xCor2 = ((xx2 * Math.Cos(-PI / 2) + yy2 * Math.Sin(-PI / 2))) + DecalX
-        yCor2 = (-xx2 * Math.Sin(-PI / 2) + yy2 * Math.Cos(-PI / 2)) + DecalY
+        xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
+        yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
         pt11 = New PointF(xCor2, yCor2)
         g.DrawLine(CrVert1, pt10, pt11)
         'tracepoint pour le Sud 
         x1 = DssSty(2).x1 : y1 = DssSty(2).y1
         xx1 = x1 * A4 : yy1 = y1 * -A4
-        xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-        yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+        xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+        yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
         g.DrawString(DssSty(2).Su, New Font("Arial", 8), Brushes.Lime, xCor1 - 12, yCor1, SF) '12 cadrage pour écrire dans le cadran
         'tracepoint pour le Nord
         x1 = DssSty(3).x1 : y1 = DssSty(3).y1
         xx1 = x1 * A4 : yy1 = y1 * -A4
-        xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-        yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+        xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+        yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
         g.DrawString(DssSty(3).No, New Font("Arial", 8), Brushes.Lime, xCor1 - 12, yCor1, SF) '12 cadrage pour écrire dans le cadran
         ' The cross at (XSdC, YSdC) is 16 units wide and 16 tall, in page units not scaled by A4,
         ' so it keeps its size at any drawing scale. "SD" starts at the crossing point.
         x1 = XSdC : y1 = YSdC
         xx1 = x1 * A4 : yy1 = y1 * -A4
-        xCor1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
-        yCor1 = (-xx1 * Math.Sin(-PI / 2) + yy1 * Math.Cos(-PI / 2)) + DecalY
+        xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
+        yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
         Dim pt30A, pt31A As PointF
         Dim pt30B, pt31B As PointF
         pt30A = New PointF(xCor1 - 8, yCor1)
@@ -1154,7 +1154,7 @@ Partial Public Class frmDessinerInaccessible
 
         x1 = largpaysheet / 2 : y1 = minY
         xx1 = x1 * A4 : yy1 = y1 * -A4
-        x1 = ((xx1 * Math.Cos(-PI / 2) + yy1 * Math.Sin(-PI / 2))) + DecalX
+        x1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
         y1 = hautpaysheet / 2
         R5 = Len("Données brutes")
         g.DrawString("Données brutes", New Font("Arial", 8), Brushes.Black, x1 - hautligne * 1.5, y1 - R5 * 3, SF)

@@ -94,7 +94,7 @@ Partial Public Class frmParamCadran
 
             HR = Int((CHR - Int(CHR / 15) * 15) * 4) * 0.25 + Int(CHR / 15) * 15
             'Conversion en HEURES Angulaires
-            lgHr(i).HrcRad = HR * DegRad
+            lgHr(i).HrcRad = HR * JP_DDR
             ' Overwritten below with the Greenwich-shifted hour when that option is on.
             lgHr(i).H = CSng(HR / 15)
 
@@ -141,15 +141,15 @@ Partial Public Class frmParamCadran
 
             ' With Greenwich time on, the angle is shifted by EpsiGrw (radians), with the sign set
             ' by the east/west label.
-            CotAnHo = 1 / (Math.Tan(HR * DegRad))
+            CotAnHo = 1 / (Math.Tan(HR * JP_DDR))
 
             If flagGreenwich = True Then
                 If lblEstOuest.Text = "Est" Then
-                    CotAnHo = 1 / (Math.Tan(HR * DegRad + EpsiGrw))
+                    CotAnHo = 1 / (Math.Tan(HR * JP_DDR + EpsiGrw))
                 End If
 
                 If lblEstOuest.Text = "Ouest" Then
-                    CotAnHo = 1 / (Math.Tan(HR * DegRad - EpsiGrw))
+                    CotAnHo = 1 / (Math.Tan(HR * JP_DDR - EpsiGrw))
                 End If
 
             End If
@@ -157,7 +157,7 @@ Partial Public Class frmParamCadran
             TanAtab = (CosLat) / (CosDec * CotAnHo + SinDec * SinLat)
 
             ' Atan returns -90..90°, so Origine below picks the half-turn the line lies in.
-            Atab = (Math.Atan(TanAtab)) * RadDeg
+            Atab = (Math.Atan(TanAtab)) * JP_RDD
 
             ' Nudges Atab by 0.0003° at the 180° hour angle; the shown position is then forced
             ' back to exactly 180° or 200 gr.
@@ -240,7 +240,7 @@ Partial Public Class frmParamCadran
                 lgHr(i).TgAhor = Format(TanAtab, "#0.00000")
             End If
 
-            lgHr(i).P = CSng(Gisement * DegRad)
+            lgHr(i).P = CSng(Gisement * JP_DDR)
 
             ' Tx1 now holds the whole degrees of the bearing. The 270 and 90 tests in the
             ' declination blocks read it, so only the 180 override below may change it.
@@ -301,9 +301,9 @@ Partial Public Class frmParamCadran
 
             '111111=================BOUTEUR HORIZON========================================
 
-            LimiteHorizon = Math.Abs(DeltaHorizon / (Math.Cos(Atab * DegRad)))
+            LimiteHorizon = Math.Abs(DeltaHorizon / (Math.Cos(Atab * JP_DDR)))
 
-            Alfa = AtSst - (Atab * DegRad)
+            Alfa = AtSst - (Atab * JP_DDR)
             S = Sst * (Math.Sin(Alfa))
             Sb = Sst * (Math.Cos(Alfa))
             ' Sa is the hypotenuse of S and Sd.
@@ -316,11 +316,11 @@ Partial Public Class frmParamCadran
             If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
                 ' VB names ignore case, so cd here is CD, and the e, b, c, d, F, g below are the
                 ' locals E, B, C, D, F, G.
-                cd = Pi - cd
+                cd = JP_Pi - cd
             End If
 
             '===========DECL22DEC==e==========================================================
-            e = cd - JP_DECE * Radiant
+            e = cd - JP_DECE * JP_GR
             ' Rc = Sa·tan(cd − curve angle) + Sb. Markers: x past LimRDec, | for a negative
             ' length, o past the horizon limit on a line bearing at least 270° or at most 90°.
             ' Every marked cell stores 0 in the matching numeric field.
@@ -353,7 +353,7 @@ Partial Public Class frmParamCadran
             End If
 
             '===========DECL21JANVNOV==b=========================================================
-            b = cd - JP_JAN_NOV * Radiant
+            b = cd - JP_JAN_NOV * JP_GR
             Rc = (Sa * Math.Tan(b)) + Sb
             If Rc > LimRDec Then
                 lgHr(i).Jan21Nov = "    x    "
@@ -384,7 +384,7 @@ Partial Public Class frmParamCadran
             End If
 
             '===========DECL21FEVROC==c=========================================================
-            c = cd - JP_FEV_OCT * Radiant
+            c = cd - JP_FEV_OCT * JP_GR
             Rc = (Sa * Math.Tan(c)) + Sb
             If Rc > LimRDec Then
                 lgHr(i).Fev21Oct = "    x    "
@@ -417,7 +417,7 @@ Partial Public Class frmParamCadran
             End If
 
             '===========DECL21MAR==d=========================================================
-            d = cd - JP_MAR_SEP * Radiant
+            d = cd - JP_MAR_SEP * JP_GR
             Rc = (Sa * Math.Tan(d)) + Sb
             If Rc > LimRDec Then
                 lgHr(i).Mar21Sep = "    x    "
@@ -449,7 +449,7 @@ Partial Public Class frmParamCadran
             End If
 
             '===========DECL21AVR==e=========================================================
-            e = cd - JP_AVR_AOU * Radiant
+            e = cd - JP_AVR_AOU * JP_GR
             Rc = (Sa * Math.Tan(e)) + Sb
             If Rc > LimRDec Then
                 lgHr(i).Avr21Aou = "    x    "
@@ -482,7 +482,7 @@ Partial Public Class frmParamCadran
             End If
 
             '===========DECL21MAI==F=========================================================
-            F = cd - JP_MAI_JUIL * Radiant
+            F = cd - JP_MAI_JUIL * JP_GR
             Rc = (Sa * Math.Tan(F)) + Sb
             If Rc > LimRDec Then
                 lgHr(i).Mai21Jui = "    x    "
@@ -515,7 +515,7 @@ Partial Public Class frmParamCadran
             End If
 
             '===========DECL21JUIN==g=========================================================
-            g = cd - JP_JUIN * Radiant
+            g = cd - JP_JUIN * JP_GR
             Rc = (Sa * Math.Tan(g)) + Sb
             If Rc > LimRDec Then
                 lgHr(i).Juin21 = "    x    "

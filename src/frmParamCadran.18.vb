@@ -35,9 +35,9 @@ Partial Public Class frmParamCadran
 
         ' HeureDemandée is converted in place, so the field keeps the converted value after this
         ' call.
-        HeureDemandée = HeureDemandée * DgDeg
+        HeureDemandée = HeureDemandée * JP_RDD
 
-        ALegpCor = LgCor * DgDeg
+        ALegpCor = LgCor * JP_RDD
 
         For i = 1 To upEqTpHL
 
@@ -177,13 +177,13 @@ Partial Public Class frmParamCadran
 
             '________________________________
 
-            CotAnHo = 1 / Math.Tan(Heure * DgRd)
-            If flagGreenwich Then CotAnHo = 1 / Math.Tan(Heure * DgRd + EpsiGrw)
+            CotAnHo = 1 / Math.Tan(Heure * JP_DDR)
+            If flagGreenwich Then CotAnHo = 1 / Math.Tan(Heure * JP_DDR + EpsiGrw)
 
             ' CosDec and SinDec are fields, not the row's Déclinaison computed above.
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             ' Atan only returns -90° to 90°, so the quadrant comes from Origine below.
-            Atab = (Math.Atan(TanAtab)) * DgDeg
+            Atab = (Math.Atan(TanAtab)) * JP_RDD
             ' At exactly 180 Atab comes out near zero; the nudge makes it positive so the Atab >=
             ' 0 test keeps Origine at 180.
             If Heure = 180 Then
@@ -200,7 +200,7 @@ Partial Public Class frmParamCadran
             If Atab >= 0 Then Origine = 180
             Gisement = Origine + Atab
 
-            HLeg(i).P = (Gisement * DgRd)
+            HLeg(i).P = (Gisement * JP_DDR)
 
             Tx1 = Int(Math.Abs(Gisement))
 
@@ -300,17 +300,17 @@ Partial Public Class frmParamCadran
             If Heure <= 180 And Atab < 0 Then Atab = Atab + 180
             If Heure = 180 Then Atab = Atab + 180
 
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * DgRd))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
             'Valeurs d'Intersections de la Ligne Horaire avec le style...
-            AzSollicité = AtSst - Atab * DgRd
+            AzSollicité = AtSst - Atab * JP_DDR
             CosA = Sst * Math.Sin(AzSollicité)
             SINA = Sst * Math.Cos(AzSollicité)
             TanHauteur = Math.Sqrt(CosA ^ 2 + Sd ^ 2)
             Hauteur = Math.Abs(Math.Atan(TanHauteur / SINA))
             ' A line more than 90° from the style position takes the supplementary height.
             If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Hauteur = 3.14159265358979 - Hauteur
-            COSdeltaA = Hauteur - Déclinaison * DgRd
+            COSdeltaA = Hauteur - Déclinaison * JP_DDR
             SINdeltaA = TanHauteur * Math.Tan(COSdeltaA) + SINA
 
             ' The first matching test wins; S is 0 whenever the cell shows a marker instead of a
@@ -324,7 +324,7 @@ Partial Public Class frmParamCadran
             ElseIf SINdeltaA > LimiteHorizon And CInt(Tx1) >= 270 Then
                 EqTpHL(i).EqIntersection = "    o    "
                 EqTpHL(i).S = 0
-            ElseIf SINdeltaA > LimiteHorizon And HLeg(i).P > 270 * DgRd Then
+            ElseIf SINdeltaA > LimiteHorizon And HLeg(i).P > 270 * JP_DDR Then
                 EqTpHL(i).EqIntersection = "    o    "
                 EqTpHL(i).S = 0
             Else

@@ -57,7 +57,7 @@ Partial Public Class frmParamCadran
             ' 1500 units make one hour, so this gives the hour angle in degrees, e.g. AnHo = 10500
             ' gives 105° for i = 1 and 120° for i = 2.
             HeureDemandée = (AnHo + 1500 * (i - 1)) / 1500 * 15
-            tDec = LgCor * 180 / Pi
+            tDec = LgCor * 180 / JP_Pi
             For j = 1 To 48
                 If Len(EqTpHL(j).EqCorrection) = 6 Then
                     sTx2 = Mid$(EqTpHL(j).EqCorrection, 1, 2)
@@ -85,11 +85,11 @@ Partial Public Class frmParamCadran
                 End If
                 ' Longitude is in radians. Within 10° of the meridian the longitude offset tDec is
                 ' added to the equation of time; beyond that only the equation of time is applied.
-                If Math.Abs(Longitude) <= 10 / 180 * Pi Then
+                If Math.Abs(Longitude) <= 10 / 180 * JP_Pi Then
                     T_FP = dH + tDec
                     Heure = HeureDemandée - T_FP
                 End If
-                If Math.Abs(Longitude) > 10 / 180 * Pi Then Heure = HeureDemandée - dH
+                If Math.Abs(Longitude) > 10 / 180 * JP_Pi Then Heure = HeureDemandée - dH
                 If Len(EqTpHL(j).EqDeclinaison) = 6 Then
                     sTx1 = Mid$(EqTpHL(j).EqDeclinaison, 1, 2)
                     sTx2 = Mid$(EqTpHL(j).EqDeclinaison, 4, 2)
@@ -106,10 +106,10 @@ Partial Public Class frmParamCadran
                 cH *= cMaE
                 ' Double division does not throw: Heure = 0 gives Tan = 0, CotAnHo = Infinity and
                 ' TanAtab = 0.
-                CotAnHo = 1 / Math.Tan(Heure / 180 * Pi)
-                If flagGreenwich Then CotAnHo = 1 / Math.Tan(Heure / 180 * Pi + EpsiGrw)
+                CotAnHo = 1 / Math.Tan(Heure / 180 * JP_Pi)
+                If flagGreenwich Then CotAnHo = 1 / Math.Tan(Heure / 180 * JP_Pi + EpsiGrw)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = Math.Atan(TanAtab) * 180 / Pi
+                Atab = Math.Atan(TanAtab) * 180 / JP_Pi
                 ' Atan returns -90..90. Origine shifts the result by 180 for negative angles and
                 ' for afternoon hour angles above 180, so Gisement covers the full turn.
                 If Atab >= 0 Then Origine = 0
@@ -123,11 +123,11 @@ Partial Public Class frmParamCadran
                 If Heure > 180 And Atab > 0 Then Atab = 180 + Atab
                 ' Near Atab = 90 the cosine is close to zero, so LimiteHorizon becomes very large
                 ' and the horizon test stops rejecting points.
-                LimiteHorizon = (Math.Abs(DeltaHorizon / (Math.Cos(Atab * Pi / 180))))
+                LimiteHorizon = (Math.Abs(DeltaHorizon / (Math.Cos(Atab * JP_Pi / 180))))
                 ' Après obtention de l'azimut(Atab)
                 ' Calcul longueur de la projection verticale de la partie du gnomon en arrière du style
                 ' Calcul de la partie du gnomon en avant du style et de la longueur de la projection verticale
-                asId = (Atab) * Pi / 180
+                asId = (Atab) * JP_Pi / 180
                 asIh1 = AtSst - asId
                 Asst = Sst * Math.Sin(asIh1)
                 Bsst = Sst * Math.Cos(asIh1)
@@ -136,14 +136,14 @@ Partial Public Class frmParamCadran
                 ' within 0..π/2 before the reflection below.
                 KAt = Math.Abs(Math.Atan(Csst / Bsst))
                 If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                    KAt = Pi - KAt
+                    KAt = JP_Pi - KAt
                 End If
-                TanK = KAt - cH * Pi / 180
+                TanK = KAt - cH * JP_Pi / 180
                 ' Tan grows without bound as TanK nears π/2; such lengths are discarded by the
                 ' LimRDec test.
                 TanC = Csst * Math.Tan(TanK) + Bsst
-                X = TanC * Math.Sin(Gisement * Pi / 180)
-                Y = TanC * Math.Cos(Gisement * Pi / 180)
+                X = TanC * Math.Sin(Gisement * JP_Pi / 180)
+                Y = TanC * Math.Cos(Gisement * JP_Pi / 180)
                 ' A point at (0,0) marks a dropped point. Because of the ReDim above, its colour
                 ' fields stay at their defaults.
                 If TanC > LimRDec Then 'Longueur d'ombre supérieure à 4 mètres
@@ -152,7 +152,7 @@ Partial Public Class frmParamCadran
                     LgHPbr(i, j).X = 0 : LgHPbr(i, j).Y = 0
                 ElseIf TanC > LimiteHorizon And CInt(Tx1) >= 270 Then
                     LgHPbr(i, j).X = 0 : LgHPbr(i, j).Y = 0
-                ElseIf TanC > LimiteHorizon And CSng(Gisement * Pi / 180) <= Pi / 2 Then
+                ElseIf TanC > LimiteHorizon And CSng(Gisement * JP_Pi / 180) <= JP_Pi / 2 Then
                     LgHPbr(i, j).X = 0 : LgHPbr(i, j).Y = 0
                 Else
                     LgHPbr(i, j).X = X : LgHPbr(i, j).Y = Y
@@ -189,7 +189,7 @@ Partial Public Class frmParamCadran
         ReDim lgEAbr(NbHeures, 49) : ReDim lgEAhh(NbHeures, 49)
         For i = 1 To NbHeures
             HeureDemandée = (AnHo + 1500 * (i - 1)) / 1500 * 15
-            tDec = LgCor * 180 / Pi
+            tDec = LgCor * 180 / JP_Pi
             For j = 48 To 96
                 If Len(EqTpHL(j).EqCorrection) = 6 Then
                     sTx2 = Mid$(EqTpHL(j).EqCorrection, 1, 2)
@@ -209,11 +209,11 @@ Partial Public Class frmParamCadran
                     dH = -dH
                     Eq1 = False
                 End If
-                If Math.Abs(Longitude) <= 10 / 180 * Pi Then
+                If Math.Abs(Longitude) <= 10 / 180 * JP_Pi Then
                     T_FP = dH + tDec
                     Heure = HeureDemandée - T_FP
                 End If
-                If Math.Abs(Longitude) > 10 / 180 * Pi Then Heure = HeureDemandée - dH
+                If Math.Abs(Longitude) > 10 / 180 * JP_Pi Then Heure = HeureDemandée - dH
                 If Len(EqTpHL(j).EqDeclinaison) = 6 Then
                     sTx1 = Mid$(EqTpHL(j).EqDeclinaison, 1, 2)
                     sTx2 = Mid$(EqTpHL(j).EqDeclinaison, 4, 2)
@@ -228,10 +228,10 @@ Partial Public Class frmParamCadran
                 If Val(Tx1) >= 0 Then cH = Val(Tx1) + Val(Tx2) / 60
                 If Tx1 = "-0" Then cH = -(Val(Tx1) + Val(Tx2) / 60)
                 cH *= cMaE
-                CotAnHo = 1 / Math.Tan(Heure / 180 * Pi)
-                If flagGreenwich Then CotAnHo = 1 / Math.Tan(Heure / 180 * Pi + EpsiGrw)
+                CotAnHo = 1 / Math.Tan(Heure / 180 * JP_Pi)
+                If flagGreenwich Then CotAnHo = 1 / Math.Tan(Heure / 180 * JP_Pi + EpsiGrw)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = Math.Atan(TanAtab) * 180 / Pi
+                Atab = Math.Atan(TanAtab) * 180 / JP_Pi
                 If Atab >= 0 Then Origine = 0
                 If Atab < 0 Then Origine = 180
                 If Heure > 180 And Atab > 0 Then Origine = 180
@@ -239,30 +239,30 @@ Partial Public Class frmParamCadran
                 Tx1 = Int(Math.Abs(Atab))
                 If Atab < 0 Then Atab = 90 + Atab + 90
                 If Heure > 180 And Atab > 0 Then Atab = 180 + Atab
-                LimiteHorizon = (Math.Abs(DeltaHorizon / (Math.Cos(Atab * Pi / 180))))
+                LimiteHorizon = (Math.Abs(DeltaHorizon / (Math.Cos(Atab * JP_Pi / 180))))
                 ' Après obtention de l'azimut(Atab)
                 ' Calcul longueur de la projection verticale de la partie du gnomon en arrière du style
                 ' Calcul de la partie du gnomon en avant du style et de la longueur de la projection verticale
-                asId = (Atab) * Pi / 180
+                asId = (Atab) * JP_Pi / 180
                 asIh1 = AtSst - asId
                 Asst = Sst * Math.Sin(asIh1)
                 Bsst = Sst * Math.Cos(asIh1)
                 Csst = Math.Sqrt(Asst ^ 2 + Sd ^ 2)
                 KAt = Math.Abs(Math.Atan(Csst / Bsst))
                 If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                    KAt = Pi - KAt
+                    KAt = JP_Pi - KAt
                 End If
-                TanK = KAt - cH * Pi / 180
+                TanK = KAt - cH * JP_Pi / 180
                 TanC = Csst * Math.Tan(TanK) + Bsst
-                X = TanC * Math.Sin(Gisement * Pi / 180)
-                Y = TanC * Math.Cos(Gisement * Pi / 180)
+                X = TanC * Math.Sin(Gisement * JP_Pi / 180)
+                Y = TanC * Math.Cos(Gisement * JP_Pi / 180)
                 If TanC > LimRDec Then 'Longueur d'ombre supérieure à 4 mètres
                     lgEAbr(i, kEA).X = 0 : lgEAbr(i, kEA).Y = 0
                 ElseIf TanC < 0 Then
                     lgEAbr(i, kEA).X = 0 : lgEAbr(i, kEA).Y = 0
                 ElseIf TanC > LimiteHorizon And CInt(Tx1) >= 270 Then
                     lgEAbr(i, kEA).X = 0 : lgEAbr(i, kEA).Y = 0
-                ElseIf TanC > LimiteHorizon And CSng(Gisement * Pi / 180) <= Pi / 2 Then
+                ElseIf TanC > LimiteHorizon And CSng(Gisement * JP_Pi / 180) <= JP_Pi / 2 Then
                     lgEAbr(i, kEA).X = 0 : lgEAbr(i, kEA).Y = 0
                 Else
                     lgEAbr(i, kEA).X = X : lgEAbr(i, kEA).Y = Y
@@ -302,42 +302,42 @@ Partial Public Class frmParamCadran
         cH = JP_MAI_JUIL * cMaE
         For i = 1 To NbHeures - 1 'On s'arrête au dernier alignement d'heure : la dernière heure affichée moins une heure
             HeureDemandée = (AnHo + 1500 * (i - 1)) / 1500 * 15
-            tDec = LgCor * 180 / Pi 'tDec est nécessaire uniquement si Longitude<>0
-            If Math.Abs(Longitude) <= 10 / 180 * Pi Then
+            tDec = LgCor * 180 / JP_Pi 'tDec est nécessaire uniquement si Longitude<>0
+            If Math.Abs(Longitude) <= 10 / 180 * JP_Pi Then
                 ' dH is not recomputed here: it still holds the equation-of-time value from the
                 ' last seasonal pass (j = 96), so reordering or removing the loop above changes
                 ' every label position.
                 T_FP = dH + tDec
                 Heure = HeureDemandée - T_FP
             End If
-            If Math.Abs(Longitude) > 10 / 180 * Pi Then Heure = HeureDemandée - dH
-            CotAnHo = 1 / Math.Tan(Heure / 180 * Pi)
-            If flagGreenwich Then CotAnHo = 1 / Math.Tan(Heure / 180 * Pi + EpsiGrw)
+            If Math.Abs(Longitude) > 10 / 180 * JP_Pi Then Heure = HeureDemandée - dH
+            CotAnHo = 1 / Math.Tan(Heure / 180 * JP_Pi)
+            If flagGreenwich Then CotAnHo = 1 / Math.Tan(Heure / 180 * JP_Pi + EpsiGrw)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(TanAtab) * 180 / Pi
+            Atab = Math.Atan(TanAtab) * 180 / JP_Pi
             If Atab >= 0 Then Origine = 0
             If Atab < 0 Then Origine = 180
             If Heure > 180 And Atab > 0 Then Origine = 180
             Gisement = Origine + Atab
             If Atab < 0 Then Atab = 90 + Atab + 90
             If Heure > 180 And Atab > 0 Then Atab = 180 + Atab
-            LimiteHorizon = (Math.Abs(DeltaHorizon / (Math.Cos(Atab * Pi / 180))))
+            LimiteHorizon = (Math.Abs(DeltaHorizon / (Math.Cos(Atab * JP_Pi / 180))))
             ' Après obtention de l'azimut(Atab)
             ' Calcul longueur de la projection verticale de la partie du gnomon en arrière du style
             ' Calcul de la partie du gnomon en avant du style et de la longueur de la projection verticale
-            asId = (Atab) * Pi / 180
+            asId = (Atab) * JP_Pi / 180
             asIh1 = AtSst - asId
             Asst = Sst * Math.Sin(asIh1)
             Bsst = Sst * Math.Cos(asIh1)
             Csst = Math.Sqrt(Asst ^ 2 + Sd ^ 2)
             KAt = Math.Abs(Math.Atan(Csst / Bsst))
             If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                KAt = Pi - KAt
+                KAt = JP_Pi - KAt
             End If
-            TanK = KAt - cH * Pi / 180
+            TanK = KAt - cH * JP_Pi / 180
             TanC = Csst * Math.Tan(TanK) + Bsst
-            X = TanC * Math.Sin(Gisement * Pi / 180)
-            Y = TanC * Math.Cos(Gisement * Pi / 180)
+            X = TanC * Math.Sin(Gisement * JP_Pi / 180)
+            Y = TanC * Math.Cos(Gisement * JP_Pi / 180)
             If X <= AbsisseMiniESTh Or X >= AbsisseMaxiESTh Then
                 NHH(i).X = 0 : NHH(i).Y = 0
             End If

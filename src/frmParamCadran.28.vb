@@ -19,7 +19,7 @@ Partial Public Class frmParamCadran
         Tangente = Math.Tan(LatRadians)
         REp = -Epsilon * 0.01570796326794895
         Origine = 0
-        If LatRadians * r2d <= 58 Then
+        If LatRadians * JP_RDD <= 58 Then
             ' At 58° or below, each line keeps only two points: slot 0 holds its first valid point
             ' and slot 1 its last, so it is drawn as one straight segment. ReDim bounds are
             ' inclusive, so 0..13 by 0..2 is allocated and only 0..12 by 0..1 is used.
@@ -28,13 +28,13 @@ Partial Public Class frmParamCadran
                 PresenceTempo = False
                 For I = 0 To 188
                     ' Samples step 0.25° apart, so I = 0 to 187 spans 46.75° from REp.
-                    Milieu = REp + I * 0.25 * d2r '(1.25%180.0)*d2R
+                    Milieu = REp + I * 0.25 * JP_DDR '(1.25%180.0)*d2R
                     ' The last sample is pinned to +Epsilon*0.01570796326794895, mirroring REp, so
                     ' the sweep ends exactly there rather than at REp + 188*0.25°.
                     If I = 188 Then Milieu = Epsilon * 0.01570796326794895
                     CosAnho = Tangente * Math.Tan(Milieu)
-                    AHS1 = Math.Acos(CosAnho) * r2d
-                    AHS2 = (360 - Math.Acos(CosAnho) * r2d)
+                    AHS1 = Math.Acos(CosAnho) * JP_RDD
+                    AHS2 = (360 - Math.Acos(CosAnho) * JP_RDD)
                     Decalage = Math.Abs(AHS2 - AHS1) / 12
                     ' Acos lies in 0..180°, so AHS2 - AHS1 = 360 - 2*AHS1 is never negative and
                     ' Lim is 12 whenever AHS1 < 180. At AHS1 = 180 the ratio is 0/0, and a CosAnho
@@ -45,7 +45,7 @@ Partial Public Class frmParamCadran
                     ' J splits the arc from AHS1 to AHS2 into 12 equal steps, so J = 0 lands on
                     ' AHS1, J = 12 on AHS2 and J = 6 on 180°. Example: AHS1 = 60° gives AHS2 =
                     ' 300°, Decalage = 20° and J = 3 at 120°.
-                    AngleGisement = (AHS1 * d2r) + (Decalage * J * d2r)
+                    AngleGisement = (AHS1 * JP_DDR) + (Decalage * J * JP_DDR)
                     CotAnHo = 1 / Math.Tan(AngleGisement)
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                     Atab = Math.Atan(TanAtab)
@@ -61,7 +61,7 @@ Partial Public Class frmParamCadran
                     Gisement = (Origine) + Atab
                     If AngleGisement < Pi And Atab < 0 Then Atab = Atab + (Pi)
                     If AngleGisement > Pi And Atab > 0 Then Atab = Atab + (Pi)
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * d2r))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
                     Hs = AtSst - Atab
                     HtCoupe = Sst * Math.Sin(Hs)
                     Alpha2 = Sst * Math.Cos(Hs)
@@ -72,8 +72,8 @@ Partial Public Class frmParamCadran
                     HtAzim = Math.Abs(Math.Atan(Distance / Alpha2))
                     ' Flips to the supplementary angle when Gisement lies at least π/2 but less
                     ' than 3π/2 away from the style position, in either direction.
-                    If Math.Abs(Gisement - RécupPosStyle * d2r) < (3 / 2 * Pi) Then
-                        If Math.Abs(RécupPosStyle * d2r - Gisement) >= ((Pi) / 2) Then
+                    If Math.Abs(Gisement - RécupPosStyle * JP_DDR) < (3 / 2 * Pi) Then
+                        If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= ((Pi) / 2) Then
                             HtAzim = Pi - HtAzim
                         End If
                     End If
@@ -108,7 +108,7 @@ Partial Public Class frmParamCadran
                         End If
                         ' In this branch, noon (J = 6) above 35° never gets a start point, so that
                         ' line stays empty.
-                        If J = 6 And LatRadians * r2d > 35 Then
+                        If J = 6 And LatRadians * JP_RDD > 35 Then
                             HTempo(J, 0).NH = Nothing
                             HTempo(J, 0).x1 = 0
                             HTempo(J, 0).y1 = 0
@@ -161,21 +161,21 @@ Partial Public Class frmParamCadran
                 End If
             Next
         End If
-        If LatRadians * r2d > 58 Then 'Latitude positive
+        If LatRadians * JP_RDD > 58 Then 'Latitude positive
             ' Above 58°, each sample keeps its own entry HTempo(J, I), so the line follows the
             ' curve point by point.
             ReDim HTempo(13, 189)
             For J = 0 To 12
                 PresenceTempo = False
                 For I = 0 To 188
-                    Milieu = REp + I * 0.25 * d2r '(1.25%180.0)*d2R
+                    Milieu = REp + I * 0.25 * JP_DDR '(1.25%180.0)*d2R
                     If I = 188 Then Milieu = Epsilon * 0.01570796326794895
                     CosAnho = Tangente * Math.Tan(Milieu)
-                    AHS1 = Math.Acos(CosAnho) * r2d
-                    AHS2 = (360 - Math.Acos(CosAnho) * r2d)
+                    AHS1 = Math.Acos(CosAnho) * JP_RDD
+                    AHS2 = (360 - Math.Acos(CosAnho) * JP_RDD)
                     Decalage = Math.Abs(AHS2 - AHS1) / 12
                     Lim = CInt(Fix((AHS2 - AHS1) / Decalage))
-                    AngleGisement = (AHS1 * d2r) + (Decalage * J * d2r)
+                    AngleGisement = (AHS1 * JP_DDR) + (Decalage * J * JP_DDR)
                     CotAnHo = 1.0 / Math.Tan(AngleGisement)
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                     Atab = Math.Atan(TanAtab)
@@ -186,14 +186,14 @@ Partial Public Class frmParamCadran
                     Gisement = (Origine) + Atab
                     If AngleGisement < Pi And Atab < 0 Then Atab = Atab + (Pi)
                     If AngleGisement > Pi And Atab > 0 Then Atab = Atab + (Pi)
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * d2r))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
                     Hs = AtSst - Atab
                     HtCoupe = Sst * Math.Sin(Hs)
                     Alpha2 = Sst * Math.Cos(Hs)
                     Distance = Math.Sqrt(Math.Pow(Math.Abs(HtCoupe), 2) + Math.Pow(Sd, 2))
                     HtAzim = Math.Abs(Math.Atan(Distance / Alpha2))
-                    If Math.Abs(Gisement - RécupPosStyle * d2r) < (3 / 2 * Pi) Then
-                        If Math.Abs(RécupPosStyle * d2r - Gisement) >= ((Pi) / 2) Then
+                    If Math.Abs(Gisement - RécupPosStyle * JP_DDR) < (3 / 2 * Pi) Then
+                        If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= ((Pi) / 2) Then
                             HtAzim = Pi - HtAzim
                         End If
                     End If
@@ -284,19 +284,19 @@ Partial Public Class frmParamCadran
         Tangente = Math.Tan(LatRadians)
         REp = -Epsilon * 0.01570796326794895
         Origine = 0
-        If LatRadians * r2d <= 58 Then
+        If LatRadians * JP_RDD <= 58 Then
             ReDim HTempo(13, 2)
             For J = 0 To 12
                 PresenceTempo = False
                 For I = 0 To 188
-                    Milieu = REp + I * 0.25 * d2r '(1.25%180.0)*d2R
+                    Milieu = REp + I * 0.25 * JP_DDR '(1.25%180.0)*d2R
                     If I = 188 Then Milieu = Epsilon * 0.01570796326794895
                     CosAnho = Tangente * Math.Tan(Milieu)
-                    AHS1 = Math.Acos(CosAnho) * r2d
-                    AHS2 = (360 - Math.Acos(CosAnho) * r2d)
+                    AHS1 = Math.Acos(CosAnho) * JP_RDD
+                    AHS2 = (360 - Math.Acos(CosAnho) * JP_RDD)
                     Decalage = Math.Abs(AHS2 - AHS1) / 12
                     Lim = CInt(Fix((AHS2 - AHS1) / Decalage))
-                    AngleGisement = (AHS1 * d2r) + (Decalage * J * d2r)
+                    AngleGisement = (AHS1 * JP_DDR) + (Decalage * J * JP_DDR)
                     CotAnHo = 1 / Math.Tan(AngleGisement)
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                     Atab = Math.Atan(TanAtab)
@@ -328,7 +328,7 @@ Partial Public Class frmParamCadran
                         If Atab > 0 Then Atab = -((Pi) - Atab)
                         If AngleGisement <= Pi And Atab < 0 Then Atab = Atab + (Pi)
                         If AngleGisement = Pi Then Atab = Atab + (Pi)
-                        LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * d2r))
+                        LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
                     End If
                     Hs = AtSst - Atab
                     HtCoupe = Sst * Math.Sin(Hs)
@@ -336,8 +336,8 @@ Partial Public Class frmParamCadran
                     Distance = Math.Sqrt(Math.Pow(Math.Abs(HtCoupe), 2) + Math.Pow(Sd, 2))
                     HtAzim = Math.Abs(Math.Atan(Distance / Alpha2))
                     If AngleGisement < Pi Then
-                        If Math.Abs(Gisement - RécupPosStyle * d2r) < (3 / 2 * Pi) Then
-                            If Math.Abs(RécupPosStyle * d2r - Gisement) >= ((Pi) / 2) Then
+                        If Math.Abs(Gisement - RécupPosStyle * JP_DDR) < (3 / 2 * Pi) Then
+                            If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= ((Pi) / 2) Then
                                 HtAzim = Pi - HtAzim
                             End If
                         End If
@@ -345,7 +345,7 @@ Partial Public Class frmParamCadran
                     ' Past 180°, only the π/2 distance test decides the flip; the 3π/2 bound used
                     ' before 180° is not applied.
                     If AngleGisement >= Pi Then
-                        If Math.Abs(RécupPosStyle * d2r - Gisement) >= ((Pi) / 2) Then
+                        If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= ((Pi) / 2) Then
                             HtAzim = Pi - HtAzim
                         End If
                     End If
@@ -412,19 +412,19 @@ Partial Public Class frmParamCadran
                 End If
             Next
         End If
-        If LatRadians * r2d > 58 Then 'Latitude positive
+        If LatRadians * JP_RDD > 58 Then 'Latitude positive
             ReDim HTempo(13, 189)
             For J = 0 To 12
                 PresenceTempo = False
                 For I = 0 To 188
-                    Milieu = REp + I * 0.25 * d2r '(1.25%180.0)*d2R
+                    Milieu = REp + I * 0.25 * JP_DDR '(1.25%180.0)*d2R
                     If I = 188 Then Milieu = Epsilon * 0.01570796326794895
                     CosAnho = Tangente * Math.Tan(Milieu)
-                    AHS1 = Math.Acos(CosAnho) * r2d
-                    AHS2 = (360 - Math.Acos(CosAnho) * r2d)
+                    AHS1 = Math.Acos(CosAnho) * JP_RDD
+                    AHS2 = (360 - Math.Acos(CosAnho) * JP_RDD)
                     Decalage = Math.Abs(AHS2 - AHS1) / 12
                     Lim = CInt(Fix((AHS2 - AHS1) / Decalage))
-                    AngleGisement = (AHS1 * d2r) + (Decalage * J * d2r)
+                    AngleGisement = (AHS1 * JP_DDR) + (Decalage * J * JP_DDR)
                     CotAnHo = 1 / Math.Tan(AngleGisement)
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                     Atab = Math.Atan(TanAtab)
@@ -449,7 +449,7 @@ Partial Public Class frmParamCadran
                         If Atab > 0 Then Atab = -((Pi) - Atab)
                         If AngleGisement <= Pi And Atab < 0 Then Atab = Atab + (Pi)
                         If AngleGisement = Pi Then Atab = Atab + (Pi)
-                        LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * d2r))
+                        LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
                     End If
                     Hs = AtSst - Atab
                     HtCoupe = Sst * Math.Sin(Hs)
@@ -457,14 +457,14 @@ Partial Public Class frmParamCadran
                     Distance = Math.Sqrt(Math.Pow(Math.Abs(HtCoupe), 2) + Math.Pow(Sd, 2))
                     HtAzim = Math.Abs(Math.Atan(Distance / Alpha2))
                     If AngleGisement < Pi Then
-                        If Math.Abs(Gisement - RécupPosStyle * d2r) < (3 / 2 * Pi) Then
-                            If Math.Abs(RécupPosStyle * d2r - Gisement) >= ((Pi) / 2) Then
+                        If Math.Abs(Gisement - RécupPosStyle * JP_DDR) < (3 / 2 * Pi) Then
+                            If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= ((Pi) / 2) Then
                                 HtAzim = Pi - HtAzim
                             End If
                         End If
                     End If
                     If AngleGisement > Pi Then
-                        If Math.Abs(RécupPosStyle * d2r - Gisement) >= ((Pi) / 2) Then
+                        If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= ((Pi) / 2) Then
                             HtAzim = Pi - HtAzim
                         End If
                     End If

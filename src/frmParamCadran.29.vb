@@ -20,28 +20,28 @@ Partial Public Class frmParamCadran
 
         Origine = 0
 
-        If Lat * Rad2Deg <= 58 Then 'Cas des latitudes <=58°
+        If Lat * JP_RDD <= 58 Then 'Cas des latitudes <=58°
             ' Column 0 holds the start (x1, y1). Column 1 holds the end (x2, y2) and the label
             ' anchor Nx, Ny. ReDim without Preserve discards the previous table.
             ReDim HTempo(13, 2)
             For HT = 0 To 12
                 Dim FlagLim As Boolean = False
                 For HP = 0 To 188
-                    Dim HauteurSoleil As Double = (H + (0.25 * Deg2Rad) * HP) 'Calcul évolution hauteur du Soleil sur 24 h par pas de 15 minutes
+                    Dim HauteurSoleil As Double = (H + (0.25 * JP_DDR) * HP) 'Calcul évolution hauteur du Soleil sur 24 h par pas de 15 minutes
                     ' The last sample is forced to exactly the positive counterpart of H, so the
                     ' sampled range is symmetric about zero. 188 steps of 0.25° span 47°.
                     If HP = 188 Then  'Solution ajustement hauteur au solstice d'été sur fin de journée
                         HauteurSoleil = Epsilon * 0.01570796326794895
                     End If
                     CosAnho = TanPH * Tan(HauteurSoleil)
-                    Az1 = Acos(CosAnho) * Rad2Deg
-                    Az2 = 360 - (Acos(CosAnho) * Rad2Deg)
+                    Az1 = Acos(CosAnho) * JP_RDD
+                    Az2 = 360 - (Acos(CosAnho) * JP_RDD)
                     Dim PasAzHTempo = Abs(Az2 - Az1) / 12
                     ' Az2 - Az1 = 360 - 2·Az1, so the step is one twelfth of that arc. For
                     ' example, Az1 = 60 gives a 20° step and MaxHTempo = 12, and HT = 3 lands at
                     ' 120°.
                     MaxHTempo = CInt(Fix((Az2 - Az1) / PasAzHTempo))
-                    Dim AzHTempo = (Az1 * Deg2Rad + (PasAzHTempo * HT * Deg2Rad)) 'Azimut temporaire dans le dièdre sud
+                    Dim AzHTempo = (Az1 * JP_DDR + (PasAzHTempo * HT * JP_DDR)) 'Azimut temporaire dans le dièdre sud
 
                     CotAnHo = 1 / Tan(AzHTempo) 'Calcul cotangente de l'angle horaire
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
@@ -72,7 +72,7 @@ Partial Public Class frmParamCadran
                     If AzHTempo > Pi And Atab > 0 Then
                         Atab = Atab + Pi
                     End If
-                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * Deg2Rad))
+                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
 Avant:
                     Dim Diff As Double = AtSst - Atab
                     Dim x1 = Sst * Sin(Diff)
@@ -84,8 +84,8 @@ Avant:
                     ' A difference of 3π/2 or more is treated as wrap-around and not folded. For
                     ' example, bearing 350° against style 10° is 340° apart. Between π/2 and 3π/2,
                     ' Beta is measured from the opposite side.
-                    If Abs(Gisement - RécupPosStyle * Deg2Rad) < 3 * Pi / 2 Then
-                        If Abs(RécupPosStyle * Deg2Rad - Gisement) >= Pi / 2 Then
+                    If Abs(Gisement - RécupPosStyle * JP_DDR) < 3 * Pi / 2 Then
+                        If Abs(RécupPosStyle * JP_DDR - Gisement) >= Pi / 2 Then
                             Beta = Pi - Beta
                         End If
                     End If
@@ -116,7 +116,7 @@ Avant:
                             HTempo(HT, 0).y1 = 0
                             FlagLim = False
                         End If
-                        If HT = 6 And Lat * Rad2Deg > 35 Then
+                        If HT = 6 And Lat * JP_RDD > 35 Then
                             HTempo(HT, 0).NH = Nothing
                             HTempo(HT, 0).x1 = 0
                             HTempo(HT, 0).y1 = 0
@@ -180,7 +180,7 @@ Avant:
         End If
 
 
-        If Lat * Rad2Deg > 58 Then 'Cas des latitudes>58°
+        If Lat * JP_RDD > 58 Then 'Cas des latitudes>58°
 
             ' Here the second index is the HP sample, so each line is kept as a chain of up to 189
             ' points rather than a start/end pair.
@@ -189,18 +189,18 @@ Avant:
             For ht = 0 To 12
                 Dim FlagLim As Boolean = False
                 For HP = 0 To 188
-                    Dim HauteurSoleil As Double = H + (0.25 * Deg2Rad) * HP
+                    Dim HauteurSoleil As Double = H + (0.25 * JP_DDR) * HP
                     If HP = 188 Then  'Solution ajustement hauteur au solstice d'été sur fin de journée
                         HauteurSoleil = Epsilon * 0.01570796326794895
                     End If
                     CosAnho = TanPH * Tan(HauteurSoleil)
-                    Az1 = Acos(CosAnho) * Rad2Deg
-                    Az2 = 360 - (Acos(CosAnho) * Rad2Deg)
+                    Az1 = Acos(CosAnho) * JP_RDD
+                    Az2 = 360 - (Acos(CosAnho) * JP_RDD)
                     Dim PasAzHTempo = Abs(Az2 - Az1) / 12
                     ' Only the value from the last inner iteration executed survives into the
                     ' filter loop below.
                     MaxHTempo = CInt(Fix((Az2 - Az1) / PasAzHTempo))
-                    Dim AzHTempo = (Az1 * Deg2Rad + (PasAzHTempo * ht * Deg2Rad)) 'Azimut temporaire dans le dièdre sud
+                    Dim AzHTempo = (Az1 * JP_DDR + (PasAzHTempo * ht * JP_DDR)) 'Azimut temporaire dans le dièdre sud
 
 
                     CotAnHo = 1 / Tan(AzHTempo)
@@ -226,7 +226,7 @@ Avant:
                     If AzHTempo > Pi And Atab > 0 Then
                         Atab = Atab + Pi
                     End If
-                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * Deg2Rad))
+                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
 Recalc:             Dim Diff As Double = AtSst - Atab
                     Dim x1 = Sst * Sin(Diff)
                     Dim y1 = Sst * Cos(Diff)
@@ -234,8 +234,8 @@ Recalc:             Dim Diff As Double = AtSst - Atab
                     Dim Rayon = Sqrt((x1 ^ 2) + Sd ^ 2)
 
                     Dim Beta = Abs(Atan(Rayon / y1))
-                    If Abs(Gisement - RécupPosStyle * Deg2Rad) < 3 * Pi / 2 Then
-                        If Abs(RécupPosStyle * Deg2Rad - Gisement) >= Pi / 2 Then
+                    If Abs(Gisement - RécupPosStyle * JP_DDR) < 3 * Pi / 2 Then
+                        If Abs(RécupPosStyle * JP_DDR - Gisement) >= Pi / 2 Then
                             Beta = Pi - Beta
                         End If
                     End If
@@ -341,14 +341,14 @@ Recalc:             Dim Diff As Double = AtSst - Atab
             Dim FlagLim As Boolean = False
             For HP = 0 To 188
 
-                HauteurSoleil = (H + (0.25 * Deg2Rad) * HP)    'Calcul évolution hauteur du Soleil sur 24 h par pas de 15 minutes
+                HauteurSoleil = (H + (0.25 * JP_DDR) * HP)    'Calcul évolution hauteur du Soleil sur 24 h par pas de 15 minutes
                 If HP = 188 Then
                     HauteurSoleil = Epsilon * 0.01570796326794895
                 End If
                 CosAnho = TanPH * Tan(HauteurSoleil)        'Calcul angle zénithal du Soleil
 
-                Az1 = Acos(CosAnho) * Rad2Deg    'Limite horizon levant
-                Az2 = 360 - (Acos(CosAnho) * Rad2Deg)    'Limite horizon couchant
+                Az1 = Acos(CosAnho) * JP_RDD    'Limite horizon levant
+                Az2 = 360 - (Acos(CosAnho) * JP_RDD)    'Limite horizon couchant
 
                 ' This is 15° of azimuth per Babylonian hour. Az1 = 60 gives Az2 = 300 and
                 ' MaxHBabylo = 16, so HB 17 to 24 are cleared.
@@ -358,8 +358,8 @@ Recalc:             Dim Diff As Double = AtSst - Atab
                 ' Because Az2 = 360 - Az1, this midpoint is always 180°. Ref1 is then reused for
                 ' the horizontal angle at that midpoint, which the Atab tests below compare
                 ' against.
-                Ref1 = (((Az1 + Az2) / 2) * Deg2Rad)
-                Ref2 = ((Az1 * Deg2Rad + (PasAzHBabylo * HB * Deg2Rad)))
+                Ref1 = (((Az1 + Az2) / 2) * JP_DDR)
+                Ref2 = ((Az1 * JP_DDR + (PasAzHBabylo * HB * JP_DDR)))
 
                 CotAnHo = 1 / Tan(Ref1)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)      'Calcul angle horizontal pour chaque itération
@@ -371,14 +371,14 @@ Recalc:             Dim Diff As Double = AtSst - Atab
 
                 ' This equals Origine - Atab in radians, the opposite sign to the temporary-hour
                 ' bearing.
-                Gisement = (Origine - Atab * Rad2Deg) * Deg2Rad
+                Gisement = (Origine - Atab * JP_RDD) * JP_DDR
 Recalc13:       Dim Diff As Double = AtSst - Atab
                 Dim x1 = Sst * Sin(Diff)
                 Dim y1 = Sst * Cos(Diff)
                 Dim Rayon = Sqrt((x1 ^ 2) + Sd ^ 2)
                 Dim Beta = Abs(Atan(Rayon / y1))
 
-                If Abs(RécupPosStyle * Deg2Rad - Gisement) >= Pi / 2 Then
+                If Abs(RécupPosStyle * JP_DDR - Gisement) >= Pi / 2 Then
                     Beta = Pi - Beta
                 End If
                 ' The sun height is added here, whereas the other two methods subtract it.
@@ -413,7 +413,7 @@ Recalc13:       Dim Diff As Double = AtSst - Atab
 
                         ' Lat is in radians, so the 56° limit is converted. The test in the block
                         ' below uses 56° inclusive on the other side.
-                        If HB <> 0 And Lat > 56 * Deg2Rad Then
+                        If HB <> 0 And Lat > 56 * JP_DDR Then
                             If Atab > Ref1 Then
                                 HBabylo(HB, 0).NH = Nothing
                                 HBabylo(HB, 0).x1 = 0
@@ -488,7 +488,7 @@ Recalc13:       Dim Diff As Double = AtSst - Atab
                             FlagLim = False
                         End If
 
-                        If Atab < Ref1 And Lat * Rad2Deg <= 56 Then
+                        If Atab < Ref1 And Lat * JP_RDD <= 56 Then
                             If Gisement < Pi And HB < 6 Then
                                 HBabylo(HB, 0).NH = Nothing
                                 HBabylo(HB, 0).x1 = 0
@@ -607,21 +607,21 @@ Recalc13:       Dim Diff As Double = AtSst - Atab
             Dim FlagLim As Boolean = False
             For HP = 0 To 188
 
-                Dim HauteurSoleil As Double = H + (0.25 * Deg2Rad) * HP    'Calcul évolution hauteur du Soleil sur 24 h par pas de 15 minutes
+                Dim HauteurSoleil As Double = H + (0.25 * JP_DDR) * HP    'Calcul évolution hauteur du Soleil sur 24 h par pas de 15 minutes
                 If HP = 188 Then
                     HauteurSoleil = Epsilon * 0.01570796326794895
                 End If
                 CosAnho = TanPH * Tan(HauteurSoleil)        'Calcul angle zénithal du Soleil
 
-                Az1 = Acos(CosAnho) * Rad2Deg    'Limite horizon levant
-                Az2 = 360 - (Acos(CosAnho) * Rad2Deg)    'Limite horizon couchant
+                Az1 = Acos(CosAnho) * JP_RDD    'Limite horizon levant
+                Az2 = 360 - (Acos(CosAnho) * JP_RDD)    'Limite horizon couchant
                 PasAzHBabylo = 15
                 ' MaxHBabylo depends only on LGminRad and LGmaxRad, so it is the same for every
                 ' sample. A span of 2 rad is 114.6°, giving 7. If both are 0, only HB = 0 can
                 ' survive.
-                Dim MaxHBabylo = CInt(Fix((LGmaxRad - LGminRad) * Rad2Deg / PasAzHBabylo))    'Calcul nombre itération max (arrêt de la boucle de recherche des publications des limites horaires)
+                Dim MaxHBabylo = CInt(Fix((LGmaxRad - LGminRad) * JP_RDD / PasAzHBabylo))    'Calcul nombre itération max (arrêt de la boucle de recherche des publications des limites horaires)
 
-                AzHBabylo = (Az1 * Deg2Rad + (PasAzHBabylo * Hb * Deg2Rad))
+                AzHBabylo = (Az1 * JP_DDR + (PasAzHBabylo * Hb * JP_DDR))
 
                 CotAnHo = 1 / Tan(AzHBabylo)                'Calcul cotangente de l'angle horaire
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)      'Calcul angle horizontal pour chaque itération
@@ -654,7 +654,7 @@ Recalc:         Dim Diff As Double = AtSst - Atab
                 Dim Rayon = Sqrt((x1 ^ 2) + Sd ^ 2)
 
                 Dim Beta = Abs(Atan(Rayon / y1))
-                If Abs(RécupPosStyle * Deg2Rad - Gisement) >= Pi / 2 Then
+                If Abs(RécupPosStyle * JP_DDR - Gisement) >= Pi / 2 Then
                     Beta = Pi - Beta
                 End If
 

@@ -14,7 +14,7 @@ Partial Public Class frmParamCadran
 
         Dim DecSOL As Double = -Epsilon * 0.01570796326794895
 
-        Origine = 180 * ToRadian
+        Origine = 180 * JP_DDR
         ' ReDim without Preserve clears earlier results. Rows 0–24 hold one hour each: slot 0 has
         ' the start plus the label midpoint, and slot 1 has the end.
         ReDim HBabylo(25, 2)
@@ -28,7 +28,7 @@ Partial Public Class frmParamCadran
                 ' The sweep takes 189 quarter-degree steps starting at DecSOL. Index 188, which is
                 ' 47° above the start, is overwritten with the positive bound, so the sweep always
                 ' ends exactly on it whatever the span.
-                Dim DeclinaisonSOLrad As Double = DecSOL + (IndexDéclinaison * 0.25 * ToRadian)
+                Dim DeclinaisonSOLrad As Double = DecSOL + (IndexDéclinaison * 0.25 * JP_DDR)
                 If IndexDéclinaison = 188 Then DeclinaisonSOLrad = Epsilon * 0.01570796326794895
                 CosAnho = TanDec * Math.Tan(DeclinaisonSOLrad)
 
@@ -42,7 +42,7 @@ Partial Public Class frmParamCadran
                 ' Babylonian hours advance 15° of hour angle from the sunrise angle. For example,
                 ' a sunrise angle of 110° gives 155° for IndexHeure 3. Angles past 360° are not
                 ' wrapped.
-                Dim AHaPrendre As Double = (COSHAauLEVER * ToRadian) + (IntervalleHeures * IndexHeure * ToRadian)
+                Dim AHaPrendre As Double = (COSHAauLEVER * JP_DDR) + (IntervalleHeures * IndexHeure * JP_DDR)
 
                 CotAnHo = 1 / Math.Tan(AHaPrendre)
                 TanAtab = CosLat / ((CosDec * CotAnHo) + (SinDec * SinLat))
@@ -59,19 +59,19 @@ Partial Public Class frmParamCadran
                 ' Math.Atan only gives −90°..90°. Origine adds the half or full turn that puts the
                 ' bearing in the right quadrant, depending on whether the hour angle is before or
                 ' after 180°.
-                If AHaPrendre < Math.PI And Atab < 0 Then Origine = 180 * ToRadian
-                If AHaPrendre > Math.PI And Atab < 0 Then Origine = 360 * ToRadian
-                If Atab >= 0 Then Origine = 180 * ToRadian
+                If AHaPrendre < Math.PI And Atab < 0 Then Origine = 180 * JP_DDR
+                If AHaPrendre > Math.PI And Atab < 0 Then Origine = 360 * JP_DDR
+                If Atab >= 0 Then Origine = 180 * JP_DDR
 
                 ' Gisement is the drawing bearing, measured from the y axis towards x (x = R·sin,
                 ' y = R·cos). It must be taken before Atab is refolded below, because the refolded
                 ' Atab only feeds the style geometry.
                 Gisement = Origine + Atab
 
-                If Atab > 0 Then Atab = -(180 * ToRadian - Atab)
-                If AHaPrendre <= Math.PI And Atab < 0 Then Atab = Atab + 180 * ToRadian
-                If AHaPrendre = Math.PI Then Atab = Atab + (180 * ToRadian)
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * ToRadian))
+                If Atab > 0 Then Atab = -(180 * JP_DDR - Atab)
+                If AHaPrendre <= Math.PI And Atab < 0 Then Atab = Atab + 180 * JP_DDR
+                If AHaPrendre = Math.PI Then Atab = Atab + (180 * JP_DDR)
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
                 ' x9 and y8 split the Sst offset into parts along and across the direction Atab,
                 ' and x10 combines the across part with Sd. For example, Sst = 2 and x8 = 30° give
@@ -83,7 +83,7 @@ Partial Public Class frmParamCadran
                 Dim Az As Double = Math.Abs(Math.Atan(x10 / x9))
                 ' Az from Math.Atan lies in 0–90°. When the hour line bearing is 90° or more from
                 ' the style position, the supplement is used instead.
-                If Math.Abs((RécupPosStyle * ToRadian) - Gisement) >= (90 * ToRadian) Then Az = (180 * ToRadian) - Az
+                If Math.Abs((RécupPosStyle * JP_DDR) - Gisement) >= (90 * JP_DDR) Then Az = (180 * JP_DDR) - Az
                 Dim Atst As Double = Az - DeclinaisonSOLrad
                 ' This is the distance from the origin along the hour line to the shadow point for
                 ' this declination. For example, x10 = 3.162 and Atst = 20° (tan ≈ 0.364) with x9
@@ -201,7 +201,7 @@ Partial Public Class frmParamCadran
 
         Dim DecSOL As Double = -Epsilon * 0.01570796326794895
 
-        Origine = 0 * ToRadian
+        Origine = 0 * JP_DDR
 
         Dim DeclinaisonSOLrad As Double
         Dim Atst As Double
@@ -213,10 +213,10 @@ Partial Public Class frmParamCadran
         ' convert to radians. For example, 37.3 splits into 30 + 7.3, Int(7.3 * 4) = 29, and (29 +
         ' 1) * 0.25 = 7.5, which gives 37.5°. A value already on a quarter, such as 37.25, also
         ' becomes 37.5°.
-        Dim Heure1erepdeb As Double = (((Int((Plage1PremHeure - (Int(Plage1PremHeure / 15) * 15)) * 4) + 1) * 0.25) + (Int(Plage1PremHeure / 15) * 15)) * ToRadian
-        Dim Heure1erepfin As Double = (((Int((Plage1DerHeure - (Int(Plage1DerHeure / 15) * 15)) * 4) + 1) * 0.25) + (Int(Plage1DerHeure / 15) * 15)) * ToRadian
-        Dim Heure2eplgdeb As Double = (((Int((Plage2PremHeure - (Int(Plage2PremHeure / 15) * 15)) * 4) + 1) * 0.25) + (Int(Plage2PremHeure / 15) * 15)) * ToRadian
-        Dim Heure2eplgfin As Double = (((Int((Plage2DerHeure - (Int(Plage2DerHeure / 15) * 15)) * 4) + 1) * 0.25) + (Int(Plage2DerHeure / 15) * 15)) * ToRadian
+        Dim Heure1erepdeb As Double = (((Int((Plage1PremHeure - (Int(Plage1PremHeure / 15) * 15)) * 4) + 1) * 0.25) + (Int(Plage1PremHeure / 15) * 15)) * JP_DDR
+        Dim Heure1erepfin As Double = (((Int((Plage1DerHeure - (Int(Plage1DerHeure / 15) * 15)) * 4) + 1) * 0.25) + (Int(Plage1DerHeure / 15) * 15)) * JP_DDR
+        Dim Heure2eplgdeb As Double = (((Int((Plage2PremHeure - (Int(Plage2PremHeure / 15) * 15)) * 4) + 1) * 0.25) + (Int(Plage2PremHeure / 15) * 15)) * JP_DDR
+        Dim Heure2eplgfin As Double = (((Int((Plage2DerHeure - (Int(Plage2DerHeure / 15) * 15)) * 4) + 1) * 0.25) + (Int(Plage2DerHeure / 15) * 15)) * JP_DDR
 
 
         ReDim HBabylo(25, 2)
@@ -232,7 +232,7 @@ Partial Public Class frmParamCadran
 
             For IndexDéclinaison As Integer = 0 To 188
 
-                DeclinaisonSOLrad = DecSOL + (IndexDéclinaison * 0.25 * ToRadian)
+                DeclinaisonSOLrad = DecSOL + (IndexDéclinaison * 0.25 * JP_DDR)
                 If IndexDéclinaison = 188 Then DeclinaisonSOLrad = Epsilon * 0.01570796326794895
                 CosAnho = TanDec * Math.Tan(DeclinaisonSOLrad)
 
@@ -240,23 +240,23 @@ Partial Public Class frmParamCadran
                 COSHAauCOUCHER = 360 - (Math.Acos(CosAnho) * 57.29577951308238)
 
 
-                AHaPrendre = (COSHAauLEVER * ToRadian) + (IntervalleHeures * IndexHeure * ToRadian)
+                AHaPrendre = (COSHAauLEVER * JP_DDR) + (IntervalleHeures * IndexHeure * JP_DDR)
 
                 CotAnHo = 1 / Math.Tan(AHaPrendre)
                 TanAtab = CosLat / ((CosDec * CotAnHo) + (SinDec * SinLat))
                 Atab = Math.Atan(TanAtab)
 
                 If Atab >= 0 Then Origine = 0
-                If Atab < 0 Then Origine = 180 * ToRadian
-                If AHaPrendre > Math.PI And Atab > 0 Then Origine = 180 * ToRadian
+                If Atab < 0 Then Origine = 180 * JP_DDR
+                If AHaPrendre > Math.PI And Atab > 0 Then Origine = 180 * JP_DDR
 
-                If AHaPrendre > Math.PI And Atab < 0 Then Origine = 360 * ToRadian
+                If AHaPrendre > Math.PI And Atab < 0 Then Origine = 360 * JP_DDR
 
                 Gisement = Origine + Atab
 
-                If AHaPrendre < Math.PI And Atab < 0 Then Atab = Atab + (180 * ToRadian)
-                If AHaPrendre > Math.PI And Atab > 0 Then Atab = Atab + (180 * ToRadian)
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * ToRadian))
+                If AHaPrendre < Math.PI And Atab < 0 Then Atab = Atab + (180 * JP_DDR)
+                If AHaPrendre > Math.PI And Atab > 0 Then Atab = Atab + (180 * JP_DDR)
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
                 Dim x8 As Double = AtSst - Atab
                 Dim y8 As Double = Sst * Math.Sin(x8)
@@ -266,8 +266,8 @@ Partial Public Class frmParamCadran
                 Dim Az As Double = Math.Abs(Math.Atan(x10 / x9))
                 ' A raw difference of 270° or more is under 90° the other way round the circle, so
                 ' Az is not flipped then.
-                If Math.Abs(Gisement - (RécupPosStyle * ToRadian)) < 270 * ToRadian Then
-                    If Math.Abs((RécupPosStyle * ToRadian) - Gisement) >= (90 * ToRadian) Then Az = (180 * ToRadian) - Az
+                If Math.Abs(Gisement - (RécupPosStyle * JP_DDR)) < 270 * JP_DDR Then
+                    If Math.Abs((RécupPosStyle * JP_DDR) - Gisement) >= (90 * JP_DDR) Then Az = (180 * JP_DDR) - Az
                 End If
 
                 Atst = Az - DeclinaisonSOLrad
@@ -380,7 +380,7 @@ Partial Public Class frmParamCadran
 
         Dim DecSOL As Double = -Epsilon * 0.01570796326794895
 
-        Origine = 0 * ToRadian
+        Origine = 0 * JP_DDR
 
         Dim DeclinaisonSOLrad As Double
         Dim Atst As Double
@@ -393,10 +393,10 @@ Partial Public Class frmParamCadran
 
         ' Same quarter-degree rounding as the east version: 52.1 becomes 45 + (Int(28.4) + 1) *
         ' 0.25 = 52.25°, and 52.25 becomes 52.5°.
-        Dim Heure1erepdeb As Double = (((Int((Plage1PremHeure - (Int(Plage1PremHeure / 15) * 15)) * 4) + 1) * 0.25) + (Int(Plage1PremHeure / 15) * 15)) * ToRadian
-        Dim Heure1erepfin As Double = (((Int((Plage1DerHeure - (Int(Plage1DerHeure / 15) * 15)) * 4) + 1) * 0.25) + (Int(Plage1DerHeure / 15) * 15)) * ToRadian
-        Dim Heure2eplgdeb As Double = (((Int((Plage2PremHeure - (Int(Plage2PremHeure / 15) * 15)) * 4) + 1) * 0.25) + (Int(Plage2PremHeure / 15) * 15)) * ToRadian
-        Dim Heure2eplgfin As Double = (((Int((Plage2DerHeure - (Int(Plage2DerHeure / 15) * 15)) * 4) + 1) * 0.25) + (Int(Plage2DerHeure / 15) * 15)) * ToRadian
+        Dim Heure1erepdeb As Double = (((Int((Plage1PremHeure - (Int(Plage1PremHeure / 15) * 15)) * 4) + 1) * 0.25) + (Int(Plage1PremHeure / 15) * 15)) * JP_DDR
+        Dim Heure1erepfin As Double = (((Int((Plage1DerHeure - (Int(Plage1DerHeure / 15) * 15)) * 4) + 1) * 0.25) + (Int(Plage1DerHeure / 15) * 15)) * JP_DDR
+        Dim Heure2eplgdeb As Double = (((Int((Plage2PremHeure - (Int(Plage2PremHeure / 15) * 15)) * 4) + 1) * 0.25) + (Int(Plage2PremHeure / 15) * 15)) * JP_DDR
+        Dim Heure2eplgfin As Double = (((Int((Plage2DerHeure - (Int(Plage2DerHeure / 15) * 15)) * 4) + 1) * 0.25) + (Int(Plage2DerHeure / 15) * 15)) * JP_DDR
 
 
         ReDim HBabylo(25, 2)
@@ -408,7 +408,7 @@ Partial Public Class frmParamCadran
 
             For IndexDéclinaison As Integer = 0 To 188
 
-                DeclinaisonSOLrad = DecSOL + (IndexDéclinaison * 0.25 * ToRadian)
+                DeclinaisonSOLrad = DecSOL + (IndexDéclinaison * 0.25 * JP_DDR)
                 If IndexDéclinaison = 188 Then DeclinaisonSOLrad = Epsilon * 0.01570796326794895
                 CosAnho = TanDec * Math.Tan(DeclinaisonSOLrad)
 
@@ -416,7 +416,7 @@ Partial Public Class frmParamCadran
                 COSHAauCOUCHER = 360 - (Math.Acos(CosAnho) * 57.29577951308238)
 
 
-                AHaPrendre = (COSHAauLEVER * ToRadian) + (IntervalleHeures * IndexHeure * ToRadian)
+                AHaPrendre = (COSHAauLEVER * JP_DDR) + (IntervalleHeures * IndexHeure * JP_DDR)
 
                 CotAnHo = 1 / Math.Tan(AHaPrendre)
                 TanAtab = CosLat / ((CosDec * CotAnHo) + (SinDec * SinLat))
@@ -426,13 +426,13 @@ Partial Public Class frmParamCadran
                 If AHaPrendre < Math.PI Then
 
                     If Atab > 0 Then Origine = 0
-                    If Atab < 0 Then Origine = 180 * ToRadian
-                    If AHaPrendre > Math.PI And Atab > 0 Then Origine = 180 * ToRadian
+                    If Atab < 0 Then Origine = 180 * JP_DDR
+                    If AHaPrendre > Math.PI And Atab > 0 Then Origine = 180 * JP_DDR
 
                     Gisement = Origine + Atab
 
-                    If Atab < 0 Then Atab = Atab + (180 * ToRadian)
-                    If AHaPrendre > Math.PI And Atab > 0 And Atab < (90 * ToRadian) Then Atab = Atab + (180 * ToRadian)
+                    If Atab < 0 Then Atab = Atab + (180 * JP_DDR)
+                    If AHaPrendre > Math.PI And Atab > 0 And Atab < (90 * JP_DDR) Then Atab = Atab + (180 * JP_DDR)
                     LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
 
 
@@ -446,14 +446,14 @@ Partial Public Class frmParamCadran
                         Origine = Math.PI
                     End If
 
-                    If AHaPrendre < Math.PI And Atab < 0 Then Origine = 180 * ToRadian
-                    If AHaPrendre > Math.PI And Atab < 0 Then Origine = 360 * ToRadian
-                    If Atab >= 0 Then Origine = 180 * ToRadian
+                    If AHaPrendre < Math.PI And Atab < 0 Then Origine = 180 * JP_DDR
+                    If AHaPrendre > Math.PI And Atab < 0 Then Origine = 360 * JP_DDR
+                    If Atab >= 0 Then Origine = 180 * JP_DDR
                     Gisement = Origine + Atab
-                    If Atab > 0 Then Atab = -(180 * ToRadian - Atab)
-                    If AHaPrendre <= Math.PI And Atab < 0 Then Atab = Atab + 180 * ToRadian
-                    If AHaPrendre = Math.PI Then Atab = Atab + (180 * ToRadian)
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * ToRadian))
+                    If Atab > 0 Then Atab = -(180 * JP_DDR - Atab)
+                    If AHaPrendre <= Math.PI And Atab < 0 Then Atab = Atab + 180 * JP_DDR
+                    If AHaPrendre = Math.PI Then Atab = Atab + (180 * JP_DDR)
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
                 End If
 
@@ -466,13 +466,13 @@ Partial Public Class frmParamCadran
 
                 ' An angle of exactly 180° takes neither flip branch, so Az stays unflipped.
                 If AHaPrendre < Math.PI Then
-                    If Math.Abs(Gisement - (RécupPosStyle * ToRadian)) < 270 * ToRadian Then
-                        If Math.Abs((RécupPosStyle * ToRadian) - Gisement) >= (90 * ToRadian) Then Az = (180 * ToRadian) - Az
+                    If Math.Abs(Gisement - (RécupPosStyle * JP_DDR)) < 270 * JP_DDR Then
+                        If Math.Abs((RécupPosStyle * JP_DDR) - Gisement) >= (90 * JP_DDR) Then Az = (180 * JP_DDR) - Az
                     End If
                 End If
 
                 If AHaPrendre > Math.PI Then
-                    If Math.Abs((RécupPosStyle * ToRadian) - Gisement) >= (90 * ToRadian) Then Az = (180 * ToRadian) - Az
+                    If Math.Abs((RécupPosStyle * JP_DDR) - Gisement) >= (90 * JP_DDR) Then Az = (180 * JP_DDR) - Az
                 End If
 
                 Atst = Az - DeclinaisonSOLrad
@@ -585,7 +585,7 @@ Partial Public Class frmParamCadran
 
         Dim DecSOL As Double = -Epsilon * 0.01570796326794895
 
-        Origine = 0 * ToRadian
+        Origine = 0 * JP_DDR
 
         Dim DeclinaisonSOLrad As Double
         Dim Atst As Double
@@ -604,7 +604,7 @@ Partial Public Class frmParamCadran
 
             For IndexDéclinaison As Integer = 0 To 188
 
-                DeclinaisonSOLrad = DecSOL + (IndexDéclinaison * 0.25 * ToRadian)
+                DeclinaisonSOLrad = DecSOL + (IndexDéclinaison * 0.25 * JP_DDR)
                 If IndexDéclinaison = 188 Then DeclinaisonSOLrad = Epsilon * 0.01570796326794895
                 CosAnho = TanDec * Math.Tan(DeclinaisonSOLrad)
 
@@ -615,7 +615,7 @@ Partial Public Class frmParamCadran
                 ' duplicate pass below uses it. For example, sunrise 110° and sunset 250° give 140
                 ' / 15 = 9.33, which Fix truncates to 9.
                 NbrHeures = CInt(Fix((COSHAauCOUCHER - COSHAauLEVER) / IntervalleHeures))
-                AHaPrendre = (COSHAauLEVER * ToRadian) + (IntervalleHeures * IndexHeure * ToRadian)
+                AHaPrendre = (COSHAauLEVER * JP_DDR) + (IntervalleHeures * IndexHeure * JP_DDR)
 
                 CotAnHo = 1 / Math.Tan(AHaPrendre)
 
@@ -624,18 +624,18 @@ Partial Public Class frmParamCadran
                 Atab = Math.Atan(TanAtab)
 
                 If Atab >= 0 Then Origine = 0
-                If Atab < 0 Then Origine = 180 * ToRadian
-                If AHaPrendre > Math.PI And Atab > 0 Then Origine = 180 * ToRadian
-                If AHaPrendre > Math.PI And Atab < 0 Then Origine = 360 * ToRadian
+                If Atab < 0 Then Origine = 180 * JP_DDR
+                If AHaPrendre > Math.PI And Atab > 0 Then Origine = 180 * JP_DDR
+                If AHaPrendre > Math.PI And Atab < 0 Then Origine = 360 * JP_DDR
 
 
                 Gisement = Origine + Atab
 
-                If AHaPrendre < Math.PI And Atab < 0 Then Atab = Atab + (180 * ToRadian)
+                If AHaPrendre < Math.PI And Atab < 0 Then Atab = Atab + (180 * JP_DDR)
 
-                If AHaPrendre > Math.PI And Atab > 0 Then Atab = Atab + (180 * ToRadian)
+                If AHaPrendre > Math.PI And Atab > 0 Then Atab = Atab + (180 * JP_DDR)
 
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * ToRadian))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
                 Dim x8 As Double = AtSst - Atab
                 Dim y8 As Double = Sst * Math.Sin(x8)
@@ -644,8 +644,8 @@ Partial Public Class frmParamCadran
 
                 Dim Az As Double = Math.Abs(Math.Atan(x10 / x9))
 
-                If Math.Abs(Gisement - (RécupPosStyle * ToRadian)) < 270 * ToRadian Then
-                    If Math.Abs((RécupPosStyle * ToRadian) - Gisement) >= (90 * ToRadian) Then Az = (180 * ToRadian) - Az
+                If Math.Abs(Gisement - (RécupPosStyle * JP_DDR)) < 270 * JP_DDR Then
+                    If Math.Abs((RécupPosStyle * JP_DDR) - Gisement) >= (90 * JP_DDR) Then Az = (180 * JP_DDR) - Az
                 End If
 
                 Atst = Az - DeclinaisonSOLrad

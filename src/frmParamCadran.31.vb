@@ -19,7 +19,7 @@ Partial Public Class frmParamCadran
         Dim angleAnho As Double
 
         ' PI/200 converts Epsilon from grads, while the sweep step below is in degrees.
-        EpsilonRad01 = (-Epsilon * (PI / 200))
+        EpsilonRad01 = (-Epsilon * (JP_Pi / 200))
         EpsilonRad1 = EpsilonRad01
 
         ' Upper bounds are inclusive, giving 26 by 3 entries. Only rows 0 to 24 are used, with
@@ -41,16 +41,16 @@ Partial Public Class frmParamCadran
 
                 ' 188 steps of 0.25 degrees cover 47 degrees starting from -Epsilon. The last
                 ' sample is forced to +Epsilon, so the sweep always ends exactly on that bound.
-                EpsilonRad1 = EpsilonRad01 + (0.25 * (PI / 180)) * Increm
+                EpsilonRad1 = EpsilonRad01 + (0.25 * (JP_Pi / 180)) * Increm
                 If Increm = 188 Then
-                    EpsilonRad1 = (Epsilon * (PI / 200))
+                    EpsilonRad1 = (Epsilon * (JP_Pi / 200))
                 End If
 
                 ' Math.Acos returns NaN when the product lies outside -1 to 1. A NaN PtSstY fails
                 ' every comparison below, so such a sample records no point.
                 CosAnho = tangente * Math.Tan(EpsilonRad1)
-                AngAnho1 = Math.Acos(CosAnho) * (180 / PI)
-                AngAnho2 = 360 - (Math.Acos(CosAnho) * (180 / PI))
+                AngAnho1 = Math.Acos(CosAnho) * (180 / JP_Pi)
+                AngAnho2 = 360 - (Math.Acos(CosAnho) * (180 / JP_Pi))
 
                 incrementangle = 15
                 ' This counts the whole 15-degree steps between the two angles. For example, 100
@@ -60,10 +60,10 @@ Partial Public Class frmParamCadran
                 ' AngAnho1 and AngAnho2 always add up to 360 degrees, so this midpoint is always
                 ' PI. The Atan result below replaces it before the Déclinaison >= 0 block compares
                 ' it with Atab.
-                angledepart = ((AngAnho1 + AngAnho2) / 2) * (PI / 180)
+                angledepart = ((AngAnho1 + AngAnho2) / 2) * (JP_Pi / 180)
                 ' Each Italic hour steps back 15 degrees from AngAnho2. With AngAnho2 = 260, hour
                 ' 3 gives 215 degrees.
-                anglefin = (AngAnho2 * (PI / 180)) - (incrementangle * HeureItali * (PI / 180))
+                anglefin = (AngAnho2 * (JP_Pi / 180)) - (incrementangle * HeureItali * (JP_Pi / 180))
 
                 'calcul de Aa
                 anglehoraire = 1 / Math.Tan(angledepart)
@@ -77,7 +77,7 @@ Partial Public Class frmParamCadran
 
                 ' Origine is read in degrees here, while the east and west routines set it in
                 ' radians.
-                Gisement = ((Origine - (Atab * (180 / PI))) * (PI / 180))
+                Gisement = ((Origine - (Atab * (180 / JP_Pi))) * (JP_Pi / 180))
 
                 anglehorizon = AtSst - Atab
                 aSSTx = Sst * Math.Sin(anglehorizon)
@@ -89,8 +89,8 @@ Partial Public Class frmParamCadran
 
                 ' When Gisement is at least a right angle away from the style position, the
                 ' supplement of the angle is used.
-                If Math.Abs((RécupPosStyle * (PI / 180)) - Gisement) >= PI_SUR_2 Then
-                    angleAbsAPK = PI - angleAbsAPK
+                If Math.Abs((RécupPosStyle * (JP_Pi / 180)) - Gisement) >= JP_90 Then
+                    angleAbsAPK = JP_Pi - angleAbsAPK
                 End If
 
 
@@ -133,7 +133,7 @@ Partial Public Class frmParamCadran
                             flag = False
                         End If
 
-                        If HeureItali > 12 And Gisement < PI Then
+                        If HeureItali > 12 And Gisement < JP_Pi Then
                             HItaliq(HeureItali, 0).NH = Nothing
                             HItaliq(HeureItali, 0).x1 = Nothing
                             HItaliq(HeureItali, 0).y1 = Nothing
@@ -204,7 +204,7 @@ Partial Public Class frmParamCadran
                             flag = False
                         End If
 
-                        If Increm > 6 And Gisement < PI Then
+                        If Increm > 6 And Gisement < JP_Pi Then
                             If Atab > angledepart Then
                                 HItaliq(HeureItali, 0).NH = Nothing
                                 HItaliq(HeureItali, 0).x1 = Nothing
@@ -371,7 +371,7 @@ Partial Public Class frmParamCadran
         Dim AngleLatitude As Double = RécupLat
         Dim tangente As Double = Math.Tan(AngleLatitude)
         Dim EpsilonRad1, EpsilonRad01 As Double
-        EpsilonRad01 = (-Epsilon * (PI / 200))
+        EpsilonRad01 = (-Epsilon * (JP_Pi / 200))
 
         ' Origine is reset here and then set for each sample below, in radians.
         Origine = 0
@@ -390,18 +390,18 @@ Partial Public Class frmParamCadran
 
             For Increm = 0 To 188
 
-                EpsilonRad1 = EpsilonRad01 + (0.25 * (PI / 180)) * Increm
+                EpsilonRad1 = EpsilonRad01 + (0.25 * (JP_Pi / 180)) * Increm
                 If Increm = 188 Then
-                    EpsilonRad1 = (Epsilon * (PI / 200))
+                    EpsilonRad1 = (Epsilon * (JP_Pi / 200))
                 End If
 
                 CosAnho = tangente * Math.Tan(EpsilonRad1)
-                AngAnho1 = Math.Acos(CosAnho) * (180 / PI)
-                AngAnho2 = 360 - (Math.Acos(CosAnho) * (180 / PI))
+                AngAnho1 = Math.Acos(CosAnho) * (180 / JP_Pi)
+                AngAnho2 = 360 - (Math.Acos(CosAnho) * (180 / JP_Pi))
 
                 incrementangle = 15
-                NombreItalique = CInt(Fix(((LGmaxRad - LGminRad) * (180 / PI)) / incrementangle))
-                anglefin = (AngAnho2 * (PI / 180)) - (incrementangle * HeureItali * (PI / 180))
+                NombreItalique = CInt(Fix(((LGmaxRad - LGminRad) * (180 / JP_Pi)) / incrementangle))
+                anglefin = (AngAnho2 * (JP_Pi / 180)) - (incrementangle * HeureItali * (JP_Pi / 180))
 
                 CotAnHo = 1 / Math.Tan(anglefin)
                 TanAtab = CosLat / ((CosDec * CotAnHo) + (SinDec * SinLat))
@@ -409,20 +409,20 @@ Partial Public Class frmParamCadran
 
                 'correction angles hemisphere Nord
                 If Atab >= 0 Then Origine = 0
-                If Atab < 0 Then Origine = PI
-                If anglefin > PI And Atab > 0 Then Origine = PI
+                If Atab < 0 Then Origine = JP_Pi
+                If anglefin > JP_Pi And Atab > 0 Then Origine = JP_Pi
 
                 ' Gisement is taken from Atab before the shifts below. The second shift tests the
                 ' already shifted Atab, so a negative Atab with anglefin > PI gets PI added twice.
                 Gisement = (Origine + Atab)
 
                 If Atab < 0 Then
-                    Atab = Atab + PI
+                    Atab = Atab + JP_Pi
                 End If
 
-                If anglefin > PI And Atab > 0 Then
+                If anglefin > JP_Pi And Atab > 0 Then
 
-                    Atab = Atab + PI
+                    Atab = Atab + JP_Pi
 
                 End If
 
@@ -434,8 +434,8 @@ Partial Public Class frmParamCadran
                 'Calcul de l'angle AngleAbsAPK:
                 angleAbsAPK = Math.Abs(Math.Atan(cSSTz / BSSTy))
 
-                If Math.Abs((RécupPosStyle * (PI / 180)) - Gisement) >= PI_SUR_2 Then
-                    angleAbsAPK = PI - angleAbsAPK
+                If Math.Abs((RécupPosStyle * (JP_Pi / 180)) - Gisement) >= JP_90 Then
+                    angleAbsAPK = JP_Pi - angleAbsAPK
                 End If
 
                 IncrementEpsil = angleAbsAPK - EpsilonRad1
@@ -541,8 +541,8 @@ Partial Public Class frmParamCadran
         Dim tangente As Double = Math.Tan(AngleLatitude)
         Dim EpsilonRad1, EpsilonRad01 As Double
 
-        EpsilonRad01 = (-Epsilon * (PI / 200))
-        Origine = PI
+        EpsilonRad01 = (-Epsilon * (JP_Pi / 200))
+        Origine = JP_Pi
 
         HItaliq = New NEWItaliques(25, 2) {}
 
@@ -557,19 +557,19 @@ Partial Public Class frmParamCadran
 
             For Increm = 0 To 188
 
-                EpsilonRad1 = EpsilonRad01 + (0.25 * (PI / 180)) * Increm
+                EpsilonRad1 = EpsilonRad01 + (0.25 * (JP_Pi / 180)) * Increm
                 If Increm = 188 Then
-                    EpsilonRad1 = (Epsilon * (PI / 200))
+                    EpsilonRad1 = (Epsilon * (JP_Pi / 200))
                 End If
 
                 CosAnho = tangente * Math.Tan(EpsilonRad1)
-                AngAnho1 = Math.Acos(CosAnho) * (180 / PI)
-                AngAnho2 = 360 - (Math.Acos(CosAnho) * (180 / PI))
+                AngAnho1 = Math.Acos(CosAnho) * (180 / JP_Pi)
+                AngAnho2 = 360 - (Math.Acos(CosAnho) * (180 / JP_Pi))
 
                 incrementangle = 15
-                NombreItalique = CInt(Fix(((LGmaxRad - LGminRad) * (180 / PI)) / incrementangle))
+                NombreItalique = CInt(Fix(((LGmaxRad - LGminRad) * (180 / JP_Pi)) / incrementangle))
 
-                anglefin = (AngAnho2 * (PI / 180)) - (incrementangle * HeureItali * (PI / 180))
+                anglefin = (AngAnho2 * (JP_Pi / 180)) - (incrementangle * HeureItali * (JP_Pi / 180))
 
                 CotAnHo = 1 / Math.Tan(anglefin)
                 TanAtab = CosLat / ((CosDec * CotAnHo) + (SinDec * SinLat))
@@ -577,27 +577,27 @@ Partial Public Class frmParamCadran
 
                 ' This is an exact comparison, so only an anglefin equal to PI bit for bit takes
                 ' this path.
-                If anglefin = PI Then
+                If anglefin = JP_Pi Then
 
                     Atab = Atab + 0.0003
-                    Origine = PI
+                    Origine = JP_Pi
 
                 End If
 
-                If anglefin < PI And Atab < 0 Then
-                    Origine = PI
+                If anglefin < JP_Pi And Atab < 0 Then
+                    Origine = JP_Pi
                 End If
 
 
-                If anglefin > PI And Atab < 0 Then
-                    Origine = 2 * PI
+                If anglefin > JP_Pi And Atab < 0 Then
+                    Origine = 2 * JP_Pi
                 End If
 
 
                 ' This is the last Origine test, so it decides the value. Origine ends at 2*PI
                 ' only when anglefin > PI and Atab < 0, and at PI in every other case. Example:
                 ' Atab = -0.2 with anglefin > PI gives a Gisement of 2*PI - 0.2.
-                If Atab >= 0 Then Origine = PI  'Pemet de corriger le gisement pour les horaires superieures à 6h
+                If Atab >= 0 Then Origine = JP_Pi  'Pemet de corriger le gisement pour les horaires superieures à 6h
 
                 Gisement = (Origine + Atab)
 
@@ -605,19 +605,19 @@ Partial Public Class frmParamCadran
                 ' With the next test, a positive Atab comes out unchanged when anglefin <= PI: 0.4
                 ' becomes 0.4 - PI, then 0.4 again. A negative Atab gets PI added.
                 If Atab > 0 Then
-                    Atab = -(PI - Atab)
+                    Atab = -(JP_Pi - Atab)
                 End If
 
-                If anglefin <= PI And Atab < 0 Then
-                    Atab = Atab + PI
+                If anglefin <= JP_Pi And Atab < 0 Then
+                    Atab = Atab + JP_Pi
                 End If
 
-                If anglefin = PI Then
+                If anglefin = JP_Pi Then
 
-                    Atab = Atab + PI
+                    Atab = Atab + JP_Pi
                 End If
 
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (PI / 180)))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (JP_Pi / 180)))
                 anglehorizon = AtSst - Atab
                 aSSTx = Sst * Math.Sin(anglehorizon)
                 BSSTy = Sst * Math.Cos(anglehorizon)
@@ -626,8 +626,8 @@ Partial Public Class frmParamCadran
                 'Calcul de l'angle AngleAbsAPK:
                 angleAbsAPK = Math.Abs(Math.Atan(cSSTz / BSSTy))
 
-                If Math.Abs((RécupPosStyle * (PI / 180)) - Gisement) >= PI_SUR_2 Then
-                    angleAbsAPK = PI - angleAbsAPK
+                If Math.Abs((RécupPosStyle * (JP_Pi / 180)) - Gisement) >= JP_90 Then
+                    angleAbsAPK = JP_Pi - angleAbsAPK
                 End If
 
                 IncrementEpsil = angleAbsAPK - EpsilonRad1

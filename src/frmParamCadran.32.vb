@@ -76,10 +76,10 @@ Partial Public Class frmParamCadran
         Dim Pl2PremHeure As Double = (Int((Plage2PremHeure - Int(Plage2PremHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage2PremHeure / 15) * 15
         Dim Pl2DerHeure As Double = (Int((Plage2DerHeure - Int(Plage2DerHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage2DerHeure / 15) * 15
         'Passage de ces 4 variables en rad
-        Pl1PremHeure = Pl1PremHeure * deg2rad
-        Pl1DerHeure = Pl1DerHeure * deg2rad
-        Pl2PremHeure = Pl2PremHeure * deg2rad
-        Pl2DerHeure = Pl2DerHeure * deg2rad
+        Pl1PremHeure = Pl1PremHeure * JP_DDR
+        Pl1DerHeure = Pl1DerHeure * JP_DDR
+        Pl2PremHeure = Pl2PremHeure * JP_DDR
+        Pl2DerHeure = Pl2DerHeure * JP_DDR
 
         'Dimension du tableau HItaliq
         ReDim HItaliq(25, 2)
@@ -97,7 +97,7 @@ Partial Public Class frmParamCadran
         For H = 0 To 24
             DebHItaliq = False
             For Dec = 0 To 188
-                Alpha = DeclinaiI + deg2rad * pDec * Dec
+                Alpha = DeclinaiI + JP_DDR * pDec * Dec
                 ' Steps 0 to 187 cover 0 to 46.75° from DeclinaiI. The last step is set to
                 ' exactly +Epsilon times the same factor, so the sweep always ends on the end
                 ' opposite DeclinaiI, whatever Epsilon is.
@@ -113,12 +113,12 @@ Partial Public Class frmParamCadran
                 ' NaN is False, so such a step neither starts nor extends a line. HA below is
                 ' HCrépuscule minus 15° per H. Example: Acos = 90° gives HCrépuscule = 270°,
                 ' and H = 6 then gives HA = 180° with label 18.
-                HAurore = Acos(CosAnho) * rad2deg
-                HCrépuscule = 360 - Acos(CosAnho) * rad2deg
+                HAurore = Acos(CosAnho) * JP_RDD
+                HCrépuscule = 360 - Acos(CosAnho) * JP_RDD
 
                 'DEBUTPAS3
                 'L'angle en h de l'heure italique ou horaire, H remplace I pour éviter les confusions avec i fin (inverse de n)
-                HA = HCrépuscule * deg2rad - pH * H * deg2rad
+                HA = HCrépuscule * JP_DDR - pH * H * JP_DDR
                 'pH=15 deg
 
                 'Calcul de l'azimut AT par angle horaire H
@@ -168,7 +168,7 @@ Partial Public Class frmParamCadran
 
                 'ENDPAS3
 
-                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * deg2rad))
+                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
 
                 'DEBUTPAS4
                 Gam = AtSst - Atab
@@ -197,13 +197,13 @@ Partial Public Class frmParamCadran
 
                 'Si l'azimut de l'aiguille 181_323 <> 0 
                 'Et l'écart entre l'azimut de l'aiguille et l'azimut de OC > 90 deg
-                If Abs(Gisement - RécupPosStyle * deg2rad) < 4.712388980384685 Then
+                If Abs(Gisement - RécupPosStyle * JP_DDR) < 4.712388980384685 Then
                     ' Flips FoiGam to π − FoiGam when the unwrapped gap between Gisement and
                     ' the style position is at least π/2 and under 3π/2 (4.712…). Example:
                     ' Gisement 200° against RécupPosStyle 10° is a 190° gap and flips. 350°
                     ' against 10° is a 340° gap and does not flip, because across 0 the two
                     ' are only 20° apart.
-                    If Abs(RécupPosStyle * deg2rad - Gisement) >= Pi * 0.5 Then
+                    If Abs(RécupPosStyle * JP_DDR - Gisement) >= Pi * 0.5 Then
                         FoiGam = Pi - FoiGam
                     End If
                 End If
@@ -421,10 +421,10 @@ Partial Public Class frmParamCadran
         Dim Pl2PremHeure As Double = (Int((Plage2PremHeure - Int(Plage2PremHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage2PremHeure / 15) * 15
         Dim Pl2DerHeure As Double = (Int((Plage2DerHeure - Int(Plage2DerHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage2DerHeure / 15) * 15
         'Passage de ces 4 variables en rad
-        Pl1PremHeure = Pl1PremHeure * deg2rad
-        Pl1DerHeure = Pl1DerHeure * deg2rad
-        Pl2PremHeure = Pl2PremHeure * deg2rad
-        Pl2DerHeure = Pl2DerHeure * deg2rad
+        Pl1PremHeure = Pl1PremHeure * JP_DDR
+        Pl1DerHeure = Pl1DerHeure * JP_DDR
+        Pl2PremHeure = Pl2PremHeure * JP_DDR
+        Pl2DerHeure = Pl2DerHeure * JP_DDR
 
 
         'Dimension du tableau HItaliq
@@ -447,7 +447,7 @@ Partial Public Class frmParamCadran
 
             For Dec = 0 To 188
 
-                Alpha = DeclinaiI + deg2rad * pDec * Dec
+                Alpha = DeclinaiI + JP_DDR * pDec * Dec
                 If Dec = 188 Then
                     Alpha = Epsilon * 0.01570796326794895
                 End If
@@ -456,12 +456,12 @@ Partial Public Class frmParamCadran
                 CosAnho = Tan(Alpha) * TanLat
 
 
-                HAurore = Acos(CosAnho) * rad2deg
-                HCrépuscule = 360 - Acos(CosAnho) * rad2deg
+                HAurore = Acos(CosAnho) * JP_RDD
+                HCrépuscule = 360 - Acos(CosAnho) * JP_RDD
 
                 'DEBUTPAS3
                 'L'angle en h de l'heure italique ou horaire, H remplace I pour éviter les confusions avec i fin (inverse de n)
-                HA = HCrépuscule * deg2rad - pH * H * deg2rad
+                HA = HCrépuscule * JP_DDR - pH * H * JP_DDR
                 'pH=15 deg
 
                 'Calcul de l'azimut AT par angle horaire H
@@ -539,7 +539,7 @@ Partial Public Class frmParamCadran
                     If HA = Pi Then
                         Atab = Atab + Pi
                     End If
-                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * deg2rad))
+                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
                     'Coordonnees du point mais repere moins x implicite Ok avec le sens trigo 
                     'm est le rayon de la base chercée, le rayon du cercle de base
                 End If
@@ -568,15 +568,15 @@ Partial Public Class frmParamCadran
                 If HA < Pi Then
                     'Si l'azimut de l'aiguille 181_323 <> 0 
                     'Et l'écart entre l'azimut de l'aiguille et l'azimut de OC > 90 deg
-                    If Abs(Gisement - RécupPosStyle * deg2rad) < 4.712388980384685 Then
-                        If Abs(RécupPosStyle * deg2rad - Gisement) >= Pi * 0.5 Then
+                    If Abs(Gisement - RécupPosStyle * JP_DDR) < 4.712388980384685 Then
+                        If Abs(RécupPosStyle * JP_DDR - Gisement) >= Pi * 0.5 Then
                             FoiGam = Pi - FoiGam
                         End If
                     End If
                 End If
 
                 If HA > Pi Then
-                    If Abs(RécupPosStyle * deg2rad - Gisement) >= Pi * 0.5 Then
+                    If Abs(RécupPosStyle * JP_DDR - Gisement) >= Pi * 0.5 Then
                         FoiGam = Pi - FoiGam
                     End If
                 End If
@@ -781,7 +781,7 @@ Partial Public Class frmParamCadran
 
             For Dec = 0 To 188
 
-                Alpha = DeclinaiI + deg2rad * pDec * Dec
+                Alpha = DeclinaiI + JP_DDR * pDec * Dec
                 If Dec = 188 Then
                     Alpha = Epsilon * 0.01570796326794895
                 End If
@@ -790,13 +790,13 @@ Partial Public Class frmParamCadran
                 CosAnho = Math.Tan(Alpha) * TanLat
 
 
-                HAurore = Acos(CosAnho) * rad2deg
+                HAurore = Acos(CosAnho) * JP_RDD
                 ' HCrépuscule − HAurore equals 360° − 2 × Acos(CosAnho), so Intervalhoraire
                 ' below lies in 0..24. Example: Acos = 90° gives 180 / 15 = 12. It is
                 ' overwritten at every step, so the pruning after the loops uses the value
                 ' from the last step computed. If CosAnho leaves −1..1 the difference is NaN
                 ' and CInt raises OverflowException.
-                HCrépuscule = 360 - Acos(CosAnho) * rad2deg
+                HCrépuscule = 360 - Acos(CosAnho) * JP_RDD
 
                 'ENDPAS3
                 'NOTE , 05/01
@@ -805,7 +805,7 @@ Partial Public Class frmParamCadran
 
                 'DEBUTPAS3
                 'L'angle en h de l'heure italique ou horaire, H remplace I pour éviter les confusions avec i fin (inverse de n)
-                HA = HCrépuscule * deg2rad - pH * H * deg2rad
+                HA = HCrépuscule * JP_DDR - pH * H * JP_DDR
                 'pH=15 deg
 
                 'Calcul de l'azimut AT par angle horaire H
@@ -845,7 +845,7 @@ Partial Public Class frmParamCadran
 
                 'ENDPAS3
 
-                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * deg2rad))
+                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
 
                 'DEBUTPAS4
                 Gam = AtSst - Atab
@@ -871,8 +871,8 @@ Partial Public Class frmParamCadran
 
                 'Si l'azimut de l'aiguille 181_323 <> 0 
                 'Et l'écart entre l'azimut de l'aiguille et l'azimut de OC > 90 deg
-                If Abs(Gisement - RécupPosStyle * deg2rad) < 4.712388980384685 Then
-                    If Abs(RécupPosStyle * deg2rad - Gisement) >= Pi * 0.5 Then
+                If Abs(Gisement - RécupPosStyle * JP_DDR) < 4.712388980384685 Then
+                    If Abs(RécupPosStyle * JP_DDR - Gisement) >= Pi * 0.5 Then
                         FoiGam = Pi - FoiGam
                     End If
                 End If

@@ -33,9 +33,9 @@ Partial Public Class frmParamCadran
             ' Floors the hour angle to a quarter degree (one minute of time) within each 15° hour.
             ' For example, 91.3 gives 90 + Int(1.3*4)*0.25 = 91.25.
             HsCc = Int((HsLg - Int(HsLg / 15) * 15) * 4) * 0.25 + Int(HsLg / 15) * 15
-            CotAnHo = 1 / System.Math.Tan(HsCc * RAZ_DEG)
+            CotAnHo = 1 / System.Math.Tan(HsCc * JP_DDR)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat) 'Formule 008
-            Atab = System.Math.Atan(TanAtab) * DEG_RAZ
+            Atab = System.Math.Atan(TanAtab) * JP_RDD
             If (System.Math.Abs(AtabN - Atab) > 90) = True Then
                 ' A jump before the midpoint trims the start of the range; a jump after it trims
                 ' the end.
@@ -136,20 +136,20 @@ Partial Public Class frmParamCadran
                     lgHr(j).flagHeure = False
                 End If
             End If
-            CotAnHo = 1 / Math.Tan(HsCc * RAZ_DEG)
+            CotAnHo = 1 / Math.Tan(HsCc * JP_DDR)
             If flagGreenwich = True Then
-                If lblEstOuest.Text = "Est" Then CotAnHo = 1 / Math.Tan(HsCc * RAZ_DEG + EpsiGrw)
-                If lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Math.Tan(HsCc * RAZ_DEG - EpsiGrw)
+                If lblEstOuest.Text = "Est" Then CotAnHo = 1 / Math.Tan(HsCc * JP_DDR + EpsiGrw)
+                If lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Math.Tan(HsCc * JP_DDR - EpsiGrw)
             End If
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat) 'Formule 008
             ' The sign is opposite to the scan loop, so TanAtab below is the tangent of the
             ' negated angle.
-            Atab = -1 * Math.Atan(TanAtab) * DEG_RAZ 'Formule 013
+            Atab = -1 * Math.Atan(TanAtab) * JP_RDD 'Formule 013
             Gisement = Origine - Atab 'Formule 015
             ' tan is undefined at 90°, so the 6h line of a limit dial gets its position directly.
             If ((flagCadLim = True) And (i = 9000)) Then Gisement = Origine + 90
             If (Déclinaison > 0) AndAlso (lgHr(j).Heure = "6h" And Gisement <= 270) Then Gisement = 90
-            TanAtab = Math.Tan(Atab * RAZ_DEG) 'Formule 017
+            TanAtab = Math.Tan(Atab * JP_DDR) 'Formule 017
             ' The smaller of tan and cot is used, so the offset is scaled by a value of at most 1.
             ' A tangent of exactly ±1 leaves Rpt unset.
             If (Atab >= 0) = True Then
@@ -195,7 +195,7 @@ Partial Public Class frmParamCadran
             If (System.Math.Abs(TanAtab) <= 1) = True Then lgHr(j).TgAhor = Format$(TanAtab, "#0.00000")
 
 
-            lgHr(j).P = Gisement * RAZ_DEG
+            lgHr(j).P = Gisement * JP_DDR
 
             Tx1 = CStr(Int(System.Math.Abs(Gisement)))
             x = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
@@ -219,17 +219,17 @@ Partial Public Class frmParamCadran
 
             ' The distance to the horizon along the line grows as the line tilts. At 60° it is
             ' twice DeltaHorizon.
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * RAZ_DEG))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
 
 
-            AuxCadLim = AtSst - Atab * RAZ_DEG
+            AuxCadLim = AtSst - Atab * JP_DDR
             HlCiv = Sst * Math.Sin(AuxCadLim)
             HsSd = Sst * Math.Cos(AuxCadLim)
             Rac = Math.Sqrt(HlCiv ^ 2 + Sd ^ 2)
             CiAuxCadLim = Math.Abs(Math.Atan(Rac / HsSd))
             ' A line more than 90° from the style position takes the supplementary angle.
-            If System.Math.Abs(RécupPosStyle - Gisement) >= 90 Then CiAuxCadLim = PI - CiAuxCadLim
+            If System.Math.Abs(RécupPosStyle - Gisement) >= 90 Then CiAuxCadLim = JP_Pi - CiAuxCadLim
             ' 0.0157079… equals π/200, so each unit of JP_ lowers CadLim by 0.9°. Each block
             ' serves the two months that share a date line.
             CadLim = CiAuxCadLim + JP_DECE * -1 * 0.01570796326794895

@@ -91,7 +91,7 @@ Partial Public Class frmParamCadran
 
             LgOrg = lg / 100
             DgOrg = Int((LgOrg - Int(LgOrg / 15.0) * 15.0) * 4.0) * 0.25 + (Int(LgOrg / 15.0) * 15.0)
-            lgHr(ii).HrcRad = DgOrg * DegToRad
+            lgHr(ii).HrcRad = DgOrg * JP_DDR
             lgHr(ii).H = DgOrg / 15
 
             If flagGreenwich = True Then
@@ -140,15 +140,15 @@ Partial Public Class frmParamCadran
             '********************************************************************************************************************
             '        'MODIFICATION 16/04/2016 remplacer ==>'CotAnHo = 1 / Tan(DgOrg * DegToRad + epsiGrw)'
             '        'PAR                                ==>'CotAnHo = 1 / Tan(DgOrg * DegToRad)'
-            CotAnHo = 1.0 / Tan(DgOrg * DegToRad)
+            CotAnHo = 1.0 / Tan(DgOrg * JP_DDR)
 
             If flagGreenwich = True Then
                 If lblEstOuest.Text = "Est" Then
                     ' The sign of EpsiGrw follows the East/West choice.
-                    CotAnHo = 1 / Tan((DgOrg * DegToRad) + EpsiGrw)
+                    CotAnHo = 1 / Tan((DgOrg * JP_DDR) + EpsiGrw)
                 End If
                 If lblEstOuest.Text = "Ouest" Then
-                    CotAnHo = 1 / Tan((DgOrg * DegToRad) - EpsiGrw)
+                    CotAnHo = 1 / Tan((DgOrg * JP_DDR) - EpsiGrw)
                 End If
             End If
 
@@ -157,7 +157,7 @@ Partial Public Class frmParamCadran
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             ' Atab lies in (-90°, 90°) with its sign flipped, and it is flipped back before the
             ' length computation.
-            Atab = -Atan(TanAtab) * RadToDeg
+            Atab = -Atan(TanAtab) * JP_RDD
 
             'Attention aux changements de semi circonférence
             If (LgOrg < 180) And (Atab < 0) Then Origine = 360
@@ -233,7 +233,7 @@ Partial Public Class frmParamCadran
                 lgHr(ii).TgAhor = Format(-(TanAtab), "#0.00000")
             End If
 
-            lgHr(ii).P = Gisement * DegToRad
+            lgHr(ii).P = Gisement * JP_DDR
 
             ' Tx1 now holds the whole degrees of Gisement and keeps them until the horizon tests
             ' below, which read CInt(Tx1). At lg = 18000 without Greenwich it becomes "180", which
@@ -300,10 +300,10 @@ Partial Public Class frmParamCadran
 
             ' Near Atab = 90° the cosine is close to zero and the limit becomes very large, so no
             ' point is cut by the horizon.
-            LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * DegToRad))
+            LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
             Dim Angle, XSst, YSst, Rayon, Inclinaison, L As Double
 
-            Angle = AtSst - (Atab * DegToRad)
+            Angle = AtSst - (Atab * JP_DDR)
             XSst = Sst * Sin(Angle)
             YSst = Sst * Cos(Angle)
 

@@ -103,13 +103,13 @@ Partial Public Class frmParamCadran
 
             ' With no correction b is 180 and the tangent is at or near zero. CotAnHo then becomes
             ' very large, TanAtab falls to about 0, and the noon row gets Atab near 0.
-            CotAnHo = 1.0! / Math.Tan(b * Pi / 180)
+            CotAnHo = 1.0! / Math.Tan(b * JP_Pi / 180)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 
-            Atab = -Math.Atan(TanAtab) * 180 / Pi
+            Atab = -Math.Atan(TanAtab) * 180 / JP_Pi
             Gisement = Origine - Atab
 
-            EqTp(i).P = Gisement * Pi / 180
+            EqTp(i).P = Gisement * JP_Pi / 180
             'conversion de P en dégré minute
             Tx1 = Int(Math.Abs(Gisement))
             a = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
@@ -141,11 +141,11 @@ Partial Public Class frmParamCadran
             '--------- Atab POUR s'adapter avec le programme Horizontale ou vertical
             '--------- Atab POUR s'adapter avec le programme Horizontale ou vertical
 
-            Atab = -Math.Atan(TanAtab) * 180 / Pi
+            Atab = -Math.Atan(TanAtab) * 180 / JP_Pi
             ' Atab is -Atan(TanAtab), so this flips the sign of TanAtab to match Atab. For
             ' example, 0.5 gives Atab -26.565° and TanAtab -0.5. The Report and tangent columns
             ' below depend on that sign.
-            TanAtab = Math.Tan(Atab * Pi / 180)
+            TanAtab = Math.Tan(Atab * JP_Pi / 180)
 
 
             '--------- Report TM
@@ -206,14 +206,14 @@ Partial Public Class frmParamCadran
             End If
 
             '--------------------  TM
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * Pi / 180))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_Pi / 180))
 
 
             '------------------------------------------------------
             '--------- Intersection
             '------------------------------------------------------
 
-            AngleHoraire = AtSst - Atab * Pi / 180
+            AngleHoraire = AtSst - Atab * JP_Pi / 180
             ComposanteA = Sst * Math.Sin(AngleHoraire)
             ComposanteB = Sst * Math.Cos(AngleHoraire)
             RayonZenit = Math.Sqrt(((Math.Abs(ComposanteA)) ^ 2) + Sd ^ 2)
@@ -221,7 +221,7 @@ Partial Public Class frmParamCadran
             ' AngleZenit π/2.
             AngleZenit = Math.Atan(RayonZenit / ComposanteB)
 
-            PtoL = AngleZenit + (LambdaSol * -1) * (Pi / 180)
+            PtoL = AngleZenit + (LambdaSol * -1) * (JP_Pi / 180)
             PtoC = RayonZenit * Math.Tan(PtoL) + ComposanteB
 
             ' Beyond LimRDec the row shows "x" and below zero it shows "|", and both store A = 0.
@@ -294,11 +294,11 @@ Partial Public Class frmParamCadran
             If (MTMH > 0) Then WrkSt = "+" & CStr(MTMH) & "min."
             MinMer(ALgMin).MTMHeure = WrkSt
             '-----------------------------
-            CotAnHo = 1.0! / Math.Tan(LongSolaire * Pi / 180)
+            CotAnHo = 1.0! / Math.Tan(LongSolaire * JP_Pi / 180)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = -Math.Atan(TanAtab) * 180 / Pi
+            Atab = -Math.Atan(TanAtab) * 180 / JP_Pi
             Gisement = Origine - Atab
-            MinMer(ALgMin).P = Gisement * Pi / 180
+            MinMer(ALgMin).P = Gisement * JP_Pi / 180
             'conversion de P en dégré , minute
             Tx1 = Int(Math.Abs(Gisement))
             b = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
@@ -319,7 +319,7 @@ Partial Public Class frmParamCadran
             If (Gisement > 315) And (Gisement <= 380) Then MinMer(ALgMin).TouC = "H"
             '--------- Atab POUR s'adapter avec le programme Horizontale ou vertical
             '--------- Atab POUR s'adapter avec le programme Horizontale ou vertical
-            TanAtab = Math.Tan(Atab * Pi / 180)
+            TanAtab = Math.Tan(Atab * JP_Pi / 180)
 
 
             '--------- Report Minutes
@@ -371,7 +371,7 @@ Partial Public Class frmParamCadran
             '-----------------------------
 
             '--------- Intersection
-            AngleHoraire = AtSst - Atab * Pi / 180
+            AngleHoraire = AtSst - Atab * JP_Pi / 180
             ComposanteA = Sst * Math.Sin(AngleHoraire)
             ComposanteB = Sst * Math.Cos(AngleHoraire)
             RayonZenit = Math.Sqrt(((Math.Abs(ComposanteA)) ^ 2) + Sd ^ 2)
@@ -381,12 +381,12 @@ Partial Public Class frmParamCadran
             AngleZenit = Math.Abs(AngleZenit)
 
             If (Math.Abs(RécupPosStyle - Gisement) >= 90.0#) Then
-                AngleZenit = PI - AngleZenit
+                AngleZenit = JP_Pi - AngleZenit
             End If
 
             ' PI/200 reads the JP_ values as gon (200 gon = π rad), unlike the degree factor used
             ' for the noon line.
-            JourPtoL = AngleZenit + (JP_DECE * -1) * (PI / 200)
+            JourPtoL = AngleZenit + (JP_DECE * -1) * (JP_Pi / 200)
 
             PtoC = RayonZenit * Math.Tan(JourPtoL) + ComposanteB
             ' The line end (x2, y2) is clipped at LimRDec along angle P. With P = 30° and a
@@ -412,7 +412,7 @@ Partial Public Class frmParamCadran
 
 
             '-------------  point C  "19/10" 
-            JourPtoL = AngleZenit + (JP_JAN_NOV * -1) * (PI / 200)
+            JourPtoL = AngleZenit + (JP_JAN_NOV * -1) * (JP_Pi / 200)
             PtoC = RayonZenit * Math.Tan(JourPtoL) + ComposanteB
             If (PtoC > LimRDec) Then
                 Angle = MinMer(ALgMin).P
@@ -434,7 +434,7 @@ Partial Public Class frmParamCadran
 
             '-------------  point D  "18/11"
 
-            JourPtoL = AngleZenit + (JP_FEV_OCT * -1) * (PI / 200)
+            JourPtoL = AngleZenit + (JP_FEV_OCT * -1) * (JP_Pi / 200)
             PtoC = RayonZenit * Math.Tan(JourPtoL) + ComposanteB
             If (PtoC > LimRDec) Then
                 Angle = MinMer(ALgMin).P
@@ -457,7 +457,7 @@ Partial Public Class frmParamCadran
 
             '-------------  point E  "23/09"
 
-            JourPtoL = AngleZenit + (JP_MAR_SEP * -1) * (PI / 200)
+            JourPtoL = AngleZenit + (JP_MAR_SEP * -1) * (JP_Pi / 200)
             PtoC = RayonZenit * Math.Tan(JourPtoL) + ComposanteB
             If (PtoC > LimRDec) Then
                 Angle = MinMer(ALgMin).P
@@ -479,7 +479,7 @@ Partial Public Class frmParamCadran
 
             '--------------- point F   "17/08"
 
-            JourPtoL = AngleZenit + (JP_AVR_AOU * -1) * (PI / 200)
+            JourPtoL = AngleZenit + (JP_AVR_AOU * -1) * (JP_Pi / 200)
             PtoC = RayonZenit * Math.Tan(JourPtoL) + ComposanteB
             If (PtoC > LimRDec) Then
                 Angle = MinMer(ALgMin).P
@@ -500,7 +500,7 @@ Partial Public Class frmParamCadran
             End If
 
             '--------- point G  "21-22/06"
-            JourPtoL = AngleZenit + (JP_MAI_JUIL * -1) * (PI / 200)
+            JourPtoL = AngleZenit + (JP_MAI_JUIL * -1) * (JP_Pi / 200)
             PtoC = RayonZenit * Math.Tan(JourPtoL) + ComposanteB
 
             ' This date never moves the line end.
@@ -517,7 +517,7 @@ Partial Public Class frmParamCadran
             End If
             '-------------------------------- Juin 21
             'JP_JUIN
-            JourPtoL = AngleZenit + (JP_JUIN * -1) * (PI / 200)
+            JourPtoL = AngleZenit + (JP_JUIN * -1) * (JP_Pi / 200)
             PtoC = RayonZenit * Math.Tan(JourPtoL) + ComposanteB
             ' The June point is the line start (x1, y1). When it falls outside, only Ptoc is set,
             ' to LimRDec, and x1 and y1 are not assigned.

@@ -30,9 +30,9 @@ Partial Public Class frmParamCadran
 
         ' Converts in place, so a second call without resetting HeureDemandée would scale it
         ' again.
-        HeureDemandée = HeureDemandée * CDbl(RadToDeg)
+        HeureDemandée = HeureDemandée * CDbl(JP_RDD)
         Dim LGgMin, dhg As Double, FlagLGgMin As Boolean, LGg As Double
-        Dim LgCorDeg As Double = LgCor * CDbl(RadToDeg)
+        Dim LgCorDeg As Double = LgCor * CDbl(JP_RDD)
         For i = 1 To upEqTpHL
             ' Only texts of 6 or 7 characters are parsed, with the sign inside the minutes field.
             ' For any other length, dehg and dechg keep the previous row's values.
@@ -95,12 +95,12 @@ Partial Public Class frmParamCadran
             ' the second one overwrites the row.
             If LGdem > PremH1 And LGdem < DerH1 Then
 
-                CotAnHo = 1 / Tan(hg * DegToRad)
-                If flagGreenwich Then CotAnHo = 1 / Tan(hg * DegToRad + EpsiGrw)
+                CotAnHo = 1 / Tan(hg * JP_DDR)
+                If flagGreenwich Then CotAnHo = 1 / Tan(hg * JP_DDR + EpsiGrw)
                 ' Formula from the header comment. When hg is a multiple of 180, Tan is 0, CotAnHo
                 ' becomes infinite and TanAtab becomes 0 without an exception.
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = -Atan(TanAtab) * CDbl(RadToDeg)
+                Atab = -Atan(TanAtab) * CDbl(JP_RDD)
 
                 ' Atan only returns -90..90, so Origine picks the quadrant. Example: hg 200 with
                 ' Atab -30 gives 150; hg 100 with Atab -30 gives 330.
@@ -110,12 +110,12 @@ Partial Public Class frmParamCadran
                 If hg > 180 And Atab >= 0 Then Origine = 0
 
                 Gisement = Origine + Atab
-                HLeg(i).P = CSng(Gisement * DegToRad)
+                HLeg(i).P = CSng(Gisement * JP_DDR)
 
                 Tx1 = Int(Abs(Gisement))
                 dhg = Int((Abs(Gisement) - Val(Tx1)) * 60)
                 Tx2 = Format$(dhg, "00")
-                HLeg(i).P = CSng(Gisement * DegToRad)
+                HLeg(i).P = CSng(Gisement * JP_DDR)
 
                 Tx1 = Int(Abs(Gisement))
                 dhg = Int((Abs(Gisement) - Val(Tx1)) * 60)
@@ -187,9 +187,9 @@ Partial Public Class frmParamCadran
                 If hg <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
 
                 'gestion des positions < positions au Horizon 
-                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * CDbl(DegToRad)))
+                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * CDbl(JP_DDR)))
 
-                HA = (AtSst - (Atab * CDbl(DegToRad)))
+                HA = (AtSst - (Atab * CDbl(JP_DDR)))
                 Xs = (Sst * Sin(HA))
                 Ys = (Sst * Cos(HA))
                 S = Math.Sqrt(Xs ^ 2 + Sd ^ 2)
@@ -201,7 +201,7 @@ Partial Public Class frmParamCadran
                         AzS = (CDbl(pi) - AzS)
                     End If
                 End If
-                Alt = AzS + (LGp * CDbl(DegToRad))
+                Alt = AzS + (LGp * CDbl(JP_DDR))
                 Alt1 = ((S * Tan(Alt)) + Ys)
                 ' The order decides the mark: beyond LimRDec gives "x", negative gives "|", beyond
                 ' the horizon gives "o". S = 0 flags a line that is not drawn.
@@ -217,7 +217,7 @@ Partial Public Class frmParamCadran
                     'intersection située au delà de limite d'horizon
                     EqTpHL(i).EqIntersection = "    o    "
                     EqTpHL(i).S = 0
-                ElseIf (Alt1 > LimiteHorizon) And (HLeg(i).P > (270 * DegToRad)) Then
+                ElseIf (Alt1 > LimiteHorizon) And (HLeg(i).P > (270 * JP_DDR)) Then
                     'intersection située au delà de limite d'horizon
                     EqTpHL(i).EqIntersection = "    o    "
                     EqTpHL(i).S = 0
@@ -229,22 +229,22 @@ Partial Public Class frmParamCadran
 
             If LGdem > PremH2 And LGdem < DerH2 Then
 
-                CotAnHo = 1 / Tan(hg * DegToRad)
-                If flagGreenwich Then CotAnHo = 1 / Tan(hg * DegToRad + EpsiGrw)
+                CotAnHo = 1 / Tan(hg * JP_DDR)
+                If flagGreenwich Then CotAnHo = 1 / Tan(hg * JP_DDR + EpsiGrw)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = -Atan(TanAtab) * CDbl(RadToDeg)
+                Atab = -Atan(TanAtab) * CDbl(JP_RDD)
 
                 If hg <= 180 And Atab > 0 Then Origine = 180
                 If hg > 180 And Atab < 0 Then Origine = 180
                 If hg > 180 And Atab >= 0 Then Origine = 0
 
                 Gisement = Origine + Atab
-                HLeg(i).P = CSng(Gisement * DegToRad)
+                HLeg(i).P = CSng(Gisement * JP_DDR)
 
                 Tx1 = Int(Abs(Gisement))
                 dhg = Int((Abs(Gisement) - Val(Tx1)) * 60)
                 Tx2 = Format$(dhg, "00")
-                HLeg(i).P = CSng(Gisement * DegToRad)
+                HLeg(i).P = CSng(Gisement * JP_DDR)
 
                 Tx1 = Int(Abs(Gisement))
                 dhg = Int((Abs(Gisement) - Val(Tx1)) * 60)
@@ -301,9 +301,9 @@ Partial Public Class frmParamCadran
                 If hg <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
 
                 'gestion des positions < positions au Horizon 
-                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * CDbl(DegToRad)))
+                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * CDbl(JP_DDR)))
 
-                HA = (AtSst - (Atab * CDbl(DegToRad)))
+                HA = (AtSst - (Atab * CDbl(JP_DDR)))
                 Xs = (Sst * Sin(HA))
                 Ys = (Sst * Cos(HA))
                 S = Math.Sqrt(Xs ^ 2 + Sd ^ 2)
@@ -311,7 +311,7 @@ Partial Public Class frmParamCadran
                 If (Abs(RécupPosStyle - Gisement) >= 90) Then
                     AzS = (CDbl(pi) - AzS)
                 End If
-                Alt = AzS + (LGp * CDbl(DegToRad))
+                Alt = AzS + (LGp * CDbl(JP_DDR))
                 Alt1 = ((S * Tan(Alt)) + Ys)
 
                 If Alt1 > LimRDec Then

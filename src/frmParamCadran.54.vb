@@ -73,7 +73,7 @@ Partial Public Class frmParamCadran
             ' 1500 units are one hour and 15 degrees are one hour of hour angle. LgMin 10500 gives
             ' 105 degrees for iHre = 1, 120 for iHre = 2.
             HeureDemandée = ((LgMin + 1500 * (iHre - 1)) / 1500) * 15
-            HHcorr = LgCor * (180 / Pi)
+            HHcorr = LgCor * (180 / JP_Pi)
 
             For i = 1 To 48
                 'Val heure
@@ -103,12 +103,12 @@ Partial Public Class frmParamCadran
                 ' Longitude is in radians. The LgCor shift, converted to degrees, is added only
                 ' when |Longitude| is at most 10 degrees. Otherwise only the table correction
                 ' moves the hour.
-                If Math.Abs(Longitude) <= 10 * (Pi / 180) Then
+                If Math.Abs(Longitude) <= 10 * (JP_Pi / 180) Then
                     HoStr = HvHem + HHcorr
                     Horaire = HeureDemandée - HoStr
                 End If
 
-                If Math.Abs(Longitude) > 10 * (Pi / 180) Then
+                If Math.Abs(Longitude) > 10 * (JP_Pi / 180) Then
                     Horaire = HeureDemandée - HvHem
                 End If
 
@@ -132,16 +132,16 @@ Partial Public Class frmParamCadran
                 ' When Horaire is a multiple of 180, Tan is 0 or nearly 0. The cotangent is then
                 ' infinite or huge, and TanAtab goes to 0 without an exception, because these are
                 ' Double operations.
-                CotAnHo = 1 / Math.Tan(Horaire * (Pi / 180))
+                CotAnHo = 1 / Math.Tan(Horaire * (JP_Pi / 180))
                 If flagGreenwich = True Then
-                    CotAnHo = 1 / Math.Tan(Horaire * (Pi / 180) + EpsiGrw)
+                    CotAnHo = 1 / Math.Tan(Horaire * (JP_Pi / 180) + EpsiGrw)
                 End If
 
                 ' CosDec, SinDec, CosLat and SinLat do not change inside the loop. AtaB and
                 ' Gisement therefore depend only on Horaire, and the table declination Decli
                 ' enters only later, through aI.
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                AtaB = Math.Atan(TanAtab) * (180 / Pi)
+                AtaB = Math.Atan(TanAtab) * (180 / JP_Pi)
                 AtaB = -AtaB
 
                 ' Math.Atan gives -90..90 degrees, and Origine places the bearing in the right
@@ -161,9 +161,9 @@ Partial Public Class frmParamCadran
                 If Horaire > 180 And AtaB > 0 Then AtaB = AtaB + 180
 
                 '+++++++ limite de l'horizon de la map au cadran
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(AtaB * Pi / 180))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(AtaB * JP_Pi / 180))
                 '++++++++++++++++++++++++++++
-                Dim fi As Double = AtSst - (AtaB * Pi / 180)
+                Dim fi As Double = AtSst - (AtaB * JP_Pi / 180)
 
                 ' The fixed length Sst is projected onto the hour line at angle fi. X0 is the part
                 ' along the line, and R0 combines the part across it with Sd.
@@ -174,16 +174,16 @@ Partial Public Class frmParamCadran
                 ' the bearing is 90 degrees or more from RécupPosStyle, the angle is taken from
                 ' the other side.
                 Dim a0 As Double = Math.Abs(Math.Atan(R0 / X0))
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then a0 = Pi - a0
-                Dim aI As Double = a0 + (Decli * (Pi / 180))
+                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then a0 = JP_Pi - a0
+                Dim aI As Double = a0 + (Decli * (JP_Pi / 180))
 
                 ' When aI nears Pi / 2, Tan becomes huge and the point is then rejected by
                 ' LimRDec. A negative radius is rejected just below.
                 Dim RHeHP1 As Double = R0 * Math.Tan(aI) + X0
                 ' Gisement is a bearing measured from +y toward +x. A bearing of 90 gives x = R, y
                 ' = 0, and 180 gives y = -R.
-                Dim xHem1 As Double = RHeHP1 * Math.Sin(Gisement * (Pi / 180))
-                Dim yHem1 As Double = RHeHP1 * Math.Cos(Gisement * (Pi / 180))
+                Dim xHem1 As Double = RHeHP1 * Math.Sin(Gisement * (JP_Pi / 180))
+                Dim yHem1 As Double = RHeHP1 * Math.Cos(Gisement * (JP_Pi / 180))
 
                 ' Only the first matching test applies: LimRDec, then a negative radius, then the
                 ' horizon. LimiteHorizon is DeltaHorizon / |cos AtaB|, so 100 at 60 degrees allows
@@ -194,7 +194,7 @@ Partial Public Class frmParamCadran
                     LgHPbr(iHre, i).X = 0 : LgHPbr(iHre, i).Y = 0
                 ElseIf RHeHP1 > LimiteHorizon And CInt(Tx1) >= 270 Then
                     LgHPbr(iHre, i).X = 0 : LgHPbr(iHre, i).Y = 0
-                ElseIf RHeHP1 > LimiteHorizon And CSng(Gisement * (Pi / 180)) > (3 * Pi / 2) Then
+                ElseIf RHeHP1 > LimiteHorizon And CSng(Gisement * (JP_Pi / 180)) > (3 * JP_Pi / 2) Then
                     LgHPbr(iHre, i).X = 0 : LgHPbr(iHre, i).Y = 0
                 Else
                     ' Colours are copied only for kept points. Rejected points keep the defaults
@@ -232,7 +232,7 @@ Partial Public Class frmParamCadran
 
         For iHre = 1 To NbHeures
             HeureDemandée = ((LgMin + 1500 * (iHre - 1)) / 1500) * 15
-            HHcorr = LgCor * (180 / Pi)
+            HHcorr = LgCor * (180 / JP_Pi)
 
             For i = 48 To 96
                 If Len(EqTpHL(i).EqCorrection) = 6 Then
@@ -250,12 +250,12 @@ Partial Public Class frmParamCadran
                 HvHem = Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs(Val(Tx3) / 60 * 15 / 60)
                 If flagci = True Then HvHem = -HvHem : flagci = False
 
-                If Math.Abs(Longitude) <= 10 * (Pi / 180) Then
+                If Math.Abs(Longitude) <= 10 * (JP_Pi / 180) Then
                     HoStr = HvHem + HHcorr
                     Horaire = HeureDemandée - HoStr
                 End If
 
-                If Math.Abs(Longitude) > 10 * (Pi / 180) Then Horaire = HeureDemandée - HvHem
+                If Math.Abs(Longitude) > 10 * (JP_Pi / 180) Then Horaire = HeureDemandée - HvHem
 
                 'Val decli
                 If Len(EqTpHL(i).EqDeclinaison) = 6 Then
@@ -272,13 +272,13 @@ Partial Public Class frmParamCadran
                 If Tx1 = "-0" Then Decli = 0 - (Val(Tx1) + (Val(Tx2) / 60))
                 Decli = Decli * cMaE
 
-                CotAnHo = 1 / Math.Tan(Horaire * (Pi / 180))
+                CotAnHo = 1 / Math.Tan(Horaire * (JP_Pi / 180))
                 If flagGreenwich = True Then
-                    CotAnHo = 1 / Math.Tan(Horaire * (Pi / 180) + EpsiGrw)
+                    CotAnHo = 1 / Math.Tan(Horaire * (JP_Pi / 180) + EpsiGrw)
                 End If
 
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                AtaB = Math.Atan(TanAtab) * (180 / Pi)
+                AtaB = Math.Atan(TanAtab) * (180 / JP_Pi)
                 AtaB = -AtaB
 
                 If Horaire < 180 And AtaB < 0 Then Origine = 360
@@ -293,20 +293,20 @@ Partial Public Class frmParamCadran
                 If Horaire > 180 And AtaB > 0 Then AtaB = AtaB + 180
 
                 '+++++++ limite de l'horizon de la map au cadran
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(AtaB * Pi / 180))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(AtaB * JP_Pi / 180))
                 '++++++++++++++++++++++++++++
-                Dim fi As Double = AtSst - (AtaB * Pi / 180)
+                Dim fi As Double = AtSst - (AtaB * JP_Pi / 180)
 
                 Dim Y0 As Double = Sst * Math.Sin(fi)
                 Dim X0 As Double = Sst * Math.Cos(fi)
                 Dim R0 As Double = Math.Sqrt((Y0 ^ 2) + (Sd ^ 2))
                 Dim a10 As Double = Math.Abs(Math.Atan(R0 / X0))
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then a10 = Pi - a10
-                Dim aI As Double = a10 + (Decli * (Pi / 180))
+                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then a10 = JP_Pi - a10
+                Dim aI As Double = a10 + (Decli * (JP_Pi / 180))
 
                 Dim RHeHP1 As Double = R0 * Math.Tan(aI) + X0
-                Dim xHem1 As Double = RHeHP1 * Math.Sin(Gisement * (Pi / 180))
-                Dim yHem1 As Double = RHeHP1 * Math.Cos(Gisement * (Pi / 180))
+                Dim xHem1 As Double = RHeHP1 * Math.Sin(Gisement * (JP_Pi / 180))
+                Dim yHem1 As Double = RHeHP1 * Math.Cos(Gisement * (JP_Pi / 180))
 
                 If RHeHP1 > LimRDec Then
                     lgEAbr(iHre, A2).X = 0 : lgEAbr(iHre, A2).Y = 0
@@ -314,7 +314,7 @@ Partial Public Class frmParamCadran
                     lgEAbr(iHre, A2).X = 0 : lgEAbr(iHre, A2).Y = 0
                 ElseIf RHeHP1 > LimiteHorizon And CInt(Tx1) >= 270 Then
                     lgEAbr(iHre, A2).X = 0 : lgEAbr(iHre, A2).Y = 0
-                ElseIf RHeHP1 > LimiteHorizon And CSng(Gisement * (Pi / 180)) > (3 * Pi / 2) Then
+                ElseIf RHeHP1 > LimiteHorizon And CSng(Gisement * (JP_Pi / 180)) > (3 * JP_Pi / 2) Then
                     lgEAbr(iHre, A2).X = 0 : lgEAbr(iHre, A2).Y = 0
                 Else
                     lgEAbr(iHre, A2).X = xHem1 : lgEAbr(iHre, A2).Y = yHem1 : lgEAbr(iHre, A2).R = EqTpHL(i).R : lgEAbr(iHre, A2).V = EqTpHL(i).V : lgEAbr(iHre, A2).B = EqTpHL(i).B
@@ -347,23 +347,23 @@ Partial Public Class frmParamCadran
         For iHre = 1 To NbHeures
 
             HeureDemandée = ((LgMin + 1500 * (iHre - 1)) / 1500) * 15
-            HHcorr = LgCor * (180 / Pi)
+            HHcorr = LgCor * (180 / JP_Pi)
 
             ' HvHem is not re-read here. It still holds the correction of entry 96, the last one
             ' parsed in the loop above, so every label uses that shift.
-            If Math.Abs(Longitude) <= 10 * (Pi / 180) Then
+            If Math.Abs(Longitude) <= 10 * (JP_Pi / 180) Then
                 HoStr = HvHem + HHcorr
                 Horaire = HeureDemandée - HoStr
             End If
 
-            If Math.Abs(Longitude) > 10 * (Pi / 180) Then
+            If Math.Abs(Longitude) > 10 * (JP_Pi / 180) Then
                 Horaire = HeureDemandée - HvHem
             End If
 
-            CotAnHo = 1 / Math.Tan(Horaire * (Pi / 180))
+            CotAnHo = 1 / Math.Tan(Horaire * (JP_Pi / 180))
 
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            AtaB = Math.Atan(TanAtab) * (180 / Pi)
+            AtaB = Math.Atan(TanAtab) * (180 / JP_Pi)
             AtaB = -AtaB
 
             If Horaire < 180 And AtaB < 0 Then Origine = 360
@@ -378,20 +378,20 @@ Partial Public Class frmParamCadran
             If Horaire > 180 And AtaB > 0 Then AtaB = AtaB + 180
 
             '+++++++ limite de l'horizon de la map au cadran
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(AtaB * Pi / 180))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(AtaB * JP_Pi / 180))
             '++++++++++++++++++++++++++++
-            Dim fi As Double = AtSst - (AtaB * Pi / 180)
+            Dim fi As Double = AtSst - (AtaB * JP_Pi / 180)
 
             Dim Y0 As Double = Sst * Math.Sin(fi)
             Dim X0 As Double = Sst * Math.Cos(fi)
             Dim R0 As Double = Math.Sqrt((Y0 ^ 2) + (Sd ^ 2))
             Dim a10 As Double = Math.Abs(Math.Atan(R0 / X0))
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then a10 = Pi - a10
-            Dim aI As Double = a10 + (Decli * (Pi / 180))
+            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then a10 = JP_Pi - a10
+            Dim aI As Double = a10 + (Decli * (JP_Pi / 180))
 
             Dim RHeHP1 As Double = R0 * Math.Tan(aI) + X0
-            Dim xHem1 As Double = RHeHP1 * Math.Sin(Gisement * (Pi / 180))
-            Dim yHem1 As Double = RHeHP1 * Math.Cos(Gisement * (Pi / 180))
+            Dim xHem1 As Double = RHeHP1 * Math.Sin(Gisement * (JP_Pi / 180))
+            Dim yHem1 As Double = RHeHP1 * Math.Cos(Gisement * (JP_Pi / 180))
 
             If xHem1 <= sHho Or xHem1 >= sHhh Then
                 NHH(iHre).x = 0
@@ -444,7 +444,7 @@ Partial Public Class frmParamCadran
 
         For iHre = 1 To NbHeures2
             HeureDemandée = ((LgMin + 1500 * (iHre - 1)) / 1500) * 15
-            HHcorr = LgCor * (180 / Pi)
+            HHcorr = LgCor * (180 / JP_Pi)
 
             For i = 1 To 48
                 'Val heure
@@ -463,12 +463,12 @@ Partial Public Class frmParamCadran
                 HvHem = Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs(Val(Tx3) / 60 * 15 / 60)
                 If flagci = True Then HvHem = -HvHem : flagci = False
 
-                If Math.Abs(Longitude) <= 10 * (Pi / 180) Then
+                If Math.Abs(Longitude) <= 10 * (JP_Pi / 180) Then
                     HoStr = HvHem + HHcorr
                     Horaire = HeureDemandée - HoStr
                 End If
 
-                If Math.Abs(Longitude) > 10 * (Pi / 180) Then Horaire = HeureDemandée - HvHem
+                If Math.Abs(Longitude) > 10 * (JP_Pi / 180) Then Horaire = HeureDemandée - HvHem
 
                 'Val decli
                 If Len(EqTpHL(i).EqDeclinaison) = 6 Then
@@ -486,13 +486,13 @@ Partial Public Class frmParamCadran
                 If Tx1 = "-0" Then Decli = 0 - (Val(Tx1) + (Val(Tx2) / 60))
                 Decli = Decli * cMaE
 
-                CotAnHo = 1 / Math.Tan(Horaire * (Pi / 180))
+                CotAnHo = 1 / Math.Tan(Horaire * (JP_Pi / 180))
                 If flagGreenwich = True Then
-                    CotAnHo = 1 / Math.Tan(Horaire * (Pi / 180) + EpsiGrw)
+                    CotAnHo = 1 / Math.Tan(Horaire * (JP_Pi / 180) + EpsiGrw)
                 End If
 
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                AtaB = Math.Atan(TanAtab) * (180 / Pi)
+                AtaB = Math.Atan(TanAtab) * (180 / JP_Pi)
                 AtaB = -AtaB
 
                 ' Here Origine is set only for Horaire above 180: 0 when AtaB is positive and 180
@@ -508,9 +508,9 @@ Partial Public Class frmParamCadran
                 If Horaire > 180 And AtaB > 0 Then AtaB = AtaB + 180
 
                 '+++++++ limite de l'horizon de la map au cadran
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(AtaB * Pi / 180))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(AtaB * JP_Pi / 180))
                 '++++++++++++++++++++++++++++
-                Dim fi As Double = AtSst - (AtaB * Pi / 180)
+                Dim fi As Double = AtSst - (AtaB * JP_Pi / 180)
 
                 Dim Y0 As Double = Sst * Math.Sin(fi)
                 Dim X0 As Double = Sst * Math.Cos(fi)
@@ -520,14 +520,14 @@ Partial Public Class frmParamCadran
                 ' Gisement 10 with RécupPosStyle 300 differs by 290, and the two are really 70
                 ' degrees apart.
                 If Math.Abs(Gisement - RécupPosStyle) < 270 Then
-                    If Math.Abs(RécupPosStyle - Gisement) >= 90 Then a0 = Pi - a0
+                    If Math.Abs(RécupPosStyle - Gisement) >= 90 Then a0 = JP_Pi - a0
                 End If
 
-                Dim aI As Double = a0 + (Decli * (Pi / 180))
+                Dim aI As Double = a0 + (Decli * (JP_Pi / 180))
 
                 Dim RHeHP2 As Double = R0 * Math.Tan(aI) + X0
-                Dim xHem2 As Double = RHeHP2 * Math.Sin(Gisement * (Pi / 180))
-                Dim yHem2 As Double = RHeHP2 * Math.Cos(Gisement * (Pi / 180))
+                Dim xHem2 As Double = RHeHP2 * Math.Sin(Gisement * (JP_Pi / 180))
+                Dim yHem2 As Double = RHeHP2 * Math.Cos(Gisement * (JP_Pi / 180))
 
                 ' In this range the horizon test rejects only bearings below Pi / 2 (90 degrees),
                 ' where the first range rejected those above 3 * Pi / 2.
@@ -537,7 +537,7 @@ Partial Public Class frmParamCadran
                     LgHPbr2(iHre, i).X = 0 : LgHPbr2(iHre, i).Y = 0
                 ElseIf RHeHP2 > LimiteHorizon And CInt(Tx1) >= 270 Then
                     LgHPbr2(iHre, i).X = 0 : LgHPbr2(iHre, i).Y = 0
-                ElseIf RHeHP2 > LimiteHorizon And CSng(Gisement * (Pi / 180)) < (Pi / 2) Then
+                ElseIf RHeHP2 > LimiteHorizon And CSng(Gisement * (JP_Pi / 180)) < (JP_Pi / 2) Then
                     LgHPbr2(iHre, i).X = 0 : LgHPbr2(iHre, i).Y = 0
                 Else
                     LgHPbr2(iHre, i).X = xHem2 : LgHPbr2(iHre, i).Y = yHem2
@@ -567,7 +567,7 @@ Partial Public Class frmParamCadran
 
         For iHre = 1 To NbHeures2
             HeureDemandée = ((LgMin + 1500 * (iHre - 1)) / 1500) * 15
-            HHcorr = LgCor * (180 / Pi)
+            HHcorr = LgCor * (180 / JP_Pi)
 
             For i = 48 To 96
                 If Len(EqTpHL(i).EqCorrection) = 6 Then
@@ -585,12 +585,12 @@ Partial Public Class frmParamCadran
                 HvHem = Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs(Val(Tx3) / 60 * 15 / 60)
                 If flagci = True Then HvHem = -HvHem : flagci = False
 
-                If Math.Abs(Longitude) <= 10 * (Pi / 180) Then
+                If Math.Abs(Longitude) <= 10 * (JP_Pi / 180) Then
                     HoStr = HvHem + HHcorr
                     Horaire = HeureDemandée - HoStr
 
                 End If
-                If Math.Abs(Longitude) > 10 * (Pi / 180) Then Horaire = HeureDemandée - HvHem
+                If Math.Abs(Longitude) > 10 * (JP_Pi / 180) Then Horaire = HeureDemandée - HvHem
 
                 'Val decli
                 If Len(EqTpHL(i).EqDeclinaison) = 6 Then
@@ -607,14 +607,14 @@ Partial Public Class frmParamCadran
                 If Tx1 = "-0" Then Decli = 0 - (Val(Tx1) + (Val(Tx2) / 60))
                 Decli = Decli * cMaE
 
-                CotAnHo = 1 / Math.Tan(Horaire * (Pi / 180))
+                CotAnHo = 1 / Math.Tan(Horaire * (JP_Pi / 180))
                 If flagGreenwich = True Then
-                    CotAnHo = 1 / Math.Tan(Horaire * (Pi / 180) + EpsiGrw)
+                    CotAnHo = 1 / Math.Tan(Horaire * (JP_Pi / 180) + EpsiGrw)
 
                 End If
 
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                AtaB = Math.Atan(TanAtab) * (180 / Pi)
+                AtaB = Math.Atan(TanAtab) * (180 / JP_Pi)
                 AtaB = -AtaB
 
                 If Horaire > 180 And AtaB > 0 Then Origine = 0
@@ -628,23 +628,23 @@ Partial Public Class frmParamCadran
                 If Horaire > 180 And AtaB > 0 Then AtaB = AtaB + 180
 
                 '+++++++ limite de l'horizon de la map au cadran
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(AtaB * Pi / 180))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(AtaB * JP_Pi / 180))
                 '++++++++++++++++++++++++++++
-                Dim fi As Double = AtSst - (AtaB * Pi / 180)
+                Dim fi As Double = AtSst - (AtaB * JP_Pi / 180)
 
                 Dim Y0 As Double = Sst * Math.Sin(fi)
                 Dim X0 As Double = Sst * Math.Cos(fi)
                 Dim R0 As Double = Math.Sqrt((Y0 ^ 2) + (Sd ^ 2))
                 Dim a0 As Double = Math.Abs(Math.Atan(R0 / X0))
                 If Math.Abs(Gisement - RécupPosStyle) < 270 Then
-                    If Math.Abs(RécupPosStyle - Gisement) >= 90 Then a0 = Pi - a0
+                    If Math.Abs(RécupPosStyle - Gisement) >= 90 Then a0 = JP_Pi - a0
                 End If
 
-                Dim aI As Double = a0 + (Decli * (Pi / 180))
+                Dim aI As Double = a0 + (Decli * (JP_Pi / 180))
 
                 Dim RHeHP2 As Double = R0 * Math.Tan(aI) + X0
-                Dim xHem2 As Double = RHeHP2 * Math.Sin(Gisement * (Pi / 180))
-                Dim yHem2 As Double = RHeHP2 * Math.Cos(Gisement * (Pi / 180))
+                Dim xHem2 As Double = RHeHP2 * Math.Sin(Gisement * (JP_Pi / 180))
+                Dim yHem2 As Double = RHeHP2 * Math.Cos(Gisement * (JP_Pi / 180))
 
                 If RHeHP2 > LimRDec Then
                     lgEAbr2(iHre, A2).X = 0 : lgEAbr2(iHre, A2).Y = 0
@@ -652,7 +652,7 @@ Partial Public Class frmParamCadran
                     lgEAbr2(iHre, A2).X = 0 : lgEAbr2(iHre, A2).Y = 0
                 ElseIf RHeHP2 > LimiteHorizon And CInt(Tx1) >= 270 Then
                     lgEAbr2(iHre, A2).X = 0 : lgEAbr2(iHre, A2).Y = 0
-                ElseIf RHeHP2 > LimiteHorizon And CSng(Gisement * (Pi / 180)) < (Pi / 2) Then
+                ElseIf RHeHP2 > LimiteHorizon And CSng(Gisement * (JP_Pi / 180)) < (JP_Pi / 2) Then
                     lgEAbr2(iHre, A2).X = 0 : lgEAbr2(iHre, A2).Y = 0
                 Else
                     lgEAbr2(iHre, A2).X = xHem2 : lgEAbr2(iHre, A2).Y = yHem2
@@ -684,20 +684,20 @@ Partial Public Class frmParamCadran
         For iHre = 1 To NbHeures2
 
             HeureDemandée = ((LgMin + 1500 * (iHre - 1)) / 1500) * 15
-            HHcorr = LgCor * (180 / Pi)
+            HHcorr = LgCor * (180 / JP_Pi)
 
-            If Math.Abs(Longitude) <= 10 * (Pi / 180) Then
+            If Math.Abs(Longitude) <= 10 * (JP_Pi / 180) Then
                 ' HvHem here is the correction of entry 96 from the loop just above.
                 HoStr = HvHem + HHcorr
                 Horaire = HeureDemandée - HoStr
             End If
 
-            If Math.Abs(Longitude) > 10 * (Pi / 180) Then Horaire = HeureDemandée - HvHem
+            If Math.Abs(Longitude) > 10 * (JP_Pi / 180) Then Horaire = HeureDemandée - HvHem
 
-            CotAnHo = 1 / Math.Tan(Horaire * (Pi / 180))
+            CotAnHo = 1 / Math.Tan(Horaire * (JP_Pi / 180))
 
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            AtaB = Math.Atan(TanAtab) * (180 / Pi)
+            AtaB = Math.Atan(TanAtab) * (180 / JP_Pi)
             AtaB = -AtaB
 
             If Horaire > 180 And AtaB > 0 Then Origine = 0
@@ -711,22 +711,22 @@ Partial Public Class frmParamCadran
             If Horaire > 180 And AtaB > 0 Then AtaB = AtaB + 180
 
             '+++++++ limite de l'horizon de la map au cadran
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(AtaB * Pi / 180))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(AtaB * JP_Pi / 180))
             '++++++++++++++++++++++++++++
-            Dim fi As Double = AtSst - (AtaB * Pi / 180)
+            Dim fi As Double = AtSst - (AtaB * JP_Pi / 180)
 
             Dim Y0 As Double = Sst * Math.Sin(fi)
             Dim X0 As Double = Sst * Math.Cos(fi)
             Dim R0 As Double = Math.Sqrt((Y0 ^ 2) + (Sd ^ 2))
             Dim a0 As Double = Math.Abs(Math.Atan(R0 / X0))
             If Math.Abs(Gisement - RécupPosStyle) < 270 Then
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then a0 = Pi - a0
+                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then a0 = JP_Pi - a0
             End If
 
-            Dim aI As Double = a0 + (Decli * (Pi / 180))
+            Dim aI As Double = a0 + (Decli * (JP_Pi / 180))
             Dim RHeHP2 As Double = R0 * Math.Tan(aI) + X0
-            Dim xHem2 As Double = RHeHP2 * Math.Sin(Gisement * (Pi / 180))
-            Dim yHem2 As Double = RHeHP2 * Math.Cos(Gisement * (Pi / 180))
+            Dim xHem2 As Double = RHeHP2 * Math.Sin(Gisement * (JP_Pi / 180))
+            Dim yHem2 As Double = RHeHP2 * Math.Cos(Gisement * (JP_Pi / 180))
 
             If xHem2 <= sHho Or xHem2 >= sHhh Then
                 NHH2(iHre).x = 0

@@ -65,7 +65,7 @@ Partial Public Class frmParamCadran
             ' 1500 units map to 15 degrees, one hour of hour angle. Example: pc = 1 with n1 =
             ' 12000 gives 12000 / 1500 * 15 = 120 degrees, labelled later as hour 8.
             HeureDemandée = (n1 + 1500 * (pc - 1)) / 1500 * 15 'Heure Légale Demandée
-            LgCorecte = LgCor * (180 / Pi) 'EN DEGREES
+            LgCorecte = LgCor * (180 / JP_Pi) 'EN DEGREES
             For J = 1 To 48 'Pour Tous les Segments Horaires
                 ' The correction string holds two fields, minutes and seconds of time. A
                 ' 6-character string has a 2-character first field; a 7-character string has a
@@ -95,11 +95,11 @@ Partial Public Class frmParamCadran
                 ' Longitude is in radians here, and Pi / 18 is 10 degrees. Inside that band the
                 ' longitude correction LgCor is added to the offset; outside it, only the
                 ' equation-of-time offset moves the hour angle.
-                If Math.Abs(Longitude) <= Pi / 18 Then
+                If Math.Abs(Longitude) <= JP_Pi / 18 Then
                     LgAdd = Hgreen + LgCorecte 'EN DEGREES15
                     HAHo2 = HeureDemandée - LgAdd 'EN DEGREES 15
                 End If
-                If Math.Abs(Longitude) > Pi / 18 Then
+                If Math.Abs(Longitude) > JP_Pi / 18 Then
                     HAHo2 = HeureDemandée - Hgreen
                 End If
                 ' Same two-field layout as the correction string: degrees, then arc minutes.
@@ -122,16 +122,16 @@ Partial Public Class frmParamCadran
 
                 ' At HAHo2 = 0 the tangent is 0 and CotAnHo becomes +Infinity, so TanAtab and Atab
                 ' come out as 0 rather than raising an error.
-                CotAnHo = 1 / Math.Tan(HAHo2 * (Pi / 180))  ' HAHo2 est l'heure angulaire
-                If FlagGreenwich Then CotAnHo = 1 / Math.Tan((HAHo2 * (Pi / 180)) + EpsiGrw)
+                CotAnHo = 1 / Math.Tan(HAHo2 * (JP_Pi / 180))  ' HAHo2 est l'heure angulaire
+                If FlagGreenwich Then CotAnHo = 1 / Math.Tan((HAHo2 * (JP_Pi / 180)) + EpsiGrw)
                 ' A zero denominator with CosLat not zero gives an infinite TanAtab and an Atab of
                 ' plus or minus 90 degrees.
                 TanAtab = CosLat / ((CosDec * cotAnHo) + (SinDec * SinLat))
-                Atab = -Math.Atan(TanAtab) * (180 / Pi)  'EN DEG
-                CotAnHo = 1 / Math.Tan(HAHo2 * (Pi / 180))
-                If FlagGreenwich Then CotAnHo = 1 / Math.Tan((HAHo2 * (Pi / 180)) + EpsiGrw)
+                Atab = -Math.Atan(TanAtab) * (180 / JP_Pi)  'EN DEG
+                CotAnHo = 1 / Math.Tan(HAHo2 * (JP_Pi / 180))
+                If FlagGreenwich Then CotAnHo = 1 / Math.Tan((HAHo2 * (JP_Pi / 180)) + EpsiGrw)
                 TanAtab = CosLat / ((CosDec * cotAnHo) + (SinDec * SinLat))
-                Atab = -Math.Atan(TanAtab) * (180 / Pi)  'EN DEG
+                Atab = -Math.Atan(TanAtab) * (180 / JP_Pi)  'EN DEG
                 ' Atan only returns -90 to 90 degrees, so Origine sets the quadrant of Gisement.
                 ' HAHo2 below 180 with Atab negative lands in 270 to 360; up to 180 with Atab zero
                 ' or positive lands in 180 to 270; above 180 with Atab negative lands in 90 to
@@ -155,9 +155,9 @@ Partial Public Class frmParamCadran
                 If HAHo2 > 180 And Atab > 0 Then Atab = Atab + 180
                 ' The cosine is near zero when Atab is near 90 or 270 degrees, which makes the
                 ' limit very large, so the horizon tests clear fewer points there.
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (Pi / 180)))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (JP_Pi / 180)))
                 ' Angle in radians between the substyle direction AtSst and the hour line.
-                SinAHo = AtSst - (Atab * (Pi / 180))
+                SinAHo = AtSst - (Atab * (JP_Pi / 180))
                 ProjSst = Sst * Math.Sin(SinAHo)  ' Projection SST/ Rd Alidade en Cm.
                 Std = Sst * Math.Cos(SinAHo)  ' Projection SST/ St en Cm.
                 Dstd = Math.Sqrt(ProjSst ^ 2 + Sd ^ 2)     ' Long. Style Distorsionnée en Cm.
@@ -168,17 +168,17 @@ Partial Public Class frmParamCadran
                 ' position take the supplement of the altitude.
                 If HAHo2 > 90 Then
                     If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                        Alt = Pi - Alt
+                        Alt = JP_Pi - Alt
                     End If
                 End If
-                Alidade = Alt + (Declin * (Pi / 180))   'EN RADIANS
+                Alidade = Alt + (Declin * (JP_Pi / 180))   'EN RADIANS
                 ' Near Alidade = Pi / 2 the tangent grows without bound; the LimRdec test below
                 ' removes such points.
                 Rdec = (Dstd * Math.Tan(Alidade)) + Std   'En CM.
                 ' Gisement is measured from the Y axis, so sine gives X and cosine gives Y.
                 ' Example: Rdec = 10 and Gisement = 270 give Xr = -10 and Yr close to 0.
-                Xr = Rdec * Math.Sin(Gisement * (Pi / 180))
-                Yr = Rdec * Math.Cos(Gisement * (Pi / 180))
+                Xr = Rdec * Math.Sin(Gisement * (JP_Pi / 180))
+                Yr = Rdec * Math.Cos(Gisement * (JP_Pi / 180))
                 ' The first matching test wins. R, V and B are copied only for kept points;
                 ' cleared points keep the default values from ReDim.
                 If Rdec > LimRdec Then
@@ -190,7 +190,7 @@ Partial Public Class frmParamCadran
                 ElseIf Rdec > LimiteHorizon And CInt(Tx1) >= 270 Then
                     LgHPbr(pc, J).x = 0
                     LgHPbr(pc, J).y = 0
-                ElseIf Rdec > LimiteHorizon And CSng(Gisement * (Pi / 180)) > 3 / 2 * Pi Then
+                ElseIf Rdec > LimiteHorizon And CSng(Gisement * (JP_Pi / 180)) > 3 / 2 * JP_Pi Then
                     LgHPbr(pc, J).x = 0
                     LgHPbr(pc, J).y = 0
                 Else
@@ -247,7 +247,7 @@ Partial Public Class frmParamCadran
         ReDim lgEAhh(NbHeures, 49)
         For pc = 1 To NbHeures 'Pour toutes les Heures
             HeureDemandée = (n1 + 1500 * (pc - 1)) / 1500 * 15 'Heure Légale Demandée
-            LgCorecte = LgCor * (180 / Pi) 'EN DEGREES
+            LgCorecte = LgCor * (180 / JP_Pi) 'EN DEGREES
             ' This pass covers segments 48 to 96, which is 49 entries and matches the second
             ' dimension of 49. Segment 48 is computed in both passes.
             For J = 48 To 96 'Pour Tous les Segments Horaires
@@ -266,11 +266,11 @@ Partial Public Class frmParamCadran
                 If Tx2 = "-0" Then FlagHG = True
                 Hgreen = Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs(Val(Tx3) / 60 * 15 / 60)    'Temps(Temps) Retard / Greenwich
                 If FlagHG Then Hgreen = -Hgreen : FlagHG = False
-                If Math.Abs(Longitude) <= Pi / 18 Then
+                If Math.Abs(Longitude) <= JP_Pi / 18 Then
                     LgAdd = Hgreen + LgCorecte 'EN DEGREES15
                     HAHo2 = HeureDemandée - LgAdd 'EN DEGREES 15 
                 End If
-                If Math.Abs(Longitude) > Pi / 18 Then
+                If Math.Abs(Longitude) > JP_Pi / 18 Then
                     HAHo2 = HeureDemandée - Hgreen
                 End If
 
@@ -289,11 +289,11 @@ Partial Public Class frmParamCadran
                 If Tx1 = "-0" Then Declin = -(Val(Tx1) + (Val(Tx2) / 60))
                 Declin *= cMaE
 
-                CotAnHo = 1 / Math.Tan(HAHo2 * (Pi / 180))
+                CotAnHo = 1 / Math.Tan(HAHo2 * (JP_Pi / 180))
 
-                If FlagGreenwich Then CotAnHo = 1 / Math.Tan((HAHo2 * (Pi / 180)) + EpsiGrw)
+                If FlagGreenwich Then CotAnHo = 1 / Math.Tan((HAHo2 * (JP_Pi / 180)) + EpsiGrw)
                 TanAtab = CosLat / ((CosDec * cotAnHo) + (SinDec * SinLat))
-                Atab = -Math.Atan(TanAtab) * (180 / Pi)  'EN DEG
+                Atab = -Math.Atan(TanAtab) * (180 / JP_Pi)  'EN DEG
                 If HAHo2 < 180 And Atab < 0 Then Origine = 360
                 If HAHo2 <= 180 And Atab >= 0 Then Origine = 180
                 If HAHo2 > 180 And Atab < 0 Then
@@ -306,21 +306,21 @@ Partial Public Class frmParamCadran
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))  'EN RADIANS
                 If Atab < 0 Then Atab = 90 + Atab + 90
                 If HAHo2 > 180 And Atab > 0 Then Atab = Atab + 180
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (Pi / 180)))
-                SinAHo = AtSst - (Atab * (Pi / 180))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (JP_Pi / 180)))
+                SinAHo = AtSst - (Atab * (JP_Pi / 180))
                 ProjSst = Sst * Math.Sin(SinAHo)  ' Projection SST/ Rd Alidade en Cm.
                 Std = Sst * Math.Cos(SinAHo)  ' Projection SST/ St en Cm.
                 Dstd = Math.Sqrt(ProjSst ^ 2 + Sd ^ 2)     ' Long. Style Distorsionnée en Cm.
                 Alt = Math.Abs(Math.Atan(Dstd / Std))  ' Hauteur de Soleil EN RADIANS
                 If HAHo2 > 90 Then
                     If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                        Alt = Pi - Alt
+                        Alt = JP_Pi - Alt
                     End If
                 End If
-                Alidade = Alt + (Declin * (Pi / 180))   'EN RADIANS
+                Alidade = Alt + (Declin * (JP_Pi / 180))   'EN RADIANS
                 Rdec = (Dstd * Math.Tan(Alidade)) + Std   'En CM.
-                Xr = Rdec * Math.Sin(Gisement * (Pi / 180))
-                Yr = Rdec * Math.Cos(Gisement * (Pi / 180))
+                Xr = Rdec * Math.Sin(Gisement * (JP_Pi / 180))
+                Yr = Rdec * Math.Cos(Gisement * (JP_Pi / 180))
                 If Rdec > LimRdec Then
                     lgEAbr(pc, h).x = 0
                     lgEAbr(pc, h).y = 0
@@ -330,7 +330,7 @@ Partial Public Class frmParamCadran
                 ElseIf Rdec > LimiteHorizon And CInt(Tx1) >= 270 Then
                     lgEAbr(pc, h).x = 0
                     lgEAbr(pc, h).y = 0
-                ElseIf Rdec > LimiteHorizon And CSng(Gisement * (Pi / 180)) > 3 / 2 * Pi Then
+                ElseIf Rdec > LimiteHorizon And CSng(Gisement * (JP_Pi / 180)) > 3 / 2 * JP_Pi Then
                     lgEAbr(pc, h).x = 0
                     lgEAbr(pc, h).y = 0
                 Else
@@ -389,19 +389,19 @@ Partial Public Class frmParamCadran
         Declin = JP_JAN_NOV * cMaE
         For pc = 1 To NbHeures 'Pour Toutes les Heures
             HeureDemandée = (n1 + 1500 * (pc - 1)) / 1500 * 15 'Heure Légale Demandée
-            LgCorecte = LgCor * (180 / Pi) ' DEGREES 
+            LgCorecte = LgCor * (180 / JP_Pi) ' DEGREES 
             ' Hgreen is not parsed again here; it still holds the value from segment 96 of the
             ' loop above, so all labels share that offset. No EpsiGrw term is added in this loop.
-            If Math.Abs(Longitude) <= Pi / 18 Then
+            If Math.Abs(Longitude) <= JP_Pi / 18 Then
                 LgAdd = Hgreen + LgCorecte 'EN DEGREES 15
                 HAHo2 = HeureDemandée - LgAdd 'EN DEGREES 15
             End If
-            If Math.Abs(Longitude) > Pi / 18 Then
+            If Math.Abs(Longitude) > JP_Pi / 18 Then
                 HAHo2 = HeureDemandée - Hgreen
             End If
-            CotAnHo = 1 / Math.Tan(HAHo2 * (Pi / 180))
+            CotAnHo = 1 / Math.Tan(HAHo2 * (JP_Pi / 180))
             TanAtab = CosLat / ((CosDec * cotAnHo) + (SinDec * SinLat))
-            Atab = -Math.Atan(TanAtab) * (180 / Pi)   'EN DEG
+            Atab = -Math.Atan(TanAtab) * (180 / JP_Pi)   'EN DEG
             If HAHo2 < 180 And Atab < 0 Then Origine = 360
             If HAHo2 <= 180 And Atab >= 0 Then Origine = 180
             If HAHo2 > 180 And Atab < 0 Then
@@ -413,21 +413,21 @@ Partial Public Class frmParamCadran
             AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))  'EN RADIANS
             If Atab < 0 Then Atab = 90 + Atab + 90
             If HAHo2 > 180 And Atab > 0 Then Atab = Atab + 180
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (Pi / 180)))
-            SinAHo = AtSst - (Atab * (Pi / 180))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (JP_Pi / 180)))
+            SinAHo = AtSst - (Atab * (JP_Pi / 180))
             ProjSst = Sst * Math.Sin(SinAHo)  ' Projection SST/ Rd Alidade en Cm.
             Std = Sst * Math.Cos(SinAHo)  ' Projection SST/ St en Cm.
             Dstd = Math.Sqrt(ProjSst ^ 2 + Sd ^ 2)     ' Long. Style Distorsionnée en Cm.
             Alt = Math.Abs(Math.Atan(Dstd / Std))  ' Hauteur de Soleil EN RADIANS
             If HAHo2 > 90 Then
                 If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                    Alt = Pi - Alt
+                    Alt = JP_Pi - Alt
                 End If
             End If
-            Alidade = Alt + (Declin * (Pi / 180))   'EN RADIANS
+            Alidade = Alt + (Declin * (JP_Pi / 180))   'EN RADIANS
             Rdec = (Dstd * Math.Tan(Alidade)) + Std   'En CM.
-            Xr = Rdec * Math.Sin(Gisement * (Pi / 180))
-            Yr = Rdec * Math.Cos(Gisement * (Pi / 180))
+            Xr = Rdec * Math.Sin(Gisement * (JP_Pi / 180))
+            Yr = Rdec * Math.Cos(Gisement * (JP_Pi / 180))
             If Xr <= X1 Or Xr >= XrDec Then
                 NHH(pc).X = 0
                 NHH(pc).y = 0
@@ -488,7 +488,7 @@ Partial Public Class frmParamCadran
         ReDim LgHPhh2(NbHeures2, 48)
         For pc = 1 To NbHeures2 'Pour Toutes les Heures
             HeureDemandée = (n1 + 1500 * (pc - 1)) / 1500 * 15 'Heure Légale Demandée
-            LgCorecte = LgCor * (180 / Pi) ' DEGREES 
+            LgCorecte = LgCor * (180 / JP_Pi) ' DEGREES 
             For J = 1 To 48 'Pour Tous les Segments Horaires
                 If Len(EqTpHL(J).EqCorrection) = 6 Then               'Calcul Correction Longitude / Greenwich
                     Txt2 = Mid(EqTpHL(J).EqCorrection, 1, 2)
@@ -505,11 +505,11 @@ Partial Public Class frmParamCadran
                 If Tx2 = "-0" Then FlagHG = True
                 Hgreen = Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs(Val(Tx3) / 60 * 15 / 60)                 'Temps(Temps) Retard / Greenwich
                 If FlagHG Then Hgreen = -Hgreen : FlagHG = False
-                If Math.Abs(Longitude) <= Pi / 18 Then
+                If Math.Abs(Longitude) <= JP_Pi / 18 Then
                     LgAdd = Hgreen + LgCorecte 'EN DEGREES15
                     HAHo2 = HeureDemandée - LgAdd 'EN DEGREES 15 
                 End If
-                If Math.Abs(Longitude) > Pi / 18 Then
+                If Math.Abs(Longitude) > JP_Pi / 18 Then
                     HAHo2 = HeureDemandée - Hgreen
                 End If
 
@@ -528,10 +528,10 @@ Partial Public Class frmParamCadran
                 If Tx1 = "-0" Then Declin = -(Val(Tx1) + (Val(Tx2) / 60))
                 Declin *= cMaE   'CORRECTION MAE
 
-                CotAnHo = 1 / Math.Tan(HAHo2 * (Pi / 180))
-                If FlagGreenwich Then CotAnHo = 1 / Math.Tan(((HAHo2 * (Pi / 180))) + EpsiGrw)
+                CotAnHo = 1 / Math.Tan(HAHo2 * (JP_Pi / 180))
+                If FlagGreenwich Then CotAnHo = 1 / Math.Tan(((HAHo2 * (JP_Pi / 180))) + EpsiGrw)
                 TanAtab = CosLat / ((CosDec * cotAnHo) + (SinDec * SinLat))
-                Atab = -Math.Atan(TanAtab) * (180 / Pi)  'EN DEG
+                Atab = -Math.Atan(TanAtab) * (180 / JP_Pi)  'EN DEG
                 ' Case 2 sets the quadrant differently. Up to 180 with Atab positive gives 180 to
                 ' 270 and sets FlagRapporteurExtraS; above 180 with Atab negative gives 90 to 180;
                 ' above 180 with Atab zero or positive gives 0 to 90. When HAHo2 is up to 180 and
@@ -550,8 +550,8 @@ Partial Public Class frmParamCadran
                 ' becomes -(90 + 60) = -150.
                 If HAHo2 > 180 And Atab > 0 Then Atab = -((90) + ((90) - Atab))
                 If HAHo2 <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (Pi / 180)))
-                SinAHo = AtSst - (Atab * (Pi / 180))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (JP_Pi / 180)))
+                SinAHo = AtSst - (Atab * (JP_Pi / 180))
                 ProjSst = Sst * Math.Sin(SinAHo)  ' Projection SST/ Rd Alidade en Cm.
                 Std = Sst * Math.Cos(SinAHo)  ' Projection SST/ St en Cm.
                 Dstd = Math.Sqrt(ProjSst ^ 2 + Sd ^ 2)     ' Long. Style Distorsionnée en Cm.
@@ -559,11 +559,11 @@ Partial Public Class frmParamCadran
 
                 ' Unlike case 1, the supplement is taken for any hour angle once the line is 90
                 ' degrees or more from the style position.
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Alt = Pi - Alt
-                Alidade = Alt + (Declin * (Pi / 180))   'EN RADIANS
+                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Alt = JP_Pi - Alt
+                Alidade = Alt + (Declin * (JP_Pi / 180))   'EN RADIANS
                 Rdec = (Dstd * Math.Tan(Alidade)) + Std   'En CM.
-                Xr = Rdec * Math.Sin(Gisement * (Pi / 180))
-                Yr = Rdec * Math.Cos(Gisement * (Pi / 180))
+                Xr = Rdec * Math.Sin(Gisement * (JP_Pi / 180))
+                Yr = Rdec * Math.Cos(Gisement * (JP_Pi / 180))
                 If Rdec > LimRdec Then
                     LgHPbr2(pc, J).x = 0
                     LgHPbr2(pc, J).y = 0
@@ -573,7 +573,7 @@ Partial Public Class frmParamCadran
                 ElseIf Rdec > LimiteHorizon And CInt(Tx1) >= 270 Then
                     LgHPbr2(pc, J).x = 0
                     LgHPbr(pc, J).y = 0
-                ElseIf Rdec > LimiteHorizon And CSng(Gisement * (Pi / 180)) < 1 / 2 * Pi Then
+                ElseIf Rdec > LimiteHorizon And CSng(Gisement * (JP_Pi / 180)) < 1 / 2 * JP_Pi Then
                     LgHPbr2(pc, J).x = 0
                     LgHPbr2(pc, J).y = 0
                 Else
@@ -625,7 +625,7 @@ Partial Public Class frmParamCadran
         For pc = 1 To NbHeures2 'Pour toutes les Heures
 
             HeureDemandée = (n1 + 1500 * (pc - 1)) / 1500 * 15 'Heure Légale Demandée
-            LgCorecte = LgCor * (180 / Pi) 'EN DEGREES
+            LgCorecte = LgCor * (180 / JP_Pi) 'EN DEGREES
             For J = 48 To 96 'Pour Tous les Segments Horaires
                 If Len(EqTpHL(J).EqCorrection) = 6 Then    'Calcul Correction Longitude / Greenwich
                     Txt2 = Mid(EqTpHL(J).EqCorrection, 1, 2)
@@ -642,11 +642,11 @@ Partial Public Class frmParamCadran
                 If Tx2 = "-0" Then FlagHG = True
                 Hgreen = Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs(Val(Tx3) / 60 * 15 / 60)    'Temps(Temps) Retard / Greenwich
                 If FlagHG Then Hgreen = -Hgreen : FlagHG = False
-                If Math.Abs(Longitude) <= Pi / 18 Then
+                If Math.Abs(Longitude) <= JP_Pi / 18 Then
                     LgAdd = Hgreen + LgCorecte 'EN DEGREES15
                     HAHo2 = HeureDemandée - LgAdd 'EN DEGREES 15
                 End If
-                If Math.Abs(Longitude) > Pi / 18 Then
+                If Math.Abs(Longitude) > JP_Pi / 18 Then
                     HAHo2 = HeureDemandée - Hgreen
                 End If
                 If Len(EqTpHL(J).EqDeclinaison) = 6 Then    'Identification des Deux Variables Déclinaison
@@ -665,10 +665,10 @@ Partial Public Class frmParamCadran
                 Declin *= cMaE
 
 
-                CotAnHo = 1 / Math.Tan(HAHo2 * (Pi / 180))
-                If FlagGreenwich Then CotAnHo = 1 / Math.Tan((HAHo2 * (Pi / 180)) + EpsiGrw)
+                CotAnHo = 1 / Math.Tan(HAHo2 * (JP_Pi / 180))
+                If FlagGreenwich Then CotAnHo = 1 / Math.Tan((HAHo2 * (JP_Pi / 180)) + EpsiGrw)
                 TanAtab = CosLat / ((CosDec * cotAnHo) + (SinDec * SinLat))
-                Atab = -Math.Atan(TanAtab) * (180 / Pi)  'EN DEG
+                Atab = -Math.Atan(TanAtab) * (180 / JP_Pi)  'EN DEG
                 If HAHo2 <= 180 And Atab > 0 Then
                     Origine = 180
                     FlagRapporteurExtraS = True
@@ -681,18 +681,18 @@ Partial Public Class frmParamCadran
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))  'EN RADIANS
                 If HAHo2 > 180 And Atab > 0 Then Atab = -((90) + ((90) - Atab))
                 If HAHo2 <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (Pi / 180)))
-                SinAHo = AtSst - (Atab * (Pi / 180))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (JP_Pi / 180)))
+                SinAHo = AtSst - (Atab * (JP_Pi / 180))
                 ProjSst = Sst * Math.Sin(SinAHo)  ' Projection SST/ Rd Alidade en Cm.
                 Std = Sst * Math.Cos(SinAHo)  ' Projection SST/ St en Cm.
                 Dstd = Math.Sqrt(ProjSst ^ 2 + Sd ^ 2)     ' Long. Style Distorsionnée en Cm.
                 Alt = Math.Abs(Math.Atan(Dstd / Std))  ' Hauteur de Soleil EN RADIANS
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Alt = Pi - Alt
+                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Alt = JP_Pi - Alt
 
-                Alidade = Alt + (Declin * (Pi / 180))   'EN RADIANS
+                Alidade = Alt + (Declin * (JP_Pi / 180))   'EN RADIANS
                 Rdec = (Dstd * Math.Tan(Alidade)) + Std   'En CM.
-                Xr = Rdec * Math.Sin(Gisement * (Pi / 180))
-                Yr = Rdec * Math.Cos(Gisement * (Pi / 180))
+                Xr = Rdec * Math.Sin(Gisement * (JP_Pi / 180))
+                Yr = Rdec * Math.Cos(Gisement * (JP_Pi / 180))
                 If Rdec > LimRdec Then
                     lgEAbr2(pc, h).x = 0
                     lgEAbr2(pc, h).y = 0
@@ -702,7 +702,7 @@ Partial Public Class frmParamCadran
                 ElseIf Rdec > LimiteHorizon And CInt(Tx1) >= 270 Then
                     lgEAbr2(pc, h).x = 0
                     lgEAbr2(pc, h).y = 0
-                ElseIf Rdec > LimiteHorizon And CSng(Gisement * (Pi / 180)) < 1 / 2 * Pi Then
+                ElseIf Rdec > LimiteHorizon And CSng(Gisement * (JP_Pi / 180)) < 1 / 2 * JP_Pi Then
                     lgEAbr2(pc, h).x = 0
                     lgEAbr2(pc, h).y = 0
                 Else
@@ -758,19 +758,19 @@ Partial Public Class frmParamCadran
         Declin = JP_JAN_NOV * cMaE
         For pc = 1 To NbHeures2 'Pour Toutes les Heures
             HeureDemandée = (n1 + 1500 * (pc - 1)) / 1500 * 15 'Heure Légale Demandée
-            LgCorecte = LgCor * (180 / Pi) ' DEGREES 
+            LgCorecte = LgCor * (180 / JP_Pi) ' DEGREES 
             ' Hgreen still holds the segment 96 value from the last loop of case 2, so every label
             ' of this case shares that offset.
-            If Math.Abs(Longitude) <= Pi / 18 Then
+            If Math.Abs(Longitude) <= JP_Pi / 18 Then
                 LgAdd = Hgreen + LgCorecte 'EN DEGREES 15
                 HAHo2 = HeureDemandée - LgAdd 'EN DEGREES 15
             End If
-            If Math.Abs(Longitude) > Pi / 18 Then
+            If Math.Abs(Longitude) > JP_Pi / 18 Then
                 HAHo2 = HeureDemandée - Hgreen
             End If
-            CotAnHo = 1 / Math.Tan(HAHo2 * (Pi / 180))
+            CotAnHo = 1 / Math.Tan(HAHo2 * (JP_Pi / 180))
             TanAtab = CosLat / ((CosDec * cotAnHo) + (SinDec * SinLat))
-            Atab = -Math.Atan(TanAtab) * (180 / Pi)   'EN DEG
+            Atab = -Math.Atan(TanAtab) * (180 / JP_Pi)   'EN DEG
             If HAHo2 <= 180 And Atab > 0 Then
                 Origine = 180
                 FlagRapporteurExtraS = True
@@ -782,18 +782,18 @@ Partial Public Class frmParamCadran
             AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))  'EN RADIANS
             If HAHo2 > 180 And Atab > 0 Then Atab = -((90) + ((90) - Atab))
             If HAHo2 <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (Pi / 180)))
-            SinAHo = AtSst - (Atab * (Pi / 180))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (JP_Pi / 180)))
+            SinAHo = AtSst - (Atab * (JP_Pi / 180))
             ProjSst = Sst * Math.Sin(SinAHo)  ' Projection SST/ Rd Alidade en Cm.
             Std = Sst * Math.Cos(SinAHo)  ' Projection SST/ St en Cm.
             Dstd = Math.Sqrt(ProjSst ^ 2 + Sd ^ 2)     ' Long. Style Distorsionnée en Cm.
             Alt = Math.Abs(Math.Atan(Dstd / Std))  ' Hauteur de Soleil EN RADIANS
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Alt = Pi - Alt
+            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Alt = JP_Pi - Alt
 
-            Alidade = Alt + (Declin * (Pi / 180))   'EN RADIANS
+            Alidade = Alt + (Declin * (JP_Pi / 180))   'EN RADIANS
             Rdec = (Dstd * Math.Tan(Alidade)) + Std   'En CM.
-            Xr = Rdec * Math.Sin(Gisement * (Pi / 180))
-            Yr = Rdec * Math.Cos(Gisement * (Pi / 180))
+            Xr = Rdec * Math.Sin(Gisement * (JP_Pi / 180))
+            Yr = Rdec * Math.Cos(Gisement * (JP_Pi / 180))
             If Xr <= X1 Or Xr >= XrDec Then
                 NHH2(pc).X = 0
                 NHH2(pc).y = 0

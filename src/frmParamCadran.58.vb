@@ -54,7 +54,7 @@ Partial Public Class frmParamCadran
 
         ' on traite le cas où aucun jour ne dépasse une durée plus longue que celui des
         ' l'équinoxe
-        If ((LRecupLat * radtodeg) <= 58) Then
+        If ((LRecupLat * JP_RDD) <= 58) Then
             ' ReDim without Preserve discards the previous table. Column 0 holds each hour's start
             ' (x1, y1). Column 1 holds its end (x2, y2), copied into Nx and Ny. Row 13 and column
             ' 2 are not written here.
@@ -76,10 +76,10 @@ Partial Public Class frmParamCadran
                     ' sample stores nothing.
                     CosAnHo = LTanLat * Tan(LHtabulé)
                     ' Calcul de la période pour chaque mois
-                    LMinEst = (Acos(CosAnHo) * radtodeg)
-                    LMaxEst = (360 - (Acos(CosAnHo) * radtodeg))
+                    LMinEst = (Acos(CosAnHo) * JP_RDD)
+                    LMaxEst = (360 - (Acos(CosAnHo) * JP_RDD))
                     PasCotAn = Abs(LMaxEst - LMinEst) / 12
-                    LMi12 = LMinEst * degtrad + PasCotAn * L * degtrad
+                    LMi12 = LMinEst * JP_DDR + PasCotAn * L * JP_DDR
                     CotAnHo = 1 / Tan(LMi12)
 
                     ' CosDec and SinDec are fields that are not changed in this loop, so across
@@ -90,7 +90,7 @@ Partial Public Class frmParamCadran
                     ' value from the last sample evaluated for L = 12. That is sample 188, or
                     ' wherever Exit For stopped. For example, a 100° bearing range with PasCotAn =
                     ' 15 gives Fix(6.67) = 6.
-                    LN = CInt(Fix(((LGmaxRad - LGminRad) * radtodeg) / PasCotAn))
+                    LN = CInt(Fix(((LGmaxRad - LGminRad) * JP_RDD) / PasCotAn))
                     Atab = Atan(TanAtab)
                     If Atab >= 0 Then
                         Origine = 0
@@ -126,7 +126,7 @@ Partial Public Class frmParamCadran
                     LS4 = Abs(Atan(LSS3 / LS3))
                     ' When the mirrored style azimuth and the bearing are 90° or more apart, the
                     ' angle is measured from the other side as pi − LS4.
-                    If Abs(LAzStyle * degtrad - Gisement) >= pi / 2 Then
+                    If Abs(LAzStyle * JP_DDR - Gisement) >= pi / 2 Then
                         LS4 = pi - LS4
                     End If
                     LS6 = LS4 - LHtabulé
@@ -214,7 +214,7 @@ Partial Public Class frmParamCadran
         ' Cas où la latitude autorise l'observation de la durée d'onde du
         ' jour le plus long. Hémisphère Sud, latitude 59° et plus
         ' On commence par calculer la période la plus longue et celle la plus courte
-        If ((LRecupLat * radtodeg) > 58) Then
+        If ((LRecupLat * JP_RDD) > 58) Then
             ' There is one column per sample, 0 to 188. Column 189 and row 13 are not written
             ' here. Each cell's point is in x1, y1. Nx and Ny end non-zero only in column 188,
             ' because the block below zeroes them for every other sample once the hour has
@@ -229,15 +229,15 @@ Partial Public Class frmParamCadran
                     End If
                     CosAnHo = LTanLat * Tan(LHtabulé)
                     ' Calcul de la période pour chaque mois
-                    LMinEst = (Acos(CosAnHo) * radtodeg)
-                    LMaxEst = (360 - (Acos(CosAnHo) * radtodeg))
+                    LMinEst = (Acos(CosAnHo) * JP_RDD)
+                    LMaxEst = (360 - (Acos(CosAnHo) * JP_RDD))
                     PasCotAn = (Abs(LMaxEst - LMinEst) / 12)
 
-                    LMi12 = LMinEst * degtrad + PasCotAn * L * degtrad
+                    LMi12 = LMinEst * JP_DDR + PasCotAn * L * JP_DDR
                     CotAnHo = 1 / Tan(LMi12)
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 
-                    LN = CInt(Fix(((LGmaxRad - LGminRad) * radtodeg) / PasCotAn))
+                    LN = CInt(Fix(((LGmaxRad - LGminRad) * JP_RDD) / PasCotAn))
                     Atab = Atan(TanAtab)
                     If Atab >= 0 Then
                         Origine = 0
@@ -264,7 +264,7 @@ Partial Public Class frmParamCadran
 
                     ' pour contrer la valeur absolue de SS3, LS4 si AtSst > 6h en été
                     LS4 = Abs((Atan(LSS3 / LS3)))
-                    If Abs(LAzStyle * degtrad - Gisement) >= pi / 2 Then
+                    If Abs(LAzStyle * JP_DDR - Gisement) >= pi / 2 Then
                         LS4 = (pi) - LS4
                     End If
                     LS6 = LS4 - LHtabulé
@@ -394,7 +394,7 @@ Partial Public Class frmParamCadran
 
         ' on traite le cas où aucun jour ne dépasse une durée plus longue que celui des
         ' l'équinoxe
-        If ((LRecupLat * radtodeg) <= 58) Then
+        If ((LRecupLat * JP_RDD) <= 58) Then
             ReDim HTempo(13, 2)
             For L = 0 To 12
                 FlagHTemporaire = False
@@ -405,10 +405,10 @@ Partial Public Class frmParamCadran
                     End If
                     CosAnHo = LTanLat * Tan(LHtabulé)
                     ' Calcul de la période pour chaque mois
-                    LMinEst = (Acos(CosAnHo) * radtodeg)
-                    LMaxEst = (360 - (Acos(CosAnHo) * radtodeg))
+                    LMinEst = (Acos(CosAnHo) * JP_RDD)
+                    LMaxEst = (360 - (Acos(CosAnHo) * JP_RDD))
                     PasCotAn = Abs(LMaxEst - LMinEst) / 12
-                    LMi12 = LMinEst * degtrad + PasCotAn * L * degtrad
+                    LMi12 = LMinEst * JP_DDR + PasCotAn * L * JP_DDR
                     ' Bug de l'hémisphère Sud, Module 1.
                     If L = 6 Then
                         LMi12 += 0.00001
@@ -417,7 +417,7 @@ Partial Public Class frmParamCadran
                     CotAnHo = 1 / Tan(LMi12)
 
                     TanAtab = (CosLat / (CosDec * CotAnHo + SinDec * SinLat))
-                    LN = CInt(Fix(((LGmaxRad - LGminRad) * radtodeg) / PasCotAn))
+                    LN = CInt(Fix(((LGmaxRad - LGminRad) * JP_RDD) / PasCotAn))
                     Atab = Atan(TanAtab)
                     ' If LMi12 equals pi exactly and Atab < 0, none of these three tests fires.
                     ' Origine then keeps the previous sample's value, or the pi set before the
@@ -442,14 +442,14 @@ Partial Public Class frmParamCadran
                         Atab += pi
                     End If
 
-                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * degtrad))
+                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
 
                     LAtsst = AtSst - Atab
                     LS2 = Sst * Sin(LAtsst)
                     LS3 = Sst * Cos(LAtsst)
                     LSS3 = Sqrt(Pow(Abs(LS2), 2) + Pow(Sd, 2))
                     LS4 = Abs(Atan(LSS3 / LS3))
-                    If Abs(LAzStyle * degtrad - Gisement) >= pi / 2 Then
+                    If Abs(LAzStyle * JP_DDR - Gisement) >= pi / 2 Then
                         LS4 = pi - LS4
                     End If
                     LS6 = LS4 - LHtabulé
@@ -529,7 +529,7 @@ Partial Public Class frmParamCadran
         ' Cas où la latitude autorise l'observation de la durée d'onde du
         ' jour le plus long. Hémisphère Sud, latitude 59° et plus
         ' On commence par calculer la période la plus longue et celle la plus courte
-        If ((LRecupLat * radtodeg) > 58) Then
+        If ((LRecupLat * JP_RDD) > 58) Then
             ReDim HTempo(13, 189)
             For L = 0 To 12
                 FlagHTemporaire = False
@@ -540,14 +540,14 @@ Partial Public Class frmParamCadran
                     End If
                     CosAnHo = LTanLat * Tan(LHtabulé)
                     ' Calcul de la période pour chaque mois
-                    LMinEst = (Acos(CosAnHo) * radtodeg)
-                    LMaxEst = (360 - (Acos(CosAnHo) * radtodeg))
+                    LMinEst = (Acos(CosAnHo) * JP_RDD)
+                    LMaxEst = (360 - (Acos(CosAnHo) * JP_RDD))
                     PasCotAn = (Abs(LMaxEst - LMinEst) / 12)
-                    LMi12 = LMinEst * degtrad + PasCotAn * L * degtrad
+                    LMi12 = LMinEst * JP_DDR + PasCotAn * L * JP_DDR
                     CotAnHo = 1 / Tan(LMi12)
 
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                    LN = CInt(Fix(((LGmaxRad - LGminRad) * radtodeg) / PasCotAn))
+                    LN = CInt(Fix(((LGmaxRad - LGminRad) * JP_RDD) / PasCotAn))
 
                     Atab = Atan(TanAtab)
                     If LMi12 < pi And Atab < 0 Then
@@ -568,14 +568,14 @@ Partial Public Class frmParamCadran
                     End If
 
                     ' Limitation de la droite d'horizon à x2 (DeltaX2) dimensions du diagramme
-                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * degtrad))
+                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
 
                     LAtsst = AtSst - Atab
                     LS2 = Sst * Sin(LAtsst)
                     LS3 = Sst * Cos(LAtsst)
                     LSS3 = Sqrt(Pow(Abs(LS2), 2) + Pow(Sd, 2))
                     LS4 = Abs(Atan(LSS3 / LS3))
-                    If Abs(LAzStyle * degtrad - Gisement) >= pi / 2 Then
+                    If Abs(LAzStyle * JP_DDR - Gisement) >= pi / 2 Then
                         LS4 = pi - LS4
                     End If
                     LS6 = LS4 - LHtabulé

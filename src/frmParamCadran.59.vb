@@ -14,7 +14,7 @@ Partial Public Class frmParamCadran
         Dim LatInRADIAN As Double = RécupLat
         Dim TanLat As Double = Math.Tan(LatInRADIAN)
         ' The PI/200 factor reads Epsilon as grads. The sweep starts at minus that angle.
-        Dim Eps As Double = -Epsilon * (PI / 200)
+        Dim Eps As Double = -Epsilon * (JP_Pi / 200)
         Dim AngleHoraireAzimut As Double
         Dim xmorc As Integer
         Dim xmic As Integer, intervA, AxeHtempo, SousRadical, CotAngHor, AngZal, GisementEnRadian As Double
@@ -26,7 +26,7 @@ Partial Public Class frmParamCadran
         Dim PosHivDansTrig As Double = 360.0 - RécupPosStyle
         Origine = 0
         ' The conditions <= 58 and > 58 are complementary, so exactly one branch fills HTempo.
-        If LatInRADIAN * RAD2DEG <= 58.0 Then
+        If LatInRADIAN * JP_RDD <= 58.0 Then
 
             ' ReDim without Preserve discards the previous table, so every line starts empty. The
             ' bounds give rows 0..13 and slots 0..2. Rows 0..12 are filled, with slot 0 holding
@@ -46,15 +46,15 @@ Partial Public Class frmParamCadran
 
                     ' The last step is forced to +Epsilon*(PI/200), the mirror of the starting
                     ' value Eps, rather than taking the value of the linear step.
-                    If xmorc = 188 Then AngleHoraireAzimut = Epsilon * (PI / 200)
+                    If xmorc = 188 Then AngleHoraireAzimut = Epsilon * (JP_Pi / 200)
 
 
 
                     ' When |CosAnho| > 1, Math.Acos returns NaN. Every comparison that follows is
                     ' then false, so in this branch that step stores nothing.
                     CosAnho = TanLat * Math.Tan(AngleHoraireAzimut)
-                    Ah1 = Math.Acos(CosAnho) * RAD2DEG 'Lever soleil
-                    Ah2 = 360.0 - Math.Acos(CosAnho) * RAD2DEG ' Coucher du soleil
+                    Ah1 = Math.Acos(CosAnho) * JP_RDD 'Lever soleil
+                    Ah2 = 360.0 - Math.Acos(CosAnho) * JP_RDD ' Coucher du soleil
 
                     intervA = Math.Abs(Ah2 - Ah1) / 12
                     ' Ah2 - Ah1 equals 360 - 2*Ah1 and is never negative, and intervA is a twelfth
@@ -66,7 +66,7 @@ Partial Public Class frmParamCadran
                     ' The span from Ah1 to Ah2 is cut into twelve equal parts, with xmic = 0 on
                     ' Ah1 and xmic = 12 on Ah2. For example, Ah1 = 60 gives Ah2 = 300, a span of
                     ' 240 and intervA = 20. xmic = 3 then gives 120 degrees, about 2.094 rad.
-                    AxeHtempo = Ah1 * DEG2RAD + intervA * xmic * DEG2RAD
+                    AxeHtempo = Ah1 * JP_DDR + intervA * xmic * JP_DDR
                     Module1.CotAnHo = 1 / Math.Tan(AxeHtempo)
                     ' A zero denominator gives Infinity for Double, and Math.Atan then returns
                     ' PI/2 instead of failing.
@@ -77,14 +77,14 @@ Partial Public Class frmParamCadran
                     Atab = Math.Atan(TanAtab)
                     '=======================================
                     If Atab >= 0 Then Origine = 0
-                    If Atab < 0 Then Origine = PI
-                    If AxeHtempo > PI And Atab > 0 Then Origine = PI
-                    If AxeHtempo > PI And Atab < 0 Then Origine = PI * 2
+                    If Atab < 0 Then Origine = JP_Pi
+                    If AxeHtempo > JP_Pi And Atab > 0 Then Origine = JP_Pi
+                    If AxeHtempo > JP_Pi And Atab < 0 Then Origine = JP_Pi * 2
                     Gisement = Origine + Atab
-                    If AxeHtempo < PI And Atab < 0 Then Atab = Atab + PI
-                    If AxeHtempo > PI And Atab > 0 Then Atab = Atab + PI
+                    If AxeHtempo < JP_Pi And Atab < 0 Then Atab = Atab + JP_Pi
+                    If AxeHtempo > JP_Pi And Atab > 0 Then Atab = Atab + JP_Pi
                     '=====================================================
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * DEG2RAD))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
                     x0 = AtSst - Atab
                     x1 = Sst * Math.Sin(x0)
                     x2 = Sst * Math.Cos(x0)
@@ -95,8 +95,8 @@ Partial Public Class frmParamCadran
                     CotAngHor = x3 / x2
                     AngZal = Math.Abs(Math.Atan(CotAngHor))
                     '********************************************
-                    If Math.Abs(Gisement - PosHivDansTrig * DEG2RAD) < 3 * PIsur2 Then
-                        If Math.Abs(PosHivDansTrig * DEG2RAD - Gisement) >= PIsur2 Then AngZal = PI - AngZal
+                    If Math.Abs(Gisement - PosHivDansTrig * JP_DDR) < 3 * JP_90 Then
+                        If Math.Abs(PosHivDansTrig * JP_DDR - Gisement) >= JP_90 Then AngZal = JP_Pi - AngZal
                     End If
                     '****************************************************************
                     GisementEnRadian = AngZal - AngleHoraireAzimut
@@ -127,7 +127,7 @@ Partial Public Class frmParamCadran
                             HTempo(xmic, 0).y1 = Nothing
                             HNoncompleteEnYsd = False
                         End If
-                        If xmic = 6 And LatInRADIAN * RAD2DEG > 35 Then
+                        If xmic = 6 And LatInRADIAN * JP_RDD > 35 Then
                             HTempo(xmic, 0).NH = Nothing
                             HTempo(xmic, 0).x1 = Nothing
                             HTempo(xmic, 0).y1 = Nothing
@@ -201,7 +201,7 @@ Partial Public Class frmParamCadran
         '*
         '*
         '***************************************************************************
-        If LatInRADIAN * RAD2DEG > 58 Then
+        If LatInRADIAN * JP_RDD > 58 Then
 
             ' Each of the 189 sweep steps owns its own column (0..188), so every accepted point of
             ' a line is kept rather than just its ends.
@@ -215,28 +215,28 @@ Partial Public Class frmParamCadran
 
                     AngleHoraireAzimut = Eps + 0.0043633231299858195 * xmorc
 
-                    If xmorc = 188 Then AngleHoraireAzimut = Epsilon * (PI / 200)
+                    If xmorc = 188 Then AngleHoraireAzimut = Epsilon * (JP_Pi / 200)
                     CosAnho = TanLat * Math.Tan(AngleHoraireAzimut)
-                    Ah1 = Math.Acos(CosAnho) * RAD2DEG 'Lever soleil
-                    Ah2 = 360.0 - Math.Acos(CosAnho) * RAD2DEG ' Coucher du soleil
+                    Ah1 = Math.Acos(CosAnho) * JP_RDD 'Lever soleil
+                    Ah2 = 360.0 - Math.Acos(CosAnho) * JP_RDD ' Coucher du soleil
 
                     intervA = Math.Abs(Ah2 - Ah1) / 12
                     Limite2plageH = CInt(Fix((Ah2 - Ah1) / intervA))
 
-                    AxeHtempo = Ah1 * DEG2RAD + intervA * xmic * DEG2RAD
+                    AxeHtempo = Ah1 * JP_DDR + intervA * xmic * JP_DDR
                     Module1.CotAnHo = 1 / Math.Tan(AxeHtempo)
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                     Atab = Math.Atan(TanAtab)
                     '=======================================
                     If Atab >= 0 Then Origine = 0
-                    If Atab < 0 Then Origine = PI
-                    If AxeHtempo > PI And Atab > 0 Then Origine = PI
-                    If AxeHtempo > PI And Atab < 0 Then Origine = PI * 2
+                    If Atab < 0 Then Origine = JP_Pi
+                    If AxeHtempo > JP_Pi And Atab > 0 Then Origine = JP_Pi
+                    If AxeHtempo > JP_Pi And Atab < 0 Then Origine = JP_Pi * 2
                     Gisement = Origine + Atab
-                    If AxeHtempo < PI And Atab < 0 Then Atab = Atab + PI
-                    If AxeHtempo > PI And Atab > 0 Then Atab = Atab + PI
+                    If AxeHtempo < JP_Pi And Atab < 0 Then Atab = Atab + JP_Pi
+                    If AxeHtempo > JP_Pi And Atab > 0 Then Atab = Atab + JP_Pi
                     ' *****************************************************
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * DEG2RAD))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
                     x0 = AtSst - Atab
                     x1 = Sst * Math.Sin(x0)
                     x2 = Sst * Math.Cos(x0)
@@ -246,8 +246,8 @@ Partial Public Class frmParamCadran
                     AngZal = Math.Abs(Math.Atan(CotAngHor))
 
                     '*****************************************************************
-                    If Math.Abs(Gisement - PosHivDansTrig * DEG2RAD) < 3 * PIsur2 Then
-                        If Math.Abs(PosHivDansTrig * DEG2RAD - Gisement) >= PIsur2 Then AngZal = PI - AngZal
+                    If Math.Abs(Gisement - PosHivDansTrig * JP_DDR) < 3 * JP_90 Then
+                        If Math.Abs(PosHivDansTrig * JP_DDR - Gisement) >= JP_90 Then AngZal = JP_Pi - AngZal
                     End If
 
                     '******************************************************************
@@ -354,7 +354,7 @@ Partial Public Class frmParamCadran
         Dim Ah2 As Double
         Dim LatInRADIAN As Double = RécupLat
         Dim TanLat As Double = Math.Tan(LatInRADIAN)
-        Dim Eps As Double = -Epsilon * (PI / 200)
+        Dim Eps As Double = -Epsilon * (JP_Pi / 200)
         Dim AngleHoraireAzimut As Double
         Dim xmorc As Integer
         Dim xmic As Integer, intervA, AxeHtempo, SousRadical, CotAngHor, AngZal, GisementEnRadian As Double
@@ -367,7 +367,7 @@ Partial Public Class frmParamCadran
         ' This reset matters for the very first step. Below PI an Atab of exactly 0 fires neither
         ' sign test, so Origine keeps whatever the previous step left.
         Origine = 0
-        If LatInRADIAN * RAD2DEG <= 58.0 Then
+        If LatInRADIAN * JP_RDD <= 58.0 Then
 
             ReDim HTempo(13, 2)
             xmic = 0
@@ -382,55 +382,55 @@ Partial Public Class frmParamCadran
                     AngleHoraireAzimut = Eps + 0.0043633231299858195 * xmorc
 
 
-                    If xmorc = 188 Then AngleHoraireAzimut = Epsilon * (PI / 200)
+                    If xmorc = 188 Then AngleHoraireAzimut = Epsilon * (JP_Pi / 200)
 
 
 
                     CosAnho = TanLat * Math.Tan(AngleHoraireAzimut)
-                    Ah1 = Math.Acos(CosAnho) * RAD2DEG 'Lever soleil
-                    Ah2 = 360.0 - Math.Acos(CosAnho) * RAD2DEG ' Coucher du soleil
+                    Ah1 = Math.Acos(CosAnho) * JP_RDD 'Lever soleil
+                    Ah2 = 360.0 - Math.Acos(CosAnho) * JP_RDD ' Coucher du soleil
 
                     intervA = Math.Abs(Ah2 - Ah1) / 12
                     Limite2plageH = CInt(Fix((Ah2 - Ah1) / intervA))
 
-                    AxeHtempo = Ah1 * DEG2RAD + intervA * xmic * DEG2RAD
+                    AxeHtempo = Ah1 * JP_DDR + intervA * xmic * JP_DDR
                     Module1.CotAnHo = 1 / Math.Tan(AxeHtempo)
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                     Atab = Math.Atan(TanAtab)
                     '*************************************************************
-                    If AxeHtempo < PI Then
+                    If AxeHtempo < JP_Pi Then
                         If Atab > 0 Then Origine = 0
-                        If Atab < 0 Then Origine = PI
-                        If AxeHtempo > PI And Atab > 0 Then Origine = PI
+                        If Atab < 0 Then Origine = JP_Pi
+                        If AxeHtempo > JP_Pi And Atab > 0 Then Origine = JP_Pi
 
                         Gisement = Origine + Atab
-                        If Atab < 0 Then Atab = Atab + PI
-                        If AxeHtempo > PI And Atab > 0 And Atab < PIsur2 Then Atab = Atab + PI
+                        If Atab < 0 Then Atab = Atab + JP_Pi
+                        If AxeHtempo > JP_Pi And Atab > 0 And Atab < JP_90 Then Atab = Atab + JP_Pi
 
                         LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
                     End If
                     '****************************************************************
 
-                    If AxeHtempo >= PI Then
+                    If AxeHtempo >= JP_Pi Then
                         ' This is an exact equality, so only an AxeHtempo computed to exactly PI
                         ' takes this path.
-                        If AxeHtempo = PI Then
+                        If AxeHtempo = JP_Pi Then
                             Atab = Atab + 0.0003
-                            Origine = PI
+                            Origine = JP_Pi
                         End If
 
-                        If AxeHtempo < PI And Atab < 0 Then Origine = PI
-                        If AxeHtempo > PI And Atab < 0 Then Origine = PI * 2
+                        If AxeHtempo < JP_Pi And Atab < 0 Then Origine = JP_Pi
+                        If AxeHtempo > JP_Pi And Atab < 0 Then Origine = JP_Pi * 2
 
 
-                        If Atab >= 0 Then Origine = PI
+                        If Atab >= 0 Then Origine = JP_Pi
                         Gisement = Origine + Atab
 
-                        If Atab > 0 Then Atab = -(PI - Atab)
-                        If AxeHtempo <= PI And Atab < 0 Then Atab = Atab + PI
-                        If AxeHtempo = PI Then Atab = Atab + PI
+                        If Atab > 0 Then Atab = -(JP_Pi - Atab)
+                        If AxeHtempo <= JP_Pi And Atab < 0 Then Atab = Atab + JP_Pi
+                        If AxeHtempo = JP_Pi Then Atab = Atab + JP_Pi
 
-                        LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * DEG2RAD))
+                        LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
                     End If
 
 
@@ -443,17 +443,17 @@ Partial Public Class frmParamCadran
                     CotAngHor = x3 / x2
                     AngZal = Math.Abs(Math.Atan(CotAngHor))
                     ' ********************************************
-                    If AxeHtempo < PI Then
-                        If Math.Abs(Gisement - PosHivDansTrig * DEG2RAD) < 3 * PIsur2 Then
-                            If Math.Abs(PosHivDansTrig * DEG2RAD - Gisement) >= PIsur2 Then AngZal = PI - AngZal
+                    If AxeHtempo < JP_Pi Then
+                        If Math.Abs(Gisement - PosHivDansTrig * JP_DDR) < 3 * JP_90 Then
+                            If Math.Abs(PosHivDansTrig * JP_DDR - Gisement) >= JP_90 Then AngZal = JP_Pi - AngZal
                         End If
                     End If
 
                     '****************************************************************
-                    If AxeHtempo >= PI Then
+                    If AxeHtempo >= JP_Pi Then
                         ' Unlike the branch above, this flip has no 3PI/2 upper bound, so a gap
                         ' that wraps past 3PI/2 also flips.
-                        If Math.Abs(PosHivDansTrig * DEG2RAD - Gisement) >= PIsur2 Then AngZal = PI - AngZal
+                        If Math.Abs(PosHivDansTrig * JP_DDR - Gisement) >= JP_90 Then AngZal = JP_Pi - AngZal
                     End If
 
                     GisementEnRadian = AngZal - AngleHoraireAzimut
@@ -544,7 +544,7 @@ Partial Public Class frmParamCadran
         '*
         '*
         '***************************************************************************
-        If LatInRADIAN * RAD2DEG > 58 Then
+        If LatInRADIAN * JP_RDD > 58 Then
 
             ReDim HTempo(13, 189)
             xmic = 0
@@ -556,50 +556,50 @@ Partial Public Class frmParamCadran
 
                     AngleHoraireAzimut = Eps + 0.0043633231299858195 * xmorc
 
-                    If xmorc = 188 Then AngleHoraireAzimut = Epsilon * (PI / 200)
+                    If xmorc = 188 Then AngleHoraireAzimut = Epsilon * (JP_Pi / 200)
                     CosAnho = TanLat * Math.Tan(AngleHoraireAzimut)
-                    Ah1 = Math.Acos(CosAnho) * RAD2DEG 'Lever soleil
-                    Ah2 = 360.0 - Math.Acos(CosAnho) * RAD2DEG ' Coucher du soleil
+                    Ah1 = Math.Acos(CosAnho) * JP_RDD 'Lever soleil
+                    Ah2 = 360.0 - Math.Acos(CosAnho) * JP_RDD ' Coucher du soleil
 
                     intervA = Math.Abs(Ah2 - Ah1) / 12
                     Limite2plageH = CInt(Fix((Ah2 - Ah1) / intervA))
 
-                    AxeHtempo = Ah1 * DEG2RAD + intervA * xmic * DEG2RAD
+                    AxeHtempo = Ah1 * JP_DDR + intervA * xmic * JP_DDR
                     Module1.CotAnHo = 1 / Math.Tan(AxeHtempo)
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                     Atab = Math.Atan(TanAtab)
                     '*************************************************************
-                    If AxeHtempo < PI Then
+                    If AxeHtempo < JP_Pi Then
                         If Atab > 0 Then Origine = 0
-                        If Atab < 0 Then Origine = PI
-                        If AxeHtempo > PI And Atab > 0 Then Origine = PI
+                        If Atab < 0 Then Origine = JP_Pi
+                        If AxeHtempo > JP_Pi And Atab > 0 Then Origine = JP_Pi
 
                         Gisement = Origine + Atab
-                        If Atab < 0 Then Atab = Atab + PI
-                        If AxeHtempo > PI And Atab > 0 And Atab < PIsur2 Then Atab = Atab + PI
+                        If Atab < 0 Then Atab = Atab + JP_Pi
+                        If AxeHtempo > JP_Pi And Atab > 0 And Atab < JP_90 Then Atab = Atab + JP_Pi
 
                         LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
                     End If
                     '****************************************************************
 
-                    If AxeHtempo >= PI Then
-                        If AxeHtempo = PI Then
+                    If AxeHtempo >= JP_Pi Then
+                        If AxeHtempo = JP_Pi Then
                             Atab = Atab + 0.0003
-                            Origine = PI
+                            Origine = JP_Pi
                         End If
 
-                        If AxeHtempo < PI And Atab < 0 Then Origine = PI
-                        If AxeHtempo > PI And Atab < 0 Then Origine = PI * 2
+                        If AxeHtempo < JP_Pi And Atab < 0 Then Origine = JP_Pi
+                        If AxeHtempo > JP_Pi And Atab < 0 Then Origine = JP_Pi * 2
 
 
-                        If Atab >= 0 Then Origine = PI
+                        If Atab >= 0 Then Origine = JP_Pi
                         Gisement = Origine + Atab
 
-                        If Atab > 0 Then Atab = -(PI - Atab)
-                        If AxeHtempo <= PI And Atab < 0 Then Atab = Atab + PI
-                        If AxeHtempo = PI Then Atab = Atab + PI
+                        If Atab > 0 Then Atab = -(JP_Pi - Atab)
+                        If AxeHtempo <= JP_Pi And Atab < 0 Then Atab = Atab + JP_Pi
+                        If AxeHtempo = JP_Pi Then Atab = Atab + JP_Pi
 
-                        LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * DEG2RAD))
+                        LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
                     End If
                     ' *****************************************************
 
@@ -611,20 +611,20 @@ Partial Public Class frmParamCadran
                     CotAngHor = x3 / x2
                     AngZal = Math.Abs(Math.Atan(CotAngHor))
 
-                    If AxeHtempo < PI Then
+                    If AxeHtempo < JP_Pi Then
                         '*****************************************************************
-                        If Math.Abs(Gisement - PosHivDansTrig * DEG2RAD) < 3 * PIsur2 Then
-                            If Math.Abs(PosHivDansTrig * DEG2RAD - Gisement) >= PIsur2 Then AngZal = PI - AngZal
+                        If Math.Abs(Gisement - PosHivDansTrig * JP_DDR) < 3 * JP_90 Then
+                            If Math.Abs(PosHivDansTrig * JP_DDR - Gisement) >= JP_90 Then AngZal = JP_Pi - AngZal
                         End If
 
                     End If
 
                     ' This test is strict. At AxeHtempo exactly PI neither flip runs here, whereas
                     ' the routine at or below 58 degrees flips on >= PI.
-                    If AxeHtempo > PI Then
+                    If AxeHtempo > JP_Pi Then
 
                         '******************************************************************
-                        If Math.Abs(PosHivDansTrig * DEG2RAD - Gisement) >= PIsur2 Then AngZal = PI - AngZal
+                        If Math.Abs(PosHivDansTrig * JP_DDR - Gisement) >= JP_90 Then AngZal = JP_Pi - AngZal
                     End If
 
                     GisementEnRadian = AngZal - AngleHoraireAzimut

@@ -26,7 +26,7 @@ Partial Public Class frmParamCadran
         RAzimuthIE = 360 - RécupPosStyle
         Origine = 0
 
-        If ((RLatitude * RadDeg) <= 58) Then
+        If ((RLatitude * JP_RDD) <= 58) Then
 
             ReDim HTempo(13, 2)
 
@@ -38,7 +38,7 @@ Partial Public Class frmParamCadran
 
                     ' Each step adds a quarter of DegRad, so 188 steps add 47 × DegRad to the
                     ' start value.
-                    RHeureTemporaire = RDeclinaison + DegRad / 4 * H
+                    RHeureTemporaire = RDeclinaison + JP_DDR / 4 * H
 
                     ' Step 188 is pinned to the mirror of the start value, whatever RDeclinaison +
                     ' 47 × DegRad gives.
@@ -51,8 +51,8 @@ Partial Public Class frmParamCadran
 
                     ' J1 and J2 are symmetric about 180°, so J2 − J1 = 360 − 2·J1. For example, J1
                     ' = 80 gives J2 = 280 and a 200° span.
-                    RHeureJ1 = Math.Acos(CosAnho) * RadDeg
-                    RHeureJ2 = 360 - (Math.Acos(CosAnho) * RadDeg)
+                    RHeureJ1 = Math.Acos(CosAnho) * JP_RDD
+                    RHeureJ2 = 360 - (Math.Acos(CosAnho) * JP_RDD)
                     ' Twelve equal parts of the span: 200° gives Rpas ≈ 16.67°. Since Rpas is a
                     ' twelfth of the same difference, M is +12 when J2 > J1 and −12 when J2 < J1,
                     ' so the I > M cleanup can only drop rows in the second case.
@@ -60,7 +60,7 @@ Partial Public Class frmParamCadran
                     M = CInt(Fix((RHeureJ2 - RHeureJ1) / Rpas))
                     ' I = 0 lands on J1, I = 12 on J2, and I = 6 on 180°, where the tangent below
                     ' is near zero and CotAnHo very large.
-                    RHeureDistanceQuelconque = (RHeureJ1 * DegRad) + Rpas * I * DegRad
+                    RHeureDistanceQuelconque = (RHeureJ1 * JP_DDR) + Rpas * I * JP_DDR
 
                     CotAnHo = 1 / Math.Tan(RHeureDistanceQuelconque)
 
@@ -71,17 +71,17 @@ Partial Public Class frmParamCadran
                     Atab = Math.Atan(TanAtab)
 
                     If Atab >= 0 Then Origine = 0
-                    If Atab < 0 Then Origine = PI
-                    If RHeureDistanceQuelconque > PI And Atab > 0 Then Origine = PI
-                    If RHeureDistanceQuelconque > PI And Atab < 0 Then Origine = 2 * PI
+                    If Atab < 0 Then Origine = JP_Pi
+                    If RHeureDistanceQuelconque > JP_Pi And Atab > 0 Then Origine = JP_Pi
+                    If RHeureDistanceQuelconque > JP_Pi And Atab < 0 Then Origine = 2 * JP_Pi
                     Gisement = Origine + Atab
 
                     ' Atab is shifted only after Gisement is formed; moving these lines above it
                     ' would shift Gisement by an extra π.
-                    If RHeureDistanceQuelconque < PI And Atab < 0 Then Atab = Atab + PI
-                    If RHeureDistanceQuelconque > PI And Atab > 0 Then Atab = Atab + PI
+                    If RHeureDistanceQuelconque < JP_Pi And Atab < 0 Then Atab = Atab + JP_Pi
+                    If RHeureDistanceQuelconque > JP_Pi And Atab > 0 Then Atab = Atab + JP_Pi
 
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * DegRad))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
                     RangleBZS = RBasesNS - Atab
                     RPointX = Sst * Math.Sin(RangleBZS)
@@ -95,8 +95,8 @@ Partial Public Class frmParamCadran
                     ' The outer test stops a pair that is far apart only across the 0/2π wrap from
                     ' flipping RangleGS. With RAzimuthIE × DegRad = 0.1 and Gisement = 6.2, the
                     ' difference of 6.1 exceeds 3π/2, so RangleGS is kept.
-                    If Math.Abs(Gisement - RAzimuthIE * DegRad) < 3 * PI / 2 Then
-                        If Math.Abs(RAzimuthIE * DegRad - Gisement) >= PI / 2 Then RangleGS = PI - RangleGS
+                    If Math.Abs(Gisement - RAzimuthIE * JP_DDR) < 3 * JP_Pi / 2 Then
+                        If Math.Abs(RAzimuthIE * JP_DDR - Gisement) >= JP_Pi / 2 Then RangleGS = JP_Pi - RangleGS
                     End If
 
                     RAzireTrig = RangleGS - RHeureTemporaire
@@ -134,7 +134,7 @@ Partial Public Class frmParamCadran
                             FlagIntersection = False
                         End If
                         ' The 180° line is dropped above 35° latitude.
-                        If I = 6 And RLatitude * RadDeg > 35 Then
+                        If I = 6 And RLatitude * JP_RDD > 35 Then
                             HTempo(I, 0).NH = Nothing
                             HTempo(I, 0).x1 = 0
                             HTempo(I, 0).y1 = 0
@@ -196,7 +196,7 @@ Partial Public Class frmParamCadran
 
         End If
 
-        If ((RLatitude * RadDeg) > 58) Then
+        If ((RLatitude * JP_RDD) > 58) Then
 
             ' One column per sample (0 to 188), so each row is a polyline rather than a segment.
             ReDim HTempo(13, 189)
@@ -207,7 +207,7 @@ Partial Public Class frmParamCadran
 
                 For H = 0 To 188
 
-                    RHeureTemporaire = RDeclinaison + DegRad / 4 * H
+                    RHeureTemporaire = RDeclinaison + JP_DDR / 4 * H
 
                     If H = 188 Then
                         RHeureTemporaire = Epsilon * 0.01570796326794895
@@ -215,26 +215,26 @@ Partial Public Class frmParamCadran
 
                     CosAnho = RTangLatitude * Math.Tan(RHeureTemporaire)
 
-                    RHeureJ1 = Math.Acos(CosAnho) * RadDeg
-                    RHeureJ2 = 360 - (Math.Acos(CosAnho) * RadDeg)
+                    RHeureJ1 = Math.Acos(CosAnho) * JP_RDD
+                    RHeureJ2 = 360 - (Math.Acos(CosAnho) * JP_RDD)
                     Rpas = Math.Abs(RHeureJ2 - RHeureJ1) / 12
                     M = CInt(Fix((RHeureJ2 - RHeureJ1) / Rpas))
-                    RHeureDistanceQuelconque = (RHeureJ1 * DegRad) + Rpas * I * DegRad
+                    RHeureDistanceQuelconque = (RHeureJ1 * JP_DDR) + Rpas * I * JP_DDR
 
                     CotAnHo = 1 / Math.Tan(RHeureDistanceQuelconque)
                     TanAtab = CosLat / ((CosDec * CotAnHo) + (SinDec * SinLat))
                     Atab = Math.Atan(TanAtab)
 
                     If Atab >= 0 Then Origine = 0
-                    If Atab < 0 Then Origine = PI
-                    If RHeureDistanceQuelconque > PI And Atab > 0 Then Origine = PI
-                    If RHeureDistanceQuelconque > PI And Atab < 0 Then Origine = 2 * PI
+                    If Atab < 0 Then Origine = JP_Pi
+                    If RHeureDistanceQuelconque > JP_Pi And Atab > 0 Then Origine = JP_Pi
+                    If RHeureDistanceQuelconque > JP_Pi And Atab < 0 Then Origine = 2 * JP_Pi
                     Gisement = Origine + Atab
 
-                    If RHeureDistanceQuelconque < PI And Atab < 0 Then Atab = Atab + PI
-                    If RHeureDistanceQuelconque > PI And Atab > 0 Then Atab = Atab + PI
+                    If RHeureDistanceQuelconque < JP_Pi And Atab < 0 Then Atab = Atab + JP_Pi
+                    If RHeureDistanceQuelconque > JP_Pi And Atab > 0 Then Atab = Atab + JP_Pi
 
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * DegRad))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
                     RangleBZS = RBasesNS - Atab
                     RPointX = Sst * Math.Sin(RangleBZS)
@@ -242,8 +242,8 @@ Partial Public Class frmParamCadran
                     RPointY = Math.Sqrt(Math.Abs(RPointX) ^ 2 + Sd ^ 2)
                     RangleGS = Math.Abs(Math.Atan(RPointY / RPointXX))
 
-                    If Math.Abs(Gisement - RAzimuthIE * DegRad) < 3 * PI / 2 Then
-                        If Math.Abs(RAzimuthIE * DegRad - Gisement) >= PI / 2 Then RangleGS = PI - RangleGS
+                    If Math.Abs(Gisement - RAzimuthIE * JP_DDR) < 3 * JP_Pi / 2 Then
+                        If Math.Abs(RAzimuthIE * JP_DDR - Gisement) >= JP_Pi / 2 Then RangleGS = JP_Pi - RangleGS
                     End If
 
                     RAzireTrig = RangleGS - RHeureTemporaire
@@ -360,7 +360,7 @@ Partial Public Class frmParamCadran
 
             For H = 0 To 188
 
-                RHeureBabylonique = RDeclinaison + DegRad / 4 * H
+                RHeureBabylonique = RDeclinaison + JP_DDR / 4 * H
 
                 If H = 188 Then
                     RHeureBabylonique = Epsilon * 0.01570796326794895
@@ -368,16 +368,16 @@ Partial Public Class frmParamCadran
 
                 CosAnho = RTangLatitude * Math.Tan(RHeureBabylonique)
 
-                RHeureJ1 = Math.Acos(CosAnho) * RadDeg
-                RHeureJ2 = 360 - (Math.Acos(CosAnho) * RadDeg)
+                RHeureJ1 = Math.Acos(CosAnho) * JP_RDD
+                RHeureJ2 = 360 - (Math.Acos(CosAnho) * JP_RDD)
                 Rpas = 15
                 ' Whole 15° steps in the span: J1 = 75 and J2 = 285 give 210 / 15 = 14, so rows 15
                 ' to 24 are dropped.
                 Mini = CInt(Fix((RHeureJ2 - RHeureJ1) / Rpas))
                 ' (J1 + J2) / 2 is 180°. After the Atan below, this variable holds the Atab of
                 ' that midpoint, which is the threshold the tests compare Atab against.
-                RHeureDistanceQuelconque = ((RHeureJ1 + RHeureJ2) / 2) * DegRad
-                RGisementDistanceQuelconque = RHeureJ1 * DegRad + Rpas * I * DegRad
+                RHeureDistanceQuelconque = ((RHeureJ1 + RHeureJ2) / 2) * JP_DDR
+                RGisementDistanceQuelconque = RHeureJ1 * JP_DDR + Rpas * I * JP_DDR
 
                 RCotAnHo = 1 / Math.Tan(RHeureDistanceQuelconque)
                 TanAtab = CosLat / ((CosDec * RCotAnHo) + (SinDec * SinLat))
@@ -388,7 +388,7 @@ Partial Public Class frmParamCadran
                 Atab = Math.Atan(TanAtab)
                 ' Origine is not assigned in this method, so Gisement depends on the value it
                 ' holds on entry. It is treated in degrees here.
-                Gisement = (Origine - Atab * RadDeg) * DegRad
+                Gisement = (Origine - Atab * JP_RDD) * JP_DDR
 
                 RangleBZS = RBasesNS - Atab
                 RPointX = Sst * Math.Sin(RangleBZS)
@@ -398,7 +398,7 @@ Partial Public Class frmParamCadran
 
                 ' There is no 3π/2 guard here, so a pair that is close only across 0/2π still
                 ' counts as far apart and flips RangleGS.
-                If Math.Abs(RAzimuthIE * DegRad - Gisement) >= PI / 2 Then RangleGS = PI - RangleGS
+                If Math.Abs(RAzimuthIE * JP_DDR - Gisement) >= JP_Pi / 2 Then RangleGS = JP_Pi - RangleGS
                 ' The sign is plus here and minus in the other two methods.
                 RAzireTrig = RangleGS + RHeureBabylonique
 
@@ -441,7 +441,7 @@ Partial Public Class frmParamCadran
                             End If
                         End If
 
-                        If I > 6 And Gisement > PI And Atab < RHeureDistanceQuelconque Then
+                        If I > 6 And Gisement > JP_Pi And Atab < RHeureDistanceQuelconque Then
                             HBabylo(I, 0).NH = Nothing
                             HBabylo(I, 0).x1 = 0
                             HBabylo(I, 0).y1 = 0
@@ -498,8 +498,8 @@ Partial Public Class frmParamCadran
                             FlagIntersection = False
                         End If
 
-                        If Atab < RHeureDistanceQuelconque And RLatitude * RadDeg <= 56 Then
-                            If Gisement < PI And I < 6 Then
+                        If Atab < RHeureDistanceQuelconque And RLatitude * JP_RDD <= 56 Then
+                            If Gisement < JP_Pi And I < 6 Then
                                 HBabylo(I, 0).NH = Nothing
                                 HBabylo(I, 0).x1 = 0
                                 HBabylo(I, 0).y1 = 0
@@ -507,7 +507,7 @@ Partial Public Class frmParamCadran
                             End If
                         End If
 
-                        If I > 6 And Gisement > PI Then
+                        If I > 6 And Gisement > JP_Pi Then
                             HBabylo(I, 0).NH = Nothing
                             HBabylo(I, 0).x1 = 0
                             HBabylo(I, 0).y1 = 0
@@ -628,7 +628,7 @@ Partial Public Class frmParamCadran
 
             For H = 0 To 188
 
-                RHeureBabylonique = RDeclinaison + DegRad / 4 * H
+                RHeureBabylonique = RDeclinaison + JP_DDR / 4 * H
 
                 If H = 188 Then
                     RHeureBabylonique = Epsilon * 0.01570796326794895
@@ -636,12 +636,12 @@ Partial Public Class frmParamCadran
 
                 CosAnho = RTangLatitude * Math.Tan(RHeureBabylonique)
 
-                RHeureJ1 = Math.Acos(CosAnho) * RadDeg
-                RHeureJ2 = 360 - (Math.Acos(CosAnho) * RadDeg)
+                RHeureJ1 = Math.Acos(CosAnho) * JP_RDD
+                RHeureJ2 = 360 - (Math.Acos(CosAnho) * JP_RDD)
                 Rpas = 15
                 ' Same for every H: a span of π/2 gives 90 / 15 = 6, so rows 7 to 24 are dropped.
-                M = CInt(Fix((LGmaxRad - LGminRad) * RadDeg / Rpas))
-                RHeureDistanceQuelconque = (RHeureJ1 * DegRad) + Rpas * I * DegRad
+                M = CInt(Fix((LGmaxRad - LGminRad) * JP_RDD / Rpas))
+                RHeureDistanceQuelconque = (RHeureJ1 * JP_DDR) + Rpas * I * JP_DDR
                 CotAnHo = 1 / Math.Tan(RHeureDistanceQuelconque)
                 TanAtab = CosLat / ((CosDec * CotAnHo) + (SinDec * SinLat))
                 Atab = Math.Atan(TanAtab)
@@ -653,21 +653,21 @@ Partial Public Class frmParamCadran
                 End If
 
                 If Atab < 0 Then
-                    Origine = PI
+                    Origine = JP_Pi
                 End If
 
-                If (RHeureDistanceQuelconque > PI) And (Atab > 0) Then
-                    Origine = PI
+                If (RHeureDistanceQuelconque > JP_Pi) And (Atab > 0) Then
+                    Origine = JP_Pi
                 End If
 
                 Gisement = Origine + Atab
 
                 If Atab < 0 Then
-                    Atab = Atab + PI
+                    Atab = Atab + JP_Pi
                 End If
 
-                If (RHeureDistanceQuelconque > PI) And (Atab > 0) And (Atab < PI / 2) Then
-                    Atab = Atab + PI
+                If (RHeureDistanceQuelconque > JP_Pi) And (Atab > 0) And (Atab < JP_Pi / 2) Then
+                    Atab = Atab + JP_Pi
                 End If
 
                 LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
@@ -679,7 +679,7 @@ Partial Public Class frmParamCadran
                 RPointY = Math.Sqrt(Math.Abs(RPointX) ^ 2 + Sd ^ 2)
                 RangleGS = Math.Abs(Math.Atan(RPointY / RPointXX))
 
-                If Math.Abs(RAzimuthIE * DegRad - Gisement) >= PI / 2 Then RangleGS = PI - RangleGS
+                If Math.Abs(RAzimuthIE * JP_DDR - Gisement) >= JP_Pi / 2 Then RangleGS = JP_Pi - RangleGS
                 RAzireTrig = RangleGS - RHeureBabylonique
 
                 RXQL = RPointY * Math.Tan(RAzireTrig) + RPointXX

@@ -28,10 +28,10 @@ Partial Public Class frmParamCadran
         ' Rounds the bound up to the next quarter degree inside its 15-degree block, always adding
         ' one quarter step. For example, 37.3 gives 30 + (29 + 1) * 0.25 = 37.5, and 37.5 itself
         ' gives 37.75. The result is scaled by DegRad so it compares with DeclOrig.
-        PremHeure1 = (Int((Plage1PremHeure - (Int(Plage1PremHeure / 15) * 15)) * 4) + 1) * 0.25 + Int(Plage1PremHeure / 15) * 15 : PremHeure1 = PremHeure1 * DegRad
-        DerHeure1 = (Int((Plage1DerHeure - (Int(Plage1DerHeure / 15) * 15)) * 4) + 1) * 0.25 + Int(Plage1DerHeure / 15) * 15 : DerHeure1 = DerHeure1 * DegRad
-        PremHeure2 = (Int((Plage2PremHeure - (Int(Plage2PremHeure / 15) * 15)) * 4) + 1) * 0.25 + Int(Plage2PremHeure / 15) * 15 : PremHeure2 = PremHeure2 * DegRad
-        DerHeure2 = (Int((Plage2DerHeure - (Int(Plage2DerHeure / 15) * 15)) * 4) + 1) * 0.25 + Int(Plage2DerHeure / 15) * 15 : DerHeure2 = DerHeure2 * DegRad
+        PremHeure1 = (Int((Plage1PremHeure - (Int(Plage1PremHeure / 15) * 15)) * 4) + 1) * 0.25 + Int(Plage1PremHeure / 15) * 15 : PremHeure1 = PremHeure1 * JP_DDR
+        DerHeure1 = (Int((Plage1DerHeure - (Int(Plage1DerHeure / 15) * 15)) * 4) + 1) * 0.25 + Int(Plage1DerHeure / 15) * 15 : DerHeure1 = DerHeure1 * JP_DDR
+        PremHeure2 = (Int((Plage2PremHeure - (Int(Plage2PremHeure / 15) * 15)) * 4) + 1) * 0.25 + Int(Plage2PremHeure / 15) * 15 : PremHeure2 = PremHeure2 * JP_DDR
+        DerHeure2 = (Int((Plage2DerHeure - (Int(Plage2DerHeure / 15) * 15)) * 4) + 1) * 0.25 + Int(Plage2DerHeure / 15) * 15 : DerHeure2 = DerHeure2 * JP_DDR
 
         ' ReDim without Preserve drops the previous table. Bounds are inclusive, giving rows 0 to
         ' 25 and columns 0 to 2, of which only rows 0 to 24 and columns 0 and 1 are filled here.
@@ -41,7 +41,7 @@ Partial Public Class frmParamCadran
             FlagPlageOuverte = False
             For IncrémDec = 0 To 188
 
-                DecGrd = Tabl_DeclRad + (90 / 360) * DegRad * IncrémDec
+                DecGrd = Tabl_DeclRad + (90 / 360) * JP_DDR * IncrémDec
                 ' The last step is forced to the exact positive counterpart of Tabl_DeclRad, so
                 ' the sweep ends symmetric even if the quarter steps do not land exactly there.
                 If IncrémDec = 188 Then DecGrd = Epsilon * (Pi / 200)
@@ -54,7 +54,7 @@ Partial Public Class frmParamCadran
                 ' Each Heures step moves the angle back 15 degrees, one hour, so Heures 2
                 ' subtracts 30 degrees. The label written later is 24 - Heures, so row 0 is
                 ' labelled 24 and row 24 is labelled 0.
-                DeclOrig = (DecAng_AzimDi * DegRad) - (IncrémAngHoraire * Heures * DegRad)
+                DeclOrig = (DecAng_AzimDi * JP_DDR) - (IncrémAngHoraire * Heures * JP_DDR)
                 ' When DeclOrig is a multiple of Pi the tangent is near zero, and the Double
                 ' division gives a huge or infinite value instead of raising an error.
                 CotAnHo = 1 / Tan(DeclOrig)
@@ -71,7 +71,7 @@ Partial Public Class frmParamCadran
                 ' above the Gisement line would change the bearing.
                 If (DeclOrig < Pi And Atab < 0) Then Atab = Atab + Pi
                 If (DeclOrig > Pi And Atab > 0) Then Atab = Atab + Pi
-                LimiteHorizon = Abs(DeltaHorizon / (Cos(Atab * DegRad)))
+                LimiteHorizon = Abs(DeltaHorizon / (Cos(Atab * JP_DDR)))
 
                 BetaV = AtSst - Atab
                 AT = Sst * Sin(BetaV)
@@ -81,8 +81,8 @@ Partial Public Class frmParamCadran
                 ' when the bearing lies at least a quarter turn from the style position but less
                 ' than 1.5 Pi away.
                 cBm = Abs(Atan(CT / ST))
-                If Abs(Gisement - (PosiStyleRadian * DegRad)) < Pi * 1.5 Then
-                    If Abs((PosiStyleRadian * DegRad) - Gisement) >= Pi / 2 Then cBm = Pi - cBm
+                If Abs(Gisement - (PosiStyleRadian * JP_DDR)) < Pi * 1.5 Then
+                    If Abs((PosiStyleRadian * JP_DDR) - Gisement) >= Pi / 2 Then cBm = Pi - cBm
                 End If
                 AzVrai = cBm - DecGrd
                 Dm = CT * Tan(AzVrai) + ST
@@ -165,10 +165,10 @@ Partial Public Class frmParamCadran
 
         Origine = 0
         IncrémAngHoraire = 15
-        PremHeure1 = (Int((Plage1PremHeure - (Int(Plage1PremHeure / 15) * 15)) * 4) + 1) * 0.25 + Int(Plage1PremHeure / 15) * 15 : PremHeure1 = PremHeure1 * DegRad
-        DerHeure1 = (Int((Plage1DerHeure - (Int(Plage1DerHeure / 15) * 15)) * 4) + 1) * 0.25 + Int(Plage1DerHeure / 15) * 15 : DerHeure1 = DerHeure1 * DegRad
-        PremHeure2 = (Int((Plage2PremHeure - (Int(Plage2PremHeure / 15) * 15)) * 4) + 1) * 0.25 + Int(Plage2PremHeure / 15) * 15 : PremHeure2 = PremHeure2 * DegRad
-        DerHeure2 = (Int((Plage2DerHeure - (Int(Plage2DerHeure / 15) * 15)) * 4) + 1) * 0.25 + Int(Plage2DerHeure / 15) * 15 : DerHeure2 = DerHeure2 * DegRad
+        PremHeure1 = (Int((Plage1PremHeure - (Int(Plage1PremHeure / 15) * 15)) * 4) + 1) * 0.25 + Int(Plage1PremHeure / 15) * 15 : PremHeure1 = PremHeure1 * JP_DDR
+        DerHeure1 = (Int((Plage1DerHeure - (Int(Plage1DerHeure / 15) * 15)) * 4) + 1) * 0.25 + Int(Plage1DerHeure / 15) * 15 : DerHeure1 = DerHeure1 * JP_DDR
+        PremHeure2 = (Int((Plage2PremHeure - (Int(Plage2PremHeure / 15) * 15)) * 4) + 1) * 0.25 + Int(Plage2PremHeure / 15) * 15 : PremHeure2 = PremHeure2 * JP_DDR
+        DerHeure2 = (Int((Plage2DerHeure - (Int(Plage2DerHeure / 15) * 15)) * 4) + 1) * 0.25 + Int(Plage2DerHeure / 15) * 15 : DerHeure2 = DerHeure2 * JP_DDR
 
         ReDim HItaliq(25, 2)
 
@@ -176,12 +176,12 @@ Partial Public Class frmParamCadran
             FlagPlageOuverte = False
             For IncrémDec = 0 To 188
 
-                DecGrd = Tabl_DeclRad + (90 / 360) * DegRad * IncrémDec
+                DecGrd = Tabl_DeclRad + (90 / 360) * JP_DDR * IncrémDec
                 If IncrémDec = 188 Then DecGrd = Epsilon * (Pi / 200)
                 CosAnho = DecRad_TanLati * Tan(DecGrd)
                 DecAng_AzimAna = Acos(CosAnho) * (180 / Pi)
                 DecAng_AzimDi = 360 - (Acos(CosAnho) * (180 / Pi))
-                DeclOrig = (DecAng_AzimDi * DegRad) - (IncrémAngHoraire * Heures * DegRad)
+                DeclOrig = (DecAng_AzimDi * JP_DDR) - (IncrémAngHoraire * Heures * JP_DDR)
                 CotAnHo = 1 / Tan(DeclOrig)
                 TanAtab = CosLat / ((CosDec * CotAnHo) + (SinDec * SinLat))
                 Atab = Atan(TanAtab)
@@ -209,7 +209,7 @@ Partial Public Class frmParamCadran
                     If Atab > 0 Then Atab = -(Pi - Atab)
                     If (DeclOrig <= Pi And Atab < 0) Then Atab = Atab + Pi
                     If DeclOrig = Pi Then Atab = Atab + Pi
-                    LimiteHorizon = Abs(DeltaHorizon / (Cos(Atab * DegRad)))
+                    LimiteHorizon = Abs(DeltaHorizon / (Cos(Atab * JP_DDR)))
                 End If
 
                 BetaV = AtSst - Atab
@@ -220,12 +220,12 @@ Partial Public Class frmParamCadran
                 ' The supplement flip differs by side: below Pi both distance tests apply, above
                 ' Pi only the quarter-turn test applies, and exactly Pi never flips.
                 If DeclOrig < Pi Then
-                    If Abs(Gisement - (PosiStyleRadian * DegRad)) < Pi * 1.5 Then
-                        If Abs((PosiStyleRadian * DegRad) - Gisement) >= Pi / 2 Then cBm = Pi - cBm
+                    If Abs(Gisement - (PosiStyleRadian * JP_DDR)) < Pi * 1.5 Then
+                        If Abs((PosiStyleRadian * JP_DDR) - Gisement) >= Pi / 2 Then cBm = Pi - cBm
                     End If
                 End If
                 If DeclOrig > Pi Then
-                    If Abs((PosiStyleRadian * DegRad) - Gisement) >= Pi / 2 Then cBm = Pi - cBm
+                    If Abs((PosiStyleRadian * JP_DDR) - Gisement) >= Pi / 2 Then cBm = Pi - cBm
                 End If
                 AzVrai = cBm - DecGrd
                 Dm = CT * Tan(AzVrai) + ST
@@ -303,7 +303,7 @@ Partial Public Class frmParamCadran
         For Heure = 0 To 24
             FlagPlageOuverte = False
             For IncrémDec = 0 To 188
-                DecGrd = Tabl_DeclRad + (90 / 360) * DegRad * IncrémDec
+                DecGrd = Tabl_DeclRad + (90 / 360) * JP_DDR * IncrémDec
                 If IncrémDec = 188 Then DecGrd = Epsilon * (Pi / 200)
                 CosAnho = DecRad_TanLati * Tan(DecGrd)
                 DecAng_AzimAna = Acos(CosAnho) * (180 / Pi)
@@ -312,7 +312,7 @@ Partial Public Class frmParamCadran
                 ' example, 100 and 260 degrees give 160 / 15 = 10.67, so 10. It is recomputed on
                 ' every step, and only the value from the last step is used after the loop.
                 CalculNbHeures = CInt(Fix(((DecAng_AzimDi - DecAng_AzimAna) / IncrémAngHoraire)))
-                DeclOrig = (DecAng_AzimDi * DegRad) - (IncrémAngHoraire * Heure * DegRad)
+                DeclOrig = (DecAng_AzimDi * JP_DDR) - (IncrémAngHoraire * Heure * JP_DDR)
                 CotAnHo = 1 / Tan(DeclOrig)
                 TanAtab = CosLat / ((CosDec * CotAnHo) + (SinDec * SinLat))
                 Atab = Atan(TanAtab)
@@ -323,15 +323,15 @@ Partial Public Class frmParamCadran
                 Gisement = Origine + Atab
                 If (DeclOrig < Pi And Atab < 0) Then Atab = Atab + Pi
                 If (DeclOrig > Pi And Atab > 0) Then Atab = Atab + Pi
-                LimiteHorizon = Abs(DeltaHorizon / (Cos(Atab * DegRad)))
+                LimiteHorizon = Abs(DeltaHorizon / (Cos(Atab * JP_DDR)))
 
                 BetaV = AzStyle - Atab
                 AT = Sst * Sin(BetaV)
                 ST = Sst * Cos(BetaV)
                 CT = Sqrt((Abs(AT)) ^ 2 + Sd ^ 2)
                 cBm = Abs(Atan(CT / ST))
-                If Abs(Gisement - (PosiStyleRadian * DegRad)) < Pi * 1.5 Then
-                    If Abs((PosiStyleRadian * DegRad) - Gisement) >= Pi / 2 Then cBm = Pi - cBm
+                If Abs(Gisement - (PosiStyleRadian * JP_DDR)) < Pi * 1.5 Then
+                    If Abs((PosiStyleRadian * JP_DDR) - Gisement) >= Pi / 2 Then cBm = Pi - cBm
                 End If
                 AzVrai = cBm - DecGrd
                 Dm = CT * Tan(AzVrai) + ST

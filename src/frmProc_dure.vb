@@ -174,7 +174,7 @@ Public Class frmProcédure
         TransRadians()
         ' This catches 180° with non-zero minutes or seconds, such as 180°00'30", which the
         ' whole-degree check lets through.
-        If ARad > 180 * ToRad Then
+        If ARad > 180 * JP_DDR Then
             Tx1 = "La valeur de la longitude est trop grande ( >180°)," : Tx2 = "Le calcul est refusé."
             MsgBox(Tx1 & vbCrLf & Tx2, MsgBoxStyle.Critical, "Erreur de saisie") : Exit Sub
         End If
@@ -182,13 +182,13 @@ Public Class frmProcédure
         ' Pi radians stands for 12h UT, so East longitude makes the passage earlier and West makes
         ' it later. Adding 2 Pi keeps the angle positive near 180° East.
         If flagEstt = True Then
-            Angle = (Pi - ARad) + CorrectionDef
+            Angle = (JP_Pi - ARad) + CorrectionDef
             If Angle <= 0 Then
-                Angle = (Pi - ARad) + CorrectionDef + 2 * Pi
+                Angle = (JP_Pi - ARad) + CorrectionDef + 2 * JP_Pi
             End If
         End If
         If flagOuestt = True Then
-            Angle = (Pi + ARad) + CorrectionDef
+            Angle = (JP_Pi + ARad) + CorrectionDef
         End If
 
         txtMériCad.BackColor = Color.White
@@ -198,7 +198,7 @@ Public Class frmProcédure
         ' From here Angle is in degrees: 15° is one hour of time and 1° is four minutes. Example:
         ' 182.5° gives 12 h, a remainder of 2.5° gives 10 min and 0 s, so the text is
         ' "12h.10m.00s.".
-        Angle = Angle * ToDegr
+        Angle = Angle * JP_RDD
         Tx1 = Int(Angle / 15)
         Tx2 = Format(Int((Angle - Val(Tx1) * 15) * 4), "00")
         ' The remainder in arc minutes, less the whole time-minutes at 15' each, times 4 gives
@@ -308,7 +308,7 @@ Public Class frmProcédure
 
         ' One minute of time is 0.25° and one second is 1/240°. Example: 14 min 20 s gives 3.5° +
         ' 0.0833° = 3.5833°.
-        CorDRad = ((Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs(Val(Tx3) / 60 * 15 / 60))) * ToRad
+        CorDRad = ((Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs(Val(Tx3) / 60 * 15 / 60))) * JP_DDR
         If FlagSig = True Then CorDRad = -CorDRad
 
         '  R.A.Midi + Corr
@@ -330,14 +330,14 @@ Public Class frmProcédure
             FlagSig = True
         End If
 
-        CorOutRad = ((Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs(Val(Tx3) / 60 * 15 / 60))) * ToRad
+        CorOutRad = ((Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs(Val(Tx3) / 60 * 15 / 60))) * JP_DDR
         If FlagSig = True Then CorOutRad = -CorOutRad
         LongD = txtDeg.Text : LongM = txtMin.Text : LongS = txtSec.Text
         ' Linear interpolation across one day by longitude, using whole degrees only; at 90° the
         ' result lies a quarter of the way from CorD to CorOut.
         CorrectionDef = CorDRad + (((CorOutRad - CorDRad) / 360 * Val(LongD)))
         ' Example: 2°20'15" gives 2.3375° before the conversion to radians.
-        ARad = ((Val(LongD) + Val(LongM) / 60 + Val(LongS) / 3600)) * ToRad
+        ARad = ((Val(LongD) + Val(LongM) / 60 + Val(LongS) / 3600)) * JP_DDR
     End Sub
     ''' <summary>
     ''' Copies CoEqTp(0..371) into EqTp(1..365); CoEqTp(59..61) are never read. Each 32-entry source
