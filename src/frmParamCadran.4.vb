@@ -500,7 +500,7 @@ Partial Public Class frmParamCadran
         cmdParamTable.Enabled = True
         ' LargeurTable and HauteurTable were set to 0 at the start, so the label changes only if a
         ' calculation called above gave them values.
-        If Not LargeurTable = 0 And Not HauteurTable = 0 Then cmdParamTable.Text = "Modifier les paramètres de la table"
+        If Not LargeurTable = 0 And Not HauteurTable = 0 Then cmdParamTable.Text = "Modifier les paramètres table"
         cmdParamTable.Visible = True
 
         ' This runs after Epure was enabled above and overrides it. The same two radian bounds are
