@@ -191,4 +191,89 @@ Partial Public Class frmParamCadran
         flagMeridienne = False
     End Sub
 
+    ''' <summary>
+    ''' Imprime la page du style puis, chacune dans son document, la grille affichée.
+    ''' </summary>
+    Private Sub cmdImprimer_Click(sender As Object, e As EventArgs) Handles cmdImprimer.Click
+        cdlImprimer.ShowDialog()
+
+        If flagImpStyleFait = False Then
+            Try
+                Dim PrStyl As New PrintDocument
+                AddHandler PrStyl.PrintPage, AddressOf pd_ImprimeStyle
+                PrStyl.Print()
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            End Try
+        End If
+
+        If flagLigneDeclinaison And flagGrilleDéclinaison Then
+            Try
+                Dim PrDecl As New PrintDocument
+                AddHandler PrDecl.PrintPage, AddressOf pd_ImprimeLigneDéclinaison
+                PrDecl.Print()
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            End Try
+        End If
+
+        If flagMeridienne And flagGrilleMéridienne Then
+            Try
+                Dim PrMerid As New PrintDocument
+                AddHandler PrMerid.PrintPage, AddressOf pd_ImprimeMéridienne
+                PrMerid.Print()
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            End Try
+            Try
+                Dim PrMinutes As New PrintDocument
+                AddHandler PrMinutes.PrintPage, AddressOf pd_ImprimeMinutesMéridienne
+                PrMinutes.Print()
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            End Try
+        End If
+
+        If flagGrilleTemBabItaFait1 Then
+            Try
+                Dim PrHeureTBI1 As New PrintDocument
+                AddHandler PrHeureTBI1.PrintPage, AddressOf pd_imprimeHeuresAnciennes1
+                PrHeureTBI1.Print()
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            End Try
+        End If
+        If flagGrilleTemBabItaFait2 Then
+            Try
+                Dim PrHeureTBI2 As New PrintDocument
+                AddHandler PrHeureTBI2.PrintPage, AddressOf pd_imprimeHeuresAnciennes2
+                PrHeureTBI2.Print()
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            End Try
+        End If
+        If flagGrilleTemBabItaFait3 Then
+            Try
+                Dim PrHeureTBI3 As New PrintDocument
+                AddHandler PrHeureTBI3.PrintPage, AddressOf pd_imprimeHeuresAnciennes3
+                PrHeureTBI3.Print()
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            End Try
+        End If
+
+        If flagHeuresLégales And flagGrilleHeuresLégales Then
+            Try
+                Dim PrHeureL As New PrintDocument
+                AddHandler PrHeureL.PrintPage, AddressOf pd_ImprimeHeuresLégales
+                PrHeureL.Print()
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            End Try
+        End If
+        flagGrilleTemBabItaFait1 = False
+        flagGrilleTemBabItaFait2 = False
+        flagGrilleTemBabItaFait3 = False
+    End Sub
+
 End Class
