@@ -276,4 +276,34 @@ Partial Public Class frmParamCadran
         flagGrilleTemBabItaFait3 = False
     End Sub
 
+    Private Sub cmdBonus_Click(sender As Object, e As EventArgs) Handles cmdBonus.Click
+        frmBonus.Show()
+        frmBonus.BringToFront()
+    End Sub
+
+    Private Sub cmdLisezMoi_Click(sender As Object, e As EventArgs) Handles cmdLisezMoi.Click
+        frmLisezmoi.Show()
+        frmLisezmoi.BringToFront()
+    End Sub
+
+    Private Sub cmdEpaisseur_Click(sender As Object, e As EventArgs) Handles cmdEpaisseur.Click
+        frmEpaisseureDuStyle.Show()
+        frmEpaisseureDuStyle.BringToFront()
+    End Sub
+
+    ''' <summary>
+    ''' Ce que le programme dit de lui-même et les références qu'il cite.
+    ''' </summary>
+    Private Sub cmdAPropos_Click(sender As Object, e As EventArgs) Handles cmdAPropos.Click
+        Dim Tx As String = My.Application.Info.Title & "   version " & My.Application.Info.Version.ToString & vbCrLf & vbCrLf
+        Tx &= "Calcul d'un CADRAN SOLAIRE VERTICAL." & vbCrLf
+        Tx &= "Ce programme calcule un cadran solaire en coordonnées polaires pour un report rapide et précis à l'aide d'un rapporteur." & vbCrLf & vbCrLf
+        Tx &= "Obliquité de l'écliptique: Meeus." & vbCrLf
+        Tx &= "Equation du temps: Pierre Bretagnon." & vbCrLf & vbCrLf
+        Tx &= "Voir le site de la COMMISSION DES CADRANS SOLAIRES de la SAF:" & vbCrLf
+        Tx &= "       https://ccs.saf-astronomie.fr/les-50-ans-de-la-ccs-1972-2022/" & vbCrLf
+        Tx &= "et les revues Cadran-Info, téléchargeables gratuitement sur le site de la CCS."
+        MsgBox(Tx, MsgBoxStyle.Information, "A propos de RenbeFen.")
+    End Sub
+
 End Class
