@@ -306,4 +306,40 @@ Partial Public Class frmParamCadran
         MsgBox(Tx, MsgBoxStyle.Information, "A propos de RenbeFen.")
     End Sub
 
+    ' Les étiquettes rouges changent de côté. Comme une nouvelle saisie, le changement périme
+    ' tous les résultats: même remise à zéro que le clic dans le champ, le champ gardant sa valeur.
+    Private Sub lblNordSud_Click(sender As Object, e As EventArgs) Handles lblNordSud.Click
+        If lblNordSud.Text = "Nord" Then lblNordSud.Text = "Sud" Else lblNordSud.Text = "Nord"
+        Dim Garde As String = txtLatDeg.Text
+        txtLatDeg_Click(sender, e)
+        txtLatDeg.Text = Garde
+    End Sub
+
+    Private Sub lblEstOuest_Click(sender As Object, e As EventArgs) Handles lblEstOuest.Click
+        If lblEstOuest.Text = "Ouest" Then lblEstOuest.Text = "Est" Else lblEstOuest.Text = "Ouest"
+        Dim Garde As String = txtLongDeg.Text
+        txtLongDeg_Click(sender, e)
+        txtLongDeg.Text = Garde
+    End Sub
+
+    Private Sub lblWE_Click(sender As Object, e As EventArgs) Handles lblWE.Click
+        If lblWE.Text = "Est" Then lblWE.Text = "Ouest" Else lblWE.Text = "Est"
+        Dim Garde As String = txtDécliDeg.Text
+        txtDécliDeg_Click(sender, e)
+        txtDécliDeg.Text = Garde
+    End Sub
+
+    Private Sub lblOptDegGrade_Click(sender As Object, e As EventArgs) Handles lblOptDegGrade.Click
+        If lblOptDegGrade.Text = " Degrés " Then
+            lblOptDegGrade.Text = " Grades "
+            flagOptDegSex = False
+        Else
+            lblOptDegGrade.Text = " Degrés "
+            flagOptDegSex = True
+        End If
+        Dim Garde As String = txtLatDeg.Text
+        txtLatDeg_Click(sender, e)
+        txtLatDeg.Text = Garde
+    End Sub
+
 End Class
