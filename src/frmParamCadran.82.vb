@@ -342,4 +342,62 @@ Partial Public Class frmParamCadran
         txtLatDeg.Text = Garde
     End Sub
 
+    ' Entrée passe au champ suivant dans l'ordre de tabulation, jusqu'au bouton de calcul.
+    Private Sub txtLieuDit_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLieuDit.KeyPress
+        Keyascii = e.KeyChar
+        If Keyascii = vbCr Then txtLatDeg.Focus()
+    End Sub
+    Private Sub txtLatDeg_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLatDeg.KeyPress
+        Keyascii = e.KeyChar
+        If Keyascii = vbCr Then txtLatMin.Focus()
+    End Sub
+    Private Sub txtLatMin_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLatMin.KeyPress
+        Keyascii = e.KeyChar
+        If Keyascii = vbCr Then txtLatSec.Focus()
+    End Sub
+    Private Sub txtLatSec_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLatSec.KeyPress
+        Keyascii = e.KeyChar
+        If Keyascii = vbCr Then txtLongDeg.Focus()
+    End Sub
+    Private Sub txtLongDeg_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLongDeg.KeyPress
+        Keyascii = e.KeyChar
+        If Keyascii = vbCr Then txtLongMin.Focus()
+    End Sub
+    Private Sub txtLongMin_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLongMin.KeyPress
+        Keyascii = e.KeyChar
+        If Keyascii = vbCr Then txtLongSec.Focus()
+    End Sub
+    Private Sub txtLongSec_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLongSec.KeyPress
+        Keyascii = e.KeyChar
+        If Keyascii = vbCr Then txtDécliDeg.Focus()
+    End Sub
+    Private Sub txtDécliDeg_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtDécliDeg.KeyPress
+        Keyascii = e.KeyChar
+        If Keyascii = vbCr Then txtDécliMin.Focus()
+    End Sub
+    Private Sub txtDécliMin_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtDécliMin.KeyPress
+        Keyascii = e.KeyChar
+        If Keyascii = vbCr Then txtDécliSec.Focus()
+    End Sub
+    Private Sub txtDécliSec_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtDécliSec.KeyPress
+        Keyascii = e.KeyChar
+        If Keyascii = vbCr Then txtLgStyle.Focus()
+    End Sub
+    Private Sub txtLgStyle_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLgStyle.KeyPress
+        Keyascii = e.KeyChar
+        If Keyascii = vbCr Then txtReport.Focus()
+    End Sub
+    Private Sub txtReport_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtReport.KeyPress
+        Keyascii = e.KeyChar
+        If Keyascii = vbCr Then cmdCalculer.Focus()
+    End Sub
+    Private Sub txtHLégale_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtHLégale.KeyPress
+        Keyascii = e.KeyChar
+        If Keyascii = vbCr Then txtMLégales.Focus()
+    End Sub
+    Private Sub txtMLégales_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtMLégales.KeyPress
+        Keyascii = e.KeyChar
+        If Keyascii = vbCr Then cmdHlégale.Focus()
+    End Sub
+
 End Class
