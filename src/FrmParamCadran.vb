@@ -91,7 +91,8 @@ Partial Public Class frmParamCadran
         ' visual styles, so it has to come before the form is constructed.
         Application.EnableVisualStyles()
         ' Run blocks until this form closes, and closing it ends the message loop and the program.
-        ' Any code after this line runs only at shutdown.
-        Application.Run(New frmParamCadran())
+        ' Any code after this line runs only at shutdown. The default instance is run, because the
+        ' other forms read this form's controls through it.
+        Application.Run(frmParamCadran)
     End Sub
 End Class
