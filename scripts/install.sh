@@ -1,0 +1,22 @@
+#!/usr/bin/env bash
+# Installs what RenbeFen needs on Debian (run as root): Mono, Xvfb, the French locale, and
+# CUPS with a cups-pdf queue as the default printer, so that each Imprimer writes a PDF.
+set -euo pipefail
+paquets="mono-complete xvfb cups printer-driver-cups-pdf locales xauth"
+manque=""
+for p in $paquets; do dpkg -s "$p" >/dev/null 2>&1 || manque="$manque $p"; done
+if [ -n "$manque" ]; then
+    apt-get update -q
+    DEBIAN_FRONTEND=noninteractive apt-get install -y -q $manque
+fi
+if ! locale -a | grep -qi '^fr_FR.utf8$'; then
+    sed -i 's/^# *fr_FR.UTF-8 UTF-8/fr_FR.UTF-8 UTF-8/' /etc/locale.gen
+    locale-gen >/dev/null
+fi
+pgrep -x cupsd >/dev/null || /usr/sbin/cupsd
+for i in $(seq 20); do lpstat -r >/dev/null 2>&1 && break; sleep 0.5; done
+if ! lpstat -v PDF >/dev/null 2>&1; then
+    lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd
+fi
+cupsenable PDF; cupsaccept PDF
+lpadmin -d PDF

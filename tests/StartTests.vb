@@ -1,0 +1,41 @@
+Public Class StartTests
+
+    <Fact>
+    Public Sub LoadFillsTheEquationOfTimeAndTheMonthDeclinations()
+        Ui.Run(Sub()
+                   Ui.Principal()
+                   Assert.Equal(RenbeFen.Module1.upCoEqtp, RenbeFen.Module1.CoEqTp.Length - 1)
+                   ' 11 February: the equation of time is about 14 minutes.
+                   Assert.InRange(Math.Abs(RenbeFen.Module1.CoEqTp(31 + 10).Y), 13.5, 14.7)
+                   ' June declination: the obliquity, about 23.44° = 26.04 grads.
+                   Assert.InRange(RenbeFen.Module1.JP_JUIN, 26.0, 26.1)
+                   Assert.InRange(RenbeFen.Module1.JP_DECE, -26.1, -26.0)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CalculerGivesTheStyleAndTheHourLines()
+        Ui.Run(Sub()
+                   Dim f = Ui.Principal()
+                   Ui.Saisir(f, "48", "2", "10")
+                   f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Est"
+                   f.cmdCalculer.PerformClick()
+                   Assert.Empty(Ui.Messages)
+                   Assert.NotEqual("", f.txtStyle.Text)
+                   Assert.NotEqual("", f.txtSousStylaire.Text)
+                   Assert.NotEqual("", f.txtPremièreHeure.Text)
+                   Assert.NotEqual("", f.txtDernièreHeure.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CalculerRefusesAnEmptyLatitude()
+        Ui.Run(Sub()
+                   Dim f = Ui.Principal()
+                   Ui.Saisir(f, "", "2", "10")
+                   f.txtDernièreHeure.Text = ""
+                   f.cmdCalculer.PerformClick()
+                   Assert.Equal({"Saisie des valeurs de départ incomplète."}, Ui.Messages)
+               End Sub)
+    End Sub
+End Class
