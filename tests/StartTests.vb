@@ -21,10 +21,13 @@ Public Class StartTests
                    f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Est"
                    f.cmdCalculer.PerformClick()
                    Assert.Empty(Ui.Messages)
-                   Assert.NotEqual("", f.txtStyle.Text)
-                   Assert.NotEqual("", f.txtSousStylaire.Text)
-                   Assert.NotEqual("", f.txtPremièreHeure.Text)
-                   Assert.NotEqual("", f.txtDernièreHeure.Text)
+                   ' Straight style = style × sin(s) and sub-style = style × cos(s), with sin(s) = cos 48° × cos 10°.
+                   Assert.Equal("0,1000", f.txtStyle.Text)
+                   Assert.Equal("0,0659", f.txtStyleDroit.Text)
+                   Assert.Equal("0,0752", f.txtSousStylaire.Text)
+                   Assert.Equal("5h.40m.", f.txtPremièreHeure.Text)
+                   Assert.Equal("17h.30m.", f.txtDernièreHeure.Text)
+                   Assert.True(f.dgwGrille.RowCount > 100)
                End Sub)
     End Sub
 

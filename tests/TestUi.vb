@@ -56,7 +56,7 @@ Public NotInheritable Class Ui
     End Function
 
     ''' <summary>Types a place and a wall on the main form: latitude, longitude and declination in degrees.</summary>
-    Public Shared Sub Saisir(f As RenbeFen.frmParamCadran, lat As String, lng As String, décli As String, Optional style As String = "100", Optional report As String = "100")
+    Public Shared Sub Saisir(f As RenbeFen.frmParamCadran, lat As String, lng As String, décli As String, Optional style As String = "0.1", Optional report As String = "0.1")
         f.txtLatDeg.Text = lat : f.txtLatMin.Text = "" : f.txtLatSec.Text = ""
         f.txtLongDeg.Text = lng : f.txtLongMin.Text = "" : f.txtLongSec.Text = ""
         f.txtDécliDeg.Text = décli : f.txtDécliMin.Text = "" : f.txtDécliSec.Text = ""
