@@ -128,7 +128,6 @@ Partial Public Class frmParamCadran
         XPos = XPos + (2 * ligneHeight)
         TxtLine = Obliquité
         g.DrawString(TxtLine, ligneFont, BlkBrush, New PointF(200, XPos))
-        g.Dispose()
         ' Set only after the whole page has been drawn.
         flagImpStyleFait = True
     End Sub
@@ -306,7 +305,6 @@ Partial Public Class frmParamCadran
             NbPages = 0
             LigneTab = 0
         End If
-        g.Dispose()        ' Libère les ressources système.
     End Sub
 
     ''' <summary>
@@ -422,6 +420,5 @@ Partial Public Class frmParamCadran
             NbPages = 0
             LigneTab = 0
         End If
-        g.Dispose()        ' Libère les ressources système.
     End Sub
 End Class

@@ -189,7 +189,6 @@ Partial Public Class frmParamCadran
 
         Next i
 
-        g.Dispose()
 
     End Sub
 
@@ -358,11 +357,9 @@ Partial Public Class frmParamCadran
             ' Resetting both counters makes the next print job start at page 1 and row 0.
             NbPages = 0
             LigneTab = 0
-            g.Dispose()
             Exit Sub
         End If
 
-        g.Dispose()
 
     End Sub
 

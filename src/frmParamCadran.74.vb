@@ -558,7 +558,6 @@ Partial Public Class frmParamCadran
 
         'Fin de Page
 
-        g.Dispose()
 
         '***********************************************************************
 

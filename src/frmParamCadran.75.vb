@@ -280,7 +280,6 @@ Partial Public Class frmParamCadran
                 End If
             Next
         End If
-        rg.Dispose()
     End Sub
 
     ''' <summary>
@@ -409,7 +408,6 @@ Partial Public Class frmParamCadran
         Next
         Txt1 = "Le <Point> est la distance relative au point 'C'."
         rg.DrawString(Txt1, FrFNormal, vbBleu, lnLeftMargin, lnDI + 2 * FrHeight, New StringFormat)
-        rg.Dispose()
     End Sub
 #End Region
 
