@@ -84,6 +84,8 @@ Partial Public Class frmParamCadran
             GrilleTmbabIta3()                                                 'Tableau trois en coordonnées polaires.
             lblAvertissement.BackColor = Color.DeepSkyBlue
             lblAvertissement.Text = "                            (3/3)   Tableau pour dessiner les heures avec les coordonnées polaires.                            "
+            lblOrdre2.Visible = False                                         'GrilleTmbabIta3 ne masque pas les deux autres.
+            lblOrdre2.Enabled = False
             lblOrdre3.Visible = True
             lblOrdre3.Enabled = True
             cmdTemBabIta.Text = "Afficher les heures temporaires, babyloniques, italiques.    (1/3)"
@@ -306,24 +308,49 @@ Partial Public Class frmParamCadran
         MsgBox(Tx, MsgBoxStyle.Information, "A propos de RenbeFen.")
     End Sub
 
-    ' Les étiquettes rouges changent de côté. Comme une nouvelle saisie, le changement périme
-    ' tous les résultats: même remise à zéro que le clic dans le champ, le champ gardant sa valeur.
+    ' Un clic sur une zone rouge la fait passer à l'autre indication, en bleu; un nouveau clic
+    ' revient à l'état précédent (Lisez-moi). Comme une nouvelle saisie, le changement périme tous
+    ' les résultats: même remise à zéro que le clic dans le champ, le champ gardant sa valeur.
     Private Sub lblNordSud_Click(sender As Object, e As EventArgs) Handles lblNordSud.Click
-        If lblNordSud.Text = "Nord" Then lblNordSud.Text = "Sud" Else lblNordSud.Text = "Nord"
+        If lblNordSud.Text = "Nord" Then
+            lblNordSud.Text = "Sud"
+            lblNordSud.BackColor = Color.Blue
+            lblNordSud.ForeColor = Color.Yellow
+        Else
+            lblNordSud.Text = "Nord"
+            lblNordSud.BackColor = Color.Red
+            lblNordSud.ForeColor = Color.Black
+        End If
         Dim Garde As String = txtLatDeg.Text
         txtLatDeg_Click(sender, e)
         txtLatDeg.Text = Garde
     End Sub
 
     Private Sub lblEstOuest_Click(sender As Object, e As EventArgs) Handles lblEstOuest.Click
-        If lblEstOuest.Text = "Ouest" Then lblEstOuest.Text = "Est" Else lblEstOuest.Text = "Ouest"
+        If lblEstOuest.Text = "Ouest" Then
+            lblEstOuest.Text = "Est"
+            lblEstOuest.BackColor = Color.Blue
+            lblEstOuest.ForeColor = Color.Yellow
+        Else
+            lblEstOuest.Text = "Ouest"
+            lblEstOuest.BackColor = Color.Red
+            lblEstOuest.ForeColor = Color.Black
+        End If
         Dim Garde As String = txtLongDeg.Text
         txtLongDeg_Click(sender, e)
         txtLongDeg.Text = Garde
     End Sub
 
     Private Sub lblWE_Click(sender As Object, e As EventArgs) Handles lblWE.Click
-        If lblWE.Text = "Est" Then lblWE.Text = "Ouest" Else lblWE.Text = "Est"
+        If lblWE.Text = "Est" Then
+            lblWE.Text = "Ouest"
+            lblWE.BackColor = Color.Blue
+            lblWE.ForeColor = Color.Yellow
+        Else
+            lblWE.Text = "Est"
+            lblWE.BackColor = Color.Red
+            lblWE.ForeColor = Color.Black
+        End If
         Dim Garde As String = txtDécliDeg.Text
         txtDécliDeg_Click(sender, e)
         txtDécliDeg.Text = Garde
@@ -332,9 +359,13 @@ Partial Public Class frmParamCadran
     Private Sub lblOptDegGrade_Click(sender As Object, e As EventArgs) Handles lblOptDegGrade.Click
         If lblOptDegGrade.Text = " Degrés " Then
             lblOptDegGrade.Text = " Grades "
+            lblOptDegGrade.BackColor = Color.Blue
+            lblOptDegGrade.ForeColor = Color.Yellow
             flagOptDegSex = False
         Else
             lblOptDegGrade.Text = " Degrés "
+            lblOptDegGrade.BackColor = Color.Red
+            lblOptDegGrade.ForeColor = Color.Black
             flagOptDegSex = True
         End If
         Dim Garde As String = txtLatDeg.Text
