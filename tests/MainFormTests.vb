@@ -1,0 +1,219 @@
+Imports System.IO
+Imports System.Reflection
+Imports RenbeFen.Module1
+
+''' <summary>
+''' The main form's buttons, red labels and fields, used as the program joins them: a wall at
+''' 48° N, 2° E declining 10° east, style and report 0.1 m, computed first.
+''' </summary>
+Public Class MainFormTests
+    Implements IDisposable
+
+    ''' <summary>
+    ''' Lets the form repaint after the windows and message boxes a test opened, so no paint is
+    ''' under way when the test run ends (Mono then fails to unload the test domain).
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui.Run(Sub()
+                   For k = 1 To 20
+                       Application.DoEvents()
+                       Threading.Thread.Sleep(20)
+                   Next
+               End Sub)
+    End Sub
+
+    Private Shared Function Calculé() As RenbeFen.frmParamCadran
+        Dim f = Ui.Principal()
+        Ui.Saisir(f, "48", "2", "10")
+        f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Est"
+        f.cmdCalculer.PerformClick()
+        Return f
+    End Function
+
+    ''' <summary>Raises a control's event as a click or a key does.</summary>
+    Private Shared Sub Lever(c As Control, evt As String, e As EventArgs)
+        GetType(Control).GetMethod("On" & evt, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
+    End Sub
+
+    Private Shared Function Ligne(g As DataGridView, premier As String) As DataGridViewRow
+        Return g.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = premier)
+    End Function
+
+    <Fact>
+    Public Sub MéridienneFillsTheMeanTimeTableAndItsMinutes()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   f.cmdMéridienne.PerformClick()
+                   ' Header row, then EqTp(1 .. upEqTp - 1).
+                   Assert.Equal(upEqTp, f.dgwGrille.RowCount)
+                   ' On 1 January the sun is about 3.5 min late: the mean noon line is at 11h56m solar time.
+                   Assert.Equal("01 Janvier", f.dgwGrille.Rows(1).Cells(0).Value)
+                   Assert.StartsWith("11h 56m", CStr(f.dgwGrille.Rows(1).Cells(2).Value))
+                   ' Minute 0 of the minutes table is noon, on the meridian (position angle 180°).
+                   Assert.Equal("Midi", MinMer(21).MTMHeure)
+                   Assert.Equal(Math.PI, MinMer(21).P, 6)
+                   Assert.True(f.cmdImprimer.Enabled)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TemBabItaShowsItsThreeTablesInTurn()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   f.cmdTemBabIta.PerformClick()
+                   ' (1/3) Sunrise at the winter solstice, 48° N: 7h55m solar time.
+                   Assert.Equal("21Dec.", f.dgwGrille.Rows(1).Cells(0).Value)
+                   Assert.Equal("7h 55m 06s", CStr(f.dgwGrille.Rows(1).Cells(2).Value).Trim())
+                   Assert.Equal("Afficher le tableau suivant. (2/3)", f.cmdTemBabIta.Text)
+                   f.cmdTemBabIta.PerformClick()
+                   ' (2/3) The sixth temporary hour is noon on every date.
+                   Dim six = Ligne(f.dgwGrille, "  6 H.")
+                   For c = 1 To 7
+                       Assert.Equal("12h 00m 00s", six.Cells(c).Value)
+                   Next
+                   f.cmdTemBabIta.PerformClick()
+                   ' (3/3) Polar coordinates: the noon line has no report on the horizontal side.
+                   six = Ligne(f.dgwGrille, "6 H.")
+                   Assert.Equal("0,0000", six.Cells(3).Value)
+                   Assert.Equal("H", six.Cells(4).Value)
+                   Assert.True(f.lblOrdre3.Visible)
+                   Assert.False(f.lblOrdre2.Visible)
+                   Assert.EndsWith("(1/3)", f.cmdTemBabIta.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub HeureLégaleGivesTheLineOfTheHourAsked()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   f.txtHLégale.Text = "10" : f.txtMLégales.Text = "30"
+                   f.cmdHlégale.PerformClick()
+                   Assert.Equal({"INFORMATIONS."}, Ui.Messages.Select(Function(m) m.Trim()))
+                   Assert.Equal("10h.30mn.", HLégaleDemandée)
+                   ' Header row and the 96 dates of the table, 22 December first.
+                   Assert.Equal(97, f.dgwGrille.RowCount)
+                   Assert.Equal("22 Décembre", EqTpHL(1).EqDate)
+                   Assert.StartsWith("193°", EqTpHL(1).EqAPosition)
+                   Assert.True(flagHeuresLégales)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub HeureLégaleRefusesMinutesOverSixtyAndHoursPastTheLastOne()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   f.txtHLégale.Text = "10" : f.txtMLégales.Text = "75"
+                   f.cmdHlégale.PerformClick()
+                   Assert.Equal("ERREUR de SAISIE", Ui.Messages.Last().Trim())
+                   Assert.Equal("", f.txtMLégales.Text)
+                   Assert.Equal(0, f.dgwGrille.RowCount)
+                   ' The last hour on this wall is 17h30.
+                   Ui.Messages.Clear()
+                   f.txtHLégale.Text = "18" : f.txtMLégales.Text = ""
+                   f.cmdHlégale.PerformClick()
+                   Assert.Equal({"ERREUR de SAISIE"}, Ui.Messages.Select(Function(m) m.Trim()))
+                   Assert.Equal("", f.txtHLégale.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ImprimerPrintsTheStylePageAndTheGridShown()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   f.txtHLégale.Text = "10" : f.txtMLégales.Text = "30"
+                   f.cmdHlégale.PerformClick()
+                   Dim dossier = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+                   Directory.CreateDirectory(dossier)
+                   Dim avant = Directory.GetFiles(dossier).ToList()
+                   f.cmdImprimer.PerformClick()
+                   ' The printer writes each job as a PDF: the style page, then the legal-hour table.
+                   Dim nouveaux As New List(Of String)
+                   For i = 1 To 60
+                       nouveaux = Directory.GetFiles(dossier).Except(avant).ToList()
+                       If nouveaux.Count >= 2 Then Exit For
+                       Threading.Thread.Sleep(500)
+                   Next
+                   ' At least these two: other programs may print to the same folder meanwhile.
+                   Assert.True(nouveaux.Count >= 2, nouveaux.Count & " PDF")
+                   Threading.Thread.Sleep(500)
+                   For Each fichier In nouveaux
+                       Assert.Matches("/Type\s*/Page\b", File.ReadAllText(fichier))
+                   Next
+                   Assert.True(flagImpStyleFait)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WallSideLabelPutsTheDialOnTheOtherSide()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   Assert.Equal("188°53'11''", f.txtStyleRapp.Text)
+                   Lever(f.lblWE, "Click", EventArgs.Empty)
+                   ' The wall now declines west; the old results are gone, the typed values stay.
+                   Assert.Equal("Ouest", f.lblWE.Text)
+                   Assert.Equal(Color.Blue, f.lblWE.BackColor)
+                   Assert.Equal("", f.txtStyleRapp.Text)
+                   Assert.False(f.cmdMéridienne.Enabled)
+                   Assert.Equal("10", f.txtDécliDeg.Text)
+                   f.cmdCalculer.PerformClick()
+                   Assert.Equal("171°06'48''", f.txtStyleRapp.Text)
+                   Assert.Equal("6h.35m.", f.txtPremièreHeure.Text)
+                   Assert.Equal("18h.25m.", f.txtDernièreHeure.Text)
+                   Lever(f.lblWE, "Click", EventArgs.Empty)
+                   Assert.Equal("Est", f.lblWE.Text)
+                   Assert.Equal(Color.Red, f.lblWE.BackColor)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DegreesLabelGivesThePositionAnglesInGrades()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   Lever(f.lblOptDegGrade, "Click", EventArgs.Empty)
+                   Try
+                       Assert.False(flagOptDegSex)
+                       f.cmdCalculer.PerformClick()
+                       ' 188°53'11'' × 400 / 360 = 209.874 grades.
+                       Assert.Equal("209,8738  Gr.", f.txtStyleRapp.Text)
+                   Finally
+                       Lever(f.lblOptDegGrade, "Click", EventArgs.Empty)
+                   End Try
+                   Assert.Equal(" Degrés ", f.lblOptDegGrade.Text)
+                   Assert.True(flagOptDegSex)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EnterMovesToTheNextFieldThenToTheButton()
+        Ui.Run(Sub()
+                   Dim f = Ui.Principal()
+                   f.Activate()
+                   f.txtLgStyle.Focus()
+                   Lever(f.txtLgStyle, "KeyPress", New KeyPressEventArgs(ChrW(13)))
+                   Assert.Same(f.txtReport, f.ActiveControl)
+                   Lever(f.txtReport, "KeyPress", New KeyPressEventArgs(ChrW(13)))
+                   Assert.Same(f.cmdCalculer, f.ActiveControl)
+                   f.txtMLégales.Enabled = True : f.cmdHlégale.Enabled = True
+                   Lever(f.txtMLégales, "KeyPress", New KeyPressEventArgs(ChrW(13)))
+                   Assert.Same(f.cmdHlégale, f.ActiveControl)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BonusLisezMoiEpaisseurAndAProposOpenTheirWindows()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   f.cmdBonus.PerformClick()
+                   f.cmdLisezMoi.PerformClick()
+                   f.cmdEpaisseur.PerformClick()
+                   Assert.True(RenbeFen.My.Forms.frmBonus.Visible)
+                   Assert.True(RenbeFen.My.Forms.frmLisezmoi.Visible)
+                   Assert.True(RenbeFen.My.Forms.frmEpaisseureDuStyle.Visible)
+                   RenbeFen.My.Forms.frmBonus.Close()
+                   RenbeFen.My.Forms.frmLisezmoi.Close()
+                   RenbeFen.My.Forms.frmEpaisseureDuStyle.Close()
+                   f.cmdAPropos.PerformClick()
+                   Assert.Equal({"A propos de RenbeFen."}, Ui.Messages)
+               End Sub)
+    End Sub
+End Class
