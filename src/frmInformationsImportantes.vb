@@ -159,7 +159,6 @@ Public Class frmInformationsImportantes
         paperLine.DrawString(texteLu, texFnt, solidBrush, tMarge, lMarge + 50 * lineHeight, New System.Drawing.StringFormat())
         texteLu = "5)__Dessiner les courbes de déclinaison."
         paperLine.DrawString(texteLu, texFnt, solidBrush, tMarge, lMarge + 51 * lineHeight, New System.Drawing.StringFormat())
-        paperLine.Dispose()
     End Sub
 
 End Class

@@ -251,7 +251,6 @@ Public Class frmLisezmoi
         ' its width.
         gr.DrawString(str, fntDosisNormal8B, fb2, leftMrg, topMrg + 71 * fontHeight, New StringFormat)
 
-        gr.Dispose()
     End Sub
 
     ''' <summary>
@@ -415,6 +414,5 @@ Public Class frmLisezmoi
 
         ' Fonts and brushes are created again on every page call, so the two pages share no
         ' drawing objects.
-        gr.Dispose()
     End Sub
 End Class

@@ -533,7 +533,6 @@ Public Class frmUtilitaires
         '       -------------------
         printaire.DrawString(texte, police_8, stylo_bleu, x0, y0 + 57 * intervalleLignes, New StringFormat())
 
-        printaire.Dispose()
     End Sub
 
 End Class
