@@ -566,7 +566,6 @@ Partial Public Class frmAnniversaire
             ' Reset so the next print job starts at page 1 and row 0.
             NbPages = 0
             LigneTab = 0
-            g.Dispose()
         End If
 
     End Sub

@@ -179,8 +179,6 @@ Partial Public Class frmAnniversaire
             NbPages = 0
             LigneTab = 0
 
-            'liberer l'imprimante
-            Grph.Dispose()
         End If
 
     End Sub

@@ -287,7 +287,6 @@ Partial Public Class frmCooHorizontales
             ' Resetting both counters lets the next print job start again at page 1 and row 0.
             NbPages = 0
             LigneTab = 0
-            mg.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -576,7 +575,6 @@ Partial Public Class frmCooHorizontales
             ' first height.
             NbPages = 0
             LigneTab = 0
-            mg.Dispose()
         End If
     End Sub
 

@@ -337,7 +337,6 @@ Partial Public Class frmCooHorizontales
             ' them makes the next print or preview start again at page 1 and row 0.
             NbPages = 0
             LigneTab = 0
-            g.Dispose()
         End If
     End Sub
 
@@ -632,7 +631,6 @@ Partial Public Class frmCooHorizontales
             ' them makes the next print or preview start again at page 1 and row 0.
             NbPages = 0
             LigneTab = 0
-            g.Dispose()
         End If
 
     End Sub

@@ -295,7 +295,6 @@ Partial Public Class frmCooHorizontales
             ' page 1, row 0. While HasMorePages is True they must keep their values between calls.
             NbPages = 0
             LigneTab = 0
-            g.Dispose()
         End If
 
     End Sub
@@ -547,7 +546,6 @@ Partial Public Class frmCooHorizontales
             ev.HasMorePages = False
             NbPages = 0
             LigneTab = 0
-            g.Dispose()
         End If
     End Sub
 

@@ -1438,8 +1438,6 @@ Public Class frmEQTdessin
         End If
         '_________________________________________________
 
-        'Clean up g.
-        g.Dispose()
         'Focus sur le bouton Fermer.
         cmdFermer.Focus()
     End Sub

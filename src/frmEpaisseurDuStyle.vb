@@ -635,7 +635,6 @@ Public Class frmEpaisseurDuStyle
 
         s = "__Pour les cadrans d'heures sidérales ou de coordonnées horizontales, il préférable d'utiliser un style conique."
         gr.DrawString(s, l_regular, blueBrush, mgLeft, mgTop + (64 * lineHeight), New StringFormat)
-        gr.Dispose()
     End Sub
 #End Region
 End Class

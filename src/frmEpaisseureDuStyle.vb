@@ -766,7 +766,6 @@ Public Class frmEpaisseureDuStyle
         g.DrawString(str, font, TitreStyle, xMargin, yMargin + (62 * p), New StringFormat)
         str = "__Pour les cadrans d'heures sidérales ou de coordonnées horizontales, il préférable d'utiliser un style conique."
         g.DrawString(str, font, Rappo, xMargin, yMargin + (63 * p), New StringFormat)
-        g.Dispose()
     End Sub
 
 End Class

@@ -472,7 +472,6 @@ Public Class frmEquationDuTemps
 
         Next
 
-        pagePrint.Dispose()
     End Sub
 
     Private Sub pd_ImprimeEquaCorLong(sender As Object, ev As PrintPageEventArgs)
@@ -585,7 +584,6 @@ Public Class frmEquationDuTemps
 
         Next
 
-        pagePrint.Dispose()
     End Sub
 
     Private Sub GrilleEqt()

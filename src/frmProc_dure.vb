@@ -522,7 +522,6 @@ Public Class frmProcédure
         vstr = "pour déterminer par différentes méthodes, l'orientation d'un cadran solaire, le calculer et l'installer."
         gc.DrawString(vstr, fReg, bBrushB, lm, tm + 40 * fLineHeight, New StringFormat)
 
-        gc.Dispose()
     End Sub
 
 End Class
