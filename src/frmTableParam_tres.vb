@@ -1067,7 +1067,7 @@ Public Class frmTableParamètres
             flagInaccessTableFait = True
         End If
         frmParamCadran.cmdParamTable.Text = "Modifier les paramètres table"
-        frmDessiner.mnuTableParamètres.Text = "Modifier les paramètres table"
+        frmDessiner.mnuTableParamètres.Text = "Modifier les paramètres de la table"
         frmDessiner.mnuTableDessiner.Enabled = True
         '2014
         optCentre.Checked = False : optStyleD.Checked = False
