@@ -494,8 +494,9 @@ Partial Public Class frmCooHorizontales
         End With
 
         With dgAziHt
-            ' NColAzi + 1 allows for the label column in front of the 18 azimuth columns.
-            .ColumnCount = NColAzi + 1
+            ' The rows are added with all 18 azimuth columns; NColAzi + 1 (the label column and
+            ' the azimuths in use) is set once they are in.
+            .ColumnCount = 19
         End With
 
         With dgAziHt.Rows
@@ -527,6 +528,7 @@ Partial Public Class frmCooHorizontales
                      TBAzi(17, X).AziY, TBAzi(18, X).AziY)
             Next
         End With
+        dgAziHt.ColumnCount = NColAzi + 1
 
     End Sub
 
@@ -557,8 +559,8 @@ Partial Public Class frmCooHorizontales
 
         With dgAziHt
             ' The three extra columns are the label, the X column and the "*" separator before the
-            ' nine Y columns.
-            .ColumnCount = NColHaut + 3
+            ' nine Y columns. The rows are added with all nine; NColHaut + 3 is set once they are in.
+            .ColumnCount = 12
         End With
 
         With dgAziHt.Rows
@@ -580,6 +582,7 @@ Partial Public Class frmCooHorizontales
                      TBHt(7, x).HtY, TBHt(8, x).HtY, TBHt(9, x).HtY)
             Next
         End With
+        dgAziHt.ColumnCount = NColHaut + 3
 
     End Sub
 
