@@ -11,7 +11,7 @@ Partial Public Class FrmCentreInaccessible
 #Region "----------------Formation de la Table de déclinaison-Heure-Azi-Hau---------------"
 
     Public Shared Property enable As Boolean
-    Private Sub FrmCentreInaccessible_Load(sender As Object, e As EventArgs)
+    Private Sub FrmCentreInaccessible_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         CenterToScreen()
 
         flagTableauINACTemBabItaFait = False
