@@ -6,7 +6,7 @@ Partial Public Class frmDessinerInaccessible
     ''' shown this cycle. With flagDisplay_1 off, nothing is ever shown and each press only clears
     ''' the done flags.
     ''' </summary>
-    Private Sub frmDessinerInaccessible_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub frmDessinerInaccessible_KeyPress(sender As Object, e As KeyPressEventArgs) Handles MyBase.KeyPress
         ' p is always True here, so it never gates a page.
         Dim p As Boolean = True
 

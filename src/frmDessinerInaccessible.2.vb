@@ -7,7 +7,7 @@ Partial Public Class frmDessinerInaccessible
     ''' per line set already computed; each later block can only switch on what the declination
     ''' block switched off.
     ''' </summary>
-    Private Sub frmDessinerInaccessible_Load(sender As Object, e As EventArgs)
+    Private Sub frmDessinerInaccessible_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         'Gestionnaire d'événements 'Paint' :
         AddHandler picBaseInaccessible.Paint, AddressOf picBaseinaccessible_Paint
