@@ -299,7 +299,6 @@ Partial Public Class FrmCentreInaccessible
         ychain = ychain + LineHeight
         MessageAffiche = "                                   Les coordonnées rectangulaires des lignes horaires sont calculées sur les bords du CADRE."
         g.DrawString(MessageAffiche, MaFontP, Bleu, xleft, ychain, New StringFormat)
-        g.Dispose()
         ' Set only after every line has been drawn, so it stays unchanged if any earlier call
         ' throws.
         flagImpStyleFait = True

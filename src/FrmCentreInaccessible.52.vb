@@ -168,12 +168,8 @@ Partial Public Class FrmCentreInaccessible
             ' Without this, a second print would continue from the old values.
             NbPages = 0
             LigneTab = 0
-            ' This disposes and returns early, so the Dispose after the If block is not reached a
-            ' second time on this path.
-            g.Dispose()
             Exit Sub
         End If
-        g.Dispose()
 
     End Sub
 
@@ -344,7 +340,6 @@ Partial Public Class FrmCentreInaccessible
         line = "|o|_La droite sort du cadre."
         g.DrawString(line, Fonte, myBrushB, xLeft, yNew, New StringFormat)
 
-        g.Dispose()
 
     End Sub
 
@@ -545,7 +540,6 @@ Partial Public Class FrmCentreInaccessible
         ' This legend is drawn two lines below the last printed row.
         line = "|o|_La droite sort du cadre,    >|+|<_Le point calculé est en dehors de la table."
         g.DrawString(line, Fonte, myBrushB, xLeft, yNew, New StringFormat)
-        g.Dispose()
 
     End Sub
 

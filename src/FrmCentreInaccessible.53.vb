@@ -162,12 +162,10 @@ Partial Public Class FrmCentreInaccessible
             ' Both counters are reset so the next print job starts again at page 1 and row 0.
             NbPages = 0
             LigneTab = 0
-            g.Dispose()
             Return
         End If
 
 
-        g.Dispose()
 
     End Sub
 End Class

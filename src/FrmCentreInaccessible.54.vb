@@ -458,7 +458,6 @@ Partial Public Class FrmCentreInaccessible
                 End If
             Next line
         End If
-        g.Dispose()
     End Sub
 
 End Class

@@ -191,6 +191,5 @@ Partial Public Class FrmCentreInaccessible
             End If
         Next I
 
-        G.Dispose()  'Suppression du support de dessin
     End Sub
 End Class

@@ -112,7 +112,6 @@ Partial Public Class FrmCentreInaccessible
             NbPages = 0
             LigneTab = 0
         End If
-        g.Dispose()
     End Sub
 
     ''' <summary>
@@ -152,7 +151,6 @@ Partial Public Class FrmCentreInaccessible
             End If
         Next i
         ev.HasMorePages = False
-        g.Dispose()
     End Sub
 
     ''' <summary>
@@ -227,7 +225,6 @@ Partial Public Class FrmCentreInaccessible
             NbPages = 0
             LigneTab = 0
         End If
-        g.Dispose()
     End Sub
 
 End Class

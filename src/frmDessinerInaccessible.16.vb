@@ -1102,7 +1102,6 @@ Partial Public Class frmDessinerInaccessible
         ' The footer sits four line heights above the bottom edge of the paper.
         g.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, Height * 2, Ht_Papier - Height * 4)
 
-        g.Dispose()
         picBaseInaccessible.Focus()
         Me.BringToFront()
     End Sub

@@ -1376,7 +1376,6 @@ Partial Public Class frmDessinerInaccessible
         lblCadranType.Enabled = True
         lblCadranType.Visible = True
 
-        g.Dispose()
         picMéridienne.Focus()
         Me.BringToFront()
 

@@ -465,7 +465,6 @@ Partial Public Class frmDessinerInaccessible
             g.DrawString("SD", New Font("Arial", 8), Brushes.Black, x1, y1 + 3)
             g.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, HauteurChaine * 2, hPage - HauteurChaine * 4)
         End If
-        g.Dispose()
         picStyle.Focus()
         Me.BringToFront()
     End Sub

@@ -617,7 +617,6 @@ Partial Public Class frmDessinerInaccessible
         ' Places the label 15 units above the cross centre so that it clears the vertical arm,
         ' which reaches 8 units up.
         e.DrawString("SD", New Font("Arial", 8), Brushes.Black, New PointF(px, py - 15))
-        e.Dispose()
         picHTU_HML.Focus()
         Me.BringToFront()
     End Sub

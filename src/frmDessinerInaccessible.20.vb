@@ -230,8 +230,6 @@ Partial Public Class frmDessinerInaccessible
         ' The footer is placed four line heights above the bottom edge of the paper.
         g.DrawString(vbNullString & lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, hs * 2, hf - hs * 4)
 
-        ' All drawing on g has to come before this line.
-        g.Dispose()
         picBabyloniques.Focus()
         Me.BringToFront()
     End Sub
@@ -439,7 +437,6 @@ Partial Public Class frmDessinerInaccessible
 
         g.DrawString(vbNullString & lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, hs * 2, hf - hs * 4)
 
-        g.Dispose()
         picItaliques.Focus()
         Me.BringToFront()
     End Sub

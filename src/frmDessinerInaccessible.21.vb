@@ -593,7 +593,6 @@ Partial Public Class frmDessinerInaccessible
                      HaPolice * 2, heightAv - HaPolice * 4)
 
 
-        g.Dispose()
 
         picSidéralesInac.Focus()
         Me.BringToFront()

@@ -337,7 +337,6 @@ Partial Public Class frmDessinerInaccessible
         ' The footer sits four line heights above the bottom edge of the sheet.
         gr.DrawString(lblTable.Text + "               " + lblDistances.Text, New System.Drawing.Font("Arial", 8), Brushes.Black, hauteurLignes * 2, nbPXH - hauteurLignes * 4)
 
-        gr.Dispose()
         picCooHori.Focus()
         Me.BringToFront()
 

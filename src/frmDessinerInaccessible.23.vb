@@ -1161,9 +1161,7 @@ Partial Public Class frmDessinerInaccessible
         'Ecriture des données du bas
         g.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, hautligne + 3, hautligne * 2, SF)
 
-        ' Disposing g makes this the last drawing call. ev.HasMorePages is left False, so the job
-        ' ends after this page.
-        g.Dispose()
+        ' ev.HasMorePages is left False, so the job ends after this page.
         picBaseInaccessible.Focus()
         Me.BringToFront()
 

@@ -562,7 +562,6 @@ Partial Public Class frmDessinerInaccessible
         End If
 
         ' HasMorePages is never set, so the layout always prints on a single page.
-        e.Dispose()
 
         'réaffichage de frmDessiner
         picStyle.Focus()

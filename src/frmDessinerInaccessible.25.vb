@@ -670,7 +670,6 @@ Partial Public Class frmDessinerInaccessible
 
         ' HasMorePages is left at its default of False, so the print job ends after this single
         ' page.
-        eg.Dispose()
         picHTU_HML.Focus()
         Me.BringToFront()
     End Sub

@@ -420,7 +420,6 @@ Partial Public Class frmDessinerInaccessible
                              Brushes.Black, HeightFont + 3, HeightFont * 2,
              formatVertical)
 
-        toGraphic.Dispose()
         picBabyloniques.Focus()
         Me.BringToFront()
 

@@ -611,7 +611,6 @@ Partial Public Class frmDessinerInaccessible
         'En bas à gauche de la boîte
         g.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), System.Drawing.Brushes.Black, HauteurPolice + 3, HauteurPolice * 2, Pf)
 
-        g.Dispose()
         'Remet le focus dans PicturBox.
         picSidéralesInac.Focus()
         'Remet la forme en position supérieure si ril y  écrasement par une autre forme.

@@ -375,7 +375,6 @@ Partial Public Class frmDessinerInaccessible
 
         'Retombée
         g.DrawString(lblTable.Text & "               " & lblDistances.Text, New System.Drawing.Font("Arial", 8), Brushes.Black, New PointF(u2 + 3, u2 * 2), fo)
-        g.Dispose()
         picCooHori.Focus()
         BringToFront()
     End Sub 'Print_page()

@@ -81,7 +81,6 @@ Partial Public Class frmDessinerInaccessible
         DessinerFocusLégales(g, A4, xCentre, yCentre, True)
 
         g.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, hauteurLigne * 2, paperheight - hauteurLigne * 4)
-        g.Dispose()
         picFocusLégales.Focus()
         Me.BringToFront()
     End Sub
@@ -220,7 +219,6 @@ Partial Public Class frmDessinerInaccessible
         g.DrawString(Titre, New Font("Arial", 8), New SolidBrush(Couleur), Milieu.X - Len(Titre) / 2 * 5.8, Milieu.Y + hs)
         g.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, hs * 2, hf - hs * 4)
 
-        g.Dispose()
         If Italiques Then picItaliques.Focus() Else picTemporaires.Focus()
         Me.BringToFront()
     End Sub
