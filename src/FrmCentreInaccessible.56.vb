@@ -130,7 +130,8 @@ Partial Public Class FrmCentreInaccessible
         Dim myBrushN As New SolidBrush(Color.Black)
         Dim myBrushB As New SolidBrush(Color.Blue)
         Dim yNew As Single = yTop + 13 * LineHeight
-        Dim Colonne() As Single = {0, 46, 62, 107, 150, 166, 208, 250}
+        ' Each text carries its name ("x1= 0.1234"), so these columns are wider than the table's.
+        Dim Colonne() As Single = {0, 46, 62, 137, 212, 228, 303, 378}
         Dim line As String = Nothing
 
         g.DrawString("Lignes horaires et courbes d'égales déclinaisons (suite).", New Font("Arial", 11), myBrushN, xLeft, yTop, New StringFormat)
