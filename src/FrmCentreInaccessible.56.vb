@@ -1,5 +1,3 @@
-Imports System.Drawing.Printing
-
 Partial Public Class FrmCentreInaccessible
     Inherits System.Windows.Forms.Form
 

@@ -1,5 +1,3 @@
-Imports System.Drawing.Printing
-
 Partial Public Class frmDessinerInaccessible
     Inherits System.Windows.Forms.Form
 
@@ -11,27 +9,27 @@ Partial Public Class frmDessinerInaccessible
     ''' turned by 90 degrees about the top right corner: a point (x, y) of that page lands on
     ''' (width - y, x) of the sheet.
     ''' </summary>
-    Private Sub ImprimePaysage(ev As PrintPageEventArgs, Portrait As PrintPageEventHandler)
-        Dim Feuille As PaperSize = ev.PageSettings.PaperSize
-        Dim Page As PageSettings = CType(ev.PageSettings.Clone(), PageSettings)
-        Page.PaperSize = New PaperSize(Feuille.PaperName, Feuille.Height, Feuille.Width)
+    Private Sub ImprimePaysage(ev As Printing.PrintPageEventArgs, Portrait As Printing.PrintPageEventHandler)
+        Dim Feuille As Printing.PaperSize = ev.PageSettings.PaperSize
+        Dim Page As Printing.PageSettings = CType(ev.PageSettings.Clone(), Printing.PageSettings)
+        Page.PaperSize = New Printing.PaperSize(Feuille.PaperName, Feuille.Height, Feuille.Width)
         ev.Graphics.TranslateTransform(Feuille.Width, 0)
         ev.Graphics.RotateTransform(90)
         Dim Marges As Rectangle = ev.MarginBounds
-        Dim evPaysage As New PrintPageEventArgs(ev.Graphics, New Rectangle(Marges.Top, Feuille.Width - Marges.Right, Marges.Height, Marges.Width), New Rectangle(0, 0, Feuille.Height, Feuille.Width), Page)
+        Dim evPaysage As New Printing.PrintPageEventArgs(ev.Graphics, New Rectangle(Marges.Top, Feuille.Width - Marges.Right, Marges.Height, Marges.Width), New Rectangle(0, 0, Feuille.Height, Feuille.Width), Page)
         Portrait(Me, evPaysage)
         ev.HasMorePages = evPaysage.HasMorePages
     End Sub
 
-    Private Sub pd_ImprimeMéridiennePaysage(ByVal sender As Object, ByVal ev As PrintPageEventArgs)
+    Private Sub pd_ImprimeMéridiennePaysage(ByVal sender As Object, ByVal ev As Printing.PrintPageEventArgs)
         ImprimePaysage(ev, AddressOf pd_ImprimeMéridiennePortrait)
     End Sub
 
-    Private Sub pd_ImprimeHeureMoyennePaysage(ByVal sender As Object, ByVal ev As PrintPageEventArgs)
+    Private Sub pd_ImprimeHeureMoyennePaysage(ByVal sender As Object, ByVal ev As Printing.PrintPageEventArgs)
         ImprimePaysage(ev, AddressOf pd_ImprimeHeureMoyennePortrait)
     End Sub
 
-    Private Sub pd_ImprimeTemporairesPaysage(ByVal sender As Object, ByVal ev As PrintPageEventArgs)
+    Private Sub pd_ImprimeTemporairesPaysage(ByVal sender As Object, ByVal ev As Printing.PrintPageEventArgs)
         ImprimePaysage(ev, AddressOf pd_ImprimeTemporairesPortrait)
     End Sub
 
@@ -39,7 +37,7 @@ Partial Public Class frmDessinerInaccessible
     ''' pd_ImprimeItaliquesPortrait fits the table to a page taller than wide only, so the turned
     ''' page is laid out by the temporary-hour page, which also fits a page wider than tall.
     ''' </summary>
-    Private Sub pd_ImprimeItaliquesPaysage(ByVal sender As Object, ByVal ev As PrintPageEventArgs)
+    Private Sub pd_ImprimeItaliquesPaysage(ByVal sender As Object, ByVal ev As Printing.PrintPageEventArgs)
         ImprimePaysage(ev, Sub(s, e) ImprimeHeuresTemporairesItaliques(e, True))
     End Sub
 
@@ -52,7 +50,7 @@ Partial Public Class frmDessinerInaccessible
     ''' drawing of picFocusLégales fitted, as on that page, to the height of the box minX..maxY that
     ''' ParamètresDuGraphique takes from XHLMin..YHLMax. One page.
     ''' </summary>
-    Private Sub pd_ImprimeHeureMoyennePortrait(ByVal sender As Object, ByVal ev As PrintPageEventArgs)
+    Private Sub pd_ImprimeHeureMoyennePortrait(ByVal sender As Object, ByVal ev As Printing.PrintPageEventArgs)
         Dim g As Graphics = ev.Graphics
         Dim paperWidth As Single = ev.PageSettings.PaperSize.Width
         Dim paperheight As Single = ev.PageSettings.PaperSize.Height
@@ -89,7 +87,7 @@ Partial Public Class frmDessinerInaccessible
 
 #Region "Impression - Heures temporaires"
 
-    Private Sub pd_ImprimeTemporairesPortrait(ByVal sender As Object, ByVal ev As PrintPageEventArgs)
+    Private Sub pd_ImprimeTemporairesPortrait(ByVal sender As Object, ByVal ev As Printing.PrintPageEventArgs)
         ImprimeHeuresTemporairesItaliques(ev, False)
     End Sub
 
@@ -98,7 +96,7 @@ Partial Public Class frmDessinerInaccessible
     ''' (or, with Italiques, the Italic hours). A page taller than wide is fitted as that page does;
     ''' one wider than tall (the turned paysage page) as pd_ImprimeBabyloniquesPaysage does.
     ''' </summary>
-    Private Sub ImprimeHeuresTemporairesItaliques(ev As PrintPageEventArgs, Italiques As Boolean)
+    Private Sub ImprimeHeuresTemporairesItaliques(ev As Printing.PrintPageEventArgs, Italiques As Boolean)
         Dim g As Graphics = ev.Graphics
         Dim l, c As Integer
         Dim wf As Single = ev.PageSettings.PaperSize.Width
