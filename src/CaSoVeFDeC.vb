@@ -462,7 +462,6 @@ Partial Public Class frmHeuresSidérales
         ev.HasMorePages = False         ' False tels QU'Excel <> Word <> Access, on modifie à True si cest pas fini!
         NbPages = 0
         LigneTab = 0
-        gdi.Dispose()
     End Sub
 
 End Class

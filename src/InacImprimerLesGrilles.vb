@@ -299,7 +299,6 @@ Partial Public Class frmHeuresSidérales
         ev.HasMorePages = False
         NbPages = 0
         LigneTab = 0
-        gfx.Dispose()
 
     End Sub
 
