@@ -1,0 +1,330 @@
+Imports System.Reflection
+
+''' <summary>
+''' The bonus and utility forms, reached as the program reaches them: frmBonus and frmUtilitaires
+''' (and FrmCentreInaccessible for the inaccessible centre), on a wall at 48°N 2°E declining 10° east,
+''' style 0.1 m. Prints go to the default cups-pdf printer and are counted as the PDFs it writes.
+''' </summary>
+Public Class BonusTests
+
+    ''' <summary>The main form computed for the wall, after leaving any inaccessible-centre dial as its Quitter does.</summary>
+    Private Shared Function Calculé() As RenbeFen.frmParamCadran
+        If RenbeFen.Module2.flagInaccessTableFait Then
+            Dim ci = RenbeFen.My.Forms.FrmCentreInaccessible
+            ci.Show() : Activer(ci) : ci.cmdQuitter.PerformClick()
+        End If
+        Dim f = Ui.Principal()
+        Ui.Saisir(f, "48", "2", "10")
+        f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Est"
+        f.cmdCalculer.PerformClick()
+        Ui.Messages.Clear()
+        Return f
+    End Function
+
+    ''' <summary>Gives a form the X input focus, as a click does, so that it is Form.ActiveForm (its Quitter closes that).</summary>
+    Private Shared Sub Activer(f As Form)
+        Using p = Process.Start(New ProcessStartInfo("xdotool", "windowfocus " & f.Handle.ToInt64()) With {.UseShellExecute = False})
+            p.WaitForExit()
+        End Using
+        For i = 1 To 50
+            Application.DoEvents()
+            If Form.ActiveForm Is f Then Exit For
+            Threading.Thread.Sleep(20)
+        Next
+    End Sub
+
+    ''' <summary>Runs form work that prints and checks that the printer writes at least as many PDFs (other jobs may share it).</summary>
+    Private Shared Sub Imprimés(attendus As Integer, action As Action)
+        Dim dossier = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        IO.Directory.CreateDirectory(dossier)
+        Dim avant = IO.Directory.GetFiles(dossier)
+        Ui.Run(action)
+        For i = 1 To 100
+            If IO.Directory.GetFiles(dossier).Except(avant).Count() >= attendus Then Exit For
+            Threading.Thread.Sleep(300)
+        Next
+        Assert.InRange(IO.Directory.GetFiles(dossier).Except(avant).Count(), attendus, 99)
+    End Sub
+
+    Private Shared Function Dessin(c As Control) As Integer
+        Application.DoEvents()
+        Using b As New Bitmap(c.Width, c.Height)
+            c.DrawToBitmap(b, New Rectangle(0, 0, b.Width, b.Height))
+            Return Ui.PixelsDessinés(b)
+        End Using
+    End Function
+
+    ''' <summary>Frames the table from a frmBonus button: its warning, a 0.8 x 0.1 m table refused, then a 0.8 x 0.6 m one with the centre 0.3 m from the left and 0.05 m from the top, which places the style's foot.</summary>
+    Private Shared Sub Table(bouton As Func(Of RenbeFen.frmBonus, Button))
+        Calculé()
+        Dim b = RenbeFen.My.Forms.frmBonus
+        b.Show()
+        bouton(b).PerformClick()
+        Assert.Equal("AVERTISSEMENT.", Ui.Messages.Single().Trim())
+        Dim t = RenbeFen.My.Forms.frmTableParamètres
+        t.optCentre.Checked = True : t.optCentre.PerformClick()
+        t.txtLargeurTab.Text = "0.8" : t.txtHauteurTab.Text = "0.1" : t.txtCentreBG.Text = "0.3" : t.txtCentreBH.Text = "0.05"
+        t.CmdCalculer.PerformClick()
+        Assert.Equal("Valeurs à modifier.", Ui.Messages.Last())
+        t.txtHauteurTab.Text = "0.6" : t.txtCentreBG.Text = "0.3" : t.txtCentreBH.Text = "0.05"
+        t.CmdCalculer.PerformClick()
+        Assert.Equal("0,288", t.txtDSTBG.Text)
+        Assert.Equal("0,124", t.txtDSTBH.Text)
+        Activer(t) : t.cmdQuitter.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub AnglesConvertBothWaysAndTooManyMinutesAreRefused()
+        Ui.Run(Sub()
+                   Calculé()
+                   Dim t = RenbeFen.My.Forms.frmTransfoAngulaires
+                   t.Show()
+                   t.cmdEffacer.PerformClick()
+                   t.cmdDms.PerformClick()
+                   t.txtA0.Text = "12" : t.txtA1.Text = "30" : t.txtA2.Text = "36"
+                   t.cmdDd.PerformClick()
+                   Assert.Equal("12°,51000000", t.txtA0.Text)
+                   t.cmdRa.PerformClick()
+                   Assert.StartsWith("0,218340", t.txtA0.Text)
+                   t.cmdEffacer.PerformClick()
+                   t.cmdDd.PerformClick()
+                   t.txtA0.Text = "12.51"
+                   t.cmdDms.PerformClick()
+                   Assert.Equal({"12°", "30'", "36''"}, {t.txtA0.Text, t.txtA1.Text, t.txtA2.Text})
+                   t.cmdEffacer.PerformClick()
+                   t.cmdDms.PerformClick()
+                   t.txtA0.Text = "12" : t.txtA1.Text = "75"
+                   t.cmdDd.PerformClick()
+                   Assert.Equal({"Erreur de saisie"}, Ui.Messages)
+                   Assert.Equal("", t.txtA1.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EquationOfTimeTableLongitudeCorrectionCurveAndPrint()
+        Imprimés(2, Sub()
+                                  Calculé()
+                                  Dim u = RenbeFen.My.Forms.frmUtilitaires
+                                  u.Show() : u.cmdEquationDuTemps.PerformClick()
+                                  Dim q = RenbeFen.My.Forms.frmEquationDuTemps
+                                  Assert.Equal("- 0h 8m 0s", q.txtCorLat.Text)
+                                  q.cmdCalculer.PerformClick()
+                                  ' 11 February, at 12h UT.
+                                  Assert.Equal("  11      +14m13s  ", q.dgEqt.Rows(10).Cells(1).Value)
+                                  q.cmdGraphique.PerformClick()
+                                  Assert.True(Dessin(RenbeFen.My.Forms.frmEQTdessin.picEQTP) > 5000)
+                                  RenbeFen.My.Forms.frmEQTdessin.cmdImprimer.PerformClick()
+                                  q.cmdAjouter.PerformClick()
+                                  ' 2° east: 8 minutes earlier.
+                                  Assert.Equal("  11        +6m13s  ", q.dgEqt.Rows(10).Cells(1).Value)
+                                  q.cmdImprimer.PerformClick()
+                              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WallDeclinationFromTwoTrianglesAndMeridianTimeAndPrint()
+        Imprimés(1, Sub()
+                                  Calculé()
+                                  Dim u = RenbeFen.My.Forms.frmUtilitaires
+                                  u.Show() : u.cmdDéclinaison.PerformClick()
+                                  Dim d = RenbeFen.My.Forms.FrmDéclimur
+                                  d.cmdEffacer.PerformClick()
+                                  d.txtCa.Text = "3" : d.txtCb.Text = "4" : d.txtCc.Text = "5"
+                                  d.cmdCalculer1.PerformClick()
+                                  d.txtCaa.Text = "4" : d.txtCbb.Text = "3" : d.txtCcc.Text = "5"
+                                  d.cmdCalculer2.PerformClick()
+                                  Assert.Equal({"36°52'11''", "53°07'48''Est", "36°52'11''Ouest", "44°59'59''Est"},
+                                               {d.txtAa.Text, d.txtDécli1.Text, d.txtDécli2.Text, d.txtDécliMoyenne.Text})
+                                  d.txtCa.Text = "1" : d.txtCb.Text = "1" : d.txtCc.Text = "5"
+                                  d.cmdCalculer1.PerformClick()
+                                  Assert.Equal({"Erreur de saisie"}, Ui.Messages)
+                                  d.cmdProcédure.PerformClick()
+                                  Dim p = RenbeFen.My.Forms.frmProcédure
+                                  p.cmbJours.Text = "30" : p.cmbMois.Text = "Février"
+                                  p.cmdCalculer.PerformClick()
+                                  Assert.Equal("Erreur de sélection", Ui.Messages.Last())
+                                  ' 11 February at 2° west: 12h + 14m13s + 8m.
+                                  p.cmbJours.Text = "11" : p.txtDeg.Text = "2" : p.txtMin.Text = "0" : p.txtSec.Text = "0"
+                                  p.cmdCalculer.PerformClick()
+                                  Assert.Equal({"12h.22m.12s.", "13h.22m.12s.", "14h.22m.12s."}, {p.txtMériCad.Text, p.txtHiver.Text, p.txtEté.Text})
+                                  p.cmdImprimeProcédure.PerformClick()
+                              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PrintsTheConstructionAdviceTheGuideAndTheInaccessibleCentreNotes()
+        Imprimés(4, Sub()
+                                  Calculé()
+                                  Dim u = RenbeFen.My.Forms.frmUtilitaires
+                                  u.Show() : u.cmdConseils.PerformClick()
+                                  RenbeFen.My.Forms.frmLisezmoi.Show()
+                                  RenbeFen.My.Forms.frmLisezmoi.cmdImprimer.PerformClick()
+                                  RenbeFen.My.Forms.frmInformationsImportantes.Show()
+                                  RenbeFen.My.Forms.frmInformationsImportantes.cmdImprimer.PerformClick()
+                                  Assert.Equal(3, Ui.Messages.Count)
+                              End Sub)
+    End Sub
+
+    ''' <summary>Puts the pointer on a point of frmPhotoSat's picture (which reads it on screen, 45 pixels lower) and raises the event.</summary>
+    Private Shared Sub Souris(c As Control, x As Integer, y As Integer, évènement As String)
+        Cursor.Position = New Point(x, y + 45)
+        Application.DoEvents()
+        Dim arg As EventArgs = If(évènement = "OnClick", EventArgs.Empty, New MouseEventArgs(MouseButtons.None, 0, x, y, 0))
+        GetType(Control).GetMethod(évènement, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {arg})
+    End Sub
+
+    <Fact>
+    Public Sub DeclinationFromTheSatelliteImageClicks()
+        Ui.Run(Sub()
+                   Calculé()
+                   Dim u = RenbeFen.My.Forms.frmUtilitaires
+                   u.Show() : u.cmdGoogle.PerformClick()
+                   Dim ps = RenbeFen.My.Forms.frmPhotoSat
+                   ps.mnuColler.PerformClick()
+                   ' The wall from (100, 300) to (300, 200), the mouse moving on, then the sun side at (300, 400).
+                   Souris(ps.picSat, 100, 300, "OnClick")
+                   Souris(ps.picSat, 300, 200, "OnClick")
+                   Souris(ps.picSat, 300, 210, "OnMouseMove")
+                   Souris(ps.picAAA, 300, 400, "OnClick")
+                   Assert.Equal("(1/4)    Hémisphère NORD:   Déclinaison = 26° 33' 54''  EST.", ps.LblDéclinaison.Text)
+                   ps.mnuAfficherProcédure.PerformClick()
+                   Assert.True(RenbeFen.My.Forms.frmInfoPhotoSat.Visible)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StyleThicknessPlacesTheSecondCentreAndPrints()
+        Imprimés(1, Sub()
+                                  Calculé()
+                                  Dim e = RenbeFen.My.Forms.frmEpaisseureDuStyle
+                                  e.Show()
+                                  Assert.Equal("188°53'11''", e.txtRécupGisement.Text)
+                                  e.txtEpaisseur.Text = "0.2"
+                                  e.cmdCalculer.PerformClick()
+                                  Assert.Equal({"Valeur trop grande."}, Ui.Messages)
+                                  e.txtEpaisseur.Text = "0.02"
+                                  e.cmdCalculer.PerformClick()
+                                  Assert.Equal({"- 0,0198", "+ 0,0031"}, {e.txtX.Text, e.txtY.Text})
+                                  Assert.True(Dessin(e.PicAAA) > 300)
+                                  e.cmdImprimer.PerformClick()
+                              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AzimuthLinesAndAltitudeCurvesOnTheTableAndPrints()
+        Imprimés(3, Sub()
+                                  Table(Function(b) b.cmdHauteurAzimut)
+                                  Dim c = RenbeFen.My.Forms.frmCooHorizontales
+                                  Assert.True(c.Visible)
+                                  c.optXYCentre.Checked = False : c.optXYStyleDroit.Checked = False
+                                  c.cmdCalculAZi.PerformClick()
+                                  Assert.Equal("Avertissement.", Ui.Messages.Last())
+                                  c.optXYCentre.Checked = True
+                                  c.cmdCalculAZi.PerformClick()
+                                  Assert.Equal("Droites d'azimuts.", c.lblAziHt.Text)
+                                  ' From 80° east to 70° west, 10° apart; the south line passes through the centre.
+                                  Assert.Equal(18, c.dgAziHt.ColumnCount)
+                                  Assert.Equal({"80° Est", "0° Sud", "70° Ouest"}, {c.dgAziHt.Rows(0).Cells(2).Value, c.dgAziHt.Rows(0).Cells(10).Value, c.dgAziHt.Rows(0).Cells(17).Value})
+                                  Assert.Equal("x= 0,0000", c.dgAziHt.Rows(1).Cells(10).Value)
+                                  c.cmdImprimerAzimut.PerformClick()
+                                  c.cmdCalculHt.PerformClick()
+                                  Assert.Equal("Courbes de hauteurs.", c.lblAziHt.Text)
+                                  Assert.True(c.dgAziHt.RowCount > 100)
+                                  c.cmdImprimerHauteurs.PerformClick()
+                              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SiderealHourLinesOnTheTableAndPrint()
+        Imprimés(1, Sub()
+                                  Table(Function(b) b.cmdSidérales)
+                                  Dim s = RenbeFen.My.Forms.frmHeuresSidérales
+                                  s.cmdCalculer.PerformClick()
+                                  Assert.Equal(15, s.dgSidérales1.RowCount)
+                                  Assert.Equal(15, s.dgSidérales2.RowCount)
+                                  s.cmdImprimer.PerformClick()
+                              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AnniversaryCurveForADayAndPrint()
+        Imprimés(1, Sub()
+                                  Calculé()
+                                  Dim b = RenbeFen.My.Forms.frmBonus
+                                  b.Show() : b.cmdAnniversaire.PerformClick()
+                                  Dim a = RenbeFen.My.Forms.frmAnniversaire
+                                  a.cmbJours.Text = "31" : a.cmbMois.Text = "Juin"
+                                  a.cmdCalculer.PerformClick()
+                                  Assert.Equal({"Erreur de sélection"}, Ui.Messages)
+                                  a.cmbJours.Text = "14" : a.cmbMois.Text = "Juillet"
+                                  a.cmdCalculer.PerformClick()
+                                  Dim r = a.dgvGrilleAn1.Rows(3).Cells
+                                  Assert.Equal({"5h50m", "262°40'", "V"}, {r(0).Value, r(3).Value, r(5).Value})
+                                  a.cmdImprimer.PerformClick()
+                              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub InaccessibleCentreAnniversaryCoordinatesSiderealThicknessAndPrints()
+        Imprimés(6, Sub()
+                                  Dim ci = Inaccessible.Cadran("88", tronqué:=True)
+                                  ci.cmdBonus.PerformClick()
+                                  RenbeFen.My.Forms.frmBonus.cmdAnniversaire.PerformClick()
+                                  Dim a = RenbeFen.My.Forms.frmAnniversaire
+                                  a.cmbJours.Text = "14" : a.cmbMois.Text = "Juillet"
+                                  a.cmdCalculer.PerformClick()
+                                  Assert.True(a.dgvGrilleAn1.RowCount > 50)
+                                  a.cmdImprimer.PerformClick()
+                                  ci.cmdBonus.PerformClick()
+                                  RenbeFen.My.Forms.frmBonus.cmdHauteurAzimut.PerformClick()
+                                  Dim c = RenbeFen.My.Forms.frmCooHorizontales
+                                  Assert.True(c.optXYStyleDroit.Checked)
+                                  c.cmdCalculAZi.PerformClick()
+                                  Assert.True(c.dgAziHt.RowCount > 50)
+                                  c.cmdImprimerAzimut.PerformClick()
+                                  c.cmdCalculHt.PerformClick()
+                                  c.cmdImprimerHauteurs.PerformClick()
+                                  ci.cmdBonus.PerformClick()
+                                  RenbeFen.My.Forms.frmBonus.cmdSidérales.PerformClick()
+                                  Dim s = RenbeFen.My.Forms.frmHeuresSidérales
+                                  s.cmdCalculerInac.PerformClick()
+                                  Assert.Equal(15, s.dgSidérales1.RowCount)
+                                  s.cmdImprimer.PerformClick()
+                                  ci.cmdEpaisseur.PerformClick()
+                                  Dim e = RenbeFen.My.Forms.frmEpaisseurDuStyle
+                                  e.txtEpaisseur.Text = "0"
+                                  e.cmdCalculer.PerformClick()
+                                  Assert.Equal("Valeur nulle.", Ui.Messages.Last())
+                                  e.txtEpaisseur.Text = "0.01"
+                                  e.cmdCalculer.PerformClick()
+                                  Assert.NotEqual("", e.txtX.Text)
+                                  e.cmdImprimer.PerformClick()
+                                  Activer(ci) : ci.cmdQuitter.PerformClick()
+                              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ClockShadowLengthAndHoursForm()
+        Ui.Run(Sub()
+                   Calculé()
+                   RenbeFen.My.Forms.frmUtilitaires.Show() : RenbeFen.My.Forms.frmUtilitaires.cmdHorloge.PerformClick()
+                   Dim h = RenbeFen.My.Forms.frmHorloge
+                   Assert.Equal(Format(Now, "D"), h.txtDate.Text)
+                   RenbeFen.My.Forms.frmUtilitaires.Show() : RenbeFen.My.Forms.frmUtilitaires.cmdOmbreParamètres.PerformClick()
+                   Dim o = RenbeFen.My.Forms.frmOmbreParamètres
+                   Assert.True(o.optParam4.Checked)
+                   o.optParam5.PerformClick()
+                   Assert.Equal(5.0, RenbeFen.Module1.OmbreCoef)
+                   Assert.Equal(0, RenbeFen.My.Forms.frmParamCadran.dgwGrille.ColumnCount)
+                   o.optParam4.PerformClick()
+                   ' With no table yet, the hours form sends to the table settings first.
+                   Dim b = RenbeFen.My.Forms.frmBonus
+                   b.Show()
+                   Assert.Equal("Heures en Temps Universel", b.cmdHTU_HTM.Text)
+                   b.cmdHTU_HTM.PerformClick()
+                   Assert.Equal("AVERTISSEMENT.", Ui.Messages.Single().Trim())
+                   Assert.Equal("Heures en temps universel.", RenbeFen.My.Forms.frmHTU_HTM.Text.Trim())
+                   Assert.True(RenbeFen.My.Forms.frmTableParamètres.Visible)
+               End Sub)
+    End Sub
+End Class
