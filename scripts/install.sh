@@ -1,9 +1,10 @@
 #!/usr/bin/env bash
-# Installs what RenbeFen needs on Debian (run as root): Mono, Xvfb, the French locale, the
+# Installs what RenbeFen needs on Debian (run as root): Mono, Xvfb with a window manager
+# (openbox; the forms close through Form.ActiveForm), xdotool, the French locale, the
 # Liberation fonts in place of Microsoft Sans Serif (the forms are laid out for its metrics), and
 # CUPS with a cups-pdf queue as the default printer, so that each Imprimer writes a PDF.
 set -euo pipefail
-paquets="mono-complete xvfb cups printer-driver-cups-pdf locales xauth fonts-liberation2"
+paquets="mono-complete xvfb cups printer-driver-cups-pdf locales xauth fonts-liberation2 openbox xdotool"
 manque=""
 for p in $paquets; do dpkg -s "$p" >/dev/null 2>&1 || manque="$manque $p"; done
 if [ -n "$manque" ]; then

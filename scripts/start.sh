@@ -8,5 +8,5 @@ dotnet build -nologo -v q src/RenbeFen.vbproj
 if [ -n "${DISPLAY:-}" ]; then
     exec mono src/bin/Debug/net48/RenbeFen.exe
 else
-    exec xvfb-run -a -s "-screen 0 1600x1200x24" mono src/bin/Debug/net48/RenbeFen.exe
+    exec xvfb-run -a -s "-screen 0 1600x1200x24" sh -c 'openbox & exec mono src/bin/Debug/net48/RenbeFen.exe'
 fi
