@@ -23,7 +23,7 @@ Partial Public Class frmDessiner
     ''' taking them in numeric order. Example: with 1, 2 and 5 selected, presses show 1, 2, 5, 1, 2,
     ''' 5 and so on.
     ''' </summary>
-    Private Sub frmDessiner_KeyPress(sender As Object, e As KeyPressEventArgs) 'CadranBrut
+    Private Sub frmDessiner_KeyPress(sender As Object, e As KeyPressEventArgs) Handles MyBase.KeyPress 'CadranBrut
 
         ' test is always True here, so only the display flags decide which block runs.
         Dim test As Boolean = True

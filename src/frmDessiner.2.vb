@@ -7,7 +7,7 @@ Partial Public Class frmDessiner
     ''' declination block and the top particular-hours menus, menus are only ever enabled or renamed
     ''' here. When a flag is false, the earlier state stays.
     ''' </summary>
-    Private Sub frmDessiner_Load(sender As Object, e As EventArgs)
+    Private Sub frmDessiner_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Each Paint handler is attached here at Load. Controls added later sit behind those added
         ' earlier in the z-order, so where these boxes overlap, picBase is in front.
         AddHandler picBase.Paint, AddressOf picBase_Paint
