@@ -1,0 +1,101 @@
+''' <summary>
+''' The views of the épure (frmDessiner) painted on a Bitmap: a wall at 48°N 2°E declining 10° east
+''' with a style of 0.1 m, computed on the main form and drawn by the épure's menus.
+''' </summary>
+Public Class DessinerPaintTests
+    Implements IDisposable
+
+    ''' <summary>Closes the épure and the table form, so that the next test loads them anew.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui.Run(Sub()
+                   For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) TypeOf x Is RenbeFen.frmDessiner OrElse TypeOf x Is RenbeFen.frmTableParamètres).ToList()
+                       f.Close()
+                   Next
+                   Application.DoEvents()
+               End Sub)
+    End Sub
+
+    ''' <summary>Computes the dial, then opens the épure with the raw data drawn.</summary>
+    Private Shared Function Epure(Optional avant As Action(Of RenbeFen.frmParamCadran) = Nothing) As RenbeFen.frmDessiner
+        Dim f = Ui.Principal()
+        Ui.Saisir(f, "48", "2", "10")
+        f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Est"
+        f.cmdCalculer.PerformClick()
+        If avant IsNot Nothing Then avant(f)
+        f.cmdEpure.PerformClick()
+        Dim d = RenbeFen.My.Forms.frmDessiner
+        d.mnuDonnéesBrutes.PerformClick()
+        Return d
+    End Function
+
+    ''' <summary>The named view of the épure painted on a Bitmap, once it is the one shown.</summary>
+    Private Shared Function Image(d As RenbeFen.frmDessiner, nom As String) As Bitmap
+        Dim p = d.Controls(nom)
+        Assert.True(p.Visible)
+        Dim b As New Bitmap(p.Width, p.Height)
+        p.DrawToBitmap(b, New Rectangle(0, 0, b.Width, b.Height))
+        Return b
+    End Function
+
+    <Fact>
+    Public Sub RawDataPaintsTheColouredDeclinationsAndTheHourLines()
+        Ui.Run(Sub()
+                   Dim d = Epure()
+                   d.mnuDécliColor.PerformClick()
+                   Dim b = Image(d, "picBase")
+                   ' White hour lines, and the December column of the circles in blue.
+                   Assert.True(Inaccessible.Contient(b, Color.White))
+                   Assert.True(Inaccessible.Contient(b, Color.FromArgb(0, 0, 255)))
+                   Assert.Equal("Données brutes", d.lblCadranType.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FocusOnTheMeanTimeMeridianPaintsItsCurve()
+        Ui.Run(Sub()
+                   Dim d = Epure(Sub(f) f.cmdMéridienne.PerformClick())
+                   d.mnuEffacerMéridienneTM.PerformClick()
+                   d.mnuFocusMéri.PerformClick()
+                   Dim b = Image(d, "picMéridienne")
+                   Dim milieu = RenbeFen.Module2.MHP(RenbeFen.Module2.upMHP \ 2)
+                   Assert.True(Inaccessible.Contient(b, Color.FromArgb(milieu.R, milieu.V, milieu.B)))
+                   Assert.Equal("Focus sur la méridienne de temps moyen", d.lblCadranType.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FocusOnTheLegalHourPaintsItsCurve()
+        Ui.Run(Sub()
+                   Dim d = Epure(Sub(f)
+                                     f.txtHLégale.Text = "14" : f.txtMLégales.Text = "30"
+                                     f.cmdHlégale.PerformClick()
+                                 End Sub)
+                   d.mnuDessinerLégale.PerformClick()
+                   d.mnuFocusHeureLégale.PerformClick()
+                   Dim b = Image(d, "picFocus")
+                   Dim milieu = RenbeFen.Module2.LgHP(RenbeFen.Module2.upLgHP \ 2)
+                   Assert.True(Inaccessible.Contient(b, Color.FromArgb(milieu.R, milieu.V, milieu.B)))
+                   Assert.Equal("Heure en Temps Universel:  14h.30mn.", d.lblCadranType.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FocusOnTheTablePaintsItsOutline()
+        Ui.Run(Sub()
+                   Dim d = Epure()
+                   d.mnuTableParamètres.PerformClick()
+                   Dim t = RenbeFen.My.Forms.frmTableParamètres
+                   t.optCentre.PerformClick()
+                   t.txtLargeurTab.Text = "0.3" : t.txtHauteurTab.Text = "0.2" : t.txtCentreBG.Text = "0.15" : t.txtCentreBH.Text = "0.02"
+                   t.CmdCalculer.PerformClick()
+                   t.cmdQuitter.PerformClick()
+                   d.mnuTableDessiner.PerformClick()
+                   d.mnuTableFocus.PerformClick()
+                   Dim b = Image(d, "picTable")
+                   ' The outline and the hour lines are white.
+                   Assert.True(Inaccessible.Contient(b, Color.White))
+                   Assert.True(Ui.PixelsDessinés(b) > 1000)
+                   Assert.Equal("Table du cadran", d.lblCadranType.Text)
+               End Sub)
+    End Sub
+End Class
