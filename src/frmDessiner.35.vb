@@ -207,14 +207,15 @@ Partial Public Class frmDessiner
 
     ''' <summary>
     ''' Colour of declination column k (2 to 8): blue to red in the north, red to blue in the
-    ''' south, where pastilles take the northern colours in reverse order. Neither hemisphere flag
-    ''' gives no colour.
+    ''' south, where pastilles take the northern colours in reverse order. Another column, or
+    ''' neither hemisphere flag, gives no colour.
     ''' </summary>
     Private Function RampeDécli(k As Integer, Pastille As Boolean) As Color
         Dim Nord() As Color = {Color.FromArgb(0, 0, 255), Color.FromArgb(59, 175, 255), Color.FromArgb(116, 255, 226),
             Color.FromArgb(168, 255, 173), Color.FromArgb(225, 255, 114), Color.FromArgb(255, 166, 56), Color.FromArgb(255, 0, 0)}
         Dim Sud() As Color = {Color.FromArgb(255, 0, 0), Color.FromArgb(255, 175, 59), Color.FromArgb(226, 255, 116),
             Color.FromArgb(173, 255, 168), Color.FromArgb(114, 255, 225), Color.FromArgb(56, 166, 255), Color.FromArgb(0, 0, 255)}
+        If k < 2 Or k > 8 Then Return Color.Empty
         If FlagHemiSud = True And Pastille = True Then Return Nord(8 - k)
         If FlagHemiSud = True Then Return Sud(k - 2)
         If FlagHemiNord = True Then Return Nord(k - 2)

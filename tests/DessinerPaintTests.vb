@@ -80,9 +80,10 @@ Public Class DessinerPaintTests
     End Sub
 
     <Fact>
-    Public Sub FocusOnTheTablePaintsItsOutline()
+    Public Sub FocusOnTheTablePaintsItsOutlineAndColouredPoints()
         Ui.Run(Sub()
                    Dim d = Epure()
+                   d.mnuDécliColor.PerformClick()
                    d.mnuTableParamètres.PerformClick()
                    Dim t = RenbeFen.My.Forms.frmTableParamètres
                    t.optCentre.PerformClick()
@@ -92,9 +93,10 @@ Public Class DessinerPaintTests
                    d.mnuTableDessiner.PerformClick()
                    d.mnuTableFocus.PerformClick()
                    Dim b = Image(d, "picTable")
-                   ' The outline and the hour lines are white.
+                   ' The outline and the hour lines in white; the December points in blue, while the
+                   ' table's unused slots (column 0) take no colour.
                    Assert.True(Inaccessible.Contient(b, Color.White))
-                   Assert.True(Ui.PixelsDessinés(b) > 1000)
+                   Assert.True(Inaccessible.Contient(b, Color.FromArgb(0, 0, 255)))
                    Assert.Equal("Table du cadran", d.lblCadranType.Text)
                End Sub)
     End Sub
