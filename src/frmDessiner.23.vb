@@ -96,6 +96,13 @@ Partial Public Class frmDessiner
             pyc = (Décal / 2) + ((maxY + minY) / 2) * A4
         End If
 
+        ' Sheet turned a quarter turn by pd_ImprimeFocusTablePaysage: the scale of the landscape prints.
+        If FormatPage > 1 Then
+            ÉchellePaysage(FormatPapier, Décal)
+            pxc = ((FormatPapier / 2) - ((maxX + minX) / 2) * A4) - largeurTexte
+            pyc = (Décal / 2) + ((maxY + minY) / 2) * A4
+        End If
+
         '''''''''''''' initialisation Pen gris avant-plan
         Dim pgris5 As New Pen(Color.Gray, 0.5)
         Dim pgris10 As New Pen(Color.Gray, 1)
