@@ -673,7 +673,6 @@ Partial Public Class frmDessiner
             GrImpHTU.DrawLine(Pen1k, p7, p8)
             GrImpHTU.DrawLine(Pen1k, p9, p10)
         Next
-        GrImpHTU.Dispose()
         picHTU_HML.Focus()
 
         Me.BringToFront()

@@ -908,7 +908,6 @@ Billeta:
 
         End If
 
-        g.Dispose()
         ' Focus goes back to the picture box, and the form comes to the front after the page is
         ' drawn.
         picMéridienne.Focus()

@@ -742,9 +742,7 @@ ExitLégal:
                 g.DrawRectangle(pbEcliptiqueNord, RectangleAni)
             Next i
         End If
-        ' No drawing on g may follow this line. ev.HasMorePages is left at its default False, so
-        ' the document prints as a single page.
-        g.Dispose() 'Ajouter pour ne pas consommer toute les ressources lors d'un trop grand nombre d'impression
+        ' ev.HasMorePages is left at its default False, so the document prints as a single page.
         ' Focus returns to the picture box and the form comes back in front after printing.
         picFocus.Focus()
         Me.BringToFront()

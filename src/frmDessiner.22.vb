@@ -163,7 +163,6 @@ Partial Public Class frmDessiner
         g.DrawString("Style droit = " + Format(StStSt(6).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, x, y - wss, StrgFmt)
 
 
-        g.Dispose()
         ' After the page is drawn, focus goes back to the preview and the form is brought to the
         ' front.
         picStyle.Focus()
@@ -413,7 +412,6 @@ Partial Public Class frmDessiner
             g.DrawLine(penFusChainOrange, StrcoCy(0), StrcoCy(1))
         Next
 
-        g.Dispose()
         picStyle.Focus()
         Me.BringToFront()
 

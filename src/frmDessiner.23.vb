@@ -1792,7 +1792,6 @@ Partial Public Class frmDessiner
         Next
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 
-        g.Dispose()
 
         ' set focus to table
         picTable.Focus()

@@ -519,7 +519,6 @@ Partial Public Class frmDessiner
         Next j
 
         '                lancer l'impression
-        Graphique.Dispose()
         'barre hor.: la redessiner avant son impression
         picHS.Focus()   'Refresh() la rend invisible en mode portrait
         Me.BringToFront()

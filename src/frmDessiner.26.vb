@@ -516,7 +516,6 @@ Partial Public Class frmDessiner
         Next
 
         '-----------------
-        RG.Dispose()
         picCH.Focus()
         Me.BringToFront()
 

@@ -2472,7 +2472,6 @@ Partial Public Class frmDessiner
             g.DrawString(lblTable.Text + "               " + lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne + 3, interligne * 2, Ecr)
         End If
 
-        g.Dispose()
         ' After printing, focus goes back to picBase and this form is brought to the front.
         picBase.Focus()
         Me.BringToFront()

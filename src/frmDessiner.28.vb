@@ -1330,7 +1330,6 @@ Partial Public Class frmDessiner
             End If
         End If
 
-        Gr.Dispose()
 
         picMéridienne.Focus()
 

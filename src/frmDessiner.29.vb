@@ -213,7 +213,6 @@ Partial Public Class frmDessiner
         ' This label uses no StringFormat, so it prints horizontally.
         Graph.DrawString("Style droit = " + Format(StStSt(6).x2, "0.0000"), New System.Drawing.Font("Arial", 8), Brushes.Black, New System.Drawing.PointF(pt.X - p, pt.Y - hPolice))
 
-        Graph.Dispose()
         picStyle.Focus()
         Me.BringToFront()
     End Sub

@@ -1255,7 +1255,6 @@ Partial Public Class frmDessiner
             Next
         End If
         '-----------------------------
-        g.Dispose()
         ' After the page is drawn, focus and the form are brought back, so the dial window stays
         ' in front once the print is done.
         picFocus.Focus()

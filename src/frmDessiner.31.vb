@@ -813,8 +813,6 @@ Partial Public Class frmDessiner
             ' smaller page x.
             g.DrawString(DssSty(i).Sd, New Font("Arial", 8), Brushes.Black, New PointF(m3, m4), Fmt)
         Next i
-        'Ferme l'objet Graphics et libère de la mémoire
-        g.Dispose()
         'la table étant dessinée on bloque le focus sur le Picturebox Impresssion...
         picHTU_HML.Focus()
         Me.BringToFront()

@@ -373,7 +373,6 @@ Partial Public Class frmDessiner
         page.DrawString("Heures babyloniques", New Font("Arial", 8), Brushes.Turquoise, LabelX - fontheightTitre * 2, LabelY - Lignes * 5.8, vertical)
 
 
-        page.Dispose()
 
         ' After printing, focus returns to the preview picture and the form is brought back to the
         ' front.

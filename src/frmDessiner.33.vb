@@ -649,7 +649,6 @@ Partial Public Class frmDessiner
             z33 = Len("Heures sidérales.") / 2
             _graphic.DrawString("Heures sidérales.", New Font("Arial", 8), Brushes.DodgerBlue, New PointF(u1 - (HauteurCaractères * 2), r1 - (z33 * 5.8)), strForm)
         End If
-        _graphic.Dispose()
         Me.picHS.Focus()
         Me.BringToFront()
     End Sub

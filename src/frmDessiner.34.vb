@@ -917,7 +917,6 @@ Partial Public Class frmDessiner
                         CSng(ycsp - PasP * 5.8), drawFormat)
         End If
 
-        gr.Dispose()
 
         ' Thread de contrôle du clavier
         picCH.Focus()
