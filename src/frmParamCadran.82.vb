@@ -12,7 +12,6 @@ Partial Public Class frmParamCadran
         lblOrdre1.Visible = False
         ' Le message des heures moyennes locales sera de nouveau affiché après la méridienne.
         flagHeureLégale = False
-        flagMeridienne = True
 
         If FlagHemiNord Then
             MéridienneTMNORDSud()
