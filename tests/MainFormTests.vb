@@ -7,20 +7,6 @@ Imports RenbeFen.Module1
 ''' 48° N, 2° E declining 10° east, style and report 0.1 m, computed first.
 ''' </summary>
 Public Class MainFormTests
-    Implements IDisposable
-
-    ''' <summary>
-    ''' Lets the form repaint after the windows and message boxes a test opened, so no paint is
-    ''' under way when the test run ends (Mono then fails to unload the test domain).
-    ''' </summary>
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Ui.Run(Sub()
-                   For k = 1 To 20
-                       Application.DoEvents()
-                       Threading.Thread.Sleep(20)
-                   Next
-               End Sub)
-    End Sub
 
     Private Shared Function Calculé() As RenbeFen.frmParamCadran
         Dim f = Ui.Principal()

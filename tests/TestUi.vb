@@ -24,7 +24,7 @@ Public NotInheritable Class Ui
         t.IsBackground = True
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
-        prêt.WaitOne()
+        If Not prêt.WaitOne(60000) Then Throw New InvalidOperationException("The UI thread did not start (no X display?).")
         Return c
     End Function
 
@@ -44,6 +44,11 @@ Public NotInheritable Class Ui
                                minuterie.Stop()
                                minuterie.Dispose()
                                Réponse = DialogResult.OK
+                               ' The forms repaint now, not while the test run ends (Mono then fails to unload the test domain).
+                               For k = 1 To 10
+                                   Application.DoEvents()
+                                   Thread.Sleep(10)
+                               Next
                            End Try
                        End Sub)
     End Sub
