@@ -11,7 +11,7 @@ log=/tmp/renbefen-tests.log
 # is then made once more. A run that ends with its summary is never repeated.
 for essai in 1 2; do
     set +e
-    timeout 900 xvfb-run -a -s "-screen 0 1600x1200x24" sh -c 'openbox & exec mono "$0" tests/bin/Debug/net48/RenbeFen.Tests.dll -noshadow -parallel none' "$runner" > "$log" 2>&1
+    timeout 600 xvfb-run -a -s "-screen 0 1600x1200x24" sh -c 'openbox & exec mono "$0" tests/bin/Debug/net48/RenbeFen.Tests.dll -noshadow -parallel none' "$runner" > "$log" 2>&1
     code=$?
     set -e
     cat "$log"
