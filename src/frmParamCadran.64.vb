@@ -5,9 +5,10 @@ Partial Public Class frmParamCadran
     ''' <summary>
     ''' Fills HeureXY (hour lines), TA to TG (one point table per column) and DcliXY (markers for
     ''' fractional hours) from lgHr. The steps run in a fixed order: hour lines, then the seven
-    ''' tables, then the bounds, then markers sized from those bounds.
+    ''' tables, then the bounds, then markers sized from those bounds. For the northern
+    ''' hemisphere (nord) the south face and the meridional wall scan the columns from A to G.
     ''' </summary>
-    Private Sub FiltreHeuresSolairesSUD()
+    Private Sub FiltreHeuresSolaires(nord As Boolean)
 
         Dim itt, ih, jj As Int32
 
@@ -73,8 +74,8 @@ Partial Public Class frmParamCadran
 
                 ' Starts from G and tests F down to B. Once one of them exceeds the running value,
                 ' the value becomes PtocMax, and the later tests compare against PtocMax. A
-                ' replaces the result only if it is larger still.
-                If (flagSud Or flagMéridional) Then
+                ' replaces the result only if it is larger still. In the north, see the next block.
+                If (flagSud Or flagMéridional) And Not nord Then
                     omb = gx
                     If omb < fx Then omb = lgHr(itt).PtocMax
                     If omb < ex Then omb = lgHr(itt).PtocMax
@@ -85,7 +86,7 @@ Partial Public Class frmParamCadran
                 End If
 
 
-                If (flagMatinSoir And flagMatin) Then
+                If (flagMatinSoir And flagMatin) Or ((flagSud Or flagMéridional) And nord) Then
 
                     ' Same scheme as the south face but scanned the other way: it starts from A,
                     ' tests B to F against PtocMax and lets G win last.
