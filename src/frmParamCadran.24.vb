@@ -6,9 +6,11 @@ Partial Public Class frmParamCadran
     ''' LgMinTrans2 to LgMaxTrans2. Each range gets three passes: EqTpHL entries 1 to 48, entries 48
     ''' to 96, and one hour-label point per hour at a fixed declination. A point that fails any test
     ''' is stored as X = 0, Y = 0, so a real point at the origin cannot be told apart from a
-    ''' rejected one.
+    ''' rejected one. Facing north-east (faceEst), the first range keeps its points with Xp < 0
+    ''' only above -St / 2 and the second range keeps those with Xp > 0 at any height; facing
+    ''' north-west it is the other way round.
     ''' </summary>
-    Private Sub HeuresLégalesHémiNORDfaceNORDOUEST2Plageshh()
+    Private Sub HeuresLégalesHémiNORDfaceNORD2Plageshh(faceEst As Boolean)
 
         ' Every degree/radian conversion in this method uses this constant, not Math.PI.
         Const Pi As Double = 3.14159265358979
@@ -332,7 +334,7 @@ Partial Public Class frmParamCadran
                         LgHPhh(iH, iP).Y = 0
                     End If
                     ' In this range only points with Xp of 0 or more are kept.
-                    If Xp < 0 Then     'Rajoute
+                    If Xp < 0 And (Not faceEst Or Yp > -St / 2) Then     'Rajoute
                         LgHPhh(iH, iP).X = 0
                         LgHPhh(iH, iP).Y = 0
                     End If
@@ -508,7 +510,7 @@ Partial Public Class frmParamCadran
                         lgEAhh(iH, iP2).Y = 0
                     End If
 
-                    If Xp < 0 Then     'Rajoute
+                    If Xp < 0 And (Not faceEst Or Yp > -St / 2) Then     'Rajoute
                         lgEAhh(iH, iP2).X = 0
                         lgEAhh(iH, iP2).Y = 0
                     End If
@@ -610,7 +612,7 @@ Partial Public Class frmParamCadran
                     NHH(iH).x = 0
                     NHH(iH).y = 0
                 End If
-                If Xp < 0 Then     'Bordement sous le Sstyle
+                If Xp < 0 And (Not faceEst Or Yp > -St / 2) Then     'Bordement sous le Sstyle
                     NHH(iH).Heure = Nothing
                     NHH(iH).x = 0
                     NHH(iH).y = 0
@@ -834,7 +836,7 @@ Partial Public Class frmParamCadran
 
                     ' In this range a point with positive Xp survives only when Yp is at most -St
                     ' / 2.
-                    If Xp > 0 And Yp > -St / 2 Then
+                    If Xp > 0 And (faceEst Or Yp > -St / 2) Then
                         LgHPhh2(iH, iP).X = 0
                         LgHPhh2(iH, iP).Y = 0
                     End If
@@ -1005,7 +1007,7 @@ Partial Public Class frmParamCadran
                         lgEAhh2(iH, iP2).X = 0
                         lgEAhh2(iH, iP2).Y = 0
                     End If
-                    If Xp > 0 And Yp > -St / 2 Then
+                    If Xp > 0 And (faceEst Or Yp > -St / 2) Then
                         lgEAhh2(iH, iP2).X = 0
                         lgEAhh2(iH, iP2).Y = 0
                     End If
@@ -1109,7 +1111,7 @@ Partial Public Class frmParamCadran
                     NHH2(iH).y = 0
                 End If
 
-                If Xp > 0 And Yp > -St / 2 Then
+                If Xp > 0 And (faceEst Or Yp > -St / 2) Then
                     NHH2(iH).Heure = Nothing
                     NHH2(iH).x = 0
                     NHH2(iH).y = 0
