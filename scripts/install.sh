@@ -1,8 +1,9 @@
 #!/usr/bin/env bash
 # Installs what RenbeFen needs on Debian (run as root): Mono, Xvfb with a window manager
-# (openbox; the forms close through Form.ActiveForm), xdotool, the French locale, the
-# Liberation fonts in place of Microsoft Sans Serif (the forms are laid out for its metrics), and
-# CUPS with a cups-pdf queue as the default printer, so that each Imprimer writes a PDF.
+# (openbox; the forms close through Form.ActiveForm; its configuration puts every window in the
+# layer of the TopMost forms, so that a newly opened form comes in front), xdotool, the French
+# locale, the Liberation fonts in place of Microsoft Sans Serif (the forms are laid out for its
+# metrics), and CUPS with a cups-pdf queue as the default printer, so that each Imprimer writes a PDF.
 set -euo pipefail
 paquets="mono-complete xvfb cups printer-driver-cups-pdf locales xauth fonts-liberation2 openbox xdotool"
 manque=""
@@ -24,6 +25,9 @@ if [ ! -f /etc/fonts/conf.d/60-renbefen.conf ]; then
 </fontconfig>
 XML
     fc-cache -f >/dev/null
+fi
+if ! grep -q '<application class="\*">' /etc/xdg/openbox/rc.xml; then
+    sed -i 's|^</applications>|  <application class="*"><layer>above</layer></application>\n&|' /etc/xdg/openbox/rc.xml
 fi
 pgrep -x cupsd >/dev/null || /usr/sbin/cupsd
 for i in $(seq 20); do lpstat -r >/dev/null 2>&1 && break; sleep 0.5; done
