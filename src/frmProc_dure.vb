@@ -298,13 +298,15 @@ Public Class frmProcédure
         End If
         Tx2 = A1 : Tx3 = A2
 
-        ' The sign is read from the minutes part alone and then applied to the whole value.
+        ' The sign is read from the minutes part (as text for "-0", which Val reads as 0) and then
+        ' applied to the whole value.
         If Val(Tx2) >= 0 Then
             FlagSig = False
         End If
         If Val(Tx2) < 0 Then
             FlagSig = True
         End If
+        If Tx2 = "-0" Then FlagSig = True
 
         ' One minute of time is 0.25° and one second is 1/240°. Example: 14 min 20 s gives 3.5° +
         ' 0.0833° = 3.5833°.
@@ -329,6 +331,7 @@ Public Class frmProcédure
         If Val(Tx2) < 0 Then
             FlagSig = True
         End If
+        If Tx2 = "-0" Then FlagSig = True
 
         CorOutRad = ((Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs(Val(Tx3) / 60 * 15 / 60))) * JP_DDR
         If FlagSig = True Then CorOutRad = -CorOutRad

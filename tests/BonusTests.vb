@@ -152,6 +152,30 @@ Public Class BonusTests
     End Sub
 
     <Fact>
+    Public Sub MeridianTimeKeepsTheSignOfACorrectionUnderOneMinute()
+        Ui.Run(Sub()
+                   Calculé()
+                   Dim u = RenbeFen.My.Forms.frmUtilitaires
+                   u.Show() : u.cmdDéclinaison.PerformClick()
+                   RenbeFen.My.Forms.FrmDéclimur.cmdProcédure.PerformClick()
+                   Dim p = RenbeFen.My.Forms.frmProcédure
+                   p.lblEstOuest.Text = "   Est   "
+                   p.cmbJours.Text = "18" : p.cmbMois.Text = "Avril" : p.txtDeg.Text = "2" : p.txtMin.Text = "21" : p.txtSec.Text = "0"
+                   p.cmdCalculer.PerformClick()
+                   ' The sun at 12h UT on 18 April 2018, the table's year (6682 days after J2000), from the almanac's
+                   ' low-precision formulas: the equation of time, signed as the table signs it (+14m in February),
+                   ' is its right ascension less its mean longitude, about -38 s.
+                   Dim n = 6682.0, L = 280.46 + 0.9856474 * n, g = (357.528 + 0.9856003 * n) * Math.PI / 180
+                   Dim λ = (L + 1.915 * Math.Sin(g) + 0.02 * Math.Sin(2 * g)) * Math.PI / 180, ε = (23.439 - 0.0000004 * n) * Math.PI / 180
+                   Dim eqt = Math.IEEERemainder(Math.Atan2(Math.Cos(ε) * Math.Sin(λ), Math.Cos(λ)) * 180 / Math.PI - L, 360) * 240
+                   ' 12h less 2°21' (9m24s) plus the equation of time.
+                   Dim t = p.txtMériCad.Text.Split("."c)
+                   p.cmdQuitter.PerformClick()
+                   Assert.InRange(Val(t(0)) * 3600 + Val(t(1)) * 60 + Val(t(2)), 43200 - 564 + eqt - 10, 43200 - 564 + eqt + 10)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PrintsTheConstructionAdviceTheGuideAndTheInaccessibleCentreNotes()
         Imprimés(4, Sub()
                                   Calculé()
