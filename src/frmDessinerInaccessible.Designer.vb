@@ -1025,7 +1025,7 @@ Partial Class frmDessinerInaccessible
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        AutoSize = True
+        AutoSize = False
         Me.BackColor = Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(45, Byte), Integer), CType(CType(48, Byte), Integer))
         ClientSize = New Size(1069, 746)
         Me.Controls.Add(picHTU_HML)

@@ -100,4 +100,19 @@ Public Class DessinerPaintTests
                    Assert.Equal("Table du cadran", d.lblCadranType.Text)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub TheMaximizedMenuBarShowsItsLastMenus()
+        Ui.Run(Sub()
+                   Dim d = Epure()
+                   ' The menu bar follows the maximized window, not the designed size, once the
+                   ' window manager has maximized it.
+                   For k = 1 To 200
+                       If d.mnuCoorHorizontales.Visible Then Exit For
+                       Application.DoEvents() : Threading.Thread.Sleep(10)
+                   Next
+                   Assert.True(d.mnuSidérales.Visible)
+                   Assert.True(d.mnuCoorHorizontales.Visible)
+               End Sub)
+    End Sub
 End Class
