@@ -171,11 +171,12 @@ Partial Public Class FrmCentreInaccessible
             ' Atab ends in (-π, 0].
             If Atab > 0 Then
                 Atab = -(3.14159265358979 - Atab)
-                Azimuth = 3.14159265358979 - Atab
             End If
 
-            If Atab > 0 Then
-                Azimuth = Atab
+            If Atab >= 0 Then
+                Azimuth = 3.14159265358979 + Atab
+            Else
+                Azimuth = 2 * 3.14159265358979 + Atab
             End If
 
             'Azimuth TaBord

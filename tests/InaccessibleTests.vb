@@ -261,6 +261,48 @@ Public Class InaccessibleCentreTests
                    Assert.Equal(0, RenbeFen.Module1.LigneTab)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub LegalHourOfANorthWestWallPutsTheDateOnItsShadowLine()
+        Ui.Run(Sub()
+                   ' Toulouse, a wall declining 92° west; a table 0.6 x 0.6 whose straight style, 0.1 m
+                   ' high, has its foot at (0.43, 0.48) of the frame.
+                   Dim f = Ui.Principal()
+                   Ui.Saisir(f, "43", "1", "92", "0.2")
+                   f.txtLatMin.Text = "36" : f.txtLongMin.Text = "26"
+                   f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Ouest"
+                   f.cmdCalculer.PerformClick()
+                   Dim ci = RenbeFen.My.Forms.FrmCentreInaccessible
+                   ci.cmdParamètrerLaTable.PerformClick()
+                   Dim t = RenbeFen.My.Forms.frmTableParamètres
+                   t.txtLargeurTab.Text = "0.6" : t.txtHauteurTab.Text = "0.6" : t.txtDSTBG.Text = "0.45" : t.txtDSTBH.Text = "0.1"
+                   t.CmdCalculer.PerformClick()
+                   t.cmdQuitter.PerformClick()
+                   ci.optStyleDroit.PerformClick()
+                   ci.txtStyleDroit.Text = "0.1"
+                   ci.cmdCalculer.PerformClick()
+                   ci.txtHLégale.Text = "15" : ci.txtMLégales.Text = "0"
+                   ci.cmdHLégale.PerformClick()
+                   ' On 22 December 15h00 is 15h07m11s solar, 46.80° past noon, the sun at -23°26'.
+                   Dim d = RenbeFen.Module1.EqTpHL(1)
+                   Assert.Equal("- 07m 11s", d.EqCorrection)
+                   Dim φ = 43.6 * Math.PI / 180, mur = 92 * Math.PI / 180
+                   Dim H = (45 + 7 / 4 + 11 / 240) * Math.PI / 180, δ = -(23 + 26 / 60) * Math.PI / 180
+                   ' The sun towards east, north and up, then along the wall's outward normal and its
+                   ' rightward side.
+                   Dim e = -Math.Cos(δ) * Math.Sin(H), n = Math.Cos(φ) * Math.Sin(δ) - Math.Sin(φ) * Math.Cos(δ) * Math.Cos(H)
+                   Dim u = Math.Sin(φ) * Math.Sin(δ) + Math.Cos(φ) * Math.Cos(δ) * Math.Cos(H)
+                   Dim sN = -e * Math.Sin(mur) - n * Math.Cos(mur), sX = e * Math.Cos(mur) - n * Math.Sin(mur)
+                   ' The shadow of the style's tip, and the centre, where the polar axis through the tip
+                   ' meets the wall: the date's line joins them.
+                   Dim x = 0.43 - 0.1 * sX / sN, y = 0.48 - 0.1 * u / sN
+                   Dim k = 0.1 / (-Math.Cos(φ) * Math.Cos(mur))
+                   Dim xC = 0.43 + k * Math.Cos(φ) * Math.Sin(mur), yC = 0.48 - k * Math.Sin(φ)
+                   Dim écart = Function(px As String, py As String) Math.Abs((CDbl(px) - x) * (yC - y) - (CDbl(py) - y) * (xC - x)) / Math.Sqrt((xC - x) ^ 2 + (yC - y) ^ 2)
+                   Assert.InRange(écart(d.Ax, d.Ay), 0, 0.0002)
+                   Assert.InRange(écart(d.Bx, d.By), 0, 0.0002)
+               End Sub)
+    End Sub
 End Class
 
 Public Class InaccessibleDrawingTests
