@@ -831,7 +831,7 @@ Partial Class frmDessinerInaccessible
         picBaseInaccessible.Location = New Point(1, 25)
         picBaseInaccessible.Name = "picBaseInaccessible"
         picBaseInaccessible.Size = New Size(1065, 689)
-        picBaseInaccessible.SizeMode = PictureBoxSizeMode.AutoSize
+        picBaseInaccessible.SizeMode = PictureBoxSizeMode.Normal
         picBaseInaccessible.TabIndex = 7
         picBaseInaccessible.TabStop = False
         picBaseInaccessible.Visible = False
@@ -844,7 +844,7 @@ Partial Class frmDessinerInaccessible
         picCooHori.Location = New Point(1, 25)
         picCooHori.Name = "picCooHori"
         picCooHori.Size = New Size(1065, 689)
-        picCooHori.SizeMode = PictureBoxSizeMode.AutoSize
+        picCooHori.SizeMode = PictureBoxSizeMode.Normal
         picCooHori.TabIndex = 8
         picCooHori.TabStop = False
         picCooHori.Visible = False
@@ -857,7 +857,7 @@ Partial Class frmDessinerInaccessible
         picSidéralesInac.Location = New Point(1, 25)
         picSidéralesInac.Name = "picSidéralesInac"
         picSidéralesInac.Size = New Size(1065, 689)
-        picSidéralesInac.SizeMode = PictureBoxSizeMode.AutoSize
+        picSidéralesInac.SizeMode = PictureBoxSizeMode.Normal
         picSidéralesInac.TabIndex = 9
         picSidéralesInac.TabStop = False
         picSidéralesInac.Visible = False
@@ -870,7 +870,7 @@ Partial Class frmDessinerInaccessible
         picStyle.Location = New Point(1, 25)
         picStyle.Name = "picStyle"
         picStyle.Size = New Size(1065, 689)
-        picStyle.SizeMode = PictureBoxSizeMode.AutoSize
+        picStyle.SizeMode = PictureBoxSizeMode.Normal
         picStyle.TabIndex = 10
         picStyle.TabStop = False
         '
@@ -882,7 +882,7 @@ Partial Class frmDessinerInaccessible
         picTemporairesInac.Location = New Point(1, 25)
         picTemporairesInac.Name = "picTemporairesInac"
         picTemporairesInac.Size = New Size(1065, 689)
-        picTemporairesInac.SizeMode = PictureBoxSizeMode.AutoSize
+        picTemporairesInac.SizeMode = PictureBoxSizeMode.Normal
         picTemporairesInac.TabIndex = 11
         picTemporairesInac.TabStop = False
         picTemporairesInac.Visible = False
@@ -907,7 +907,7 @@ Partial Class frmDessinerInaccessible
         picItaliquesInac.Location = New Point(1, 25)
         picItaliquesInac.Name = "picItaliquesInac"
         picItaliquesInac.Size = New Size(1065, 689)
-        picItaliquesInac.SizeMode = PictureBoxSizeMode.AutoSize
+        picItaliquesInac.SizeMode = PictureBoxSizeMode.Normal
         picItaliquesInac.TabIndex = 13
         picItaliquesInac.TabStop = False
         picItaliquesInac.Visible = False
@@ -920,7 +920,7 @@ Partial Class frmDessinerInaccessible
         picAAAinac.Location = New Point(1, 25)
         picAAAinac.Name = "picAAAinac"
         picAAAinac.Size = New Size(1065, 689)
-        picAAAinac.SizeMode = PictureBoxSizeMode.AutoSize
+        picAAAinac.SizeMode = PictureBoxSizeMode.Normal
         picAAAinac.TabIndex = 14
         picAAAinac.TabStop = False
         '
@@ -945,7 +945,7 @@ Partial Class frmDessinerInaccessible
         picTemporaires.Location = New Point(1, 25)
         picTemporaires.Name = "picTemporaires"
         picTemporaires.Size = New Size(1065, 689)
-        picTemporaires.SizeMode = PictureBoxSizeMode.AutoSize
+        picTemporaires.SizeMode = PictureBoxSizeMode.Normal
         picTemporaires.TabIndex = 16
         picTemporaires.TabStop = False
         picTemporaires.Visible = False
@@ -958,7 +958,7 @@ Partial Class frmDessinerInaccessible
         picBabyloniques.Location = New Point(1, 25)
         picBabyloniques.Name = "picBabyloniques"
         picBabyloniques.Size = New Size(1065, 689)
-        picBabyloniques.SizeMode = PictureBoxSizeMode.AutoSize
+        picBabyloniques.SizeMode = PictureBoxSizeMode.Normal
         picBabyloniques.TabIndex = 17
         picBabyloniques.TabStop = False
         picBabyloniques.Visible = False
@@ -971,7 +971,7 @@ Partial Class frmDessinerInaccessible
         picItaliques.Location = New Point(1, 25)
         picItaliques.Name = "picItaliques"
         picItaliques.Size = New Size(1065, 689)
-        picItaliques.SizeMode = PictureBoxSizeMode.AutoSize
+        picItaliques.SizeMode = PictureBoxSizeMode.Normal
         picItaliques.TabIndex = 18
         picItaliques.TabStop = False
         picItaliques.Visible = False
@@ -990,7 +990,7 @@ Partial Class frmDessinerInaccessible
         picMéridienne.Location = New Point(1, 25)
         picMéridienne.Name = "picMéridienne"
         picMéridienne.Size = New Size(1065, 689)
-        picMéridienne.SizeMode = PictureBoxSizeMode.AutoSize
+        picMéridienne.SizeMode = PictureBoxSizeMode.Normal
         picMéridienne.TabIndex = 19
         picMéridienne.TabStop = False
         picMéridienne.Visible = False
@@ -1003,7 +1003,7 @@ Partial Class frmDessinerInaccessible
         picFocusLégales.Location = New Point(1, 25)
         picFocusLégales.Name = "picFocusLégales"
         picFocusLégales.Size = New Size(1065, 689)
-        picFocusLégales.SizeMode = PictureBoxSizeMode.AutoSize
+        picFocusLégales.SizeMode = PictureBoxSizeMode.Normal
         picFocusLégales.TabIndex = 20
         picFocusLégales.TabStop = False
         picFocusLégales.Visible = False
@@ -1016,7 +1016,7 @@ Partial Class frmDessinerInaccessible
         picHTU_HML.Location = New Point(0, 25)
         picHTU_HML.Name = "picHTU_HML"
         picHTU_HML.Size = New Size(1065, 689)
-        picHTU_HML.SizeMode = PictureBoxSizeMode.AutoSize
+        picHTU_HML.SizeMode = PictureBoxSizeMode.Normal
         picHTU_HML.TabIndex = 21
         picHTU_HML.TabStop = False
         picHTU_HML.Visible = False
