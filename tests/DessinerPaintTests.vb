@@ -107,10 +107,7 @@ Public Class DessinerPaintTests
                    Dim d = Epure()
                    ' The menu bar follows the maximized window, not the designed size, once the
                    ' window manager has maximized it.
-                   For k = 1 To 200
-                       If d.mnuCoorHorizontales.Visible Then Exit For
-                       Application.DoEvents() : Threading.Thread.Sleep(10)
-                   Next
+                   Ui.Attendre(Function() d.mnuCoorHorizontales.Visible)
                    Assert.True(d.mnuSidérales.Visible)
                    Assert.True(d.mnuCoorHorizontales.Visible)
                End Sub)

@@ -338,10 +338,7 @@ Public Class InaccessibleDrawingTests
         Ui.Run(Sub()
                    Dim d = Inaccessible.Epure(Inaccessible.Cadran("88"))
                    ' The window manager maximizes the window beyond its designed 1069 x 746.
-                   For k = 1 To 200
-                       If d.ClientSize.Width > 1069 Then Exit For
-                       Application.DoEvents() : Threading.Thread.Sleep(10)
-                   Next
+                   Ui.Attendre(Function() d.ClientSize.Width > 1069)
                    Assert.InRange(d.ClientSize.Width - d.picBaseInaccessible.Right, 0, 10)
                    Assert.InRange(d.ClientSize.Height - d.picBaseInaccessible.Bottom, 0, 60)
                End Sub)

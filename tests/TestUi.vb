@@ -53,6 +53,14 @@ Public NotInheritable Class Ui
                        End Sub)
     End Sub
 
+    ''' <summary>Lets the form work run until the condition holds (the window manager acts meanwhile), two seconds at most.</summary>
+    Public Shared Sub Attendre(condition As Func(Of Boolean))
+        For k = 1 To 200
+            If condition() Then Exit For
+            Application.DoEvents() : Thread.Sleep(10)
+        Next
+    End Sub
+
     ''' <summary>The main form as the program runs it: its default instance, shown, so Load has run.</summary>
     Public Shared Function Principal() As RenbeFen.frmParamCadran
         Dim f = RenbeFen.My.Forms.frmParamCadran
