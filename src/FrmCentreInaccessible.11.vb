@@ -61,12 +61,6 @@ Partial Public Class FrmCentreInaccessible
             ' "-" alors la valeur de la longitude est négative. Sinon la valeur de la longitude
             ' est positive.
 
-            Tx1 = Int(HoAnOM / 15)                      ' C est Ca la conversion de la valeur
-            Tx2 = Int((HoAnOM - Val(Tx1) * 15) * 4)     ' des Heures angulaires Locales Vraies
-            Tx3 = (((HoAnOM - Val(Tx1) * 15) * 60) - Val(Tx2) * 15) * 4 + 0.00000001 ' de la longitude
-            Tx4 = Int(Tx3)
-            EqTpHL(ligne).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
-
             ' Longitude and LgCor are in radians, so the 10° limit is written in radians.
             If Math.Abs(Longitude) <= 10 * 3.14159265358979 / 180 Then
                 Result = (EstOuest) + LgCorDeg              ' Conversion de la valeur de EstOuest
@@ -77,6 +71,12 @@ Partial Public Class FrmCentreInaccessible
             If Math.Abs(Longitude) > 10 * 3.14159265358979 / 180 Then
                 HoAnOM = HeureDemandée - EstOuest
             End If
+
+            Tx1 = Int(HoAnOM / 15)                      ' C est Ca la conversion de la valeur
+            Tx2 = Int((HoAnOM - Val(Tx1) * 15) * 4)     ' des Heures angulaires Locales Vraies
+            Tx3 = (((HoAnOM - Val(Tx1) * 15) * 60) - Val(Tx2) * 15) * 4 + 0.00000001 ' de la longitude
+            Tx4 = Int(Tx3)
+            EqTpHL(ligne).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
 
             ' Conversion de la valeur de Result, si Result > 0
             If Result > 0 Then
@@ -291,12 +291,6 @@ Partial Public Class FrmCentreInaccessible
             ' "-" alors la valeur de la longitude est négative. Sinon la valeur de la longitude
             ' est positive.
 
-            Tx1 = Int(HoAnOM / 15)                      ' C est Ca la conversion de la valeur
-            Tx2 = Int((HoAnOM - Val(Tx1) * 15) * 4)     ' des Heures angulaires Locales Vraies
-            Tx3 = (((HoAnOM - Val(Tx1) * 15) * 60) - Val(Tx2) * 15) * 4 + 0.00000001 ' de la longitude
-            Tx4 = Int(Tx3)
-            EqTpHL(ligne).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
-
             If Math.Abs(Longitude) <= 10 * 3.14159265358979 / 180 Then
                 Result = (EstOuest) + LgCorDeg              ' Conversion de la valeur de EstOuest
                 HoAnOM = HeureDemandée - Result             ' Calcul de l'Heure Angulaire Omogramme
@@ -304,6 +298,12 @@ Partial Public Class FrmCentreInaccessible
             If Math.Abs(Longitude) > 10 * 3.14159265358979 / 180 Then
                 HoAnOM = HeureDemandée - EstOuest
             End If
+
+            Tx1 = Int(HoAnOM / 15)                      ' C est Ca la conversion de la valeur
+            Tx2 = Int((HoAnOM - Val(Tx1) * 15) * 4)     ' des Heures angulaires Locales Vraies
+            Tx3 = (((HoAnOM - Val(Tx1) * 15) * 60) - Val(Tx2) * 15) * 4 + 0.00000001 ' de la longitude
+            Tx4 = Int(Tx3)
+            EqTpHL(ligne).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
 
             ' Conversion de la valeur de Result, si Result > 0
             If Result > 0 Then
