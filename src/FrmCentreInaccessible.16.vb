@@ -427,7 +427,7 @@ Partial Public Class FrmCentreInaccessible
                                     HTempo(j, 0).y1 = 0
 
                                 Else
-                                    If pH + DHxt < 0 Then
+                                    If pH < 0 Or pH + DHxt < 0 Then
                                         HTempo(j, 0).NH = Nothing
                                         HTempo(j, 0).x1 = 0
                                         HTempo(j, 0).y1 = 0
@@ -564,7 +564,7 @@ Partial Public Class FrmCentreInaccessible
                     End If
                     ' For the sunrise line only, leaving the left edge ends the line: the previous
                     ' sample is repeated and becomes the label position.
-                    If j = 0 And XcoordHTempo <= -0.01 Then
+                    If j = 0 And i > 0 And XcoordHTempo <= -0.01 Then
                         HTempo(j, i).x1 = HTempo(j, i - 1).x1
                         HTempo(j, i).y1 = HTempo(j, i - 1).y1
                         HTempo(j, 188).Nx = HTempo(j, i).x1
