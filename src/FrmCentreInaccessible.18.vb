@@ -57,7 +57,7 @@ Partial Public Class FrmCentreInaccessible
                 ' This is the zone's hour angle in radians: Atabmin plus 15 degrees per zone.
                 LGmaxRad = Atabmin * (PI / 180) + Pas * Zone * (PI / 180)
                 CotanLGmin = 1 / Math.Tan(LGminRad)
-                TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
+                TanAtab = CosLat / (CosDec * CotanLGmin + SinDec * SinLat)
                 LGminRad = Math.Atan(TanAtab)
 
                 CotAnHo = 1 / Math.Tan(LGmaxRad)
@@ -337,7 +337,7 @@ Partial Public Class FrmCentreInaccessible
                 LGmaxRad = Atabmin * (PI / 180) + Pas * Zone * (PI / 180)
 
                 CotanLGmin = 1 / Math.Tan(LGminRad)
-                TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
+                TanAtab = CosLat / (CosDec * CotanLGmin + SinDec * SinLat)
                 LGminRad = Math.Atan(TanAtab)
 
                 CotAnHo = 1 / Math.Tan(LGmaxRad)
