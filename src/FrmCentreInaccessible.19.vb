@@ -93,6 +93,7 @@ Partial Public Class FrmCentreInaccessible
                         HItaliq(i1, 0).NH = Nothing
                         HItaliq(i1, 0).x1 = 0
                         HItaliq(i1, 0).y1 = 0
+                        TrouveH = False
                     End If
 
                     If LatInterRad + SmallV < 0 Then
