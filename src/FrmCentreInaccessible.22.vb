@@ -114,6 +114,7 @@ Partial Public Class FrmCentreInaccessible
             If Latitude1 < 180 And Atab < 0 Then Origine = 6.28318530717958
             If Latitude1 <= 180 And Atab >= 0 Then Origine = 3.14159265358979
             If Latitude1 > 180 And Atab < 0 Then Origine = 3.14159265358979
+            If Latitude1 > 180 And Atab >= 0 Then Origine = 0
             Azimuth = Origine + Atab
             'Changement de Repère
             Atab = (-Atab)
