@@ -198,7 +198,7 @@ Private Sub MinutesMTmSUD()
                 MinMer(I).Gy = yPtCalc
             Else
                 ' Si la lg-t-m ne coupe pas la circonférence du cadran
-                MinMer(I).Juin21 = "  >|x|<  "
+                MinMerInac(I).Juin21 = "  >|x|<  "
                 Angle = MinMer(I).P
                 MinMer(I).Gx = 0
                 MinMer(I).Gy = 0
