@@ -72,14 +72,6 @@ Partial Public Class FrmCentreInaccessible
 				HL = -HL
 				Displ = False
 			End If
-			Tx1 = Int(HeureCorr / 15)
-			Tx2 = Int((HeureCorr - (Val(Tx1) * 15)) * 4)
-			' Converts degrees to h m s at 4 minutes per degree. The 1e-8 keeps Int from dropping
-			' a whole second on values like 59.99999. For example, 37.5 degrees gives 2h 30m 0s.
-			Tx3 = (((HeureCorr - (Val(Tx1) * 15)) * 60) - (Val(Tx2) * 15)) * 4 + 0.00000001
-			Tx4 = Int(Tx3)
-			EqTpHL(i).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
-
 			' 0.1745 rad is 10 degrees. Beyond that, Sa1 is never set and stays 0, so the
 			' correction text is left unchanged.
 			If Math.Abs(Longitude) <= 0.17453292519943278 Then
@@ -90,6 +82,13 @@ Partial Public Class FrmCentreInaccessible
 			If Math.Abs(Longitude) > 0.17453292519943278 Then
 				HeureCorr = HeureDemandée - HL
 			End If
+			Tx1 = Int(HeureCorr / 15)
+			Tx2 = Int((HeureCorr - (Val(Tx1) * 15)) * 4)
+			' Converts degrees to h m s at 4 minutes per degree. The 1e-8 keeps Int from dropping
+			' a whole second on values like 59.99999. For example, 37.5 degrees gives 2h 30m 0s.
+			Tx3 = (((HeureCorr - (Val(Tx1) * 15)) * 60) - (Val(Tx2) * 15)) * 4 + 0.00000001
+			Tx4 = Int(Tx3)
+			EqTpHL(i).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
 			' The rewritten text is nine characters long, so it no longer matches the six- or
 			' seven-character layouts parsed above.
 			If Sa1 > 0 Then
@@ -284,12 +283,6 @@ Sortie:
 				Displ = False
 			End If
 
-			Tx1 = Int(HeureCorr / 15)
-			Tx2 = Int((HeureCorr - (Val(Tx1) * 15)) * 4)
-			Tx3 = (((HeureCorr - (Val(Tx1) * 15)) * 60) - (Val(Tx2) * 15)) * 4 + 0.00000001
-			Tx4 = Int(Tx3)
-			EqTpHL(i).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
-
 			If Math.Abs(Longitude) <= 0.17453292519943278 Then
 				Sa1 = HL + LgC
 				HeureCorr = HeureDemandée - Sa1
@@ -298,6 +291,12 @@ Sortie:
 			If Math.Abs(Longitude) > 0.17453292519943278 Then
 				HeureCorr = HeureDemandée - HL
 			End If
+
+			Tx1 = Int(HeureCorr / 15)
+			Tx2 = Int((HeureCorr - (Val(Tx1) * 15)) * 4)
+			Tx3 = (((HeureCorr - (Val(Tx1) * 15)) * 60) - (Val(Tx2) * 15)) * 4 + 0.00000001
+			Tx4 = Int(Tx3)
+			EqTpHL(i).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
 
 			If Sa1 > 0 Then
 				Tx1 = Int(Sa1 / 15)
