@@ -510,8 +510,8 @@ premier_0:
                     ' Hour 0 stops at the right frame edge: this sample repeats the previous point
                     ' and the label anchor moves there.
                     If HeurTemp = 0 And Xprovi >= LargeurCadre Then
-                        HTempo(HeurTemp, i).x1 = HTempo(HeurTemp, i - 1).x1
-                        HTempo(HeurTemp, i).y1 = HTempo(HeurTemp, i - 1).y1
+                        HTempo(HeurTemp, i).x1 = HTempo(HeurTemp, Math.Max(i - 1, 0)).x1
+                        HTempo(HeurTemp, i).y1 = HTempo(HeurTemp, Math.Max(i - 1, 0)).y1
                         HTempo(HeurTemp, 188).Nx = HTempo(HeurTemp, i).x1
                         HTempo(HeurTemp, 188).Ny = HTempo(HeurTemp, i).y1
                         Exit For
