@@ -437,7 +437,7 @@ Partial Public Class FrmCentreInaccessible
                     End If
                     ' For the closing line, the first sample left of the plate takes the previous
                     ' sample's point, which also becomes the node, and the line stops there.
-                    If Grav = 12 And Gnon <= -0.01 Then
+                    If Grav = 12 And Gnon <= -0.01 And i > 0 Then
                         HTempo(Grav, i).x1 = HTempo(Grav, i - 1).x1
                         HTempo(Grav, i).y1 = HTempo(Grav, i - 1).y1
                         HTempo(Grav, 188).Nx = HTempo(Grav, i).x1
@@ -513,7 +513,7 @@ Partial Public Class FrmCentreInaccessible
                     If Atab > 0 Then Atab = -(3.14159265358979 - Atab)
                     If Latste <= 3.14159265358979 And Atab < 0 Then Atab = Atab + 3.14159265358979
 
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement * 0.017453292519943278))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement))
 
                     beta = AtSst - Atab
                     sA = SousStyleinac * Math.Sin(beta)
@@ -615,7 +615,7 @@ Partial Public Class FrmCentreInaccessible
                     If Atab > 0 Then Atab = -(3.14159265358979 - Atab)
                     If Latste <= 3.14159265358979 And Atab < 0 Then Atab = Atab + 3.14159265358979                            '** 35.7
 
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement * 0.017453292519943278))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement))
 
                     beta = AtSst - Atab
                     sA = SousStyleinac * Math.Sin(beta)
