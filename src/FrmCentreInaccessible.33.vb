@@ -108,6 +108,7 @@ Partial Public Class FrmCentreInaccessible
                         HItaliq(J, 0).NH = Nothing
                         HItaliq(J, 0).x1 = 0.0
                         HItaliq(J, 0).y1 = 0.0
+                        CoderDépart = False
                     End If
                     ' A negative Ss0 + Sh discards the start and lets a later declination try
                     ' again.
