@@ -236,13 +236,13 @@ Partial Public Class FrmCentreInaccessible
                 yPB = YcentreINAC + (xDx - XcentreINAC) * Math.Tan(Math.PI / 2 - Azimuth)
             End If
             If (Azimuth >= GisCentreB And Azimuth < GisCentreC) Then
-                If (Azimuth >= 0 And Azimuth < GisCentreB) Then
+                If (Azimuth >= 0 And Azimuth <= 3 * Math.PI / 2) Then
                     xPA = XcentreINAC + (-YcentreINAC) * Math.Tan(Azimuth)
                     yPA = 0
                     xPB = XcentreINAC + (xCx - XcentreINAC) * Math.Tan(Azimuth)
                     yPB = yCy
                 End If
-                If (Azimuth > GisCentreB And Azimuth > 270) Then
+                If (Azimuth >= GisCentreB And Azimuth > 3 * Math.PI / 2) Then
                     xPA = XcentreINAC - (-YcentreINAC) * Math.Tan(2 * Math.PI - Azimuth)
                     yPA = 0
                     xPB = XcentreINAC - (yBy - YcentreINAC) * Math.Tan(2 * Math.PI - Azimuth)
