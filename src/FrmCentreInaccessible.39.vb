@@ -519,8 +519,7 @@ Partial Public Class FrmCentreInaccessible
                 Exit For
             End If
         Next J
-        ' If no lgEA point qualifies, k stays 0 and the min/max keep the values from the previous
-        ' run.
+        ' If no lgEA point qualifies, k stays 0 and the first kept LgHP point seeds the min/max.
         For J = k To upLgEA
             If lgEA(J).X <> 0 And lgEA(J).Y <> 0 Then
                 If xXmin <= lgEA(J).X Then
@@ -545,6 +544,13 @@ Partial Public Class FrmCentreInaccessible
         ' LgHP is scanned from 1, since its slot 0 is never filled.
         For J = 1 To upLgHP
             If LgHP(J).X <> 0 And LgHP(J).Y <> 0 Then
+                If k = 0 Then
+                    xXmin = LgHP(J).X
+                    xXmax = LgHP(J).X
+                    yYmin = LgHP(J).Y
+                    yYmax = LgHP(J).Y
+                    k = 1
+                End If
                 If xXmin <= LgHP(J).X Then
                     xXmin = xXmin
                 Else : xXmin = LgHP(J).X
