@@ -456,8 +456,7 @@ Partial Public Class FrmCentreInaccessible
             MsgBox(Tx1, MsgBoxStyle.Information, "                                                       INFORMATIONS.")
             FlagTABLEhlFaite = True
             flagHeureLégale = False
-        End If
-        If flagHeureLégale = False And flagMeridienne Then
+        ElseIf flagHeureLégale = False And flagMeridienne Then
             MsgBox(Tx1, MsgBoxStyle.Information, "                                                       INFORMATIONS.")
             FlagTABLEhlFaite = True
             flagHeureLégale = False
