@@ -88,7 +88,7 @@ Partial Public Class FrmCentreInaccessible
                 End If
                 '                     LMax 3  : BORNE EXTREME SUD
                 If HeureXY(j).LMax = 3 Then
-                    If HeureXY(j).x1 > 0 Then
+                    If HeureXY(j).x2 > xCx Then
                         HeureXY(j).x2 = xCx
                         HeureXY(j).y2 = HeureXY(j).y1 + (xCx - HeureXY(j).x1) * Math.Tan(3.14159265358979 / 2 - HeureXY(j).P)
                     End If
