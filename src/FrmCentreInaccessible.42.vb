@@ -374,7 +374,7 @@ Partial Public Class FrmCentreInaccessible
         Next
 
         upDCHLegHP = j - 1
-        ReDim Preserve DCHlegEA(upDCHLegHP)
+        ReDim Preserve DCHlegHP(upDCHLegHP)
 
 
         ' HLeg is emptied here, so the label loops below must take the angle from the P already
@@ -398,8 +398,8 @@ Partial Public Class FrmCentreInaccessible
 
 
         D3 = D3 * 6
-        ' Six passes assume six month-firsts were found in each half of the table.
-        For j = 1 To 6
+        ' One pass per month-first found in each half of the table.
+        For j = 1 To upDCHLegHP
             Angle = DCHlegHP(j).P 'l'angle verticale par rapport au Nord
             ii = DCHlegHP(j).i
 
@@ -414,7 +414,7 @@ Partial Public Class FrmCentreInaccessible
             DCHlegHP(j).R = D3
         Next
 
-        For j = 1 To 6
+        For j = 1 To upDCHLegEA
             Angle = DCHlegEA(j).P 'l'angle verticale par rapport au Nord
             ii = DCHlegEA(j).i
 
@@ -552,7 +552,7 @@ Partial Public Class FrmCentreInaccessible
         Next
 
         upDCHLegHP = j - 1
-        ReDim Preserve DCHlegEA(upDCHLegHP)
+        ReDim Preserve DCHlegHP(upDCHLegHP)
 
 
         ReDim HLeg(0)
@@ -570,7 +570,7 @@ Partial Public Class FrmCentreInaccessible
 
 
         D3 = D3 * 6
-        For j = 1 To 6
+        For j = 1 To upDCHLegHP
             Angle = DCHlegHP(j).P 'l'angle verticale par rapport au Nord
             ii = DCHlegHP(j).i
 
@@ -591,7 +591,7 @@ Partial Public Class FrmCentreInaccessible
             DCHlegHP(j).R = D3
         Next
 
-        For j = 1 To 6
+        For j = 1 To upDCHLegEA
             Angle = DCHlegEA(j).P 'l'angle verticale par rapport au Nord
             ii = DCHlegEA(j).i
 
