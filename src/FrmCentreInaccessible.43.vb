@@ -129,7 +129,7 @@ Partial Public Class FrmCentreInaccessible
 
         'RECUPERATION DES CONTOURS DES DATES DE CHANGEMENT D'HEURE
         upDCHLegHP = iC - 1
-        ReDim Preserve DCHlegEA(upDCHLegHP)
+        ReDim Preserve DCHlegHP(upDCHLegHP)
 
 
         ReDim HLeg(0)
@@ -506,9 +506,9 @@ Partial Public Class FrmCentreInaccessible
                         End If
 
                         If HeureXY(iH).x2 < 0 Then
-                            HeureXY(iH).x2 = xCx
-                            HeureXY(iH).y2 = HeureXY(iH).y1 + (xCx - HeureXY(iH).x1) * Math.Tan(1.570796326794895 - HeureXY(iH).P)
-                            HeureXY(iH).x3 = DssTB(2).x1 - 0.011
+                            HeureXY(iH).x2 = 0
+                            HeureXY(iH).y2 = HeureXY(iH).y1 - HeureXY(iH).x1 * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                            HeureXY(iH).x3 = DssTB(0).x1 + 0.015
                             HeureXY(iH).y3 = HeureXY(iH).y2
                         End If
 
