@@ -225,8 +225,8 @@ Partial Public Class FrmCentreInaccessible
                     DeltaX = HBabylo(j, 0).x1 - HBabylo(j, 1).x2
                     DeltaY = HBabylo(j, 0).y1 - HBabylo(j, 1).y2
                     alphahelix = Math.Atan(DeltaY / DeltaX)
-                    HBabylo(j, 0).x1 = -0.01
                     HBabylo(j, 0).y1 = HBabylo(j, 0).y1 - CSng((HBabylo(j, 0).x1 + 0.01) * Math.Tan(alphahelix))
+                    HBabylo(j, 0).x1 = -0.01
 
                     HBabylo(j, 0).Nx = HBabylo(j, 0).x1 + (HBabylo(j, 1).x2 - HBabylo(j, 0).x1) / 2
                     'hélice de gauche
@@ -468,8 +468,8 @@ Partial Public Class FrmCentreInaccessible
                     DeltaX = HItaliq(j, 0).x1 - HItaliq(j, 1).x2
                     DeltaY = HItaliq(j, 0).y1 - HItaliq(j, 1).y2
                     alphahelix = Math.Atan(DeltaY / DeltaX)
-                    HItaliq(j, 0).x1 = -0.01
                     HItaliq(j, 0).y1 = HItaliq(j, 0).y1 - CSng((HItaliq(j, 0).x1 + 0.01) * Math.Tan(alphahelix))
+                    HItaliq(j, 0).x1 = -0.01
 
                     HItaliq(j, 0).Nx = HItaliq(j, 0).x1 + (HItaliq(j, 1).x2 - HItaliq(j, 0).x1) / 2
                     'hélice de gauche
