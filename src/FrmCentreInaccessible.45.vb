@@ -107,6 +107,7 @@ aaaa:   If C = 0 Then txtLati.Text = Tx3 + "°" + Tx4 + "'" + Tx5 + "''" : lblLa
         txtLongi.Text = Tx3 + "°" + Tx4 + "'" + Tx5 + "''" : lblLongi.Text = Tx6
 bbbb:   If C = 0 Then txtLongi.Text = Tx3 + "°" + Tx4 + "'" + Tx5 + "''"
 
+        Tx6 = ""
         If Déclinaison < 0.0# Then Tx6 = "Est"
         If Déclinaison > 0.0# Then Tx6 = "Ouest"
         Tx3 = frmParamCadran.txtDécliDeg.Text
