@@ -10,8 +10,8 @@ Partial Public Class FrmCentreInaccessible
         ' the same value is used for all four margins of every page.
         Dim flDrx As Integer = PrinterUnitConvert.Convert(100, PrinterUnit.TenthsOfAMillimeter, PrinterUnit.Display)
 
-        cdlImprimer.ShowDialog()
         cdlImprimer.UseEXDialog = True
+        If cdlImprimer.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
         '*******************************************************************
 
@@ -25,6 +25,7 @@ Partial Public Class FrmCentreInaccessible
             Try
                 'Lancer l'impression
                 Dim PrStyl As New PrintDocument
+                AppliquerRéglages(PrStyl)
                 AddHandler PrStyl.PrintPage, AddressOf pd_ImprimeStyle
                 PrStyl.Print()
             Catch ex As Exception
@@ -46,6 +47,7 @@ Partial Public Class FrmCentreInaccessible
             Try
                 'Lancer l'impression
                 Dim PrDecl As New PrintDocument
+                AppliquerRéglages(PrDecl)
                 AddHandler PrDecl.PrintPage, AddressOf pd_ImprimeLigneDéclinaison
                 PrDecl.Print()
             Catch ex As Exception
@@ -65,6 +67,7 @@ Partial Public Class FrmCentreInaccessible
                 Try
                     'Lancer l'impression
                     Dim PrDeclSuite As New PrintDocument
+                    AppliquerRéglages(PrDeclSuite)
                     AddHandler PrDeclSuite.PrintPage, AddressOf pd_ImprimeLigneDéclinaisonSuite
                     PrDeclSuite.Print()
                 Catch ex As Exception
@@ -88,6 +91,7 @@ Partial Public Class FrmCentreInaccessible
             Try
                 'Lancer l'impression
                 Dim PrMerid As New PrintDocument
+                AppliquerRéglages(PrMerid)
                 AddHandler PrMerid.PrintPage, AddressOf pd_ImprimeMéridienne
                 PrMerid.Print()
             Catch ex As Exception
@@ -100,6 +104,7 @@ Partial Public Class FrmCentreInaccessible
             Try
                 'Lancer l'impression
                 Dim pr_Méridienne1 As New PrintDocument
+                AppliquerRéglages(pr_Méridienne1)
                 AddHandler pr_Méridienne1.PrintPage, AddressOf pd_ImprimeMinutesMéridienne1
                 pr_Méridienne1.Print()
             Catch ex As Exception
@@ -110,6 +115,7 @@ Partial Public Class FrmCentreInaccessible
             Try
                 'Lancer l'impression
                 Dim pr_Méridienne As New PrintDocument
+                AppliquerRéglages(pr_Méridienne)
                 AddHandler pr_Méridienne.PrintPage, AddressOf pd_ImprimeMinutesMéridienne2
                 pr_Méridienne.Print()
             Catch ex As Exception
@@ -132,6 +138,7 @@ Partial Public Class FrmCentreInaccessible
             Try
                 'Lancer l'impression
                 Dim PrHeureTBI3 As New PrintDocument
+                AppliquerRéglages(PrHeureTBI3)
                 ' Flag 1 prints handler 3, flag 2 prints handler 4 and flag 3 prints handler 5.
                 AddHandler PrHeureTBI3.PrintPage, AddressOf pd_imprimeHeuresAnciennes3
                 PrHeureTBI3.Print()
@@ -152,6 +159,7 @@ Partial Public Class FrmCentreInaccessible
             Try
                 'Lancer l'impression
                 Dim PrHeureTBI4 As New PrintDocument
+                AppliquerRéglages(PrHeureTBI4)
                 AddHandler PrHeureTBI4.PrintPage, AddressOf pd_imprimeHeuresAnciennes4
                 PrHeureTBI4.Print()
             Catch ex As Exception
@@ -171,6 +179,7 @@ Partial Public Class FrmCentreInaccessible
             Try
                 'Lancer l'impression
                 Dim PrHeureTBI5 As New PrintDocument
+                AppliquerRéglages(PrHeureTBI5)
                 AddHandler PrHeureTBI5.PrintPage, AddressOf pd_imprimeHeuresAnciennes5
                 PrHeureTBI5.Print()
             Catch ex As Exception
@@ -190,9 +199,11 @@ Partial Public Class FrmCentreInaccessible
             Try
                 'Lancer l'impression
                 Dim PrHeureL As New PrintDocument
+                AppliquerRéglages(PrHeureL)
                 AddHandler PrHeureL.PrintPage, AddressOf pd_ImprimeHeuresLégales
                 PrHeureL.Print()
             Catch ex As Exception
+                MessageBox.Show(ex.Message)
 
             Finally
             End Try
@@ -342,6 +353,15 @@ Partial Public Class FrmCentreInaccessible
         If FlagHemiSud = True And flagSoir = True Then SUDHeuresLégalesFaceSUDOUESThh()
 
 
+    End Sub
+
+    Private Sub AppliquerRéglages(ByVal doc As PrintDocument)
+        doc.PrinterSettings = cdlImprimer.PrinterSettings
+        With doc.DefaultPageSettings
+            .Landscape = pd_printPage.DefaultPageSettings.Landscape
+            .Color = pd_printPage.DefaultPageSettings.Color
+            .Margins = pd_printPage.DefaultPageSettings.Margins
+        End With
     End Sub
 
 
