@@ -48,7 +48,7 @@ Partial Public Class FrmCentreInaccessible
         If optStyleDroit.Checked Then strTmp2 = "Style conique.   "
         If optStyleTronqué.Checked Then strTmp2 = "Style tronqué.   "
         If optStyleMaxi.Checked Then strTmp2 = "Style de grande largeur.   "
-        g.DrawString(textLine, printFont, brush, leftMargin, topMargin + (6 * linePrintFont), New StringFormat)
+        g.DrawString(strTmp2, printFont, brush, leftMargin, topMargin + (6 * linePrintFont), New StringFormat)
         strTmp2 = strTmp2 & "Longueur du style: " & txtDimStyle.Text & "   "
         strTmp3 = "Longueur de la sous stylaire: " & txtDimSousStylaire.Text & "   "
         strTmp4 = "Hauteur du style droit: " & txtDimStyleDroit.Text
@@ -110,7 +110,7 @@ Partial Public Class FrmCentreInaccessible
         ' The table starts at the header line. Each row moves yPos down before it is drawn.
         yPos = topMargin + (17 * linePrintFont)
         For i = LigneTab To upTBi
-            ' n counts the table rows drawn on this page. The budget of linesPerPage - 20 leaves
+            ' n counts the lines used by the table rows on this page. The budget of linesPerPage - 20 leaves
             ' room for the 17 heading lines drawn above.
             If n < linesPerPage - 20 Then
 
@@ -132,7 +132,7 @@ Partial Public Class FrmCentreInaccessible
                     g.DrawString(textLine, printFont, brush, leftMargin + 187, yPos, New StringFormat)
                     textLine = TBi(i).TeCoucher
                     g.DrawString(textLine, printFont, brush, leftMargin + 261, yPos, New StringFormat)
-                    n += 1
+                    n += 2
                 Else
                     If RTrim(TBi(i).TeDate) = "*" Then
                         Dim point As String = " ="
@@ -152,6 +152,12 @@ Partial Public Class FrmCentreInaccessible
             End If
 
         Next
+
+        printFont.Dispose()
+        printFont2.Dispose()
+        titleFont.Dispose()
+        brush.Dispose()
+        brush2.Dispose()
 
         ' The loop leaves i at or below upTBi only through Exit For. When every row has been
         ' printed, i ends at upTBi + 1.
