@@ -960,7 +960,7 @@ Partial Public Class FrmCentreInaccessible
                 DssSty(2).Su = "S"
                 DssSty(1).x1 = xSu
                 DssSty(1).y1 = ySu
-                DssSty(3).Su = ""
+                DssSty(3).No = ""
             End If
 
         End If
