@@ -59,7 +59,7 @@ Partial Public Class frmCooHorizontales
                 Dz1 = "° Ouest"
                 TBHt(1, p).Azi = CStr(360 - Angle) + Dz1
             End If
-            TBHt(1, p).Azi = CStr(Angle) + Dz1
+            If Angle < 180 Then TBHt(1, p).Azi = CStr(Angle) + Dz1
             TBHt(1, p).Aa = Angle
 
             ' Angle is in degrees and angleDécli in radians, so only Angle is multiplied by
@@ -260,7 +260,7 @@ Partial Public Class frmCooHorizontales
                     End If
                     If FlagFinColonne7 = True Then
                         If TBHt(w, p).HtY = "     --     " _
-                                And TBHt(w, p + 1).HtY <> "     --     " Then
+                                AndAlso TBHt(w, p + 1).HtY <> "     --     " Then
                             PremLigneVide = p + 1
                             FlagFinColonne7 = False
                             Exit Do
