@@ -86,7 +86,7 @@ Partial Public Class frmCooHorizontales
                             End If
                             ' Test n°2:surface désécliptique ici AU DESSUS:inaccessible
                             If DécembreY > JuinY Then
-                                If Yacc < DécembreY Then
+                                If Yacc > DécembreY Then
                                     Module1.TBAzi(Col, n).CooY = 0
                                     Module1.TBAzi(Col, n).AziY = "     --     "
                                 End If
