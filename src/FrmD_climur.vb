@@ -35,12 +35,12 @@ Public Class FrmDéclimur
     Private Sub cmdCalculer1_Click(sender As Object, e As EventArgs) Handles cmdCalculer1.Click
         'Le Nord du Cadran utilisera Est = +      & Ouest = -. 
         If txtCa.Text = "" Then MsgBox("Vous devez entrer les longueurs des trois côtés.", _
-                                           MsgBoxStyle.Critical, "Erreur de saisie") : txtCa.TabIndex = 0 : Exit Sub
+                                           MsgBoxStyle.Critical, "Erreur de saisie") : txtCa.Focus() : Exit Sub
         ' Only empty boxes are rejected; any other text goes through Val below.
         If txtCb.Text = "" Then MsgBox("Vous devez entrer les longueurs des trois côtés.", _
-                                          MsgBoxStyle.Critical, "Erreur de saisie") : txtCa.TabIndex = 0 : Exit Sub
+                                          MsgBoxStyle.Critical, "Erreur de saisie") : txtCa.Focus() : Exit Sub
         If txtCc.Text = "" Then MsgBox("Vous devez entrer les longueurs des trois côtés.", _
-                                          MsgBoxStyle.Critical, "Erreur de saisie") : txtCa.TabIndex = 0 : Exit Sub
+                                          MsgBoxStyle.Critical, "Erreur de saisie") : txtCa.Focus() : Exit Sub
         ' Val reads a leading number with '.' as the decimal separator whatever the locale, and
         ' stops at the first character it cannot use.
         Ca = Val(txtCa.Text)
@@ -51,7 +51,7 @@ Public Class FrmDéclimur
         CosAa = (Cb ^ 2 + Cc ^ 2 - Ca ^ 2) / (2 * Cb * Cc)
         ' For positive sides, any side longer than the sum of the other two pushes this cosine
         ' past ±1, so passing this one test also keeps CosAb and CosAc in range for Math.Acos.
-        If Math.Abs(CosAa) > 1 Then
+        If Ca = 0 Or Cb = 0 Or Cc = 0 Or Math.Abs(CosAa) > 1 Then
             MsgBox("Faute sur l'entrée des longueurs du premier triangle.", _
                 MsgBoxStyle.Critical, "Erreur de saisie")
             txtCa.Text = ""
