@@ -21,7 +21,7 @@ Partial Public Class frmDessiner
         yBs += Ratioy
         yHt -= Ratioy
 
-        upTabDec = upDcliXY * 8
+        upTabDec = (upDcliXY + 1) * 8
         ReDim TabDec(upTabDec)
         ii = 0
         For I = 0 To upDcliXY
@@ -253,6 +253,9 @@ Partial Public Class frmDessiner
                     Y1 = HTempo(i, 0).y1
                     X2 = HTempo(i, 1).x2
                     Y2 = HTempo(i, 1).y2
+                Else
+                    X1 = Nothing
+                    X2 = Nothing
                 End If
                 If X1 <> Nothing And X2 <> Nothing Then
                     '** L'heure est tout-à-fait DANS le champs
@@ -275,6 +278,10 @@ Partial Public Class frmDessiner
                         TabTempo(I1).y1 = Y1 + (xGauche - X1) * Taux
                         TabTempo(I1).x2 = X2
                         TabTempo(I1).y2 = Y2
+                        If X2 > xDroite Then
+                            TabTempo(I1).x2 = xDroite
+                            TabTempo(I1).y2 = Y1 + (xDroite - X1) * Taux
+                        End If
                         I1 += 1
                     End If
                     '** L'heure X1 est DANS LE CHAMP MAIS X2 est HORS LE CHAMP
@@ -287,10 +294,14 @@ Partial Public Class frmDessiner
                         TabTempo(I1).y1 = Y1
                         TabTempo(I1).x2 = xGauche
                         TabTempo(I1).y2 = Y2 + (xGauche - X2) * Taux
+                        If X1 > xDroite Then
+                            TabTempo(I1).x1 = xDroite
+                            TabTempo(I1).y1 = Y2 + (xDroite - X2) * Taux
+                        End If
                         I1 += 1
                     End If
                     '****
-                    If X1 < xDroite And X2 > xDroite Then
+                    If X1 >= xGauche And X1 < xDroite And X2 > xDroite Then
                         Dim dX, dy As Double
                         dX = X2 - X1
                         dy = Y2 - Y1
@@ -301,7 +312,7 @@ Partial Public Class frmDessiner
                         TabTempo(I1).y2 = Y1 + (xDroite - X1) * Taux
                         I1 += 1
                     End If
-                    If X1 > xDroite And X2 < xDroite Then
+                    If X1 > xDroite And X2 < xDroite And X2 >= xGauche Then
                         Dim dX, dy As Double
                         dX = X1 - X2
                         dy = Y1 - Y2
@@ -326,6 +337,7 @@ Partial Public Class frmDessiner
                 Y1 = TabTempo(i).y1
                 X2 = TabTempo(i).x2
                 Y2 = TabTempo(i).y2
+                TabTempo(I1).heure = TabTempo(i).heure
                 Dim dX, dy As Double
                 dX = X2 - X1
                 dy = Y2 - Y1
@@ -358,6 +370,10 @@ Partial Public Class frmDessiner
                     TabTempo(I1).y1 = yBas
                     TabTempo(I1).x2 = X2
                     TabTempo(I1).y2 = Y2
+                    If Y2 > yTop Then
+                        TabTempo(I1).x2 = X1 + (yTop - Y1) * Taux
+                        TabTempo(I1).y2 = yTop
+                    End If
                     I1 += 1
                 End If
 
@@ -369,10 +385,14 @@ Partial Public Class frmDessiner
                     TabTempo(I1).y1 = Y1
                     TabTempo(I1).x2 = X2 + (yBas - Y2) * Taux
                     TabTempo(I1).y2 = yBas
+                    If Y1 > yTop Then
+                        TabTempo(I1).x1 = X2 + (yTop - Y2) * Taux
+                        TabTempo(I1).y1 = yTop
+                    End If
                     I1 += 1
                 End If
 
-                If Y1 < yTop And Y2 > yTop Then
+                If Y1 >= yBas And Y1 < yTop And Y2 > yTop Then
                     dX = X2 - X1
                     dy = Y2 - Y1
                     Dim Taux As Single = dX / dy
@@ -383,7 +403,7 @@ Partial Public Class frmDessiner
                     I1 += 1
                 End If
 
-                If Y1 > yTop And Y2 < yTop Then
+                If Y1 > yTop And Y2 < yTop And Y2 >= yBas Then
                     dX = X1 - X2
                     dy = Y1 - Y2
                     Dim Taux As Single = dX / dy
