@@ -2879,7 +2879,7 @@ Module Module1
             End If
 
             If Tx2 = "59" Then GoTo sorTemp
-            Tx2 = Int((HeT - Val(Tx1) * 15) * 4) + 1
+            Tx2 = Format(Int((HeT - Val(Tx1) * 15) * 4) + 1, "00")
         End If
         'minutes
 sorTemp:
@@ -2912,7 +2912,7 @@ sorTemp:
             End If
 
             If Tx2 = "59" Then GoTo sorHms
-            Tx2 = Int((Hrad - Val(Tx1) * 15) * 4) + 1
+            Tx2 = Format(Int((Hrad - Val(Tx1) * 15) * 4) + 1, "00")
         End If
         'minutes
 sorHms:
@@ -2942,7 +2942,7 @@ sorHms:
             End If
 
             If Tx2 = "59" Then GoTo sortTx12
-            Tx2 = Int((Hr1 - Val(Tx1) * 15) * 4) + 1
+            Tx2 = Format(Int((Hr1 - Val(Tx1) * 15) * 4) + 1, "00")
         End If
 sortTx12:
         If Tx2 = "0" Then Tx2 = "00"
@@ -2963,7 +2963,7 @@ sortTx12:
             End If
 
             If Tx2 = "59" Then GoTo sortTx2
-            Tx2 = Int((Hr2 - Val(Tx1) * 15) * 4) + 1
+            Tx2 = Format(Int((Hr2 - Val(Tx1) * 15) * 4) + 1, "00")
         End If
 sortTx2:
         If Tx2 = "0" Then Tx2 = "00"
