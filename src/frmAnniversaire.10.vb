@@ -236,6 +236,7 @@ suivLimHorizonV:
             DblAniH = AniH / 100
             HeureBuf = Int((DblAniH - Int(DblAniH / 15) * 15) * 4) * 0.25 + Int(DblAniH / 15) * 15
             'Si le signe du déclin a changé on enregistre les heures limites
+            CotAnHo = 1 / Tan(HeureBuf * JP_DDR)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             Atab = Math.Atan(TanAtab) * (1 / JP_DDR)
             ' With the same sign as the declination, the angle is moved by 180° so consecutive
@@ -351,6 +352,7 @@ suivLimHorizonV:
                 Ani(z).Rpt = Format(Report, "#0.0000 ")
             End If
             If Gisement > 270 And Gisement <= 380 Then
+                If Atab <= 0 And Atab >= -45 Then Report = -(TanAtab * Val(frmParamCadran.txtReport.Text))
                 If Atab < -45 Then Report = 1 / TanAtab * Val(frmParamCadran.txtReport.Text)
                 Ani(z).Rpt = Format(Report, "#0.0000 ")
             End If
