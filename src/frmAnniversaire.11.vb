@@ -42,6 +42,7 @@ Partial Public Class frmAnniversaire
             ' This truncates Deg to a quarter degree. For Heur = 4625, Deg = 46.25, Int(46.25 /
             ' 15) = 3, the remainder 1.25 times 4 is 5, so Dg = 45 + 1.25 = 46.25.
             Dg = (Int((Deg - Int(Deg / 15) * 15) * 4)) * 0.25 + Int(Deg / 15) * 15
+            CotAnHo = 1 / (Tan(Dg * 0.017453292519943278))
             ' calcul de la tangente de Atab
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             ' calcul de l'azimut de la Tab en degrés (Arctangente) sans tenir compte de l'"Origine"
@@ -168,9 +169,9 @@ Partial Public Class frmAnniversaire
             Tn = Int(((Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format(Tn, "00")
             If Atab < 0 Then Ani(Rang).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            ' This runs after the minus-sign line, so a negative Atab under 1° loses its sign. The
+            ' This runs after the minus-sign line and only for an angle shown as zero. The
             ' next line restores "+" for positive values.
-            If Tx1 = "0" Then Ani(Rang).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(Rang).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then Ani(Rang).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             ' calcul de la tangente de la Tab
             If Math.Abs(TanAtab) > 1 Then Ani(Rang).TgAhor = Format(-(1 / TanAtab), "#0.00000")
