@@ -176,9 +176,9 @@ Partial Public Class frmAnniversaire
             Tx3 = Format(C, "00")
             'MODIF
             If Atab < 0 Then Ani(k).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            ' The order matters here. For -1 < Atab < 0 this overwrites the "-" form with an
-            ' unsigned one. A positive value below 1° still gets "+" from the next line.
-            If Tx1 = "0" Then Ani(k).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            ' The order matters here. For -1 < Atab < 0 the "-" form is kept, and only a zero
+            ' angle is unsigned. A positive value below 1° still gets "+" from the next line.
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(k).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then Ani(k).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             ' The displayed ratio stays within ±1 by switching to the cotangent, so TanAtab = 2
             ' gives -0.50000.
@@ -393,7 +393,7 @@ Partial Public Class frmAnniversaire
             Tx3 = Format(C, "00")
             'MODIF
             If Atab < 0 Then Ani(k).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then Ani(k).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(k).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then Ani(k).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Math.Abs(TanAtab) > 1 Then Ani(k).TgAhor = Format(-(1 / TanAtab), "#0.00000")
             If Math.Abs(TanAtab) <= 1 Then Ani(k).TgAhor = Format(-TanAtab, "#0.00000")
