@@ -672,13 +672,13 @@ Partial Public Class frmAnniversaire
         '
         '----------------------------------------
         If Azimuth >= GisCentreB And Azimuth < GisCentreC Then
-            If Azimuth >= 0 And Azimuth < GisCentreB Then
+            If Azimuth >= 0 And Azimuth < GisCentreC Then
                 xPA = XcentreINAC + -YcentreINAC * Math.Tan(Azimuth)
                 yPA = 0
                 xPB = XcentreINAC + (xCx - XcentreINAC) * Math.Tan(Azimuth)
                 yPB = yCy
             End If
-            If Azimuth > GisCentreB And Azimuth > 270 Then
+            If Azimuth > GisCentreB And Azimuth > 3 * 3.14159265358979 / 2 Then
                 xPA = XcentreINAC - -YcentreINAC * Math.Tan((2 * 3.14159265358979) - Azimuth)
                 yPA = 0
                 xPB = XcentreINAC - (yBy - YcentreINAC) * Math.Tan((2 * 3.14159265358979) - Azimuth)
