@@ -374,12 +374,14 @@ Partial Public Class frmAnniversaire
     Private Sub cmdImprimer_Click(sender As Object, e As EventArgs) Handles cmdImprimer.Click
 
         Dim printer As Integer = Printing.PrinterUnitConvert.Convert(100, Printing.PrinterUnit.TenthsOfAMillimeter, Printing.PrinterUnit.Display)
-        pdlImprim.ShowDialog()
+        If pdlImprim.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         pdlImprim.UseEXDialog = True
 
 
         If flagInaccessTableFait = False Then
-            With pd_PrintPage.DefaultPageSettings
+            Dim pdImprimer As New Printing.PrintDocument
+            pdImprimer.PrinterSettings = pdlImprim.PrinterSettings
+            With pdImprimer.DefaultPageSettings
                 .Landscape = False
                 .Color = False
             End With
@@ -387,7 +389,6 @@ Partial Public Class frmAnniversaire
             Try
                 ' A new PrintDocument is created on each click, so the PrintPage handler is
                 ' attached only once per print job.
-                Dim pdImprimer As New Printing.PrintDocument
                 AddHandler pdImprimer.PrintPage, AddressOf pd_Imprimer
                 pdImprimer.Print()
             Catch ex As Exception
@@ -396,12 +397,13 @@ Partial Public Class frmAnniversaire
         End If
 
         If flagInaccessTableFait = True Then
-            With pd_PrintPage.DefaultPageSettings
+            Dim pdImprimer As New Printing.PrintDocument
+            pdImprimer.PrinterSettings = pdlImprim.PrinterSettings
+            With pdImprimer.DefaultPageSettings
                 .Landscape = False
                 .Color = False
             End With
             Try
-                Dim pdImprimer As New Printing.PrintDocument
                 AddHandler pdImprimer.PrintPage, AddressOf pd_ImprimerInacc
                 pdImprimer.Print()
             Catch ex As Exception
