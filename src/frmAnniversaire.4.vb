@@ -319,6 +319,7 @@ Partial Public Class frmAnniversaire
                 Module1.Ani(index).Rpt = Format(Module1.Report, "#0.0000 ")
             End If
             If Module1.Gisement > 270 And Module1.Gisement <= 380 Then
+                If Atab <= 0 And Atab >= -45 Then Module1.Report = TanAtab * Val(frmParamCadran.txtReport.Text)
                 If Atab < -45 Then Module1.Report = -(1 / TanAtab * Val(frmParamCadran.txtReport.Text))
                 Module1.Ani(index).Rpt = Format(Module1.Report, "#0.0000 ")
             End If
