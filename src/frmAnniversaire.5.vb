@@ -214,8 +214,8 @@ Partial Public Class frmAnniversaire
 			' The upper bound of 380 lets values slightly above 360 still count as "H".
 			If Gisement > 315 And Gisement <= 380 Then Ani(m).TouC = "H"
 			
-			If Atab < 0 Then Atab = 90 + Atab + 90
 			If h > 180 And Atab > 0 Then Atab = 180 + Atab
+			If Atab < 0 Then Atab = 90 + Atab + 90
 			
 			' This is the length along the line at angle Atab needed to reach the offset
 			' DeltaHorizon, and it grows without bound as Atab nears 90°.
