@@ -520,7 +520,7 @@ Partial Public Class frmAnniversaire
                 Ani(indiceAni).PAni = "    o    "
                 Ani(indiceAni).A = 0
             Else
-                Ani(indiceAni).PAni = Format(Asst + Aser, "#0.0000")
+                Ani(indiceAni).PAni = Format(Asst, "#0.0000")
                 Ani(indiceAni).A = Asst
             End If
 
