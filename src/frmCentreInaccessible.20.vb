@@ -818,7 +818,7 @@ Partial Public Class FrmCentreInaccessible
                 DssSty(2).Su = "N"
                 DssSty(1).x1 = CStig
                 DssSty(1).y1 = DStig
-                DssSty(3).Su = ""
+                DssSty(3).No = ""
             End If
         End If
 
