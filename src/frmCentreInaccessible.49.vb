@@ -155,7 +155,7 @@ Partial Public Class FrmCentreInaccessible
                 For a = 1 To upAABB
                     If AABB(a - 1).Juin21 <> "  >|x|<  " And AABB(a).Juin21 = "  >|x|<  " Then
                         ' TEST a-2 (passage en hémisphère Sud)
-                        If a - 2 <> 0 And AABB(a - 2).Juin21 = "    o    " Then
+                        If a - 2 > 0 AndAlso AABB(a - 2).Juin21 = "    o    " Then
                             Exit For
                         Else
                             flagLeverSoleilSud = True
