@@ -505,7 +505,7 @@ Partial Public Class frmCooHorizontales
         If TBAzi(NColAzi, 4).CooX < 0 Then
             'par Azimut la droite origine de la courbe en X doit se trouver dans le fueillet
             'on supprime cette courbe qui se trouve en dehors de la page imprimée
-            For I = 1 To upTBAzi - 3
+            For I = 1 To upTBAzi
                 TDAzi(NColAzi, 1).Titre = Nothing
                 TBAzi(NColAzi, I).CooY = 0
                 TBAzi(NColAzi, I).AziY = "     --     "
