@@ -328,6 +328,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(b, d).R = R1                                                       'Medium = R1 (2ème taille)
                         DAzi(b, d).X = TBAzi(b, 4).CooX - R1 / 2
                         DAzi(b, d).Y = TBAzi(b, a).CooY + R1 / 2
+                        If TBAzi(b, a).CooY = 0 Then DAzi(b, d).X = -(LargeurTable * 3)
                         ' The marker's Y is moved off only when both row 4 and this row of the
                         ' column are 0.
                         If TBAzi(b, 4).CooY = 0 And TBAzi(b, a).CooY = 0 Then DAzi(b, d).Y = -(HauteurTable * 3)
@@ -336,6 +337,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(b, d).R = R2
                         DAzi(b, d).X = TBAzi(b, 4).CooX - R2 / 2
                         DAzi(b, d).Y = TBAzi(b, a).CooY + R2 / 2
+                        If TBAzi(b, a).CooY = 0 And a > 3 Then DAzi(b, d).X = -(LargeurTable * 3)
                         If TBAzi(b, 4).CooY = 0 And TBAzi(b, a).CooY = 0 Then DAzi(b, d).Y = -(HauteurTable * 3)
                     End If
                 Next b
@@ -376,7 +378,7 @@ Partial Public Class frmCooHorizontales
             Next b
             ' Restores column 1's title at Y = 20*uTCy when its row 3 was dropped.
             If Latitude > 859.4366926962357 Then       'latitude(Nord-Sud arbitraire) = 859.4366926962357
-                If TBAzi(1, 3).CooY = 0 And TDAzi(b, 1).Titre = Nothing Then
+                If TBAzi(1, 3).CooY = 0 And TDAzi(1, 1).Titre = Nothing Then
                     longTitre = Len(KeepTitre)
                     x = longTitre
                     TDAzi(1, 1).Titre = KeepTitre
