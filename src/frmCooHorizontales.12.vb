@@ -161,15 +161,15 @@ Partial Public Class frmCooHorizontales
                 End If
             Next i
             '       Recherche du 2ème point
-            For i = j0 To upTBHt - 1
+            For i = j0 To upTBHt
                 If Rang1 <> 0 Then
                     If i = upTBHt And TBHt(j, i).HtY <> "     --     " Then
                         Rang2 = upTBHt
                         Exit For
                     End If
                     ' Rang2 is the last point of the first visible run, the one followed by a
-                    ' blank; the loop stops at upTBHt - 1 so that i + 1 stays in bounds.
-                    If TBHt(j, i).HtY <> "     --     " And TBHt(j, i + 1).HtY = "     --     " Then
+                    ' blank; at i = upTBHt the point is blank here, so i + 1 is never read.
+                    If TBHt(j, i).HtY <> "     --     " AndAlso TBHt(j, i + 1).HtY = "     --     " Then
                         Rang2 = i
                         j0 = i + 1
                         Exit For
