@@ -160,7 +160,7 @@ Partial Public Class frmCooHorizontales
         ' When the last, most western column lies left of x = 0, its label and heights are
         ' blanked.
         If TBAzi(NColAzi, 4).CooX < 0 Then
-            For i = 1 To upTBAzi - 3
+            For i = 3 To upTBAzi
                 TDAzi(NColAzi, 1).Titre = Nothing
                 TBAzi(NColAzi, i).CooY = 0
                 TBAzi(NColAzi, i).AziY = "     --     "
@@ -694,7 +694,7 @@ Partial Public Class frmCooHorizontales
                 End If
             Next j
             If Latitude > 859.4366926962357 Then
-                If TBAzi(1, 3).CooY = 0 And TDAzi(j, 1).Titre = Nothing Then
+                If TBAzi(1, 3).CooY = 0 And TDAzi(1, 1).Titre = Nothing Then
                     x = Len(lg)         '  tableau des azimuts.
                     L = x
                     TDAzi(1, 1).Titre = lg
