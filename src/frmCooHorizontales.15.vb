@@ -219,7 +219,7 @@ Partial Public Class frmCooHorizontales
             cpt += 1
         Next
 
-        For m = CInt((azG - azGbis) / 10) + 2 To NColAzi
+        For m = Max(1, CInt((azG - azGbis) / 10) + 2) To NColAzi
             TBAzi(m, 3).CooY = 0
             TBAzi(m, 3).AziY = "     --     "
         Next
@@ -388,7 +388,7 @@ Partial Public Class frmCooHorizontales
                                     If x0 >= x1 Then
                                         If XAzi >= x1 Then
                                             a1 = Atan((y1 - y0) / (x0 - x1))
-                                            a2 = Atan((YAzi - y0) / (x0 - x1))
+                                            a2 = Atan((YAzi - y0) / (x0 - XAzi))
                                             If a2 < a1 Then
                                                 TBAzi(nAz, nHt).CooY = 0
                                                 TBAzi(nAz, nHt).AziY = "     --     "
@@ -569,7 +569,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(m, i).X = TBAzi(m, 4).CooX - (h2 / 2)
                         DAzi(m, i).Y = TBAzi(m, n).CooY + (h2 / 2)
 
-                        If TBAzi(m, 4).CooY = 0 And TBAzi(m, n).CooY = 0 Then
+                        If TBAzi(m, n).CooY = 0 Then
                             DAzi(m, i).Y = -HauteurTable * 3
                         End If
                     End If
@@ -579,7 +579,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(m, i).X = TBAzi(m, 4).CooX - (h3 / 2)
                         DAzi(m, i).Y = TBAzi(m, n).CooY + (h3 / 2)
 
-                        If TBAzi(m, 4).CooY = 0 And TBAzi(m, n).CooY = 0 Then
+                        If TBAzi(m, n).CooY = 0 And (n > 3 Or TBAzi(m, 4).CooY = 0) Then
                             DAzi(m, i).Y = -HauteurTable * 3
                         End If
                     End If
