@@ -120,6 +120,7 @@ Partial Public Class frmCooHorizontales
             ReDim TiDHaut(1, upTiDHaut)
             For col = 2 To NColHaut
                 'on compare toutes solutions non --- , c'est donc ordné
+                LH1 = 0 : LH2 = 0
                 For iT = 0 To upTBHt
                     If TBHt(col, iT).HtY <> TX90 Then
                         LH1 = iT
@@ -159,7 +160,7 @@ Partial Public Class frmCooHorizontales
                     If Not booleen = True Then             'le premier du parcour qui n'est pas ---
                         If TBHt(col, iT).HtY <> TX90 Then
                             LH1 = iT
-                            iT += 1 'on regarde si le suivant n'est pas ---
+                            If iT < upTBHt Then iT += 1 'on regarde si le suivant n'est pas ---
                             booleen = True
                         End If
                     End If
@@ -356,7 +357,7 @@ Partial Public Class frmCooHorizontales
                                     If XminPlage >= XmaxPlage Then
                                         If XSty >= XmaxPlage Then
                                             aG = Math.Atan((YmaxPlage - YminPlage) / (XminPlage - XmaxPlage))
-                                            aD = Math.Atan((YSty - YminPlage) / (XminPlage - XmaxPlage))
+                                            aD = Math.Atan((YSty - YminPlage) / (XminPlage - XSty))
                                             If aD < aG Then
                                                 TBHt(ilig, col).CooY = 0
                                                 TBHt(ilig, col).HtY = TX90
