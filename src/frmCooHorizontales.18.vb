@@ -171,7 +171,7 @@ Partial Public Class frmCooHorizontales
                         ' cannot start on the first visible point.
                         If TBHt(i, j).HtY <> "     --     " Then d = j : j = j + 1 : flag = True ' j/2
                     End If
-                    If flag = True Then
+                    If flag = True AndAlso j <= upTBHt Then
                         ' k keeps the step where the upper part ended. The backward search for the
                         ' lower part stops at k, so the two titles never take their points from
                         ' the same stretch.
@@ -196,7 +196,7 @@ Partial Public Class frmCooHorizontales
                     If flag = False Then
                         If TBHt(i, j).HtY <> "     --     " Then f = j : j = j - 1 : flag = True ' j/2
                     End If
-                    If flag = True Then
+                    If flag = True AndAlso j < upTBHt Then
                         If TBHt(i, j).HtY = "     --     " And TBHt(i, j + 1).HtY <> "     --     " Then d = j + 1 : flag = False : Exit For
                     End If
                 Next
