@@ -24,7 +24,7 @@ Partial Public Class frmCooHorizontales
         ' columns.
         NColAzi = (nbG + 1) + (nbD + 1) + 1
         upTBAzi = LHtMax + 4
-        ReDim TBAzi(19, upTBAzi), TDAzi(19, 1)
+        ReDim TBAzi(Math.Max(19, NColAzi), upTBAzi), TDAzi(Math.Max(19, NColAzi), 1)
 
         k = nbG + 1
         For i = 1 To k
@@ -169,7 +169,7 @@ Partial Public Class frmCooHorizontales
                     ' table. upTBAzi becomes i + 2, which is this row's index n, so that blank row
                     ' stays as the last one. ReDim Preserve may change only this last dimension.
                     upTBAzi = i + 2
-                    ReDim Preserve TBAzi(19, upTBAzi)
+                    ReDim Preserve TBAzi(Math.Max(19, NColAzi), upTBAzi)
                     Exit For
                 End If
             End If
@@ -341,7 +341,7 @@ Partial Public Class frmCooHorizontales
                                     If x1 >= xa Then
                                         If CX >= xa Then
                                             Pent = Math.Atan((ya - y1) / (x1 - xa))
-                                            pent1 = Math.Atan((CY - y1) / (x1 - xa))
+                                            pent1 = Math.Atan((CY - y1) / (x1 - CX))
                                             If pent1 < Pent Then
                                                 TBAzi(j, j1).CooY = 0
                                                 TBAzi(j, j1).AziY = "     --     "
@@ -590,13 +590,13 @@ Partial Public Class frmCooHorizontales
                         DAzi(j, n).R = d12
                         DAzi(j, n).X = TBAzi(j, 4).CooX - d12 / 2
                         DAzi(j, n).Y = TBAzi(j, i).CooY + d12 / 2
-                        If TBAzi(j, 4).CooY = 0 And TBAzi(j, i).CooY = 0 Then DAzi(j, n).Y = -HauteurTable * 3
+                        If TBAzi(j, i).CooY = 0 Then DAzi(j, n).Y = -HauteurTable * 3
                     End If
                     If TBAzi(1, i - 3).Aa / 10 - Math.Truncate(TBAzi(1, i - 3).Aa / 10) = 0 Then
                         DAzi(j, n).R = d10
                         DAzi(j, n).X = TBAzi(j, 4).CooX - d10 / 2
                         DAzi(j, n).Y = TBAzi(j, i).CooY + d10 / 2
-                        If TBAzi(j, 4).CooY = 0 And TBAzi(j, i).CooY = 0 Then DAzi(j, n).Y = -HauteurTable * 3
+                        If TBAzi(j, i).CooY = 0 And (i > 3 Or TBAzi(j, 4).CooY = 0) Then DAzi(j, n).Y = -HauteurTable * 3
                     End If
                 Next j
                 n = n + 1
