@@ -350,6 +350,11 @@ Serie0: 'angle plafond
                         End If
                     End If
                 Next
+                If flag = True Then
+                    B2 = Ecart + 1
+                    flag = False
+                    C = Ecart + 2
+                End If
                 BB = CInt((B2 + B1) / 2)
 
                 TiDHaut(1, AA).Titre = "+ " & (AA - 1) * 10 & "°"
@@ -613,7 +618,7 @@ Serie0: 'angle plafond
                                             'calcule l'azimut de la droite "Laplace"
                                             PenteDroit = Math.Atan((yBa - yHa) / (xD - xG))
                                             'calcule l'azimut de la droite En Court TA.
-                                            PenteGauche = Math.Atan((Y10 - yHa) / (xD - xG))
+                                            PenteGauche = Math.Atan((Y10 - yHa) / (xD - X10))
                                             If PenteGauche < PenteDroit Then
                                                 TBHt(C, B).CooY = 0 : TBHt(C, B).HtY = "     --     " ' Nothing
                                             End If
