@@ -299,7 +299,7 @@ Partial Public Class frmCooHorizontales
         Tx1 = azG2
         Tx2 = azD2
         Tx3 = "°Ouest"
-        If azG2 = 180 Then Tx3 = "°Nord"
+        If azD2 = 180 Then Tx3 = "°Nord"
         'nx------------------------------------------------
         Dim Dx1 As Double = XminPlage - 0.01 - xSd
         Dim Dx3 As Double = XmaxPlage + 0.01 - xSd
@@ -361,7 +361,7 @@ Partial Public Class frmCooHorizontales
         ReDim TDAzi(19, 1)
         Angle = nG
         For j = 1 To NbLsEst + 1
-            TBAzi(j, 1).Aa = Angle
+            TBAzi(j, 1).Aa = nG
             txDir1 = "° Ouest"
             txAbr = "°O."
             Angle = nG
