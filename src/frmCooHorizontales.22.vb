@@ -55,6 +55,7 @@ Partial Public Class frmCooHorizontales
         'Inutile de rejeter ceux situés sur analemme supérieur gauche ;
         'ils ne rentrent pas dans l'écran et seront masqués par les ANTIHO
 
+        FlagCourbeInverse = False
         For A = 0 To upTA2 - 1
             x0_Ms = TA2(A).X
             y0_Ms = TA2(A).Y
@@ -68,8 +69,8 @@ Partial Public Class frmCooHorizontales
                     'Analemme TropiqueNord
                     For J = upTBAzi To 0 Step -1
                         For S = 1 To NbAzi
-                            ' FlagCourbeInverse still holds whatever value an earlier run left. It
-                            ' is only reset after this loop, when TG2 is scanned.
+                            ' FlagCourbeInverse is reset before this loop. It is set again after
+                            ' this loop, when TG2 is scanned.
                             If Not FlagCourbeInverse Then
                                 'sans tenir compte du centre
                                 If optXYStyleDroit.Checked Then
@@ -308,7 +309,7 @@ Partial Public Class frmCooHorizontales
                 For J = 0 To upTBAzi
                     For S = NbAzi + 1 To NColAzi
                         If optXYStyleDroit.Checked Then
-                            x0_Js = TBAzi(S, 4).CooX + CSng(Dltx)
+                            x0_Js = TBAzi(S, 4).CooX - CSng(Dltx)
                             y0_Js = TBAzi(S, J).CooY - CSng(Dlty)
                         End If
                         If optXYCentre.Checked Then
@@ -452,7 +453,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(A, ImCol).R = R_Moyen
                         DAzi(A, ImCol).X = TBAzi(A, 4).CooX - R_Moyen / 2
                         DAzi(A, ImCol).Y = TBAzi(A, J).CooY + R_Moyen / 2
-                        If TBAzi(A, 4).CooY = 0.0! And TBAzi(A, J).CooY = 0.0! Then
+                        If TBAzi(A, J).CooY = 0.0! Then
                             DAzi(A, ImCol).Y = -HauteurTable * 3
                         End If
                     End If
@@ -461,7 +462,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(A, ImCol).R = R_Maxi
                         DAzi(A, ImCol).X = TBAzi(A, 4).CooX - R_Maxi / 2
                         DAzi(A, ImCol).Y = TBAzi(A, J).CooY + R_Maxi / 2
-                        If TBAzi(A, 4).CooY = 0.0! And TBAzi(A, J).CooY = 0.0! Then
+                        If TBAzi(A, J).CooY = 0.0! And (J > 3 Or TBAzi(A, 4).CooY = 0.0!) Then
                             DAzi(A, ImCol).Y = -HauteurTable * 3
                         End If
                     End If
