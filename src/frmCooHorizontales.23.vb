@@ -79,7 +79,7 @@ Partial Public Class frmCooHorizontales
             Module1.TBHt(1, J).HtX = Format(Pt, "#0.0000")
 
             If optXYStyleDroit.Checked = True Then
-                If Module1.TBAzi(I, 4).CooX < (-DistBG) Then
+                If Module1.TBHt(1, J).CooX < (-DistBG) Then
                     Module1.TBHt(1, J).Azi = vbNullString
                     Module1.TBHt(1, J).Aa = Nothing
                     Module1.TBHt(1, J).Coté = Nothing
@@ -91,7 +91,7 @@ Partial Public Class frmCooHorizontales
             End If
 
             If optXYCentre.Checked = True Then
-                If Module1.TBAzi(I, 4).CooX <= (-DistBG - Dltx) Then
+                If Module1.TBHt(1, J).CooX <= (-DistBG - Dltx) Then
                     Module1.TBHt(1, J).Azi = vbNullString
                     Module1.TBHt(1, J).Aa = Nothing
                     Module1.TBHt(1, J).Coté = Nothing
@@ -323,6 +323,7 @@ Partial Public Class frmCooHorizontales
 
             For I = 2 To Module2.NColHaut
 
+                Flag = False
                 For J = 0 To NAzimutBD2 - NAzimutBG2 + 1
 
 
@@ -349,6 +350,12 @@ Partial Public Class frmCooHorizontales
                     End If
 
                 Next
+
+                If Flag Then
+                    L = NAzimutBD2 - NAzimutBG2 + 1
+                    N = L + 1
+                    Flag = False
+                End If
 
                 ' CInt rounds halves to even. Example: K = 5, L = 20 gives CInt(12.5) = 12.
                 J = CInt((L + K) / 2)
@@ -505,8 +512,8 @@ Partial Public Class frmCooHorizontales
                         Module1.TBHt(I, J).HtY = "     --     " 'efface point
                     End If
                     If Pt1 < Décembre2X Then
-                        Module1.TBAzi(I, J).CooY = 0
-                        Module1.TBAzi(I, J).AziY = "     --     " 'efface point
+                        Module1.TBHt(I, J).CooY = 0
+                        Module1.TBHt(I, J).HtY = "     --     " 'efface point
                     End If
 
 Suite1:
