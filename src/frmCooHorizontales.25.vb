@@ -56,7 +56,7 @@ Partial Public Class frmCooHorizontales
                         ' set above. Such a point is then hidden only by the Y test below.
                         DAzi(f, col).X = TBAzi(f, 4).CooX - DAzi(f, col).R / 2
                         DAzi(f, col).Y = TBAzi(f, i).CooY + DAzi(f, col).R / 2
-                        If TBAzi(f, 4).CooY = 0 And TBAzi(f, i).CooY = 0 Then
+                        If TBAzi(f, i).CooY = 0 Then
                             DAzi(f, col).Y = -(HauteurTable * 3)
                         End If
                     End If
@@ -66,7 +66,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(f, col).R = RONDgd
                         DAzi(f, col).X = TBAzi(f, 4).CooX - DAzi(f, col).R / 2
                         DAzi(f, col).Y = TBAzi(f, i).CooY + DAzi(f, col).R / 2
-                        If TBAzi(f, 4).CooY = 0 And TBAzi(f, i).CooY = 0 Then
+                        If TBAzi(f, i).CooY = 0 And (i > 3 Or TBAzi(f, 4).CooY = 0) Then
                             DAzi(f, col).Y = -(HauteurTable * 3)
                         End If
                     End If
@@ -541,6 +541,7 @@ Partial Public Class frmCooHorizontales
                 End If
             Next jg
 
+            DHaut2 = DHaut1
             For jg = DHt + 3 To upTBHt
                 If TBHt(Ctx, jg).HtY <> "     --     " Then
                     DHaut2 = jg
@@ -597,7 +598,7 @@ Partial Public Class frmCooHorizontales
         Dim tan_xH As Double
         Dim Horizon As Double
         '==================================
-        Plage1 = CInt(Math.Round(azG - azD) + 1)
+        Plage1 = CInt(azG) - CInt(azD) + 1
 
         'Filtre zone cache 1
         '=========================================================================================\\\\\\\
@@ -763,7 +764,7 @@ Partial Public Class frmCooHorizontales
             For Ctx = 0 To 2
                 'On élimine le 1er point à Haut SI à droite, non nul et que
                 'la Ht suivante est à "---"
-                If TBHt(j, 0).CooY <> 0 And TBHt(j, Ctx + 1).HtY = "     --     " Then
+                If TBHt(j, Ctx).CooY <> 0 And TBHt(j, Ctx + 1).HtY = "     --     " Then
                     TBHt(j, Ctx).HtY = "     --     "
                     Exit For
                 End If
