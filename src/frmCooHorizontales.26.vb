@@ -834,7 +834,7 @@ Partial Public Class frmCooHorizontales
         ' A last column still on the negative x side is cleared over every kept row. A blanked
         ' column has CooX 0 and is not cleared here.
         If TBAzi(NColAzi, 4).CooX < 0 Then
-            For CadranI = 1 To upTBAzi - 3 Step 1
+            For CadranI = 1 To upTBAzi - 1 Step 1
                 TDAzi(NColAzi, 1).Titre = Nothing
                 TBAzi(NColAzi, CadranI).CooY = Nothing
                 TBAzi(NColAzi, CadranI).AziY = "     --     "
