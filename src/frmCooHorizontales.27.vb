@@ -351,12 +351,14 @@ Partial Class frmCooHorizontales
                     DAzi(row, NRows).X = TBAzi(row, 4).CooX - epaisseurTrait2 / 2
                     DAzi(row, NRows).Y = TBAzi(row, NColumns).CooY + epaisseurTrait2 / 2
                     If TBAzi(row, 4).CooY = 0 And TBAzi(row, NColumns).CooY = 0 Then DAzi(row, NRows).Y = -(HauteurTable * 3)
+                    If TBAzi(row, NColumns).CooY = 0 Then DAzi(row, NRows).X = -(LargeurTable * 3)
                 End If
                 If TBAzi(1, NColumns - 3).Aa / 10 - Math.Truncate(TBAzi(1, NColumns - 3).Aa / 10) = 0 Then
                     DAzi(row, NRows).R = epaisseurTrait4
                     DAzi(row, NRows).X = TBAzi(row, 4).CooX - epaisseurTrait4 / 2
                     DAzi(row, NRows).Y = TBAzi(row, NColumns).CooY + epaisseurTrait4 / 2
                     If TBAzi(row, 4).CooY = 0 And TBAzi(row, NColumns).CooY = 0 Then DAzi(row, NRows).Y = -(HauteurTable * 3)
+                    If NColumns > 3 And TBAzi(row, NColumns).CooY = 0 Then DAzi(row, NRows).X = -(LargeurTable * 3)
                 End If
             Next row
             NRows = NRows + 1
@@ -390,7 +392,7 @@ Partial Class frmCooHorizontales
         Next row
 
         If Latitude > 859.4366926962357 Then
-            If TBAzi(1, 3).CooY = 0 And TDAzi(row, 1).Titre = Nothing Then
+            If TBAzi(1, 3).CooY = 0 And TDAzi(1, 1).Titre = Nothing Then
                 W = Len(L)
                 DHt0Interval = W
                 TDAzi(1, 1).Titre = L
