@@ -781,8 +781,8 @@ Partial Public Class frmCooHorizontales
         If TBAzi(NColAzi, 4).CooX < 0 Then
 
             ' When the last column lands left of the origin, its title is removed. The CooY values
-            ' in rows 1 to upTBAzi - 3 are also blanked.
-            For co = 1 To upTBAzi - 3
+            ' in rows 3 to upTBAzi are also blanked.
+            For co = 3 To upTBAzi
                 TDAzi(NColAzi, 1).Titre = Nothing
                 TBAzi(NColAzi, co).CooY = 0
                 TBAzi(NColAzi, co).AziY = "     --     "
