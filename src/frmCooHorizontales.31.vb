@@ -355,7 +355,7 @@ Partial Public Class frmCooHorizontales
             End If
         Next j
         If Latitude > 859.4366926962357 Then
-            If TBAzi(1, 3).CooY = 0 And TDAzi(j, 1).Titre = vbNullString Then
+            If TBAzi(1, 3).CooY = 0 And TDAzi(1, 1).Titre = vbNullString Then
                 l = Len(Titre)
                 dTitre = l
                 TDAzi(1, 1).Titre = Titre
