@@ -326,11 +326,11 @@ Partial Public Class frmCooHorizontales
         If (((TBAzi(1, a - 3).Aa / 10) - (Math.Truncate((TBAzi(1, a - 3).Aa / 10)))) = 0.5) Then
           DAzi(b, c).R = tailleR4
           ' This recomputes X and replaces the off-table X set above. These larger markers are
-          ' pushed off the table through Y, and only when row 4 is also zero.
+          ' pushed off the table through Y when their own row is zero.
           DAzi(b, c).X = TBAzi(b, 4).CooX - tailleR4 / 2
           DAzi(b, c).Y = TBAzi(b, a).CooY + tailleR4 / 2
           'pour les coordonnées égales à zéro
-          If TBAzi(b, 4).CooY = 0 And TBAzi(b, a).CooY = 0 Then
+          If TBAzi(b, a).CooY = 0 Then
             DAzi(b, c).Y = -(HauteurTable * 3)
           End If
         End If
@@ -340,7 +340,7 @@ Partial Public Class frmCooHorizontales
           DAzi(b, c).X = TBAzi(b, 4).CooX - tailleR5 / 2
           DAzi(b, c).Y = TBAzi(b, a).CooY + tailleR5 / 2
           'pour les coordonnées égales à zéro
-          If TBAzi(b, 4).CooY = 0 And TBAzi(b, a).CooY = 0 Then
+          If TBAzi(b, a).CooY = 0 And (a > 3 Or TBAzi(b, 4).CooY = 0) Then
             DAzi(b, c).Y = -(HauteurTable * 3)
           End If
         End If
