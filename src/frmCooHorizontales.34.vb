@@ -577,9 +577,9 @@ Partial Public Class frmCooHorizontales
         ' Storing the Double in an Integer rounds half to even. azG = 20 and azD = 35 give 5.5,
         ' which becomes 6, while a sum of 45 gives 4.5, which becomes 4.
         Nref = ((azG + azD) / 10)
-        ' Round is half-to-even here too. azG = 25 gives 2.5, then 2, then 20. azG = 35 gives 3.5,
-        ' then 4, then 40.
-        nG = Round(azG / 10) * 10   ' limite <= azG
+        ' Floor rounds down. azG = 25 gives 2.5, then 2, then 20. azG = 35 gives 3.5,
+        ' then 3, then 30.
+        nG = Floor(azG / 10) * 10   ' limite <= azG
 
         'Nref correspond au nbre de colonnes - 1 ou au nbre d'azimut max
         NColAzi = Nref + 1
@@ -731,7 +731,7 @@ Partial Public Class frmCooHorizontales
 
         ' si X0=0=coin de la table, il faut remettre à 0 les coordonnées de la colonne 2
         If (TBAzi(NColAzi, 4).CooX < 0) Then
-            For J = 1 To upTBAzi - 3
+            For J = 3 To upTBAzi
                 TDAzi(NColAzi, 1).Titre = Nothing
                 TBAzi(NColAzi, J).CooY = 0
                 TBAzi(NColAzi, J).AziY = "     --     "
