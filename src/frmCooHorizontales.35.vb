@@ -70,7 +70,7 @@ Partial Public Class frmCooHorizontales
                                     End If
                                 End If
                                 If yA < yB Then
-                                    If yC > yA Then
+                                    If yC > yB Then
                                         TBAzi(cl, cH).CooY = 0
                                         TBAzi(cl, cH).AziY = "     --     "
                                     End If
