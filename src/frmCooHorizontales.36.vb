@@ -661,7 +661,7 @@ Partial Public Class frmCooHorizontales
         Next
         ' A last column left of the origin is blanked on every row but keeps its CooX in row 4.
         If TBAzi(NColAzi, 4).CooX < 0.0 Then
-            For indexL = 1 To upTBAzi - 3
+            For indexL = 1 To upTBAzi
                 TDAzi(NColAzi, 1).Titre = Nothing
                 TBAzi(NColAzi, indexL).CooY = 0.0
                 TBAzi(NColAzi, indexL).AziY = SoulDroite
