@@ -312,7 +312,7 @@ Partial Public Class frmCooHorizontales
                                 'DATA dans la ligne qui va en partant de la gauche vers la droite
                                 'et au dessus de la ligne en partant de la droite vers la gauche
                                 'ajout au plus bas de la ligne dite ligne droite
-                                If xxx <= x1 And xxx >= x2 Then
+                                If xxx >= x1 And xxx <= x2 Then
                                     ' Inside this segment's X span, rows between y1 and y3 are
                                     ' cleared. When y3 is 0 and y1 is not negative, the span is
                                     ' empty and nothing is cleared.
@@ -546,12 +546,14 @@ Partial Public Class frmCooHorizontales
                         DAzi(iX, tP).X = TBAzi(iX, 4).CooX - deuxpafix / 2
                         DAzi(iX, tP).Y = TBAzi(iX, iLig).CooY + deuxpafix / 2
                         'cas particulière non imprimé
+                        If TBAzi(iX, iLig).CooY = Nothing Then DAzi(iX, tP).X = -(LargeurTable * 3)
                         If TBAzi(iX, 4).CooY = Nothing And TBAzi(iX, iLig).CooY = Nothing Then DAzi(iX, tP).Y = -(HauteurTable * 3)
                     End If
                     If (TBAzi(1, iLig - 3).Aa / 10 - System.Math.Truncate(TBAzi(1, iLig - 3).Aa / 10)) = 0 Then
                         DAzi(iX, tP).R = troispafix
                         DAzi(iX, tP).X = TBAzi(iX, 4).CooX - troispafix / 2
                         DAzi(iX, tP).Y = TBAzi(iX, iLig).CooY + troispafix / 2
+                        If iLig > 3 And TBAzi(iX, iLig).CooY = Nothing Then DAzi(iX, tP).X = -(LargeurTable * 3)
                         If TBAzi(iX, 4).CooY = Nothing And TBAzi(iX, iLig).CooY = Nothing Then DAzi(iX, tP).Y = -(HauteurTable * 3)
                     End If
                 Next iX
@@ -595,7 +597,7 @@ Partial Public Class frmCooHorizontales
             ' bring back the saved title.
             If Not Latitude <= 859.4366926962357 Then
 
-                If TBAzi(1, 3).CooY = Nothing And TDAzi(iX, 1).Titre = Nothing Then
+                If TBAzi(1, 3).CooY = Nothing And TDAzi(1, 1).Titre = Nothing Then
                     nLen = Microsoft.VisualBasic.Len(stitre1)
                     sTicre = nLen
                     'titre avec la même taille que la date sous forme de ligne
