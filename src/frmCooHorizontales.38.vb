@@ -88,15 +88,15 @@ Partial Public Class frmCooHorizontales
                     Exit For
                 End If
             Next
-            ' This scan stops at nD - 1, so the test for courbe = nD inside it is never reached.
-            ' When the first run is still visible at the last index, pas stays 0 and neither label
-            ' is set for this altitude.
-            For courbe = ez To nD - 1
+            ' This scan runs up to nD, so when the first run is still visible at the last index
+            ' pas is set to nD. AndAlso keeps courbe + 1 from being read when the point at nD
+            ' is hidden.
+            For courbe = ez To nD
                 If ou <> 0 Then
                     If courbe = nD And TBHt(CourbeHt, courbe).HtY <> "     --     " Then
                         pas = nD : Exit For
                     End If
-                    If TBHt(CourbeHt, courbe).HtY <> "     --     " And TBHt(CourbeHt, courbe + 1).HtY = "     --     " Then
+                    If TBHt(CourbeHt, courbe).HtY <> "     --     " AndAlso TBHt(CourbeHt, courbe + 1).HtY = "     --     " Then
                         pas = courbe : ez = courbe + 1
                         Exit For ' on à trouvé la limite de la 1ere courbe pour rediriger le tracé.
                     End If
@@ -337,7 +337,7 @@ Partial Public Class frmCooHorizontales
                                     If CooY >= CooNY Then
                                         If xX < DécembreX And xY < DécembreY Then
                                             sfT = Math.Atan((TA(upTA - 2).X - DécembreX) / (DécembreY - TA(upTA - 2).Y))
-                                            sfE = Math.Atan((xX - DécembreX) / (xY - DécembreX))
+                                            sfE = Math.Atan((xX - DécembreX) / (xY - DécembreY))
                                             If sfE < sfT Then TBHt(CourbeHt, ez).CooY = 0 : TBHt(CourbeHt, ez).HtY = "     --     "
                                         End If
                                     End If
@@ -361,7 +361,7 @@ Partial Public Class frmCooHorizontales
                                 End If
                                 If xX < xDécembre And xY < yDécembre Then
                                     sfT = Math.Atan((TA(1).Y - yDécembre) / (TA(1).X - xDécembre))
-                                    sfE = Math.Atan((xDécembre - xX) / (yDécembre - xY))
+                                    sfE = Math.Atan((yDécembre - xY) / (xDécembre - xX))
                                     If sfE < sfT Then TBHt(CourbeHt, ez).CooY = 0 : TBHt(CourbeHt, ez).HtY = "     --     "
                                 End If
                             Next
@@ -420,7 +420,7 @@ Partial Public Class frmCooHorizontales
                 ' When the first azimuth column is visible but the next one is hidden, the first
                 ' point is left as an isolated dot and is hidden here. Only HtY is changed; CooY
                 ' keeps its value.
-                If TBHt(axe, 0).CooY <> 0 And TBHt(axe, courbe + 1).HtY = "     --     " Then TBHt(axe, 0).HtY = "     --     " : Exit Do
+                If TBHt(axe, 0).CooY <> 0 And TBHt(axe, 1).HtY = "     --     " Then TBHt(axe, 0).HtY = "     --     " : Exit Do
                 If TBHt(axe, 0).CooY <> 0 And TBHt(axe, courbe + 1).HtY = "     --     " Then TBHt(axe, courbe).HtY = "     --     " : Exit Do
             courbe = courbe + 1
             Loop Until courbe > 2
