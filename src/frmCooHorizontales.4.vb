@@ -84,9 +84,9 @@ Partial Public Class frmCooHorizontales
 
         '"limites azimuts" construction du tableau des cotes et des aziths selon Azislimites
         NTD = (azG + azD) / 10    'Nombre d'azimuth ext à droite la table   depuis azG
-        ' Math.Round rounds half to even. azG 45 gives 4.5, then 4, then 40, and azG 47 gives 50,
-        ' so the first column may lie above or below azG.
-        nG = (Math.Round(azG / 10)) * 10  'Angle gauche arrondi (d abord à la dizaine inf)
+        ' Math.Floor takes the lower ten. azG 45 gives 4.5, then 4, then 40, and azG 47 gives 40,
+        ' so the first column never lies above azG.
+        nG = (Math.Floor(azG / 10)) * 10  'Angle gauche arrondi (d abord à la dizaine inf)
         Module2.NColAzi = NTD + 1  'Nombre de Rangées de titres Azimuths
 
         upTBAzi = LHtMax + 4   'Nbre de ligne Ht-Az-Tx
@@ -524,7 +524,7 @@ Partial Public Class frmCooHorizontales
                     DAzi(N, Ac).X = TBAzi(N, 4).CooX - Box / 2
                     DAzi(N, Ac).Y = TBAzi(N, Ha).CooY + Box / 2
 
-                    If TBAzi(N, 4).CooY = 0 And TBAzi(N, Ha).CooY = 0 Then   ' ligne des hauteurs limitation de Hauteur inaccessible ?
+                    If TBAzi(N, Ha).CooY = 0 Then   ' ligne des hauteurs limitation de Hauteur inaccessible ?
                         DAzi(N, Ac).Y = -HauteurTable * 3
                     End If
                 End If
@@ -533,7 +533,7 @@ Partial Public Class frmCooHorizontales
                     DAzi(N, Ac).X = TBAzi(N, 4).CooX - BoxCv / 2
                     DAzi(N, Ac).Y = TBAzi(N, Ha).CooY + BoxCv / 2
 
-                    If TBAzi(N, 4).CooY = 0 And TBAzi(N, Ha).CooY = 0 Then   ' ligne des hauteurs limitation de Hauteur inaccessible ?
+                    If TBAzi(N, Ha).CooY = 0 And (Ha > 3 Or TBAzi(N, 4).CooY = 0) Then   ' ligne des hauteurs limitation de Hauteur inaccessible ?
                         DAzi(N, Ac).Y = -HauteurTable * 3
                     End If
                 End If
