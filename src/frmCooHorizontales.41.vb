@@ -219,7 +219,7 @@ Partial Public Class frmCooHorizontales
                                     If XTGM1 >= XTGa Then
                                         If X >= XTGa Then
                                             angleTG = Math.Atan((YTGa - YTGM1) / (XTGM1 - XTGa))
-                                            angleECK = Math.Atan((Y - YTGM1) / (XTGM1 - XTGa))
+                                            angleECK = Math.Atan((Y - YTGM1) / (XTGM1 - X))
                                             If angleECK < angleTG Then TBAzi(jTG, kTG).CooY = 0 : TBAzi(jTG, kTG).AziY = "     --     "
                                         End If
                                     End If
@@ -337,6 +337,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(kDAz, li).X = TBAzi(kDAz, 4).CooX - d4uTCx / 2
                         DAzi(kDAz, li).Y = TBAzi(kDAz, jDAz).CooY + d4uTCx / 2
                         If TBAzi(kDAz, 4).CooY = 0 And TBAzi(kDAz, jDAz).CooY = 0 Then DAzi(kDAz, li).Y = -(HauteurTable * 3)
+                        If TBAzi(kDAz, jDAz).AziY = "     --     " Then DAzi(kDAz, li).X = -(LargeurTable * 3)
 
                     End If
                     If (TBAzi(1, jDAz - 3).Aa / 10) - Fix(TBAzi(1, jDAz - 3).Aa / 10) = 0 Then
@@ -344,6 +345,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(kDAz, li).X = TBAzi(kDAz, 4).CooX - d5uTCx / 2
                         DAzi(kDAz, li).Y = TBAzi(kDAz, jDAz).CooY + d5uTCx / 2
                         If TBAzi(kDAz, 4).CooY = 0 And TBAzi(kDAz, jDAz).CooY = 0 Then DAzi(kDAz, li).Y = -(HauteurTable * 3)
+                        If TBAzi(kDAz, jDAz).AziY = "     --     " Then DAzi(kDAz, li).X = -(LargeurTable * 3)
                     End If
                 Next kDAz
                 li = li + 1
