@@ -352,7 +352,7 @@ Partial Public Class frmCooHorizontales
                                     If x1 >= x2 Then
                                         If xc >= x2 Then
                                             test = Atan((y2 - y1) / (x1 - x2))
-                                            test2 = Atan((yc - y1) / (x1 - x2))
+                                            test2 = Atan((yc - y1) / (x1 - xc))
                                             If test2 < test Then
                                                 TBHt(k, j).CooY = 0 : TBHt(k, j).HtY = "     --     "
                                             End If
@@ -589,7 +589,7 @@ Partial Public Class frmCooHorizontales
             Next j
             For j = 1 To upTiDHaut
                 ln = Len(TiDHaut(2, j).Titre) : Lt = ln
-                TiDHaut(2, j).X = TiDHaut(2, j).X - (Lt / 2) * 12 * uTCx
+                TiDHaut(2, j).X = TiDHaut(2, j).X - (Lt / 2) * 2 * uTCx
                 TiDHaut(2, j).Y = TiDHaut(2, j).Y + 12 * (uTCx + uTCy) / 2
             Next j
         End If
