@@ -77,7 +77,7 @@ Partial Public Class frmCooHorizontales
         azD = Math.Round((azD))     'MODIF. 01/02/2024
 
         'Sauver azimuts pour info de la plage d'été avant les calculs.
-        Tx1 = azD : Tx2 = azG : Tx3 = "°Est" : If azG = 180 Then Tx3 = "°Nord"
+        Tx1 = azD : Tx2 = azG : Tx3 = "°Est" : If azD = 180 Then Tx3 = "°Sud"
 
         Dim xG2 As Double, xD2 As Double
         xG2 = XminPlage2 - 0.01 - xSd
@@ -110,7 +110,7 @@ Partial Public Class frmCooHorizontales
                 txtLimitAzi.Text = "De " & Tx2 & "°Est à 180°Sud et " & Int(360 - azD) & "°Ouest  <et>  " _
                 & "0 x 0"
             End If
-            If azG2 > 180 Then
+            If azG2 > 180 And azD > 180 Then
                 txtLimitAzi.Text = "De " & Tx2 & "°Est à 180°Sud et " & Int(360 - azD) & "°Ouest  <et>  " _
                 & "0 x 0"
             End If
@@ -152,18 +152,18 @@ Partial Public Class frmCooHorizontales
         nD = Math.Round(azG / 10) * 10
         nG = Math.Round(azG2 / 10) * 10
         ' Example: Nbcol1 = 8 and Nbcol2 = 3 give 9 + 4 + 1 = 14 columns, the extra 1 being the
-        ' central node. TBAzi and TDAzi are redimensioned below with a fixed first bound of 19, so
-        ' NColAzi must not exceed 19. ReDim without Preserve empties both tables on every run.
+        ' central node. TBAzi and TDAzi are redimensioned below with a first bound of 19, or
+        ' NColAzi when larger. ReDim without Preserve empties both tables on every run.
         NColAzi = Nbcol1 + 1 + (Nbcol2 + 1) + 1 'node central compte aussi.
 
         'définir upTBAzi=str Som, upTBAzi -1=str Virg, 1 str d'écart.
         upTBAzi = LHtMax + 4
 
         'Ajustement du tableau Table Azimut à la nouvelle dimension:
-        ReDim TBAzi(19, upTBAzi)
+        ReDim TBAzi(Math.Max(19, NColAzi), upTBAzi)
 
         'Ajustement du tableau d'affichage des azimut à la nouvelle dimension:
-        ReDim TDAzi(19, 1)
+        ReDim TDAzi(Math.Max(19, NColAzi), 1)
 
         'utiliser des strings pour travailler avec les azimuths < 10.
         Dim numazi$, numaziD$, Abreviazi$
@@ -180,7 +180,7 @@ Partial Public Class frmCooHorizontales
             'Convertir en string pour les calculs et créer Titre1.
             numazi$ = "° Est" : Abreviazi$ = "°E." : Angle = nD : Tempo = Angle
             If Angle = 180 Then
-                numazi$ = "° Sud" : Abreviazi$ = "°N." : Tempo = Angle
+                numazi$ = "° Sud" : Abreviazi$ = "°S." : Tempo = Angle
             End If
             ' Azimuths past 180 are labelled west and shown as 360 - Angle, so 200 shows as 160°
             ' Ouest.
@@ -355,7 +355,7 @@ Partial Public Class frmCooHorizontales
                 ' which is the one cut here.
                 If Lim = 0 Then
                     upTBAzi = rangb% + 2
-                    ReDim Preserve TBAzi(19, upTBAzi)
+                    ReDim Preserve TBAzi(UBound(TBAzi, 1), upTBAzi)
                     Exit For
                 End If
             End If
