@@ -50,6 +50,9 @@ Partial Public Class frmCooHorizontales
                         If (TBAzi(j, 4).CooY = 0 And TBAzi(j, k).CooY = 0) Then
                             DAzi(j, I).Y = -HauteurTable * 3
                         End If
+                        If (TBAzi(j, k).AziY = "     --     ") Then
+                            DAzi(j, I).X = -LargeurTable * 3
+                        End If
                     End If
                     If (TBAzi(1, k - 3).Aa / 10 - System.Math.Truncate(TBAzi(1, k - 3).Aa / 10)) = 0 Then
                         DAzi(j, I).R = DessiCarteroide
@@ -57,6 +60,9 @@ Partial Public Class frmCooHorizontales
                         DAzi(j, I).Y = TBAzi(j, k).CooY + DessiCarteroide / 2
                         If (TBAzi(j, 4).CooY = 0 And TBAzi(j, k).CooY = 0) Then
                             DAzi(j, I).Y = -HauteurTable * 3
+                        End If
+                        If (TBAzi(j, k).AziY = "     --     ") Then
+                            DAzi(j, I).X = -LargeurTable * 3
                         End If
 
                     End If
