@@ -522,9 +522,9 @@ Partial Public Class frmCooHorizontales
 
         '2°Plage
         If optXYStyleDroit.Checked Then
-            ' The second range is drawn from Plage1 + 3 to upTBHt - 1. Rows Plage1 + 1, Plage1 + 2
-            ' and upTBHt get no marker.
-            For k = Plage1 + 3 To upTBHt - 1
+            ' The second range is drawn from Plage1 + 2 to upTBHt - 1. Row Plage1 + 1 is noon and
+            ' row upTBHt lies one degree past azD2, and they get no marker.
+            For k = Plage1 + 2 To upTBHt - 1
                 For m = 1 To NColHaut
                     If TBHt(m, k).HtY <> "     --     " Then
                         DHaut(m, n).R = S
@@ -552,7 +552,7 @@ Partial Public Class frmCooHorizontales
         End If
 
         If optXYCentre.Checked Then
-            For k = Plage1 + 3 To upTBHt - 1
+            For k = Plage1 + 2 To upTBHt - 1
                 For m = 1 To NColHaut
                     If TBHt(m, k).HtY <> "     --     " Then
                         DHaut(m, n).R = S
@@ -700,13 +700,16 @@ Partial Public Class frmCooHorizontales
         ' Each later assignment overwrites the text, so the last test that matches wins. Keep this
         ' order.
         txtLimitAzi.Text = "De " & Tx2 & "°Est à " & Tx1 & Tx3 & "  <et>  " & Tx4 & "°Ouest à " & Tx5 & "°Ouest"
-        If azD > 180 Then txtLimitAzi.Text = "De " & Tx2 & "°Est à 180°Sud°Ouest  <et>  " & Tx4 & "°Ouest à " & Tx5 & "°Ouest"
+        If azG2 > 180 Then txtLimitAzi.Text = "De " & Tx2 & "°Est à " & Tx1 & Tx3 & "  <et>  " & Int(360 - azG2) & "°Est à 180°Sud et " & Tx5 & "°Ouest"
+        If azD > 180 Then
+            txtLimitAzi.Text = "De " & Tx2 & "°Est à 180°Sud°Ouest  <et>  " & Tx4 & "°Ouest à " & Tx5 & "°Ouest"
+            If azG2 > 180 Then txtLimitAzi.Text = "De " & Tx2 & "°Est à 180°Sud°Ouest  <et>  " & Int(360 - azG2) & "°Est à 180°Sud et " & Tx5 & "°Ouest"
+        End If
         ' Equal rounded limits mean the first range has no width, and it is shown as 0 x 0.
         If azG = azD Then
             txtLimitAzi.Text = "De 0 x 0  <et>  " & Tx4 & "°Ouest à " & Tx5 & "°Ouest"
             If azG2 > 180 Then txtLimitAzi.Text = "De 0 x 0  <et>  " & Int(360 - azG2) & "°Est à 180°Sud et " & Tx5 & "°Ouest"
         End If
-        If azG2 > 180 Then txtLimitAzi.Text = "De " & Tx2 & "°Est à " & Tx1 & Tx3 & "  <et>  " & Int(360 - azG2) & "°Est à 180°Sud et " & Tx5 & "°Ouest"
         ' A June point of the first range at (0, 0) together with matching December ends also
         ' means an empty first range.
         If xJuin = 0 And JuinX = 0 Then
