@@ -305,7 +305,7 @@ Partial Public Class frmCooHorizontales
                                 If py >= Ty And py < YT Then
                                     If Tx >= XT Then
                                         If px >= XT Then
-                                            AT = Atan((YT - Ty) / (Tx - XT)) : B = Atan((py - Ty) / (Tx - XT))
+                                            AT = Atan((YT - Ty) / (Tx - XT)) : B = Atan((py - Ty) / (Tx - px))
                                             If B < AT Then TBAzi(i, t).CooY = 0 : TBAzi(i, t).AziY = "     --     "
                                         End If
                                     End If
