@@ -252,7 +252,7 @@ Partial Public Class frmCooHorizontales
             If optXYCentre.Checked = True Then
                 ' In centre mode X already includes Dltx, so the left edge moves by the same
                 ' amount.
-                If TBHt(1, L).CooX <= -(DistBG + Dltx) Then
+                If TBHt(1, L).CooX <= -DistBG + Dltx Then
                     TBHt(1, L).Azi = Nothing
                     TBHt(1, L).Aa = 0
                     TBHt(1, L).Coté = 0
