@@ -396,7 +396,7 @@ Y1 = TA2(I).Y
                                         If X0 >= X1 Then                                         ' x0bis entre X0 X1
                                             If x0bis >= X1 Then
                                                 angLim = Math.Atan((Y1 - Y0) / (X0 - X1))
-                                                AngPt = Math.Atan((y0bis - Y0) / (X0 - X1))
+                                                AngPt = Math.Atan((y0bis - Y0) / (X0 - x0bis))
                                                 If AngPt < angLim Then
                                                     TBHt(j, k).CooY = 0
                                                     TBHt(j, k).HtY = "     --     "
@@ -959,8 +959,8 @@ Tx1 = CStr(azG)
 Tx2 = CStr(azD)
 
 Tx3 = "°Est"
-' "°Sud" is used only when azG is exactly 180.
-If azG = 180 Then Tx3 = "°Sud"
+' "°Sud" is used only when azD is exactly 180.
+If azD = 180 Then Tx3 = "°Sud"
 
 'azimuth sur 360 digitale/declimetre du 30/09/2023
 'bornes gauche et droite de l'hyperbole et astuce du 360 pour avoir un azimuth positif pour lectue par déclimètre
