@@ -164,7 +164,7 @@ Partial Public Class frmCooHorizontales
         For Q1 = 1 To NColAzi
 
             If TBAzi(Q1, 1).Azi = "     *     " Then
-                For j = 1 To upTBAzi - 3
+                For j = 3 To upTBAzi
                     TBAzi(Q1, j).AziY = "     *     "
                 Next
             End If
