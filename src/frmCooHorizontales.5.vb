@@ -78,7 +78,7 @@ Partial Public Class frmCooHorizontales
 
                             tan_p = (TAtab(upTAtab - 2).Y - DécembreY) / (DécembreX - TAtab(upTAtab - 2).X)
 
-                            tan_q = (DécembreX - Y) / (X - DécembreX)
+                            tan_q = (DécembreY - Y) / (X - DécembreX)
 
                             Aij = Math.Atan(tan_p)
                             Bij = Math.Atan(tan_q)
