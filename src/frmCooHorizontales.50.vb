@@ -531,9 +531,9 @@ Partial Public Class frmCooHorizontales
 
         'Remplissage DHaut à partir de Sud Pour dessiner les Supports Sud
         If optXYStyleDroit.Checked Then
-            ' This starts at Plage1 + 3, skipping the separator columns. k carries on from the
+            ' This starts at Plage1 + 2, skipping the separator column. k carries on from the
             ' first range, and its last value stays below upDHaut.
-            For i = Plage1 + 3 To upTBHt - 1
+            For i = Plage1 + 2 To upTBHt - 1
                 For j = 1 To NColHaut
                     If TBHt(j, i).HtY <> Chr(32) & Chr(32) & Chr(32) & Chr(32) & Chr(32) & Chr(45) & Chr(45) & Chr(32) & Chr(32) & Chr(32) & Chr(32) & Chr(32) Then
                         DHaut(j, k).R = rdc1 : DHaut(j, k).X = TBHt(1, i).CooX - rdc1 / 2 : DHaut(j, k).Y = TBHt(j, i).CooY + rdc1 / 2
@@ -546,7 +546,7 @@ Partial Public Class frmCooHorizontales
             Next i
         End If
         If optXYCentre.Checked Then
-            For i = Plage1 + 3 To upTBHt - 1
+            For i = Plage1 + 2 To upTBHt - 1
                 For j = 1 To NColHaut
                     If TBHt(j, i).HtY <> Chr(32) & Chr(32) & Chr(32) & Chr(32) & Chr(32) & Chr(45) & Chr(45) & Chr(32) & Chr(32) & Chr(32) & Chr(32) & Chr(32) Then
                         DHaut(j, k).R = rdc1 : DHaut(j, k).X = TBHt(1, i).CooX - rdc1 / 2 : DHaut(j, k).Y = TBHt(j, i).CooY + rdc1 / 2
