@@ -285,6 +285,12 @@ Partial Public Class frmCooHorizontales
             CompteurLigneA = CompteurLigneA + 1
         Next
         'Fin de l'impression des Azimuts
+        FonteAp8.Dispose()
+        FonteAp8G.Dispose()
+        FonteAp11.Dispose()
+        Noir.Dispose()
+        Bleu.Dispose()
+        Rouge.Dispose()
 
         If X1 <= upTBAzi - 4 Then
             ev.HasMorePages = True
@@ -539,6 +545,11 @@ Partial Public Class frmCooHorizontales
             CompteurLig = CompteurLig + 1
         Next X1
         'Fin de l'impression des hauteurs
+        FonteAp8.Dispose()
+        FonteAp8G.Dispose()
+        FonteAp11.Dispose()
+        Noir.Dispose()
+        Bleu.Dispose()
         If X1 <= upTBHt - 1 Then
             ev.HasMorePages = True
             Exit Sub
