@@ -511,8 +511,8 @@ Partial Public Class frmCooHorizontales
             End If
         Next
         '2509 140150 '010125
-        If Latitude > 859.4366926962357 Then
-            If TBAzi(1, 3).CooY = 0 And TDAzi(k1, 1).Titre = Nothing Then
+        If Latitude > 15 * JP_DDR Then
+            If TBAzi(1, 3).CooY = 0 And TDAzi(1, 1).Titre = Nothing Then
                 L1 = Len(NAzi) : S4 = L1
                 TDAzi(1, 1).Titre = NAzi : TDAzi(1, 1).pAzX = TBAzi(1, 4).CooX - (S4 / 2) * 4 * uTCx : TDAzi(1, 1).pAzY = 0 + 26 * uTCy
             End If
