@@ -100,6 +100,8 @@ Partial Public Class frmCooHorizontales
 
         ' Debut and Fin are the first and last visible columns of the altitude row.
         For I = 2 To NColHaut
+            Debut = 0
+            Fin = 0
             For J = 0 To upTBHt
                 If TBHt(I, J).HtY <> "     --     " Then
                     Debut = J
@@ -671,7 +673,7 @@ Sui2:
                     TBAzi(J, COL).AziY = "     --     "
                 End If
                 ' Lim sums the row. Blanked points contribute 0.
-                Lim += Y1
+                If TBAzi(J, COL).AziY <> "     --     " Then Lim += Y1
             Next J
 
             ' From the sixth row on, a zero sum is taken to mean the whole row is blanked. The
