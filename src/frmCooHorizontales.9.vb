@@ -446,7 +446,7 @@ Partial Public Class frmCooHorizontales
         NColHaut = CInt(Fix(LHtMax / 10)) + 1
         LimiteHt = HauteurTable - DistBH
 
-        upTBHt = nD
+        upTBHt = nD - 1
         ReDim TBHt(0 To NColHaut + 1, 0 To upTBHt)
         'Chaine et Hauteur
         For j = 1 To NColHaut '(1->nhauteur de tableau de la boucle en hauteur)
