@@ -352,7 +352,11 @@ Partial Public Class frmDessiner
         mnuHiverPrintemps.Text = "Hiver et printemps"
         mnuEtéAutomne.Text = "Eté et automne"
         mnuEffacerCadre.Text = "Effacer le cadre"
-        mnuEffacerMéridienne.Text = "Effacer la méridienne"
+        If flagSud = True OrElse flagMéridional = True Then
+            mnuEffacerMéridienne.Text = "Effacer la méridienne"
+        Else
+            mnuEffacerMéridienne.Text = "Effacer le méridien"
+        End If
         mnuEffacerSolsticesSidérales.Text = "Effacer les courbes des solstices"
         mnuHiverPrintemps.Enabled = False
         mnuEtéAutomne.Enabled = False
