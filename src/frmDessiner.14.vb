@@ -19,6 +19,8 @@ Partial Public Class frmDessiner
         Dim PenW, PenG, PenR, PenCo As Pen
         Dim Gr As Graphics = e.Graphics
         Dim PenB0 As New Pen(Color.White, 2)
+        Dim Fnt10 As New Font("Arial", 10)
+        Dim Fnt12 As New Font("Arial", 12)
         ' DssTabH is read from index 1, so index 0 is never drawn; DRap and TabHeure below start
         ' at 0.
         For b = 1 To upDssTabH '********Dessin du Tableau des Ecliptiques*******
@@ -30,6 +32,7 @@ Partial Public Class frmDessiner
             PointD = New PointF(x2, y2)
             Gr.DrawLine(PenB0, PointG, PointD)
         Next b
+        PenB0.Dispose()
         ' Protractor arcs are drawn only while flagBaRapporteur is False.
         If Not flagBaRapporteur Then '************Dessin du Tableau des arcs du Rapporteur
             Dim PenGr1 As New Pen(Color.Gray, 1)
@@ -42,6 +45,7 @@ Partial Public Class frmDessiner
                 PointD = New PointF(x2, y2)
                 Gr.DrawLine(PenGr1, PointG, PointD)
             Next c
+            PenGr1.Dispose()
         End If
         ' Vertical line at data X = 0, spanning the Y range of the first ecliptic row. It reads
         ' DssTabH(1) even when upDssTabH is 0. The "M" sits 9 px left of, and 40 px above, the end
@@ -55,7 +59,8 @@ Partial Public Class frmDessiner
             PointG = New PointF(x1, y1)
             PointD = New PointF(x2, y2)
             Gr.DrawLine(PenCo, PointG, PointD)
-            Gr.DrawString("M", New Font("Arial", 12), Brushes.DodgerBlue, New PointF(x2 - 9, y2 - 40))
+            Gr.DrawString("M", Fnt12, Brushes.DodgerBlue, New PointF(x2 - 9, y2 - 40))
+            PenCo.Dispose()
         End If
         If flagDhT Then '***** Dessin des Heures
             PenR = New Pen(Color.Red, 1)
@@ -74,14 +79,15 @@ Partial Public Class frmDessiner
                 HrY = Ybi - (dy + TabHeure(c).y3 * Coef)
                 PointG = New PointF(x1, y1)
                 PointD = New PointF(x2, y2)
-                ' Once this runs, On Error Resume Next stays in effect until the method ends. Any
-                ' later runtime error in this handler, including in the seasonal lines and gnomons
-                ' below, then moves on to the next statement instead of stopping the paint. It
-                ' takes effect only when flagDhT is set.
+                ' Once this runs, On Error Resume Next stays in effect until the hour loop ends. A
+                ' runtime error while drawing the hour lines and labels then moves on to the next
+                ' statement instead of stopping the paint. It takes effect only when flagDhT is set.
                 On Error Resume Next
                 Gr.DrawLine(PenR, PointG, PointD)
-                Gr.DrawString(TabHeure(c).Heure, New Font("Arial", 12), Brushes.Red, New PointF(HrX + pos1, HrY))
+                Gr.DrawString(TabHeure(c).Heure, Fnt12, Brushes.Red, New PointF(HrX + pos1, HrY))
             Next c
+            On Error GoTo 0
+            PenR.Dispose()
         End If
         ' Geodesics are drawn only while flagSoT is False.
         If Not flagSoT Then '*********************Dessin du Tableau des Geodesiques
@@ -128,6 +134,7 @@ Partial Public Class frmDessiner
                     Gr.DrawLine(PenGr2, PointG, PointD)
                 Next c
             End If
+            PenGr2.Dispose()
         End If
         ' Draws both seasonal tables together with 1.5 px pens; the seasonal modes below use 1 px.
         ' If more than one of flagAnT, flagHPT and flagEAT is set, all their lines and numerals
@@ -153,6 +160,7 @@ Partial Public Class frmDessiner
                         PointG = New PointF(x1, y1)
                         PointD = New PointF(x2, y2)
                         Gr.DrawLine(PenW, PointG, PointD)
+                        PenW.Dispose()
                     End If
                 Next b
             Next c
@@ -172,6 +180,7 @@ Partial Public Class frmDessiner
                         PointG = New PointF(x1, y1)
                         PointD = New PointF(x2, y2)
                         Gr.DrawLine(PenG, PointG, PointD)
+                        PenG.Dispose()
                     End If
                 Next b
             Next c
@@ -182,7 +191,7 @@ Partial Public Class frmDessiner
                 pos1 = -3 * lgH
                 HrX = dx + (NHH(c).x * Coef)
                 HrY = Ybi - (dy + (NHH(c).y * Coef))
-                Gr.DrawString(NHH(c).Heure, New Font("Arial", 10), Brushes.White, New PointF(HrX + pos1, HrY))
+                Gr.DrawString(NHH(c).Heure, Fnt10, Brushes.White, New PointF(HrX + pos1, HrY))
             Next c
             ' The three tests compare |Longitude| against one threshold. Only a nonzero value at
             ' or below it gives the universal-time caption; exactly zero, or anything above it,
@@ -217,6 +226,7 @@ Partial Public Class frmDessiner
                             PointG = New PointF(x1, y1)
                             PointD = New PointF(x2, y2)
                             Gr.DrawLine(PenW, PointG, PointD)
+                            PenW.Dispose()
                         End If
                     Next b
                 End If
@@ -234,6 +244,7 @@ Partial Public Class frmDessiner
                             PointG = New PointF(x1, y1)
                             PointD = New PointF(x2, y2)
                             Gr.DrawLine(PenG, PointG, PointD)
+                            PenG.Dispose()
                         End If
                     Next b
                 End If
@@ -243,7 +254,7 @@ Partial Public Class frmDessiner
                 pos1 = -3 * lgH
                 HrX = dx + (NHH(c).x * Coef)
                 HrY = Ybi - (dy + (NHH(c).y * Coef))
-                Gr.DrawString(NHH(c).Heure, New Font("Arial", 10), Brushes.White, New PointF(HrX + pos1, HrY))
+                Gr.DrawString(NHH(c).Heure, Fnt10, Brushes.White, New PointF(HrX + pos1, HrY))
             Next c
             If Math.Abs(Longitude) <= 0.17453292519943278 And Math.Abs(Longitude) <> 0 Then lblCadranType.Text = "Hiver et printemps _ Heures en temps universel"
             If Math.Abs(Longitude) <= 0.17453292519943278 And Math.Abs(Longitude) = 0 Then lblCadranType.Text = "Hiver et printemps _ Heures moyennes locales"
@@ -271,6 +282,7 @@ Partial Public Class frmDessiner
                             PointG = New PointF(x1, y1)
                             PointD = New PointF(x2, y2)
                             Gr.DrawLine(PenG, PointG, PointD)
+                            PenG.Dispose()
                         End If
                     Next b
                 End If
@@ -288,6 +300,7 @@ Partial Public Class frmDessiner
                             PointG = New PointF(x1, y1)
                             PointD = New PointF(x2, y2)
                             Gr.DrawLine(PenW, PointG, PointD)
+                            PenW.Dispose()
                         End If
                     Next b
                 End If
@@ -297,7 +310,7 @@ Partial Public Class frmDessiner
                 pos1 = -3 * lgH
                 HrX = dx + (NHH(c).x * Coef)
                 HrY = Ybi - (dy + (NHH(c).y * Coef))
-                Gr.DrawString(NHH(c).Heure, New Font("Arial", 10), Brushes.White, New PointF(HrX + pos1, HrY))
+                Gr.DrawString(NHH(c).Heure, Fnt10, Brushes.White, New PointF(HrX + pos1, HrY))
             Next c
             If Math.Abs(Longitude) <= 0.17453292519943278 And Math.Abs(Longitude) <> 0 Then lblCadranType.Text = "Eté et automne _ Heures en temps universel"
             If Math.Abs(Longitude) <= 0.17453292519943278 And Math.Abs(Longitude) = 0 Then lblCadranType.Text = "Eté et automne _ Heures moyennes locales"
@@ -325,6 +338,7 @@ Partial Public Class frmDessiner
                             PointG = New PointF(x1, y1)
                             PointD = New PointF(x2, y2)
                             Gr.DrawLine(PenW, PointG, PointD)
+                            PenW.Dispose()
                         End If
                     Next b
                 Next c
@@ -342,6 +356,7 @@ Partial Public Class frmDessiner
                             PointG = New PointF(x1, y1)
                             PointD = New PointF(x2, y2)
                             Gr.DrawLine(PenG, PointG, PointD)
+                            PenG.Dispose()
                         End If
                     Next b
                 Next c
@@ -350,7 +365,7 @@ Partial Public Class frmDessiner
                     pos1 = -3 * lgH
                     HrX = dx + (NHH2(c).x * Coef)
                     HrY = Ybi - (dy + (NHH2(c).y * Coef))
-                    Gr.DrawString(NHH2(c).Heure, New Font("Arial", 10), Brushes.White, New PointF(HrX + pos1, HrY))
+                    Gr.DrawString(NHH2(c).Heure, Fnt10, Brushes.White, New PointF(HrX + pos1, HrY))
                 Next c
                 If Math.Abs(Longitude) <= 0.17453292519943278 And Math.Abs(Longitude) <> 0 Then lblCadranType.Text = "Heures en temps universel"
                 If Math.Abs(Longitude) <= 0.17453292519943278 And Math.Abs(Longitude) = 0 Then lblCadranType.Text = "Heures moyennes locales"
@@ -376,6 +391,7 @@ Partial Public Class frmDessiner
                                 PointG = New PointF(x1, y1)
                                 PointD = New PointF(x2, y2)
                                 Gr.DrawLine(PenW, PointG, PointD)
+                                PenW.Dispose()
                             End If
                         Next b
                     End If
@@ -393,6 +409,7 @@ Partial Public Class frmDessiner
                                 PointG = New PointF(x1, y1)
                                 PointD = New PointF(x2, y2)
                                 Gr.DrawLine(PenG, PointG, PointD)
+                                PenG.Dispose()
                             End If
                         Next b
                     End If
@@ -402,7 +419,7 @@ Partial Public Class frmDessiner
                     pos1 = -3 * lgH
                     HrX = dx + (NHH2(c).x * Coef)
                     HrY = Ybi - (dy + (NHH2(c).y * Coef))
-                    Gr.DrawString(NHH2(c).Heure, New Font("Arial", 10), Brushes.White, New PointF(HrX + pos1, HrY))
+                    Gr.DrawString(NHH2(c).Heure, Fnt10, Brushes.White, New PointF(HrX + pos1, HrY))
                 Next c
                 If Math.Abs(Longitude) <= 0.17453292519943278 And Math.Abs(Longitude) <> 0 Then lblCadranType.Text = "Hiver et printemps _ Heures en temps universel"
                 If Math.Abs(Longitude) <= 0.17453292519943278 And Math.Abs(Longitude) = 0 Then lblCadranType.Text = "Hiver et printemps _ Heures moyennes locales"
@@ -428,6 +445,7 @@ Partial Public Class frmDessiner
                                 PointG = New PointF(x1, y1)
                                 PointD = New PointF(x2, y2)
                                 Gr.DrawLine(PenG, PointG, PointD)
+                                PenG.Dispose()
                             End If
                         Next b
                     End If
@@ -445,6 +463,7 @@ Partial Public Class frmDessiner
                                 PointG = New PointF(x1, y1)
                                 PointD = New PointF(x2, y2)
                                 Gr.DrawLine(PenW, PointG, PointD)
+                                PenW.Dispose()
                             End If
                         Next b
                     End If
@@ -454,7 +473,7 @@ Partial Public Class frmDessiner
                     pos1 = -3 * lgH
                     HrX = dx + (NHH2(c).x * Coef)
                     HrY = Ybi - (dy + (NHH2(c).y * Coef))
-                    Gr.DrawString(NHH2(c).Heure, New Font("Arial", 10), Brushes.White, New PointF(HrX + pos1, HrY))
+                    Gr.DrawString(NHH2(c).Heure, Fnt10, Brushes.White, New PointF(HrX + pos1, HrY))
                 Next c
                 If Math.Abs(Longitude) <= 0.17453292519943278 And Math.Abs(Longitude) <> 0 Then lblCadranType.Text = "Eté et automne _ Heures en temps universel"
                 If Math.Abs(Longitude) <= 0.17453292519943278 And Math.Abs(Longitude) = 0 Then lblCadranType.Text = "Eté et automne _ Heures moyennes locales"
@@ -488,8 +507,12 @@ Partial Public Class frmDessiner
             Gr.DrawLine(PenW0, Cih, Cib)
             Gr.DrawLine(PenW0, Si1, Si2)
             Gr.DrawLine(PenW0, Sih, Sib)
-            Gr.DrawString(DssSty(b).Ce, New Font("Arial", 10), Brushes.White, New PointF(dx + (DssSty(b).x1 * Coef), Ybi - (dy + (DssSty(b).y1 * Coef))))
-            Gr.DrawString(DssSty(b).Sd, New Font("Arial", 10), Brushes.White, New PointF(dx + (DssSty(b).x2 * Coef), Ybi - (dy + (DssSty(b).y2 * Coef)) - 15))
+            Gr.DrawString(DssSty(b).Ce, Fnt10, Brushes.White, New PointF(dx + (DssSty(b).x1 * Coef), Ybi - (dy + (DssSty(b).y1 * Coef))))
+            Gr.DrawString(DssSty(b).Sd, Fnt10, Brushes.White, New PointF(dx + (DssSty(b).x2 * Coef), Ybi - (dy + (DssSty(b).y2 * Coef)) - 15))
         Next b
+        PenG.Dispose()
+        PenW0.Dispose()
+        Fnt10.Dispose()
+        Fnt12.Dispose()
     End Sub
 End Class
