@@ -61,7 +61,9 @@ Partial Public Class frmDessiner
                 Dim P1 As PointF = New PointF(x1, y1)
                 Dim P2 As PointF = New PointF(x2, y2)
                 g.DrawLine(GrisClair2, P1, P2)
-                g.DrawString(TabHeure(i).Heure, New Font("Arial", 14), Brushes.Gray, New PointF(HrX + cc, HrY))
+                Using fnt As New Font("Arial", 14)
+                    g.DrawString(TabHeure(i).Heure, fnt, Brushes.Gray, New PointF(HrX + cc, HrY))
+                End Using
             Next
         End If
 
@@ -77,9 +79,12 @@ Partial Public Class frmDessiner
                 Dim P1 As PointF = New PointF(x1, y1)
                 Dim P2 As PointF = New PointF(x2, y2)
                 g.DrawLine(JauneT, P1, P2)
+                JauneT.Dispose()
                 x1 = dx + NumTabTempo(i).x * Coef
                 y1 = Ybi - (dy + NumTabTempo(i).y * Coef)
-                g.DrawString(NumTabTempo(i).H, New Font("Arial", 11), Brushes.White, New PointF(x1, y1))
+                Using fnt As New Font("Arial", 11)
+                    g.DrawString(NumTabTempo(i).H, fnt, Brushes.White, New PointF(x1, y1))
+                End Using
             Next
         End If
         ' TabHTL holds 13 hour curves (i = 0 to 12). Each curve has points 1 to 188, and index 188
@@ -100,6 +105,7 @@ Partial Public Class frmDessiner
                         Dim P1 As PointF = New PointF(x1, y1)
                         Dim P2 As PointF = New PointF(x2, y2)
                         g.DrawLine(JauneT, P1, P2)
+                        JauneT.Dispose()
                     Next
                 Next
             End If
@@ -120,6 +126,7 @@ Partial Public Class frmDessiner
                         Dim P1 As PointF = New PointF(x1, y1)
                         Dim P2 As PointF = New PointF(x2, y2)
                         g.DrawLine(JauneT, P1, P2)
+                        JauneT.Dispose()
                     Next
                 Next
             End If
@@ -138,6 +145,7 @@ Partial Public Class frmDessiner
                         Dim P1 As PointF = New PointF(x1, y1)
                         Dim P2 As PointF = New PointF(x2, y2)
                         g.DrawLine(JauneT, P1, P2)
+                        JauneT.Dispose()
                     Next
                 Next
             End If
@@ -146,7 +154,9 @@ Partial Public Class frmDessiner
                 Dim x1, y1 As Single
                 x1 = dx + TabHTL(i, 188).xN * Coef
                 y1 = Ybi - (dy + TabHTL(i, 188).yN * Coef)
-                g.DrawString(TabHTL(i, 188).heure, New Font("Arial", 11), Brushes.White, New PointF(x1, y1))
+                Using fnt As New Font("Arial", 11)
+                    g.DrawString(TabHTL(i, 188).heure, fnt, Brushes.White, New PointF(x1, y1))
+                End Using
             Next
         End If
 
@@ -229,10 +239,14 @@ Partial Public Class frmDessiner
             g.DrawLine(ThinWhiteColor, PointLeft2, PointRight2)
             g.DrawLine(ThinWhiteColor, PointUp2, PointDown2)
 
-            g.DrawString(DssSty(i).Ce, New Font("Arial", 10), Brushes.White, New PointF(dx + DssSty(i).x1 * Coef, Ybi - (dy + DssSty(i).y1 * Coef)))
-            ' Sd is lifted 15 px so it sits above the end cross instead of over it.
-            g.DrawString(DssSty(i).Sd, New Font("Arial", 10), Brushes.White, New PointF(dx + DssSty(i).x2 * Coef, Ybi - (dy + DssSty(i).y2 * Coef) - 15))
+            Using fnt As New Font("Arial", 10)
+                g.DrawString(DssSty(i).Ce, fnt, Brushes.White, New PointF(dx + DssSty(i).x1 * Coef, Ybi - (dy + DssSty(i).y1 * Coef)))
+                ' Sd is lifted 15 px so it sits above the end cross instead of over it.
+                g.DrawString(DssSty(i).Sd, fnt, Brushes.White, New PointF(dx + DssSty(i).x2 * Coef, Ybi - (dy + DssSty(i).y2 * Coef) - 15))
+            End Using
         Next
+        AzurColor.Dispose()
+        ThinWhiteColor.Dispose()
 
         ' The caption is reset on every paint, so it names whichever dial painted last.
         lblCadranType.Text = "Heures temporaires"
@@ -320,9 +334,12 @@ Partial Public Class frmDessiner
             Dim P1 As PointF = New PointF(x1, y1)
             Dim P2 As PointF = New PointF(x2, y2)
             g.DrawLine(cyantt, P1, P2)
+            cyantt.Dispose()
             x1 = dx + NumTabBabylo(i).x * Coef
             y1 = Ybi - (dy + NumTabBabylo(i).y * Coef)
-            g.DrawString(NumTabBabylo(i).H, New Font("Arial", 11), Brushes.White, New PointF(x1, y1))
+            Using fnt As New Font("Arial", 11)
+                g.DrawString(NumTabBabylo(i).H, fnt, Brushes.White, New PointF(x1, y1))
+            End Using
         Next
 
         ' The solstice chains here use the same tables and range rules as on the temporary dial.
