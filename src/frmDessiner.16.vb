@@ -37,6 +37,7 @@ Partial Public Class frmDessiner
                 pt2 = New PointF(x2, y2)
                 c.DrawLine(Plm8, pt1, pt2)
             Next
+            Plm8.Dispose()
         End If
 
         If flagTrameItaliques Then
@@ -52,6 +53,7 @@ Partial Public Class frmDessiner
                 y2 = TabDec(X).R * Coef
                 cercle = New RectangleF(x1, y1, x2, y2)
                 c.DrawEllipse(Plm7, cercle)
+                Plm7.Dispose()
             Next
 
 
@@ -74,8 +76,11 @@ Partial Public Class frmDessiner
                 pt3 = New PointF(x1, y1)
                 pt4 = New PointF(x2, y2)
                 c.DrawLine(Plm7, pt3, pt4)
-                c.DrawString(TabHeure(X).Heure, New Font("Arial", 14), Brushes.Gray, New PointF(HrX + longueurChaine, HrY))
+                Using fHeure As New Font("Arial", 14)
+                    c.DrawString(TabHeure(X).Heure, fHeure, Brushes.Gray, New PointF(HrX + longueurChaine, HrY))
+                End Using
             Next
+            Plm7.Dispose()
 
         End If
 
@@ -92,9 +97,12 @@ Partial Public Class frmDessiner
             PointA = New PointF(x1, y1)
             PointB = New PointF(x2, y2)
             c.DrawLine(tabCadrans, PointA, PointB)
+            tabCadrans.Dispose()
             x1 = dx + (NumTabItali(X).x * Coef)
             y1 = Ybi - (dy + (NumTabItali(X).y * Coef))
-            c.DrawString(NumTabItali(X).H, New Font("Arial", 11), Brushes.White, New PointF(x1, y1))
+            Using fNum As New Font("Arial", 11)
+                c.DrawString(NumTabItali(X).H, fNum, Brushes.White, New PointF(x1, y1))
+            End Using
         Next
 
         If flagCleanSolsticesItaliques Then
@@ -143,6 +151,7 @@ Partial Public Class frmDessiner
                     c.DrawLine(Plm7, PointC, PointD)
                 Next
             End If
+            Plm7.Dispose()
         End If
 
 
@@ -172,10 +181,14 @@ Partial Public Class frmDessiner
             c.DrawLine(Plm6, PtD1, PtD2)
             c.DrawLine(Plm6, PtD3, PtD4)
 
-            c.DrawString(DssSty(i).Ce, New Font("Arial", 10), Brushes.White, New PointF(dx + DssSty(i).x1 * Coef, Ybi - (dy + DssSty(i).y1 * Coef)))
-            ' The Sd label sits 15 pixels above the second end, while Ce starts at the first end.
-            c.DrawString(DssSty(i).Sd, New Font("Arial", 10), Brushes.White, New PointF(dx + DssSty(i).x2 * Coef, Ybi - (dy + DssSty(i).y2 * Coef) - 15))
+            Using fSty As New Font("Arial", 10)
+                c.DrawString(DssSty(i).Ce, fSty, Brushes.White, New PointF(dx + DssSty(i).x1 * Coef, Ybi - (dy + DssSty(i).y1 * Coef)))
+                ' The Sd label sits 15 pixels above the second end, while Ce starts at the first end.
+                c.DrawString(DssSty(i).Sd, fSty, Brushes.White, New PointF(dx + DssSty(i).x2 * Coef, Ybi - (dy + DssSty(i).y2 * Coef) - 15))
+            End Using
         Next i
+        Plm5.Dispose()
+        Plm6.Dispose()
 
         'Titrage
         lblCadranType.Text = "Heures italiques"
