@@ -20,6 +20,7 @@ Partial Public Class frmDessiner
         Dim Srp As Pen
         Gr = e.Graphics
         Srp = New Pen(Color.White, 2)
+        Dim Fnt As New Font("Arial", 10)
         Dim dssp1, dssp2 As PointF
         For i = 1 To upDssCad
             ' Screen X = dx + (x - HSvDx) * Coef. For example dx = 20, x = 3, HSvDx = 1 and Coef =
@@ -32,6 +33,7 @@ Partial Public Class frmDessiner
             dssp2.Y = Ybi - (dy + (DssTab(i).y2 - HSvDy) * Coef)
             Gr.DrawLine(Srp, dssp1, dssp2)
         Next
+        Srp.Dispose()
 
         'tracage des courbes solstices
         If flagHSEffacerSolstices Then
@@ -84,6 +86,7 @@ Partial Public Class frmDessiner
                     Gr.DrawLine(Pns, ptg21, ptg22)
                 Next
             End If
+            Pns.Dispose()
         End If
         'tracage du cadre
         If Not flagHSEffacerCadre Then
@@ -98,6 +101,7 @@ Partial Public Class frmDessiner
                 cp2.Y = Ybi - (dy + (DssCad(i).y2 - HSvDy) * Coef)
                 Gr.DrawLine(Pnc, cp1, cp2)
             Next
+            Pnc.Dispose()
         End If
         'traçage de la méridienne
         If Not flagHSEffacerMéridienne Then
@@ -110,7 +114,10 @@ Partial Public Class frmDessiner
             M2 = New PointF(M1.X, Ybi - (dy + DssTabH(1).y1 * Coef))
             Gr.DrawLine(Mrd, M1, M2)
             ' The "M" is placed 9 px left of the meridian's end and 40 px above it.
-            Gr.DrawString("M", New Font("Arial", 12), Brushes.DodgerBlue, New PointF(M2.X - 9, M2.Y - 40))
+            Using FntM As New Font("Arial", 12)
+                Gr.DrawString("M", FntM, Brushes.DodgerBlue, New PointF(M2.X - 9, M2.Y - 40))
+            End Using
+            Mrd.Dispose()
         End If
         'traçage des heures sidérales
         If FlagHemiNord Then
@@ -132,8 +139,9 @@ Partial Public Class frmDessiner
                     Ds1 = New PointF(x1, y1)
                     Ds2 = New PointF(x2, y2)
                     Gr.DrawLine(PnHS, Ds1, Ds2)
-                    Gr.DrawString(DssS(i).Heure, New Font("Arial", 10), Brushes.White, New PointF(dx + (HrX - HSvDx) * Coef + Dbx, Ybi - (dy + (HrY - HSvDy) * Coef) + Dby))
+                    Gr.DrawString(DssS(i).Heure, Fnt, Brushes.White, New PointF(dx + (HrX - HSvDx) * Coef + Dbx, Ybi - (dy + (HrY - HSvDy) * Coef) + Dby))
                 Next
+                PnHS.Dispose()
             End If
             If flagHSEpure2 Then '  Heures 0 à 11 
                 Dim PnHS2 As Pen = New Pen(Color.OrangeRed, 1) ' On fixe le pinceau (objet Pen)
@@ -149,8 +157,9 @@ Partial Public Class frmDessiner
                     Ds1 = New PointF(x1, y1)
                     Ds2 = New PointF(x2, y2)
                     Gr.DrawLine(PnHS2, Ds1, Ds2)
-                    Gr.DrawString(DssS(i).Heure, New Font("Arial", 10), Brushes.White, New PointF(dx + (HrX - HSvDx) * Coef + Dbx, Ybi - (dy + (HrY - HSvDy) * Coef) + Dby))
+                    Gr.DrawString(DssS(i).Heure, Fnt, Brushes.White, New PointF(dx + (HrX - HSvDx) * Coef + Dbx, Ybi - (dy + (HrY - HSvDy) * Coef) + Dby))
                 Next
+                PnHS2.Dispose()
             End If
             ' Epure 3 draws both hour ranges, as epures 1 and 2 together do.
             If flagHSEpure3 Then
@@ -167,8 +176,9 @@ Partial Public Class frmDessiner
                     Ds1 = New PointF(x1, y1)
                     Ds2 = New PointF(x2, y2)
                     Gr.DrawLine(PnHS, Ds1, Ds2)
-                    Gr.DrawString(DssS(i).Heure, New Font("Arial", 10), Brushes.White, New PointF(dx + (HrX - HSvDx) * Coef + Dbx, Ybi - (dy + (HrY - HSvDy) * Coef) + Dby))
+                    Gr.DrawString(DssS(i).Heure, Fnt, Brushes.White, New PointF(dx + (HrX - HSvDx) * Coef + Dbx, Ybi - (dy + (HrY - HSvDy) * Coef) + Dby))
                 Next
+                PnHS.Dispose()
                 Dim PnHS2 As Pen = New Pen(Color.OrangeRed, 1) ' On fixe le pinceau (objet Pen)
                 For i = 0 To 11
                     If DssS(i).Flag = 0 Then i += 1 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
@@ -182,8 +192,9 @@ Partial Public Class frmDessiner
                     Ds1 = New PointF(x1, y1)
                     Ds2 = New PointF(x2, y2)
                     Gr.DrawLine(PnHS2, Ds1, Ds2)
-                    Gr.DrawString(DssS(i).Heure, New Font("Arial", 10), Brushes.White, New PointF(dx + (HrX - HSvDx) * Coef + Dbx, Ybi - (dy + (HrY - HSvDy) * Coef) + Dby))
+                    Gr.DrawString(DssS(i).Heure, Fnt, Brushes.White, New PointF(dx + (HrX - HSvDx) * Coef + Dbx, Ybi - (dy + (HrY - HSvDy) * Coef) + Dby))
                 Next
+                PnHS2.Dispose()
             End If
         End If
         'traçage des heures sidérales
@@ -204,8 +215,9 @@ Partial Public Class frmDessiner
                     Ds1 = New PointF(x1, y1)
                     Ds2 = New PointF(x2, y2)
                     Gr.DrawLine(PnHS, Ds1, Ds2)
-                    Gr.DrawString(DssS(i).Heure, New Font("Arial", 10), Brushes.White, New PointF(dx + (HrX - HSvDx) * Coef + Dbx, Ybi - (dy + (HrY - HSvDy) * Coef) + Dby))
+                    Gr.DrawString(DssS(i).Heure, Fnt, Brushes.White, New PointF(dx + (HrX - HSvDx) * Coef + Dbx, Ybi - (dy + (HrY - HSvDy) * Coef) + Dby))
                 Next
+                PnHS.Dispose()
             End If
             If flagHSEpure2 Then
                 Dim PnHS2 As Pen = New Pen(Color.Gold, 1) ' On fixe le pinceau (objet Pen)
@@ -221,8 +233,9 @@ Partial Public Class frmDessiner
                     Ds1 = New PointF(x1, y1)
                     Ds2 = New PointF(x2, y2)
                     Gr.DrawLine(PnHS2, Ds1, Ds2)
-                    Gr.DrawString(DssS(i).Heure, New Font("Arial", 10), Brushes.White, New PointF(dx + (HrX - HSvDx) * Coef + Dbx, Ybi - (dy + (HrY - HSvDy) * Coef) + Dby))
+                    Gr.DrawString(DssS(i).Heure, Fnt, Brushes.White, New PointF(dx + (HrX - HSvDx) * Coef + Dbx, Ybi - (dy + (HrY - HSvDy) * Coef) + Dby))
                 Next
+                PnHS2.Dispose()
             End If
             If flagHSEpure3 Then
                 Dim PnHS As Pen = New Pen(Color.Gold, 1) ' On fixe le pinceau (objet Pen)
@@ -238,8 +251,9 @@ Partial Public Class frmDessiner
                     Ds1 = New PointF(x1, y1)
                     Ds2 = New PointF(x2, y2)
                     Gr.DrawLine(PnHS, Ds1, Ds2)
-                    Gr.DrawString(DssS(i).Heure, New Font("Arial", 10), Brushes.White, New PointF(dx + (HrX - HSvDx) * Coef + Dbx, Ybi - (dy + (HrY - HSvDy) * Coef) + Dby))
+                    Gr.DrawString(DssS(i).Heure, Fnt, Brushes.White, New PointF(dx + (HrX - HSvDx) * Coef + Dbx, Ybi - (dy + (HrY - HSvDy) * Coef) + Dby))
                 Next
+                PnHS.Dispose()
                 Dim PnHS2 As Pen = New Pen(Color.OrangeRed, 1) ' On fixe le pinceau (objet Pen)
                 For i = 0 To 11
                     If DssS(i).Flag = 0 Then i += 1 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
@@ -253,8 +267,9 @@ Partial Public Class frmDessiner
                     Ds1 = New PointF(x1, y1)
                     Ds2 = New PointF(x2, y2)
                     Gr.DrawLine(PnHS2, Ds1, Ds2)
-                    Gr.DrawString(DssS(i).Heure, New Font("Arial", 10), Brushes.White, New PointF(dx + (HrX - HSvDx) * Coef + Dbx, Ybi - (dy + (HrY - HSvDy) * Coef) + Dby))
+                    Gr.DrawString(DssS(i).Heure, Fnt, Brushes.White, New PointF(dx + (HrX - HSvDx) * Coef + Dbx, Ybi - (dy + (HrY - HSvDy) * Coef) + Dby))
                 Next
+                PnHS2.Dispose()
             End If
         End If
         ' Traçage des droites de style
@@ -285,9 +300,12 @@ Partial Public Class frmDessiner
 
             ' The Ce text is anchored at the first end of the style line, and the Sd text 15 px
             ' above the second end.
-            Gr.DrawString(DssSty(i).Ce, New Font("Arial", 10), Brushes.White, New PointF(dx + DssSty(i).x1 * Coef, Ybi - (dy + DssSty(i).y1 * Coef)))
-            Gr.DrawString(DssSty(i).Sd, New Font("Arial", 10), Brushes.White, New PointF(dx + DssSty(i).x2 * Coef, Ybi - (dy + DssSty(i).y2 * Coef) - 15))
+            Gr.DrawString(DssSty(i).Ce, Fnt, Brushes.White, New PointF(dx + DssSty(i).x1 * Coef, Ybi - (dy + DssSty(i).y1 * Coef)))
+            Gr.DrawString(DssSty(i).Sd, Fnt, Brushes.White, New PointF(dx + DssSty(i).x2 * Coef, Ybi - (dy + DssSty(i).y2 * Coef) - 15))
         Next
+        Lln.Dispose()
+        BCe.Dispose()
+        Fnt.Dispose()
         ' These are separate Ifs, so when several flags are set the last match wins and epure 3
         ' takes precedence.
         If flagHSEpure1 Then lblCadranType.Text = "Heures sidérales: hiver et printemps."
