@@ -15,6 +15,7 @@ Partial Public Class frmDessiner
         g = e.Graphics
 
         Dim penW As New Pen(Color.White, 2)
+        Dim fontA8 As New Font("Arial", 8)
 
         Dim debXY, finXY As PointF
 
@@ -39,6 +40,7 @@ Partial Public Class frmDessiner
             g.DrawLine(penW, debXY, finXY)
 
         Next
+        penW.Dispose()
         '============================================================================================================================================
         '============================================================================================================================================
         'Traçé des cercles des hauteurs, couleur Gray
@@ -94,6 +96,7 @@ Partial Public Class frmDessiner
                         g.DrawLine(penGray, debTGXY, finTGXY)
                     Next
                 End If
+                penGray.Dispose()
             End If
         End If
         '============================================================================================================================================
@@ -111,9 +114,12 @@ Partial Public Class frmDessiner
             finMerXY = New PointF(X2, Y2)
 
             g.DrawLine(penDodger, debMerXY, finMerXY)
+            penDodger.Dispose()
             ' The label sits 9 px left of and 40 px above the segment-1 end. The offset is in
             ' pixels, so it does not scale with Coef.
-            g.DrawString("M", New Font("Arial", 12), Brushes.DodgerBlue, New PointF(X2 - 9, Y2 - 40))
+            Using fontA12 As New Font("Arial", 12)
+                g.DrawString("M", fontA12, Brushes.DodgerBlue, New PointF(X2 - 9, Y2 - 40))
+            End Using
         End If
 
         If flagTracerAxes Then
@@ -132,14 +138,15 @@ Partial Public Class frmDessiner
                 g.DrawLine(penred, debrouge1, finrouge1)
 
                 X1 = dx + (DssTabH(1).x1) * Coef
-                Y1 = Ybi - (dy + DssSty(1).x1 * Coef)
+                Y1 = Ybi - (dy + DssSty(1).y1 * Coef)
                 X2 = dx + (DssTabH(3).x1) * Coef
-                Y2 = Ybi - (dy + DssSty(1).x1 * Coef)
+                Y2 = Ybi - (dy + DssSty(1).y1 * Coef)
 
                 debGris1 = New PointF(X1, Y1)
                 finGris1 = New PointF(X2, Y2)
 
                 g.DrawLine(penred, debGris1, finGris1)
+                penred.Dispose()
             End If
 
             ' Same pair of axes, but taken through the gnomon tip (x2, y2).
@@ -164,6 +171,7 @@ Partial Public Class frmDessiner
                 finGrisD = New PointF(X2, Y2)
 
                 g.DrawLine(penred, debGrisD, finGrisD)
+                penred.Dispose()
 
             End If
         End If
@@ -177,7 +185,7 @@ Partial Public Class frmDessiner
                 ' scaling, so the shift grows with Coef. Ybi - ((y + CHvDy)*Coef + dy) is the
                 ' outline's formula with y + CHvDy in place of y.
                 Y1 = Ybi - ((TDAzi(i, 1).pAzY + CHvDy) * Coef + dy)
-                g.DrawString(TDAzi(i, 1).Titre, New Font("Arial", 8), Brushes.YellowGreen, New PointF(X1, Y1))
+                g.DrawString(TDAzi(i, 1).Titre, fontA8, Brushes.YellowGreen, New PointF(X1, Y1))
             Next
             For j = 1 To upDAzi
                 Dim penBlancD1 As New Pen(Color.Green, 1)
@@ -194,6 +202,7 @@ Partial Public Class frmDessiner
                     Dim MonRectangle As New RectangleF(X1, Y1, X2, Y2)
                     g.DrawEllipse(penBlancD1, MonRectangle)
                 Next
+                penBlancD1.Dispose()
             Next
 
             ' Rows of TiDHaut: one range shows row 1, or rows 1 and 2 when the curve is inverted.
@@ -204,18 +213,18 @@ Partial Public Class frmDessiner
                     For i = 1 To upTiDHaut
                         X1 = dx + (TiDHaut(1, i).X + CHvDx) * Coef
                         Y1 = Ybi - ((TiDHaut(1, i).Y + CHvDy) * Coef + dy)
-                        g.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(X1, Y1))
+                        g.DrawString(TiDHaut(1, i).Titre, fontA8, Brushes.Aqua, New PointF(X1, Y1))
                     Next
                 End If
                 If FlagCourbeInverse Then
                     For i = 1 To upTiDHaut
                         X1 = dx + (TiDHaut(1, i).X + CHvDx) * Coef
                         Y1 = Ybi - ((TiDHaut(1, i).Y + CHvDy) * Coef + dy)
-                        g.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(X1, Y1))
+                        g.DrawString(TiDHaut(1, i).Titre, fontA8, Brushes.Aqua, New PointF(X1, Y1))
 
                         X1 = dx + (TiDHaut(2, i).X + CHvDx) * Coef
                         Y1 = Ybi - ((TiDHaut(2, i).Y + CHvDy) * Coef + dy)
-                        g.DrawString(TiDHaut(2, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(X1, Y1))
+                        g.DrawString(TiDHaut(2, i).Titre, fontA8, Brushes.Aqua, New PointF(X1, Y1))
                     Next
                 End If
             End If
@@ -225,13 +234,13 @@ Partial Public Class frmDessiner
                 For i = 1 To upTiDHaut
                     X1 = dx + (TiDHaut(1, i).X + CHvDx) * Coef
                     Y1 = Ybi - ((TiDHaut(1, i).Y + CHvDy) * Coef + dy)
-                    g.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(X1, Y1))
+                    g.DrawString(TiDHaut(1, i).Titre, fontA8, Brushes.Aqua, New PointF(X1, Y1))
                     X1 = dx + (TiDHaut(2, i).X + CHvDx) * Coef
                     Y1 = Ybi - ((TiDHaut(2, i).Y + CHvDy) * Coef + dy)
-                    g.DrawString(TiDHaut(2, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(X1, Y1))
+                    g.DrawString(TiDHaut(2, i).Titre, fontA8, Brushes.Aqua, New PointF(X1, Y1))
                     X1 = dx + (TiDHaut(3, i).X + CHvDx) * Coef
                     Y1 = Ybi - ((TiDHaut(3, i).Y + CHvDy) * Coef + dy)
-                    g.DrawString(TiDHaut(3, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(X1, Y1))
+                    g.DrawString(TiDHaut(3, i).Titre, fontA8, Brushes.Aqua, New PointF(X1, Y1))
                 Next
             End If
 
@@ -246,6 +255,7 @@ Partial Public Class frmDessiner
                     Dim MonRectangle As New RectangleF(X1, Y1, X2, Y2)
                     g.DrawEllipse(penBlanc1, MonRectangle)
                 Next
+                penBlanc1.Dispose()
             Next
         End If
 
@@ -253,7 +263,7 @@ Partial Public Class frmDessiner
             For i = 1 To NColAzi
                 X1 = dx + (TDAzi(i, 1).pAzX + CHvDx) * Coef
                 Y1 = Ybi - ((TDAzi(i, 1).pAzY + CHvDy) * Coef + dy)
-                g.DrawString(TDAzi(i, 1).Titre, New Font("Arial", 8), Brushes.YellowGreen, New PointF(X1, Y1))
+                g.DrawString(TDAzi(i, 1).Titre, fontA8, Brushes.YellowGreen, New PointF(X1, Y1))
             Next
             For j = 1 To upDAzi
                 Dim penBlancD As New Pen(Color.Green, 1)
@@ -265,6 +275,7 @@ Partial Public Class frmDessiner
                     Dim MonRectangle As New RectangleF(X1, Y1, X2, Y2)
                     g.DrawEllipse(penBlancD, MonRectangle)
                 Next
+                penBlancD.Dispose()
             Next
 
         End If
@@ -278,15 +289,15 @@ Partial Public Class frmDessiner
                 If Not FlagCourbeInverse Then
                     X1 = dx + (TiDHaut(1, i).X + CHvDx) * Coef
                     Y1 = Ybi - ((TiDHaut(1, i).Y + CHvDy) * Coef + dy)
-                    g.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(X1, Y1))
+                    g.DrawString(TiDHaut(1, i).Titre, fontA8, Brushes.Aqua, New PointF(X1, Y1))
                 End If
                 If FlagCourbeInverse Then
                     X1 = dx + (TiDHaut(1, i).X + CHvDx) * Coef
                     Y1 = Ybi - ((TiDHaut(1, i).Y + CHvDy) * Coef + dy)
-                    g.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(X1, Y1))
+                    g.DrawString(TiDHaut(1, i).Titre, fontA8, Brushes.Aqua, New PointF(X1, Y1))
                     X1 = dx + (TiDHaut(2, i).X + CHvDx) * Coef
                     Y1 = Ybi - ((TiDHaut(2, i).Y + CHvDy) * Coef + dy)
-                    g.DrawString(TiDHaut(2, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(X1, Y1))
+                    g.DrawString(TiDHaut(2, i).Titre, fontA8, Brushes.Aqua, New PointF(X1, Y1))
                 End If
             Next
 
@@ -294,13 +305,13 @@ Partial Public Class frmDessiner
                 For i = 1 To upTiDHaut
                     X1 = dx + (TiDHaut(1, i).X + CHvDx) * Coef
                     Y1 = Ybi - ((TiDHaut(1, i).Y + CHvDy) * Coef + dy)
-                    g.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(X1, Y1))
+                    g.DrawString(TiDHaut(1, i).Titre, fontA8, Brushes.Aqua, New PointF(X1, Y1))
                     X1 = dx + (TiDHaut(2, i).X + CHvDx) * Coef
                     Y1 = Ybi - ((TiDHaut(2, i).Y + CHvDy) * Coef + dy)
-                    g.DrawString(TiDHaut(2, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(X1, Y1))
+                    g.DrawString(TiDHaut(2, i).Titre, fontA8, Brushes.Aqua, New PointF(X1, Y1))
                     X1 = dx + (TiDHaut(3, i).X + CHvDx) * Coef
                     Y1 = Ybi - ((TiDHaut(3, i).Y + CHvDy) * Coef + dy)
-                    g.DrawString(TiDHaut(3, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(X1, Y1))
+                    g.DrawString(TiDHaut(3, i).Titre, fontA8, Brushes.Aqua, New PointF(X1, Y1))
                 Next
             End If
 
@@ -312,6 +323,7 @@ Partial Public Class frmDessiner
                     Dim MonRectangle As New RectangleF(X1, Y1, DHaut(i, j).R * Coef, DHaut(i, j).R * Coef)
                     g.DrawEllipse(penBlanc1, MonRectangle)
                 Next
+                penBlanc1.Dispose()
             Next
         End If
         '============================================================================================================================================
@@ -360,11 +372,16 @@ Partial Public Class frmDessiner
             g.DrawLine(penGras, debgriXY, fingriXY)
             g.DrawLine(penGras, debGauXY, fGauXY)
 
-            g.DrawString(DssSty(i).Ce, New Font("Arial", 10), Brushes.White, New PointF(dx + (DssSty(i).x1) * Coef, Ybi - (dy + DssSty(i).y1 * Coef)))
-            ' The tip label starts 15 px above the tip, while the foot label starts at the foot
-            ' point itself.
-            g.DrawString(DssSty(i).Sd, New Font("Arial", 10), Brushes.White, New PointF(dx + (DssSty(i).x2) * Coef, Ybi - (dy + DssSty(i).y2 * Coef) - 15))
+            Using fontA10 As New Font("Arial", 10)
+                g.DrawString(DssSty(i).Ce, fontA10, Brushes.White, New PointF(dx + (DssSty(i).x1) * Coef, Ybi - (dy + DssSty(i).y1 * Coef)))
+                ' The tip label starts 15 px above the tip, while the foot label starts at the foot
+                ' point itself.
+                g.DrawString(DssSty(i).Sd, fontA10, Brushes.White, New PointF(dx + (DssSty(i).x2) * Coef, Ybi - (dy + DssSty(i).y2 * Coef) - 15))
+            End Using
         Next
+        penLime.Dispose()
+        penGras.Dispose()
+        fontA8.Dispose()
         ' The checks run in order and the last flag set wins. With none set, the label keeps
         ' whatever text it had before.
         If flagAzimutHauteur Then
