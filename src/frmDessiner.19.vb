@@ -343,7 +343,7 @@ Partial Public Class frmDessiner
         'seg 20
         StC(20).x1 = StC(19).x2
         StC(20).y1 = StC(19).y2
-        StC(20).x2 = StC(16).x2
+        StC(20).x2 = StC(19).x2
         StC(20).y2 = StC(16).y1
         'seg 21
         StC(21).x1 = StC(16).x2
