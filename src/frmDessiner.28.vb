@@ -243,11 +243,10 @@ Partial Public Class frmDessiner
                                     Gr.DrawEllipse(PenNoir05, RECT1)
                                 End If
 
-                                ' This condition is false only when all three seasonal-hour flags
-                                ' are set. With one or two of them set, both branches run: the
-                                ' black outline is drawn first and the coloured one on top of it.
+                                ' This condition is true only when no seasonal-hour flag is set.
+                                ' With any of them set, only the black outline is drawn.
                                 ' With none set, only the coloured branch runs.
-                                If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                                If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                                     If flagColorVar = False Then
                                         Gr.DrawEllipse(PenRond, RECT1)
                                     End If
@@ -305,7 +304,7 @@ Partial Public Class frmDessiner
                                     Gr.FillEllipse(BrNoir, New RectangleF(Xp, Yp, Rx, Ry))
                                 End If
 
-                                If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                                If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                                     If flagColorVar = False Then
                                         Gr.FillEllipse(BrPastille, New RectangleF(Xp, Yp, Rx, Ry))
                                     End If
@@ -367,7 +366,7 @@ Partial Public Class frmDessiner
                             Gr.DrawLine(PenNoir05, P1, P2)
                         End If
 
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 Gr.DrawLine(PenRouge05, P1, P2)
                             End If
@@ -400,7 +399,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             Gr.DrawLine(PenNoir05, P2, p3)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 Gr.DrawLine(PenRouge05, P2, p3)
                             End If
@@ -433,7 +432,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             Gr.DrawLine(PenNoir05, P4, p5)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 Gr.DrawLine(PenRouge05, P4, p5)
                             End If
@@ -466,7 +465,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             Gr.DrawLine(PenNoir05, p6, p7)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 Gr.DrawLine(PenRouge05, p6, p7)
                             End If
@@ -499,7 +498,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             Gr.DrawLine(PenNoir05, p8, p9)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 Gr.DrawLine(PenRouge05, p8, p9)
                             End If
@@ -532,7 +531,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             Gr.DrawLine(PenNoir05, p10, p11)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 Gr.DrawLine(PenRouge05, p10, p11)
                             End If
@@ -565,7 +564,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             Gr.DrawLine(PenNoir05, p12, p13)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 Gr.DrawLine(PenRouge05, p12, p13)
                             End If
@@ -694,9 +693,9 @@ Partial Public Class frmDessiner
                 ' last point drawn is upDMInA-1. The same bounds hold for series B to G.
                 X1 = DMinA(d).X + OffX
                 Y1 = DMinA(d).Y + OffY
-                ' Once this line runs, On Error Resume Next stays in force until the method ends.
-                ' Any later run-time error then skips its statement silently instead of raising:
-                ' an index past an array bound, a colour component outside 0 to 255. It is
+                ' Once this line runs, On Error Resume Next stays in force until this loop ends.
+                ' Any run-time error in the loop then skips its statement silently instead of
+                ' raising, such as an index past an array bound. It is
                 ' switched on only in minute mode, and only if this loop runs at least once.
                 On Error Resume Next
                 Xr = X1 * A4
@@ -722,6 +721,7 @@ Partial Public Class frmDessiner
                     Gr.DrawLine(CLRiS_H12, p1, p2)
                 End If
             Next 'D
+            On Error GoTo 0
 
             For d = 1 To upDMInB - 2
                 X1 = DMinB(d).X + OffX
@@ -1077,6 +1077,7 @@ Partial Public Class frmDessiner
                     Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                     Gr.DrawLine(PenTrait, p1, p2)
+                    PenTrait.Dispose()
 
                 End If
             Next 'D
@@ -1107,6 +1108,7 @@ Partial Public Class frmDessiner
                     Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                     Gr.DrawLine(PenTrait, p1, p2)
+                    PenTrait.Dispose()
                 End If
             Next 'D
 
@@ -1281,7 +1283,7 @@ Partial Public Class frmDessiner
                 Gr.DrawLine(PenTrait, p1, p2)
 
                 ' X2 still holds 0 + OffX from above, so the "M" sits on the meridian line.
-                Y2 = YMMin
+                Y2 = YMMin + OffY
                 Xr = X2 * A4
                 Yr = Y2 * -A4
                 Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
@@ -1321,7 +1323,7 @@ Partial Public Class frmDessiner
 
                         ' CInt rounds to the nearest integer and sends halves to the even value,
                         ' so 2.5 becomes 2 and 3.5 becomes 4.
-                        Dim MyReversibleRectangle As Rectangle = New Rectangle(CInt(Xp), CInt(Yp), CInt(Rx), CInt(Ry))
+                        Dim MyReversibleRectangle As Rectangle = New Rectangle(CInt(Xp + Rx), CInt(Yp), CInt(-Rx), CInt(Ry))
 
                         Gr.DrawRectangle(PenBleu05, MyReversibleRectangle)
                     End If
