@@ -35,6 +35,7 @@ Partial Public Class frmDessiner
 					' pile up on a reused document.
 					Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 					AddHandler Impression.PrintPage, AddressOf pd_ImprimeDonnéesBrutesPortrait
+					Impression.DefaultPageSettings = _pageSettings
 					' Print() runs the whole job before returning. Errors such as a missing
 					' printer are shown to the user and do not close the form.
 					Impression.Print()
@@ -53,6 +54,7 @@ Partial Public Class frmDessiner
 				Try
 					Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 					AddHandler Impression.PrintPage, AddressOf pd_ImprimeDonnéesBrutesPaysage
+					Impression.DefaultPageSettings = _pageSettings
 					Impression.Print()
 				Catch exc As Exception
 					MessageBox.Show(exc.Message)
@@ -74,6 +76,7 @@ Partial Public Class frmDessiner
 				Try
 					Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 					AddHandler Impression.PrintPage, AddressOf pd_ImprimeMéridiennePortrait
+					Impression.DefaultPageSettings = _pageSettings
 					Impression.Print()
 				Catch exc As Exception
 					MessageBox.Show(exc.Message)
@@ -89,6 +92,7 @@ Partial Public Class frmDessiner
 				Try
 					Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 					AddHandler Impression.PrintPage, AddressOf pd_ImprimeMéridiennePaysage
+					Impression.DefaultPageSettings = _pageSettings
 					Impression.Print()
 				Catch exc As Exception
 					MessageBox.Show(exc.Message)
@@ -112,6 +116,7 @@ Partial Public Class frmDessiner
 				Try
 					Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 					AddHandler Impression.PrintPage, AddressOf pd_ImprimeHeureMoyenneLocalePortrait
+					Impression.DefaultPageSettings = _pageSettings
 					Impression.Print()
 				Catch exc As Exception
 					MessageBox.Show(exc.Message)
@@ -127,6 +132,7 @@ Partial Public Class frmDessiner
 				Try
 					Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 					AddHandler Impression.PrintPage, AddressOf pd_ImprimeHeureMoyenneLocalePaysage
+					Impression.DefaultPageSettings = _pageSettings
 					Impression.Print()
 				Catch exc As Exception
 					MessageBox.Show(exc.Message)
@@ -148,6 +154,7 @@ Partial Public Class frmDessiner
 			Try
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeFocusTablePortrait
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
@@ -165,6 +172,7 @@ Partial Public Class frmDessiner
 			Try
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeFocusTablePaysage
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
@@ -184,6 +192,7 @@ Partial Public Class frmDessiner
 			Try
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeHTU_HMLPortrait
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
@@ -202,6 +211,7 @@ Partial Public Class frmDessiner
 			Try
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeHTU_HMLPaysage
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
@@ -220,6 +230,7 @@ Partial Public Class frmDessiner
 			Try
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeTemporairesPortrait
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
@@ -238,6 +249,7 @@ Partial Public Class frmDessiner
 			Try
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeTemporairesPaysage
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
@@ -256,6 +268,7 @@ Partial Public Class frmDessiner
 			Try
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeBabyloniquesPortrait
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
@@ -274,6 +287,7 @@ Partial Public Class frmDessiner
 			Try
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeBabyloniquesPaysage
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
@@ -291,6 +305,7 @@ Partial Public Class frmDessiner
 			Try
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeItaliquesPortrait
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
@@ -309,6 +324,7 @@ Partial Public Class frmDessiner
 			Try
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeItaliquesPaysage
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
@@ -326,6 +342,7 @@ Partial Public Class frmDessiner
 			Try
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeSidéralesPortrait
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
@@ -344,6 +361,7 @@ Partial Public Class frmDessiner
 			Try
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeSidéralesPaysage
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
@@ -361,6 +379,7 @@ Partial Public Class frmDessiner
 			Try
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeHorizontalesPortrait
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
@@ -379,6 +398,7 @@ Partial Public Class frmDessiner
 			Try
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeHorizontalesPaysage
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
@@ -402,6 +422,7 @@ Partial Public Class frmDessiner
 				'portrait
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeStylePortrait
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
@@ -422,6 +443,7 @@ Partial Public Class frmDessiner
 				'paysage
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeStylePaysage
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
@@ -444,6 +466,7 @@ Partial Public Class frmDessiner
 				'portrait
 				Dim Impression As Printing.PrintDocument = New Printing.PrintDocument()
 				AddHandler Impression.PrintPage, AddressOf pd_ImprimeStyleConiquePortrait
+				Impression.DefaultPageSettings = _pageSettings
 				Impression.Print()
 			Catch exc As Exception
 				MessageBox.Show(exc.Message)
