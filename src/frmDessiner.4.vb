@@ -705,7 +705,7 @@ Partial Public Class frmDessiner
             mnuPastilles.Enabled = False
             mnuRappoteur.Enabled = False
             If flagGreenwich = True Then mnuMéridien.Enabled = False
-            If flagGreenwich = False Then mnuMéridien.Enabled = True
+            If flagGreenwich = False Then mnuMéridien.Enabled = False
             mnuAnniversaire.Enabled = False
             mnuTemporaires.Enabled = False
             mnuBabyloniques.Enabled = False
