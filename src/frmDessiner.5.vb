@@ -501,6 +501,8 @@ Partial Public Class frmDessiner
             End If
 
             flagFocusLégal = False
+            picFocus.Visible = False
+            picFocus.Enabled = False
             picBase.Visible = True
             picBase.Enabled = True
             CadranBrutParamètres()
@@ -569,6 +571,8 @@ Partial Public Class frmDessiner
                 mnuHTU_HTMEtéAutomne.Enabled = True
             End If
             flagFocusLégal = False
+            picFocus.Visible = False
+            picFocus.Enabled = False
             picBase.Visible = True
             picBase.Enabled = True
             CadranBrutParamètres()
