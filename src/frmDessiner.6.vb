@@ -220,6 +220,18 @@ Partial Public Class frmDessiner
                 tt = tt & "Vous devrez relancer les calculs."
                 MsgBox(tt, MsgBoxStyle.Exclamation, "                                                Avertissement.")
 
+                flagHTU_HTM = False
+                flagAC = False : flagHP = False : flagEA = False : flagAnT = False
+                flagHPT = False : flagEAT = False
+                flagDhT = False : flagMéT = False : flagSoT = False
+                mnuHTU_HTMAnnéeTable.Enabled = False : mnuHTU_HTMHiverPrintempsTable.Enabled = False
+                mnuHTM_HTUEtéAutomneTable.Enabled = False : mnuHTU_HTMDessinerDroites.Enabled = False
+                mnuHTU_HTMMéridienne.Enabled = False : mnuHTU_HTMSolstices.Enabled = False
+                mnuHTU_HTMEffacerHeures.Enabled = False : mnuHTU_HTMAnnéeComplète.Enabled = False
+                mnuHTM_HTUHiverPrintemps.Enabled = False : mnuHTU_HTMEtéAutomne.Enabled = False
+                ReDim LgHPbr(0, 0), LgHPhh(0, 0), lgEAbr(0, 0), lgEAhh(0, 0)
+                ReDim LgHPbr2(0, 0), LgHPhh2(0, 0), lgEAbr2(0, 0), lgEAhh2(0, 0)
+
                 flagHeuresSidéralesFait = False
                 frmHeuresSidérales.Close() : ReDim DS(0), DssS(0)
                 flagModifTable = True
@@ -246,6 +258,18 @@ Partial Public Class frmDessiner
                 tt = tt & "des COORDONNEES HORIZONTALES et " & tt2 & vbCrLf & vbCrLf
                 tt = tt & "Vous devrez relancer les calculs."
                 MsgBox(tt, MsgBoxStyle.Exclamation, "                                                Avertissement.")
+
+                flagHTU_HTM = False
+                flagAC = False : flagHP = False : flagEA = False : flagAnT = False
+                flagHPT = False : flagEAT = False
+                flagDhT = False : flagMéT = False : flagSoT = False
+                mnuHTU_HTMAnnéeTable.Enabled = False : mnuHTU_HTMHiverPrintempsTable.Enabled = False
+                mnuHTM_HTUEtéAutomneTable.Enabled = False : mnuHTU_HTMDessinerDroites.Enabled = False
+                mnuHTU_HTMMéridienne.Enabled = False : mnuHTU_HTMSolstices.Enabled = False
+                mnuHTU_HTMEffacerHeures.Enabled = False : mnuHTU_HTMAnnéeComplète.Enabled = False
+                mnuHTM_HTUHiverPrintemps.Enabled = False : mnuHTU_HTMEtéAutomne.Enabled = False
+                ReDim LgHPbr(0, 0), LgHPhh(0, 0), lgEAbr(0, 0), lgEAhh(0, 0)
+                ReDim LgHPbr2(0, 0), LgHPhh2(0, 0), lgEAbr2(0, 0), lgEAhh2(0, 0)
 
                 flagAzimutHauteurFait = False
                 frmCooHorizontales.Close()
