@@ -398,6 +398,15 @@ Partial Public Class frmDessiner
             tt &= " > Le cadran > Dessiner les données brutes du cadran."
             MsgBox(tt, MsgBoxStyle.Exclamation, "                                                Avertissement.")
         Else
+            flagDisplay_1 = True
+            flagDisplay_1_fait = False
+            flagDisplay_2_fait = False
+            flagDisplay_3_fait = False
+            flagDisplay_4_fait = False
+            flagDisplay_5_fait = False
+            flagDisplay_6_fait = False
+            flagDisplay_7_fait = False
+            flagDisplay_8_fait = False
             picMéridienne.Visible = False
             picMéridienne.Enabled = False
             picFocus.Visible = False
