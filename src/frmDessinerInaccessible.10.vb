@@ -61,6 +61,9 @@ Partial Public Class frmDessinerInaccessible
         Dim PenB As New Pen(Color.White, 2)
         Dim j, f1 As Integer
         Dim pt1, pt2 As PointF
+        Dim fArial12 As New Font("Arial", 12)
+        Dim fArial8 As New Font("Arial", 8)
+        Dim fArial10 As New Font("Arial", 10)
         ' Every point below goes through the same world-to-screen mapping: x = dx + X*Coef, y
         ' = Ybi - (dy + Y*Coef). World Y points up and screen Y points down. Example: dx=10,
         ' dy=10, Coef=2, Ybi=500, point (5,5) gives pixel (20, 480).
@@ -143,6 +146,7 @@ Partial Public Class frmDessinerInaccessible
                         End If
                     End If
                 Next f
+                p2.Dispose()
             Next j
         End If
         'Dessiner les PASTILLES si demandées 
@@ -182,6 +186,7 @@ Partial Public Class frmDessinerInaccessible
                             End If
                         End If
                     End If
+                    p4.Dispose()
                 Next f
             Next j
         End If
@@ -305,7 +310,7 @@ Partial Public Class frmDessinerInaccessible
             ' its statement silently instead of aborting the paint.
             On Error Resume Next
             g.DrawLine(PenBlanc9, pta1, ptb1)
-            g.DrawString(HeureXY(j).Heure, New Font("Arial", 12), Brushes.White, New PointF(HrX + DecalH, HrY))
+            g.DrawString(HeureXY(j).Heure, fArial12, Brushes.White, New PointF(HrX + DecalH, HrY))
 
         Next j
 MinutesMM:
@@ -340,9 +345,9 @@ MinutesMM:
                 ' The "M" label is shown only in local-time mode, in 12 pt, shifted 9 px per
                 ' character. Other labels use 8 pt and a 4 px shift, so "15" moves 8 px left.
                 If nMM(j).N = "M" Then
-                    If FrmCentreInaccessible.optHeureLocale.Checked = True Then g.DrawString("M", New Font("Arial", 12), Brushes.Cyan, New PointF(x1f - LgN * 9, y1f))
+                    If FrmCentreInaccessible.optHeureLocale.Checked = True Then g.DrawString("M", fArial12, Brushes.Cyan, New PointF(x1f - LgN * 9, y1f))
                 Else
-                    g.DrawString(nMM(j).N, New Font("Arial", 8), Brushes.Cyan, New PointF(x1f - LgN * 4, y1f))
+                    g.DrawString(nMM(j).N, fArial8, Brushes.Cyan, New PointF(x1f - LgN * 4, y1f))
                 End If
             Next j
             'Dessiner les demi-minutes Amplitude =
@@ -467,7 +472,7 @@ MinutesMM:
                     x1f = dx + (HTempo(j, 1).Nx) * Coef
 
                     y1f = Ybi - (dy + HTempo(j, 1).Ny * Coef)
-                    g.DrawString(HTempo(j, 0).NH, New Font("Arial", 8), Brushes.Gold, New PointF(x1f, y1f))
+                    g.DrawString(HTempo(j, 0).NH, fArial8, Brushes.Gold, New PointF(x1f, y1f))
                 Next j
             End If
 
@@ -490,6 +495,7 @@ MinutesMM:
                                 pta1 = New PointF(x1f, y1f)
                                 ptb1 = New PointF(x2f, y2f)
                                 g.DrawLine(pTempG, pta1, ptb1)
+                                pTempG.Dispose()
                             End If
                         End If
                     Next f
@@ -503,7 +509,7 @@ MinutesMM:
                         x1f = dx + (HTempo(j, 188).Nx) * Coef
 
                         y1f = Ybi - (dy + HTempo(j, 188).Ny * Coef)
-                        g.DrawString(HTempo(j, 188).NH, New Font("Arial", 8), Brushes.Gold, New PointF(x1f, y1f))
+                        g.DrawString(HTempo(j, 188).NH, fArial8, Brushes.Gold, New PointF(x1f, y1f))
                     Else
 
                         For f = 1 To 188
@@ -512,7 +518,7 @@ MinutesMM:
                                 x1f = dx + (HTempo(j, f - 1).x1) * Coef
 
                                 y1f = Ybi - (dy + HTempo(j, f - 1).y1 * Coef)
-                                g.DrawString(HTempo(j, 188).NH, New Font("Arial", 8), Brushes.Gold, New PointF(x1f, y1f))
+                                g.DrawString(HTempo(j, 188).NH, fArial8, Brushes.Gold, New PointF(x1f, y1f))
                             End If
                         Next f
                     End If
@@ -544,7 +550,7 @@ MinutesMM:
                 x1f = dx + (HBabylo(j, 0).Nx) * Coef
 
                 y1f = Ybi - (dy + HBabylo(j, 0).Ny * Coef)
-                g.DrawString(HBabylo(j, 0).NH, New Font("Arial", 8), Brushes.Turquoise, New PointF(x1f, y1f))
+                g.DrawString(HBabylo(j, 0).NH, fArial8, Brushes.Turquoise, New PointF(x1f, y1f))
             Next j
         End If
         'Dessiner les lignes des heures =  ITALIQUES 
@@ -566,7 +572,7 @@ MinutesMM:
                 x1f = dx + (HItaliq(j, 0).Nx) * Coef
 
                 y1f = Ybi - (dy + HItaliq(j, 0).Ny * Coef)
-                g.DrawString(HItaliq(j, 0).NH, New Font("Arial", 8), Brushes.Magenta, New PointF(x1f, y1f))
+                g.DrawString(HItaliq(j, 0).NH, fArial8, Brushes.Magenta, New PointF(x1f, y1f))
             Next j
         End If
 Epilogue:
@@ -595,6 +601,7 @@ Epilogue:
                     px2 = New PointF(x1f, y1f)
                     py2 = New PointF(x2f, y2f)
                     g.DrawLine(PJuneMer, px2, py2)
+                    PJuneMer.Dispose()
 
 
                 End If
@@ -615,6 +622,7 @@ Epilogue:
                     pt3 = New PointF(x1f, y1f)
                     pt4 = New PointF(x2f, y2f)
                     g.DrawLine(PJuneMer, pt3, pt4)
+                    PJuneMer.Dispose()
 
                 End If
             Next j
@@ -679,8 +687,8 @@ Epilogue:
                 y1f = Ybi - (dy + (DCMéri(j).Ye * Coef))
                 ' P below pi puts the date 4 px to the right of its anchor. Otherwise it goes
                 ' 28 px (4*7) to the left, since LgDate is Len("0/00") = 4.
-                If DCMéri(j).P < 3.14159265358979 Then g.DrawString(DCMéri(j).D, New Font("Arial", 8), Brushes.LightGray, New PointF(x1f + LgDate, y1f))
-                If DCMéri(j).P >= 3.14159265358979 Then g.DrawString(DCMéri(j).D, New Font("Arial", 8), Brushes.LightGray, New PointF(x1f - LgDate * 7, y1f))
+                If DCMéri(j).P < 3.14159265358979 Then g.DrawString(DCMéri(j).D, fArial8, Brushes.LightGray, New PointF(x1f + LgDate, y1f))
+                If DCMéri(j).P >= 3.14159265358979 Then g.DrawString(DCMéri(j).D, fArial8, Brushes.LightGray, New PointF(x1f - LgDate * 7, y1f))
 
 
                 'Dessiner les Cercles 
@@ -712,7 +720,7 @@ Epilogue:
                     g.DrawLine(PdeBaMéridien, pt9, pt10)
                     y2f = Ybi - (dy + YMMin * Coef)
                     ' The label sits 9 px left of the line and 100 px above YMMin on screen.
-                    g.DrawString("M", New Font("Arial", 12), Brushes.DodgerBlue, New PointF(x2f - 9, y2f - 100))
+                    g.DrawString("M", fArial12, Brushes.DodgerBlue, New PointF(x2f - 9, y2f - 100))
                 End If
             End If
 
@@ -748,7 +756,7 @@ FinalNonSolution:
         pd = New PointF(dx + (XSdC * Coef), (Ybi - (dy + YSdC * Coef) + 8))
         g.DrawLine(PenBC, pa, pb)
         g.DrawLine(PenBC, pc, pd)
-        g.DrawString("SD", New Font("Arial", 10), Brushes.White, New PointF(dx + (XSdC * Coef), Ybi - (dy + YSdC * Coef) - 15))
+        g.DrawString("SD", fArial10, Brushes.White, New PointF(dx + (XSdC * Coef), Ybi - (dy + YSdC * Coef) - 15))
         lblCadranType.Text = "Focus sur la méridienne de temps moyen"
         ' Centres the caption on the form. Example: form width 800, caption width 300 gives
         ' Left = 250.
@@ -758,5 +766,18 @@ FinalNonSolution:
         lblCadranType.Visible = True
         ' Printing is enabled only once a full paint has reached this point.
         mnuImprimeEpure.Enabled = True
+        LibérerTout(pJauneF, pJauneClairF, pTurquoiseF, pTurquoiseClairF, pVertF, pViolacéFC, pViolétRF,
+                    bJauneF, bJauneClairF, bTurquoiseF, bTurquoiseClairF, bVertF, bViolacéFC, bViolétRF,
+                    PenRF, PenFC, PenVF, PenTCF, PenTF, PenJCF, PenJF,
+                    bJauneFF, bJauneClairFF, bTurquoiseFF, bTurquoiseClairFF, bVertFF, bViolacéFCF, bVioletRF,
+                    StylodeCadran, StylodeCadranII, StylodeCadranIII, StylodeTrame,
+                    PenJ, PenJC, PenT, PenTC, PenV, PenF, PenR, PenRC, PenFF, PenVC, PenTCC, PenTT, PenJCC, PenJJ,
+                    PenB, fArial12, fArial8, fArial10)
+    End Sub
+
+    Private Shared Sub LibérerTout(ParamArray objets() As IDisposable)
+        For Each o As IDisposable In objets
+            o.Dispose()
+        Next
     End Sub
 End Class
