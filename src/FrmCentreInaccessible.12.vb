@@ -79,6 +79,17 @@ Partial Public Class FrmCentreInaccessible
             End If
 
             '------------------------------------------------------------------------------
+            '------------------------------------------------------------------------------
+
+            If Math.Abs(Longitude) <= 0.17453292519943278 Then
+                AngleHoraire2Local = OubDetermin + Path1
+                AngleHoraire = HeureDemandée - AngleHoraire2Local
+            End If
+            If Math.Abs(Longitude) > 0.17453292519943278 Then
+                AngleHoraire = HeureDemandée - OubDetermin
+            End If
+
+            '------------------------------------------------------------------------------
             'convertion de l'angle horaire (heures en arc) en heures en temps
             '------------------------------------------------------------------------------
 
@@ -90,17 +101,6 @@ Partial Public Class FrmCentreInaccessible
             'convertion de Mid(Ab) en heures en temps
             Tx4 = (Int(Tx3))
             EqTpHL(ii).EqHeure = Tx1 + "h " + Tx2 + "m " + Tx4 + "s"
-
-            '------------------------------------------------------------------------------
-            '------------------------------------------------------------------------------
-
-            If Math.Abs(Longitude) <= 0.17453292519943278 Then
-                AngleHoraire2Local = OubDetermin + Path1
-                AngleHoraire = HeureDemandée - AngleHoraire2Local
-            End If
-            If Math.Abs(Longitude) > 0.17453292519943278 Then
-                AngleHoraire = HeureDemandée - OubDetermin
-            End If
 
             'convertion de lheure demandée en radians en heures en Temps
             '---------------------------------------------------------------------------------------------------
