@@ -58,14 +58,14 @@ Partial Public Class FrmCentreInaccessible
       ' The first field counts time minutes (0.25° each) and the second time seconds. For example,
       ' "-07" and "30" give -(1.75 + 0.125) = -1.875°; the sign covers both parts.
       CorrAngleHoraire = ((Math.Abs(Val(Tx2) / 60 * 15) + (Math.Abs(Val(Tx3) / 60 * 15 / 60)))) : If Valeurnégative = True Then CorrAngleHoraire = -CorrAngleHoraire : Valeurnégative = False
-      ' Splits degrees at 15° per hour, 4 minutes per degree and 4 seconds per arc-minute. For
-      ' example, 37.5° gives 2h 30m 0s.
-      Tx1 = Int(AngleHoraire / 15) : Tx2 = Int((AngleHoraire - Val(Tx1) * 15) * 4) : Tx3 = ((AngleHoraire - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 1.0E-08 : Tx4 = Int(Tx3) 'La valeur "0.00000001" qui est ajouté à Tx3 est empirique, mais résoud les problèmes de division en ajoutant un peu de poids à Tx3 afin de ramener son approximation de division à un chiffre correct 
-      EqTpHL(i).EqHeure = Tx1 + "h " + Tx2 + "m " + Tx4 + "s"
       ' Beyond 10 * c180s the longitude offset Décalage is not applied and AngleHoraireCorrigé is
       ' not assigned here.
       If Math.Abs(Longitude) <= 10 * JP_DDR Then AngleHoraireCorrigé = CorrAngleHoraire + Décalage : AngleHoraire = HeureDemandée - AngleHoraireCorrigé
       If Math.Abs(Longitude) > 10 * JP_DDR Then AngleHoraire = HeureDemandée - CorrAngleHoraire
+      ' Splits degrees at 15° per hour, 4 minutes per degree and 4 seconds per arc-minute. For
+      ' example, 37.5° gives 2h 30m 0s.
+      Tx1 = Int(AngleHoraire / 15) : Tx2 = Int((AngleHoraire - Val(Tx1) * 15) * 4) : Tx3 = ((AngleHoraire - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 1.0E-08 : Tx4 = Int(Tx3) 'La valeur "0.00000001" qui est ajouté à Tx3 est empirique, mais résoud les problèmes de division en ajoutant un peu de poids à Tx3 afin de ramener son approximation de division à un chiffre correct 
+      EqTpHL(i).EqHeure = Tx1 + "h " + Tx2 + "m " + Tx4 + "s"
 
       ' Only minutes and seconds are written back, never Tx1. A value of exactly 0 leaves the
       ' table text unchanged.
