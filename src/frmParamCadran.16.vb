@@ -69,17 +69,6 @@ Partial Class frmParamCadran
                 flagNeg = False
             End If
 
-            'Heure tabulaire convertie en heures, minutes, secondes
-            Tx1 = Int(HTabet / 15) 'déterminer le 1er élément (heures) convertit en dms degrés minutes secondes
-            ' EqHeure is written before HTabet is recomputed below. Each row therefore shows the
-            ' tabular hour left by the previous date, and the first row shows 0h 0m 0s.
-            Tx2 = Int((HTabet - Val(Tx1) * 15) * 4) 'déterminer le 2ème élément, extrait le nombre de minutes
-            ' The tiny addition keeps a value like 29.9999999999 from truncating to 29. For
-            ' example, 16.5° gives 1 h, 6 min, 0 s.
-            Tx3 = ((HTabet - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001 'détermine les secondes
-            Tx4 = Int(Tx3)
-            EqTpHL(i).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s" ' corps du tableau heures lég.
-
             If Math.Abs(Longitude) <= 0.17453292519943278 Then
                 HRdec = CorrectionEqTemps + LgCorDeg 'heure corrigée avec l'heure tabulaire est convertie en degrés (sur la droite)
                 HTabet = HeureDemandée - HRdec
@@ -91,6 +80,15 @@ Partial Class frmParamCadran
             If Math.Abs(Longitude) > 0.17453292519943278 Then
                 HTabet = HeureDemandée - CorrectionEqTemps
             End If
+
+            'Heure tabulaire convertie en heures, minutes, secondes
+            Tx1 = Int(HTabet / 15) 'déterminer le 1er élément (heures) convertit en dms degrés minutes secondes
+            Tx2 = Int((HTabet - Val(Tx1) * 15) * 4) 'déterminer le 2ème élément, extrait le nombre de minutes
+            ' The tiny addition keeps a value like 29.9999999999 from truncating to 29. For
+            ' example, 16.5° gives 1 h, 6 min, 0 s.
+            Tx3 = ((HTabet - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001 'détermine les secondes
+            Tx4 = Int(Tx3)
+            EqTpHL(i).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s" ' corps du tableau heures lég.
 
             If HRdec > 0 Then
                 Tx1 = Int(HRdec / 15) 'déterminer le 1er élément (heures)
