@@ -53,14 +53,6 @@ Partial Public Class frmParamCadran
                 Psi1 = -Psi1
                 Hor = False
             End If
-            ' Splits degrees into h m s at 15° per hour and 4 minutes per degree. The added 1e-8
-            ' stops Int from truncating a value like 59.9999999 down to 59. For example, 37.5°
-            ' gives 2h 30m 0s.
-            Tx1 = Int(HeureL / 15)
-            Tx2 = Int((HeureL - Val(Tx1) * 15) * 4)
-            Tx3 = ((HeureL - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001
-            Tx4 = Int(Tx3)
-            EqTpHL(j).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
             ' 0.1745 rad is 10°. Only within ±10° of longitude is the longitude correction
             ' LgCorDeg added to the time correction.
             If Math.Abs(Longitude) <= 0.17453292519943278 Then
@@ -70,6 +62,14 @@ Partial Public Class frmParamCadran
             If Math.Abs(Longitude) > 0.17453292519943278 Then
                 HeureL = HeureDemandée - Psi1
             End If
+            ' Splits degrees into h m s at 15° per hour and 4 minutes per degree. The added 1e-8
+            ' stops Int from truncating a value like 59.9999999 down to 59. For example, 37.5°
+            ' gives 2h 30m 0s.
+            Tx1 = Int(HeureL / 15)
+            Tx2 = Int((HeureL - Val(Tx1) * 15) * 4)
+            Tx3 = ((HeureL - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001
+            Tx4 = Int(Tx3)
+            EqTpHL(j).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
             'Mettre la correction en HA vraie
             If Psi2 > 0 Then
                 Tx1 = Int(Psi2 / 15)
