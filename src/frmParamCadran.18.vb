@@ -82,6 +82,15 @@ Partial Public Class frmParamCadran
                 DetSig = False
             End If
 
+            If Math.Abs(Longitude) <= 0.17453292519943278 Then
+                EqHeurePos = mm + ALegpCor
+                Heure = HeureDemandée - EqHeurePos
+            End If
+
+            If Math.Abs(Longitude) > 0.17453292519943278 Then
+                Heure = HeureDemandée - mm
+            End If
+
             '...et mise en DEG
 
             Tx1 = Int(Heure / 15)
@@ -95,15 +104,6 @@ Partial Public Class frmParamCadran
             Tx4 = Int(Tx3)
 
             EqTpHL(i).EqHeure = Tx1 + "h " + Tx2 + "m " + Tx4 + "s"
-
-            If Math.Abs(Longitude) <= 0.17453292519943278 Then
-                EqHeurePos = mm + ALegpCor
-                Heure = HeureDemandée - EqHeurePos
-            End If
-
-            If Math.Abs(Longitude) > 0.17453292519943278 Then
-                Heure = HeureDemandée - mm
-            End If
 
 
             ' When EqHeurePos is exactly zero neither branch runs and EqCorrection keeps its input
