@@ -60,11 +60,6 @@ Partial Public Class frmParamCadran
                 flagMoins = False
             End If
             '-------------------------------------------------------------------------------------------------
-            Tx1 = Int(AngHoraireFinal / 15) : Tx2 = Int((AngHoraireFinal - Val(Tx1) * 15) * 4)
-            ' The 1e-8 nudge keeps Int from dropping a second when the product lands just under a
-            ' whole number.
-            Tx3 = ((AngHoraireFinal - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001 : Tx4 = Int(Tx3)
-            EqTpHL(a).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
             ' 0.1745 rad is 10°. Only within ±10° of longitude is the longitude correction
             ' LgCorDeg added to the equation of time.
             If Math.Abs(Longitude) <= 0.17453292519943278 Then
@@ -74,6 +69,11 @@ Partial Public Class frmParamCadran
             If Math.Abs(Longitude) > 0.17453292519943278 Then
                 AngHoraireFinal = HeureDemandée - CorMinM
             End If  'en sexab. corrigé pour lg.quelc
+            Tx1 = Int(AngHoraireFinal / 15) : Tx2 = Int((AngHoraireFinal - Val(Tx1) * 15) * 4)
+            ' The 1e-8 nudge keeps Int from dropping a second when the product lands just under a
+            ' whole number.
+            Tx3 = ((AngHoraireFinal - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001 : Tx4 = Int(Tx3)
+            EqTpHL(a).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
             If CorrectionExcesDeLongitude > 0 Then 'en sexab. corrigé pour lg.quelc
                 ' Example: 1.2° gives 0 h, Int(4.8) = 4 min, (72 - 60) * 4 = 48 s, shown as "+ 04m
                 ' 48s". Whole hours are not part of the text.
