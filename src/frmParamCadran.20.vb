@@ -70,14 +70,6 @@ Partial Public Class frmParamCadran
                 CoorHori = -CoorHori
                 SensHori = False
             End If
-            Tx1 = Int(Hdem / 15)
-            Tx2 = Int((Hdem - Val(Tx1) * 15) * 4)
-            ' Seconds of time are the leftover arcminutes minus 15 per minute, times 4. Hdem =
-            ' 47.6 gives 3h 10m 24s. The 1e-8 stops Int from dropping a second when the product
-            ' lands just under a whole number.
-            Tx3 = ((Hdem - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001
-            Tx4 = Int(Tx3)
-            EqTpHL(i).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
             ' 0.1745 rad is 10°. Only within that longitude is the correction FLH added to the
             ' equation of time.
             If Abs(Longitude) <= 0.17453292519943278 Then
@@ -87,6 +79,14 @@ Partial Public Class frmParamCadran
             If Abs(Longitude) > 0.17453292519943278 Then
                 Hdem = HeureDemandée - CoorHori
             End If
+            Tx1 = Int(Hdem / 15)
+            Tx2 = Int((Hdem - Val(Tx1) * 15) * 4)
+            ' Seconds of time are the leftover arcminutes minus 15 per minute, times 4. Hdem =
+            ' 47.6 gives 3h 10m 24s. The 1e-8 stops Int from dropping a second when the product
+            ' lands just under a whole number.
+            Tx3 = ((Hdem - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001
+            Tx4 = Int(Tx3)
+            EqTpHL(i).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
             ' When Hori is exactly zero neither branch runs and EqCorrection keeps its input text.
             If Hori > 0 Then
                 Tx1 = Int(Hori / 15)
