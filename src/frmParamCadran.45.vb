@@ -62,13 +62,6 @@ Partial Public Class frmParamCadran
             Ddec = (Math.Abs(Val(Tx2) / 60.0# * 15.0#) + (Math.Abs(Val(Tx3) / 60.0# * 15.0# / 60.0#)))
             If FlagNeg Then Ddec = -Ddec : FlagNeg = False
 
-            Tx1 = Int(X0 / 15.0#)
-            Tx2 = Int((X0 - Val(Tx1) * 15.0#) * 4.0#)
-            ' The 1e-8 keeps Int from dropping a whole second when the product lands just below an
-            ' integer.
-            Tx3 = (((X0 - Val(Tx1) * 15.0#) * 60.0# - Val(Tx2) * 15.0#) * 4.0# + 1.0E-08)
-            Tx4 = Int(Tx3)
-            EqTpHL(i).EqHeure = Tx1 + "h " + Tx2 + "m " + Tx4 + "s"
             ' 0.1745 rad is 10°. Only within that band is the longitude correction added.
             ' Otherwise toc stays 0, and EqCorrection keeps its input text.
             If Math.Abs(Longitude) <= 0.17453292519943278 Then
@@ -76,6 +69,13 @@ Partial Public Class frmParamCadran
                 X0 = HeureDemandée - toc
             End If
             If Math.Abs(Longitude) > 0.17453292519943278 Then X0 = HeureDemandée - Ddec
+            Tx1 = Int(X0 / 15.0#)
+            Tx2 = Int((X0 - Val(Tx1) * 15.0#) * 4.0#)
+            ' The 1e-8 keeps Int from dropping a whole second when the product lands just below an
+            ' integer.
+            Tx3 = (((X0 - Val(Tx1) * 15.0#) * 60.0# - Val(Tx2) * 15.0#) * 4.0# + 1.0E-08)
+            Tx4 = Int(Tx3)
+            EqTpHL(i).EqHeure = Tx1 + "h " + Tx2 + "m " + Tx4 + "s"
             If toc > 0 Then
                 Tx1 = Int(toc / 15.0#)
                 Tx2 = Int((toc - Val(Tx1) * 15.0#) * 4.0#)
