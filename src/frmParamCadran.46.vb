@@ -53,8 +53,12 @@ Partial Public Class frmParamCadran
                 LiEqT = -LiEqT
                 Posi = False
             End If
-            ' This formats the hour angle left by the previous row; on the first row AriH is still
-            ' 0.
+            'calcul de l'heure légale
+            If Math.Abs(Longitude) <= 0.17453292519943278 Then
+                Lh = LiEqT + LgCorDeg
+                AriH = HeureDemandée - Lh
+            End If
+            If Math.Abs(Longitude) > 0.17453292519943278 Then AriH = HeureDemandée - LiEqT
             Tx1 = Int(AriH / 15)
             ' One degree is 4 minutes of time. The small constant keeps Int from rounding an exact
             ' value down, e.g. 47.5° gives 3h 10m 0s.
@@ -62,12 +66,6 @@ Partial Public Class frmParamCadran
             Tx3 = (((AriH - Val(Tx1) * 15) * 60) - (Val(Tx2) * 15)) * 4 + 0.00000001
             Tx4 = Int(Tx3)
             EqTpHL(a).EqHeure = Tx1 + "h " + Tx2 + "m " + Tx4 + "s"
-            'calcul de l'heure légale
-            If Math.Abs(Longitude) <= 0.17453292519943278 Then
-                Lh = LiEqT + LgCorDeg
-                AriH = HeureDemandée - Lh
-            End If
-            If Math.Abs(Longitude) > 0.17453292519943278 Then AriH = HeureDemandée - LiEqT
             ' When Lh is exactly 0, neither branch runs and EqCorrection keeps its text as read.
             If Lh > 0 Then
                 ' Only minutes and seconds are shown, so whole hours of a correction of 15° or
