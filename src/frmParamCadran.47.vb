@@ -70,14 +70,6 @@ Partial Public Class frmParamCadran
                 flagNéga = False
             End If
 
-            Tx1 = Int(HeureLégale / 15)
-            Tx2 = Int((HeureLégale - Val(Tx1) * 15) * 4)
-            ' The 1e-8 stops a value like 29.9999999 from truncating to 29. Example: 47.5° gives
-            ' 3h 10m 0s.
-            Tx3 = ((HeureLégale - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001   'CorSec
-            Tx4 = Int(Tx3)
-            EqTpHL(Éq).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
-
             ' 0.17453 rad is 10°. Within it the longitude correction joins the equation of time;
             ' beyond it Réc is never set and stays 0, so EqCorrection keeps the text it was read
             ' with.
@@ -86,6 +78,13 @@ Partial Public Class frmParamCadran
                 HeureLégale = HeureDemandée - Réc
             End If
             If Math.Abs(Longitude) > 0.17453292519943278 Then HeureLégale = HeureDemandée - Ct
+            Tx1 = Int(HeureLégale / 15)
+            Tx2 = Int((HeureLégale - Val(Tx1) * 15) * 4)
+            ' The 1e-8 stops a value like 29.9999999 from truncating to 29. Example: 47.5° gives
+            ' 3h 10m 0s.
+            Tx3 = ((HeureLégale - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001   'CorSec
+            Tx4 = Int(Tx3)
+            EqTpHL(Éq).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
 
 
             If Réc > 0 Then
