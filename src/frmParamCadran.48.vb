@@ -77,6 +77,13 @@ Partial Public Class frmParamCadran
                 Correction = -Correction
                 ValBasse = False
             End If
+            If Abs(Longitude) <= 10 * PI / 180 Then
+                d2 = Correction + LgCorDeg
+                HeureDem = HeureDemandée - d2
+            End If
+            If Abs(Longitude) > 10 * PI / 180 Then
+                HeureDem = HeureDemandée - Correction
+            End If
             Tx1 = Int(HeureDem / 15)
             Tx2 = Int((HeureDem - Val(Tx1) * 15) * 4)
             ' The 1e-8 nudge keeps Int from dropping a whole second through rounding. Example:
@@ -85,13 +92,6 @@ Partial Public Class frmParamCadran
             Tx4 = Int(Tx3)
 
             EqTpHL(i).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
-            If Abs(Longitude) <= 10 * PI / 180 Then
-                d2 = Correction + LgCorDeg
-                HeureDem = HeureDemandée - d2
-            End If
-            If Abs(Longitude) > 10 * PI / 180 Then
-                HeureDem = HeureDemandée - Correction
-            End If
             ' d2 is set only when |Longitude| is 10° or less. Otherwise it stays 0 and neither
             ' branch rewrites the correction text. When d2 is exactly 0, neither branch runs
             ' either.
