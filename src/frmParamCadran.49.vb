@@ -47,6 +47,10 @@ Partial Public Class frmParamCadran
             ' is 1/240°, so 12 m 30 s gives 3 + 0.125 = 3.125°.
             LGg = Abs(Val(Tx2) / 60 * 15) + Abs(Val(Tx3) / 60 * 15 / 60)
             If FlagLGgMin = True Then LGg = -LGg : FlagLGgMin = False
+            ' 0.17453292519943278 is 10° in radians. LGgMin, and with it LgCorDeg, is assigned
+            ' only inside this 10° band. Outside it, hg uses the tabulated correction alone.
+            If Abs(Longitude) <= 0.17453292519943278 Then LGgMin = LGg + LgCorDeg : hg = HeureDemandée - LGgMin
+            If Abs(Longitude) > 0.17453292519943278 Then hg = HeureDemandée - (LGg)
             ' Splits hg degrees into h m s at 15° per hour and 4 minutes per degree. For example,
             ' 37.5° gives 2h 30m 0s. The tiny addend stops Int from dropping a second when a float
             ' lands just below a whole number.
@@ -55,10 +59,6 @@ Partial Public Class frmParamCadran
             Tx3 = ((hg - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001
             Tx4 = Int(Tx3)
             EqTpHL(i).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
-            ' 0.17453292519943278 is 10° in radians. LGgMin, and with it LgCorDeg, is assigned
-            ' only inside this 10° band. Outside it, hg uses the tabulated correction alone.
-            If Abs(Longitude) <= 0.17453292519943278 Then LGgMin = LGg + LgCorDeg : hg = HeureDemandée - LGgMin
-            If Abs(Longitude) > 0.17453292519943278 Then hg = HeureDemandée - (LGg)
             ' When LGgMin is exactly zero, neither branch runs and EqCorrection keeps its parsed
             ' text.
             If LGgMin > 0 Then
