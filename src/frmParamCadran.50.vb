@@ -76,14 +76,6 @@ Partial Public Class frmParamCadran
                 DeltHg = -DeltHg
                 flagPlusAhor = False
             End If
-            ' HContinue is assigned only further down, so EqHeure shows the value from the
-            ' previous pass (0 on the first). The 1e-8 nudge stops Int from dropping a second when
-            ' the float lands just below a whole value. Example: 97.5° gives 6h 30m 0s.
-            Tx1 = Int(HContinue / 15)
-            Tx2 = Int((HContinue - Val(Tx1) * 15) * 4)
-            Tx3 = ((HContinue - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001
-            Tx4 = Int(Tx3)
-            EqTpHL(i).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
 
             ' Longitude does not change inside the loop. Temp1 is set only in this branch, so
             ' beyond 10° (pi/18) it stays 0 and EqCorrection is not rewritten below.
@@ -95,6 +87,13 @@ Partial Public Class frmParamCadran
             If Abs(Longitude) > pi / 18 Then
                 HContinue = HeureDemandée - DeltHg
             End If
+            ' The 1e-8 nudge stops Int from dropping a second when the float lands just below a
+            ' whole value. Example: 97.5° gives 6h 30m 0s.
+            Tx1 = Int(HContinue / 15)
+            Tx2 = Int((HContinue - Val(Tx1) * 15) * 4)
+            Tx3 = ((HContinue - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001
+            Tx4 = Int(Tx3)
+            EqTpHL(i).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
 
             'calcul de la correction
             If Temp1 > 0 Then
