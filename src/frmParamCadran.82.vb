@@ -196,11 +196,12 @@ Partial Public Class frmParamCadran
     ''' Imprime la page du style puis, chacune dans son document, la grille affichée.
     ''' </summary>
     Private Sub cmdImprimer_Click(sender As Object, e As EventArgs) Handles cmdImprimer.Click
-        cdlImprimer.ShowDialog()
+        If cdlImprimer.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         If flagImpStyleFait = False Then
             Try
                 Dim PrStyl As New PrintDocument
+                PrStyl.PrinterSettings = cdlImprimer.PrinterSettings
                 AddHandler PrStyl.PrintPage, AddressOf pd_ImprimeStyle
                 PrStyl.Print()
             Catch ex As Exception
@@ -211,6 +212,7 @@ Partial Public Class frmParamCadran
         If flagLigneDeclinaison And flagGrilleDéclinaison Then
             Try
                 Dim PrDecl As New PrintDocument
+                PrDecl.PrinterSettings = cdlImprimer.PrinterSettings
                 AddHandler PrDecl.PrintPage, AddressOf pd_ImprimeLigneDéclinaison
                 PrDecl.Print()
             Catch ex As Exception
@@ -221,6 +223,7 @@ Partial Public Class frmParamCadran
         If flagMeridienne And flagGrilleMéridienne Then
             Try
                 Dim PrMerid As New PrintDocument
+                PrMerid.PrinterSettings = cdlImprimer.PrinterSettings
                 AddHandler PrMerid.PrintPage, AddressOf pd_ImprimeMéridienne
                 PrMerid.Print()
             Catch ex As Exception
@@ -228,6 +231,7 @@ Partial Public Class frmParamCadran
             End Try
             Try
                 Dim PrMinutes As New PrintDocument
+                PrMinutes.PrinterSettings = cdlImprimer.PrinterSettings
                 AddHandler PrMinutes.PrintPage, AddressOf pd_ImprimeMinutesMéridienne
                 PrMinutes.Print()
             Catch ex As Exception
@@ -238,6 +242,7 @@ Partial Public Class frmParamCadran
         If flagGrilleTemBabItaFait1 Then
             Try
                 Dim PrHeureTBI1 As New PrintDocument
+                PrHeureTBI1.PrinterSettings = cdlImprimer.PrinterSettings
                 AddHandler PrHeureTBI1.PrintPage, AddressOf pd_imprimeHeuresAnciennes1
                 PrHeureTBI1.Print()
             Catch ex As Exception
@@ -247,6 +252,7 @@ Partial Public Class frmParamCadran
         If flagGrilleTemBabItaFait2 Then
             Try
                 Dim PrHeureTBI2 As New PrintDocument
+                PrHeureTBI2.PrinterSettings = cdlImprimer.PrinterSettings
                 AddHandler PrHeureTBI2.PrintPage, AddressOf pd_imprimeHeuresAnciennes2
                 PrHeureTBI2.Print()
             Catch ex As Exception
@@ -256,6 +262,7 @@ Partial Public Class frmParamCadran
         If flagGrilleTemBabItaFait3 Then
             Try
                 Dim PrHeureTBI3 As New PrintDocument
+                PrHeureTBI3.PrinterSettings = cdlImprimer.PrinterSettings
                 AddHandler PrHeureTBI3.PrintPage, AddressOf pd_imprimeHeuresAnciennes3
                 PrHeureTBI3.Print()
             Catch ex As Exception
@@ -266,6 +273,7 @@ Partial Public Class frmParamCadran
         If flagHeuresLégales And flagGrilleHeuresLégales Then
             Try
                 Dim PrHeureL As New PrintDocument
+                PrHeureL.PrinterSettings = cdlImprimer.PrinterSettings
                 AddHandler PrHeureL.PrintPage, AddressOf pd_ImprimeHeuresLégales
                 PrHeureL.Print()
             Catch ex As Exception
