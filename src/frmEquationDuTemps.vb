@@ -247,18 +247,19 @@ Public Class frmEquationDuTemps
 
         Dim margin As Integer = Printing.PrinterUnitConvert.Convert(100, PrinterUnit.TenthsOfAMillimeter, PrinterUnit.Display)
 
-        cdlImprimer.ShowDialog()
         cdlImprimer.UseEXDialog = True
+        If cdlImprimer.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         ' The flag set by the last Calculer or Ajouter press picks which table is printed.
         If flagCalculerEqt Then
-            With pd_printPage.DefaultPageSettings
+            Dim Doc As New PrintDocument
+            Doc.PrinterSettings = cdlImprimer.PrinterSettings
+            With Doc.DefaultPageSettings
                 .Landscape = False
                 .Color = False
             End With
 
             Try
-                Dim Doc As New PrintDocument
                 AddHandler Doc.PrintPage, AddressOf pd_ImprimeEquatemps
                 Doc.Print()
             Catch ex As Exception
@@ -268,13 +269,14 @@ Public Class frmEquationDuTemps
         End If
 
         If flagcalculerCorLong Then
-            With pd_printPage.DefaultPageSettings
+            Dim Doc As New PrintDocument
+            Doc.PrinterSettings = cdlImprimer.PrinterSettings
+            With Doc.DefaultPageSettings
                 .Landscape = False
                 .Color = False
             End With
 
             Try
-                Dim Doc As New PrintDocument
                 AddHandler Doc.PrintPage, AddressOf pd_ImprimeEquaCorLong
                 Doc.Print()
             Catch ex As Exception
