@@ -84,20 +84,20 @@ Public Class frmUtilitaires
         '---------------------------------------------------------
         Dim InchTimes100 As Integer = System.Drawing.Printing.PrinterUnitConvert.Convert(100, PrinterUnit.TenthsOfAMillimeter, PrinterUnit.Display)
 
+        cdlImprimer.UseEXDialog = True
         ' Cancelling or closing the print dialog leaves before anything is sent to the printer.
         If cdlImprimer.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         '---------------------------------------------------------
-        cdlImprimer.UseEXDialog = True
 
-        Dim pageSetup As PageSettings = pd_printPage.DefaultPageSettings
+        ' A fresh PrintDocument is built on every click rather than reusing pd_printPage, so
+        ' it carries no handler or state from an earlier print.
+        Dim pd As New System.Drawing.Printing.PrintDocument()
+        pd.PrinterSettings = cdlImprimer.PrinterSettings
+        Dim pageSetup As PageSettings = pd.DefaultPageSettings
         pageSetup.Landscape = False
         pageSetup.Color = False
 
         Try
-            ' A fresh PrintDocument is built on every click rather than reusing pd_printPage, so
-            ' it carries no handler or state from an earlier print.
-            Dim pd As New System.Drawing.Printing.PrintDocument()
-
             AddHandler pd.PrintPage, AddressOf pd_ImprimeConseils_1
 
             ' Print raises PrintPage on this thread before returning, so the handler runs once per
