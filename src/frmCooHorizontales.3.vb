@@ -231,15 +231,17 @@ Partial Public Class frmCooHorizontales
 
 
 
-        pdlImprim.ShowDialog()
         pdlImprim.UseEXDialog = True
+        If pdlImprim.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         ' flagInaccessTableFait and FlagCouper together choose one of four page handlers. When
         ' flagAzi is false, nothing is printed.
         If flagInaccessTableFait = False Then
             If flagAzi = True And FlagCouper = False Then
 
-                With pd_PrintPage.DefaultPageSettings
+                Dim p As New Drawing.Printing.PrintDocument
+                p.PrinterSettings = pdlImprim.PrinterSettings
+                With p.DefaultPageSettings
                     .Landscape = False                              'Paysage true ou false
                     .Color = False                                      'Couleur true ou false
                     .Margins = New Drawing.Printing.Margins(Unités, Unités, Unités, Unités)
@@ -248,7 +250,6 @@ Partial Public Class frmCooHorizontales
                 Try
                     ' A new PrintDocument is created on each click, so PrintPage handlers do not
                     ' pile up over repeated prints.
-                    Dim p As New Drawing.Printing.PrintDocument
                     AddHandler p.PrintPage, AddressOf pd_ImprimerDroitesAzi
                     p.Print()
                 Catch ex As Exception
@@ -257,14 +258,15 @@ Partial Public Class frmCooHorizontales
             End If
 
             If flagAzi = True And FlagCouper = True Then
-                With pd_PrintPage.DefaultPageSettings
+                Dim p As New Drawing.Printing.PrintDocument
+                p.PrinterSettings = pdlImprim.PrinterSettings
+                With p.DefaultPageSettings
                     .Landscape = False                              'Paysage true ou false
                     .Color = False                                      'Couleur true ou false
                     .Margins = New Drawing.Printing.Margins(Unités, Unités, Unités, Unités)
                 End With
 
                 Try
-                    Dim p As New Drawing.Printing.PrintDocument
                     AddHandler p.PrintPage, AddressOf pd_ImprimerDroitesSuivantes
                     p.Print()
                 Catch ex As Exception
@@ -277,7 +279,9 @@ Partial Public Class frmCooHorizontales
         If flagInaccessTableFait = True Then
             If flagAzi = True And FlagCouper = False Then
 
-                With pd_PrintPage.DefaultPageSettings
+                Dim p As New Drawing.Printing.PrintDocument
+                p.PrinterSettings = pdlImprim.PrinterSettings
+                With p.DefaultPageSettings
                     .Landscape = False                              'Paysage true ou false
                     .Color = False                                      'Couleur true ou false
                     .Margins = New Drawing.Printing.Margins(Unités, Unités, Unités, Unités)
@@ -285,7 +289,6 @@ Partial Public Class frmCooHorizontales
 
 
                 Try
-                    Dim p As New Drawing.Printing.PrintDocument
                     AddHandler p.PrintPage, AddressOf pd_ImprimerDroitesAziInaccessible
                     p.Print()
                 Catch ex As Exception
@@ -295,14 +298,15 @@ Partial Public Class frmCooHorizontales
 
             If flagAzi = True And FlagCouper = True Then
 
-                With pd_PrintPage.DefaultPageSettings
+                Dim p As New Drawing.Printing.PrintDocument
+                p.PrinterSettings = pdlImprim.PrinterSettings
+                With p.DefaultPageSettings
                     .Landscape = False                              'Paysage true ou false
                     .Color = False                                      'Couleur true ou false
                     .Margins = New Drawing.Printing.Margins(Unités, Unités, Unités, Unités)
                 End With
 
                 Try
-                    Dim p As New Drawing.Printing.PrintDocument
                     AddHandler p.PrintPage, AddressOf pd_ImprimerDroitesSuivantesInaccessible
                     p.Print()
                 Catch ex As Exception
@@ -321,22 +325,23 @@ Partial Public Class frmCooHorizontales
         Dim Unités As Integer
         Unités = PrinterUnitConvert.Convert(100, PrinterUnit.TenthsOfAMillimeter, PrinterUnit.Display)
 
-        pdlImprim.ShowDialog()
         pdlImprim.UseEXDialog = True
+        If pdlImprim.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         ' Only flagHt is tested here, because the curves have no split-line variant.
         If flagInaccessTableFait = False Then
             If flagHt = True Then
 
 
-                With pd_PrintPage.DefaultPageSettings
+                Dim p As New Drawing.Printing.PrintDocument
+                p.PrinterSettings = pdlImprim.PrinterSettings
+                With p.DefaultPageSettings
                     .Landscape = False                              'Paysage true ou false
                     .Color = False                                      'Couleur true ou false
                     .Margins = New Drawing.Printing.Margins(Unités, Unités, Unités, Unités)
                 End With
 
                 Try
-                    Dim p As New Drawing.Printing.PrintDocument
                     AddHandler p.PrintPage, AddressOf pd_ImprimerCourbesHt
                     p.Print()
                 Catch ex As Exception
@@ -348,7 +353,9 @@ Partial Public Class frmCooHorizontales
         If flagInaccessTableFait = True Then
             If flagHt = True Then
 
-                With pd_PrintPage.DefaultPageSettings
+                Dim p As New Drawing.Printing.PrintDocument
+                p.PrinterSettings = pdlImprim.PrinterSettings
+                With p.DefaultPageSettings
                     .Landscape = False                              'Paysage true ou false
                     .Color = False                                      'Couleur true ou false
                     .Margins = New Drawing.Printing.Margins(Unités, Unités, Unités, Unités)
@@ -356,7 +363,6 @@ Partial Public Class frmCooHorizontales
 
 
                 Try
-                    Dim p As New Drawing.Printing.PrintDocument
                     AddHandler p.PrintPage, AddressOf pd_ImprimerCourbesHtInaccessible
                     p.Print()
                 Catch ex As Exception
