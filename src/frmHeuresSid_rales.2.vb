@@ -437,15 +437,17 @@ Partial Public Class frmHeuresSidérales
         ' into about 39.
         Marges = PrinterUnitConvert.Convert(100, PrinterUnit.TenthsOfAMillimeter, PrinterUnit.Display)
 
-        pdlImprim.ShowDialog()
         pdlImprim.UseEXDialog = True
+        If pdlImprim.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         'Section risquée----\\__/\\__/\\__/\\__/\\__/\\__/\\__/\\__/\\__/\\__/\\__/\\__/\\__/\\__/\\__/\\__/\\__/\\__/\\__/\\__/\\__/\\__/\\__/
 
 
         If flagInaccessTableFait = False Then
 
-            With pd_PrintPage.DefaultPageSettings
+            Dim pd As New Drawing.Printing.PrintDocument
+            pd.PrinterSettings = pdlImprim.PrinterSettings
+            With pd.DefaultPageSettings
 
                 .Landscape = False 'Horizontal (980 pixels)non autorisé --> imprimante SYSTEME.
                 .Color = False 'Couleur ne permet pas l'impression sélective sur toner (imp. multicouleurs)
@@ -455,7 +457,6 @@ Partial Public Class frmHeuresSidérales
 
             ' Any exception from printing is shown in a message box and not rethrown.
             Try
-                Dim pd As New Drawing.Printing.PrintDocument
                 AddHandler pd.PrintPage, AddressOf pd_ImprimerLesGrilles
                 pd.Print()
 
@@ -466,7 +467,9 @@ Partial Public Class frmHeuresSidérales
 
         If flagInaccessTableFait = True Then
 
-            With pd_PrintPage.DefaultPageSettings
+            Dim pd As New Drawing.Printing.PrintDocument
+            pd.PrinterSettings = pdlImprim.PrinterSettings
+            With pd.DefaultPageSettings
 
                 .Landscape = False
                 .Color = False
@@ -474,7 +477,6 @@ Partial Public Class frmHeuresSidérales
             End With
 
             Try
-                Dim pd As New Drawing.Printing.PrintDocument
                 AddHandler pd.PrintPage, AddressOf pd_INACImprimerLesGrilles
                 pd.Print()
             Catch ex As Exception
