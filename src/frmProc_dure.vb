@@ -31,16 +31,17 @@ Public Class frmProcédure
         Dim curUnit As System.Drawing.Printing.PrinterUnit = System.Drawing.Printing.PrinterUnit.TenthsOfAMillimeter
         Dim x As Integer = System.Drawing.Printing.PrinterUnitConvert.Convert(100, _
             curUnit, System.Drawing.Printing.PrinterUnit.Display)
-        Me.pdlImprim.ShowDialog()
         Me.pdlImprim.UseEXDialog = True
-        With pd_printPage.DefaultPageSettings
+        If Me.pdlImprim.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Dim pd As New System.Drawing.Printing.PrintDocument()
+        pd.PrinterSettings = pdlImprim.PrinterSettings
+        With pd.DefaultPageSettings
             .Landscape = False
             .Color = False
         End With
         Try
             ' A new document is built on each click, and pd_ImprimeLaPage leaves HasMorePages
             ' False, so exactly one page prints.
-            Dim pd As New System.Drawing.Printing.PrintDocument()
             'Se produit quand la page commence à être imprimée et dirige le processus d'impression.
             AddHandler pd.PrintPage, AddressOf pd_ImprimeLaPage
             ': Réellement, seul cette ligne lance l'imprimante
