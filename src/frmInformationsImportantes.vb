@@ -10,9 +10,11 @@ Public Class frmInformationsImportantes
     End Sub
 
     Private Sub cmdImprimer_Click(sender As Object, e As EventArgs) Handles cmdImprimer.Click
-        pdlImprim.ShowDialog()
         pdlImprim.UseEXDialog = True
-        Dim settings As Drawing.Printing.PageSettings = pd_printPage.DefaultPageSettings
+        If pdlImprim.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Dim pd As New Drawing.Printing.PrintDocument
+        pd.PrinterSettings = pdlImprim.PrinterSettings
+        Dim settings As Drawing.Printing.PageSettings = pd.DefaultPageSettings
         settings.Landscape = False
         settings.Color = False
         settings = Nothing
@@ -20,7 +22,6 @@ Public Class frmInformationsImportantes
             Try
                 ' A new document is made on each click, so the PrintPage handler is attached once
                 ' to each document and never builds up.
-                Dim pd As New Drawing.Printing.PrintDocument
                 AddHandler pd.PrintPage, AddressOf pd_ImprimeLaPage 'Quand il y a une page à imprimer
                 pd.Print() 'On imprime
             Finally
