@@ -22,13 +22,8 @@ Public Class frmLisezmoi
         Dim myPrintDoc As PrintDocument
         Dim x2 As Integer = PrinterUnitConvert.Convert(100, PrinterUnit.TenthsOfAMillimeter, PrinterUnit.Display)
 
-        pdlImprim.ShowDialog() ' imprimante
         pdlImprim.UseEXDialog = True
-
-        With pd_printPage.DefaultPageSettings
-            .Landscape = False ' True=Paysage;  False=Portrait
-            .Color = False  ' True = réglage couleur de l'imprimante;  False = force le noir et blanc
-        End With
+        If pdlImprim.ShowDialog() <> DialogResult.OK Then Exit Sub ' imprimante
 
         ' Each page is a separate PrintDocument, so each is its own print job. Neither page
         ' handler sets HasMorePages, so each job prints exactly one page. Both jobs sit inside one
@@ -37,6 +32,9 @@ Public Class frmLisezmoi
             '1ère page ________________________________________________________________________
             myPrintDoc = New PrintDocument
             With myPrintDoc
+                .PrinterSettings = pdlImprim.PrinterSettings
+                .DefaultPageSettings.Landscape = False ' True=Paysage;  False=Portrait
+                .DefaultPageSettings.Color = False  ' True = réglage couleur de l'imprimante;  False = force le noir et blanc
                 ' A new document gets the handler once. Adding the same handler twice to one
                 ' document would draw the page twice per PrintPage event.
                 AddHandler .PrintPage, AddressOf pd_ImprimeLaPage1
@@ -45,6 +43,9 @@ Public Class frmLisezmoi
             '2ème page ________________________________________________________________________
             myPrintDoc = New PrintDocument
             With myPrintDoc
+                .PrinterSettings = pdlImprim.PrinterSettings
+                .DefaultPageSettings.Landscape = False
+                .DefaultPageSettings.Color = False
                 AddHandler .PrintPage, AddressOf pd_ImprimeLaPage2
                 .Print()
             End With
