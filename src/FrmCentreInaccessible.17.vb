@@ -137,7 +137,7 @@ Partial Public Class FrmCentreInaccessible
                         End If
 
                         ' Unlike the two tests above, this one also resets fields of slot 1.
-                        If Pas + ChainD < 0 Then
+                        If Pas < 0 Or Pas + ChainD < 0 Then
                             HTempo(Dec, 0).NH = Nothing
                             HTempo(Dec, 0).x1 = Nothing
                             HTempo(Dec, 0).y1 = Nothing
@@ -377,7 +377,7 @@ Partial Public Class FrmCentreInaccessible
                             HTempo(Dec, 0).x1 = Nothing
                             HTempo(Dec, 0).y1 = Nothing
 
-                        ElseIf Pas + ChainD < 0 Then
+                        ElseIf Pas < 0 Or Pas + ChainD < 0 Then
                             HTempo(Dec, 0).NH = Nothing
                             HTempo(Dec, 0).x1 = Nothing
                             HTempo(Dec, 0).y1 = Nothing
@@ -516,7 +516,7 @@ Partial Public Class FrmCentreInaccessible
                     End If
 
                     ' Correction des astronomiques tronquées
-                    If Dec = 12 And XP >= LargeurCadre Then
+                    If Dec = 12 And H > 0 And XP >= LargeurCadre Then
                         ' For the last line, a sample at or past LargeurCadre takes the previous
                         ' column's point, which also becomes Nx and Ny, and the sweep stops. Later
                         ' columns keep their ReDim values.
