@@ -110,7 +110,7 @@ Partial Public Class FrmCentreInaccessible
                         HBabylo(Zone, 0).y1 = 0
                         BThorizon = False
 
-                    ElseIf ValH + S0 < 0 Then
+                    ElseIf ValH < 0 Or ValH + S0 < 0 Then
                         HBabylo(Zone, 0).NH = Nothing
                         HBabylo(Zone, 0).x1 = 0
                         HBabylo(Zone, 0).y1 = 0
@@ -247,7 +247,7 @@ Partial Public Class FrmCentreInaccessible
                     HBabylo(Zone, 0).x1 = ValH * Math.Sin(Gisement)
                     HBabylo(Zone, 0).y1 = ValH * Math.Cos(Gisement)
                     If BThorizon = False Then BThorizon = True
-                    If ValH + S0 < 0 Then
+                    If ValH < 0 Or ValH + S0 < 0 Then
                         HBabylo(Zone, 0).NH = Nothing
                         HBabylo(Zone, 0).x1 = 0
                         HBabylo(Zone, 0).y1 = 0
@@ -377,7 +377,7 @@ Partial Public Class FrmCentreInaccessible
                     x2 = HBabylo(Zone, 0).x1
                     y2 = HBabylo(Zone, 0).y1
                     If BThorizon = False Then BThorizon = True
-                    If ValH + S0 < 0 Then
+                    If ValH < 0 Or ValH + S0 < 0 Then
                         HBabylo(Zone, 0).NH = Nothing
                         HBabylo(Zone, 0).x1 = 0
                         HBabylo(Zone, 0).y1 = 0
