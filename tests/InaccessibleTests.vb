@@ -215,6 +215,30 @@ Public Class InaccessibleCentreTests
     End Sub
 
     <Fact>
+    Public Sub LegalHourGivesEachDateItsOwnSolarTime()
+        Ui.Run(Sub()
+                   Dim ci = Inaccessible.Cadran("88")
+                   ci.txtHLégale.Text = "8" : ci.txtMLégales.Text = "30"
+                   ci.cmdHLégale.PerformClick()
+                   ' On 22 December 8h30 at 2° E is 8m later by the longitude and 1m27s by the
+                   ' equation of time.
+                   Assert.Equal("- 09m 27s", RenbeFen.Module1.EqTpHL(1).EqCorrection)
+                   Assert.Equal("8h 39m 27s", RenbeFen.Module1.EqTpHL(1).EqHeure)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CancellingThePrintDialogPrintsNothing()
+        Ui.Run(Sub()
+                   Dim ci = Inaccessible.Cadran("88")
+                   Assert.True(ci.cmdImprimer.Enabled)
+                   Ui.Réponse = DialogResult.Cancel
+                   ci.cmdImprimer.PerformClick()
+                   Assert.False(RenbeFen.Module1.flagImpStyleFait)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub LegalHourRefusesMoreThanSixtyMinutes()
         Ui.Run(Sub()
                    Dim ci = Inaccessible.Cadran("88")
