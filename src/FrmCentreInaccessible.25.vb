@@ -343,6 +343,7 @@ Sortie:
 			If HeureCorr < 180 And Atab < 0 Then Origine = 6.28318530717958
 			If HeureCorr <= 180 And Atab >= 0 Then Origine = 3.14159265358979
 			If HeureCorr > 180 And Atab < 0 Then Origine = 3.14159265358979
+			If HeureCorr > 180 And Atab >= 0 Then Origine = 0
 			Azimuth = Origine + Atab
 
 			Atab = -Atab
