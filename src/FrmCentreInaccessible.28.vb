@@ -128,6 +128,7 @@ Partial Public Class FrmCentreInaccessible
                 If f < 180 And Atab < 0 Then Origine = 2 * pi
                 If f <= 180 And Atab >= 0 Then Origine = pi
                 If f > 180 And Atab < 0 Then Origine = pi
+                If f > 180 And Atab >= 0 Then Origine = 0
                 Azimuth = Origine + Atab
                 Atab = (-Atab) 'azimut horaire du soleil avec le signe et corrigé
                 AtSst = Atan(Sin(Déclinaison) / Tan(Latitude))
@@ -279,6 +280,7 @@ Partial Public Class FrmCentreInaccessible
                 If f < 180 And Atab < 0 Then Origine = 2 * pi
                 If f <= 180 And Atab >= 0 Then Origine = pi
                 If f > 180 And Atab < 0 Then Origine = pi
+                If f > 180 And Atab >= 0 Then Origine = 0
                 'angle entre l'azimut de l'axe style par rapport au nord et l'azimut de l'astre par rapport au nord
                 Azimuth = Origine + Atab
                 Atab = (-Atab) 'azimut horaire du soleil avec le signe et corrigé
@@ -384,6 +386,7 @@ Partial Public Class FrmCentreInaccessible
             If f < 180 And Atab < 0 Then Origine = 2 * pi
             If f <= 180 And Atab >= 0 Then Origine = pi
             If f > 180 And Atab < 0 Then Origine = pi
+            If f > 180 And Atab >= 0 Then Origine = 0
             'angle entre l'azimut de l'axe style par rapport au nord et l'azimut de l'astre par rapport au nord
             Azimuth = Origine + Atab
             Atab = (-Atab) 'azimut horaire du soleil avec le signe et corrigé
