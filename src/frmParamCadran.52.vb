@@ -109,6 +109,7 @@ Partial Public Class frmParamCadran
                 If H < 180 And Atab < 0 Then Origine = 360
                 If H <= 180 And Atab >= 0 Then Origine = 180
                 If H > 180 And Atab < 0 Then Origine = 180
+                If H > 180 And Atab >= 0 Then Origine = 0
                 Gisement = Origine + Atab
 
                 ' The whole degrees of bearing are kept in Tx1 for the 270° horizon test below.
@@ -220,6 +221,7 @@ Partial Public Class frmParamCadran
                 If H < 180 And Atab < 0 Then Origine = 360
                 If H <= 180 And Atab >= 0 Then Origine = 180
                 If H > 180 And Atab < 0 Then Origine = 180
+                If H > 180 And Atab >= 0 Then Origine = 0
                 Gisement = Origine + Atab
 
                 Tx1 = Int(Math.Abs(Gisement))
@@ -309,6 +311,7 @@ Partial Public Class frmParamCadran
             If H < 180 And Atab < 0 Then Origine = 360
             If H <= 180 And Atab >= 0 Then Origine = 180
             If H > 180 And Atab < 0 Then Origine = 180
+            If H > 180 And Atab >= 0 Then Origine = 0
             Gisement = Origine + Atab
             Atab = -Atab
 
