@@ -516,11 +516,11 @@ Partial Public Class frmAnniversaire
 
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             Atab = -Math.Atan(TanAtab)   ' Atab devient negatif (libére l'axe X positif)
-            ' For HT = 180 (12h) with Atab < 0, or for HT > 180 with Atab ≥ 0, no case applies and
-            ' Origine keeps its previous value.
+            ' For HT = 180 (12h) with Atab < 0 no case applies and Origine keeps its previous value.
             If HT < 180 And Atab < 0 Then Origine = 2 * Math.PI
             If HT <= 180 And Atab >= 0 Then Origine = Math.PI
             If HT > 180 And Atab < 0 Then Origine = Math.PI   '(c'est des malades ces nordistes)
+            If HT > 180 And Atab >= 0 Then Origine = 0
             Azimuth = Origine + Atab
 
 
