@@ -612,7 +612,7 @@ Partial Public Class FrmCentreInaccessible
                     If Atab > 0 Then Atab = -(3.14159265358979 - Atab)
                     If Lt <= 3.14159265358979 And Atab < 0 Then Atab += 3.14159265358979
 
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement * JP_DDR))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement))
 
                     ChainA = AtSst - Atab
                     ChainB = SousStyleinac * Math.Sin(ChainA)
@@ -746,7 +746,7 @@ Partial Public Class FrmCentreInaccessible
                     If Atab > 0 Then Atab = -(3.14159265358979 - Atab)
                     If Lt <= 3.14159265358979 And Atab < 0 Then Atab += 3.14159265358979
 
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement * JP_DDR))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement))
 
                     ChainA = AtSst - Atab
                     ChainB = SousStyleinac * Math.Sin(ChainA)
