@@ -327,6 +327,27 @@ Public Class InaccessibleCentreTests
                    Assert.InRange(écart(d.Bx, d.By), 0, 0.0002)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub LegalHourOfASouthernEastWallGivesEachDateItsOwnSolarHour()
+        Ui.Run(Sub()
+                   Dim f = Ui.Principal()
+                   f.lblNordSud.Text = "Sud"
+                   Try
+                       Dim ci = Inaccessible.Cadran("88", bordGauche:="0.6")
+                       ci.txtHLégale.Text = "8" : ci.txtMLégales.Text = "0"
+                       ci.cmdHLégale.PerformClick()
+                       ' Each date's solar hour is 8h less that date's own correction.
+                       Dim d1 = RenbeFen.Module1.EqTpHL(1), d2 = RenbeFen.Module1.EqTpHL(2)
+                       Assert.Equal("- 09m 27s", d1.EqCorrection)
+                       Assert.Equal("8h 9m 27s", d1.EqHeure)
+                       Assert.Equal("- 08m 57s", d2.EqCorrection)
+                       Assert.Equal("8h 8m 57s", d2.EqHeure)
+                   Finally
+                       f.lblNordSud.Text = "Nord"
+                   End Try
+               End Sub)
+    End Sub
 End Class
 
 Public Class InaccessibleDrawingTests
