@@ -219,6 +219,7 @@ Partial Public Class FrmCentreInaccessible
         'TROUVER LES POINTS LIMITES
         For iL = 1 To upLgHP
             If LgHP(iL).X <> 0 And LgHP(iL).Y <> 0 Then
+                If iP = 0 Then xXmin = LgHP(iL).X : xXmax = LgHP(iL).X : yYmin = LgHP(iL).Y : yYmax = LgHP(iL).Y : iP = 1
                 If xXmin <= LgHP(iL).X Then xXmin = xXmin Else xXmin = LgHP(iL).X
                 If yYmin <= LgHP(iL).Y Then yYmin = yYmin Else yYmin = LgHP(iL).Y
 
