@@ -112,8 +112,8 @@ Partial Public Class frmParamCadran
 
         Next i
 
-        upDCHLegEA = j - 1
-        ReDim Preserve DCHlegEA(upDCHLegEA)
+        upDCHLegHP = j - 1
+        ReDim Preserve DCHlegHP(upDCHLegHP)
 
         ' HLeg is emptied only after both loops have read it, so nothing below may use it.
         ReDim HLeg(0)
