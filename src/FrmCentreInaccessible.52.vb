@@ -65,7 +65,7 @@ Partial Public Class FrmCentreInaccessible
         If optStyleDroit.Checked = True Then Nbr = "Style conique.   "
         If optStyleTronqué.Checked = True Then Nbr = "Style tronqué.   "
         If optStyleMaxi.Checked = True Then Nbr = "Style de grande largeur.   "
-        g.DrawString(line, Fonte, myBrushN, xLeft, yTop + 6 * LineHeight, New StringFormat)
+        g.DrawString(Nbr, Fonte, myBrushN, xLeft, yTop + 6 * LineHeight, New StringFormat)
 
         Nbr = Nbr + "Longueur du style: " + txtDimStyle.Text + "   "
         Nbr2 = "Longueur de la sous stylaire: " + txtDimSousStylaire.Text + "   "
