@@ -287,6 +287,18 @@ Public Class InaccessibleCentreTests
     End Sub
 
     <Fact>
+    Public Sub PrintsTheTemporaryHourTableAboveTheBottomMargin()
+        Ui.Run(Sub()
+                   Dim ci = Inaccessible.Cadran("88")
+                   ci.cmdTemBabIta.PerformClick()
+                   ' A date row takes two lines, an hour row one: no row may reach the one inch margin.
+                   For Each p In Inaccessible.Pages(ci, "pd_imprimeHeuresAnciennes3")
+                       Assert.Equal(0, Ui.PixelsDessinés(p.Clone(New Rectangle(0, p.Height - 100, p.Width, 100), p.PixelFormat)))
+                   Next
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub LegalHourOfANorthWestWallPutsTheDateOnItsShadowLine()
         Ui.Run(Sub()
                    ' Toulouse, a wall declining 92° west; a table 0.6 x 0.6 whose straight style, 0.1 m
