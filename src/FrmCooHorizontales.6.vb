@@ -477,9 +477,8 @@ Partial Public Class frmCooHorizontales
                     DAzi(Col, N).R = dzd1
                     DAzi(Col, N).X = Module1.TBAzi(Col, 4).CooX - dzd1 / 2
                     DAzi(Col, N).Y = Module1.TBAzi(Col, C).CooY + dzd1 / 2
-                    ' For these marks the point is hidden through Y instead, and only when row 4
-                    ' of the column is also blank.
-                    If (Module1.TBAzi(Col, 4).CooY = 0) And (Module1.TBAzi(Col, C).CooY = 0) _
+                    ' For these marks the point is hidden through Y instead.
+                    If (Module1.TBAzi(Col, C).CooY = 0) _
                        Then DAzi(Col, N).Y = -(Module1.HauteurTable * 3)
                 End If
 
@@ -488,7 +487,7 @@ Partial Public Class frmCooHorizontales
                     DAzi(Col, N).R = dzd2
                     DAzi(Col, N).X = Module1.TBAzi(Col, 4).CooX - dzd2 / 2
                     DAzi(Col, N).Y = Module1.TBAzi(Col, C).CooY + dzd2 / 2
-                    If (Module1.TBAzi(Col, 4).CooY = 0) And (Module1.TBAzi(Col, C).CooY = 0) _
+                    If (Module1.TBAzi(Col, C).CooY = 0) And (C > 3 Or Module1.TBAzi(Col, 4).CooY = 0) _
                        Then DAzi(Col, N).Y = -(Module1.HauteurTable * 3)
                 End If
 
