@@ -464,8 +464,8 @@ Partial Public Class frmCooHorizontales
                 DAzi(k1, k3).X = TBAzi(k1, 4).CooX - rH1 / 2
                 DAzi(k1, k3).Y = TBAzi(k1, k2).CooY + rH1 / 2
                 ' A hidden point is pushed three table widths to the left so it falls outside the
-                ' drawing. The size branches below recompute X and hide by Y only when row 4's
-                ' CooY is also 0.
+                ' drawing. The size branches below recompute X and hide by Y instead, on the 0°
+                ' row only when row 4's CooY is also 0.
                 If TBAzi(k1, k2).CooY = 0 Or TBAzi(k1, k2).CooY = 0 Then
                     DAzi(k1, k3).X = -LargeurTable * 3
                 End If
@@ -474,14 +474,14 @@ Partial Public Class frmCooHorizontales
                     DAzi(k1, k3).R = rH2
                     DAzi(k1, k3).X = TBAzi(k1, 4).CooX - rH2 / 2
                     DAzi(k1, k3).Y = TBAzi(k1, k2).CooY + rH2 / 2
-                    If TBAzi(k1, 4).CooY = 0 And TBAzi(k1, k2).CooY = 0 Then DAzi(k1, k3).Y = -HauteurTable * 3
+                    If TBAzi(k1, k2).CooY = 0 Then DAzi(k1, k3).Y = -HauteurTable * 3
                 End If
                 '------------------------------------------
                 If TBAzi(1, k2 - 3).Aa / 10 - Fix(TBAzi(1, k2 - 3).Aa / 10) = 0 Then
                     DAzi(k1, k3).R = rH3
                     DAzi(k1, k3).X = TBAzi(k1, 4).CooX - rH3 / 2
                     DAzi(k1, k3).Y = TBAzi(k1, k2).CooY + rH3 / 2
-                    If TBAzi(k1, 4).CooY = 0 And TBAzi(k1, k2).CooY = 0 Then DAzi(k1, k3).Y = -HauteurTable * 3
+                    If TBAzi(k1, k2).CooY = 0 And (k2 > 3 Or TBAzi(k1, 4).CooY = 0) Then DAzi(k1, k3).Y = -HauteurTable * 3
                 End If
             Next k1
             k3 = k3 + 1
