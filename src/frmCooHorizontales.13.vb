@@ -648,7 +648,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(j, z).R = TailleA
                         DAzi(j, z).X = TBAzi(j, 4).CooX - (TailleA / 2)
                         DAzi(j, z).Y = TBAzi(j, i).CooY + (TailleA / 2)
-                        If TBAzi(j, 4).CooY = 0 And TBAzi(j, i).CooY = 0 Then
+                        If TBAzi(j, i).CooY = 0 Then
                             DAzi(j, z).Y = -(HauteurTable * 3)
                         End If
                     End If
@@ -656,7 +656,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(j, z).R = TailleC
                         DAzi(j, z).X = TBAzi(j, 4).CooX - (TailleC / 2)
                         DAzi(j, z).Y = TBAzi(j, i).CooY + (TailleC / 2)
-                        If TBAzi(j, 4).CooY = 0 And TBAzi(j, i).CooY = 0 Then
+                        If TBAzi(j, i).CooY = 0 And (i > 3 Or TBAzi(j, 4).CooY = 0) Then
                             DAzi(j, z).Y = -(HauteurTable * 3)
                         End If
                     End If
