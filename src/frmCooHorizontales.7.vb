@@ -145,9 +145,10 @@ Partial Public Class frmCooHorizontales
         'Use: flagAzimut
         Dim dag, NC, hc, Li1 As Integer
         Dim xg, BY As Double
-        ' Both CInt and Math.Round round halves to even. Example: azG=34, azD=47 gives
-        ' dag=CInt(8.1)=8, NColAzi=9 and nG=Round(3.4)*10=30, so the columns run 30, 20, ... -50.
-        dag = CInt((azG + azD) / 10) : nG = CInt(Math.Round(azG / 10) * 10)
+        ' CInt rounds halves to even and Math.Floor takes the lower ten. Example: azG=34, azD=47
+        ' gives dag=CInt(8.1)=8, NColAzi=9 and nG=Floor(3.4)*10=30, so the columns run 30, 20,
+        ' ... -50.
+        dag = CInt((azG + azD) / 10) : nG = CInt(Math.Floor(azG / 10) * 10)
         NColAzi = dag + 1
         '-------------------
         upTBAzi = LHtMax + 4
