@@ -404,10 +404,10 @@ Partial Public Class frmCooHorizontales
         Dim I, B, C As Integer
         Dim AziTest, YY As Double
 
-        ' CInt and Math.Round both round halves to even. With azG = 37 and azD = 24, ND = 6,
-        ' NColAzi = 7 and nG = 40, giving columns 40°, 30° down to -20°.
+        ' CInt rounds halves to even and Math.Floor takes the lower ten. With azG = 37 and azD =
+        ' 24, ND = 6, NColAzi = 7 and nG = 30, giving columns 30°, 20° down to -30°.
         Dim ND As Integer = CInt((azG + azD) / 10)
-        nG = CInt(Math.Round(azG / 10) * 10)
+        nG = CInt(Math.Floor(azG / 10) * 10)
 
         NColAzi = ND + 1
         upTBAzi = LHtMax + 4
