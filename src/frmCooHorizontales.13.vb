@@ -16,13 +16,12 @@ Partial Public Class frmCooHorizontales
         Dim y As Double
 
         ' There is one column per 10° between the two limits, plus one for the start. Example: azG
-        ' = 57 and azD = 40 give NbColAzi = 10 and NColAzi = 11, with angles running from 60 down
-        ' to -40.
+        ' = 57 and azD = 40 give NbColAzi = 10 and NColAzi = 11, with angles running from 50 down
+        ' to -50.
         NbColAzi = CInt((azG + azD) / 10)
 
-        ' Math.Round sends halves to the even value, so azG = 45 gives nG = 40 and azG = 55 gives
-        ' 60.
-        nG = CInt(Math.Round(azG / 10) * 10)
+        ' Math.Floor takes the lower ten, so azG = 45 gives nG = 40 and azG = 55 gives 50.
+        nG = CInt(Math.Floor(azG / 10) * 10)
 
         NColAzi = NbColAzi + 1
         upTBAzi = LHtMax + 4
