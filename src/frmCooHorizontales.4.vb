@@ -174,7 +174,7 @@ Partial Public Class frmCooHorizontales
 
         'Controle last azimuth gche / ht non accessibles seulement
         If TBAzi(Module2.NColAzi, 4).CooX < 0 Then
-            For Ha = 1 To upTBAzi - 3   'transypostion pour climite table de l7avant derniere colonne
+            For Ha = 1 To upTBAzi   'transypostion pour climite table de l7avant derniere colonne
                 TDAzi(Module2.NColAzi, 1).Titre = Nothing
                 TBAzi(Module2.NColAzi, Ha).CooY = 0
                 TBAzi(Module2.NColAzi, Ha).AziY = "     --     "
