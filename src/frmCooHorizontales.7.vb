@@ -238,7 +238,7 @@ Partial Public Class frmCooHorizontales
             'L'azimuth 30° Ouest est le dernier élément du tableau TBAzi(19,n).CooX
             'elle contient obligatoirement la valeur Nothing
             'remarquez l'instruction ajoutée ci-dessous:-----------------------ajout1/5/d19
-            For Li1 = 1 To upTBAzi - 3
+            For Li1 = 1 To upTBAzi
                 TDAzi(NColAzi, 1).Titre = Nothing 'arrive en fin de courbe
                 TBAzi(NColAzi, Li1).CooY = 0 : TBAzi(NColAzi, Li1).AziY = "     --     "
             Next Li1
