@@ -567,9 +567,8 @@ Partial Public Class frmCooHorizontales
                 TDAzi(N, 1).Titre = Nothing : TDAzi(N, 1).pAzX = 0 : TDAzi(N, 1).pAzY = 0
             End If
         Next
-        ' N here holds NColAzi + 1, the value the For loop above leaves behind.
-        If Latitude > 859.4366926962357 Then
-            If TBAzi(1, 3).CooY = 0 And TDAzi(N, 1).Titre = Nothing Then
+        If Latitude > 15 * JP_DDR Then
+            If TBAzi(1, 3).CooY = 0 And TDAzi(1, 1).Titre = Nothing Then
                 lT = Len(TAzi)
                 Dim lTx As Single = lT
                 TDAzi(1, 1).Titre = TAzi : TDAzi(1, 1).pAzX = TBAzi(1, 4).CooX - (lTx / 2) * 4 * uTCx : TDAzi(1, 1).pAzY = 0 + 26 * uTCy    ' augmentation de l'écart entre titres et ligne des Az
