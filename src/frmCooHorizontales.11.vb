@@ -377,7 +377,7 @@ Partial Public Class frmCooHorizontales
                 End If
             Next b
             ' Restores column 1's title at Y = 20*uTCy when its row 3 was dropped.
-            If Latitude > 859.4366926962357 Then       'latitude(Nord-Sud arbitraire) = 859.4366926962357
+            If Latitude > 15 * JP_DDR Then
                 If TBAzi(1, 3).CooY = 0 And TDAzi(1, 1).Titre = Nothing Then
                     longTitre = Len(KeepTitre)
                     x = longTitre
