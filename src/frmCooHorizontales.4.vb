@@ -596,7 +596,7 @@ Partial Public Class frmCooHorizontales
         Module2.NColHaut = CInt(Fix(LHtMax / 10)) + 1        '+ 1 : Antéhisto absent sur dessin
         LimiteHt = HauteurTable - DistBH 'Dist au PT de la table     
 
-        upTBHt = nD       'nbre de ligneds d azis et coones  avec les deux lignes de titres
+        upTBHt = nD - 1       'nbre de ligneds d azis et coones  avec les deux lignes de titres
         ReDim TBHt(Module2.NColHaut + 1, upTBHt)
 
         'Remplir TBTiHAut
