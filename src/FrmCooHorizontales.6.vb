@@ -578,9 +578,9 @@ Partial Public Class frmCooHorizontales
         'nombre de colonnes  
         LimiteHt = HauteurTable - DistBH
 
-        ' Rows run from 0 to nD, so there are nD + 1 azimuths. With azD 10 and nD 46 the angles go
-        ' from 10° to 56°.
-        upTBHt = nD
+        ' Rows run from 0 to nD - 1, so there are nD azimuths. With azD 10 and nD 46 the angles go
+        ' from 10° to 55°.
+        upTBHt = nD - 1
         ReDim Module1.TBHt(NColHaut + 1, upTBHt)
 
 
