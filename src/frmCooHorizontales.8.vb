@@ -8,15 +8,15 @@ Partial Public Class frmCooHorizontales
         Dim Sa As String
 
 
-        ' Columns run one degree apart from azG down to -azD, so there are nD + 1 of them (indices
-        ' 0 to nD). Example: azG = 30 and azD = 20 give nD = 51, with angles from 30 down to -21.
+        ' Columns run one degree apart from azG down to -azD, so there are nD of them (indices 0
+        ' to nD - 1). Example: azG = 30 and azD = 20 give nD = 51, with angles from 30 down to -20.
         nD = CInt(azG + azD) + 1
         Col = 0
         ' Altitude lines are every 10° from 0°, and the division is integer division. Example:
         ' LHtMax = 65 gives 7 lines (0° to 60°).
         NColHaut = LHtMax \ 10 + 1
         LimiteHt = HauteurTable - DistBH
-        upTBHt = nD
+        upTBHt = nD - 1
 
         ' Row 1 holds the altitude labels (Hteur, indexed by J up to NColHaut) as well as the
         ' per-azimuth data. This requires upTBHt >= NColHaut.
