@@ -21,8 +21,8 @@ Partial Public Class frmCooHorizontales
         Lgn = "Ht. = "
         K = "°"
 
-        ' Angle runs from azG down to azG - nD in whole degrees; for azG = 60 and azD = 40, nD =
-        ' 101 and the last angle is -41.
+        ' Angle runs from azG down to azG - nD + 1 in whole degrees; for azG = 60 and azD = 40, nD
+        ' = 101 and the last angle is -40.
         nD = CInt(azG + azD) + 1
         i = 0
 
@@ -32,7 +32,7 @@ Partial Public Class frmCooHorizontales
         LimiteHt = HauteurTable - DistBH
         ' Repère visuel placé le long des graduations.
         ' ont leur abscicce toujours coHérente avec les 4 bords (XminPlage)
-        upTBHt = nD
+        upTBHt = nD - 1
 
         '     La 1ère colonne est la col. des repères  (j = 0)
         ReDim TBHt(NColHaut + 1, upTBHt)
