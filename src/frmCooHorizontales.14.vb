@@ -23,7 +23,7 @@ Partial Public Class frmCooHorizontales
         d1 = "Ht. = "
         d2 = "°"
         ' Number of one-degree azimuth steps: azG = 50 and azD = 40 give 91, and the loop below
-        ' covers i = 0 to 91, that is 50° Est down to 41° Ouest.
+        ' covers i = 0 to 90, that is 50° Est down to 40° Ouest.
         nD = CInt(azG + azD) + 1
         Dim kHa As Integer = 0
 #End Region
@@ -32,7 +32,7 @@ Partial Public Class frmCooHorizontales
         NColHaut = CInt(Fix(LHtMax / 10)) + 1
         LimiteHt = HauteurTable - DistBH
 
-        upTBHt = nD
+        upTBHt = nD - 1
 
         ReDim TBHt(NColHaut + 1, upTBHt)
         For j = 1 To NColHaut
