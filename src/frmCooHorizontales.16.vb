@@ -20,7 +20,7 @@ Partial Public Class frmCooHorizontales
         ' 10, 20, 30).
         NColHaut = CInt(Fix(LHtMax / 10)) + 1
         LimiteHt = (HauteurTable - DistBH)
-        upTBHt = nD
+        upTBHt = nD - 1
         ' Column index 1 also carries the per-azimuth data (Azi, Aa, Coté, CooX, HtX) for all
         ' altitude columns.
         ReDim TBHt(NColHaut + 1, upTBHt)
