@@ -28,10 +28,10 @@ Partial Public Class frmCooHorizontales
         LimiteHt = HauteurTable - DistBH 'MODIF 03/02/2014
 
         'Dimensionnement du tableau
-        upTBHt = nD
+        upTBHt = nD - 1
         ' The first index is the height curve and the second is the azimuth step. Row 1 also holds
         ' each step's azimuth data: Azi, Aa, Coté and CooX. With azG=120 and azD=150, nD is 31 and
-        ' the steps run from 0 to 31.
+        ' the steps run from 0 to 30.
         ReDim TBHt(NColHaut + 1, upTBHt)
 
         'Titre colonne
