@@ -659,14 +659,15 @@ Partial Public Class frmCooHorizontales
         upTiDHaut = Module2.NColHaut
         ReDim TiDHaut(1, upTiDHaut)
         For Ha = 2 To Module2.NColHaut
+            minHa = 0 : maxHa = 0
             For N = 0 To upTBHt
                 If TBHt(Ha, N).HtY <> "     --     " Then minHa = N : Exit For
             Next
             For N = upTBHt To 0 Step -1
                 If TBHt(Ha, N).HtY <> "     --     " Then maxHa = N : Exit For
             Next
-            ' minHa and maxHa keep the previous column's values when a column has no value. Once
-            ' they are equal, every higher column is skipped and keeps no title.
+            ' minHa and maxHa stay 0 when a column has no value. Once they are equal, every
+            ' higher column is skipped and keeps no title.
             If minHa = maxHa Then Exit For
             ' Assigning to an Integer rounds half to even. For example, (3 + 6) / 2 = 4.5 gives
             ' row 4.
