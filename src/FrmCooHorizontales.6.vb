@@ -685,9 +685,10 @@ Partial Public Class frmCooHorizontales
         ReDim Module2.TiDHaut(1, upTiDHaut)
 
         For Col = 2 To NColHaut
+            col2 = 0 : col3 = 0
             For Ligne = 0 To upTBHt
                 ' First and last rows of this altitude column that are not marked blank. col2 and
-                ' col3 keep the previous column's values when no such row exists.
+                ' col3 stay 0 when no such row exists.
                 If Module1.TBHt(Col, Ligne).HtY <> "     --     " Then
                     col2 = Ligne
                     Exit For
