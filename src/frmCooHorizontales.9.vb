@@ -522,6 +522,7 @@ Partial Public Class frmCooHorizontales
         ' Each line from 10° up is labelled at the middle of its first and last visible points.
         ' When these coincide, this line and all higher ones get no label.
         For k = 2 To NColHaut '2
+            kini = 0 : kfin = 0
             For j = 0 To upTBHt
                 If TBHt(k, j).HtY <> "     --     " Then
                     kini = j
