@@ -131,6 +131,7 @@ Partial Public Class frmCooHorizontales
             ReDim TiDHaut(1, upTiDHaut)
             ' Curve 1 (0°) never receives a title.
             For i = 2 To NColHaut
+                d = 0 : f = 0
                 'Sélection des valeurs pour le titre
                 For j = 0 To upTBHt
                     If TBHt(i, j).HtY <> "     --     " Then d = j : Exit For
