@@ -264,6 +264,7 @@ Serie0: 'angle plafond
             ReDim TiDHaut(3, upTiDHaut)
 
             For AA = 2 To NColHaut
+                B1 = 0 : B2 = 0
                 For BB = 0 To Ecart + 1
                     If TBHt(AA, BB).HtY <> "     --     " Then
                         B1 = BB
