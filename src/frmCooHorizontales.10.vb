@@ -486,7 +486,7 @@ Partial Public Class frmCooHorizontales
                 ' Cut values count as 0 in Lim.
                 If YY < -LimiteHt Then YY = 0 : TBAzi(B, C).CooY = 0 : TBAzi(B, C).AziY = "     --     "
 
-                Lim = Lim + YY
+                If TBAzi(B, C).AziY <> "     --     " Then Lim = Lim + YY
             Next B
 
             ' Rows up to I = 4 are always kept. After that, a row whose Y values sum to 0 ends the
