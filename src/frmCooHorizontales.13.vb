@@ -137,7 +137,7 @@ Partial Public Class frmCooHorizontales
                     TBAzi(r, v).AziY = "     --     "
                 End If
 
-                Lim = Lim + y
+                If TBAzi(r, v).AziY <> "     --     " Then Lim = Lim + y
             Next
 
             ' ici si toute une colone ne depasse pas la table je la supprime
