@@ -202,7 +202,7 @@ Partial Public Class frmCooHorizontales
                     TBAzi(m, cpt).CooY = 0
                     TBAzi(m, cpt).AziY = "     --     "
                 End If
-                Lim = Lim + y
+                If TBAzi(m, cpt).AziY <> "     --     " Then Lim = Lim + y
             Next
             ' Trimming starts only after row 4. If all visible y values at one altitude sum to
             ' zero, no column shows a point there, so higher altitudes are dropped.
