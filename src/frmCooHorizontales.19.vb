@@ -178,7 +178,7 @@ Partial Public Class frmCooHorizontales
 
         ' The horizon row is cleared for first-period columns past azGbis. azG = 250 and azGbis =
         ' 220 start the clearing at column 5.
-        For j = CInt((azG - azGbis) / 10) + 2 To nbG + 1
+        For j = Math.Max(1, CInt((azG - azGbis) / 10) + 2) To nbG + 1
             TBAzi(j, 3).CooY = 0
             TBAzi(j, 3).AziY = "     --     "
         Next j
