@@ -95,8 +95,8 @@ Partial Public Class frmCooHorizontales
                 End If
                 TBAzi(c, i).CooY = z
                 TBAzi(c, i).AziY = Format(z, "#0.0000")
-                ' Off-plate columns only get the dash label here; CooY keeps z and still counts
-                ' toward Lim.
+                ' Off-plate columns only get the dash label here; CooY keeps z, which does not
+                ' count toward Lim.
                 If TBAzi(c, 1).Azi = Nothing Then
                     TBAzi(c, i).AziY = "     --     "
                 End If
@@ -118,7 +118,7 @@ Partial Public Class frmCooHorizontales
                     TBAzi(c, i).CooY = 0
                     TBAzi(c, i).AziY = "     --     "
                 End If
-                Lim = Lim + z
+                If TBAzi(c, i).AziY <> "     --     " Then Lim = Lim + z
             Next
             ' Past altitude 4°, the first row whose points are all cut ends the table at that row
             ' (i = a+2). ReDim Preserve can resize only the last dimension, which is why rows are
