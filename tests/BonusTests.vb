@@ -248,8 +248,8 @@ Public Class BonusTests
                                   Assert.Equal("Droites d'azimuts.", c.lblAziHt.Text)
                                   ' From 80° east to 70° west, 10° apart; the south line passes through the centre.
                                   Assert.Equal(18, c.dgAziHt.ColumnCount)
-                                  Assert.Equal({"80° Est", "0° Sud", "70° Ouest"}, {c.dgAziHt.Rows(0).Cells(2).Value, c.dgAziHt.Rows(0).Cells(10).Value, c.dgAziHt.Rows(0).Cells(17).Value})
-                                  Assert.Equal("x= 0,0000", c.dgAziHt.Rows(1).Cells(10).Value)
+                                  Assert.Equal({"80° Est", "0° Sud", "70° Ouest"}, {c.dgAziHt.Rows(0).Cells(1).Value, c.dgAziHt.Rows(0).Cells(9).Value, c.dgAziHt.Rows(0).Cells(16).Value})
+                                  Assert.Equal("x= 0,0000", c.dgAziHt.Rows(1).Cells(9).Value)
                                   c.cmdImprimerAzimut.PerformClick()
                                   c.cmdCalculHt.PerformClick()
                                   Assert.Equal("Courbes de hauteurs.", c.lblAziHt.Text)
