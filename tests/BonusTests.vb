@@ -328,6 +328,25 @@ Public Class BonusTests
     End Sub
 
     <Fact>
+    Public Sub InaccessibleCentreAltitudeTableOfANorthWestWallEndsAtItsAzimuthLimit()
+        ' Closes the forms an earlier test may have left open with other settings.
+        Inaccessible.Ranger()
+        Ui.Run(Sub()
+                   Dim ci = Inaccessible.Cadran("100", bordGauche:="0.65", côté:="Ouest")
+                   ci.cmdBonus.PerformClick()
+                   RenbeFen.My.Forms.frmBonus.cmdHauteurAzimut.PerformClick()
+                   Dim c = RenbeFen.My.Forms.frmCooHorizontales
+                   c.cmdCalculAZi.PerformClick()
+                   Assert.Equal("De 27° Ouest  à 128° Ouest", c.txtLimitAzi.Text)
+                   c.cmdCalculHt.PerformClick()
+                   ' One row a degree from 27° to 128° west, under the three title rows.
+                   Assert.Equal(3 + 102, c.dgAziHt.RowCount)
+                   Assert.Equal("128° Ouest", c.dgAziHt.Rows(c.dgAziHt.RowCount - 1).Cells(0).Value)
+                   Activer(ci) : ci.cmdQuitter.PerformClick()
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ClockShadowLengthAndHoursForm()
         Ui.Run(Sub()
                    Calculé()

@@ -10,12 +10,13 @@ Friend NotInheritable Class Inaccessible
 
     ''' <summary>
     ''' Types the place and the wall on the main form and computes it, then sets the table and the
-    ''' style on FrmCentreInaccessible and computes the dial there.
+    ''' style on FrmCentreInaccessible and computes the dial there. The wall declines east unless
+    ''' côté says "Ouest".
     ''' </summary>
-    Public Shared Function Cadran(décli As String, Optional tronqué As Boolean = False, Optional bordGauche As String = "0.15", Optional largeur As String = "0.8", Optional hauteur As String = "0.6") As RenbeFen.FrmCentreInaccessible
+    Public Shared Function Cadran(décli As String, Optional tronqué As Boolean = False, Optional bordGauche As String = "0.15", Optional largeur As String = "0.8", Optional hauteur As String = "0.6", Optional côté As String = "Est") As RenbeFen.FrmCentreInaccessible
         Dim f = Ui.Principal()
         Ui.Saisir(f, "48", "2", décli)
-        f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Est"
+        f.lblEstOuest.Text = "Est" : f.lblWE.Text = côté
         f.txtLieuDit.Text = "Essai"
         f.cmdCalculer.PerformClick()
         ' Below 85° the main form asks through frmDécision; its choice of the straight style closes
