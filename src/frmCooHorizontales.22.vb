@@ -391,7 +391,7 @@ Partial Public Class frmCooHorizontales
         For J = 0 To upTBAzi
             For S = 1 To NColAzi
                 If optXYStyleDroit.Checked Then
-                    x0_Js = TBAzi(S, 4).CooX + CSng(Dltx)
+                    x0_Js = TBAzi(S, 4).CooX - CSng(Dltx)
                     y0_Js = TBAzi(S, J).CooY - CSng(Dlty)
                 End If
                 If optXYCentre.Checked Then
