@@ -798,7 +798,7 @@ Suite2:
                     For I = 1 To Module2.NColHaut
 
                         If optXYStyleDroit.Checked = True Then
-                            Pt1 = Module1.TBHt(1, J).CooX + Dltx
+                            Pt1 = Module1.TBHt(1, J).CooX - Dltx
                             Pt2 = Module1.TBHt(I, J).CooY - Dlty
                         End If
 
@@ -919,7 +919,7 @@ Suite2:
 
 
                 If optXYStyleDroit.Checked = True Then
-                    Pt1 = Module1.TBHt(1, J).CooX + Dltx
+                    Pt1 = Module1.TBHt(1, J).CooX - Dltx
                     Pt2 = Module1.TBHt(I, J).CooY - Dlty
                 End If
 
