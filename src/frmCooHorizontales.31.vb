@@ -305,11 +305,11 @@ Partial Public Class frmCooHorizontales
                 If (TBAzi(1, i - 3).Aa / 10 - Fix(TBAzi(1, i - 3).Aa / 10)) = 0.5 Then
                     DAzi(j, nt).R = diam40
                     ' These branches reset X from CooX, replacing the X set above for a hidden
-                    ' point. Here only Y is moved, and only when both row 4 and row i have CooY =
-                    ' 0.
+                    ' point, so a hidden point is moved off through Y. At 0° (row 3) every Y is 0,
+                    ' so there row 4 must be 0 as well.
                     DAzi(j, nt).X = TBAzi(j, 4).CooX - (diam40 / 2)
                     DAzi(j, nt).Y = TBAzi(j, i).CooY + (diam40 / 2)
-                    If TBAzi(j, 4).CooY = 0 And TBAzi(j, i).CooY = 0 Then
+                    If TBAzi(j, i).CooY = 0 Then
                         DAzi(j, nt).Y = -(HauteurTable * 3)
                     End If
                 End If
@@ -317,7 +317,7 @@ Partial Public Class frmCooHorizontales
                     DAzi(j, nt).R = diam50
                     DAzi(j, nt).X = TBAzi(j, 4).CooX - (diam50 / 2)
                     DAzi(j, nt).Y = TBAzi(j, i).CooY + (diam50 / 2)
-                    If TBAzi(j, 4).CooY = 0 And TBAzi(j, i).CooY = 0 Then
+                    If TBAzi(j, i).CooY = 0 And (i > 3 Or TBAzi(j, 4).CooY = 0) Then
                         DAzi(j, nt).Y = -(HauteurTable * 3)
                     End If
                 End If
