@@ -456,13 +456,13 @@ Partial Public Class frmCooHorizontales
                         DAzi(cl, pC).R = baseGr
                         DAzi(cl, pC).X = TBAzi(cl, 4).CooX - (baseGr / 2)
                         DAzi(cl, pC).Y = TBAzi(cl, cH).CooY + (baseGr / 2)
-                        If TBAzi(cl, 4).CooY = 0 And TBAzi(cl, cH).CooY = 0 Then DAzi(cl, pC).Y = -HauteurTable * 3
+                        If TBAzi(cl, cH).CooY = 0 Then DAzi(cl, pC).Y = -HauteurTable * 3
                     End If
                     If TBAzi(1, cH - 3).Aa / 10 - Fix(TBAzi(1, cH - 3).Aa / 10) = 0 Then
                         DAzi(cl, pC).R = base
                         DAzi(cl, pC).X = TBAzi(cl, 4).CooX - (base / 2)
                         DAzi(cl, pC).Y = TBAzi(cl, cH).CooY + (base / 2)
-                        If TBAzi(cl, 4).CooY = 0 And TBAzi(cl, cH).CooY = 0 Then DAzi(cl, pC).Y = -HauteurTable * 3
+                        If TBAzi(cl, cH).CooY = 0 And (cH > 3 Or TBAzi(cl, 4).CooY = 0) Then DAzi(cl, pC).Y = -HauteurTable * 3
                     End If
                 Next
                 pC = pC + 1
