@@ -154,6 +154,7 @@ Partial Public Class frmCooHorizontales
 
         '------------------------------------------------------ filtre gauche
         'restriction du tableau des azimuts pour les valeurs inférieures à celles de la table
+        FlagCourbeInverse = False
         For a = 0 To upTA - 1
             VBar1 = TA(a).X
             VBar2 = TA(a).Y
@@ -165,8 +166,7 @@ Partial Public Class frmCooHorizontales
                 If VBar1 <= VBar3 Then
                     For k = upTBAzi To 0 Step -1
                         For b = 1 To NColAzi
-                            ' FlagCourbeInverse is reset and recomputed only after this loop, so
-                            ' here it still holds the value it had before this call.
+                            ' FlagCourbeInverse is reset before this loop and recomputed after it.
                             If Not FlagCourbeInverse Then
                                 If optXYStyleDroit.Checked Then
                                     ' Both options give the same frame, style coordinates minus
