@@ -327,6 +327,7 @@ Partial Public Class frmCooHorizontales
         '=================================================================================================
         'Limitation des azimuths = l'enveloppe du solstice d'Hiver (à gauche)
         '=================================================================================================
+        FlagCourbeInverse = False
         For m = upTG - 1 To 0 Step -1
 
             ' A (0,0) entry in TG is treated as unused. Stepping m back one skips the segment
@@ -348,8 +349,7 @@ Partial Public Class frmCooHorizontales
 
                     For p = upTBAzi To 0 Step -1
                         For j = 1 To NColAzi
-                            ' FlagCourbeInverse is reset only after this loop, so here it still
-                            ' holds whatever value it had when this sub was entered.
+                            ' FlagCourbeInverse is reset before this loop and recomputed after it.
                             If FlagCourbeInverse = False Then
                                 'Coordonnees du point a controler
                                 If optXYStyleDroit.Checked Then
