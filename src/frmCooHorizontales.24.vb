@@ -442,10 +442,8 @@ Partial Public Class frmCooHorizontales
 		Dim X_ombre As Double
 		'---------------------------------------------------------------------
 		For i = 1 To NColJuin
-			' Angle still holds the value from the previous pass here, so column i gets the angle
-			' of column i - 1. Column 1 gets the direct-zone limit from the caller, and TBAzi(1,
-			' 1).Aa is overwritten with 1 further down.
-			TBAzi(i, 1).Aa = Angle
+			' TBAzi(1, 1).Aa is overwritten with 1 further down.
+			TBAzi(i, 1).Aa = nD
 			text1 = "° Est"
 			text2 = "°E."
 			'-------------------------------------------------------------------
