@@ -718,11 +718,11 @@ Partial Public Class frmCooHorizontales
         Dim CadranI As Integer
 
         Dim Intervalle As Integer  ' l'intervalle
-        ' CInt and Round both round halves to even. Example: azG = 25 and azD = 50 give Intervalle
-        ' = CInt(7.5) = 8 and NColAzi = 9. nG = Round(2.5) × 10 = 20, so columns run from 20° west
-        ' to 60° east, past azD; columns beyond the table edges are blanked below.
+        ' CInt rounds halves to even and Floor rounds down. Example: azG = 25 and azD = 50 give
+        ' Intervalle = CInt(7.5) = 8 and NColAzi = 9. nG = Floor(2.5) × 10 = 20, so columns run from
+        ' 20° west to 60° east, past azD; columns beyond the table edges are blanked below.
         Intervalle = CInt((azG + azD) / 10)   '10 par 10 10°=2U...  20 par 20 20°=4U... 
-        nG = CInt(Round(azG / 10) * 10)
+        nG = CInt(Floor(azG / 10) * 10)
         NColAzi = Intervalle + 1   ' NColAzi = Nombre de lignes de cadran Azimut
 
 
