@@ -655,10 +655,10 @@ Partial Public Class frmCooHorizontales
         Dim Tp As String, Tx As String
         Dim CoordY As Double, CoordYbis As Double
 
-        ' CInt also rounds halves to even. For example, azG 47 and azD 28 give 7.5, so 8 steps; nG
-        ' is then 50.
+        ' CInt rounds halves to even. For example, azG 47 and azD 28 give 7.5, so 8 steps; nG
+        ' is then 40, not above azG.
         NbAzi = CInt((azG + azD) / 10)
-        nG = CInt(Math.Round(azG / 10) * 10)
+        nG = CInt(Math.Floor(azG / 10) * 10)
         NColAzi = NbAzi + 1
 
         upTBAzi = LHtMax + 4
