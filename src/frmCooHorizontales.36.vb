@@ -567,7 +567,7 @@ Partial Public Class frmCooHorizontales
         ' = 50. That makes NColAzi = 7 columns, for 50° down to -10°. Column indices stop at 19,
         ' so NColAzi must stay within 19.
         Nc = CInt((azG + azD) / 10.0)
-        nG = CInt(Round(azG / 10.0) * 10.0)
+        nG = CInt(Floor(azG / 10.0) * 10.0)
         NColAzi = Nc + 1
         upTBAzi = LHtMax + 4
         ReDim TBAzi(19, upTBAzi)
