@@ -286,6 +286,7 @@ Partial Public Class frmCooHorizontales
 
                 Next
 
+                L = K
                 For J = NAzimutBD2 - NAzimutBG2 + 3 To Module1.upTBHt
 
                     If Not Module1.TBHt(I, J).HtY = "     --     " Then
@@ -418,6 +419,7 @@ Partial Public Class frmCooHorizontales
 
                 Next
 
+                L = K
                 For J = NAzimutBD2 - NAzimutBG2 + 3 To Module1.upTBHt
 
                     If Not Module1.TBHt(I, J).HtY = "     --     " Then
