@@ -883,13 +883,13 @@ Suite2:
 
         End If
 
-        ' Row cleanup. If the row starts with a point in column 0 and one of columns 1 to 3 is
+        ' Row cleanup. If the row starts with a point in column 1 and one of columns 1 to 3 is
         ' blanked, the column just before that blank is blanked as well.
         For I = 1 To Module2.NColHaut
 
             For J = 0 To 2
 
-                If Not Module1.TBHt(I, 0).CooY = 0 Then
+                If Not Module1.TBHt(I, 1).CooY = 0 Then
                     If Module1.TBHt(I, J + 1).HtY = "     --     " Then
                         Module1.TBHt(I, J).HtY = "     --     "
                         Exit For
