@@ -258,6 +258,57 @@ Public Class BonusTests
                               End Sub)
     End Sub
 
+    ''' <summary>Computes the azimuth lines of a wall at 48°S 2°E declining 10° to the given side, on the table that Table frames, with the given origin; the main form is set back to the north after.</summary>
+    Private Shared Function AzimutsSud(côté As String, styleDroit As Boolean) As RenbeFen.frmCooHorizontales
+        Dim f = Calculé()
+        Try
+            Ui.Saisir(f, "48", "2", "10")
+            f.lblNordSud.Text = "Sud" : f.lblEstOuest.Text = côté : f.lblWE.Text = côté
+            f.cmdCalculer.PerformClick()
+            Dim b = RenbeFen.My.Forms.frmBonus
+            b.Show() : b.cmdHauteurAzimut.PerformClick()
+            Dim t = RenbeFen.My.Forms.frmTableParamètres
+            t.optCentre.Checked = True : t.optCentre.PerformClick()
+            t.txtLargeurTab.Text = "0.8" : t.txtHauteurTab.Text = "0.6" : t.txtCentreBG.Text = "0.3" : t.txtCentreBH.Text = "0.05"
+            t.CmdCalculer.PerformClick()
+            Activer(t) : t.cmdQuitter.PerformClick()
+            Dim c = RenbeFen.My.Forms.frmCooHorizontales
+            c.optXYCentre.Checked = Not styleDroit : c.optXYStyleDroit.Checked = styleDroit
+            c.cmdCalculAZi.PerformClick()
+            Return c
+        Finally
+            f.lblNordSud.Text = "Nord"
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub HiddenAzimuthPointsOfASouthernWestWallAreDrawnOffTheTable()
+        Ui.Run(Sub()
+                   Dim c = AzimutsSud("Ouest", styleDroit:=True)
+                   Assert.Equal("De 87° Ouest  à  0°Nord  et  70° Est", c.txtLimitAzi.Text)
+                   ' From 1° up a Y of 0 is a hidden point: its circle lies off the table.
+                   For i = 1 To RenbeFen.Module2.NColAzi
+                       For r = 4 To RenbeFen.Module1.upTBAzi
+                           Dim m = RenbeFen.Module2.DAzi(i, r - 2)
+                           If RenbeFen.Module1.TBAzi(i, r).CooY = 0 Then Assert.True(m.X < -RenbeFen.Module1.LargeurTable OrElse m.Y < -RenbeFen.Module1.HauteurTable, $"{i}, {r - 3}°")
+                       Next
+                   Next
+                   ' At 0° every Y is 0: the 80° Ouest line, seen from 0° up, keeps its circle there.
+                   Assert.Equal({"80° Ouest", "0,0000"}, {c.dgAziHt.Rows(0).Cells(1).Value, c.dgAziHt.Rows(3).Cells(1).Value})
+                   Assert.True(RenbeFen.Module2.DAzi(1, 1).X > -RenbeFen.Module1.LargeurTable)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AzimuthLinesOfASouthernEastWallKeepTheirPointsAlongTheWinterCurve()
+        Ui.Run(Sub()
+                   Dim c = AzimutsSud("Est", styleDroit:=False)
+                   Assert.Equal("De 68° Ouest  à  0°Nord  et  89° Est", c.txtLimitAzi.Text)
+                   ' The 30° Ouest line at 13°, inside the winter solstice curve.
+                   Assert.Equal({"30° Ouest", "13°", "-0,0942"}, {c.dgAziHt.Rows(0).Cells(4).Value, c.dgAziHt.Rows(16).Cells(0).Value, c.dgAziHt.Rows(16).Cells(4).Value})
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub SiderealHourLinesOnTheTableAndPrint()
         Imprimés(1, Sub()
