@@ -676,7 +676,7 @@ Partial Public Class frmCooHorizontales
         Tx1 = azD
         Tx2 = azG
         Tx3 = "°Est"
-        If azG = 180 Then Tx3 = "°Sud"
+        If azD = 180 Then Tx3 = "°Sud"
 
         '2°Plage
         Dim xmin2 As Double = XminPlage2 - 0.01 - xSd
