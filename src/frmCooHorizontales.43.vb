@@ -380,7 +380,7 @@ Partial Public Class frmCooHorizontales
             ' The central node is found by its exact label text, which must match the one written
             ' after the left loop.
             If TBAzi(cola%, 1).Azi = "     *     " Then
-                For rangé% = 1 To upTBAzi - 3
+                For rangé% = 3 To upTBAzi
                     TBAzi(cola%, rangé%).AziY = "     *     "
                 Next rangé%
             End If
