@@ -130,7 +130,7 @@ Partial Public Class frmCooHorizontales
 
         For k = 1 To NColAzi
             If TBAzi(k, 1).Azi = "     *     " Then
-                For t = 1 To upTBAzi - 3
+                For t = 3 To upTBAzi
                     TBAzi(k, t).AziY = "     *     "
                 Next t
             End If
