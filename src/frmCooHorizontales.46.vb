@@ -15,14 +15,14 @@ Partial Public Class frmCooHorizontales
         ' 120, not 130.
         nD = Round((azG2 / 10)) * 10
         nG = Round((azG / 10)) * 10
-        ' This count covers the east columns, one separator column and the west columns. It must
-        ' stay within the 19 columns allocated below.
+        ' This count covers the east columns, one separator column and the west columns. The
+        ' tables below get 19 columns, or NColAzi when larger.
         NColAzi = Azid + 1 + (Azig2 + 1) + 1
 
         upTBAzi = LHtMax + 4
         ' Both dimensions are fixed here. Only the row dimension of TBAzi may be resized later
         ' with Preserve.
-        ReDim TBAzi(19, upTBAzi), TDAzi(19, 1)
+        ReDim TBAzi(Max(19, NColAzi), upTBAzi), TDAzi(Max(19, NColAzi), 1)
 
         Angle = nG
         For k = 1 To Azid + 1
@@ -120,7 +120,7 @@ Partial Public Class frmCooHorizontales
             If i > 4 Then
                 If Lim = 0 Then
                     upTBAzi = i + 2
-                    ReDim Preserve TBAzi(19, upTBAzi)
+                    ReDim Preserve TBAzi(UBound(TBAzi, 1), upTBAzi)
                     Exit For
                 End If
             End If
