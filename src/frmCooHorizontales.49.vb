@@ -24,15 +24,15 @@ Partial Public Class frmCooHorizontales
         nD = CInt(Math.Round(azG2 / 10) * 10)
         nG = CInt(Math.Round(azG / 10) * 10)
         ' Left range, then one separator column, then right range. Example: azG=40, azD=120,
-        ' azD2=190, azG2=250 gives 9 + 1 + 7 = 17 columns. It must stay at 19 or less, or the
-        ' ReDim below overflows.
+        ' azD2=190, azG2=250 gives 9 + 1 + 7 = 17 columns. The tables below get 19 columns, or
+        ' NColAzi when larger.
         NColAzi = Diff1 + 1 + (Diff2 + 1) + 1
 
         upTBAzi = LHtMax + 4
         ' Rows are the second index because ReDim Preserve can only resize the last dimension.
         ' That resize happens when the array is trimmed below.
-        ReDim TBAzi(19, upTBAzi)
-        ReDim TDAzi(19, 1)
+        ReDim TBAzi(Math.Max(19, NColAzi), upTBAzi)
+        ReDim TDAzi(Math.Max(19, NColAzi), 1)
         Angle = nG
 
         For j = 1 To Diff1 + 1
@@ -151,7 +151,7 @@ Partial Public Class frmCooHorizontales
             If i > 4 Then
                 If Lim = 0 Then
                     upTBAzi = i + 2
-                    ReDim Preserve TBAzi(19, upTBAzi)
+                    ReDim Preserve TBAzi(UBound(TBAzi, 1), upTBAzi)
                     Exit For
                 End If
             End If
