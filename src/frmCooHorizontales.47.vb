@@ -46,6 +46,9 @@ Partial Public Class frmCooHorizontales
                         If TBAzi(L, 4).CooY = 0 And TBAzi(L, co).CooY = 0 Then
                             DAzi(L, k).Y = -HauteurTable * 3
                         End If
+                        If TBAzi(L, co).AziY = "     --     " Then
+                            DAzi(L, k).X = -LargeurTable * 3
+                        End If
                     End If
 
                     If TBAzi(1, co - 3).Aa / 10 - Truncate(TBAzi(1, co - 3).Aa / 10) = 0 Then
@@ -54,6 +57,9 @@ Partial Public Class frmCooHorizontales
                         DAzi(L, k).Y = TBAzi(L, co).CooY + five / 2
                         If TBAzi(L, 4).CooY = 0 And TBAzi(L, co).CooY = 0 Then
                             DAzi(L, k).Y = -HauteurTable * 3
+                        End If
+                        If TBAzi(L, co).AziY = "     --     " Then
+                            DAzi(L, k).X = -LargeurTable * 3
                         End If
                     End If
 
