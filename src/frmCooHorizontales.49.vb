@@ -513,6 +513,9 @@ Partial Public Class frmCooHorizontales
                         If TBAzi(Q1, 4).CooY = 0 And TBAzi(Q1, Q2).CooY = 0 Then
                             DAzi(Q1, i).Y = -HauteurTable * 3
                         End If
+                        If TBAzi(Q1, Q2).AziY = "     --     " Then
+                            DAzi(Q1, i).X = -LargeurTable * 3
+                        End If
                     End If
 
                     ' A fraction of 0 means a multiple of 10, including 0°.
@@ -524,6 +527,9 @@ Partial Public Class frmCooHorizontales
 
                         If TBAzi(Q1, 4).CooY = 0 And TBAzi(Q1, Q2).CooY = 0 Then
                             DAzi(Q1, i).Y = -HauteurTable * 3
+                        End If
+                        If TBAzi(Q1, Q2).AziY = "     --     " Then
+                            DAzi(Q1, i).X = -LargeurTable * 3
                         End If
                     End If
 
