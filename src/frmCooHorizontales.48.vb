@@ -730,9 +730,9 @@ Next I
 '----------------------------------------------------------
 
 If optXYStyleDroit.Checked = True Then
-        ' Drawing of the second range starts at Plage1 + 3 and stops at upTBHt - 1. Columns Plage1
-        ' + 2 and upTBHt get no marker.
-        For I = Plage1 + 3 To upTBHt - 1
+        ' Drawing of the second range starts at Plage1 + 2 and stops at upTBHt - 1. Column upTBHt
+        ' gets no marker.
+        For I = Plage1 + 2 To upTBHt - 1
             For j = 1 To NColHaut
                 If TBHt(j, I).HtY <> "     --     " Then
                 DHaut(j, k).R = uTCx2
@@ -767,7 +767,7 @@ If optXYStyleDroit.Checked = True Then
 
 If optXYCentre.Checked = True Then
 
-    For I = Plage1 + 3 To upTBHt - 1
+    For I = Plage1 + 2 To upTBHt - 1
         For j = 1 To NColHaut
             If TBHt(j, I).HtY <> "     --     " Then
                 DHaut(j, k).R = uTCx2
