@@ -156,10 +156,10 @@ Partial Public Class frmCooHorizontales
 		'-------------------------------------------------------------------
 		If optXYStyleDroit.Checked = True Then
 
-			' Rows Plage1 + 1 and Plage1 + 2 are skipped and f does not advance for them. The
-			' second range therefore follows straight after the first, and both together fill
-			' upTBHt - 2 rows, within upDHaut.
-			For a = Plage1 + 3 To upTBHt - 1
+			' Row Plage1 + 1 is skipped and f does not advance for it. The second range therefore
+			' follows straight after the first, and both together fill upTBHt - 1 rows, within
+			' upDHaut.
+			For a = Plage1 + 2 To upTBHt - 1
 				For c = 1 To NColHaut
 					'On teste pour ne pas créer de coordonnees lorsqu'il  n'y pas d'info à afficher
 					'----------------------------------------------------
@@ -201,7 +201,7 @@ Partial Public Class frmCooHorizontales
 
 		If optXYCentre.Checked = True Then
 
-			For a = Plage1 + 3 To upTBHt - 1
+			For a = Plage1 + 2 To upTBHt - 1
 				For c = 1 To NColHaut
 					'On teste pour ne pas créer de coordonnees lorsqu'il  n'y pas d'info à afficher
 					'----------------------------------------------------
