@@ -618,7 +618,7 @@ Partial Public Class frmCooHorizontales
 		'--------------------------------------------------------------------------------
 		For i = 1 To NColAzi
 			If TBAzi(i, 1).Azi = "     *     " Then
-				For P = 1 To (upTBAzi - 3)
+				For P = 3 To upTBAzi
 					TBAzi(i, P).AziY = "     *     "
 				Next P
 			End If
