@@ -431,8 +431,8 @@ Partial Public Class frmCooHorizontales
 		upTBAzi = (LHtMax + 4)
 
 		'Redimensionner le tableau des heures et des azimuts
-		ReDim TBAzi(0 To 19, 0 To upTBAzi)
-		ReDim TDAzi(0 To 19, 0 To 1)
+		ReDim TBAzi(0 To Math.Max(19, NColAzi), 0 To upTBAzi)
+		ReDim TDAzi(0 To Math.Max(19, NColAzi), 0 To 1)
 		'----------------------------------------------------------------
 		'Calcul des Limites Azimuts
 		'----------------------------------------------------------------
@@ -594,7 +594,7 @@ Partial Public Class frmCooHorizontales
 					' the last one. upTBAzi becomes A + 2, which equals the current P, so the
 					' first row found empty is kept as the last row.
 					upTBAzi = (A + 2)
-					ReDim Preserve TBAzi(0 To 19, 0 To upTBAzi)
+					ReDim Preserve TBAzi(0 To UBound(TBAzi, 1), 0 To upTBAzi)
 					Exit For
 				End If
 			End If
