@@ -276,6 +276,12 @@ Partial Public Class frmCooHorizontales
                 Exit For
             End If
         Next i
+        printFont.Dispose()
+        printFontGras.Dispose()
+        label.Dispose()
+        couleur.Dispose()
+        couleur1.Dispose()
+        couleur2.Dispose()
         ' After a For loop runs to its end, i is one past the bound (upTBAzi - 3), so this test is
         ' false only when every row was printed. After Exit For, i is still within the bound and
         ' another page is requested. If the resume row already exceeds the bound, the loop does
@@ -565,6 +571,12 @@ Partial Public Class frmCooHorizontales
                 Exit For
             End If
         Next i
+        printFont.Dispose()
+        printFontGras.Dispose()
+        label.Dispose()
+        couleur.Dispose()
+        couleur1.Dispose()
+        couleur2.Dispose()
         ' As on the left side, i is one past the bound only when the loop ran to completion, and
         ' only then does the job end.
         If i <= (upTBAzi - 4) Then
