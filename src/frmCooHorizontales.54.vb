@@ -325,6 +325,11 @@ Partial Public Class frmCooHorizontales
                 Exit For
             End If
         Next
+        PrintFont.Dispose()
+        PrintFontBold.Dispose()
+        PrintFont11.Dispose()
+        Brush.Dispose()
+        BrushB.Dispose()
 
         ' A loop that runs to the end leaves Ligne at upTBHt, and the job stops. After Exit For,
         ' Ligne is the first row not yet printed, and it is already saved in LigneTab for the next
@@ -619,6 +624,12 @@ Partial Public Class frmCooHorizontales
                 Exit For
             End If
         Next
+        PrintFont.Dispose()
+        PrintFontBold.Dispose()
+        PrintFont11.Dispose()
+        Brush.Dispose()
+        BrushB.Dispose()
+        BrushR.Dispose()
 
         ' Because of the +3 row offset, a loop that runs to the end leaves Ligne at upTBAzi - 3,
         ' and the job stops. After Exit For, Ligne is still at most upTBAzi - 4, so another page
