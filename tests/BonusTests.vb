@@ -310,6 +310,39 @@ Public Class BonusTests
     End Sub
 
     <Fact>
+    Public Sub SouthernMorningAltitudeTableNamesAzimuthsPastTheSouthAsWest()
+        Ui.Run(Sub()
+                   Dim f = Ui.Principal()
+                   f.lblNordSud.Text = "Sud"
+                   Try
+                       ' 5° S, a wall declining 150° east: one morning range, from 74° east past the south (180°).
+                       Ui.Saisir(f, "5", "2", "150")
+                       f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Est"
+                       f.cmdCalculer.PerformClick()
+                       Dim b = RenbeFen.My.Forms.frmBonus
+                       b.Show()
+                       b.cmdHauteurAzimut.PerformClick()
+                       Dim t = RenbeFen.My.Forms.frmTableParamètres
+                       t.optCentre.Checked = True : t.optCentre.PerformClick()
+                       t.txtLargeurTab.Text = "0.8" : t.txtHauteurTab.Text = "0.6" : t.txtCentreBG.Text = "0.45" : t.txtCentreBH.Text = "0.2"
+                       t.CmdCalculer.PerformClick()
+                       Activer(t) : t.cmdQuitter.PerformClick()
+                       Dim c = RenbeFen.My.Forms.frmCooHorizontales
+                       Assert.True(c.Visible)
+                       c.optXYCentre.Checked = True
+                       c.cmdCalculAZi.PerformClick()
+                       c.cmdCalculHt.PerformClick()
+                       Assert.Equal("Courbes de hauteurs.", c.lblAziHt.Text)
+                       ' One row per degree: 181° is 179° west, as the azimuth lines name it.
+                       Dim azimuts = c.dgAziHt.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToList()
+                       Assert.Equal("179° Ouest", azimuts(azimuts.IndexOf("180° Sud") + 1))
+                   Finally
+                       f.lblNordSud.Text = "Nord"
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SiderealHourLinesOnTheTableAndPrint()
         Imprimés(1, Sub()
                                   Table(Function(b) b.cmdSidérales)
