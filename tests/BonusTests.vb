@@ -373,6 +373,26 @@ Public Class BonusTests
     End Sub
 
     <Fact>
+    Public Sub AnniversaryReportOfANorthWestWallFollowsEachHourLine()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   ' A wall declining 120° west: on summer evenings its hour lines come within 45° of the vertical.
+                   Ui.Saisir(f, "48", "2", "120")
+                   f.lblWE.Text = "Ouest"
+                   f.cmdCalculer.PerformClick()
+                   RenbeFen.My.Forms.frmAnniversaire.Close()
+                   Dim b = RenbeFen.My.Forms.frmBonus
+                   b.Show() : b.cmdAnniversaire.PerformClick()
+                   Dim a = RenbeFen.My.Forms.frmAnniversaire
+                   a.cmbJours.Text = "14" : a.cmbMois.Text = "Juillet"
+                   a.cmdCalculer.PerformClick()
+                   ' At 19h the line is 40°42' from the vertical: its report is its tangent times the 0.1 m report.
+                   Dim r = a.dgvGrilleAn1.Rows.Cast(Of DataGridViewRow)().First(Function(x) CStr(x.Cells(0).Value) = "19h").Cells
+                   Assert.Equal({"-40°42'49''", "-0,86056", "-0,0861 "}, {r(1).Value, r(2).Value, r(4).Value})
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub InaccessibleCentreAnniversaryCoordinatesSiderealThicknessAndPrints()
         Imprimés(6, Sub()
                                   Dim ci = Inaccessible.Cadran("88", tronqué:=True)
