@@ -180,6 +180,7 @@ Partial Public Class frmAnniversaire
             End If
 
             If Gisement > 270 And Gisement <= 380 Then
+                If Atab <= 0 And Atab >= -45 Then Report = TanAtab * Val(frmParamCadran.txtReport.Text)
                 If Atab < -45 Then Report = -(1 / TanAtab * Val(frmParamCadran.txtReport.Text))
 
                 Ani(indiceAni).Rpt = Format(Report, "#0.0000 ")
@@ -437,6 +438,7 @@ Partial Public Class frmAnniversaire
             End If
 
             If Gisement > 270 And Gisement <= 380 Then
+                If Atab <= 0 And Atab >= -45 Then Report = TanAtab * Val(frmParamCadran.txtReport.Text)
                 If Atab < -45 Then Report = -(1 / TanAtab * Val(frmParamCadran.txtReport.Text))
 
                 Ani(indiceAni).Rpt = Format(Report, "#0.0000 ")
