@@ -163,6 +163,7 @@ Partial Public Class frmAnniversaire
                 Ani(k).Rpt = Format(Report, "#0.0000 ")
             End If
             If Gisement >= 270 And Gisement <= 380 Then
+                If Atab <= 0 And Atab >= -45 Then Report = -(TanAtab * Val(frmParamCadran.txtReport.Text))
                 If Atab < -45 Then Report = 1 / TanAtab * Val(frmParamCadran.txtReport.Text)
                 Ani(k).Rpt = Format(Report, "#0.0000 ")
             End If
