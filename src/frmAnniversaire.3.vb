@@ -229,11 +229,11 @@ Partial Public Class frmAnniversaire
             Tx3 = Format(dp, "00")
 
             ' These tests run in order and later ones overwrite earlier ones. Between -1 and 0 the
-            ' sign is lost; between 0 and 1 the "+" test runs last and wins.
+            ' "-" is kept; between 0 and 1 the "+" test runs last and wins.
             If Atab < 0 Then
                 Ani(inv).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
-            If Tx1 = "0" Then
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                 Ani(inv).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
             If Atab > 0 Then
@@ -548,12 +548,12 @@ Partial Public Class frmAnniversaire
             dp = Int(((Math.Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format(dp, "00")
 
-            ' Later tests overwrite earlier ones: between -1 and 0 the sign is lost, and between 0
+            ' Later tests overwrite earlier ones: between -1 and 0 the "-" is kept, and between 0
             ' and 1 "+" wins.
             If Atab < 0 Then
                 Ani(inv).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
-            If Tx1 = "0" Then
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                 Ani(inv).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
             If Atab > 0 Then
