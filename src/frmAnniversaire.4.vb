@@ -141,11 +141,11 @@ Partial Public Class frmAnniversaire
             Tx2 = Format(W, "00")
             W = Int(((Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format(W, "00")
-            ' For magnitudes under 1° the "0" test drops the minus sign, while a positive angle
+            ' Under 1° the "0" test unsigns only an angle shown as zero, while a positive angle
             ' gets its plus back on the next line. For example, -12.3456 gives 12, 20 and 44, so
             ' the result is "-12°20'44''".
             If Atab < 0 Then Module1.Ani(index).Ahor = "-" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
-            If Tx1 = "0" Then Module1.Ani(index).Ahor = Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Module1.Ani(index).Ahor = Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             If Atab > 0 Then Module1.Ani(index).Ahor = "+" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             ' Shows whichever of tan and cot stays within ±1.
             If Abs(TanAtab) > 1 Then Module1.Ani(index).TgAhor = Format(1 / TanAtab, "#0.00000")
@@ -330,7 +330,7 @@ Partial Public Class frmAnniversaire
             Tx3 = Format(W, "00")
 
             If Atab < 0 Then Module1.Ani(index).Ahor = "-" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
-            If Tx1 = "0" Then Module1.Ani(index).Ahor = Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Module1.Ani(index).Ahor = Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             If Atab > 0 Then Module1.Ani(index).Ahor = "+" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             If Abs(TanAtab) > 1 Then Module1.Ani(index).TgAhor = Format(1 / TanAtab, "#0.00000")
             If Abs(TanAtab) <= 1 Then Module1.Ani(index).TgAhor = Format(TanAtab, "#0.00000")
