@@ -179,7 +179,7 @@ Partial Public Class frmAnniversaire
 			Tx3 = Format(Voi2, "00")
 			
 			If Atab < 0 Then Ani(m).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-			If Tx1 = "0" Then Ani(m).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+			If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(m).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			If Atab > 0 Then Ani(m).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			
 			' Whichever of the tangent and its reciprocal has magnitude at most 1 is the one
@@ -406,7 +406,7 @@ Partial Public Class frmAnniversaire
 			Tx3 = Format(Voi2, "00")
 			
 			If Atab < 0 Then Ani(m).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-			If Tx1 = "0" Then Ani(m).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+			If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(m).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			If Atab > 0 Then Ani(m).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			
 			If Math.Abs(TanAtab) > 1 Then Ani(m).TgAhor = Format(1 / TanAtab, "#0.00000")
