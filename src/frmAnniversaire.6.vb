@@ -197,7 +197,7 @@ Partial Public Class frmAnniversaire
             ' The three assignments run in order, and the last one that matches sets Ahor. For
             ' example, -23.51 gives "-23°30'36''".
             If Atab < 0 Then Ani(indiceAni).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then Ani(indiceAni).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(indiceAni).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then Ani(indiceAni).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
 
@@ -453,7 +453,7 @@ Partial Public Class frmAnniversaire
             AtabSec = Int(((Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format(AtabSec, "00")
             If Atab < 0 Then Ani(indiceAni).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then Ani(indiceAni).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(indiceAni).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then Ani(indiceAni).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
 
