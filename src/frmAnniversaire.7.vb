@@ -197,10 +197,10 @@ Partial Public Class frmAnniversaire
             Tm = Int(((Math.Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format$(Tm, "00")
 
-            ' The last matching line wins. Between −1° and 0° the minus sign is replaced by the
-            ' unsigned form, while a positive angle under 1° keeps its plus.
+            ' The last matching line wins. Between −1° and 0° the minus sign is kept, while a
+            ' positive angle under 1° keeps its plus.
             If Atab < 0 Then Ani(hs).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then Ani(hs).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(hs).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then Ani(hs).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
 
@@ -439,7 +439,7 @@ Partial Public Class frmAnniversaire
             Tx3 = Format$(Tm, "00")
 
             If Atab < 0 Then Ani(hs).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then Ani(hs).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(hs).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then Ani(hs).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
             If Math.Abs(TanAtab) > 1 Then
