@@ -546,7 +546,7 @@ Partial Public Class frmAnniversaire
             If Atab < 0 Then
                 Ani(HL).Ahor = "-" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             End If
-            If Tx1 = "0" Then
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                 Ani(HL).Ahor = Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             End If
             If Atab > 0 Then
