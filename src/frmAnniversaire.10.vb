@@ -160,7 +160,7 @@ Partial Public Class frmAnniversaire
             sec = Int(((Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format(sec, "00")
             If Atab < 0 Then Ani(z).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then Ani(z).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(z).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then Ani(z).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Abs(TanAtab) > 1 Then
                 Ani(z).TgAhor = Format(1 / TanAtab, "#0.00000")
@@ -364,7 +364,7 @@ suivLimHorizonV:
             sec = Int(((Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format(sec, "00")
             If Atab < 0 Then Ani(z).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then Ani(z).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(z).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then Ani(z).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Abs(TanAtab) > 1 Then
                 Ani(z).TgAhor = Format(-(1 / TanAtab), "#0.00000")
