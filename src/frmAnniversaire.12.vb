@@ -143,9 +143,9 @@ Partial Public Class frmAnniversaire
 			Nb = Int(((Abs(Atab) - Val(tx1)) * 60 - Val(Tx2)) * 60)
 			Tx3 = Format(Nb, "00")
 			If Atab < 0 Then Ani(H).Ahor = "-" & tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-			' Order matters here. Below one whole degree, this unsigned form replaces the minus
-			' set just above, while a positive angle gets its + back on the next line.
-			If tx1 = "0" Then Ani(H).Ahor = tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+			' Order matters here. Below one whole degree, this unsigned form is kept for an angle
+			' shown as zero, while a positive angle gets its + back on the next line.
+			If tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(H).Ahor = tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			If Atab > 0 Then Ani(H).Ahor = "+" & tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
 			' This shows whichever of tan and cot is at most 1 in magnitude, with the sign of
@@ -351,7 +351,7 @@ Partial Public Class frmAnniversaire
 			Nb = Int(((Abs(Atab) - Val(tx1)) * 60 - Val(Tx2)) * 60)
 			Tx3 = Format(Nb, "00")
 			If Atab < 0 Then Ani(H).Ahor = "-" & tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-			If tx1 = "0" Then Ani(H).Ahor = tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+			If tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(H).Ahor = tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			If Atab > 0 Then Ani(H).Ahor = "+" & tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
 			If Abs(TanAtab) > 1 Then Ani(H).TgAhor = Format(-(1 / TanAtab), "#0.00000")
