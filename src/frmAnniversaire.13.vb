@@ -196,7 +196,7 @@ Partial Public Class frmAnniversaire
             If Atab < 0 Then
                 Ani(J).Ahor = "-" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             End If
-            If Tx1 = "0" Then
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                 Ani(J).Ahor = Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             End If
             If Atab > 0 Then
@@ -451,7 +451,7 @@ Partial Public Class frmAnniversaire
             If Atab < 0 Then
                 Ani(J).Ahor = "-" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             End If
-            If Tx1 = "0" Then
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                 Ani(J).Ahor = Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             End If
             If Atab > 0 Then
