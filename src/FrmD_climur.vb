@@ -152,16 +152,16 @@ Public Class FrmDéclimur
     Private Sub cmdCalculer2_Click(sender As Object, e As EventArgs) Handles cmdCalculer2.Click
         'Le Nord (physique) du Cadran utilisera Est = +      & Ouest = -. 
         If txtCaa.Text = "" Then MsgBox("Vous devez entrer les longueurs des trois côtés.", _
-                                               MsgBoxStyle.Critical, "Erreur de saisie") : txtCaa.TabIndex = 54 : Exit Sub
+                                               MsgBoxStyle.Critical, "Erreur de saisie") : txtCaa.Focus() : Exit Sub
         If txtCbb.Text = "" Then MsgBox("Vous devez entrer les longueurs des trois côtés.", _
-                                               MsgBoxStyle.Critical, "Erreur de saisie") : txtCaa.TabIndex = 54 : Exit Sub
+                                               MsgBoxStyle.Critical, "Erreur de saisie") : txtCaa.Focus() : Exit Sub
         If txtCcc.Text = "" Then MsgBox("Vous devez entrer les longueurs des trois côtés.", _
-                                               MsgBoxStyle.Critical, "Erreur de saisie") : txtCaa.TabIndex = 54 : Exit Sub
+                                               MsgBoxStyle.Critical, "Erreur de saisie") : txtCaa.Focus() : Exit Sub
         Ca = Val(txtCaa.Text)
         Cb = Val(txtCbb.Text)
         Cc = Val(txtCcc.Text)
         CosAa = (Cb ^ 2 + Cc ^ 2 - Ca ^ 2) / (2 * Cb * Cc)
-        If Math.Abs(CosAa) > 1 Then
+        If Ca = 0 Or Cb = 0 Or Cc = 0 Or Math.Abs(CosAa) > 1 Then
             MsgBox("Faute sur l'entrée des longueurs du deuxième triangle.", _
                 MsgBoxStyle.Critical, "Erreur de saisie")
             txtCaa.Text = ""
