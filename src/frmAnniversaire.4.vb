@@ -179,8 +179,8 @@ Partial Public Class frmAnniversaire
 
             ' Folds negative angles into 90° to 180°, and adds 180 after 12h, before the horizon
             ' limit and the style angle use Atab.
-            If Atab < 0 Then Atab = 90 + Atab + 90
             If LgCivile > 180 And Atab > 0 Then Atab = Atab + 180
+            If Atab < 0 Then Atab = 90 + Atab + 90
             ' The limit grows as cos(Atab) nears zero. At exactly 90° the double division gives
             ' Infinity and the horizon test never fires.
             Module1.LimiteHorizon = Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
