@@ -239,13 +239,10 @@ Partial Public Class frmAnniversaire
             If (Gisement > 225 And Gisement <= 315) Then Ani(hs).TouC = "V"
             If (Gisement > 315 And Gisement <= 380) Then Ani(hs).TouC = "H"
 
+            If pp > 180 And Atab > 0 Then Atab = Atab + 180
             If Atab < 0 Then
                 Atab = 90 + Atab + 90
             End If
-
-            ' This test sees Atab after the change above, so a negative Atab with pp > 180 gets
-            ' both corrections.
-            If pp > 180 And Atab > 0 Then Atab = Atab + 180
 
             ' As Atab nears 90°, Cos nears 0 and the limit grows without bound.
             LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
