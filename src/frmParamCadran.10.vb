@@ -148,10 +148,10 @@ Partial Public Class frmParamCadran
             JH = Int(((System.Math.Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format(JH, "00")
             If Atab < 0 Then lgHr(i).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            ' This runs after the negative form and before the positive one. A negative angle
-            ' under 1° is therefore shown unsigned, a positive one still gets "+", and an Atab of
+            ' This runs after the negative form and before the positive one. Only an angle shown
+            ' as 0°00'00'' is written unsigned here, a positive one still gets "+", and an Atab of
             ' exactly 0 gets only this form.
-            If Tx1 = "0" Then lgHr(i).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then lgHr(i).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then lgHr(i).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
             ' Shows tan or cot, whichever lies within -1 to 1.
