@@ -222,7 +222,7 @@ Partial Public Class frmParamCadran
                 lgHr(i).Ahor = "-" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             End If
 
-            If Tx1 = "0" Then
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                 lgHr(i).Ahor = Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             End If
 
