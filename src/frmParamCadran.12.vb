@@ -204,12 +204,12 @@ Partial Public Class frmParamCadran
             Me34 = Int((((Math.Abs(Atab) - Val(Tx1)) * 60) - Val(Tx2)) * 60) : Tx3 = Format(Me34, "00")
 
             ' The order of these three tests decides the sign. Later tests overwrite earlier ones,
-            ' so under 1° a negative angle is written without a sign, while a positive one still
+            ' so only an angle shown as zero is written without a sign, while a positive one still
             ' gets "+".
             If Atab < 0 Then
                 lgHr(indice).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
-            If Tx1 = "0" Then
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                 lgHr(indice).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
             If Atab > 0 Then
@@ -642,7 +642,7 @@ Partial Public Class frmParamCadran
             If Atab < 0 Then
                 lgHr(indice).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
-            If Tx1 = "0" Then
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                 lgHr(indice).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
             If Atab > 0 Then
