@@ -254,9 +254,9 @@ Partial Public Class frmParamCadran
             rslt = Int(((Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format((rslt), "00")
             If Atab < 0 Then lgHr(IndTabLgHr).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            ' Whole degrees of 0 override the minus set just before, so angles between -1° and 0
-            ' show unsigned. The "+" line still runs after this one. Exactly 0 shows 0°00'00''.
-            If Tx1 = "0" Then lgHr(IndTabLgHr).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            ' An angle shown as zero overrides the minus set just before, so it shows unsigned.
+            ' The "+" line still runs after this one. Exactly 0 shows 0°00'00''.
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then lgHr(IndTabLgHr).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then lgHr(IndTabLgHr).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             '
             If Abs(TanAtab) > 1 Then
@@ -715,7 +715,7 @@ Partial Public Class frmParamCadran
             Tx3 = Format((rslt), "00")
 
             If Atab < 0 Then lgHr(IndTabLgHr).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then lgHr(IndTabLgHr).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then lgHr(IndTabLgHr).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then lgHr(IndTabLgHr).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
             If Abs(TanAtab) > 1 Then
