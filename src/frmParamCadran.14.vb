@@ -195,8 +195,8 @@ Partial Public Class frmParamCadran
             'Affichage Azimut horaire
             If Atab < 0 Then lgHr(i).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             ' Of these three lines, the last one that matches wins. A positive angle always gets
-            ' "+", while Tx1 = "0" replaces the "-" of a negative angle under one degree.
-            If Tx1 = "0" Then lgHr(i).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            ' "+", while only an angle shown as zero loses the "-" of a negative angle.
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then lgHr(i).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then lgHr(i).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
             'Affichage Tangente de Azimut horaire
@@ -521,7 +521,7 @@ Partial Public Class frmParamCadran
 
 			'Affichage Azimut horaire
 			If Atab < 0 Then lgHr(i).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-			If Tx1 = "0" Then lgHr(i).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+			If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then lgHr(i).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			If Atab > 0 Then lgHr(i).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
 			'Affichage Tangente de Azimut horaire
