@@ -198,9 +198,9 @@ Partial Class frmParamCadran
             'Afficher le signe de l'angle horizotal d'après la table des signes
             'NB Pas de tg d'angle horaire à 0 degrés. tgAhor prend l'angle Horaire avec Signe
             If Atab < 0 Then EqTpHL(i).EqAhor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            ' This runs after the negative case, so a negative angle under 1° loses its minus
+            ' This runs after the negative case, so only an angle shown as zero loses its minus
             ' sign. A positive one gets "+" back on the next line.
-            If Tx1 = "0" Then EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then EqTpHL(i).EqAhor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
             ' This uses the same folding as the report: the table shows whichever of tangent or
