@@ -176,7 +176,7 @@ Partial Public Class frmParamCadran
             Psi7 = Int(((Math.Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format(Psi7, "00")
             If Atab < 0 Then EqTpHL(j).EqAhor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then EqTpHL(j).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then EqTpHL(j).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then EqTpHL(j).EqAhor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             ' Shows the tangent or its inverse, whichever stays within ±1.
             If Math.Abs(TanAtab) > 1 Then EqTpHL(j).EqTgAHor = Format(1 / TanAtab, "#0.00000")
