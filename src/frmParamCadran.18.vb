@@ -274,8 +274,8 @@ Partial Public Class frmParamCadran
 
             End If
 
-            ' This runs after the negative case, so under 1° the minus sign is dropped.
-            If Tx1 = "0" Then
+            ' This runs after the negative case, so an angle shown as zero loses its minus sign.
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
 
                 EqTpHL(i).EqAhor = "" + Tx1 + ChrW(176) + Tx2 + Chr(39) + Tx3 + "''"
 
