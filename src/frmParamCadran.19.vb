@@ -161,7 +161,7 @@ Partial Public Class frmParamCadran
                 Tx1 = Int(Math.Abs(Atab)) : Distorigine = Int((Math.Abs(Atab) - Val(Tx1)) * 60) : Tx2 = Format$(Distorigine, "00")
                 Distorigine = Int(((Math.Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60) : Tx3 = Format$(Distorigine, "00")
                 If Atab < 0 Then EqTpHL(a).EqAhor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-                If Tx1 = "0" Then EqTpHL(a).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+                If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then EqTpHL(a).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 If Atab > 0 Then EqTpHL(a).EqAhor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 ' The tangent or its reciprocal is shown, whichever is at most 1 in magnitude.
                 If Math.Abs(TanAtab) > 1 Then EqTpHL(a).EqTgAHor = Format$(1 / TanAtab, "#0.00000")
@@ -270,7 +270,7 @@ Partial Public Class frmParamCadran
                 Tx1 = Int(Math.Abs(Atab)) : Distorigine = Int((Math.Abs(Atab) - Val(Tx1)) * 60) : Tx2 = Format$(Distorigine, "00")
                 Distorigine = Int(((Math.Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60) : Tx3 = Format$(Distorigine, "00")
                 If Atab < 0 Then EqTpHL(a).EqAhor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-                If Tx1 = "0" Then EqTpHL(a).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+                If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then EqTpHL(a).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 If Atab > 0 Then EqTpHL(a).EqAhor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 If Math.Abs(TanAtab) > 1 Then EqTpHL(a).EqTgAHor = Format$(1 / TanAtab, "#0.00000")
                 If Math.Abs(TanAtab) <= 1 Then EqTpHL(a).EqTgAHor = Format$(TanAtab, "#0.00000")
