@@ -225,9 +225,9 @@ Partial Public Class frmParamCadran
                 If Atab < 0 Then
                     EqTpHL(i).EqAhor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 End If
-                ' Order matters here. Angles under 1° are rewritten unsigned, and the next test
+                ' Order matters here. Angles shown as zero are rewritten unsigned, and the next test
                 ' then restores "+" for positive ones only.
-                If Tx1 = "0" Then
+                If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                     EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 End If
                 If Atab > 0 Then
@@ -382,7 +382,7 @@ sasssasa:
                 If Atab < 0 Then
                     EqTpHL(i).EqAhor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 End If
-                If Tx1 = "0" Then
+                If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                     EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 End If
                 If Atab > 0 Then
