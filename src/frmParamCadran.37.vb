@@ -185,10 +185,10 @@ Partial Public Class frmParamCadran
             x = Int(((Math.Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format$(x, "00")
             ' Order matters: the "0" case runs after the negative case and before the positive
-            ' one. A negative angle under 1° ends up unsigned, while a positive one keeps "+". For
+            ' one. A negative angle shown as zero ends up unsigned, while a positive one keeps "+". For
             ' example, -12.5 gives "-12°30'00''".
             If (Atab < 0) = True Then lgHr(j).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If (Tx1 = "0") = True Then lgHr(j).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If (Tx1 = "0" And Tx2 = "00" And Tx3 = "00") = True Then lgHr(j).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If (Atab > 0) = True Then lgHr(j).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             ' TgAhor stores whichever of tan and cot lies within ±1.
             If (System.Math.Abs(TanAtab) > 1) = True Then lgHr(j).TgAhor = Format$(1 / TanAtab, "#0.00000")
