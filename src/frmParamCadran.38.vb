@@ -188,9 +188,9 @@ Partial Public Class frmParamCadran
             If Atab < 0 Then
                 lgHr(cr).Ahor = "-" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             End If
-            ' This runs after the negative case, so angles between -1° and 0 lose their minus
+            ' This runs after the negative case, so an angle shown as zero loses its minus
             ' sign.
-            If Tx1 = "0" Then
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                 lgHr(cr).Ahor = Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             End If
             If Atab > 0 Then
