@@ -214,9 +214,9 @@ Partial Public Class frmParamCadran
                 lgHr(ii).Ahor = "-" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             End If
 
-            ' This runs after the negative case, so between -1° and 0° the minus sign is dropped,
+            ' This runs after the negative case, so an angle shown as zero loses its minus sign,
             ' while a positive value gets its "+" back just below.
-            If Tx1 = "0" Then
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                 lgHr(ii).Ahor = Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             End If
             If Atab > 0.0 Then
