@@ -259,9 +259,9 @@ Partial Public Class frmParamCadran
             Tx3 = Format(m, "00")                      'Tx3 contient les secondes de l'angle horaire temps légal		
 
             If Atab < 0 Then lgHr(i).Ahor = "-" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"   'Temps légal standard
-            ' Order matters here. This line drops the minus for angles under 1 degree, but a
+            ' Order matters here. This line drops the minus for an angle shown as zero, but a
             ' positive one below 1 still gets "+" from the next line.
-            If Tx1 = "0" Then lgHr(i).Ahor = Tx1 + "°" + Tx2 + "'" + Tx3 + "''"        'Midi local
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then lgHr(i).Ahor = Tx1 + "°" + Tx2 + "'" + Tx3 + "''"        'Midi local
             If Atab > 0 Then lgHr(i).Ahor = "+" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"   'Temps légal daylight
 
             'Affectation des valeurs tangente (at) et gisement (p)	pour chaque minute de longitude
