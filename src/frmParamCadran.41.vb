@@ -210,9 +210,9 @@ Partial Public Class frmParamCadran
                 lgHr(i).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
 
-            ' Order matters. When Tx1 is "0" (|Atab| below 1), this unsigned text replaces the "-"
+            ' Order matters. For an angle shown as zero, this unsigned text replaces the "-"
             ' form above. For Atab between 0 and 1, the "+" form below replaces it again.
-            If (Tx1 = "0") Then
+            If (Tx1 = "0" And Tx2 = "00" And Tx3 = "00") Then
                 lgHr(i).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
 
@@ -619,7 +619,7 @@ Partial Public Class frmParamCadran
                 lgHr(i).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
 
-            If (Tx1 = "0") Then
+            If (Tx1 = "0" And Tx2 = "00" And Tx3 = "00") Then
                 lgHr(i).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
 
