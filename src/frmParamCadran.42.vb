@@ -260,9 +260,9 @@ Partial Public Class frmParamCadran
 			'
 			'Angle horaire
 			If Atab < 0 Then lgHr(hh).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-			' Order matters: the unsigned form for under one degree replaces the minus form but is
-			' itself replaced by the plus form.
-			If Tx1 = "0" Then lgHr(hh).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+			' Order matters: the unsigned form for an angle shown as zero replaces the minus form
+			' but is itself replaced by the plus form.
+			If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then lgHr(hh).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			If (Atab > 0) Then lgHr(hh).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			'Tangente de l'angle horaire
 			If Math.Abs(TanAtab) > 1 Then lgHr(hh).TgAhor = Format(-(1 / TanAtab), "#0.00000")
@@ -725,7 +725,7 @@ Partial Public Class frmParamCadran
 			'
 			'Angle horaire
 			If Atab < 0 Then lgHr(hh).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-			If Tx1 = "0" Then lgHr(hh).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+			If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then lgHr(hh).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			If (Atab > 0) Then lgHr(hh).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			'Tangente de l'angle horaire
 			If Math.Abs(TanAtab) > 1 Then lgHr(hh).TgAhor = Format(-(1 / TanAtab), "#0.00000")
