@@ -188,11 +188,11 @@ Partial Public Class frmParamCadran
             Tx2 = Format(x, "00")
             x = Int(((Math.Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format(x, "00")
-            ' The order of these three lines matters. A negative Atab under 1° loses its minus
+            ' The order of these three lines matters. A negative Atab shown as zero loses its minus
             ' sign through the Tx1 = "0" line, while a positive one under 1° gets its plus back
             ' from the next line. Example: Atab -12.5 reads "-12°30'00''".
             If Atab < 0 Then lgHr(I).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then lgHr(I).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then lgHr(I).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then lgHr(I).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             ' The cotangent is used once |TanAtab| passes 1, so TgAhor stays within -1 to 1.
             If Math.Abs(TanAtab) > 1 Then lgHr(I).TgAhor = Format(-(1 / TanAtab), "#0.00000") 'Composante Horizontale
@@ -576,7 +576,7 @@ Partial Public Class frmParamCadran
             x = Int(((Math.Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format(x, "00")
             If Atab < 0 Then lgHr(I).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then lgHr(I).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then lgHr(I).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then lgHr(I).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Math.Abs(TanAtab) > 1 Then lgHr(I).TgAhor = Format(-(1 / TanAtab), "#0.00000") 'Composante Horizontale
             If Math.Abs(TanAtab) <= 1 Then lgHr(I).TgAhor = Format(-TanAtab, "#0.00000") 'Composante verticale
