@@ -185,10 +185,10 @@ Partial Public Class frmParamCadran
             If Atab < 0 Then
                 EqTp(i).EqAhor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
-            ' Order matters here. A zero degree part replaces a negative result with an unsigned
+            ' Order matters here. An angle shown as zero replaces a negative result with an unsigned
             ' one, and a positive Atab then overrides it again with "+". Atab of exactly 0 gets
             ' only this form.
-            If Tx1 = "0" Then
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                 EqTp(i).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "'"
             End If
             If Atab > 0 Then
