@@ -181,7 +181,7 @@ Partial Public Class frmParamCadran
             T = Int((((Math.Abs(Atab)) - Val(Tx1)) * 60.0# - Val(Tx2)) * 60.0#)
             Tx3 = Format(T, "00")
             If Atab < 0 Then EqTpHL(i).EqAhor = "-" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
-            If Tx1 = "0" Then EqTpHL(i).EqAhor = (Tx1 + "°" + Tx2 + "'" + Tx3 + "''")
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then EqTpHL(i).EqAhor = (Tx1 + "°" + Tx2 + "'" + Tx3 + "''")
             If Atab > 0 Then EqTpHL(i).EqAhor = "+" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
 
             If Math.Abs(TanAtab) > 1.0# Then EqTpHL(i).EqTgAHor = Format(-(1.0# / TanAtab), "#0.00000")
