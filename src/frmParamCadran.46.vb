@@ -179,8 +179,8 @@ Partial Public Class frmParamCadran
             Tmp = Int(((Math.Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)       'sauvegarde des secondes
             Tx3 = Format$(Tmp, "00")                        'conversion des secondes en 2 chiffres
             If Atab < 0 Then EqTpHL(a).EqAhor = "-" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
-            ' An angle under 1° is written without a sign.
-            If Tx1 = "0" Then EqTpHL(a).EqAhor = Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
+            ' An angle shown as zero is written without a sign.
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then EqTpHL(a).EqAhor = Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             If Atab > 0 Then EqTpHL(a).EqAhor = "+" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             '     formattage de la tangente axiale
             If Math.Abs(TanAtab) > 1 Then EqTpHL(a).EqTgAHor = Format$(-(1 / TanAtab), "#0.00000")
