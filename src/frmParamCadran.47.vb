@@ -253,9 +253,9 @@ Partial Public Class frmParamCadran
 
             End If
 
-            ' This follows the "-" form, so angles between -1° and 0° print unsigned; positive
+            ' This follows the "-" form, so an angle shown as zero prints unsigned; positive
             ' ones get "+" again below.
-            If Tx1 = "0" Then
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                 EqTpHL(Éq).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
             End If
