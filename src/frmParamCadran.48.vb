@@ -223,9 +223,9 @@ Partial Public Class frmParamCadran
                 Tx3 = Format$(Xx, "00")
 
                 If Atab < 0 Then EqTpHL(i).EqAhor = "-" & Tx1 & "°" & Tx2 & Chr(39) & Tx3 & "''"
-                ' Order matters: this replaces the "-" form for angles under 1°, and the next line
-                ' replaces it again for positive angles. Atab of exactly 0 gives "0°00'00''".
-                If Tx1 = "0" Then EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & Chr(39) & Tx3 & "''"
+                ' Order matters: this replaces the "-" form for an angle shown as zero, and the next
+                ' line replaces it again for positive angles. Atab of exactly 0 gives "0°00'00''".
+                If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & Chr(39) & Tx3 & "''"
                 If Atab > 0 Then EqTpHL(i).EqAhor = "+" & Tx1 & "°" & Tx2 & Chr(39) & Tx3 & "''"
 
                 ' The tangent or its reciprocal is shown, whichever has magnitude 1 or less, with
@@ -348,7 +348,7 @@ Partial Public Class frmParamCadran
                 Tx3 = Format$(Xx, "00")
 
                 If Atab < 0 Then EqTpHL(i).EqAhor = "-" & Tx1 & "°" & Tx2 & Chr(39) & Tx3 & "''"
-                If Tx1 = "0" Then EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & Chr(39) & Tx3 & "''"
+                If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & Chr(39) & Tx3 & "''"
                 If Atab > 0 Then EqTpHL(i).EqAhor = "+" & Tx1 & "°" & Tx2 & Chr(39) & Tx3 & "''"
 
                 If Abs(TanAtab) > 1 Then EqTpHL(i).EqTgAHor = Format(-(1 / TanAtab), "#0.00000")
