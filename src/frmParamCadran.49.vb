@@ -168,7 +168,7 @@ Partial Public Class frmParamCadran
                 dhg = Int((((Abs(Atab) - Val(Tx1)) * 60) - Val(Tx2)) * 60)
                 Tx3 = Format$(dhg, "00")
                 If Atab < 0 Then EqTpHL(i).EqAhor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-                If Tx1 = "0" Then EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+                If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 If Atab > 0 Then EqTpHL(i).EqAhor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
                 ' Shows whichever of tan and cot has magnitude ≤ 1. The sign is flipped to match
@@ -286,7 +286,7 @@ Partial Public Class frmParamCadran
                 dhg = Int((((Abs(Atab) - Val(Tx1)) * 60) - Val(Tx2)) * 60)
                 Tx3 = Format$(dhg, "00")
                 If Atab < 0 Then EqTpHL(i).EqAhor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-                If Tx1 = "0" Then EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+                If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 If Atab > 0 Then EqTpHL(i).EqAhor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
                 If Abs(TanAtab) > 1 Then EqTpHL(i).EqTgAHor = Format$((-(1 / TanAtab)), "#0.00000")
