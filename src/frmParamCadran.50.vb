@@ -293,9 +293,9 @@ Partial Public Class frmParamCadran
                     EqTpHL(i).EqAhor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 End If
 
-                ' The order matters. For -1 < Atab < 0 this line drops the "-" set above, while
-                ' for 0 < Atab < 1 the next test restores "+". Example: 12.5 gives +12°30'00''.
-                If Tx1 = "0" Then
+                ' The order matters. For an angle shown as zero this line drops the "-" set above,
+                ' while for 0 < Atab < 1 the next test restores "+". Example: 12.5 gives +12°30'00''.
+                If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                     EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 End If
 
@@ -505,7 +505,7 @@ Partial Public Class frmParamCadran
                     EqTpHL(i).EqAhor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 End If
 
-                If Tx1 = "0" Then
+                If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                     EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 End If
 
