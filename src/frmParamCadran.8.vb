@@ -229,12 +229,12 @@ Partial Public Class frmParamCadran
             Uy3 = Int(((Math.Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format(Uy3, "00")
 
-            ' The checks overlap and the last match wins. A value between -1° and 0 is shown
-            ' without its minus sign, and one between 0 and 1° keeps "+".
+            ' The checks overlap and the last match wins. A value shown as zero is shown without
+            ' its minus sign, and one between 0 and 1° keeps "+".
             If Atab < 0 Then
                 lgHr(j).Ahor = "-" & (Tx1 & "°") & Tx2 & "'" & Tx3 & "''"
             End If
-            If Tx1 = "0" Then
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                 lgHr(j).Ahor = (Tx1 & "°") & Tx2 & "'" & Tx3 & "''"
             End If
             If Atab > 0 Then
