@@ -218,10 +218,10 @@ Partial Public Class frmParamCadran
             Tx2 = Format(Tx4, "00")
             Tx4 = Int(((Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format(Tx4, "00")
-            ' Order matters: under 1° the "0" line overwrites the minus sign, and the next line
-            ' puts "+" back for positive angles. For -12.5 the text is "-12°30'00''".
+            ' Order matters: for an angle shown as zero the "0" line overwrites the minus sign, and
+            ' the next line puts "+" back for positive angles. For -12.5 the text is "-12°30'00''".
             If Atab < 0 Then lgHr(j).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then lgHr(j).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then lgHr(j).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then lgHr(j).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
             'Tan(Atab) avec la Cotangente si |TanAtab| > 1:
