@@ -239,6 +239,9 @@ Partial Public Class frmParamCadran
             '
             ' metre l'angle horaire ddtq angle horaire gisement 270 - 380°
             If Gisement > 270 And Gisement <= 380 Then
+                If Atab <= 0 And Atab >= -45 Then
+                    Report = TanAtab * Val(txtReport.Text)
+                End If
                 If Atab < -45 Then
                     Report = ((1 / TanAtab) * Val(txtReport.Text)) * (-1)
                 End If
@@ -699,6 +702,9 @@ Partial Public Class frmParamCadran
             '
             ' metre l'angle horaire ddtq angle horaire gisement 270 - 380°
             If Gisement > 270 And Gisement <= 380 Then
+                If Atab <= 0 And Atab >= -45 Then
+                    Report = TanAtab * Val(txtReport.Text)
+                End If
                 If Atab < -45 Then
                     Report = ((1 / TanAtab) * Val(txtReport.Text)) * (-1)
                 End If
