@@ -506,6 +506,7 @@ Partial Public Class frmParamCadran
                 lgHr(i).Rpt = VB.Format(Report, "#0.0000 ")
             End If
             If Gisement > 270 And Gisement <= 380 Then
+				If Atab <= 0 And Atab >= -45 Then Report = TanAtab * VB.Val(txtReport.Text)
 				If Atab < -45 Then Report = -(1 / TanAtab * VB.Val(txtReport.Text))
 				lgHr(i).Rpt = VB.Format(Report, "#0.0000 ")
 			End If
