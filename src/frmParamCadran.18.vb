@@ -254,6 +254,7 @@ Partial Public Class frmParamCadran
             End If
 
             If Gisement > 270 And Gisement <= 380 Then      ' OK
+                If Atab <= 0 And Atab >= -45 Then Report = TanAtab * Val(txtReport.Text)
                 If Atab < -45 Then Report = -(1 / TanAtab * Val(txtReport.Text))
                 EqTpHL(i).EqRpt = Format(Report, "#0.0000 ")
             End If
