@@ -176,6 +176,7 @@ Partial Public Class frmParamCadran
                 lgHr(I).Rpt = Format(Report, "#0.0000 ")
             End If
             If Gisement >= 270 And Gisement <= 380 Then
+                If Atab <= 0 And Atab >= -45 Then Report = -(TanAtab * Val(txtReport.Text))
                 If Atab < -45 Then Report = 1 / TanAtab * Val(txtReport.Text)
                 lgHr(I).Rpt = Format(Report, "#0.0000 ")
             End If
