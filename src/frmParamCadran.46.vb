@@ -169,6 +169,7 @@ Partial Public Class frmParamCadran
                 EqTpHL(a).EqRpt = Format$(Report, "#0.0000 ")
             End If
             If Gisement > 270 And Gisement <= 380 Then
+                If Atab <= 0 And Atab >= -45 Then Report = -(TanAtab * Val(txtReport.Text))
                 If Atab < -45 Then Report = 1 / TanAtab * Val(txtReport.Text)
                 EqTpHL(a).EqRpt = Format$(Report, "#0.0000 ")
             End If
