@@ -211,6 +211,7 @@ Partial Public Class frmParamCadran
                     EqTpHL(i).EqRpt = Format$(Report, "#0.0000 ")
                 End If
                 If Gisement > 270 And Gisement <= 380 Then
+                    If Atab <= 0 And Atab >= -45 Then Report = -(TanAtab * Val(txtReport.Text))
                     If Atab < -45 Then Report = (1 / TanAtab) * Val(txtReport.Text)
                     EqTpHL(i).EqRpt = Format$(Report, "#0.0000 ")
                 End If
@@ -338,6 +339,7 @@ Partial Public Class frmParamCadran
                     EqTpHL(i).EqRpt = Format$(Report, "#0.0000 ")
                 End If
                 If Gisement > 270 And Gisement <= 380 Then
+                    If Atab <= 0 And Atab >= -45 Then Report = -(TanAtab * Val(txtReport.Text))
                     If Atab < -45 Then Report = (1 / TanAtab) * Val(txtReport.Text)
                     EqTpHL(i).EqRpt = Format$(Report, "#0.0000 ")
                 End If
