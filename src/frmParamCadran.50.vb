@@ -277,6 +277,9 @@ Partial Public Class frmParamCadran
                 End If
                 If Gisement > 270 And Gisement <= 380 Then
 
+                    If Atab <= 0 And Atab >= -45 Then
+                        Report = -(TanAtab * Val(txtReport.Text))
+                    End If
                     If Atab < -45 Then
                         Report = 1 / TanAtab * Val(txtReport.Text)
                     End If
