@@ -588,7 +588,7 @@ Partial Public Class frmParamCadran
             If (Gisement < 90) Then
                 If ((Atab <= 0) And (Atab <= -45)) Then Report = TanAtab * Val(txtReport.Text)
                 If (Atab > 45) Then Report = -(1 / TanAtab * Val(txtReport.Text))
-                If (Atab > 0) Then Report = -(TanAtab * Val(txtReport.Text))
+                If (Atab > 0 And Atab <= 45) Then Report = -(TanAtab * Val(txtReport.Text))
                 lgHr(i).Rpt = Format(Report, "#0.0000 ")
             End If
 
