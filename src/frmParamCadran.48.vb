@@ -325,7 +325,7 @@ Partial Public Class frmParamCadran
                 If Gisement < 90 Then
                     If Atab <= 0 And Atab <= -45 Then Report = TanAtab * Val(txtReport.Text)
                     If Atab > 45 Then Report = -((1 / TanAtab) * Val(txtReport.Text))
-                    If Atab > 0 Then Report = -(TanAtab * Val(txtReport.Text))
+                    If Atab > 0 And Atab <= 45 Then Report = -(TanAtab * Val(txtReport.Text))
                     EqTpHL(i).EqRpt = Format$(Report, "#0.0000 ")
                 End If
                 If Gisement >= 90 And Gisement <= 180 Then
