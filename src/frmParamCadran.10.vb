@@ -190,8 +190,8 @@ Partial Public Class frmParamCadran
 
             ' From here on Atab is a direction from 0 to 360°. The text fields above need the
             ' signed Atan value, so this must stay after them.
-            If Atab < 0 Then Atab = 90 + Atab + 90
             If CH > 180 And Atab > 0 Then Atab = Atab + 180
+            If Atab < 0 Then Atab = 90 + Atab + 90
 
             ' Distance along the hour line to the horizon line. As Atab nears 90° the cosine nears
             ' 0 and the limit grows without bound.
