@@ -241,10 +241,9 @@ Partial Public Class frmParamCadran
             If Gisement > 315 And Gisement <= 380 Then lgHr(i).TouC = "H"
 
             '**** Azimut horaire transformé Atab  ---- OBTUS ----
-            If Atab < 0 Then Atab = 90 + Atab + 90
-            ' For hour angles up to 180°, this leaves Atab equal to Gisement. For example, -30
-            ' becomes 150.
             If RapidePlage1 > 180 And Atab > 0 Then Atab = Atab + 180
+            If Atab < 0 Then Atab = 90 + Atab + 90
+            ' This leaves Atab equal to Gisement. For example, -30 becomes 150.
             '*************************************************
             LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (PI / 180)))
             'Calcul declinaison de l'ombre (DecliRd) du style en fonction azimut point repéré (B2)
