@@ -182,8 +182,8 @@ Partial Public Class frmParamCadran
             If Math.Abs(TanAtab) > 1 Then EqTpHL(j).EqTgAHor = Format(1 / TanAtab, "#0.00000")
             If Math.Abs(TanAtab) <= 1 Then EqTpHL(j).EqTgAHor = Format(TanAtab, "#0.00000")
             ' A negative angle becomes its supplement, for example -30° becomes 150°.
-            If Atab < 0 Then Atab = 90 + Atab + 90
             If HeureL > 180 And Atab > 0 Then Atab = Atab + 180
+            If Atab < 0 Then Atab = 90 + Atab + 90
 
             ' The horizon margin measured along the hour line grows as the line turns toward 90°.
             LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
