@@ -168,8 +168,8 @@ Partial Public Class frmParamCadran
                 If Math.Abs(TanAtab) <= 1 Then EqTpHL(a).EqTgAHor = Format$(TanAtab, "#0.00000")
                 ' Atab is remapped onto 0..360° here; the text fields above were already built
                 ' from the unmapped value.
-                If Atab < 0 Then Atab = 90 + Atab + 90
                 If AngHoraireFinal > 180 And Atab > 0 Then Atab = Atab + 180
+                If Atab < 0 Then Atab = 90 + Atab + 90
                 ' Infinite when Atab is 90° or 270° (division by zero gives Infinity), so the
                 ' horizon test cannot mark that line.
                 LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
