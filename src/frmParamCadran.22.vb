@@ -119,8 +119,8 @@ Partial Public Class frmParamCadran
                 Tx1 = Int(Math.Abs(Atab))
                 ' Atab is remapped after Gisement is taken, e.g. -30 becomes 150; Tx1 above still
                 ' holds the unmapped magnitude.
-                If Atab < 0 Then Atab = 90 + Atab + 90
                 If Heure > 180 And Atab > 0 Then Atab = 180 + Atab
+                If Atab < 0 Then Atab = 90 + Atab + 90
                 ' Near Atab = 90 the cosine is close to zero, so LimiteHorizon becomes very large
                 ' and the horizon test stops rejecting points.
                 LimiteHorizon = (Math.Abs(DeltaHorizon / (Math.Cos(Atab * JP_Pi / 180))))
@@ -237,8 +237,8 @@ Partial Public Class frmParamCadran
                 If Heure > 180 And Atab > 0 Then Origine = 180
                 Gisement = Origine + Atab
                 Tx1 = Int(Math.Abs(Atab))
-                If Atab < 0 Then Atab = 90 + Atab + 90
                 If Heure > 180 And Atab > 0 Then Atab = 180 + Atab
+                If Atab < 0 Then Atab = 90 + Atab + 90
                 LimiteHorizon = (Math.Abs(DeltaHorizon / (Math.Cos(Atab * JP_Pi / 180))))
                 ' Après obtention de l'azimut(Atab)
                 ' Calcul longueur de la projection verticale de la partie du gnomon en arrière du style
@@ -319,8 +319,8 @@ Partial Public Class frmParamCadran
             If Atab < 0 Then Origine = 180
             If Heure > 180 And Atab > 0 Then Origine = 180
             Gisement = Origine + Atab
-            If Atab < 0 Then Atab = 90 + Atab + 90
             If Heure > 180 And Atab > 0 Then Atab = 180 + Atab
+            If Atab < 0 Then Atab = 90 + Atab + 90
             LimiteHorizon = (Math.Abs(DeltaHorizon / (Math.Cos(Atab * JP_Pi / 180))))
             ' Après obtention de l'azimut(Atab)
             ' Calcul longueur de la projection verticale de la partie du gnomon en arrière du style
