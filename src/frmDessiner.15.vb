@@ -319,7 +319,9 @@ Partial Public Class frmDessiner
                 Dim P1 As PointF = New PointF(x1, y1)
                 Dim P2 As PointF = New PointF(x2, y2)
                 g.DrawLine(GrisClair2, P1, P2)
-                g.DrawString(TabHeure(i).Heure, New Font("Arial", 14), Brushes.Gray, New PointF(HrX + cc, HrY))
+                Using fnt As New Font("Arial", 14)
+                    g.DrawString(TabHeure(i).Heure, fnt, Brushes.Gray, New PointF(HrX + cc, HrY))
+                End Using
             Next
         End If
 
@@ -418,9 +420,13 @@ Partial Public Class frmDessiner
             g.DrawLine(ThinWhiteColor, PointLeft2, PointRight2)
             g.DrawLine(ThinWhiteColor, PointUp2, PointDown2)
 
-            g.DrawString(DssSty(i).Ce, New Font("Arial", 10), Brushes.White, New PointF(dx + DssSty(i).x1 * Coef, Ybi - (dy + DssSty(i).y1 * Coef)))
-            g.DrawString(DssSty(i).Sd, New Font("Arial", 10), Brushes.White, New PointF(dx + DssSty(i).x2 * Coef, Ybi - (dy + DssSty(i).y2 * Coef) - 15))
+            Using fnt As New Font("Arial", 10)
+                g.DrawString(DssSty(i).Ce, fnt, Brushes.White, New PointF(dx + DssSty(i).x1 * Coef, Ybi - (dy + DssSty(i).y1 * Coef)))
+                g.DrawString(DssSty(i).Sd, fnt, Brushes.White, New PointF(dx + DssSty(i).x2 * Coef, Ybi - (dy + DssSty(i).y2 * Coef) - 15))
+            End Using
         Next
+        AzurColor.Dispose()
+        ThinWhiteColor.Dispose()
 
         ' The caption color matches the turquoise of the Babylonian lines.
         lblCadranType.Text = "Heures babyloniques"
