@@ -231,11 +231,11 @@ Partial Public Class frmDessiner
                 Dim PTE0 As New PointF(x2, y2)
                 RG.DrawLine(PenRouge0, PTS0, PTE0)
                 x = DssTabH(1).x1
-                y = DssSty(1).x1
+                y = DssSty(1).y1
                 x = x * A4 + vX
                 y = y * -A4 + vY
                 x2 = DssTabH(3).x1
-                y2 = DssSty(1).x1
+                y2 = DssSty(1).y1
                 x2 = x2 * A4 + vX
                 y2 = y2 * -A4 + vY
                 Dim PTS1 As New PointF(x, y)
