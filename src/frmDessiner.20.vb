@@ -213,10 +213,9 @@ Partial Public Class frmDessiner
                             If LgR = 16 Then H = LgR : X -= 8 : Y -= 8
                             Dim PointXY1 As New RectangleF(X, Y, H, H)       'XYLgHt
                             If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then g.DrawEllipse(PenPCadran, PointXY1)
-                            ' This condition is true unless all three hour systems are on. With
-                            ' only some of them on, the thin black outline and the coloured mark
-                            ' are both drawn, with the coloured one on top.
-                            If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                            ' This condition is true only when no hour system is on, so the
+                            ' coloured mark and the thin black outline are never both drawn.
+                            If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                                 If flagColorVar = False Then g.DrawEllipse(PenPolaris, PointXY1)
                                 If flagColorVar = True Then
                                     ' The north ramp runs blue at i = 2 to red at i = 8, matching
@@ -269,7 +268,7 @@ ProchainPastille:
                                 ' to Ro. The coloured fills below use H instead.
                                 g.FillEllipse(BrushnMM, New RectangleF(X, Y, LgR, LgV))
                             End If
-                            If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                            If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                                 If flagColorVar = False Then g.FillEllipse(MyBrush, New RectangleF(X, Y, H, H))
                                 If flagColorVar = True Then
                                     If flagHemiNord = True Then
@@ -317,7 +316,7 @@ LigneSuivante:
 
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then g.DrawLine(PenPCadran, PtCadran2, PtCadran3)
 
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(PenRougeCadran, PtCadran2, PtCadran3)
                             If flagHemiNord = True And flagColorVar = True Then g.DrawLine(PenD, PtCadran2, PtCadran3)
                             If flagHemiSud = True And flagColorVar = True Then g.DrawLine(PenS, PtCadran2, PtCadran3)
@@ -337,7 +336,7 @@ LigneSuivante:
 
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then g.DrawLine(PenPCadran, PtCadran2, PtCadran3)
 
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(PenRougeCadran, PtCadran2, PtCadran3)
                             If flagHemiNord = True And flagColorVar = True Then g.DrawLine(PenE, PtCadran2, PtCadran3)
                             If flagHemiSud = True And flagColorVar = True Then g.DrawLine(PenE1, PtCadran2, PtCadran3)
@@ -357,7 +356,7 @@ LigneSuivante:
 
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then g.DrawLine(PenPCadran, PtCadran2, PtCadran3)
 
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(PenRougeCadran, PtCadran2, PtCadran3)
                             If flagHemiNord = True And flagColorVar = True Then g.DrawLine(PenF, PtCadran2, PtCadran3)
                             If flagHemiSud = True And flagColorVar = True Then g.DrawLine(PenF1, PtCadran2, PtCadran3)
@@ -377,7 +376,7 @@ LigneSuivante:
 
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then g.DrawLine(PenPCadran, PtCadran2, PtCadran3)
 
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(PenRougeCadran, PtCadran2, PtCadran3)
                             If flagHemiNord = True And flagColorVar = True Then g.DrawLine(PenG, PtCadran2, PtCadran3)
                             If flagHemiSud = True And flagColorVar = True Then g.DrawLine(PenG1, PtCadran2, PtCadran3)
@@ -397,7 +396,7 @@ LigneSuivante:
 
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then g.DrawLine(PenPCadran, PtCadran2, PtCadran3)
 
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(PenRougeCadran, PtCadran2, PtCadran3)
                             If flagHemiNord = True And flagColorVar = True Then g.DrawLine(PenH, PtCadran2, PtCadran3)
                             If flagHemiSud = True And flagColorVar = True Then g.DrawLine(PenH1, PtCadran2, PtCadran3)
@@ -417,7 +416,7 @@ LigneSuivante:
 
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then g.DrawLine(PenPCadran, PtCadran2, PtCadran3)
 
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(PenRougeCadran, PtCadran2, PtCadran3)
                             If flagHemiNord = True And flagColorVar = True Then g.DrawLine(PenI, PtCadran2, PtCadran3)
                             If flagHemiSud = True And flagColorVar = True Then g.DrawLine(PenI1, PtCadran2, PtCadran3)
@@ -437,7 +436,7 @@ LigneSuivante:
 
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then g.DrawLine(PenPCadran, PtCadran2, PtCadran3)
 
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(PenRougeCadran, PtCadran2, PtCadran3)
                             If flagHemiNord = True And flagColorVar = True Then g.DrawLine(PenJ, PtCadran2, PtCadran3)
                             If flagHemiSud = True And flagColorVar = True Then g.DrawLine(PenJ1, PtCadran2, PtCadran3)
