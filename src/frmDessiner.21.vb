@@ -175,13 +175,10 @@ Partial Public Class frmDessiner
                             '*******************************************
                             Dim RectangleF1 As New System.Drawing.RectangleF(FX, FY, RayonCercle, RayonCercle)
                             ' If any of the three hour flags is set, a thin black outline is
-                            ' drawn. The next test is true whenever any of them is clear. So with
-                            ' one or two flags set, both tests pass and the coloured outline is
-                            ' drawn over the black one. Only when all three are set does black
-                            ' appear alone, and only when none are set does the colour appear
-                            ' alone.
+                            ' drawn. The next test is true only when none of them is set, so the
+                            ' colour appears alone then and black appears alone otherwise.
                             If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawEllipse(pbBlack1, RectangleF1)
-                            If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                            If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                                 If flagColorVar = False Then g.DrawEllipse(pRed, RectangleF1)
                                 If flagColorVar = True Then
                                     '==================================
@@ -233,7 +230,7 @@ ligTrace1gCer:
                             ' keeps the last matched size.
                             If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.FillEllipse(pcBlack, New System.Drawing.RectangleF(FX, FY, RayonFX, RayonFY))   ' ici on dessine noir quelque soit le milieu
                             ' moyen, toujours pastilles , mème horizontales. Sauf si HtMilieu=True = heures de la marche du soleil
-                            If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                            If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                                 If flagColorVar = False Then g.FillEllipse(pcRed, New System.Drawing.RectangleF(FX, FY, DiamCercle, DiamCercle))
                                 If flagColorVar = True Then
                                     '==================================
@@ -283,7 +280,7 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(pbBlack1, P1h3, P2h3)  ' ici on dessine en noir
                         ' quelque soit lee milieu moyen, toujours les lignes , mème horizontales
                         ' sauf si HtMilieu=True = heures de la marche du soleil
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(pbRed, P1h3, P2h3)
                             ' The colour index follows the table order (TA uses 1, up to TG using
                             ' 7). This matches the j = 2..8 colours of the circle mode, so a date
@@ -303,7 +300,7 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(pbBlack1, P1h3x1, P2h3x1)  ' ici on dessine en noir
                         ' quelque soit lee milieu moyen, toujours les lignes , mème horizontales
                         ' sauf si HtMilieu=True = heures de la marche du soleil
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(pbRed, P1h3x1, P2h3x1)
                             If FlagHemiNord = True And flagColorVar = True Then g.DrawLine(pbBlue2, P1h3x1, P2h3x1)
                             If FlagHemiSud = True And flagColorVar = True Then g.DrawLine(pbRed2, P1h3x1, P2h3x1)
@@ -320,7 +317,7 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(pbBlack1, P1h3x2, P2h3x2)  ' ici on dessine en noir
                         ' quelque soit lee milieu moyen, toujours les lignes , mème horizontales
                         ' sauf si HtMilieu=True = heures de la marche du soleil
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(pbRed, P1h3x2, P2h3x2)
                             If FlagHemiNord = True And flagColorVar = True Then g.DrawLine(pbBlue3, P1h3x2, P2h3x2)
                             If FlagHemiSud = True And flagColorVar = True Then g.DrawLine(pbRed3, P1h3x2, P2h3x2)
@@ -337,7 +334,7 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(pbBlack1, P1h3x3, P2h3x3)  ' ici on dessine en noir
                         ' quelque soit lee milieu moyen, toujours les lignes , mème horizontales
                         ' sauf si HtMilieu=True = heures de la marche du soleil
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(pbRed, P1h3x3, P2h3x3)
                             If FlagHemiNord = True And flagColorVar = True Then g.DrawLine(pbBlue4, P1h3x3, P2h3x3)
                             If FlagHemiSud = True And flagColorVar = True Then g.DrawLine(pbRed4, P1h3x3, P2h3x3)
@@ -354,7 +351,7 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(pbBlack1, P1h3x4, P2h3x4)  ' ici on dessine en noir
                         ' quelque soit lee milieu moyen, toujours les lignes , mème horizontales
                         ' sauf si HtMilieu=True = heures de la marche du soleil
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(pbRed, P1h3x4, P2h3x4)
                             If FlagHemiNord = True And flagColorVar = True Then g.DrawLine(pbBlue5, P1h3x4, P2h3x4)
                             If FlagHemiSud = True And flagColorVar = True Then g.DrawLine(pbRed5, P1h3x4, P2h3x4)
@@ -371,7 +368,7 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(pbBlack1, P1h3x5, P2h3x5)  ' ici on dessine en noir
                         ' quelque soit lee milieu moyen, toujours les lignes , mème horizontales
                         ' sauf si HtMilieu=True = heures de la marche du soleil
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(pbRed, P1h3x5, P2h3x5)
                             If FlagHemiNord = True And flagColorVar = True Then g.DrawLine(pbBlue6, P1h3x5, P2h3x5)
                             If FlagHemiSud = True And flagColorVar = True Then g.DrawLine(pbRed6, P1h3x5, P2h3x5)
@@ -388,7 +385,7 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(pbBlack1, P1h3x6, P2h3x6)  ' ici on dessine en noir
                         ' quelque soit lee milieu moyen, toujours les lignes , mème horizontales
                         ' sauf si HtMilieu=True = heures de la marche du soleil
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(pbRed, P1h3x6, P2h3x6)
                             If FlagHemiNord = True And flagColorVar = True Then g.DrawLine(pbBlue7, P1h3x6, P2h3x6)
                             If FlagHemiSud = True And flagColorVar = True Then g.DrawLine(pbRed7, P1h3x6, P2h3x6)
