@@ -215,7 +215,7 @@ Partial Public Class frmDessiner
 
                 If flagColorVar = False Then
 
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         g.DrawEllipse(pRouge05, RectF)
                     End If
 
@@ -225,7 +225,7 @@ Partial Public Class frmDessiner
 
                 End If
                 If flagColorVar = True Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         If FlagHemiNord = True Then
                             If indexColor = 2 Then g.DrawEllipse(pbleu01, RectF)
                             If indexColor = 3 Then g.DrawEllipse(pbleu02, RectF)
@@ -270,7 +270,7 @@ Partial Public Class frmDessiner
                 indexColor = TabDec(m).D
 
                 If flagColorVar = False Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
 
                         g.FillEllipse(pinceauRouge, px, py, pxH, pyH)
                     End If
@@ -279,7 +279,7 @@ Partial Public Class frmDessiner
                     End If
                 End If
                 If flagColorVar = True Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         If FlagHemiNord = True Then
                             If indexColor = 2 Then g.FillEllipse(SBbleu01, px, py, pxH, pyH)
                             If indexColor = 3 Then g.FillEllipse(Sbbleu02, px, py, pxH, pyH)
@@ -324,7 +324,7 @@ Partial Public Class frmDessiner
                 Dim pC As New PointF(px2, py2)  ' Text
 
                 If flagColorVar = False Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         g.DrawLine(pRouge05, p1, pC)
                     End If
                     If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then
@@ -332,7 +332,7 @@ Partial Public Class frmDessiner
                     End If
                 End If
                 If flagColorVar = True Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         If FlagHemiNord = True Then g.DrawLine(pbleu01, p1, pC)
                         If FlagHemiSud = True Then g.DrawLine(SUDpbleu01, p1, pC)
                     End If
@@ -357,7 +357,7 @@ Partial Public Class frmDessiner
                 Dim pC As New PointF(px2, py2)  ' Text
 
                 If flagColorVar = False Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         g.DrawLine(pRouge05, p1, pC)
                     End If
                     If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then
@@ -365,7 +365,7 @@ Partial Public Class frmDessiner
                     End If
                 End If
                 If flagColorVar = True Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         If FlagHemiNord = True Then g.DrawLine(pbleu02, p1, pC)
                         If FlagHemiSud = True Then g.DrawLine(SUDpbleu02, p1, pC)
                     End If
@@ -389,7 +389,7 @@ Partial Public Class frmDessiner
                 Dim pC As New PointF(px2, py2)  ' Text
 
                 If flagColorVar = False Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         g.DrawLine(pRouge05, p1, pC)
                     End If
                     If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then
@@ -397,7 +397,7 @@ Partial Public Class frmDessiner
                     End If
                 End If
                 If flagColorVar = True Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         If FlagHemiNord = True Then g.DrawLine(pbleu03, p1, pC)
                         If FlagHemiSud = True Then g.DrawLine(SUDpbleu03, p1, pC)
                     End If
@@ -422,7 +422,7 @@ Partial Public Class frmDessiner
                 Dim pC As New PointF(px2, py2)  ' Text
 
                 If flagColorVar = False Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         g.DrawLine(pRouge05, p1, pC)
                     End If
                     If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then
@@ -430,7 +430,7 @@ Partial Public Class frmDessiner
                     End If
                 End If
                 If flagColorVar = True Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         If FlagHemiNord = True Then g.DrawLine(pvert01, p1, pC)
                         If FlagHemiSud = True Then g.DrawLine(SUDpvert01, p1, pC)
                     End If
@@ -454,7 +454,7 @@ Partial Public Class frmDessiner
                 Dim pC As New PointF(px2, py2)  ' Text
 
                 If flagColorVar = False Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         g.DrawLine(pRouge05, p1, pC)
                     End If
                     If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then
@@ -462,7 +462,7 @@ Partial Public Class frmDessiner
                     End If
                 End If
                 If flagColorVar = True Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         If FlagHemiNord = True Then g.DrawLine(pvert02, p1, pC)
                         If FlagHemiSud = True Then g.DrawLine(SUDpvert02, p1, pC)
                     End If
@@ -487,7 +487,7 @@ Partial Public Class frmDessiner
                 Dim pC As New PointF(px2, py2)  ' Text
 
                 If flagColorVar = False Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         g.DrawLine(pRouge05, p1, pC)
                     End If
                     If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then
@@ -495,7 +495,7 @@ Partial Public Class frmDessiner
                     End If
                 End If
                 If flagColorVar = True Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         If FlagHemiNord = True Then g.DrawLine(pvert03, p1, pC)
                         If FlagHemiSud = True Then g.DrawLine(SUDpvert03, p1, pC)
                     End If
@@ -520,7 +520,7 @@ Partial Public Class frmDessiner
                 Dim pC As New PointF(px2, py2)  ' Text
 
                 If flagColorVar = False Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         g.DrawLine(pRouge05, p1, pC)
                     End If
                     If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then
@@ -528,7 +528,7 @@ Partial Public Class frmDessiner
                     End If
                 End If
                 If flagColorVar = True Then
-                    If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                    If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                         If FlagHemiNord = True Then g.DrawLine(ppain, p1, pC)
                         If FlagHemiSud = True Then g.DrawLine(SUDppain, p1, pC)
                     End If
@@ -556,7 +556,7 @@ Partial Public Class frmDessiner
                     Dim pC As New PointF(px2, py2)  ' Text
 
                     If flagColorVar = False Then
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             g.DrawLine(pRouge05, p1, pC)
                         End If
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then
@@ -564,7 +564,7 @@ Partial Public Class frmDessiner
                         End If
                     End If
                     If flagColorVar = True Then
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If FlagHemiNord = True Then g.DrawLine(pbleu01, p1, pC)
                             If FlagHemiSud = True Then g.DrawLine(SUDpbleu01, p1, pC)
 
@@ -590,7 +590,7 @@ Partial Public Class frmDessiner
                     Dim pC As New PointF(px2, py2)  ' Text
 
                     If flagColorVar = False Then
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             g.DrawLine(pRouge05, p1, pC)
                         End If
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then
@@ -598,7 +598,7 @@ Partial Public Class frmDessiner
                         End If
                     End If
                     If flagColorVar = True Then
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If FlagHemiNord = True Then g.DrawLine(pbleu02, p1, pC)
                             If FlagHemiSud = True Then g.DrawLine(SUDpbleu02, p1, pC)
 
@@ -623,7 +623,7 @@ Partial Public Class frmDessiner
                     Dim pC As New PointF(px2, py2)  ' Text
 
                     If flagColorVar = False Then
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             g.DrawLine(pRouge05, p1, pC)
                         End If
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then
@@ -631,7 +631,7 @@ Partial Public Class frmDessiner
                         End If
                     End If
                     If flagColorVar = True Then
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If FlagHemiNord = True Then g.DrawLine(pbleu03, p1, pC)
                             If FlagHemiSud = True Then g.DrawLine(SUDpbleu03, p1, pC)
 
@@ -656,7 +656,7 @@ Partial Public Class frmDessiner
                     Dim pC As New PointF(px2, py2)  ' Text
 
                     If flagColorVar = False Then
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             g.DrawLine(pRouge05, p1, pC)
                         End If
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then
@@ -664,7 +664,7 @@ Partial Public Class frmDessiner
                         End If
                     End If
                     If flagColorVar = True Then
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If FlagHemiNord = True Then g.DrawLine(pvert01, p1, pC)
                             If FlagHemiSud = True Then g.DrawLine(SUDpvert01, p1, pC)
 
@@ -689,7 +689,7 @@ Partial Public Class frmDessiner
                     Dim pC As New PointF(px2, py2)  ' Text
 
                     If flagColorVar = False Then
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             g.DrawLine(pRouge05, p1, pC)
                         End If
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then
@@ -697,7 +697,7 @@ Partial Public Class frmDessiner
                         End If
                     End If
                     If flagColorVar = True Then
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If FlagHemiNord = True Then g.DrawLine(pvert02, p1, pC)
                             If FlagHemiSud = True Then g.DrawLine(SUDpvert02, p1, pC)
 
@@ -722,7 +722,7 @@ Partial Public Class frmDessiner
                     Dim pC As New PointF(px2, py2)  ' Text
 
                     If flagColorVar = False Then
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             g.DrawLine(pRouge05, p1, pC)
                         End If
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then
@@ -730,7 +730,7 @@ Partial Public Class frmDessiner
                         End If
                     End If
                     If flagColorVar = True Then
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If FlagHemiNord = True Then g.DrawLine(pvert03, p1, pC)
                             If FlagHemiSud = True Then g.DrawLine(SUDpvert03, p1, pC)
 
@@ -755,7 +755,7 @@ Partial Public Class frmDessiner
                     Dim pC As New PointF(px2, py2)  ' Text
 
                     If flagColorVar = False Then
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             g.DrawLine(pRouge05, p1, pC)
                         End If
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then
@@ -763,7 +763,7 @@ Partial Public Class frmDessiner
                         End If
                     End If
                     If flagColorVar = True Then
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If FlagHemiNord = True Then g.DrawLine(ppain, p1, pC)
                             If FlagHemiSud = True Then g.DrawLine(SUDppain, p1, pC)
 
