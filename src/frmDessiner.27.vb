@@ -278,10 +278,9 @@ Partial Public Class frmDessiner
                             If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                                 g.DrawEllipse(Noir05, Rect)
                             End If
-                            ' This test is true unless all three hour systems are on. So with one
-                            ' or two of them on, each circle is drawn twice: black first, then in
-                            ' colour on top.
-                            If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                            ' This test is true only when no hour system is on. So each circle is
+                            ' drawn once, in black or in colour.
+                            If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                                 ' Without varying colours every circle is red. With them, the
                                 ' colour comes from column k and the hemisphere; if neither
                                 ' hemisphere flag is set, no coloured circle is drawn.
@@ -338,7 +337,7 @@ Partial Public Class frmDessiner
                             If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                                 g.FillEllipse(SbrsNoir, Rect)
                             End If
-                            If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                            If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                                 If flagColorVar = False Then
                                     g.FillEllipse(SbrsRouge, Rect)
                                 End If
@@ -401,7 +400,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -433,7 +432,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -465,7 +464,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -497,7 +496,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -529,7 +528,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -561,7 +560,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -593,7 +592,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -633,7 +632,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -665,7 +664,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -697,7 +696,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -729,7 +728,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -761,7 +760,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -793,7 +792,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -825,7 +824,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -860,7 +859,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -892,7 +891,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -924,7 +923,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -956,7 +955,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -988,7 +987,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -1020,7 +1019,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
@@ -1052,7 +1051,7 @@ Partial Public Class frmDessiner
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
                             g.DrawLine(Noir05, pt1, pt2)
                         End If
-                        If Not flagHeuresTemporaires Or Not flagHeuresBabyloniques Or Not flagHeuresItaliques Then
+                        If Not flagHeuresTemporaires And Not flagHeuresBabyloniques And Not flagHeuresItaliques Then
                             If flagColorVar = False Then
                                 g.DrawLine(CrRouge05, pt1, pt2)
                             End If
