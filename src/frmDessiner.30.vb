@@ -247,7 +247,7 @@ Partial Public Class frmDessiner
                                 If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawEllipse(crDivisions, ellipse)
 
                                 'Afficher la grille COULEURS SAUF pour les heures  TEMPORAIRES , BALBYLONIQUES & ITALIQUES
-                                If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                                If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                                     'Cadran Coul ou Noir et blanc
                                     If flagColorVar = False Then g.DrawEllipse(crBisCercle, ellipse)
 
@@ -330,7 +330,7 @@ Partial Public Class frmDessiner
                                 If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.FillEllipse(crPastilleNoire, New RectangleF(Xo, Yo, rmm, rmm))
 
                                 'Afficher la grille COULEURS SAUF pour les heures  TEMPORAIRES & BALBYLONIQUES
-                                If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                                If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                                     'Cadran Coul ou Noir et blanc
                                     If flagColorVar = False Then g.FillEllipse(crBisFillCercle, New RectangleF(Xo, Yo, rmm, rmm))
 
@@ -390,7 +390,7 @@ Partial Public Class frmDessiner
                         'Ligne horaire dans le Cadran
                         'Cadran
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(crDivisions, pointlgHora1, pointlgHora2)
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(crTempRg, pointlgHora1, pointlgHora2)
                             If flagColorVar = True And FlagHemiNord = True Then g.DrawLine(cr2R, pointlgHora1, pointlgHora2)
                             If flagColorVar = True And FlagHemiSud = True Then g.DrawLine(cr2rR, pointlgHora1, pointlgHora2)
@@ -418,7 +418,7 @@ Partial Public Class frmDessiner
                         'Ligne horaire dans le Cadran
                         'Cadran
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(crDivisions, pointlgHora1, pointlgHora2)
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(crTempRg, pointlgHora1, pointlgHora2)
                             If flagColorVar = True And FlagHemiNord = True Then g.DrawLine(cr2B, pointlgHora1, pointlgHora2)
                             If flagColorVar = True And FlagHemiSud = True Then g.DrawLine(cr2rB, pointlgHora1, pointlgHora2)
@@ -445,7 +445,7 @@ Partial Public Class frmDessiner
                         'Ligne horaire dans le Cadran
                         'Cadran
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(crDivisions, pointlgHora1, pointlgHora2)
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(crTempRg, pointlgHora1, pointlgHora2)
                             If flagColorVar = True And FlagHemiNord = True Then g.DrawLine(cr2C, pointlgHora1, pointlgHora2)
                             If flagColorVar = True And FlagHemiSud = True Then g.DrawLine(cr2rC, pointlgHora1, pointlgHora2)
@@ -472,7 +472,7 @@ Partial Public Class frmDessiner
                         'Ligne horaire dans le Cadran
                         'Cadran
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(crDivisions, pointlgHora1, pointlgHora2)
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(crTempRg, pointlgHora1, pointlgHora2)
                             If flagColorVar = True And FlagHemiNord = True Then g.DrawLine(cr2V, pointlgHora1, pointlgHora2)
                             If flagColorVar = True And FlagHemiSud = True Then g.DrawLine(cr2rV, pointlgHora1, pointlgHora2)
@@ -499,7 +499,7 @@ Partial Public Class frmDessiner
                         'Ligne horaire dans le Cadran
                         'Cadran
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(crDivisions, pointlgHora1, pointlgHora2)
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(crTempRg, pointlgHora1, pointlgHora2)
                             If flagColorVar = True And FlagHemiNord = True Then g.DrawLine(cr2J, pointlgHora1, pointlgHora2)
                             If flagColorVar = True And FlagHemiSud = True Then g.DrawLine(cr2rJ, pointlgHora1, pointlgHora2)
@@ -526,7 +526,7 @@ Partial Public Class frmDessiner
                         'Ligne horaire dans le Cadran
                         'Cadran
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(crDivisions, pointlgHora1, pointlgHora2)
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(crTempRg, pointlgHora1, pointlgHora2)
                             If flagColorVar = True And FlagHemiNord = True Then g.DrawLine(cr2O, pointlgHora1, pointlgHora2)
                             If flagColorVar = True And FlagHemiSud = True Then g.DrawLine(cr2rO, pointlgHora1, pointlgHora2)
@@ -553,7 +553,7 @@ Partial Public Class frmDessiner
                         'Ligne horaire dans le Cadran
                         'Cadran
                         If flagHeuresTemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(crDivisions, pointlgHora1, pointlgHora2)
-                        If flagHeuresTemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then g.DrawLine(crTempRg, pointlgHora1, pointlgHora2)
                             If flagColorVar = True And FlagHemiNord = True Then g.DrawLine(cr2G, pointlgHora1, pointlgHora2)
                             If flagColorVar = True And FlagHemiSud = True Then g.DrawLine(cr2rG, pointlgHora1, pointlgHora2)
