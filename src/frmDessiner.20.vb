@@ -515,10 +515,9 @@ LigneSuivante:
 
             Next t
 
-            ' From this statement on, On Error Resume Next stays active for the rest of the
-            ' method. Any later runtime error in this method is skipped, and execution continues
-            ' with the next statement, including errors in the analemma, label and anniversary
-            ' drawing.
+            ' From this statement on, On Error Resume Next stays active until this loop ends.
+            ' A runtime error in the loop is skipped, and execution continues with the next
+            ' statement.
             For t = 1 To upDMInA - 2
                 ' Segments join point t to point t + 1 for t from 1 to upDMInA - 2, so the last
                 ' point used is upDMInA - 1.
@@ -538,6 +537,7 @@ LigneSuivante:
                 If FlagHemiNord = True Then g.DrawLine(PenDP, PtA, PtA1)
                 If FlagHemiSud = True Then g.DrawLine(PenDS, PtA, PtA1)
             Next t
+            On Error GoTo 0
 
             For t = 1 To upDMInB - 2
                 X = DMinB(t).X : Y = DMinB(t).Y
