@@ -143,6 +143,8 @@ Partial Public Class frmDessinerInaccessible
                 End If
 
                 flagFocusLégal = False
+                picFocusLégales.Visible = False
+                picFocusLégales.Enabled = False
                 picBaseInaccessible.Visible = True
                 picBaseInaccessible.Enabled = True
                 CadranParamètres()
@@ -229,6 +231,8 @@ Partial Public Class frmDessinerInaccessible
                         End If
 
                         flagFocusLégal = False
+                        picFocusLégales.Visible = False
+                        picFocusLégales.Enabled = False
                         picBaseInaccessible.Visible = True
                         picBaseInaccessible.Enabled = True
                         CadranParamètres
