@@ -37,6 +37,7 @@ Partial Public Class frmDessinerInaccessible
                 ' remaining panes.
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeDonnéesBrutesPortrait
                         .Print()
                     End With
@@ -57,6 +58,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeDonnéesBrutesPaysage
                         .Print()
                     End With
@@ -81,6 +83,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeMéridiennePortrait
                         .Print()
                     End With
@@ -98,6 +101,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeMéridiennePaysage
                         .Print()
                     End With
@@ -120,6 +124,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeHeureMoyennePortrait
                         .Print()
                     End With
@@ -138,6 +143,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeHeureMoyennePaysage
                         .Print()
                     End With
@@ -160,6 +166,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeHTU_HMLPortrait
                         .Print()
                     End With
@@ -178,6 +185,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeHTU_HMLPaysage
                         .Print()
                     End With
@@ -200,6 +208,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeTemporairesPortrait
                         .Print()
                     End With
@@ -218,6 +227,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeTemporairesPaysage
                         .Print()
                     End With
@@ -240,6 +250,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeBabyloniquesPortrait
                         .Print()
                     End With
@@ -258,6 +269,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeBabyloniquesPaysage
                         .Print()
                     End With
@@ -280,6 +292,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeItaliquesPortrait
                         .Print()
                     End With
@@ -298,6 +311,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeItaliquesPaysage
                         .Print()
                     End With
@@ -320,6 +334,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeSidéralesPortrait
                         .Print()
                     End With
@@ -338,6 +353,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeSidéralesPaysage
                         .Print()
                     End With
@@ -360,6 +376,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeHorizontalesPortrait
                         .Print()
                     End With
@@ -378,6 +395,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeHorizontalesPaysage
                         .Print()
                     End With
@@ -400,6 +418,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeStylePortrait
                         .Print()
                     End With
@@ -418,6 +437,7 @@ Partial Public Class frmDessinerInaccessible
 
                 Try
                     With New PrintDocument
+                        .DefaultPageSettings = pd_printPage.DefaultPageSettings
                         AddHandler .PrintPage, AddressOf pd_ImprimeStylePaysage
                         .Print()
                     End With
