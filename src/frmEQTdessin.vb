@@ -144,6 +144,7 @@ Public Class frmEQTdessin
         Try
             'Impression proprement dite du graphique
             Dim doc As PrintDocument = New PrintDocument()
+            doc.DefaultPageSettings = pd_printPage.DefaultPageSettings
             ' The document is new on each click, so the handler is attached once per print. The
             ' handler never sets HasMorePages, so exactly one page prints.
             AddHandler doc.PrintPage, AddressOf pd_ImprimeGraphique ' Paint()
