@@ -404,6 +404,7 @@ Public Class frmEpaisseurDuStyle
         End With
         Try
             Dim PrintDoc As New PrintDocument()
+            PrintDoc.DefaultPageSettings = pd_printPage.DefaultPageSettings
             AddHandler PrintDoc.PrintPage, AddressOf pd_ImprimeEpaisseur
             ' Printing goes straight to the default printer, and any failure, such as no printer,
             ' is only shown in a message box.
