@@ -437,6 +437,7 @@ Public Class frmEpaisseureDuStyle
 
         Try
             Dim pd As New PrintDocument
+            pd.DefaultPageSettings = pd_printPage.DefaultPageSettings
             AddHandler pd.PrintPage, AddressOf pd_ImprimeEpaisseur
             ' Printing starts without the dialog, so it goes to the default printer; a failure
             ' such as no printer installed is shown in a message box.
