@@ -35,6 +35,9 @@ Partial Public Class frmDessiner
                 Ay = HBabylo(i, 0).y1
                 Bx = HBabylo(i, 1).x2
                 By = HBabylo(i, 1).y2
+            Else
+                Ax = Nothing
+                Bx = Nothing
             End If
 
             ' For a Single, Nothing compares equal to 0, so a line with an endpoint at exactly x =
@@ -56,8 +59,7 @@ Partial Public Class frmDessiner
             ' Left edge crossing. s is dy/dx, so y at xGauche = Ay + (xGauche - Ax) * s. Example:
             ' xGauche = 1, A = (-1, 0), B = (3, 4) gives s = 1 and a new start of (1, 2).
             If Ax < xGauche And Bx > xGauche Then
-                ' Every branch that matches writes its own entry and advances n, so one line can
-                ' add more than one entry.
+                ' A line crossing both side edges is cut at both here, so it adds one entry.
                 X = Bx - Ax
                 Y = By - Ay
                 s = Y / X
@@ -65,6 +67,10 @@ Partial Public Class frmDessiner
                 TabBabylo(n).y1 = Ay + (xGauche - Ax) * s
                 TabBabylo(n).x2 = Bx
                 TabBabylo(n).y2 = By
+                If Bx > xDroite Then
+                    TabBabylo(n).x2 = xDroite
+                    TabBabylo(n).y2 = Ay + (xDroite - Ax) * s
+                End If
                 n += 1
             End If
 
@@ -76,10 +82,14 @@ Partial Public Class frmDessiner
                 TabBabylo(n).y1 = Ay
                 TabBabylo(n).x2 = xGauche
                 TabBabylo(n).y2 = By + (xGauche - Bx) * s
+                If Ax > xDroite Then
+                    TabBabylo(n).x1 = xDroite
+                    TabBabylo(n).y1 = By + (xDroite - Bx) * s
+                End If
                 n += 1
             End If
             ' Right edge crossing. The end moves to xDroite and keeps the same slope.
-            If Ax < xDroite And Bx > xDroite Then
+            If Ax >= xGauche And Ax < xDroite And Bx > xDroite Then
                 X = Bx - Ax
                 Y = By - Ay
                 s = Y / X
@@ -90,7 +100,7 @@ Partial Public Class frmDessiner
                 n += 1
             End If
 
-            If Ax > xDroite And Bx < xDroite Then
+            If Ax > xDroite And Bx < xDroite And Bx >= xGauche Then
                 X = Ax - Bx
                 Y = Ay - By
                 s = Y / X
@@ -112,6 +122,7 @@ Partial Public Class frmDessiner
             Ay = TabBabylo(i).y1
             Bx = TabBabylo(i).x2
             By = TabBabylo(i).y2
+            TabBabylo(n).heure = TabBabylo(i).heure
             Dim X As Double = Bx - Ax
             Dim Y As Double = By - Ay
 
@@ -139,6 +150,10 @@ Partial Public Class frmDessiner
                 TabBabylo(n).y1 = yBas
                 TabBabylo(n).x2 = Bx
                 TabBabylo(n).y2 = By
+                If By > yTop Then
+                    TabBabylo(n).x2 = Ax + (yTop - Ay) * s
+                    TabBabylo(n).y2 = yTop
+                End If
                 n += 1
             End If
 
@@ -150,10 +165,14 @@ Partial Public Class frmDessiner
                 TabBabylo(n).y1 = Ay
                 TabBabylo(n).x2 = Bx + (yBas - By) * s
                 TabBabylo(n).y2 = yBas
+                If Ay > yTop Then
+                    TabBabylo(n).x1 = Bx + (yTop - By) * s
+                    TabBabylo(n).y1 = yTop
+                End If
                 n += 1
             End If
 
-            If Ay < yTop And By > yTop Then
+            If Ay >= yBas And Ay < yTop And By > yTop Then
                 X = Bx - Ax
                 Y = By - Ay
                 Dim s As Single = X / Y
@@ -164,7 +183,7 @@ Partial Public Class frmDessiner
                 n += 1
             End If
 
-            If Ay > yTop And By < yTop Then
+            If Ay > yTop And By < yTop And By >= yBas Then
                 X = Ax - Bx
                 Y = Ay - By
                 Dim s As Single = X / Y
@@ -223,6 +242,9 @@ Partial Public Class frmDessiner
                 Ay = HItaliq(i, 0).y1
                 Bx = HItaliq(i, 1).x2
                 By = HItaliq(i, 1).y2
+            Else
+                Ax = Nothing
+                Bx = Nothing
             End If
 
             ' For a Single, Nothing is 0, so an endpoint at x = 0 makes the line count as absent.
@@ -249,6 +271,10 @@ Partial Public Class frmDessiner
                 TabItali(n).y1 = Ay + (xGauche - Ax) * s
                 TabItali(n).x2 = Bx
                 TabItali(n).y2 = By
+                If Bx > xDroite Then
+                    TabItali(n).x2 = xDroite
+                    TabItali(n).y2 = Ay + (xDroite - Ax) * s
+                End If
                 n += 1
             End If
 
@@ -260,9 +286,13 @@ Partial Public Class frmDessiner
                 TabItali(n).y1 = Ay
                 TabItali(n).x2 = xGauche
                 TabItali(n).y2 = By + (xGauche - Bx) * s
+                If Ax > xDroite Then
+                    TabItali(n).x1 = xDroite
+                    TabItali(n).y1 = By + (xDroite - Bx) * s
+                End If
                 n += 1
             End If
-            If Ax < xDroite And Bx > xDroite Then
+            If Ax >= xGauche And Ax < xDroite And Bx > xDroite Then
                 X = Bx - Ax
                 Y = By - Ay
                 s = Y / X
@@ -272,7 +302,7 @@ Partial Public Class frmDessiner
                 TabItali(n).y2 = Ay + (xDroite - Ax) * s
                 n += 1
             End If
-            If Ax > xDroite And Bx < xDroite Then
+            If Ax > xDroite And Bx < xDroite And Bx >= xGauche Then
                 X = Ax - Bx
                 Y = Ay - By
                 s = Y / X
@@ -293,6 +323,7 @@ Partial Public Class frmDessiner
             Ay = TabItali(i).y1
             Bx = TabItali(i).x2
             By = TabItali(i).y2
+            TabItali(n).heure = TabItali(i).heure
             Dim X As Double = Bx - Ax
             Dim Y As Double = By - Ay
 
@@ -316,6 +347,10 @@ Partial Public Class frmDessiner
                 TabItali(n).y1 = yBas
                 TabItali(n).x2 = Bx
                 TabItali(n).y2 = By
+                If By > yTop Then
+                    TabItali(n).x2 = Ax + (yTop - Ay) * s
+                    TabItali(n).y2 = yTop
+                End If
                 n += 1
             End If
             If Ay > yBas And By < yBas Then
@@ -326,9 +361,13 @@ Partial Public Class frmDessiner
                 TabItali(n).y1 = Ay
                 TabItali(n).x2 = Bx + (yBas - By) * s
                 TabItali(n).y2 = yBas
+                If Ay > yTop Then
+                    TabItali(n).x1 = Bx + (yTop - By) * s
+                    TabItali(n).y1 = yTop
+                End If
                 n += 1
             End If
-            If Ay < yTop And By > yTop Then
+            If Ay >= yBas And Ay < yTop And By > yTop Then
                 X = Bx - Ax
                 Y = By - Ay
                 Dim s As Single = X / Y
@@ -338,7 +377,7 @@ Partial Public Class frmDessiner
                 TabItali(n).y2 = yTop
                 n += 1
             End If
-            If Ay > yTop And By < yTop Then
+            If Ay > yTop And By < yTop And By >= yBas Then
                 X = Ax - Bx
                 Y = Ay - By
                 Dim s As Single = X / Y
