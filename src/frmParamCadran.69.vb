@@ -44,6 +44,9 @@ Partial Public Class frmParamCadran
                     oY1 = HTempo(i, 0).y1
                     oX2 = HTempo(i, 1).x2
                     oY2 = HTempo(i, 1).y2
+                Else
+                    oX1 = 0
+                    oX2 = 0
                 End If
                 ' An endpoint at x = 0 marks an hour with no line. The hour is skipped and iCol
                 ' does not advance.
@@ -71,6 +74,10 @@ Partial Public Class frmParamCadran
                         TabTempo(iCol).y1 = oY1 + ((xGauche - oX1) * pente)
                         TabTempo(iCol).x2 = oX2
                         TabTempo(iCol).y2 = oY2
+                        If oX2 > xDroite Then
+                            TabTempo(iCol).x2 = xDroite
+                            TabTempo(iCol).y2 = oY1 + ((xDroite - oX1) * pente)
+                        End If
                         iCol += 1
                     End If
                     ' The segment crosses the left edge going left. Its end moves onto xGauche,
@@ -83,11 +90,15 @@ Partial Public Class frmParamCadran
                         TabTempo(iCol).y1 = oY1
                         TabTempo(iCol).x2 = xGauche
                         TabTempo(iCol).y2 = oY2 + ((xGauche - oX2) * pente)
+                        If oX1 > xDroite Then
+                            TabTempo(iCol).x1 = xDroite
+                            TabTempo(iCol).y1 = oY2 + ((xDroite - oX2) * pente)
+                        End If
                         iCol += 1
                     End If
                     ' The segment crosses the right edge going right. Its end moves onto xDroite,
                     ' interpolated from the start.
-                    If oX1 < xDroite And oX2 > xDroite Then
+                    If oX1 >= xGauche And oX1 < xDroite And oX2 > xDroite Then
                         dX = oX2 - oX1
                         dY = oY2 - oY1
                         pente = dY / dX
@@ -98,7 +109,7 @@ Partial Public Class frmParamCadran
                         iCol += 1
                     End If
                     ' The segment crosses the right edge going left. Its start moves onto xDroite.
-                    If oX1 > xDroite And oX2 < xDroite Then
+                    If oX1 > xDroite And oX2 < xDroite And oX2 >= xGauche Then
                         dX = oX1 - oX2
                         dY = oY1 - oY2
                         pente = dY / dX
@@ -125,6 +136,7 @@ Partial Public Class frmParamCadran
                 oY1 = TabTempo(i).y1
                 oX2 = TabTempo(i).x2
                 oY2 = TabTempo(i).y2
+                TabTempo(iCol).heure = TabTempo(i).heure
                 dX = oX2 - oX1
                 dY = oY2 - oY1
                 If oX1 < xGauche And oX2 < xGauche Then
@@ -153,6 +165,10 @@ Partial Public Class frmParamCadran
                     TabTempo(iCol).y1 = yBas
                     TabTempo(iCol).x2 = oX2
                     TabTempo(iCol).y2 = oY2
+                    If oY2 > yTop Then
+                        TabTempo(iCol).x2 = oX1 + ((yTop - oY1) * pente)
+                        TabTempo(iCol).y2 = yTop
+                    End If
                     iCol += 1
                 End If
                 ' The segment crosses the bottom going down. Its end moves onto yBas.
@@ -164,10 +180,14 @@ Partial Public Class frmParamCadran
                     TabTempo(iCol).y1 = oY1
                     TabTempo(iCol).x2 = oX2 + ((yBas - oY2) * pente)
                     TabTempo(iCol).y2 = yBas
+                    If oY1 > yTop Then
+                        TabTempo(iCol).x1 = oX2 + ((yTop - oY2) * pente)
+                        TabTempo(iCol).y1 = yTop
+                    End If
                     iCol += 1
                 End If
                 ' The segment crosses the top going up. Its end moves onto yTop.
-                If oY1 < yTop And oY2 > yTop Then
+                If oY1 >= yBas And oY1 < yTop And oY2 > yTop Then
                     dX = oX2 - oX1
                     dY = oY2 - oY1
                     pente = dX / dY
@@ -178,7 +198,7 @@ Partial Public Class frmParamCadran
                     iCol += 1
                 End If
                 ' The segment crosses the top going down. Its start moves onto yTop.
-                If oY1 > yTop And oY2 < yTop Then
+                If oY1 > yTop And oY2 < yTop And oY2 >= yBas Then
                     dX = oX1 - oX2
                     dY = oY1 - oY2
                     pente = dX / dY
