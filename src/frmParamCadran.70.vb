@@ -25,14 +25,17 @@ Partial Public Class frmParamCadran
         For N As Integer = 0 To 24
             Dim ax1, ay1, ax2, ay2 As Single
             ' In VB a variable declared in a loop body without an initializer keeps its value from
-            ' the previous pass. So when NH is Nothing, ax1..ay2 still hold the last hour's
-            ' coordinates. The line runs from the start of segment 0 to the end of segment 1.
+            ' the previous pass, so when NH is Nothing, ax1 and ax2 are cleared and the hour is
+            ' skipped. The line runs from the start of segment 0 to the end of segment 1.
             If HBabylo(N, 0).NH <> Nothing Then
                 TabBabylo(Ah).heure = HBabylo(N, 0).NH
                 ax1 = HBabylo(N, 0).x1
                 ay1 = HBabylo(N, 0).y1
                 ax2 = HBabylo(N, 1).x2
                 ay2 = HBabylo(N, 1).y2
+            Else
+                ax1 = Nothing
+                ax2 = Nothing
             End If
 
             ' For a Single, Nothing compares as 0, so a line whose start or end x is exactly 0 is
@@ -58,6 +61,7 @@ Partial Public Class frmParamCadran
                 Dim ap As Single = ay / ax
                 TabBabylo(Ah).x1 = xGauche : TabBabylo(Ah).y1 = ay1 + (xGauche - ax1) * ap
                 TabBabylo(Ah).x2 = ax2 : TabBabylo(Ah).y2 = ay2
+                If ax2 > xDroite Then TabBabylo(Ah).x2 = xDroite : TabBabylo(Ah).y2 = ay1 + (xDroite - ax1) * ap
                 Ah += 1
             End If
 
@@ -67,12 +71,13 @@ Partial Public Class frmParamCadran
                 Dim ap As Single = ay / ax
                 TabBabylo(Ah).x1 = ax1 : TabBabylo(Ah).y1 = ay1
                 TabBabylo(Ah).x2 = xGauche : TabBabylo(Ah).y2 = ay2 + (xGauche - ax2) * ap
+                If ax1 > xDroite Then TabBabylo(Ah).x1 = xDroite : TabBabylo(Ah).y1 = ay2 + (xDroite - ax2) * ap
                 Ah += 1
             End If
 
-            ' A line crossing both side edges matches a left test and a right test. It is stored
-            ' twice, each copy cut at one edge only.
-            If ax1 < xDroite And ax2 > xDroite Then
+            ' A line crossing both side edges is cut at both by a left test above, and the right
+            ' tests leave it alone.
+            If ax1 >= xGauche And ax1 < xDroite And ax2 > xDroite Then
                 Dim ax As Double = ax2 - ax1
                 Dim ay As Double = ay2 - ay1
                 Dim ap As Single = ay / ax
@@ -81,7 +86,7 @@ Partial Public Class frmParamCadran
                 Ah += 1
             End If
 
-            If ax1 > xDroite And ax2 < xDroite Then
+            If ax1 > xDroite And ax2 < xDroite And ax2 >= xGauche Then
                 Dim ax As Double = ax1 - ax2
                 Dim ay As Double = ay1 - ay2
                 Dim ap As Single = ay / ax
@@ -97,13 +102,13 @@ Partial Public Class frmParamCadran
 
         'deuxième passe du modul TrimHEURES--------------------
         Ah = 0
-        ' Rewrites TabBabylo in place at index Ah. Only coordinates are written here; the heure in
-        ' each slot is the one the first pass left there.
+        ' Rewrites TabBabylo in place at index Ah, moving each heure with its coordinates.
         For M As Integer = 0 To upTabBabylo
             Dim ax1 As Single = TabBabylo(M).x1
             Dim ay1 As Single = TabBabylo(M).y1
             Dim ax2 As Single = TabBabylo(M).x2
             Dim ay2 As Single = TabBabylo(M).y2
+            TabBabylo(Ah).heure = TabBabylo(M).heure
             Dim ax As Double = ax2 - ax1
             Dim ay As Double = ay2 - ay1
             If ax1 < xGauche And ax2 < xGauche Then M += 1
@@ -126,6 +131,7 @@ Partial Public Class frmParamCadran
                 Dim ap As Single = ax / ay
                 TabBabylo(Ah).x1 = ax1 + (yBas - ay1) * ap : TabBabylo(Ah).y1 = yBas
                 TabBabylo(Ah).x2 = ax2 : TabBabylo(Ah).y2 = ay2
+                If ay2 > yTop Then TabBabylo(Ah).x2 = ax1 + (yTop - ay1) * ap : TabBabylo(Ah).y2 = yTop
                 Ah += 1
             End If
 
@@ -135,10 +141,11 @@ Partial Public Class frmParamCadran
                 Dim ap As Single = ax / ay
                 TabBabylo(Ah).x1 = ax1 : TabBabylo(Ah).y1 = ay1
                 TabBabylo(Ah).x2 = ax2 + (yBas - ay2) * ap : TabBabylo(Ah).y2 = yBas
+                If ay1 > yTop Then TabBabylo(Ah).x1 = ax2 + (yTop - ay2) * ap : TabBabylo(Ah).y1 = yTop
                 Ah += 1
             End If
 
-            If ay1 < yTop And ay2 > yTop Then
+            If ay1 >= yBas And ay1 < yTop And ay2 > yTop Then
                 ax = ax2 - ax1
                 ay = ay2 - ay1
                 Dim ap As Single = ax / ay
@@ -147,7 +154,7 @@ Partial Public Class frmParamCadran
                 Ah += 1
             End If
 
-            If ay1 > yTop And ay2 < yTop Then
+            If ay1 > yTop And ay2 < yTop And ay2 >= yBas Then
                 ax = ax1 - ax2
                 ay = ay1 - ay2
                 Dim ap As Single = ax / ay
@@ -200,6 +207,9 @@ Partial Public Class frmParamCadran
                 ay1 = HItaliq(N, 0).y1
                 ax2 = HItaliq(N, 1).x2
                 ay2 = HItaliq(N, 1).y2
+            Else
+                ax1 = Nothing
+                ax2 = Nothing
             End If
 
             If ax1 = Nothing Or ax2 = Nothing Then Continue For
@@ -218,6 +228,7 @@ Partial Public Class frmParamCadran
                 Dim ap As Single = ay / ax
                 TabItali(Ah).x1 = xGauche : TabItali(Ah).y1 = ay1 + (xGauche - ax1) * ap
                 TabItali(Ah).x2 = ax2 : TabItali(Ah).y2 = ay2
+                If ax2 > xDroite Then TabItali(Ah).x2 = xDroite : TabItali(Ah).y2 = ay1 + (xDroite - ax1) * ap
                 Ah += 1
             End If
 
@@ -227,10 +238,11 @@ Partial Public Class frmParamCadran
                 Dim ap As Single = ay / ax
                 TabItali(Ah).x1 = ax1 : TabItali(Ah).y1 = ay1
                 TabItali(Ah).x2 = xGauche : TabItali(Ah).y2 = ay2 + (xGauche - ax2) * ap
+                If ax1 > xDroite Then TabItali(Ah).x1 = xDroite : TabItali(Ah).y1 = ay2 + (xDroite - ax2) * ap
                 Ah += 1
             End If
 
-            If ax1 < xDroite And ax2 > xDroite Then
+            If ax1 >= xGauche And ax1 < xDroite And ax2 > xDroite Then
                 Dim ax As Double = ax2 - ax1
                 Dim ay As Double = ay2 - ay1
                 Dim ap As Single = ay / ax
@@ -239,7 +251,7 @@ Partial Public Class frmParamCadran
                 Ah += 1
             End If
 
-            If ax1 > xDroite And ax2 < xDroite Then
+            If ax1 > xDroite And ax2 < xDroite And ax2 >= xGauche Then
                 Dim ax As Double = ax1 - ax2
                 Dim ay As Double = ay1 - ay2
                 Dim ap As Single = ay / ax
@@ -258,6 +270,7 @@ Partial Public Class frmParamCadran
             Dim ay1 As Single = TabItali(M).y1
             Dim ax2 As Single = TabItali(M).x2
             Dim ay2 As Single = TabItali(M).y2
+            TabItali(Ah).heure = TabItali(M).heure
             Dim ax As Double = ax2 - ax1
             Dim ay As Double = ay2 - ay1
             If ax1 < xGauche And ax2 < xGauche Then M += 1
@@ -277,6 +290,7 @@ Partial Public Class frmParamCadran
                 Dim ap As Single = ax / ay
                 TabItali(Ah).x1 = ax1 + (yBas - ay1) * ap : TabItali(Ah).y1 = yBas
                 TabItali(Ah).x2 = ax2 : TabItali(Ah).y2 = ay2
+                If ay2 > yTop Then TabItali(Ah).x2 = ax1 + (yTop - ay1) * ap : TabItali(Ah).y2 = yTop
                 Ah += 1
             End If
 
@@ -286,10 +300,11 @@ Partial Public Class frmParamCadran
                 Dim ap As Single = ax / ay
                 TabItali(Ah).x1 = ax1 : TabItali(Ah).y1 = ay1
                 TabItali(Ah).x2 = ax2 + (yBas - ay2) * ap : TabItali(Ah).y2 = yBas
+                If ay1 > yTop Then TabItali(Ah).x1 = ax2 + (yTop - ay2) * ap : TabItali(Ah).y1 = yTop
                 Ah += 1
             End If
 
-            If ay1 < yTop And ay2 > yTop Then
+            If ay1 >= yBas And ay1 < yTop And ay2 > yTop Then
                 ax = ax2 - ax1
                 ay = ay2 - ay1
                 Dim ap As Single = ax / ay
@@ -298,7 +313,7 @@ Partial Public Class frmParamCadran
                 Ah += 1
             End If
 
-            If ay1 > yTop And ay2 < yTop Then
+            If ay1 > yTop And ay2 < yTop And ay2 >= yBas Then
                 ax = ax1 - ax2
                 ay = ay1 - ay2
                 Dim ap As Single = ax / ay
