@@ -102,6 +102,19 @@ Public Class DessinerPaintTests
     End Sub
 
     <Fact>
+    Public Sub TheConicalStyleRunsDownItsRightEdge()
+        Ui.Run(Sub()
+                   Dim d = Epure()
+                   d.mnuStyleConique.PerformClick()
+                   Dim b = Image(d, "PicStyleConique")
+                   ' The cone's right edge is white at x = 55.5, halfway between y = 17.5 and 57.
+                   Dim champ = Function(nom As String) CSng(GetType(RenbeFen.frmDessiner).GetField(nom, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d))
+                   Dim x = CInt(champ("dx") + 55.5 * champ("Coef")), y = CInt(champ("Ybi") - (champ("dy") + 37 * champ("Coef")))
+                   Assert.True((From i In {-1, 0, 1} From j In {-1, 0, 1} Where b.GetPixel(x + i, y + j).ToArgb() = Color.White.ToArgb()).Any())
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub TheMaximizedMenuBarShowsItsLastMenus()
         Ui.Run(Sub()
                    Dim d = Epure()
