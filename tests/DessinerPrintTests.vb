@@ -91,6 +91,7 @@ Public Class DessinerPrintTests
     Private Shared ReadOnly Turquoise As Func(Of Color, Boolean) = Function(c) c.R < c.G - 80 And c.R < c.B - 80
     Private Shared ReadOnly Magenta As Func(Of Color, Boolean) = Function(c) c.G < c.R - 100 And c.G < c.B - 100
     Private Shared ReadOnly Sombre As Func(Of Color, Boolean) = Function(c) c.GetBrightness() < 0.4
+    Private Shared ReadOnly Rouge As Func(Of Color, Boolean) = Function(c) c.R > 200 And c.G < 90 And c.B < 90
 
     ''' <summary>Portrait: hour lines inside the frame and the title under it.</summary>
     Private Shared Sub LignesEtTitrePortrait(b As Bitmap, teinteDe As Func(Of Color, Boolean))
@@ -159,6 +160,18 @@ Public Class DessinerPrintTests
         AvecÉpure(Sub(d)
                       Vue(d, d.mnuDessinerTemporaires)
                       LignesEtTitrePaysage(Page(d, "pd_ImprimeTemporairesPaysage"), Doré)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MeridianInLandscapeDrawsTheDialInBlackOnlyWithTheTemporaryHours()
+        AvecÉpure(Sub(d)
+                      Vue(d, d.mnuDessinerTemporaires)
+                      Dim b = Page(d, "pd_ImprimeMéridiennePaysage", 1169, 827)
+                      Dim feuille = New Rectangle(0, 0, b.Width, b.Height)
+                      ' The circles and hour lines are black, with no red drawn over them.
+                      Assert.True(Teinte(b, feuille, Sombre) > 1000)
+                      Assert.Equal(0, Teinte(b, feuille, Rouge))
                   End Sub)
     End Sub
 
