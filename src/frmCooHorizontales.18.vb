@@ -297,9 +297,8 @@ Partial Public Class frmCooHorizontales
                                     angleG1 = Math.Atan((f1 - d1) / (g1 - e1))  '---x/y del 2 pts
                                     angleD1 = Math.Atan((xPt - d1) / (yPt - e1)) '-- Pt2 en Y par rapport Pt 1
                                     If angleD1 < angleG1 Then TBHt(e, d).CooY = Nothing : TBHt(e, d).HtY = "     --     "
-                                    ' This also blanks the azimuth table TBAzi for points west of
-                                    ' DécembreX.
-                                    If xPt < DécembreX Then TBAzi(e, d).CooY = Nothing : TBAzi(e, d).AziY = "     --     "
+                                    ' Points west of DécembreX are blanked as well.
+                                    If xPt < DécembreX Then TBHt(e, d).CooY = Nothing : TBHt(e, d).HtY = "     --     "
                                 End If
                             End If
 
