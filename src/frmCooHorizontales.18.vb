@@ -165,8 +165,8 @@ Partial Public Class frmCooHorizontales
             For i = 2 To NColHaut
                 'récup des valeurs Partie INVERSE au-dessus
                 For j = 0 To upTBHt
-                    ' flag is declared once for the whole routine and only changes inside these
-                    ' searches, so its value carries over from one curve to the next.
+                    ' flag is declared once for the whole routine. An upper part that runs to the
+                    ' last step is closed just after this loop, so no curve starts with flag set.
                     If flag = False Then
                         ' Adding 1 to j inside the For loop skips the next step, so the end search
                         ' cannot start on the first visible point.
@@ -179,6 +179,7 @@ Partial Public Class frmCooHorizontales
                         If TBHt(i, j).HtY = "     --     " And TBHt(i, j - 1).HtY <> "     --     " Then f = j - 1 : flag = False : k = j : Exit For 'MODIF 05/01/2019
                     End If
                 Next
+                If flag Then f = upTBHt : k = upTBHt + 1 : flag = False
 
                 'titre Partie INVERSE au-dessus j/2 dans la courbe
                 j = CInt((f + d) / 2)
