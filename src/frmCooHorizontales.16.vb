@@ -239,6 +239,7 @@ Partial Public Class frmCooHorizontales
         Dim aG, aD, DiS As Double
         Const TX90 As String = "     --     "
         'cas 8 et 9
+        FlagCourbeInverse = False
         If upTA <> 0 Then
             For iT = 0 To upTA - 1
                 XminPlage = TA(iT).X
@@ -252,9 +253,8 @@ Partial Public Class frmCooHorizontales
                 aG = Math.Atan((XmaxPlage - XminPlage) / (YminPlage - YmaxPlage))
                 For col = 0 To upTBHt
                     For ilig = 1 To NColHaut
-                        ' FlagCourbeInverse still holds the value left by earlier work at this
-                        ' point; it is recomputed from TG only after this TA pass, so this
-                        ' pass is skipped whenever that earlier value was True.
+                        ' FlagCourbeInverse is reset before this TA pass and recomputed from TG
+                        ' after it.
                         If Not FlagCourbeInverse Then
                             If optXYStyleDroit.Checked Then
                                 XSty = TBHt(1, col).CooX + CSng(Dltx)
