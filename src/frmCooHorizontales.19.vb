@@ -216,6 +216,7 @@ Partial Public Class frmCooHorizontales
         Dim NbCX As Integer = CInt((azG - azD) / 10) + 1
         '___________________________________________courbe de gauche____________________________________________________
 
+        FlagCourbeInverse = False
         If upTA <> 0 Then
             For i = 0 To upTA - 1
                 x1 = TA(i).X
