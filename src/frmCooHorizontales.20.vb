@@ -462,6 +462,7 @@ Serie0: 'angle plafond
         '-----------------------
 
 
+        FlagCourbeInverse = False
         If upTA <> 0 Then
 
             ' TA, TG and TG2 are read as chains of segments from point A to A + 1. A point at (0,
@@ -482,8 +483,7 @@ Serie0: 'angle plafond
 
                     'For B, AA and BB are the TBHt coordinates to filter
                     For C = 1 To NColHaut Step 1
-                        ' This reads the flag as it was before this call. It is reset and
-                        ' recomputed from TG just below.
+                        ' The flag is reset before this pass and recomputed from TG just below.
                         If FlagCourbeInverse = False Then
                             ' The curves are in plate-centre coordinates. In style-droit mode the
                             ' table holds style-relative values, so they are moved by +Dltx and
