@@ -254,6 +254,7 @@ Partial Public Class frmCooHorizontales
 
         '*******************************Traitement si courbe en U ou en M******************************************************
 
+        flagCourbeInverse = False
         If upTA Then
             For a = 0 To upTA - 1
                 '*******************************Points de la courbe********************************************************
@@ -266,8 +267,8 @@ Partial Public Class frmCooHorizontales
                 If (x1 = 0 And y1 = 0) Then Exit For
                 For nHt = 0 To upTBAzi
                     For nAz = 1 To NColAzi
-                        ' flagCourbeInverse is reset only further down, so this pass sees the
-                        ' value left by the previous call or by other code.
+                        ' flagCourbeInverse is reset before this pass and recomputed further
+                        ' down.
                         If Not flagCourbeInverse Then
                             If optXYStyleDroit.Checked Then
                                 ' In style-right mode the table coordinates are shifted by Dltx
