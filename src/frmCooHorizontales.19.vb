@@ -28,7 +28,7 @@ Partial Public Class frmCooHorizontales
 
         k = nbG + 1
         For i = 1 To k
-            TBAzi(i, 1).Aa = Angle
+            TBAzi(i, 1).Aa = nD
             plmmAzi = "° Est"
             plmAzi = "°E."
             Angle = nD
