@@ -189,7 +189,7 @@ Partial Public Class frmCooHorizontales
 
         For j = 1 To NColAzi
             If TBAzi(j, 1).Azi = "     *     " Then
-                For n = 1 To upTBAzi - 3
+                For n = 3 To upTBAzi
                     TBAzi(j, n).AziY = "     *     "
                 Next n
             End If
