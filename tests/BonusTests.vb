@@ -310,6 +310,32 @@ Public Class BonusTests
     End Sub
 
     <Fact>
+    Public Sub AltitudeCurvesOfANorthWestWallLeaveTheAzimuthLinesAsComputed()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   ' 48° N, a wall declining 100° west: one evening range.
+                   Ui.Saisir(f, "48", "2", "100")
+                   f.lblEstOuest.Text = "Ouest" : f.lblWE.Text = "Ouest"
+                   f.cmdCalculer.PerformClick()
+                   Dim b = RenbeFen.My.Forms.frmBonus
+                   b.Show() : b.cmdHauteurAzimut.PerformClick()
+                   Dim t = RenbeFen.My.Forms.frmTableParamètres
+                   t.optCentre.Checked = True : t.optCentre.PerformClick()
+                   t.txtLargeurTab.Text = "0.8" : t.txtHauteurTab.Text = "0.6" : t.txtCentreBG.Text = "0.6" : t.txtCentreBH.Text = "0.3"
+                   t.CmdCalculer.PerformClick()
+                   Activer(t) : t.cmdQuitter.PerformClick()
+                   Dim c = RenbeFen.My.Forms.frmCooHorizontales
+                   c.optXYStyleDroit.PerformClick()
+                   c.cmdCalculAZi.PerformClick()
+                   Dim azimuts = RenbeFen.Module1.TBAzi.Cast(Of RenbeFen.Module1.Azimut)().Select(Function(a) a.AziY).ToList()
+                   c.cmdCalculHt.PerformClick()
+                   Assert.Equal("Courbes de hauteurs.", c.lblAziHt.Text)
+                   ' The altitude filter blanks altitude points only.
+                   Assert.Equal(azimuts, RenbeFen.Module1.TBAzi.Cast(Of RenbeFen.Module1.Azimut)().Select(Function(a) a.AziY).ToList())
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SouthernMorningAltitudeTableNamesAzimuthsPastTheSouthAsWest()
         Ui.Run(Sub()
                    Dim f = Ui.Principal()
