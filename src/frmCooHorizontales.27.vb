@@ -391,7 +391,7 @@ Partial Class frmCooHorizontales
             If A = 0 Then TDAzi(row, 1).Titre = Nothing : TDAzi(row, 1).pAzX = 0 : TDAzi(row, 1).pAzY = 0
         Next row
 
-        If Latitude > 859.4366926962357 Then
+        If Latitude > 15 * JP_DDR Then
             If TBAzi(1, 3).CooY = 0 And TDAzi(1, 1).Titre = Nothing Then
                 W = Len(L)
                 DHt0Interval = W
