@@ -354,7 +354,7 @@ Partial Public Class frmCooHorizontales
                 TDAzi(j, 1).pAzX = 0 : TDAzi(j, 1).pAzY = 0
             End If
         Next j
-        If Latitude > 859.4366926962357 Then
+        If Latitude > 15 * JP_DDR Then
             If TBAzi(1, 3).CooY = 0 And TDAzi(1, 1).Titre = vbNullString Then
                 l = Len(Titre)
                 dTitre = l
