@@ -498,9 +498,8 @@ Partial Public Class frmCooHorizontales
             Next
             'Ajout du Titre de la première coordonnée azimutales si la deuxième est à la limite haute en
             'ISD+
-            If Latitude > 859.4366926962357 Then
-                ' cl holds NColAzi + 1 here, the value the preceding For loop leaves behind.
-                If TBAzi(1, 3).CooY = 0 And TDAzi(cl, 1).Titre = Nothing Then
+            If Latitude > 15 * JP_DDR Then
+                If TBAzi(1, 3).CooY = 0 And TDAzi(1, 1).Titre = Nothing Then
                     I = Len(Titre)
                     t = I
                     TDAzi(1, 1).Titre = Titre
