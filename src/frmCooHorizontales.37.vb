@@ -595,7 +595,7 @@ Partial Public Class frmCooHorizontales
             Next iX
             ' The number is a fixed threshold. Only above it can a cleared first row of column 1
             ' bring back the saved title.
-            If Not Latitude <= 859.4366926962357 Then
+            If Not Latitude <= 15 * JP_DDR Then
 
                 If TBAzi(1, 3).CooY = Nothing And TDAzi(1, 1).Titre = Nothing Then
                     nLen = Microsoft.VisualBasic.Len(stitre1)
