@@ -428,7 +428,7 @@ Partial Class frmCooHorizontales
         NColHaut = CInt(Fix(LHtMax / 10)) + 1
         ' Points whose Y is below -LimiteHt are blanked further down.
         LimiteHt = HauteurTable - DistBH
-        upTBHt = nD
+        upTBHt = nD - 1
         ReDim TBHt(NColHaut + 1, upTBHt)
         For NRows = 1 To NColHaut
             TBHt(1, NRows).Hteur = TEAB & (NRows - 1) * 10 & TEPB
