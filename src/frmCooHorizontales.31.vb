@@ -378,9 +378,9 @@ Partial Public Class frmCooHorizontales
         Dim mi, ma As Integer
 
         Unite = "Ht. = " : Litre = "°"
-        ' CInt rounds a .5 tie to the nearest even integer. Rows run 0 to nD, one degree apart,
-        ' going down from azG. For example azG = 40 and azD = 50 give nD = 91 and angles 40 down
-        ' to -51.
+        ' CInt rounds a .5 tie to the nearest even integer. Rows run 0 to nD - 1, one degree
+        ' apart, going down from azG. For example azG = 40 and azD = 50 give nD = 91 and angles 40
+        ' down to -50.
         nD = CInt(azG + azD) + 1
 
         à = 0
@@ -389,7 +389,7 @@ Partial Public Class frmCooHorizontales
         NColHaut = CInt(Fix(LHtMax / 10)) + 1
         LimiteHt = HauteurTable - DistBH
 
-        upTBHt = nD : ReDim TBHt(NColHaut + 1, upTBHt)
+        upTBHt = nD - 1 : ReDim TBHt(NColHaut + 1, upTBHt)
         For j = 1 To NColHaut
             ' Altitude captions go in column 1, rows 1 to NColHaut, beside the azimuth data of
             ' column 1 filled below.
