@@ -391,7 +391,7 @@ Partial Public Class frmCooHorizontales
 
     LimiteHt = HauteurTable - DistBH
 
-    upTBHt = nD
+    upTBHt = nD - 1
     ReDim TBHt(NColHaut + 1, upTBHt)
 
     For a = 1 To NColHaut
