@@ -593,7 +593,7 @@ Partial Public Class frmCooHorizontales
         ' to 60°.
         NColHaut = CInt(Fix(LHtMax / 10)) + 1
         LimiteHt = HauteurTable - DistBH
-        upTBHt = nD
+        upTBHt = nD - 1
         ReDim TBHt(NColHaut + 1, upTBHt)
 
         For cl = 1 To NColHaut
