@@ -10,9 +10,9 @@ Partial Public Class frmCooHorizontales
     Private Sub SUDNordOuest_HAUTEUR_cas6()
         Dim CourbeHt As Integer, ez As Integer, ihauteur2 As Integer
         Dim azi2 As String = "Ht. = ", hd4 As String = "°"
-        ' One azimuth per degree from azG west going east. With azG = 60 and azD = 40, nD is 101
-        ' and the angles run from 60 to -41.
-        nD = CInt(azG + azD) + 1 : ihauteur2 = 0
+        ' One azimuth per degree from azG west going east. With azG = 60 and azD = 40, nD is 100
+        ' and the angles run from 60 to -40.
+        nD = CInt(azG + azD) : ihauteur2 = 0
         ' One curve every 10° of altitude, 0° included. LHtMax = 65 gives 7 curves, from 0° to
         ' 60°.
         NColHaut = CInt(Fix(LHtMax / 10)) + 1
