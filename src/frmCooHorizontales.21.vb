@@ -353,12 +353,12 @@ Partial Public Class frmCooHorizontales
         nD = Math.Round(azG / 10) * 10
         nG = Math.Round(azG2 / 10) * 10
         ' West lines, one separator column, then East lines: NbLsEst = 4 and NbLsOuest = 3 give 10
-        ' columns; TBAzi has only 19 columns, so a larger count raises an index error.
+        ' columns; TBAzi takes 19 columns, or NColAzi when larger.
         NColAzi = NbLsEst + 1 + (NbLsOuest + 1) + 1
         upTBAzi = LHtMax + 4
         ' Titles are kept in row 1 only.
-        ReDim TBAzi(19, upTBAzi)
-        ReDim TDAzi(19, 1)
+        ReDim TBAzi(Math.Max(19, NColAzi), upTBAzi)
+        ReDim TDAzi(Math.Max(19, NColAzi), 1)
         Angle = nG
         For j = 1 To NbLsEst + 1
             TBAzi(j, 1).Aa = nG
@@ -490,7 +490,7 @@ Partial Public Class frmCooHorizontales
                     upTBAzi = L1 + 2
                     ' Preserve keeps the rows already filled and can only resize this last
                     ' dimension.
-                    ReDim Preserve TBAzi(19, upTBAzi)
+                    ReDim Preserve TBAzi(UBound(TBAzi, 1), upTBAzi)
                     Exit For
                 End If
             End If
