@@ -498,7 +498,7 @@ Partial Public Class frmCooHorizontales
         Next
 
         '//Efface les mesures en dessous de l'horizontale---------------------
-        For j = (CInt((azG - azGbis) / 10) + 2) To NbLsEst + 1
+        For j = Math.Max(1, CInt((azG - azGbis) / 10) + 2) To NbLsEst + 1
             TBAzi(j, 3).CooY = 0
             TBAzi(j, 3).AziY = "     --     "
         Next
