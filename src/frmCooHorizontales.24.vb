@@ -605,7 +605,7 @@ Partial Public Class frmCooHorizontales
 		'Par rapport à son notoque
 		'================================================================================
 
-		For i = CInt((azG - azGbis) / 10) + 2 To NColJuin
+		For i = Math.Max(1, CInt((azG - azGbis) / 10) + 2) To NColJuin
 			TBAzi(i, 3).CooY = 0
 			TBAzi(i, 3).AziY = "     --     "
 		Next i
