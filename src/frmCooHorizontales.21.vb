@@ -510,7 +510,7 @@ Partial Public Class frmCooHorizontales
             ' Only the separator column carries the star text, and it is copied into every height
             ' row.
             If TBAzi(j, 1).Azi = "     *     " Then
-                For L2 = 1 To upTBAzi - 3
+                For L2 = 3 To upTBAzi
                     TBAzi(j, L2).AziY = "     *     "
                 Next
             End If
