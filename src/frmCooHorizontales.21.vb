@@ -8,7 +8,7 @@ Partial Public Class frmCooHorizontales
     '/////////2 PLAGES D'HORAIRE/cas9/Matin/Style unique/Nord/36<L<66°/////
     Private Sub NORDmatin_2Plages_HAUTEURdessin_cas9()
         ' Fills DHaut with one marker per kept TBHt cell for the first range (rows 0 to Plage1)
-        ' and the second range (rows Plage1 + 3 to upTBHt - 1), then shifts the W, M and T titles
+        ' and the second range (rows Plage1 + 2 to upTBHt - 1), then shifts the W, M and T titles
         ' by their text length.
         Dim i As Integer, n As Integer, azI As Single
         Dim nW As Integer, nM As Integer, uL As Integer
@@ -140,8 +140,8 @@ Partial Public Class frmCooHorizontales
         'nA--------------------------------------------
         'nD--F84--------------
         If optXYStyleDroit.Checked = True Then
-            ' Rows Plage1 + 1 and Plage1 + 2 get no marker and do not advance n.
-            For i = Plage1 + 3 To upTBHt - 1
+            ' Row Plage1 + 1 gets no marker and does not advance n.
+            For i = Plage1 + 2 To upTBHt - 1
                 For nW = 1 To NColHaut 'lignes de Midi à Midi
                     If TBHt(nW, i).HtY <> "     --     " Then
                         '   '//////enregistrement //tout Petits\Points////////////
@@ -174,7 +174,7 @@ Partial Public Class frmCooHorizontales
         End If
         'nD--F84--------------
         If optXYCentre.Checked = True Then
-            For i = Plage1 + 3 To upTBHt - 1
+            For i = Plage1 + 2 To upTBHt - 1
                 For nM = 1 To NColHaut 'lignes de Midi à Midi
                     If TBHt(nM, i).HtY <> "     --     " Then
                         '//////enreg //tout Petits\Points////////////
