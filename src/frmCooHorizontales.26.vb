@@ -158,7 +158,7 @@ Partial Public Class frmCooHorizontales
         'PLAGE 2 EN BLEU sans ECHELLE PRECISION DES HEURES   1/4h       MINUTES
         If optXYStyleDroit.Checked = True Then
 
-            For i1 = Plage1 + 3 To upTBHt - 1 Step 1
+            For i1 = Plage1 + 2 To upTBHt - 1 Step 1
 
                 For CNTR = 1 To NColHaut
 
@@ -196,7 +196,7 @@ Partial Public Class frmCooHorizontales
 
         If optXYCentre.Checked = True Then
 
-            For i1 = Plage1 + 3 To upTBHt - 1 Step 1
+            For i1 = Plage1 + 2 To upTBHt - 1 Step 1
 
                 For CNTR = 1 To NColHaut
 
