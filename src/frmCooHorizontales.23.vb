@@ -233,6 +233,7 @@ Partial Public Class frmCooHorizontales
             For I = 2 To Module2.NColHaut
 
                 ' In this row, K is the first visible column of the first range and L is the last.
+                K = 0 : L = 0
                 For J = 0 To NAzimutBD2 - NAzimutBG2 + 1
 
                     If Not Module1.TBHt(I, J).HtY = "     --     " Then
