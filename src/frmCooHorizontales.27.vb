@@ -497,6 +497,7 @@ Partial Class frmCooHorizontales
 
         ' Labels start at row 2 because row 1, the 0° line, has only zero Y values.
         For NRows = 2 To NColHaut
+            PA = 0 : PB = 0
             For NColumns = 0 To upTBHt
                 If TBHt(NRows, NColumns).HtY <> "     --     " Then PA = NColumns : Exit For
             Next NColumns
