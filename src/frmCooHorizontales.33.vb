@@ -467,6 +467,7 @@ Partial Public Class frmCooHorizontales
     ReDim TiDHaut(1, upTiDHaut)
     ' Labelling starts at 10°, because the 0° row is all zeros.
     For a = 2 To NColHaut
+      d = 0 : e = 0
       For b = 0 To upTBHt
         If TBHt(a, b).HtY <> "     --     " Then
           d = b : Exit For
