@@ -336,6 +336,18 @@ Public Class BonusTests
     End Sub
 
     <Fact>
+    Public Sub AltitudeTableOfASouthernEastWallEndsAtItsAzimuthLimit()
+        Ui.Run(Sub()
+                   Dim c = AzimutsSud("Est", styleDroit:=True)
+                   Assert.Equal("De 68° Ouest  à  0°Nord  et  89° Est", c.txtLimitAzi.Text)
+                   c.cmdCalculHt.PerformClick()
+                   ' One row a degree from 68° west to 89° east, under the three title rows.
+                   Assert.Equal(3 + 158, c.dgAziHt.RowCount)
+                   Assert.Equal("89° Est", c.dgAziHt.Rows(c.dgAziHt.RowCount - 1).Cells(0).Value)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SouthernMorningAltitudeTableNamesAzimuthsPastTheSouthAsWest()
         Ui.Run(Sub()
                    Dim f = Ui.Principal()
