@@ -330,11 +330,11 @@ suivLimHorizonV:
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             Atab = -Math.Atan(TanAtab) * (1 / JP_DDR)
 
-            ' Origine depends on the half of the day and the sign of the angle. With an hour above
-            ' 180 and Atab ≥ 0, the previous value is kept.
+            ' Origine depends on the half of the day and the sign of the angle.
             If DblAniH < 180 And Atab < 0 Then Origine = 360
             If DblAniH <= 180 And Atab >= 0 Then Origine = 180
             If DblAniH > 180 And Atab < 0 Then Origine = 180
+            If DblAniH > 180 And Atab >= 0 Then Origine = 0
 
             Gisement = Origine + Atab
             If Gisement > 90 And Gisement <= 180 Then
