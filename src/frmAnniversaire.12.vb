@@ -113,6 +113,7 @@ Partial Public Class frmAnniversaire
 			If Hdec < 180 And Atab < 0 Then Origine = 360
 			If Hdec <= 180 And Atab >= 0 Then Origine = 180
 			If Hdec > 180 And Atab < 0 Then Origine = 180
+			If Hdec > 180 And Atab >= 0 Then Origine = 0
 			'Le gisement
 			Gisement = Origine + Atab
 			'Le report
