@@ -148,6 +148,7 @@ Partial Public Class frmAnniversaire
             If a < 180 And Atab < 0 Then Origine = 360
             If a <= 180 And Atab >= 0 Then Origine = 180
             If a > 180 And Atab < 0 Then Origine = 180
+            If a > 180 And Atab >= 0 Then Origine = 0
             Gisement = Origine + Atab
             If Gisement > 90 And Gisement <= 180 Then
                 ' Report uses the tangent up to 45° and the cotangent beyond, which keeps its size
