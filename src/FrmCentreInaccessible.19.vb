@@ -96,7 +96,7 @@ Partial Public Class FrmCentreInaccessible
                         TrouveH = False
                     End If
 
-                    If LatInterRad + SmallV < 0 Then
+                    If LatInterRad < 0 Or LatInterRad + SmallV < 0 Then
                         HItaliq(i1, 0).NH = Nothing
                         HItaliq(i1, 0).x1 = 0
                         HItaliq(i1, 0).y1 = 0
@@ -236,7 +236,7 @@ Partial Public Class FrmCentreInaccessible
                         HItaliq(i1, 0).y1 = 0
                         TrouveH = False
                     End If
-                    If LatInterRad + SmallV < 0 Then
+                    If LatInterRad < 0 Or LatInterRad + SmallV < 0 Then
                         HItaliq(i1, 0).NH = Nothing
                         HItaliq(i1, 0).x1 = 0
                         HItaliq(i1, 0).y1 = 0
@@ -349,7 +349,7 @@ Partial Public Class FrmCentreInaccessible
                         TrouveH = True
 
                     End If
-                    If LatInterRad + SmallV < 0 Then
+                    If LatInterRad < 0 Or LatInterRad + SmallV < 0 Then
                         HItaliq(i1, 0).NH = Nothing
                         HItaliq(i1, 0).x1 = 0
                         HItaliq(i1, 0).y1 = 0
