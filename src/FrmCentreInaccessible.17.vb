@@ -367,7 +367,7 @@ Partial Public Class FrmCentreInaccessible
                             HTempo(Dec, 0).x1 = Nothing
                             HTempo(Dec, 0).y1 = Nothing
 
-                        ElseIf XP <= 0 - BordGauche Or XP >= LargeurCadre + BordDroitCadre Then
+                        ElseIf XP <= 0 - BordGauche Or XP >= LargeurCadre Then
                             HTempo(Dec, 0).NH = Nothing
                             HTempo(Dec, 0).x1 = Nothing
                             HTempo(Dec, 0).y1 = Nothing
@@ -401,8 +401,7 @@ Partial Public Class FrmCentreInaccessible
 
                         If Pas < LimiteHorizon Then Exit For
 
-                        ' The right limit here is LargeurCadre alone, whereas the start test
-                        ' allows BordDroitCadre beyond it.
+                        ' The right limit here is LargeurCadre alone, as in the start test.
                         If XP <= 0 - BordGauche Or XP >= LargeurCadre Then Exit For
 
                         If Test > CSng(YcentreINAC) Then Exit For
