@@ -50,8 +50,7 @@ Partial Public Class frmCooHorizontales
         Angle = Angle * (180 / PI) + 1 'Ajout 1 degré de sécurité.
         Angle = 90 + Angle
         ' Math.Round rounds halves to the even neighbour, so 124.5 gives 124 and 125.5 gives 126;
-        ' the same holds for azG, azD, azG2 and azD2 below. Angle stays in the shared field, and
-        ' the first pass of the left loop records it in TBAzi(1, 1).Aa before overwriting it.
+        ' the same holds for azG, azD, azG2 and azD2 below. Angle stays in the shared field.
         azGbis = Math.Round((Angle))    'MODIF. 01/02/2024
         'Borner en °||° les courbes des solstices d'été et d'hiver.
         DistBD = LargeurTable - DistBG
@@ -175,7 +174,7 @@ Partial Public Class frmCooHorizontales
         For cola% = 1 To Nbcol1 + 1
 
             'Noter les angles-heures.
-            TBAzi(cola%, 1).Aa = Angle
+            TBAzi(cola%, 1).Aa = nD
 
             'Convertir en string pour les calculs et créer Titre1.
             numazi$ = "° Est" : Abreviazi$ = "°E." : Angle = nD : Tempo = Angle
