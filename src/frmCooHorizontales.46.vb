@@ -26,7 +26,7 @@ Partial Public Class frmCooHorizontales
 
         Angle = nG
         For k = 1 To Azid + 1
-            TBAzi(k, 1).Aa = Angle
+            TBAzi(k, 1).Aa = nG
             Az = "° Est" : azi = "°E." : Angle = nG : res = Angle
             If Angle = 180 Then Az = "° Sud" : azi = "°S." : res = Angle
             TBAzi(k, 1).Azi = res & Az
