@@ -36,7 +36,7 @@ Partial Public Class frmCooHorizontales
         Angle = nG
 
         For j = 1 To Diff1 + 1
-            TBAzi(j, 1).Aa = Angle
+            TBAzi(j, 1).Aa = nG
             czN = "° Est"
             sS = "°E."
             Angle = nG
