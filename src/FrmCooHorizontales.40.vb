@@ -32,9 +32,9 @@ Partial Public Class frmCooHorizontales
         LimiteHt = HauteurTable - DistBH
 
         '_______dimensionnement des tableaux______________________________________
-        upTBHt = nD
+        upTBHt = nD - 1
         ' Column 1 holds the per-azimuth data (Azi, Aa, Coté, CooX, HtX) and also the 0° curve.
-        ' Rows run 0 to upTBHt, one more than nD.
+        ' Rows run 0 to upTBHt, one for each of the nD degrees.
         ReDim TBHt(NColHaut + 1, upTBHt)
         '______________________________________________________________________
         '_______Dimensionnement des titres des colonnes TBCol________
