@@ -15,13 +15,13 @@ Partial Public Class frmCooHorizontales
         Dim t, y As Double
         sHt = "Ht. = "
         sAz = "°"
-        ' Example: azG 250 and azD 100 give nD = 151, so rows 0 to 151 cover 152 one-degree steps.
+        ' Example: azG 250 and azD 100 give nD = 151, so rows 0 to 150 cover 151 one-degree steps.
         nD = CInt(azG - azD) + 1
         i = 0
         ' Example: LHtMax 65 gives 7 columns, for altitudes 0° to 60°.
         NColHaut = CInt(Fix(LHtMax / 10)) + 1
         LimiteHt = HauteurTable - DistBH
-        upTBHt = nD
+        upTBHt = nD - 1
         ReDim TBHt(NColHaut + 1, upTBHt)
         For iCol = 1 To NColHaut
             TBHt(1, iCol).Hteur = sHt & (iCol - 1) * 10 & sAz
