@@ -355,11 +355,10 @@ Partial Public Class frmCooHorizontales
                                         TBHt(w, v).CooY = 0
                                         TBHt(w, v).HtY = "     --     "
                                     End If
-                                    ' Points left of xJuin are also hidden in the azimuth table
-                                    ' TBAzi.
+                                    ' Points left of xJuin are hidden as well.
                                     If Tvx < xJuin Then
-                                        TBAzi(w, v).CooY = 0
-                                        TBAzi(w, v).AziY = "     --     "
+                                        TBHt(w, v).CooY = 0
+                                        TBHt(w, v).HtY = "     --     "
                                     End If
                                 End If
                             End If
