@@ -124,6 +124,7 @@ Partial Public Class frmCooHorizontales
 
         ' With upTG = 0 the TG outline is skipped. Segments run from point iTG to iTG + 1 and are
         ' walked from the last one down.
+        FlagCourbeInverse = False
         If upTG <> 0 Then
             For iTG = upTG - 1 To 0 Step -1
                 'on teste l'existence des points à 0 et donc pas à tracer puis on remonte d'un cran
@@ -159,8 +160,8 @@ Partial Public Class frmCooHorizontales
             Next iTG
         End If
 
-        ' The TG pass above reads FlagCourbeInverse as the previous run left it. It is reset only
-        ' here, before TA is scanned.
+        ' FlagCourbeInverse is reset before the TG pass above and again here, before TA is
+        ' scanned.
         FlagCourbeInverse = False
         For iTG = upTA - 1 To 0 Step -1
             'on teste l'existence des points à 0 et donc pas à tracer puis on remonte d'un cran
