@@ -116,6 +116,7 @@ Partial Public Class frmCooHorizontales
             ReDim TiDHaut(1, upTiDHaut)
             Dim iHt1, iHt2, iH As Integer
             For iCol = 2 To NColHaut
+                iHt1 = 0 : iHt2 = 0
                 For iHt = 0 To upTBHt
                     If TBHt(iCol, iHt).HtY <> "     --     " Then
                         iHt1 = iHt
