@@ -374,6 +374,7 @@ Partial Public Class frmCooHorizontales
 
             For L = 2 To NColHaut  ' 3a 16
                 flagCoupure = False
+                posDebut = 0 : posFin = 0
                 For co = 0 To c + 1
                     If TBHt(L, co).HtY <> "     --     " Then
                         posDebut = co
@@ -435,6 +436,7 @@ Partial Public Class frmCooHorizontales
             ReDim TiDHaut(3, upTiDHaut)
 
             For L = 2 To NColHaut  ' 3a 16
+                posDebut = 0 : posFin = 0
                 For co = 0 To c + 1
                     If TBHt(L, co).HtY <> "     --     " Then
                         posDebut = co
