@@ -148,6 +148,7 @@ Partial Public Class frmCooHorizontales
         upTiDHaut = NColHaut : ReDim TiDHaut(3, upTiDHaut)
 
         For i = 2 To NColHaut 'Titre Heures
+            col1 = 0 : col2 = 0
             'Boucle : de Nord à P1: Ht. des Supports au Sud
             For j = 0 To NbLigne + 1
                 If TBHt(i, j).HtY <> Chr(32) & Chr(32) & Chr(32) & Chr(32) & Chr(32) & Chr(45) & Chr(45) & Chr(32) & Chr(32) & Chr(32) & Chr(32) & Chr(32) Then col1 = j : Exit For
