@@ -108,16 +108,16 @@ Partial Public Class frmCooHorizontales
                     DAzi(j, I).X = TBAzi(j, 4).CooX - DessiCarreter / 2
                     DAzi(j, I).Y = TBAzi(j, k).CooY + DessiCarreter / 2
 
-                    ' In centre mode, hiding depends on the placeholder text rather than on a zero
-                    ' height.
-                    If (TBAzi(j, k).AziY = "     --     ") Then
+                    ' In centre mode a hidden point has the placeholder text or a zero height: the
+                    ' horizon lies at -Dlty, not at 0.
+                    If (TBAzi(j, k).AziY = "     --     ") Or (TBAzi(j, k).CooY = 0) Then
                         DAzi(j, I).X = -LargeurTable * 3
                     End If
                     If (TBAzi(1, k - 3).Aa / 10 - System.Math.Truncate(TBAzi(1, k - 3).Aa / 10)) = 0.5 Then
                         DAzi(j, I).R = DessiCarétoile
                         DAzi(j, I).X = TBAzi(j, 4).CooX - DessiCarétoile / 2
                         DAzi(j, I).Y = TBAzi(j, k).CooY + DessiCarétoile / 2
-                        If (TBAzi(j, k).AziY = "     --     ") Then
+                        If (TBAzi(j, k).AziY = "     --     ") Or (TBAzi(j, k).CooY = 0) Then
                             DAzi(j, I).X = -LargeurTable * 3
                         End If
                     End If
@@ -125,7 +125,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(j, I).R = DessiCarteroide
                         DAzi(j, I).X = TBAzi(j, 4).CooX - DessiCarteroide / 2
                         DAzi(j, I).Y = TBAzi(j, k).CooY + DessiCarteroide / 2
-                        If (TBAzi(j, k).AziY = "     --     ") Then
+                        If (TBAzi(j, k).AziY = "     --     ") Or (TBAzi(j, k).CooY = 0) Then
                             DAzi(j, I).X = -LargeurTable * 3
                         End If
                     End If
