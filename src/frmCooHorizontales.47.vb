@@ -111,8 +111,9 @@ Partial Public Class frmCooHorizontales
                     DAzi(L, k).X = TBAzi(L, 4).CooX - two / 2
                     DAzi(L, k).Y = TBAzi(L, co).CooY + two / 2
 
-                    ' This option finds blanked entries by the "--" text in AziY, not by CooY = 0.
-                    If TBAzi(L, co).AziY = "     --     " Then
+                    ' This option finds blanked entries by the "--" text in AziY or by CooY = 0: the
+                    ' horizon lies at -Dlty, not at 0.
+                    If TBAzi(L, co).AziY = "     --     " Or TBAzi(L, co).CooY = 0 Then
                         DAzi(L, k).X = -LargeurTable * 3
                     End If
                     ''cas limite --> 0 ou 0
@@ -120,7 +121,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(L, k).R = four
                         DAzi(L, k).X = TBAzi(L, 4).CooX - four / 2
                         DAzi(L, k).Y = TBAzi(L, co).CooY + four / 2
-                        If TBAzi(L, co).AziY = "     --     " Then
+                        If TBAzi(L, co).AziY = "     --     " Or TBAzi(L, co).CooY = 0 Then
                             DAzi(L, k).X = -LargeurTable * 3
                         End If
 
@@ -133,7 +134,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(L, k).R = five
                         DAzi(L, k).X = TBAzi(L, 4).CooX - five / 2
                         DAzi(L, k).Y = TBAzi(L, co).CooY + five / 2
-                        If TBAzi(L, co).AziY = "     --     " Then
+                        If TBAzi(L, co).AziY = "     --     " Or TBAzi(L, co).CooY = 0 Then
                             DAzi(L, k).X = -LargeurTable * 3
                         End If
 
