@@ -381,6 +381,39 @@ Public Class BonusTests
     End Sub
 
     <Fact>
+    Public Sub SouthernEveningAltitudeTableEndsAtItsAzimuthLimit()
+        Ui.Run(Sub()
+                   Dim f = Ui.Principal()
+                   f.lblNordSud.Text = "Sud"
+                   Try
+                       ' 5° S, a wall declining 150° west: one evening range, from 74° west past the south (180°).
+                       Ui.Saisir(f, "5", "2", "150")
+                       f.lblEstOuest.Text = "Ouest" : f.lblWE.Text = "Ouest"
+                       f.cmdCalculer.PerformClick()
+                       Dim b = RenbeFen.My.Forms.frmBonus
+                       b.Show()
+                       b.cmdHauteurAzimut.PerformClick()
+                       Dim t = RenbeFen.My.Forms.frmTableParamètres
+                       t.optCentre.Checked = True : t.optCentre.PerformClick()
+                       t.txtLargeurTab.Text = "0.8" : t.txtHauteurTab.Text = "0.6" : t.txtCentreBG.Text = "0.35" : t.txtCentreBH.Text = "0.2"
+                       t.CmdCalculer.PerformClick()
+                       Activer(t) : t.cmdQuitter.PerformClick()
+                       Dim c = RenbeFen.My.Forms.frmCooHorizontales
+                       Assert.True(c.Visible)
+                       c.optXYCentre.Checked = True
+                       c.cmdCalculAZi.PerformClick()
+                       Assert.Equal("De 74° Ouest  à  180° Sud  et  154° Est", c.txtLimitAzi.Text)
+                       c.cmdCalculHt.PerformClick()
+                       ' One row a degree from 74° west to 154° east (206°), under the three title rows.
+                       Assert.Equal(3 + 133, c.dgAziHt.RowCount)
+                       Assert.Equal("154° Est", c.dgAziHt.Rows(c.dgAziHt.RowCount - 1).Cells(0).Value)
+                   Finally
+                       f.lblNordSud.Text = "Nord"
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SiderealHourLinesOnTheTableAndPrint()
         Imprimés(1, Sub()
                                   Table(Function(b) b.cmdSidérales)
