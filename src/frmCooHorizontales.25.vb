@@ -492,6 +492,7 @@ Partial Public Class frmCooHorizontales
 
         ' Altitude 0 is skipped, so titles start at +10°.
         For Ctx = 2 To NColHaut
+            DHaut1 = 0 : DHaut2 = 0
             For j = 0 To DHt + 1
                 If TBHt(Ctx, j).HtY <> "     --     " Then
                     DHaut1 = j
