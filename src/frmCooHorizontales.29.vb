@@ -362,9 +362,10 @@ Partial Public Class frmCooHorizontales
 
         'Titre des azimuts à droite
         For i = 2 To NColHaut
+            ArrCoDébut = 0 : ArrCoFin = 0
             For j = 0 To upTBHt
-                ' These are the first and last drawn rows of the column. If none is drawn, the
-                ' values from the previous column are kept.
+                ' These are the first and last drawn rows of the column. If none is drawn, both
+                ' stay 0.
                 If TBHt(i, j).HtY <> "     --     " Then ArrCoDébut = j : Exit For
             Next j
             For j = upTBHt To 0 Step -1
