@@ -450,6 +450,7 @@ Partial Public Class frmCooHorizontales
 
         upTiDHaut = NColHaut : ReDim TiDHaut(1, upTiDHaut)
         For j = 2 To NColHaut
+            mi = 0 : ma = 0
             For i = 0 To upTBHt
                 ' mi and ma are the first and last visible rows of the column.
                 If TBHt(j, i).HtY <> "     --     " Then
