@@ -159,6 +159,7 @@ Partial Public Class frmCooHorizontales
             Do While w <= NColHaut
 
                 p = 0
+                PremLigneVide = 0 : DerLignevide = 0
 
                 Do While p <= upTBHt
                     If TBHt(w, p).HtY <> "     --     " Then
