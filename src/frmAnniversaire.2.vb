@@ -374,8 +374,8 @@ Partial Public Class frmAnniversaire
     Private Sub cmdImprimer_Click(sender As Object, e As EventArgs) Handles cmdImprimer.Click
 
         Dim printer As Integer = Printing.PrinterUnitConvert.Convert(100, Printing.PrinterUnit.TenthsOfAMillimeter, Printing.PrinterUnit.Display)
-        If pdlImprim.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         pdlImprim.UseEXDialog = True
+        If pdlImprim.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
 
         If flagInaccessTableFait = False Then
