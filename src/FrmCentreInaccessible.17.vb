@@ -137,7 +137,7 @@ Partial Public Class FrmCentreInaccessible
                         End If
 
                         ' Unlike the two tests above, this one also resets fields of slot 1.
-                        If Pas + ChainD < 0 Then
+                        If Pas < 0 Or Pas + ChainD < 0 Then
                             HTempo(Dec, 0).NH = Nothing
                             HTempo(Dec, 0).x1 = Nothing
                             HTempo(Dec, 0).y1 = Nothing
@@ -367,7 +367,7 @@ Partial Public Class FrmCentreInaccessible
                             HTempo(Dec, 0).x1 = Nothing
                             HTempo(Dec, 0).y1 = Nothing
 
-                        ElseIf XP <= 0 - BordGauche Or XP >= LargeurCadre + BordDroitCadre Then
+                        ElseIf XP <= 0 - BordGauche Or XP >= LargeurCadre Then
                             HTempo(Dec, 0).NH = Nothing
                             HTempo(Dec, 0).x1 = Nothing
                             HTempo(Dec, 0).y1 = Nothing
@@ -377,7 +377,7 @@ Partial Public Class FrmCentreInaccessible
                             HTempo(Dec, 0).x1 = Nothing
                             HTempo(Dec, 0).y1 = Nothing
 
-                        ElseIf Pas + ChainD < 0 Then
+                        ElseIf Pas < 0 Or Pas + ChainD < 0 Then
                             HTempo(Dec, 0).NH = Nothing
                             HTempo(Dec, 0).x1 = Nothing
                             HTempo(Dec, 0).y1 = Nothing
@@ -401,8 +401,7 @@ Partial Public Class FrmCentreInaccessible
 
                         If Pas < LimiteHorizon Then Exit For
 
-                        ' The right limit here is LargeurCadre alone, whereas the start test
-                        ' allows BordDroitCadre beyond it.
+                        ' The right limit here is LargeurCadre alone, as in the start test.
                         If XP <= 0 - BordGauche Or XP >= LargeurCadre Then Exit For
 
                         If Test > CSng(YcentreINAC) Then Exit For
@@ -516,7 +515,7 @@ Partial Public Class FrmCentreInaccessible
                     End If
 
                     ' Correction des astronomiques tronquées
-                    If Dec = 12 And XP >= LargeurCadre Then
+                    If Dec = 12 And H > 0 And XP >= LargeurCadre Then
                         ' For the last line, a sample at or past LargeurCadre takes the previous
                         ' column's point, which also becomes Nx and Ny, and the sweep stops. Later
                         ' columns keep their ReDim values.
@@ -612,7 +611,7 @@ Partial Public Class FrmCentreInaccessible
                     If Atab > 0 Then Atab = -(3.14159265358979 - Atab)
                     If Lt <= 3.14159265358979 And Atab < 0 Then Atab += 3.14159265358979
 
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement * JP_DDR))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement))
 
                     ChainA = AtSst - Atab
                     ChainB = SousStyleinac * Math.Sin(ChainA)
@@ -746,7 +745,7 @@ Partial Public Class FrmCentreInaccessible
                     If Atab > 0 Then Atab = -(3.14159265358979 - Atab)
                     If Lt <= 3.14159265358979 And Atab < 0 Then Atab += 3.14159265358979
 
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement * JP_DDR))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement))
 
                     ChainA = AtSst - Atab
                     ChainB = SousStyleinac * Math.Sin(ChainA)

@@ -57,7 +57,7 @@ Partial Public Class FrmCentreInaccessible
                 ' This is the zone's hour angle in radians: Atabmin plus 15 degrees per zone.
                 LGmaxRad = Atabmin * (PI / 180) + Pas * Zone * (PI / 180)
                 CotanLGmin = 1 / Math.Tan(LGminRad)
-                TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
+                TanAtab = CosLat / (CosDec * CotanLGmin + SinDec * SinLat)
                 LGminRad = Math.Atan(TanAtab)
 
                 CotAnHo = 1 / Math.Tan(LGmaxRad)
@@ -110,7 +110,7 @@ Partial Public Class FrmCentreInaccessible
                         HBabylo(Zone, 0).y1 = 0
                         BThorizon = False
 
-                    ElseIf ValH + S0 < 0 Then
+                    ElseIf ValH < 0 Or ValH + S0 < 0 Then
                         HBabylo(Zone, 0).NH = Nothing
                         HBabylo(Zone, 0).x1 = 0
                         HBabylo(Zone, 0).y1 = 0
@@ -247,7 +247,7 @@ Partial Public Class FrmCentreInaccessible
                     HBabylo(Zone, 0).x1 = ValH * Math.Sin(Gisement)
                     HBabylo(Zone, 0).y1 = ValH * Math.Cos(Gisement)
                     If BThorizon = False Then BThorizon = True
-                    If ValH + S0 < 0 Then
+                    If ValH < 0 Or ValH + S0 < 0 Then
                         HBabylo(Zone, 0).NH = Nothing
                         HBabylo(Zone, 0).x1 = 0
                         HBabylo(Zone, 0).y1 = 0
@@ -337,7 +337,7 @@ Partial Public Class FrmCentreInaccessible
                 LGmaxRad = Atabmin * (PI / 180) + Pas * Zone * (PI / 180)
 
                 CotanLGmin = 1 / Math.Tan(LGminRad)
-                TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
+                TanAtab = CosLat / (CosDec * CotanLGmin + SinDec * SinLat)
                 LGminRad = Math.Atan(TanAtab)
 
                 CotAnHo = 1 / Math.Tan(LGmaxRad)
@@ -377,7 +377,7 @@ Partial Public Class FrmCentreInaccessible
                     x2 = HBabylo(Zone, 0).x1
                     y2 = HBabylo(Zone, 0).y1
                     If BThorizon = False Then BThorizon = True
-                    If ValH + S0 < 0 Then
+                    If ValH < 0 Or ValH + S0 < 0 Then
                         HBabylo(Zone, 0).NH = Nothing
                         HBabylo(Zone, 0).x1 = 0
                         HBabylo(Zone, 0).y1 = 0

@@ -32,9 +32,9 @@ Partial Public Class frmCooHorizontales
         LimiteHt = HauteurTable - DistBH
 
         '_______dimensionnement des tableaux______________________________________
-        upTBHt = nD
+        upTBHt = nD - 1
         ' Column 1 holds the per-azimuth data (Azi, Aa, Coté, CooX, HtX) and also the 0° curve.
-        ' Rows run 0 to upTBHt, one more than nD.
+        ' Rows run 0 to upTBHt, one for each of the nD degrees.
         ReDim TBHt(NColHaut + 1, upTBHt)
         '______________________________________________________________________
         '_______Dimensionnement des titres des colonnes TBCol________
@@ -59,7 +59,7 @@ Partial Public Class frmCooHorizontales
                 Dz1 = "° Ouest"
                 TBHt(1, p).Azi = CStr(360 - Angle) + Dz1
             End If
-            TBHt(1, p).Azi = CStr(Angle) + Dz1
+            If Angle < 180 Then TBHt(1, p).Azi = CStr(Angle) + Dz1
             TBHt(1, p).Aa = Angle
 
             ' Angle is in degrees and angleDécli in radians, so only Angle is multiplied by
@@ -159,6 +159,7 @@ Partial Public Class frmCooHorizontales
             Do While w <= NColHaut
 
                 p = 0
+                PremLigneVide = 0 : DerLignevide = 0
 
                 Do While p <= upTBHt
                     If TBHt(w, p).HtY <> "     --     " Then
@@ -260,7 +261,7 @@ Partial Public Class frmCooHorizontales
                     End If
                     If FlagFinColonne7 = True Then
                         If TBHt(w, p).HtY = "     --     " _
-                                And TBHt(w, p + 1).HtY <> "     --     " Then
+                                AndAlso TBHt(w, p + 1).HtY <> "     --     " Then
                             PremLigneVide = p + 1
                             FlagFinColonne7 = False
                             Exit Do
@@ -355,11 +356,10 @@ Partial Public Class frmCooHorizontales
                                         TBHt(w, v).CooY = 0
                                         TBHt(w, v).HtY = "     --     "
                                     End If
-                                    ' Points left of xJuin are also hidden in the azimuth table
-                                    ' TBAzi.
+                                    ' Points left of xJuin are hidden as well.
                                     If Tvx < xJuin Then
-                                        TBAzi(w, v).CooY = 0
-                                        TBAzi(w, v).AziY = "     --     "
+                                        TBHt(w, v).CooY = 0
+                                        TBHt(w, v).HtY = "     --     "
                                     End If
                                 End If
                             End If

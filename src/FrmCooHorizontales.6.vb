@@ -86,7 +86,7 @@ Partial Public Class frmCooHorizontales
                             End If
                             ' Test n°2:surface désécliptique ici AU DESSUS:inaccessible
                             If DécembreY > JuinY Then
-                                If Yacc < DécembreY Then
+                                If Yacc > DécembreY Then
                                     Module1.TBAzi(Col, n).CooY = 0
                                     Module1.TBAzi(Col, n).AziY = "     --     "
                                 End If
@@ -477,9 +477,8 @@ Partial Public Class frmCooHorizontales
                     DAzi(Col, N).R = dzd1
                     DAzi(Col, N).X = Module1.TBAzi(Col, 4).CooX - dzd1 / 2
                     DAzi(Col, N).Y = Module1.TBAzi(Col, C).CooY + dzd1 / 2
-                    ' For these marks the point is hidden through Y instead, and only when row 4
-                    ' of the column is also blank.
-                    If (Module1.TBAzi(Col, 4).CooY = 0) And (Module1.TBAzi(Col, C).CooY = 0) _
+                    ' For these marks the point is hidden through Y instead.
+                    If (Module1.TBAzi(Col, C).CooY = 0) _
                        Then DAzi(Col, N).Y = -(Module1.HauteurTable * 3)
                 End If
 
@@ -488,7 +487,7 @@ Partial Public Class frmCooHorizontales
                     DAzi(Col, N).R = dzd2
                     DAzi(Col, N).X = Module1.TBAzi(Col, 4).CooX - dzd2 / 2
                     DAzi(Col, N).Y = Module1.TBAzi(Col, C).CooY + dzd2 / 2
-                    If (Module1.TBAzi(Col, 4).CooY = 0) And (Module1.TBAzi(Col, C).CooY = 0) _
+                    If (Module1.TBAzi(Col, C).CooY = 0) And (C > 3 Or Module1.TBAzi(Col, 4).CooY = 0) _
                        Then DAzi(Col, N).Y = -(Module1.HauteurTable * 3)
                 End If
 
@@ -579,9 +578,9 @@ Partial Public Class frmCooHorizontales
         'nombre de colonnes  
         LimiteHt = HauteurTable - DistBH
 
-        ' Rows run from 0 to nD, so there are nD + 1 azimuths. With azD 10 and nD 46 the angles go
-        ' from 10° to 56°.
-        upTBHt = nD
+        ' Rows run from 0 to nD - 1, so there are nD azimuths. With azD 10 and nD 46 the angles go
+        ' from 10° to 55°.
+        upTBHt = nD - 1
         ReDim Module1.TBHt(NColHaut + 1, upTBHt)
 
 
@@ -686,9 +685,10 @@ Partial Public Class frmCooHorizontales
         ReDim Module2.TiDHaut(1, upTiDHaut)
 
         For Col = 2 To NColHaut
+            col2 = 0 : col3 = 0
             For Ligne = 0 To upTBHt
                 ' First and last rows of this altitude column that are not marked blank. col2 and
-                ' col3 keep the previous column's values when no such row exists.
+                ' col3 stay 0 when no such row exists.
                 If Module1.TBHt(Col, Ligne).HtY <> "     --     " Then
                     col2 = Ligne
                     Exit For

@@ -160,7 +160,7 @@ Partial Public Class frmAnniversaire
             sec = Int(((Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format(sec, "00")
             If Atab < 0 Then Ani(z).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then Ani(z).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(z).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then Ani(z).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Abs(TanAtab) > 1 Then
                 Ani(z).TgAhor = Format(1 / TanAtab, "#0.00000")
@@ -236,6 +236,7 @@ suivLimHorizonV:
             DblAniH = AniH / 100
             HeureBuf = Int((DblAniH - Int(DblAniH / 15) * 15) * 4) * 0.25 + Int(DblAniH / 15) * 15
             'Si le signe du déclin a changé on enregistre les heures limites
+            CotAnHo = 1 / Tan(HeureBuf * JP_DDR)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             Atab = Math.Atan(TanAtab) * (1 / JP_DDR)
             ' With the same sign as the declination, the angle is moved by 180° so consecutive
@@ -329,11 +330,11 @@ suivLimHorizonV:
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             Atab = -Math.Atan(TanAtab) * (1 / JP_DDR)
 
-            ' Origine depends on the half of the day and the sign of the angle. With an hour above
-            ' 180 and Atab ≥ 0, the previous value is kept.
+            ' Origine depends on the half of the day and the sign of the angle.
             If DblAniH < 180 And Atab < 0 Then Origine = 360
             If DblAniH <= 180 And Atab >= 0 Then Origine = 180
             If DblAniH > 180 And Atab < 0 Then Origine = 180
+            If DblAniH > 180 And Atab >= 0 Then Origine = 0
 
             Gisement = Origine + Atab
             If Gisement > 90 And Gisement <= 180 Then
@@ -351,6 +352,7 @@ suivLimHorizonV:
                 Ani(z).Rpt = Format(Report, "#0.0000 ")
             End If
             If Gisement > 270 And Gisement <= 380 Then
+                If Atab <= 0 And Atab >= -45 Then Report = -(TanAtab * Val(frmParamCadran.txtReport.Text))
                 If Atab < -45 Then Report = 1 / TanAtab * Val(frmParamCadran.txtReport.Text)
                 Ani(z).Rpt = Format(Report, "#0.0000 ")
             End If
@@ -362,7 +364,7 @@ suivLimHorizonV:
             sec = Int(((Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format(sec, "00")
             If Atab < 0 Then Ani(z).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then Ani(z).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(z).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then Ani(z).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Abs(TanAtab) > 1 Then
                 Ani(z).TgAhor = Format(-(1 / TanAtab), "#0.00000")

@@ -113,6 +113,7 @@ Partial Public Class frmAnniversaire
 			If Hdec < 180 And Atab < 0 Then Origine = 360
 			If Hdec <= 180 And Atab >= 0 Then Origine = 180
 			If Hdec > 180 And Atab < 0 Then Origine = 180
+			If Hdec > 180 And Atab >= 0 Then Origine = 0
 			'Le gisement
 			Gisement = Origine + Atab
 			'Le report
@@ -130,6 +131,7 @@ Partial Public Class frmAnniversaire
 				Ani(H).Rpt = Format(Report, "#0.0000 ")
 			End If
 			If Gisement > 270 And Gisement <= 380 Then
+				If Atab <= 0 And Atab >= -45 Then Report = -(TanAtab * Val(frmParamCadran.txtReport.Text))
 				If Atab < -45 Then Report = 1 / TanAtab * Val(frmParamCadran.txtReport.Text)
 				Ani(H).Rpt = Format(Report, "#0.0000 ")
 			End If
@@ -142,9 +144,9 @@ Partial Public Class frmAnniversaire
 			Nb = Int(((Abs(Atab) - Val(tx1)) * 60 - Val(Tx2)) * 60)
 			Tx3 = Format(Nb, "00")
 			If Atab < 0 Then Ani(H).Ahor = "-" & tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-			' Order matters here. Below one whole degree, this unsigned form replaces the minus
-			' set just above, while a positive angle gets its + back on the next line.
-			If tx1 = "0" Then Ani(H).Ahor = tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+			' Order matters here. Below one whole degree, this unsigned form is kept for an angle
+			' shown as zero, while a positive angle gets its + back on the next line.
+			If tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(H).Ahor = tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			If Atab > 0 Then Ani(H).Ahor = "+" & tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
 			' This shows whichever of tan and cot is at most 1 in magnitude, with the sign of
@@ -324,7 +326,7 @@ Partial Public Class frmAnniversaire
 			If Gisement < 90 Then
 				If Atab <= 0 And Atab <= -45 Then Report = TanAtab * Val(frmParamCadran.txtReport.Text)
 				If Atab > 45 Then Report = -(1 / TanAtab * Val(frmParamCadran.txtReport.Text))
-				If Atab > 0 Then Report = -(TanAtab * Val(frmParamCadran.txtReport.Text))
+				If Atab > 0 And Atab <= 45 Then Report = -(TanAtab * Val(frmParamCadran.txtReport.Text))
 				Ani(H).Rpt = Format(Report, "#0.0000 ")
 			End If
 			If Gisement >= 90 And Gisement <= 180 Then
@@ -338,6 +340,7 @@ Partial Public Class frmAnniversaire
 				Ani(H).Rpt = Format(Report, "#0.0000 ")
 			End If
 			If Gisement > 270 And Gisement <= 380 Then
+				If Atab <= 0 And Atab >= -45 Then Report = -(TanAtab * Val(frmParamCadran.txtReport.Text))
 				If Atab < -45 Then Report = 1 / TanAtab * Val(frmParamCadran.txtReport.Text)
 				Ani(H).Rpt = Format(Report, "#0.0000 ")
 			End If
@@ -349,7 +352,7 @@ Partial Public Class frmAnniversaire
 			Nb = Int(((Abs(Atab) - Val(tx1)) * 60 - Val(Tx2)) * 60)
 			Tx3 = Format(Nb, "00")
 			If Atab < 0 Then Ani(H).Ahor = "-" & tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-			If tx1 = "0" Then Ani(H).Ahor = tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+			If tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(H).Ahor = tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			If Atab > 0 Then Ani(H).Ahor = "+" & tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
 			If Abs(TanAtab) > 1 Then Ani(H).TgAhor = Format(-(1 / TanAtab), "#0.00000")

@@ -179,7 +179,7 @@ Partial Public Class frmAnniversaire
 			Tx3 = Format(Voi2, "00")
 			
 			If Atab < 0 Then Ani(m).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-			If Tx1 = "0" Then Ani(m).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+			If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(m).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			If Atab > 0 Then Ani(m).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			
 			' Whichever of the tangent and its reciprocal has magnitude at most 1 is the one
@@ -214,8 +214,8 @@ Partial Public Class frmAnniversaire
 			' The upper bound of 380 lets values slightly above 360 still count as "H".
 			If Gisement > 315 And Gisement <= 380 Then Ani(m).TouC = "H"
 			
-			If Atab < 0 Then Atab = 90 + Atab + 90
 			If h > 180 And Atab > 0 Then Atab = 180 + Atab
+			If Atab < 0 Then Atab = 90 + Atab + 90
 			
 			' This is the length along the line at angle Atab needed to reach the offset
 			' DeltaHorizon, and it grows without bound as Atab nears 90°.
@@ -406,7 +406,7 @@ Partial Public Class frmAnniversaire
 			Tx3 = Format(Voi2, "00")
 			
 			If Atab < 0 Then Ani(m).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-			If Tx1 = "0" Then Ani(m).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+			If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(m).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			If Atab > 0 Then Ani(m).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			
 			If Math.Abs(TanAtab) > 1 Then Ani(m).TgAhor = Format(1 / TanAtab, "#0.00000")

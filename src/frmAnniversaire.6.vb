@@ -180,6 +180,7 @@ Partial Public Class frmAnniversaire
             End If
 
             If Gisement > 270 And Gisement <= 380 Then
+                If Atab <= 0 And Atab >= -45 Then Report = TanAtab * Val(frmParamCadran.txtReport.Text)
                 If Atab < -45 Then Report = -(1 / TanAtab * Val(frmParamCadran.txtReport.Text))
 
                 Ani(indiceAni).Rpt = Format(Report, "#0.0000 ")
@@ -196,7 +197,7 @@ Partial Public Class frmAnniversaire
             ' The three assignments run in order, and the last one that matches sets Ahor. For
             ' example, -23.51 gives "-23°30'36''".
             If Atab < 0 Then Ani(indiceAni).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then Ani(indiceAni).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(indiceAni).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then Ani(indiceAni).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
 
@@ -437,6 +438,7 @@ Partial Public Class frmAnniversaire
             End If
 
             If Gisement > 270 And Gisement <= 380 Then
+                If Atab <= 0 And Atab >= -45 Then Report = TanAtab * Val(frmParamCadran.txtReport.Text)
                 If Atab < -45 Then Report = -(1 / TanAtab * Val(frmParamCadran.txtReport.Text))
 
                 Ani(indiceAni).Rpt = Format(Report, "#0.0000 ")
@@ -451,7 +453,7 @@ Partial Public Class frmAnniversaire
             AtabSec = Int(((Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format(AtabSec, "00")
             If Atab < 0 Then Ani(indiceAni).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then Ani(indiceAni).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(indiceAni).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then Ani(indiceAni).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
 
@@ -520,7 +522,7 @@ Partial Public Class frmAnniversaire
                 Ani(indiceAni).PAni = "    o    "
                 Ani(indiceAni).A = 0
             Else
-                Ani(indiceAni).PAni = Format(Asst + Aser, "#0.0000")
+                Ani(indiceAni).PAni = Format(Asst, "#0.0000")
                 Ani(indiceAni).A = Asst
             End If
 

@@ -197,10 +197,10 @@ Partial Public Class frmAnniversaire
             Tm = Int(((Math.Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format$(Tm, "00")
 
-            ' The last matching line wins. Between −1° and 0° the minus sign is replaced by the
-            ' unsigned form, while a positive angle under 1° keeps its plus.
+            ' The last matching line wins. Between −1° and 0° the minus sign is kept, while a
+            ' positive angle under 1° keeps its plus.
             If Atab < 0 Then Ani(hs).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then Ani(hs).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(hs).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then Ani(hs).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
 
@@ -239,13 +239,10 @@ Partial Public Class frmAnniversaire
             If (Gisement > 225 And Gisement <= 315) Then Ani(hs).TouC = "V"
             If (Gisement > 315 And Gisement <= 380) Then Ani(hs).TouC = "H"
 
+            If pp > 180 And Atab > 0 Then Atab = Atab + 180
             If Atab < 0 Then
                 Atab = 90 + Atab + 90
             End If
-
-            ' This test sees Atab after the change above, so a negative Atab with pp > 180 gets
-            ' both corrections.
-            If pp > 180 And Atab > 0 Then Atab = Atab + 180
 
             ' As Atab nears 90°, Cos nears 0 and the limit grows without bound.
             LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
@@ -425,6 +422,7 @@ Partial Public Class frmAnniversaire
             '     *****   Gisement entre 270° et 360°
 
             If (Gisement > 270 And Gisement <= 380) Then
+                If Atab <= 0 And Atab >= -45 Then Report = TanAtab * Val(frmParamCadran.txtReport.Text)
                 If Atab < -45 Then Report = -(1 / TanAtab * Val(frmParamCadran.txtReport.Text))
                 Ani(hs).Rpt = Format$(Report, "#0.0000 ")
             End If
@@ -438,7 +436,7 @@ Partial Public Class frmAnniversaire
             Tx3 = Format$(Tm, "00")
 
             If Atab < 0 Then Ani(hs).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            If Tx1 = "0" Then Ani(hs).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then Ani(hs).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then Ani(hs).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
             If Math.Abs(TanAtab) > 1 Then

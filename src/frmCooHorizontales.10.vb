@@ -404,10 +404,10 @@ Partial Public Class frmCooHorizontales
         Dim I, B, C As Integer
         Dim AziTest, YY As Double
 
-        ' CInt and Math.Round both round halves to even. With azG = 37 and azD = 24, ND = 6,
-        ' NColAzi = 7 and nG = 40, giving columns 40°, 30° down to -20°.
+        ' CInt rounds halves to even and Math.Floor takes the lower ten. With azG = 37 and azD =
+        ' 24, ND = 6, NColAzi = 7 and nG = 30, giving columns 30°, 20° down to -30°.
         Dim ND As Integer = CInt((azG + azD) / 10)
-        nG = CInt(Math.Round(azG / 10) * 10)
+        nG = CInt(Math.Floor(azG / 10) * 10)
 
         NColAzi = ND + 1
         upTBAzi = LHtMax + 4
@@ -486,7 +486,7 @@ Partial Public Class frmCooHorizontales
                 ' Cut values count as 0 in Lim.
                 If YY < -LimiteHt Then YY = 0 : TBAzi(B, C).CooY = 0 : TBAzi(B, C).AziY = "     --     "
 
-                Lim = Lim + YY
+                If TBAzi(B, C).AziY <> "     --     " Then Lim = Lim + YY
             Next B
 
             ' Rows up to I = 4 are always kept. After that, a row whose Y values sum to 0 ends the
@@ -505,7 +505,7 @@ Partial Public Class frmCooHorizontales
         If TBAzi(NColAzi, 4).CooX < 0 Then
             'par Azimut la droite origine de la courbe en X doit se trouver dans le fueillet
             'on supprime cette courbe qui se trouve en dehors de la page imprimée
-            For I = 1 To upTBAzi - 3
+            For I = 1 To upTBAzi
                 TDAzi(NColAzi, 1).Titre = Nothing
                 TBAzi(NColAzi, I).CooY = 0
                 TBAzi(NColAzi, I).AziY = "     --     "

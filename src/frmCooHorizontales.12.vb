@@ -21,8 +21,8 @@ Partial Public Class frmCooHorizontales
         Lgn = "Ht. = "
         K = "°"
 
-        ' Angle runs from azG down to azG - nD in whole degrees; for azG = 60 and azD = 40, nD =
-        ' 101 and the last angle is -41.
+        ' Angle runs from azG down to azG - nD + 1 in whole degrees; for azG = 60 and azD = 40, nD
+        ' = 101 and the last angle is -40.
         nD = CInt(azG + azD) + 1
         i = 0
 
@@ -32,7 +32,7 @@ Partial Public Class frmCooHorizontales
         LimiteHt = HauteurTable - DistBH
         ' Repère visuel placé le long des graduations.
         ' ont leur abscicce toujours coHérente avec les 4 bords (XminPlage)
-        upTBHt = nD
+        upTBHt = nD - 1
 
         '     La 1ère colonne est la col. des repères  (j = 0)
         ReDim TBHt(NColHaut + 1, upTBHt)
@@ -161,15 +161,15 @@ Partial Public Class frmCooHorizontales
                 End If
             Next i
             '       Recherche du 2ème point
-            For i = j0 To upTBHt - 1
+            For i = j0 To upTBHt
                 If Rang1 <> 0 Then
                     If i = upTBHt And TBHt(j, i).HtY <> "     --     " Then
                         Rang2 = upTBHt
                         Exit For
                     End If
                     ' Rang2 is the last point of the first visible run, the one followed by a
-                    ' blank; the loop stops at upTBHt - 1 so that i + 1 stays in bounds.
-                    If TBHt(j, i).HtY <> "     --     " And TBHt(j, i + 1).HtY = "     --     " Then
+                    ' blank; at i = upTBHt the point is blank here, so i + 1 is never read.
+                    If TBHt(j, i).HtY <> "     --     " AndAlso TBHt(j, i + 1).HtY = "     --     " Then
                         Rang2 = i
                         j0 = i + 1
                         Exit For

@@ -16,13 +16,12 @@ Partial Public Class frmCooHorizontales
         Dim y As Double
 
         ' There is one column per 10° between the two limits, plus one for the start. Example: azG
-        ' = 57 and azD = 40 give NbColAzi = 10 and NColAzi = 11, with angles running from 60 down
-        ' to -40.
+        ' = 57 and azD = 40 give NbColAzi = 10 and NColAzi = 11, with angles running from 50 down
+        ' to -50.
         NbColAzi = CInt((azG + azD) / 10)
 
-        ' Math.Round sends halves to the even value, so azG = 45 gives nG = 40 and azG = 55 gives
-        ' 60.
-        nG = CInt(Math.Round(azG / 10) * 10)
+        ' Math.Floor takes the lower ten, so azG = 45 gives nG = 40 and azG = 55 gives 50.
+        nG = CInt(Math.Floor(azG / 10) * 10)
 
         NColAzi = NbColAzi + 1
         upTBAzi = LHtMax + 4
@@ -138,7 +137,7 @@ Partial Public Class frmCooHorizontales
                     TBAzi(r, v).AziY = "     --     "
                 End If
 
-                Lim = Lim + y
+                If TBAzi(r, v).AziY <> "     --     " Then Lim = Lim + y
             Next
 
             ' ici si toute une colone ne depasse pas la table je la supprime
@@ -160,7 +159,7 @@ Partial Public Class frmCooHorizontales
         ' When the last, most western column lies left of x = 0, its label and heights are
         ' blanked.
         If TBAzi(NColAzi, 4).CooX < 0 Then
-            For i = 1 To upTBAzi - 3
+            For i = 3 To upTBAzi
                 TDAzi(NColAzi, 1).Titre = Nothing
                 TBAzi(NColAzi, i).CooY = 0
                 TBAzi(NColAzi, i).AziY = "     --     "
@@ -648,7 +647,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(j, z).R = TailleA
                         DAzi(j, z).X = TBAzi(j, 4).CooX - (TailleA / 2)
                         DAzi(j, z).Y = TBAzi(j, i).CooY + (TailleA / 2)
-                        If TBAzi(j, 4).CooY = 0 And TBAzi(j, i).CooY = 0 Then
+                        If TBAzi(j, i).CooY = 0 Then
                             DAzi(j, z).Y = -(HauteurTable * 3)
                         End If
                     End If
@@ -656,7 +655,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(j, z).R = TailleC
                         DAzi(j, z).X = TBAzi(j, 4).CooX - (TailleC / 2)
                         DAzi(j, z).Y = TBAzi(j, i).CooY + (TailleC / 2)
-                        If TBAzi(j, 4).CooY = 0 And TBAzi(j, i).CooY = 0 Then
+                        If TBAzi(j, i).CooY = 0 And (i > 3 Or TBAzi(j, 4).CooY = 0) Then
                             DAzi(j, z).Y = -(HauteurTable * 3)
                         End If
                     End If
@@ -693,8 +692,8 @@ Partial Public Class frmCooHorizontales
                     TDAzi(j, 1).pAzY = 0
                 End If
             Next j
-            If Latitude > 859.4366926962357 Then
-                If TBAzi(1, 3).CooY = 0 And TDAzi(j, 1).Titre = Nothing Then
+            If Latitude > 15 * JP_DDR Then
+                If TBAzi(1, 3).CooY = 0 And TDAzi(1, 1).Titre = Nothing Then
                     x = Len(lg)         '  tableau des azimuts.
                     L = x
                     TDAzi(1, 1).Titre = lg

@@ -202,7 +202,7 @@ Partial Public Class frmCooHorizontales
                     TBAzi(m, cpt).CooY = 0
                     TBAzi(m, cpt).AziY = "     --     "
                 End If
-                Lim = Lim + y
+                If TBAzi(m, cpt).AziY <> "     --     " Then Lim = Lim + y
             Next
             ' Trimming starts only after row 4. If all visible y values at one altitude sum to
             ' zero, no column shows a point there, so higher altitudes are dropped.
@@ -219,7 +219,7 @@ Partial Public Class frmCooHorizontales
             cpt += 1
         Next
 
-        For m = CInt((azG - azGbis) / 10) + 2 To NColAzi
+        For m = Max(1, CInt((azG - azGbis) / 10) + 2) To NColAzi
             TBAzi(m, 3).CooY = 0
             TBAzi(m, 3).AziY = "     --     "
         Next
@@ -254,6 +254,7 @@ Partial Public Class frmCooHorizontales
 
         '*******************************Traitement si courbe en U ou en M******************************************************
 
+        flagCourbeInverse = False
         If upTA Then
             For a = 0 To upTA - 1
                 '*******************************Points de la courbe********************************************************
@@ -266,8 +267,8 @@ Partial Public Class frmCooHorizontales
                 If (x1 = 0 And y1 = 0) Then Exit For
                 For nHt = 0 To upTBAzi
                     For nAz = 1 To NColAzi
-                        ' flagCourbeInverse is reset only further down, so this pass sees the
-                        ' value left by the previous call or by other code.
+                        ' flagCourbeInverse is reset before this pass and recomputed further
+                        ' down.
                         If Not flagCourbeInverse Then
                             If optXYStyleDroit.Checked Then
                                 ' In style-right mode the table coordinates are shifted by Dltx
@@ -388,7 +389,7 @@ Partial Public Class frmCooHorizontales
                                     If x0 >= x1 Then
                                         If XAzi >= x1 Then
                                             a1 = Atan((y1 - y0) / (x0 - x1))
-                                            a2 = Atan((YAzi - y0) / (x0 - x1))
+                                            a2 = Atan((YAzi - y0) / (x0 - XAzi))
                                             If a2 < a1 Then
                                                 TBAzi(nAz, nHt).CooY = 0
                                                 TBAzi(nAz, nHt).AziY = "     --     "
@@ -569,7 +570,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(m, i).X = TBAzi(m, 4).CooX - (h2 / 2)
                         DAzi(m, i).Y = TBAzi(m, n).CooY + (h2 / 2)
 
-                        If TBAzi(m, 4).CooY = 0 And TBAzi(m, n).CooY = 0 Then
+                        If TBAzi(m, n).CooY = 0 Then
                             DAzi(m, i).Y = -HauteurTable * 3
                         End If
                     End If
@@ -579,7 +580,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(m, i).X = TBAzi(m, 4).CooX - (h3 / 2)
                         DAzi(m, i).Y = TBAzi(m, n).CooY + (h3 / 2)
 
-                        If TBAzi(m, 4).CooY = 0 And TBAzi(m, n).CooY = 0 Then
+                        If TBAzi(m, n).CooY = 0 And (n > 3 Or TBAzi(m, 4).CooY = 0) Then
                             DAzi(m, i).Y = -HauteurTable * 3
                         End If
                     End If

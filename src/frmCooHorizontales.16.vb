@@ -20,7 +20,7 @@ Partial Public Class frmCooHorizontales
         ' 10, 20, 30).
         NColHaut = CInt(Fix(LHtMax / 10)) + 1
         LimiteHt = (HauteurTable - DistBH)
-        upTBHt = nD
+        upTBHt = nD - 1
         ' Column index 1 also carries the per-azimuth data (Azi, Aa, Coté, CooX, HtX) for all
         ' altitude columns.
         ReDim TBHt(NColHaut + 1, upTBHt)
@@ -120,6 +120,7 @@ Partial Public Class frmCooHorizontales
             ReDim TiDHaut(1, upTiDHaut)
             For col = 2 To NColHaut
                 'on compare toutes solutions non --- , c'est donc ordné
+                LH1 = 0 : LH2 = 0
                 For iT = 0 To upTBHt
                     If TBHt(col, iT).HtY <> TX90 Then
                         LH1 = iT
@@ -159,7 +160,7 @@ Partial Public Class frmCooHorizontales
                     If Not booleen = True Then             'le premier du parcour qui n'est pas ---
                         If TBHt(col, iT).HtY <> TX90 Then
                             LH1 = iT
-                            iT += 1 'on regarde si le suivant n'est pas ---
+                            If iT < upTBHt Then iT += 1 'on regarde si le suivant n'est pas ---
                             booleen = True
                         End If
                     End If
@@ -238,6 +239,7 @@ Partial Public Class frmCooHorizontales
         Dim aG, aD, DiS As Double
         Const TX90 As String = "     --     "
         'cas 8 et 9
+        FlagCourbeInverse = False
         If upTA <> 0 Then
             For iT = 0 To upTA - 1
                 XminPlage = TA(iT).X
@@ -251,9 +253,8 @@ Partial Public Class frmCooHorizontales
                 aG = Math.Atan((XmaxPlage - XminPlage) / (YminPlage - YmaxPlage))
                 For col = 0 To upTBHt
                     For ilig = 1 To NColHaut
-                        ' FlagCourbeInverse still holds the value left by earlier work at this
-                        ' point; it is recomputed from TG only after this TA pass, so this
-                        ' pass is skipped whenever that earlier value was True.
+                        ' FlagCourbeInverse is reset before this TA pass and recomputed from TG
+                        ' after it.
                         If Not FlagCourbeInverse Then
                             If optXYStyleDroit.Checked Then
                                 XSty = TBHt(1, col).CooX + CSng(Dltx)
@@ -356,7 +357,7 @@ Partial Public Class frmCooHorizontales
                                     If XminPlage >= XmaxPlage Then
                                         If XSty >= XmaxPlage Then
                                             aG = Math.Atan((YmaxPlage - YminPlage) / (XminPlage - XmaxPlage))
-                                            aD = Math.Atan((YSty - YminPlage) / (XminPlage - XmaxPlage))
+                                            aD = Math.Atan((YSty - YminPlage) / (XminPlage - XSty))
                                             If aD < aG Then
                                                 TBHt(ilig, col).CooY = 0
                                                 TBHt(ilig, col).HtY = TX90

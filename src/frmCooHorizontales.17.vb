@@ -95,8 +95,8 @@ Partial Public Class frmCooHorizontales
                 End If
                 TBAzi(c, i).CooY = z
                 TBAzi(c, i).AziY = Format(z, "#0.0000")
-                ' Off-plate columns only get the dash label here; CooY keeps z and still counts
-                ' toward Lim.
+                ' Off-plate columns only get the dash label here; CooY keeps z, which does not
+                ' count toward Lim.
                 If TBAzi(c, 1).Azi = Nothing Then
                     TBAzi(c, i).AziY = "     --     "
                 End If
@@ -118,7 +118,7 @@ Partial Public Class frmCooHorizontales
                     TBAzi(c, i).CooY = 0
                     TBAzi(c, i).AziY = "     --     "
                 End If
-                Lim = Lim + z
+                If TBAzi(c, i).AziY <> "     --     " Then Lim = Lim + z
             Next
             ' Past altitude 4°, the first row whose points are all cut ends the table at that row
             ' (i = a+2). ReDim Preserve can resize only the last dimension, which is why rows are
@@ -154,6 +154,7 @@ Partial Public Class frmCooHorizontales
 
         '------------------------------------------------------ filtre gauche
         'restriction du tableau des azimuts pour les valeurs inférieures à celles de la table
+        FlagCourbeInverse = False
         For a = 0 To upTA - 1
             VBar1 = TA(a).X
             VBar2 = TA(a).Y
@@ -165,8 +166,7 @@ Partial Public Class frmCooHorizontales
                 If VBar1 <= VBar3 Then
                     For k = upTBAzi To 0 Step -1
                         For b = 1 To NColAzi
-                            ' FlagCourbeInverse is reset and recomputed only after this loop, so
-                            ' here it still holds the value it had before this call.
+                            ' FlagCourbeInverse is reset before this loop and recomputed after it.
                             If Not FlagCourbeInverse Then
                                 If optXYStyleDroit.Checked Then
                                     ' Both options give the same frame, style coordinates minus

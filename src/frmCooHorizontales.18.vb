@@ -28,10 +28,10 @@ Partial Public Class frmCooHorizontales
         LimiteHt = HauteurTable - DistBH 'MODIF 03/02/2014
 
         'Dimensionnement du tableau
-        upTBHt = nD
+        upTBHt = nD - 1
         ' The first index is the height curve and the second is the azimuth step. Row 1 also holds
         ' each step's azimuth data: Azi, Aa, Coté and CooX. With azG=120 and azD=150, nD is 31 and
-        ' the steps run from 0 to 31.
+        ' the steps run from 0 to 30.
         ReDim TBHt(NColHaut + 1, upTBHt)
 
         'Titre colonne
@@ -131,6 +131,7 @@ Partial Public Class frmCooHorizontales
             ReDim TiDHaut(1, upTiDHaut)
             ' Curve 1 (0°) never receives a title.
             For i = 2 To NColHaut
+                d = 0 : f = 0
                 'Sélection des valeurs pour le titre
                 For j = 0 To upTBHt
                     If TBHt(i, j).HtY <> "     --     " Then d = j : Exit For
@@ -164,20 +165,21 @@ Partial Public Class frmCooHorizontales
             For i = 2 To NColHaut
                 'récup des valeurs Partie INVERSE au-dessus
                 For j = 0 To upTBHt
-                    ' flag is declared once for the whole routine and only changes inside these
-                    ' searches, so its value carries over from one curve to the next.
+                    ' flag is declared once for the whole routine. An upper part that runs to the
+                    ' last step is closed just after this loop, so no curve starts with flag set.
                     If flag = False Then
                         ' Adding 1 to j inside the For loop skips the next step, so the end search
                         ' cannot start on the first visible point.
                         If TBHt(i, j).HtY <> "     --     " Then d = j : j = j + 1 : flag = True ' j/2
                     End If
-                    If flag = True Then
+                    If flag = True AndAlso j <= upTBHt Then
                         ' k keeps the step where the upper part ended. The backward search for the
                         ' lower part stops at k, so the two titles never take their points from
                         ' the same stretch.
                         If TBHt(i, j).HtY = "     --     " And TBHt(i, j - 1).HtY <> "     --     " Then f = j - 1 : flag = False : k = j : Exit For 'MODIF 05/01/2019
                     End If
                 Next
+                If flag Then f = upTBHt : k = upTBHt + 1 : flag = False
 
                 'titre Partie INVERSE au-dessus j/2 dans la courbe
                 j = CInt((f + d) / 2)
@@ -196,7 +198,7 @@ Partial Public Class frmCooHorizontales
                     If flag = False Then
                         If TBHt(i, j).HtY <> "     --     " Then f = j : j = j - 1 : flag = True ' j/2
                     End If
-                    If flag = True Then
+                    If flag = True AndAlso j < upTBHt Then
                         If TBHt(i, j).HtY = "     --     " And TBHt(i, j + 1).HtY <> "     --     " Then d = j + 1 : flag = False : Exit For
                     End If
                 Next
@@ -296,9 +298,8 @@ Partial Public Class frmCooHorizontales
                                     angleG1 = Math.Atan((f1 - d1) / (g1 - e1))  '---x/y del 2 pts
                                     angleD1 = Math.Atan((xPt - d1) / (yPt - e1)) '-- Pt2 en Y par rapport Pt 1
                                     If angleD1 < angleG1 Then TBHt(e, d).CooY = Nothing : TBHt(e, d).HtY = "     --     "
-                                    ' This also blanks the azimuth table TBAzi for points west of
-                                    ' DécembreX.
-                                    If xPt < DécembreX Then TBAzi(e, d).CooY = Nothing : TBAzi(e, d).AziY = "     --     "
+                                    ' Points west of DécembreX are blanked as well.
+                                    If xPt < DécembreX Then TBHt(e, d).CooY = Nothing : TBHt(e, d).HtY = "     --     "
                                 End If
                             End If
 

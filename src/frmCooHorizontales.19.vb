@@ -24,11 +24,11 @@ Partial Public Class frmCooHorizontales
         ' columns.
         NColAzi = (nbG + 1) + (nbD + 1) + 1
         upTBAzi = LHtMax + 4
-        ReDim TBAzi(19, upTBAzi), TDAzi(19, 1)
+        ReDim TBAzi(Math.Max(19, NColAzi), upTBAzi), TDAzi(Math.Max(19, NColAzi), 1)
 
         k = nbG + 1
         For i = 1 To k
-            TBAzi(i, 1).Aa = Angle
+            TBAzi(i, 1).Aa = nD
             plmmAzi = "° Est"
             plmAzi = "°E."
             Angle = nD
@@ -169,7 +169,7 @@ Partial Public Class frmCooHorizontales
                     ' table. upTBAzi becomes i + 2, which is this row's index n, so that blank row
                     ' stays as the last one. ReDim Preserve may change only this last dimension.
                     upTBAzi = i + 2
-                    ReDim Preserve TBAzi(19, upTBAzi)
+                    ReDim Preserve TBAzi(Math.Max(19, NColAzi), upTBAzi)
                     Exit For
                 End If
             End If
@@ -178,7 +178,7 @@ Partial Public Class frmCooHorizontales
 
         ' The horizon row is cleared for first-period columns past azGbis. azG = 250 and azGbis =
         ' 220 start the clearing at column 5.
-        For j = CInt((azG - azGbis) / 10) + 2 To nbG + 1
+        For j = Math.Max(1, CInt((azG - azGbis) / 10) + 2) To nbG + 1
             TBAzi(j, 3).CooY = 0
             TBAzi(j, 3).AziY = "     --     "
         Next j
@@ -189,7 +189,7 @@ Partial Public Class frmCooHorizontales
 
         For j = 1 To NColAzi
             If TBAzi(j, 1).Azi = "     *     " Then
-                For n = 1 To upTBAzi - 3
+                For n = 3 To upTBAzi
                     TBAzi(j, n).AziY = "     *     "
                 Next n
             End If
@@ -216,6 +216,7 @@ Partial Public Class frmCooHorizontales
         Dim NbCX As Integer = CInt((azG - azD) / 10) + 1
         '___________________________________________courbe de gauche____________________________________________________
 
+        FlagCourbeInverse = False
         If upTA <> 0 Then
             For i = 0 To upTA - 1
                 x1 = TA(i).X
@@ -341,7 +342,7 @@ Partial Public Class frmCooHorizontales
                                     If x1 >= xa Then
                                         If CX >= xa Then
                                             Pent = Math.Atan((ya - y1) / (x1 - xa))
-                                            pent1 = Math.Atan((CY - y1) / (x1 - xa))
+                                            pent1 = Math.Atan((CY - y1) / (x1 - CX))
                                             If pent1 < Pent Then
                                                 TBAzi(j, j1).CooY = 0
                                                 TBAzi(j, j1).AziY = "     --     "
@@ -590,13 +591,13 @@ Partial Public Class frmCooHorizontales
                         DAzi(j, n).R = d12
                         DAzi(j, n).X = TBAzi(j, 4).CooX - d12 / 2
                         DAzi(j, n).Y = TBAzi(j, i).CooY + d12 / 2
-                        If TBAzi(j, 4).CooY = 0 And TBAzi(j, i).CooY = 0 Then DAzi(j, n).Y = -HauteurTable * 3
+                        If TBAzi(j, i).CooY = 0 Then DAzi(j, n).Y = -HauteurTable * 3
                     End If
                     If TBAzi(1, i - 3).Aa / 10 - Math.Truncate(TBAzi(1, i - 3).Aa / 10) = 0 Then
                         DAzi(j, n).R = d10
                         DAzi(j, n).X = TBAzi(j, 4).CooX - d10 / 2
                         DAzi(j, n).Y = TBAzi(j, i).CooY + d10 / 2
-                        If TBAzi(j, 4).CooY = 0 And TBAzi(j, i).CooY = 0 Then DAzi(j, n).Y = -HauteurTable * 3
+                        If TBAzi(j, i).CooY = 0 And (i > 3 Or TBAzi(j, 4).CooY = 0) Then DAzi(j, n).Y = -HauteurTable * 3
                     End If
                 Next j
                 n = n + 1

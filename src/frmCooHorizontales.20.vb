@@ -264,6 +264,7 @@ Serie0: 'angle plafond
             ReDim TiDHaut(3, upTiDHaut)
 
             For AA = 2 To NColHaut
+                B1 = 0 : B2 = 0
                 For BB = 0 To Ecart + 1
                     If TBHt(AA, BB).HtY <> "     --     " Then
                         B1 = BB
@@ -350,6 +351,11 @@ Serie0: 'angle plafond
                         End If
                     End If
                 Next
+                If flag = True Then
+                    B2 = Ecart + 1
+                    flag = False
+                    C = Ecart + 2
+                End If
                 BB = CInt((B2 + B1) / 2)
 
                 TiDHaut(1, AA).Titre = "+ " & (AA - 1) * 10 & "°"
@@ -456,6 +462,7 @@ Serie0: 'angle plafond
         '-----------------------
 
 
+        FlagCourbeInverse = False
         If upTA <> 0 Then
 
             ' TA, TG and TG2 are read as chains of segments from point A to A + 1. A point at (0,
@@ -476,8 +483,7 @@ Serie0: 'angle plafond
 
                     'For B, AA and BB are the TBHt coordinates to filter
                     For C = 1 To NColHaut Step 1
-                        ' This reads the flag as it was before this call. It is reset and
-                        ' recomputed from TG just below.
+                        ' The flag is reset before this pass and recomputed from TG just below.
                         If FlagCourbeInverse = False Then
                             ' The curves are in plate-centre coordinates. In style-droit mode the
                             ' table holds style-relative values, so they are moved by +Dltx and
@@ -613,7 +619,7 @@ Serie0: 'angle plafond
                                             'calcule l'azimut de la droite "Laplace"
                                             PenteDroit = Math.Atan((yBa - yHa) / (xD - xG))
                                             'calcule l'azimut de la droite En Court TA.
-                                            PenteGauche = Math.Atan((Y10 - yHa) / (xD - xG))
+                                            PenteGauche = Math.Atan((Y10 - yHa) / (xD - X10))
                                             If PenteGauche < PenteDroit Then
                                                 TBHt(C, B).CooY = 0 : TBHt(C, B).HtY = "     --     " ' Nothing
                                             End If

@@ -8,7 +8,7 @@ Partial Public Class frmCooHorizontales
     '/////////2 PLAGES D'HORAIRE/cas9/Matin/Style unique/Nord/36<L<66°/////
     Private Sub NORDmatin_2Plages_HAUTEURdessin_cas9()
         ' Fills DHaut with one marker per kept TBHt cell for the first range (rows 0 to Plage1)
-        ' and the second range (rows Plage1 + 3 to upTBHt - 1), then shifts the W, M and T titles
+        ' and the second range (rows Plage1 + 2 to upTBHt - 1), then shifts the W, M and T titles
         ' by their text length.
         Dim i As Integer, n As Integer, azI As Single
         Dim nW As Integer, nM As Integer, uL As Integer
@@ -140,8 +140,8 @@ Partial Public Class frmCooHorizontales
         'nA--------------------------------------------
         'nD--F84--------------
         If optXYStyleDroit.Checked = True Then
-            ' Rows Plage1 + 1 and Plage1 + 2 get no marker and do not advance n.
-            For i = Plage1 + 3 To upTBHt - 1
+            ' Row Plage1 + 1 gets no marker and does not advance n.
+            For i = Plage1 + 2 To upTBHt - 1
                 For nW = 1 To NColHaut 'lignes de Midi à Midi
                     If TBHt(nW, i).HtY <> "     --     " Then
                         '   '//////enregistrement //tout Petits\Points////////////
@@ -174,7 +174,7 @@ Partial Public Class frmCooHorizontales
         End If
         'nD--F84--------------
         If optXYCentre.Checked = True Then
-            For i = Plage1 + 3 To upTBHt - 1
+            For i = Plage1 + 2 To upTBHt - 1
                 For nM = 1 To NColHaut 'lignes de Midi à Midi
                     If TBHt(nM, i).HtY <> "     --     " Then
                         '//////enreg //tout Petits\Points////////////
@@ -299,7 +299,7 @@ Partial Public Class frmCooHorizontales
         Tx1 = azG2
         Tx2 = azD2
         Tx3 = "°Ouest"
-        If azG2 = 180 Then Tx3 = "°Nord"
+        If azD2 = 180 Then Tx3 = "°Nord"
         'nx------------------------------------------------
         Dim Dx1 As Double = XminPlage - 0.01 - xSd
         Dim Dx3 As Double = XmaxPlage + 0.01 - xSd
@@ -353,15 +353,15 @@ Partial Public Class frmCooHorizontales
         nD = Math.Round(azG / 10) * 10
         nG = Math.Round(azG2 / 10) * 10
         ' West lines, one separator column, then East lines: NbLsEst = 4 and NbLsOuest = 3 give 10
-        ' columns; TBAzi has only 19 columns, so a larger count raises an index error.
+        ' columns; TBAzi takes 19 columns, or NColAzi when larger.
         NColAzi = NbLsEst + 1 + (NbLsOuest + 1) + 1
         upTBAzi = LHtMax + 4
         ' Titles are kept in row 1 only.
-        ReDim TBAzi(19, upTBAzi)
-        ReDim TDAzi(19, 1)
+        ReDim TBAzi(Math.Max(19, NColAzi), upTBAzi)
+        ReDim TDAzi(Math.Max(19, NColAzi), 1)
         Angle = nG
         For j = 1 To NbLsEst + 1
-            TBAzi(j, 1).Aa = Angle
+            TBAzi(j, 1).Aa = nG
             txDir1 = "° Ouest"
             txAbr = "°O."
             Angle = nG
@@ -490,7 +490,7 @@ Partial Public Class frmCooHorizontales
                     upTBAzi = L1 + 2
                     ' Preserve keeps the rows already filled and can only resize this last
                     ' dimension.
-                    ReDim Preserve TBAzi(19, upTBAzi)
+                    ReDim Preserve TBAzi(UBound(TBAzi, 1), upTBAzi)
                     Exit For
                 End If
             End If
@@ -498,7 +498,7 @@ Partial Public Class frmCooHorizontales
         Next
 
         '//Efface les mesures en dessous de l'horizontale---------------------
-        For j = (CInt((azG - azGbis) / 10) + 2) To NbLsEst + 1
+        For j = Math.Max(1, CInt((azG - azGbis) / 10) + 2) To NbLsEst + 1
             TBAzi(j, 3).CooY = 0
             TBAzi(j, 3).AziY = "     --     "
         Next
@@ -510,7 +510,7 @@ Partial Public Class frmCooHorizontales
             ' Only the separator column carries the star text, and it is copied into every height
             ' row.
             If TBAzi(j, 1).Azi = "     *     " Then
-                For L2 = 1 To upTBAzi - 3
+                For L2 = 3 To upTBAzi
                     TBAzi(j, L2).AziY = "     *     "
                 Next
             End If

@@ -79,7 +79,7 @@ Partial Public Class frmCooHorizontales
             Module1.TBHt(1, J).HtX = Format(Pt, "#0.0000")
 
             If optXYStyleDroit.Checked = True Then
-                If Module1.TBAzi(I, 4).CooX < (-DistBG) Then
+                If Module1.TBHt(1, J).CooX < (-DistBG) Then
                     Module1.TBHt(1, J).Azi = vbNullString
                     Module1.TBHt(1, J).Aa = Nothing
                     Module1.TBHt(1, J).Coté = Nothing
@@ -91,7 +91,7 @@ Partial Public Class frmCooHorizontales
             End If
 
             If optXYCentre.Checked = True Then
-                If Module1.TBAzi(I, 4).CooX <= (-DistBG - Dltx) Then
+                If Module1.TBHt(1, J).CooX <= (-DistBG - Dltx) Then
                     Module1.TBHt(1, J).Azi = vbNullString
                     Module1.TBHt(1, J).Aa = Nothing
                     Module1.TBHt(1, J).Coté = Nothing
@@ -233,6 +233,7 @@ Partial Public Class frmCooHorizontales
             For I = 2 To Module2.NColHaut
 
                 ' In this row, K is the first visible column of the first range and L is the last.
+                K = 0 : L = 0
                 For J = 0 To NAzimutBD2 - NAzimutBG2 + 1
 
                     If Not Module1.TBHt(I, J).HtY = "     --     " Then
@@ -286,6 +287,7 @@ Partial Public Class frmCooHorizontales
 
                 Next
 
+                L = K
                 For J = NAzimutBD2 - NAzimutBG2 + 3 To Module1.upTBHt
 
                     If Not Module1.TBHt(I, J).HtY = "     --     " Then
@@ -323,6 +325,7 @@ Partial Public Class frmCooHorizontales
 
             For I = 2 To Module2.NColHaut
 
+                Flag = False
                 For J = 0 To NAzimutBD2 - NAzimutBG2 + 1
 
 
@@ -349,6 +352,12 @@ Partial Public Class frmCooHorizontales
                     End If
 
                 Next
+
+                If Flag Then
+                    L = NAzimutBD2 - NAzimutBG2 + 1
+                    N = L + 1
+                    Flag = False
+                End If
 
                 ' CInt rounds halves to even. Example: K = 5, L = 20 gives CInt(12.5) = 12.
                 J = CInt((L + K) / 2)
@@ -411,6 +420,7 @@ Partial Public Class frmCooHorizontales
 
                 Next
 
+                L = K
                 For J = NAzimutBD2 - NAzimutBG2 + 3 To Module1.upTBHt
 
                     If Not Module1.TBHt(I, J).HtY = "     --     " Then
@@ -505,8 +515,8 @@ Partial Public Class frmCooHorizontales
                         Module1.TBHt(I, J).HtY = "     --     " 'efface point
                     End If
                     If Pt1 < Décembre2X Then
-                        Module1.TBAzi(I, J).CooY = 0
-                        Module1.TBAzi(I, J).AziY = "     --     " 'efface point
+                        Module1.TBHt(I, J).CooY = 0
+                        Module1.TBHt(I, J).HtY = "     --     " 'efface point
                     End If
 
 Suite1:
@@ -791,7 +801,7 @@ Suite2:
                     For I = 1 To Module2.NColHaut
 
                         If optXYStyleDroit.Checked = True Then
-                            Pt1 = Module1.TBHt(1, J).CooX + Dltx
+                            Pt1 = Module1.TBHt(1, J).CooX - Dltx
                             Pt2 = Module1.TBHt(I, J).CooY - Dlty
                         End If
 
@@ -874,13 +884,13 @@ Suite2:
 
         End If
 
-        ' Row cleanup. If the row starts with a point in column 0 and one of columns 1 to 3 is
+        ' Row cleanup. If the row starts with a point in column 1 and one of columns 1 to 3 is
         ' blanked, the column just before that blank is blanked as well.
         For I = 1 To Module2.NColHaut
 
             For J = 0 To 2
 
-                If Not Module1.TBHt(I, 0).CooY = 0 Then
+                If Not Module1.TBHt(I, 1).CooY = 0 Then
                     If Module1.TBHt(I, J + 1).HtY = "     --     " Then
                         Module1.TBHt(I, J).HtY = "     --     "
                         Exit For
@@ -912,7 +922,7 @@ Suite2:
 
 
                 If optXYStyleDroit.Checked = True Then
-                    Pt1 = Module1.TBHt(1, J).CooX + Dltx
+                    Pt1 = Module1.TBHt(1, J).CooX - Dltx
                     Pt2 = Module1.TBHt(I, J).CooY - Dlty
                 End If
 

@@ -156,10 +156,10 @@ Partial Public Class frmCooHorizontales
 		'-------------------------------------------------------------------
 		If optXYStyleDroit.Checked = True Then
 
-			' Rows Plage1 + 1 and Plage1 + 2 are skipped and f does not advance for them. The
-			' second range therefore follows straight after the first, and both together fill
-			' upTBHt - 2 rows, within upDHaut.
-			For a = Plage1 + 3 To upTBHt - 1
+			' Row Plage1 + 1 is skipped and f does not advance for it. The second range therefore
+			' follows straight after the first, and both together fill upTBHt - 1 rows, within
+			' upDHaut.
+			For a = Plage1 + 2 To upTBHt - 1
 				For c = 1 To NColHaut
 					'On teste pour ne pas créer de coordonnees lorsqu'il  n'y pas d'info à afficher
 					'----------------------------------------------------
@@ -201,7 +201,7 @@ Partial Public Class frmCooHorizontales
 
 		If optXYCentre.Checked = True Then
 
-			For a = Plage1 + 3 To upTBHt - 1
+			For a = Plage1 + 2 To upTBHt - 1
 				For c = 1 To NColHaut
 					'On teste pour ne pas créer de coordonnees lorsqu'il  n'y pas d'info à afficher
 					'----------------------------------------------------
@@ -431,8 +431,8 @@ Partial Public Class frmCooHorizontales
 		upTBAzi = (LHtMax + 4)
 
 		'Redimensionner le tableau des heures et des azimuts
-		ReDim TBAzi(0 To 19, 0 To upTBAzi)
-		ReDim TDAzi(0 To 19, 0 To 1)
+		ReDim TBAzi(0 To Math.Max(19, NColAzi), 0 To upTBAzi)
+		ReDim TDAzi(0 To Math.Max(19, NColAzi), 0 To 1)
 		'----------------------------------------------------------------
 		'Calcul des Limites Azimuts
 		'----------------------------------------------------------------
@@ -442,10 +442,8 @@ Partial Public Class frmCooHorizontales
 		Dim X_ombre As Double
 		'---------------------------------------------------------------------
 		For i = 1 To NColJuin
-			' Angle still holds the value from the previous pass here, so column i gets the angle
-			' of column i - 1. Column 1 gets the direct-zone limit from the caller, and TBAzi(1,
-			' 1).Aa is overwritten with 1 further down.
-			TBAzi(i, 1).Aa = Angle
+			' TBAzi(1, 1).Aa is overwritten with 1 further down.
+			TBAzi(i, 1).Aa = nD
 			text1 = "° Est"
 			text2 = "°E."
 			'-------------------------------------------------------------------
@@ -596,7 +594,7 @@ Partial Public Class frmCooHorizontales
 					' the last one. upTBAzi becomes A + 2, which equals the current P, so the
 					' first row found empty is kept as the last row.
 					upTBAzi = (A + 2)
-					ReDim Preserve TBAzi(0 To 19, 0 To upTBAzi)
+					ReDim Preserve TBAzi(0 To UBound(TBAzi, 1), 0 To upTBAzi)
 					Exit For
 				End If
 			End If
@@ -607,7 +605,7 @@ Partial Public Class frmCooHorizontales
 		'Par rapport à son notoque
 		'================================================================================
 
-		For i = CInt((azG - azGbis) / 10) + 2 To NColJuin
+		For i = Math.Max(1, CInt((azG - azGbis) / 10) + 2) To NColJuin
 			TBAzi(i, 3).CooY = 0
 			TBAzi(i, 3).AziY = "     --     "
 		Next i
@@ -620,7 +618,7 @@ Partial Public Class frmCooHorizontales
 		'--------------------------------------------------------------------------------
 		For i = 1 To NColAzi
 			If TBAzi(i, 1).Azi = "     *     " Then
-				For P = 1 To (upTBAzi - 3)
+				For P = 3 To upTBAzi
 					TBAzi(i, P).AziY = "     *     "
 				Next P
 			End If

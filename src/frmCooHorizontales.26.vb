@@ -158,7 +158,7 @@ Partial Public Class frmCooHorizontales
         'PLAGE 2 EN BLEU sans ECHELLE PRECISION DES HEURES   1/4h       MINUTES
         If optXYStyleDroit.Checked = True Then
 
-            For i1 = Plage1 + 3 To upTBHt - 1 Step 1
+            For i1 = Plage1 + 2 To upTBHt - 1 Step 1
 
                 For CNTR = 1 To NColHaut
 
@@ -196,7 +196,7 @@ Partial Public Class frmCooHorizontales
 
         If optXYCentre.Checked = True Then
 
-            For i1 = Plage1 + 3 To upTBHt - 1 Step 1
+            For i1 = Plage1 + 2 To upTBHt - 1 Step 1
 
                 For CNTR = 1 To NColHaut
 
@@ -718,11 +718,11 @@ Partial Public Class frmCooHorizontales
         Dim CadranI As Integer
 
         Dim Intervalle As Integer  ' l'intervalle
-        ' CInt and Round both round halves to even. Example: azG = 25 and azD = 50 give Intervalle
-        ' = CInt(7.5) = 8 and NColAzi = 9. nG = Round(2.5) × 10 = 20, so columns run from 20° west
-        ' to 60° east, past azD; columns beyond the table edges are blanked below.
+        ' CInt rounds halves to even and Floor rounds down. Example: azG = 25 and azD = 50 give
+        ' Intervalle = CInt(7.5) = 8 and NColAzi = 9. nG = Floor(2.5) × 10 = 20, so columns run from
+        ' 20° west to 60° east, past azD; columns beyond the table edges are blanked below.
         Intervalle = CInt((azG + azD) / 10)   '10 par 10 10°=2U...  20 par 20 20°=4U... 
-        nG = CInt(Round(azG / 10) * 10)
+        nG = CInt(Floor(azG / 10) * 10)
         NColAzi = Intervalle + 1   ' NColAzi = Nombre de lignes de cadran Azimut
 
 
@@ -834,7 +834,7 @@ Partial Public Class frmCooHorizontales
         ' A last column still on the negative x side is cleared over every kept row. A blanked
         ' column has CooX 0 and is not cleared here.
         If TBAzi(NColAzi, 4).CooX < 0 Then
-            For CadranI = 1 To upTBAzi - 3 Step 1
+            For CadranI = 1 To upTBAzi - 1 Step 1
                 TDAzi(NColAzi, 1).Titre = Nothing
                 TBAzi(NColAzi, CadranI).CooY = Nothing
                 TBAzi(NColAzi, CadranI).AziY = "     --     "

@@ -351,12 +351,14 @@ Partial Class frmCooHorizontales
                     DAzi(row, NRows).X = TBAzi(row, 4).CooX - epaisseurTrait2 / 2
                     DAzi(row, NRows).Y = TBAzi(row, NColumns).CooY + epaisseurTrait2 / 2
                     If TBAzi(row, 4).CooY = 0 And TBAzi(row, NColumns).CooY = 0 Then DAzi(row, NRows).Y = -(HauteurTable * 3)
+                    If TBAzi(row, NColumns).CooY = 0 Then DAzi(row, NRows).X = -(LargeurTable * 3)
                 End If
                 If TBAzi(1, NColumns - 3).Aa / 10 - Math.Truncate(TBAzi(1, NColumns - 3).Aa / 10) = 0 Then
                     DAzi(row, NRows).R = epaisseurTrait4
                     DAzi(row, NRows).X = TBAzi(row, 4).CooX - epaisseurTrait4 / 2
                     DAzi(row, NRows).Y = TBAzi(row, NColumns).CooY + epaisseurTrait4 / 2
                     If TBAzi(row, 4).CooY = 0 And TBAzi(row, NColumns).CooY = 0 Then DAzi(row, NRows).Y = -(HauteurTable * 3)
+                    If NColumns > 3 And TBAzi(row, NColumns).CooY = 0 Then DAzi(row, NRows).X = -(LargeurTable * 3)
                 End If
             Next row
             NRows = NRows + 1
@@ -389,8 +391,8 @@ Partial Class frmCooHorizontales
             If A = 0 Then TDAzi(row, 1).Titre = Nothing : TDAzi(row, 1).pAzX = 0 : TDAzi(row, 1).pAzY = 0
         Next row
 
-        If Latitude > 859.4366926962357 Then
-            If TBAzi(1, 3).CooY = 0 And TDAzi(row, 1).Titre = Nothing Then
+        If Latitude > 15 * JP_DDR Then
+            If TBAzi(1, 3).CooY = 0 And TDAzi(1, 1).Titre = Nothing Then
                 W = Len(L)
                 DHt0Interval = W
                 TDAzi(1, 1).Titre = L
@@ -426,7 +428,7 @@ Partial Class frmCooHorizontales
         NColHaut = CInt(Fix(LHtMax / 10)) + 1
         ' Points whose Y is below -LimiteHt are blanked further down.
         LimiteHt = HauteurTable - DistBH
-        upTBHt = nD
+        upTBHt = nD - 1
         ReDim TBHt(NColHaut + 1, upTBHt)
         For NRows = 1 To NColHaut
             TBHt(1, NRows).Hteur = TEAB & (NRows - 1) * 10 & TEPB
@@ -495,6 +497,7 @@ Partial Class frmCooHorizontales
 
         ' Labels start at row 2 because row 1, the 0° line, has only zero Y values.
         For NRows = 2 To NColHaut
+            PA = 0 : PB = 0
             For NColumns = 0 To upTBHt
                 If TBHt(NRows, NColumns).HtY <> "     --     " Then PA = NColumns : Exit For
             Next NColumns

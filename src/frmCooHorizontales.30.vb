@@ -655,10 +655,10 @@ Partial Public Class frmCooHorizontales
         Dim Tp As String, Tx As String
         Dim CoordY As Double, CoordYbis As Double
 
-        ' CInt also rounds halves to even. For example, azG 47 and azD 28 give 7.5, so 8 steps; nG
-        ' is then 50.
+        ' CInt rounds halves to even. For example, azG 47 and azD 28 give 7.5, so 8 steps; nG
+        ' is then 40, not above azG.
         NbAzi = CInt((azG + azD) / 10)
-        nG = CInt(Math.Round(azG / 10) * 10)
+        nG = CInt(Math.Floor(azG / 10) * 10)
         NColAzi = NbAzi + 1
 
         upTBAzi = LHtMax + 4
@@ -781,8 +781,8 @@ Partial Public Class frmCooHorizontales
         If TBAzi(NColAzi, 4).CooX < 0 Then
 
             ' When the last column lands left of the origin, its title is removed. The CooY values
-            ' in rows 1 to upTBAzi - 3 are also blanked.
-            For co = 1 To upTBAzi - 3
+            ' in rows 3 to upTBAzi are also blanked.
+            For co = 3 To upTBAzi
                 TDAzi(NColAzi, 1).Titre = Nothing
                 TBAzi(NColAzi, co).CooY = 0
                 TBAzi(NColAzi, co).AziY = "     --     "

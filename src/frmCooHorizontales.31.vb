@@ -305,11 +305,11 @@ Partial Public Class frmCooHorizontales
                 If (TBAzi(1, i - 3).Aa / 10 - Fix(TBAzi(1, i - 3).Aa / 10)) = 0.5 Then
                     DAzi(j, nt).R = diam40
                     ' These branches reset X from CooX, replacing the X set above for a hidden
-                    ' point. Here only Y is moved, and only when both row 4 and row i have CooY =
-                    ' 0.
+                    ' point, so a hidden point is moved off through Y. At 0° (row 3) every Y is 0,
+                    ' so there row 4 must be 0 as well.
                     DAzi(j, nt).X = TBAzi(j, 4).CooX - (diam40 / 2)
                     DAzi(j, nt).Y = TBAzi(j, i).CooY + (diam40 / 2)
-                    If TBAzi(j, 4).CooY = 0 And TBAzi(j, i).CooY = 0 Then
+                    If TBAzi(j, i).CooY = 0 Then
                         DAzi(j, nt).Y = -(HauteurTable * 3)
                     End If
                 End If
@@ -317,7 +317,7 @@ Partial Public Class frmCooHorizontales
                     DAzi(j, nt).R = diam50
                     DAzi(j, nt).X = TBAzi(j, 4).CooX - (diam50 / 2)
                     DAzi(j, nt).Y = TBAzi(j, i).CooY + (diam50 / 2)
-                    If TBAzi(j, 4).CooY = 0 And TBAzi(j, i).CooY = 0 Then
+                    If TBAzi(j, i).CooY = 0 And (i > 3 Or TBAzi(j, 4).CooY = 0) Then
                         DAzi(j, nt).Y = -(HauteurTable * 3)
                     End If
                 End If
@@ -354,8 +354,8 @@ Partial Public Class frmCooHorizontales
                 TDAzi(j, 1).pAzX = 0 : TDAzi(j, 1).pAzY = 0
             End If
         Next j
-        If Latitude > 859.4366926962357 Then
-            If TBAzi(1, 3).CooY = 0 And TDAzi(j, 1).Titre = vbNullString Then
+        If Latitude > 15 * JP_DDR Then
+            If TBAzi(1, 3).CooY = 0 And TDAzi(1, 1).Titre = vbNullString Then
                 l = Len(Titre)
                 dTitre = l
                 TDAzi(1, 1).Titre = Titre
@@ -378,9 +378,9 @@ Partial Public Class frmCooHorizontales
         Dim mi, ma As Integer
 
         Unite = "Ht. = " : Litre = "°"
-        ' CInt rounds a .5 tie to the nearest even integer. Rows run 0 to nD, one degree apart,
-        ' going down from azG. For example azG = 40 and azD = 50 give nD = 91 and angles 40 down
-        ' to -51.
+        ' CInt rounds a .5 tie to the nearest even integer. Rows run 0 to nD - 1, one degree
+        ' apart, going down from azG. For example azG = 40 and azD = 50 give nD = 91 and angles 40
+        ' down to -50.
         nD = CInt(azG + azD) + 1
 
         à = 0
@@ -389,7 +389,7 @@ Partial Public Class frmCooHorizontales
         NColHaut = CInt(Fix(LHtMax / 10)) + 1
         LimiteHt = HauteurTable - DistBH
 
-        upTBHt = nD : ReDim TBHt(NColHaut + 1, upTBHt)
+        upTBHt = nD - 1 : ReDim TBHt(NColHaut + 1, upTBHt)
         For j = 1 To NColHaut
             ' Altitude captions go in column 1, rows 1 to NColHaut, beside the azimuth data of
             ' column 1 filled below.
@@ -450,6 +450,7 @@ Partial Public Class frmCooHorizontales
 
         upTiDHaut = NColHaut : ReDim TiDHaut(1, upTiDHaut)
         For j = 2 To NColHaut
+            mi = 0 : ma = 0
             For i = 0 To upTBHt
                 ' mi and ma are the first and last visible rows of the column.
                 If TBHt(j, i).HtY <> "     --     " Then

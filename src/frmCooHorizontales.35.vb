@@ -70,7 +70,7 @@ Partial Public Class frmCooHorizontales
                                     End If
                                 End If
                                 If yA < yB Then
-                                    If yC > yA Then
+                                    If yC > yB Then
                                         TBAzi(cl, cH).CooY = 0
                                         TBAzi(cl, cH).AziY = "     --     "
                                     End If
@@ -456,13 +456,13 @@ Partial Public Class frmCooHorizontales
                         DAzi(cl, pC).R = baseGr
                         DAzi(cl, pC).X = TBAzi(cl, 4).CooX - (baseGr / 2)
                         DAzi(cl, pC).Y = TBAzi(cl, cH).CooY + (baseGr / 2)
-                        If TBAzi(cl, 4).CooY = 0 And TBAzi(cl, cH).CooY = 0 Then DAzi(cl, pC).Y = -HauteurTable * 3
+                        If TBAzi(cl, cH).CooY = 0 Then DAzi(cl, pC).Y = -HauteurTable * 3
                     End If
                     If TBAzi(1, cH - 3).Aa / 10 - Fix(TBAzi(1, cH - 3).Aa / 10) = 0 Then
                         DAzi(cl, pC).R = base
                         DAzi(cl, pC).X = TBAzi(cl, 4).CooX - (base / 2)
                         DAzi(cl, pC).Y = TBAzi(cl, cH).CooY + (base / 2)
-                        If TBAzi(cl, 4).CooY = 0 And TBAzi(cl, cH).CooY = 0 Then DAzi(cl, pC).Y = -HauteurTable * 3
+                        If TBAzi(cl, cH).CooY = 0 And (cH > 3 Or TBAzi(cl, 4).CooY = 0) Then DAzi(cl, pC).Y = -HauteurTable * 3
                     End If
                 Next
                 pC = pC + 1
@@ -498,9 +498,8 @@ Partial Public Class frmCooHorizontales
             Next
             'Ajout du Titre de la première coordonnée azimutales si la deuxième est à la limite haute en
             'ISD+
-            If Latitude > 859.4366926962357 Then
-                ' cl holds NColAzi + 1 here, the value the preceding For loop leaves behind.
-                If TBAzi(1, 3).CooY = 0 And TDAzi(cl, 1).Titre = Nothing Then
+            If Latitude > 15 * JP_DDR Then
+                If TBAzi(1, 3).CooY = 0 And TDAzi(1, 1).Titre = Nothing Then
                     I = Len(Titre)
                     t = I
                     TDAzi(1, 1).Titre = Titre
@@ -594,7 +593,7 @@ Partial Public Class frmCooHorizontales
         ' to 60°.
         NColHaut = CInt(Fix(LHtMax / 10)) + 1
         LimiteHt = HauteurTable - DistBH
-        upTBHt = nD
+        upTBHt = nD - 1
         ReDim TBHt(NColHaut + 1, upTBHt)
 
         For cl = 1 To NColHaut

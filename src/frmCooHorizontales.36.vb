@@ -567,7 +567,7 @@ Partial Public Class frmCooHorizontales
         ' = 50. That makes NColAzi = 7 columns, for 50° down to -10°. Column indices stop at 19,
         ' so NColAzi must stay within 19.
         Nc = CInt((azG + azD) / 10.0)
-        nG = CInt(Round(azG / 10.0) * 10.0)
+        nG = CInt(Floor(azG / 10.0) * 10.0)
         NColAzi = Nc + 1
         upTBAzi = LHtMax + 4
         ReDim TBAzi(19, upTBAzi)
@@ -661,7 +661,7 @@ Partial Public Class frmCooHorizontales
         Next
         ' A last column left of the origin is blanked on every row but keeps its CooX in row 4.
         If TBAzi(NColAzi, 4).CooX < 0.0 Then
-            For indexL = 1 To upTBAzi - 3
+            For indexL = 1 To upTBAzi
                 TDAzi(NColAzi, 1).Titre = Nothing
                 TBAzi(NColAzi, indexL).CooY = 0.0
                 TBAzi(NColAzi, indexL).AziY = SoulDroite

@@ -84,9 +84,9 @@ Partial Public Class frmCooHorizontales
 
         '"limites azimuts" construction du tableau des cotes et des aziths selon Azislimites
         NTD = (azG + azD) / 10    'Nombre d'azimuth ext à droite la table   depuis azG
-        ' Math.Round rounds half to even. azG 45 gives 4.5, then 4, then 40, and azG 47 gives 50,
-        ' so the first column may lie above or below azG.
-        nG = (Math.Round(azG / 10)) * 10  'Angle gauche arrondi (d abord à la dizaine inf)
+        ' Math.Floor takes the lower ten. azG 45 gives 4.5, then 4, then 40, and azG 47 gives 40,
+        ' so the first column never lies above azG.
+        nG = (Math.Floor(azG / 10)) * 10  'Angle gauche arrondi (d abord à la dizaine inf)
         Module2.NColAzi = NTD + 1  'Nombre de Rangées de titres Azimuths
 
         upTBAzi = LHtMax + 4   'Nbre de ligne Ht-Az-Tx
@@ -174,7 +174,7 @@ Partial Public Class frmCooHorizontales
 
         'Controle last azimuth gche / ht non accessibles seulement
         If TBAzi(Module2.NColAzi, 4).CooX < 0 Then
-            For Ha = 1 To upTBAzi - 3   'transypostion pour climite table de l7avant derniere colonne
+            For Ha = 1 To upTBAzi   'transypostion pour climite table de l7avant derniere colonne
                 TDAzi(Module2.NColAzi, 1).Titre = Nothing
                 TBAzi(Module2.NColAzi, Ha).CooY = 0
                 TBAzi(Module2.NColAzi, Ha).AziY = "     --     "
@@ -524,7 +524,7 @@ Partial Public Class frmCooHorizontales
                     DAzi(N, Ac).X = TBAzi(N, 4).CooX - Box / 2
                     DAzi(N, Ac).Y = TBAzi(N, Ha).CooY + Box / 2
 
-                    If TBAzi(N, 4).CooY = 0 And TBAzi(N, Ha).CooY = 0 Then   ' ligne des hauteurs limitation de Hauteur inaccessible ?
+                    If TBAzi(N, Ha).CooY = 0 Then   ' ligne des hauteurs limitation de Hauteur inaccessible ?
                         DAzi(N, Ac).Y = -HauteurTable * 3
                     End If
                 End If
@@ -533,7 +533,7 @@ Partial Public Class frmCooHorizontales
                     DAzi(N, Ac).X = TBAzi(N, 4).CooX - BoxCv / 2
                     DAzi(N, Ac).Y = TBAzi(N, Ha).CooY + BoxCv / 2
 
-                    If TBAzi(N, 4).CooY = 0 And TBAzi(N, Ha).CooY = 0 Then   ' ligne des hauteurs limitation de Hauteur inaccessible ?
+                    If TBAzi(N, Ha).CooY = 0 And (Ha > 3 Or TBAzi(N, 4).CooY = 0) Then   ' ligne des hauteurs limitation de Hauteur inaccessible ?
                         DAzi(N, Ac).Y = -HauteurTable * 3
                     End If
                 End If
@@ -567,9 +567,8 @@ Partial Public Class frmCooHorizontales
                 TDAzi(N, 1).Titre = Nothing : TDAzi(N, 1).pAzX = 0 : TDAzi(N, 1).pAzY = 0
             End If
         Next
-        ' N here holds NColAzi + 1, the value the For loop above leaves behind.
-        If Latitude > 859.4366926962357 Then
-            If TBAzi(1, 3).CooY = 0 And TDAzi(N, 1).Titre = Nothing Then
+        If Latitude > 15 * JP_DDR Then
+            If TBAzi(1, 3).CooY = 0 And TDAzi(1, 1).Titre = Nothing Then
                 lT = Len(TAzi)
                 Dim lTx As Single = lT
                 TDAzi(1, 1).Titre = TAzi : TDAzi(1, 1).pAzX = TBAzi(1, 4).CooX - (lTx / 2) * 4 * uTCx : TDAzi(1, 1).pAzY = 0 + 26 * uTCy    ' augmentation de l'écart entre titres et ligne des Az
@@ -597,7 +596,7 @@ Partial Public Class frmCooHorizontales
         Module2.NColHaut = CInt(Fix(LHtMax / 10)) + 1        '+ 1 : Antéhisto absent sur dessin
         LimiteHt = HauteurTable - DistBH 'Dist au PT de la table     
 
-        upTBHt = nD       'nbre de ligneds d azis et coones  avec les deux lignes de titres
+        upTBHt = nD - 1       'nbre de ligneds d azis et coones  avec les deux lignes de titres
         ReDim TBHt(Module2.NColHaut + 1, upTBHt)
 
         'Remplir TBTiHAut
@@ -660,14 +659,15 @@ Partial Public Class frmCooHorizontales
         upTiDHaut = Module2.NColHaut
         ReDim TiDHaut(1, upTiDHaut)
         For Ha = 2 To Module2.NColHaut
+            minHa = 0 : maxHa = 0
             For N = 0 To upTBHt
                 If TBHt(Ha, N).HtY <> "     --     " Then minHa = N : Exit For
             Next
             For N = upTBHt To 0 Step -1
                 If TBHt(Ha, N).HtY <> "     --     " Then maxHa = N : Exit For
             Next
-            ' minHa and maxHa keep the previous column's values when a column has no value. Once
-            ' they are equal, every higher column is skipped and keeps no title.
+            ' minHa and maxHa stay 0 when a column has no value. Once they are equal, every
+            ' higher column is skipped and keeps no title.
             If minHa = maxHa Then Exit For
             ' Assigning to an Integer rounds half to even. For example, (3 + 6) / 2 = 4.5 gives
             ' row 4.

@@ -124,6 +124,7 @@ Partial Public Class frmCooHorizontales
 
         ' With upTG = 0 the TG outline is skipped. Segments run from point iTG to iTG + 1 and are
         ' walked from the last one down.
+        FlagCourbeInverse = False
         If upTG <> 0 Then
             For iTG = upTG - 1 To 0 Step -1
                 'on teste l'existence des points à 0 et donc pas à tracer puis on remonte d'un cran
@@ -159,8 +160,8 @@ Partial Public Class frmCooHorizontales
             Next iTG
         End If
 
-        ' The TG pass above reads FlagCourbeInverse as the previous run left it. It is reset only
-        ' here, before TA is scanned.
+        ' FlagCourbeInverse is reset before the TG pass above and again here, before TA is
+        ' scanned.
         FlagCourbeInverse = False
         For iTG = upTA - 1 To 0 Step -1
             'on teste l'existence des points à 0 et donc pas à tracer puis on remonte d'un cran
@@ -219,7 +220,7 @@ Partial Public Class frmCooHorizontales
                                     If XTGM1 >= XTGa Then
                                         If X >= XTGa Then
                                             angleTG = Math.Atan((YTGa - YTGM1) / (XTGM1 - XTGa))
-                                            angleECK = Math.Atan((Y - YTGM1) / (XTGM1 - XTGa))
+                                            angleECK = Math.Atan((Y - YTGM1) / (XTGM1 - X))
                                             If angleECK < angleTG Then TBAzi(jTG, kTG).CooY = 0 : TBAzi(jTG, kTG).AziY = "     --     "
                                         End If
                                     End If
@@ -337,6 +338,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(kDAz, li).X = TBAzi(kDAz, 4).CooX - d4uTCx / 2
                         DAzi(kDAz, li).Y = TBAzi(kDAz, jDAz).CooY + d4uTCx / 2
                         If TBAzi(kDAz, 4).CooY = 0 And TBAzi(kDAz, jDAz).CooY = 0 Then DAzi(kDAz, li).Y = -(HauteurTable * 3)
+                        If TBAzi(kDAz, jDAz).AziY = "     --     " Then DAzi(kDAz, li).X = -(LargeurTable * 3)
 
                     End If
                     If (TBAzi(1, jDAz - 3).Aa / 10) - Fix(TBAzi(1, jDAz - 3).Aa / 10) = 0 Then
@@ -344,6 +346,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(kDAz, li).X = TBAzi(kDAz, 4).CooX - d5uTCx / 2
                         DAzi(kDAz, li).Y = TBAzi(kDAz, jDAz).CooY + d5uTCx / 2
                         If TBAzi(kDAz, 4).CooY = 0 And TBAzi(kDAz, jDAz).CooY = 0 Then DAzi(kDAz, li).Y = -(HauteurTable * 3)
+                        If TBAzi(kDAz, jDAz).AziY = "     --     " Then DAzi(kDAz, li).X = -(LargeurTable * 3)
                     End If
                 Next kDAz
                 li = li + 1

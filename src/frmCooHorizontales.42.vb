@@ -15,13 +15,13 @@ Partial Public Class frmCooHorizontales
         Dim t, y As Double
         sHt = "Ht. = "
         sAz = "°"
-        ' Example: azG 250 and azD 100 give nD = 151, so rows 0 to 151 cover 152 one-degree steps.
+        ' Example: azG 250 and azD 100 give nD = 151, so rows 0 to 150 cover 151 one-degree steps.
         nD = CInt(azG - azD) + 1
         i = 0
         ' Example: LHtMax 65 gives 7 columns, for altitudes 0° to 60°.
         NColHaut = CInt(Fix(LHtMax / 10)) + 1
         LimiteHt = HauteurTable - DistBH
-        upTBHt = nD
+        upTBHt = nD - 1
         ReDim TBHt(NColHaut + 1, upTBHt)
         For iCol = 1 To NColHaut
             TBHt(1, iCol).Hteur = sHt & (iCol - 1) * 10 & sAz
@@ -116,6 +116,7 @@ Partial Public Class frmCooHorizontales
             ReDim TiDHaut(1, upTiDHaut)
             Dim iHt1, iHt2, iH As Integer
             For iCol = 2 To NColHaut
+                iHt1 = 0 : iHt2 = 0
                 For iHt = 0 To upTBHt
                     If TBHt(iCol, iHt).HtY <> "     --     " Then
                         iHt1 = iHt
@@ -352,7 +353,7 @@ Partial Public Class frmCooHorizontales
                                     If x1 >= x2 Then
                                         If xc >= x2 Then
                                             test = Atan((y2 - y1) / (x1 - x2))
-                                            test2 = Atan((yc - y1) / (x1 - x2))
+                                            test2 = Atan((yc - y1) / (x1 - xc))
                                             If test2 < test Then
                                                 TBHt(k, j).CooY = 0 : TBHt(k, j).HtY = "     --     "
                                             End If
@@ -589,7 +590,7 @@ Partial Public Class frmCooHorizontales
             Next j
             For j = 1 To upTiDHaut
                 ln = Len(TiDHaut(2, j).Titre) : Lt = ln
-                TiDHaut(2, j).X = TiDHaut(2, j).X - (Lt / 2) * 12 * uTCx
+                TiDHaut(2, j).X = TiDHaut(2, j).X - (Lt / 2) * 2 * uTCx
                 TiDHaut(2, j).Y = TiDHaut(2, j).Y + 12 * (uTCx + uTCy) / 2
             Next j
         End If

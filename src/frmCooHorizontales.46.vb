@@ -15,18 +15,18 @@ Partial Public Class frmCooHorizontales
         ' 120, not 130.
         nD = Round((azG2 / 10)) * 10
         nG = Round((azG / 10)) * 10
-        ' This count covers the east columns, one separator column and the west columns. It must
-        ' stay within the 19 columns allocated below.
+        ' This count covers the east columns, one separator column and the west columns. The
+        ' tables below get 19 columns, or NColAzi when larger.
         NColAzi = Azid + 1 + (Azig2 + 1) + 1
 
         upTBAzi = LHtMax + 4
         ' Both dimensions are fixed here. Only the row dimension of TBAzi may be resized later
         ' with Preserve.
-        ReDim TBAzi(19, upTBAzi), TDAzi(19, 1)
+        ReDim TBAzi(Max(19, NColAzi), upTBAzi), TDAzi(Max(19, NColAzi), 1)
 
         Angle = nG
         For k = 1 To Azid + 1
-            TBAzi(k, 1).Aa = Angle
+            TBAzi(k, 1).Aa = nG
             Az = "° Est" : azi = "°E." : Angle = nG : res = Angle
             If Angle = 180 Then Az = "° Sud" : azi = "°S." : res = Angle
             TBAzi(k, 1).Azi = res & Az
@@ -120,7 +120,7 @@ Partial Public Class frmCooHorizontales
             If i > 4 Then
                 If Lim = 0 Then
                     upTBAzi = i + 2
-                    ReDim Preserve TBAzi(19, upTBAzi)
+                    ReDim Preserve TBAzi(UBound(TBAzi, 1), upTBAzi)
                     Exit For
                 End If
             End If
@@ -130,7 +130,7 @@ Partial Public Class frmCooHorizontales
 
         For k = 1 To NColAzi
             If TBAzi(k, 1).Azi = "     *     " Then
-                For t = 1 To upTBAzi - 3
+                For t = 3 To upTBAzi
                     TBAzi(k, t).AziY = "     *     "
                 Next t
             End If
@@ -305,7 +305,7 @@ Partial Public Class frmCooHorizontales
                                 If py >= Ty And py < YT Then
                                     If Tx >= XT Then
                                         If px >= XT Then
-                                            AT = Atan((YT - Ty) / (Tx - XT)) : B = Atan((py - Ty) / (Tx - XT))
+                                            AT = Atan((YT - Ty) / (Tx - XT)) : B = Atan((py - Ty) / (Tx - px))
                                             If B < AT Then TBAzi(i, t).CooY = 0 : TBAzi(i, t).AziY = "     --     "
                                         End If
                                     End If

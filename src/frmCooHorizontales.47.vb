@@ -46,6 +46,9 @@ Partial Public Class frmCooHorizontales
                         If TBAzi(L, 4).CooY = 0 And TBAzi(L, co).CooY = 0 Then
                             DAzi(L, k).Y = -HauteurTable * 3
                         End If
+                        If TBAzi(L, co).AziY = "     --     " Then
+                            DAzi(L, k).X = -LargeurTable * 3
+                        End If
                     End If
 
                     If TBAzi(1, co - 3).Aa / 10 - Truncate(TBAzi(1, co - 3).Aa / 10) = 0 Then
@@ -54,6 +57,9 @@ Partial Public Class frmCooHorizontales
                         DAzi(L, k).Y = TBAzi(L, co).CooY + five / 2
                         If TBAzi(L, 4).CooY = 0 And TBAzi(L, co).CooY = 0 Then
                             DAzi(L, k).Y = -HauteurTable * 3
+                        End If
+                        If TBAzi(L, co).AziY = "     --     " Then
+                            DAzi(L, k).X = -LargeurTable * 3
                         End If
                     End If
 
@@ -105,8 +111,9 @@ Partial Public Class frmCooHorizontales
                     DAzi(L, k).X = TBAzi(L, 4).CooX - two / 2
                     DAzi(L, k).Y = TBAzi(L, co).CooY + two / 2
 
-                    ' This option finds blanked entries by the "--" text in AziY, not by CooY = 0.
-                    If TBAzi(L, co).AziY = "     --     " Then
+                    ' This option finds blanked entries by the "--" text in AziY or by CooY = 0: the
+                    ' horizon lies at -Dlty, not at 0.
+                    If TBAzi(L, co).AziY = "     --     " Or TBAzi(L, co).CooY = 0 Then
                         DAzi(L, k).X = -LargeurTable * 3
                     End If
                     ''cas limite --> 0 ou 0
@@ -114,7 +121,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(L, k).R = four
                         DAzi(L, k).X = TBAzi(L, 4).CooX - four / 2
                         DAzi(L, k).Y = TBAzi(L, co).CooY + four / 2
-                        If TBAzi(L, co).AziY = "     --     " Then
+                        If TBAzi(L, co).AziY = "     --     " Or TBAzi(L, co).CooY = 0 Then
                             DAzi(L, k).X = -LargeurTable * 3
                         End If
 
@@ -127,7 +134,7 @@ Partial Public Class frmCooHorizontales
                         DAzi(L, k).R = five
                         DAzi(L, k).X = TBAzi(L, 4).CooX - five / 2
                         DAzi(L, k).Y = TBAzi(L, co).CooY + five / 2
-                        If TBAzi(L, co).AziY = "     --     " Then
+                        If TBAzi(L, co).AziY = "     --     " Or TBAzi(L, co).CooY = 0 Then
                             DAzi(L, k).X = -LargeurTable * 3
                         End If
 
@@ -252,7 +259,7 @@ Partial Public Class frmCooHorizontales
             If optXYCentre.Checked = True Then
                 ' In centre mode X already includes Dltx, so the left edge moves by the same
                 ' amount.
-                If TBHt(1, L).CooX <= -(DistBG + Dltx) Then
+                If TBHt(1, L).CooX <= -DistBG + Dltx Then
                     TBHt(1, L).Azi = Nothing
                     TBHt(1, L).Aa = 0
                     TBHt(1, L).Coté = 0
@@ -368,6 +375,7 @@ Partial Public Class frmCooHorizontales
 
             For L = 2 To NColHaut  ' 3a 16
                 flagCoupure = False
+                posDebut = 0 : posFin = 0
                 For co = 0 To c + 1
                     If TBHt(L, co).HtY <> "     --     " Then
                         posDebut = co
@@ -429,6 +437,7 @@ Partial Public Class frmCooHorizontales
             ReDim TiDHaut(3, upTiDHaut)
 
             For L = 2 To NColHaut  ' 3a 16
+                posDebut = 0 : posFin = 0
                 For co = 0 To c + 1
                     If TBHt(L, co).HtY <> "     --     " Then
                         posDebut = co

@@ -24,19 +24,19 @@ Partial Public Class frmCooHorizontales
         nD = CInt(Math.Round(azG2 / 10) * 10)
         nG = CInt(Math.Round(azG / 10) * 10)
         ' Left range, then one separator column, then right range. Example: azG=40, azD=120,
-        ' azD2=190, azG2=250 gives 9 + 1 + 7 = 17 columns. It must stay at 19 or less, or the
-        ' ReDim below overflows.
+        ' azD2=190, azG2=250 gives 9 + 1 + 7 = 17 columns. The tables below get 19 columns, or
+        ' NColAzi when larger.
         NColAzi = Diff1 + 1 + (Diff2 + 1) + 1
 
         upTBAzi = LHtMax + 4
         ' Rows are the second index because ReDim Preserve can only resize the last dimension.
         ' That resize happens when the array is trimmed below.
-        ReDim TBAzi(19, upTBAzi)
-        ReDim TDAzi(19, 1)
+        ReDim TBAzi(Math.Max(19, NColAzi), upTBAzi)
+        ReDim TDAzi(Math.Max(19, NColAzi), 1)
         Angle = nG
 
         For j = 1 To Diff1 + 1
-            TBAzi(j, 1).Aa = Angle
+            TBAzi(j, 1).Aa = nG
             czN = "° Est"
             sS = "°E."
             Angle = nG
@@ -151,7 +151,7 @@ Partial Public Class frmCooHorizontales
             If i > 4 Then
                 If Lim = 0 Then
                     upTBAzi = i + 2
-                    ReDim Preserve TBAzi(19, upTBAzi)
+                    ReDim Preserve TBAzi(UBound(TBAzi, 1), upTBAzi)
                     Exit For
                 End If
             End If
@@ -164,7 +164,7 @@ Partial Public Class frmCooHorizontales
         For Q1 = 1 To NColAzi
 
             If TBAzi(Q1, 1).Azi = "     *     " Then
-                For j = 1 To upTBAzi - 3
+                For j = 3 To upTBAzi
                     TBAzi(Q1, j).AziY = "     *     "
                 Next
             End If
@@ -513,6 +513,9 @@ Partial Public Class frmCooHorizontales
                         If TBAzi(Q1, 4).CooY = 0 And TBAzi(Q1, Q2).CooY = 0 Then
                             DAzi(Q1, i).Y = -HauteurTable * 3
                         End If
+                        If TBAzi(Q1, Q2).AziY = "     --     " Then
+                            DAzi(Q1, i).X = -LargeurTable * 3
+                        End If
                     End If
 
                     ' A fraction of 0 means a multiple of 10, including 0°.
@@ -524,6 +527,9 @@ Partial Public Class frmCooHorizontales
 
                         If TBAzi(Q1, 4).CooY = 0 And TBAzi(Q1, Q2).CooY = 0 Then
                             DAzi(Q1, i).Y = -HauteurTable * 3
+                        End If
+                        If TBAzi(Q1, Q2).AziY = "     --     " Then
+                            DAzi(Q1, i).X = -LargeurTable * 3
                         End If
                     End If
 

@@ -145,9 +145,10 @@ Partial Public Class frmCooHorizontales
         'Use: flagAzimut
         Dim dag, NC, hc, Li1 As Integer
         Dim xg, BY As Double
-        ' Both CInt and Math.Round round halves to even. Example: azG=34, azD=47 gives
-        ' dag=CInt(8.1)=8, NColAzi=9 and nG=Round(3.4)*10=30, so the columns run 30, 20, ... -50.
-        dag = CInt((azG + azD) / 10) : nG = CInt(Math.Round(azG / 10) * 10)
+        ' CInt rounds halves to even and Math.Floor takes the lower ten. Example: azG=34, azD=47
+        ' gives dag=CInt(8.1)=8, NColAzi=9 and nG=Floor(3.4)*10=30, so the columns run 30, 20,
+        ' ... -50.
+        dag = CInt((azG + azD) / 10) : nG = CInt(Math.Floor(azG / 10) * 10)
         NColAzi = dag + 1
         '-------------------
         upTBAzi = LHtMax + 4
@@ -237,7 +238,7 @@ Partial Public Class frmCooHorizontales
             'L'azimuth 30° Ouest est le dernier élément du tableau TBAzi(19,n).CooX
             'elle contient obligatoirement la valeur Nothing
             'remarquez l'instruction ajoutée ci-dessous:-----------------------ajout1/5/d19
-            For Li1 = 1 To upTBAzi - 3
+            For Li1 = 1 To upTBAzi
                 TDAzi(NColAzi, 1).Titre = Nothing 'arrive en fin de courbe
                 TBAzi(NColAzi, Li1).CooY = 0 : TBAzi(NColAzi, Li1).AziY = "     --     "
             Next Li1
@@ -464,8 +465,8 @@ Partial Public Class frmCooHorizontales
                 DAzi(k1, k3).X = TBAzi(k1, 4).CooX - rH1 / 2
                 DAzi(k1, k3).Y = TBAzi(k1, k2).CooY + rH1 / 2
                 ' A hidden point is pushed three table widths to the left so it falls outside the
-                ' drawing. The size branches below recompute X and hide by Y only when row 4's
-                ' CooY is also 0.
+                ' drawing. The size branches below recompute X and hide by Y instead, on the 0°
+                ' row only when row 4's CooY is also 0.
                 If TBAzi(k1, k2).CooY = 0 Or TBAzi(k1, k2).CooY = 0 Then
                     DAzi(k1, k3).X = -LargeurTable * 3
                 End If
@@ -474,14 +475,14 @@ Partial Public Class frmCooHorizontales
                     DAzi(k1, k3).R = rH2
                     DAzi(k1, k3).X = TBAzi(k1, 4).CooX - rH2 / 2
                     DAzi(k1, k3).Y = TBAzi(k1, k2).CooY + rH2 / 2
-                    If TBAzi(k1, 4).CooY = 0 And TBAzi(k1, k2).CooY = 0 Then DAzi(k1, k3).Y = -HauteurTable * 3
+                    If TBAzi(k1, k2).CooY = 0 Then DAzi(k1, k3).Y = -HauteurTable * 3
                 End If
                 '------------------------------------------
                 If TBAzi(1, k2 - 3).Aa / 10 - Fix(TBAzi(1, k2 - 3).Aa / 10) = 0 Then
                     DAzi(k1, k3).R = rH3
                     DAzi(k1, k3).X = TBAzi(k1, 4).CooX - rH3 / 2
                     DAzi(k1, k3).Y = TBAzi(k1, k2).CooY + rH3 / 2
-                    If TBAzi(k1, 4).CooY = 0 And TBAzi(k1, k2).CooY = 0 Then DAzi(k1, k3).Y = -HauteurTable * 3
+                    If TBAzi(k1, k2).CooY = 0 And (k2 > 3 Or TBAzi(k1, 4).CooY = 0) Then DAzi(k1, k3).Y = -HauteurTable * 3
                 End If
             Next k1
             k3 = k3 + 1
@@ -511,8 +512,8 @@ Partial Public Class frmCooHorizontales
             End If
         Next
         '2509 140150 '010125
-        If Latitude > 859.4366926962357 Then
-            If TBAzi(1, 3).CooY = 0 And TDAzi(k1, 1).Titre = Nothing Then
+        If Latitude > 15 * JP_DDR Then
+            If TBAzi(1, 3).CooY = 0 And TDAzi(1, 1).Titre = Nothing Then
                 L1 = Len(NAzi) : S4 = L1
                 TDAzi(1, 1).Titre = NAzi : TDAzi(1, 1).pAzX = TBAzi(1, 4).CooX - (S4 / 2) * 4 * uTCx : TDAzi(1, 1).pAzY = 0 + 26 * uTCy
             End If

@@ -446,7 +446,7 @@ Partial Public Class frmCooHorizontales
         NColHaut = CInt(Fix(LHtMax / 10)) + 1
         LimiteHt = HauteurTable - DistBH
 
-        upTBHt = nD
+        upTBHt = nD - 1
         ReDim TBHt(0 To NColHaut + 1, 0 To upTBHt)
         'Chaine et Hauteur
         For j = 1 To NColHaut '(1->nhauteur de tableau de la boucle en hauteur)
@@ -522,6 +522,7 @@ Partial Public Class frmCooHorizontales
         ' Each line from 10° up is labelled at the middle of its first and last visible points.
         ' When these coincide, this line and all higher ones get no label.
         For k = 2 To NColHaut '2
+            kini = 0 : kfin = 0
             For j = 0 To upTBHt
                 If TBHt(k, j).HtY <> "     --     " Then
                     kini = j

@@ -148,10 +148,10 @@ Partial Public Class frmParamCadran
             JH = Int(((System.Math.Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)
             Tx3 = Format(JH, "00")
             If Atab < 0 Then lgHr(i).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-            ' This runs after the negative form and before the positive one. A negative angle
-            ' under 1° is therefore shown unsigned, a positive one still gets "+", and an Atab of
+            ' This runs after the negative form and before the positive one. Only an angle shown
+            ' as 0°00'00'' is written unsigned here, a positive one still gets "+", and an Atab of
             ' exactly 0 gets only this form.
-            If Tx1 = "0" Then lgHr(i).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then lgHr(i).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then lgHr(i).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
             ' Shows tan or cot, whichever lies within -1 to 1.
@@ -190,8 +190,8 @@ Partial Public Class frmParamCadran
 
             ' From here on Atab is a direction from 0 to 360°. The text fields above need the
             ' signed Atan value, so this must stay after them.
-            If Atab < 0 Then Atab = 90 + Atab + 90
             If CH > 180 And Atab > 0 Then Atab = Atab + 180
+            If Atab < 0 Then Atab = 90 + Atab + 90
 
             ' Distance along the hour line to the horizon line. As Atab nears 90° the cosine nears
             ' 0 and the limit grows without bound.

@@ -195,8 +195,8 @@ Partial Public Class frmParamCadran
             'Affichage Azimut horaire
             If Atab < 0 Then lgHr(i).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             ' Of these three lines, the last one that matches wins. A positive angle always gets
-            ' "+", while Tx1 = "0" replaces the "-" of a negative angle under one degree.
-            If Tx1 = "0" Then lgHr(i).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+            ' "+", while only an angle shown as zero loses the "-" of a negative angle.
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then lgHr(i).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Atab > 0 Then lgHr(i).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
             'Affichage Tangente de Azimut horaire
@@ -241,10 +241,9 @@ Partial Public Class frmParamCadran
             If Gisement > 315 And Gisement <= 380 Then lgHr(i).TouC = "H"
 
             '**** Azimut horaire transformé Atab  ---- OBTUS ----
-            If Atab < 0 Then Atab = 90 + Atab + 90
-            ' For hour angles up to 180°, this leaves Atab equal to Gisement. For example, -30
-            ' becomes 150.
             If RapidePlage1 > 180 And Atab > 0 Then Atab = Atab + 180
+            If Atab < 0 Then Atab = 90 + Atab + 90
+            ' This leaves Atab equal to Gisement. For example, -30 becomes 150.
             '*************************************************
             LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (PI / 180)))
             'Calcul declinaison de l'ombre (DecliRd) du style en fonction azimut point repéré (B2)
@@ -506,6 +505,7 @@ Partial Public Class frmParamCadran
                 lgHr(i).Rpt = VB.Format(Report, "#0.0000 ")
             End If
             If Gisement > 270 And Gisement <= 380 Then
+				If Atab <= 0 And Atab >= -45 Then Report = TanAtab * VB.Val(txtReport.Text)
 				If Atab < -45 Then Report = -(1 / TanAtab * VB.Val(txtReport.Text))
 				lgHr(i).Rpt = VB.Format(Report, "#0.0000 ")
 			End If
@@ -521,7 +521,7 @@ Partial Public Class frmParamCadran
 
 			'Affichage Azimut horaire
 			If Atab < 0 Then lgHr(i).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-			If Tx1 = "0" Then lgHr(i).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+			If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then lgHr(i).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 			If Atab > 0 Then lgHr(i).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
 
 			'Affichage Tangente de Azimut horaire

@@ -82,6 +82,15 @@ Partial Public Class frmParamCadran
                 DetSig = False
             End If
 
+            If Math.Abs(Longitude) <= 0.17453292519943278 Then
+                EqHeurePos = mm + ALegpCor
+                Heure = HeureDemandée - EqHeurePos
+            End If
+
+            If Math.Abs(Longitude) > 0.17453292519943278 Then
+                Heure = HeureDemandée - mm
+            End If
+
             '...et mise en DEG
 
             Tx1 = Int(Heure / 15)
@@ -95,15 +104,6 @@ Partial Public Class frmParamCadran
             Tx4 = Int(Tx3)
 
             EqTpHL(i).EqHeure = Tx1 + "h " + Tx2 + "m " + Tx4 + "s"
-
-            If Math.Abs(Longitude) <= 0.17453292519943278 Then
-                EqHeurePos = mm + ALegpCor
-                Heure = HeureDemandée - EqHeurePos
-            End If
-
-            If Math.Abs(Longitude) > 0.17453292519943278 Then
-                Heure = HeureDemandée - mm
-            End If
 
 
             ' When EqHeurePos is exactly zero neither branch runs and EqCorrection keeps its input
@@ -254,6 +254,7 @@ Partial Public Class frmParamCadran
             End If
 
             If Gisement > 270 And Gisement <= 380 Then      ' OK
+                If Atab <= 0 And Atab >= -45 Then Report = TanAtab * Val(txtReport.Text)
                 If Atab < -45 Then Report = -(1 / TanAtab * Val(txtReport.Text))
                 EqTpHL(i).EqRpt = Format(Report, "#0.0000 ")
             End If
@@ -274,8 +275,8 @@ Partial Public Class frmParamCadran
 
             End If
 
-            ' This runs after the negative case, so under 1° the minus sign is dropped.
-            If Tx1 = "0" Then
+            ' This runs after the negative case, so an angle shown as zero loses its minus sign.
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
 
                 EqTpHL(i).EqAhor = "" + Tx1 + ChrW(176) + Tx2 + Chr(39) + Tx3 + "''"
 

@@ -60,11 +60,6 @@ Partial Public Class frmParamCadran
                 flagMoins = False
             End If
             '-------------------------------------------------------------------------------------------------
-            Tx1 = Int(AngHoraireFinal / 15) : Tx2 = Int((AngHoraireFinal - Val(Tx1) * 15) * 4)
-            ' The 1e-8 nudge keeps Int from dropping a second when the product lands just under a
-            ' whole number.
-            Tx3 = ((AngHoraireFinal - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001 : Tx4 = Int(Tx3)
-            EqTpHL(a).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
             ' 0.1745 rad is 10°. Only within ±10° of longitude is the longitude correction
             ' LgCorDeg added to the equation of time.
             If Math.Abs(Longitude) <= 0.17453292519943278 Then
@@ -74,6 +69,11 @@ Partial Public Class frmParamCadran
             If Math.Abs(Longitude) > 0.17453292519943278 Then
                 AngHoraireFinal = HeureDemandée - CorMinM
             End If  'en sexab. corrigé pour lg.quelc
+            Tx1 = Int(AngHoraireFinal / 15) : Tx2 = Int((AngHoraireFinal - Val(Tx1) * 15) * 4)
+            ' The 1e-8 nudge keeps Int from dropping a second when the product lands just under a
+            ' whole number.
+            Tx3 = ((AngHoraireFinal - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001 : Tx4 = Int(Tx3)
+            EqTpHL(a).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
             If CorrectionExcesDeLongitude > 0 Then 'en sexab. corrigé pour lg.quelc
                 ' Example: 1.2° gives 0 h, Int(4.8) = 4 min, (72 - 60) * 4 = 48 s, shown as "+ 04m
                 ' 48s". Whole hours are not part of the text.
@@ -161,15 +161,15 @@ Partial Public Class frmParamCadran
                 Tx1 = Int(Math.Abs(Atab)) : Distorigine = Int((Math.Abs(Atab) - Val(Tx1)) * 60) : Tx2 = Format$(Distorigine, "00")
                 Distorigine = Int(((Math.Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60) : Tx3 = Format$(Distorigine, "00")
                 If Atab < 0 Then EqTpHL(a).EqAhor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-                If Tx1 = "0" Then EqTpHL(a).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+                If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then EqTpHL(a).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 If Atab > 0 Then EqTpHL(a).EqAhor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 ' The tangent or its reciprocal is shown, whichever is at most 1 in magnitude.
                 If Math.Abs(TanAtab) > 1 Then EqTpHL(a).EqTgAHor = Format$(1 / TanAtab, "#0.00000")
                 If Math.Abs(TanAtab) <= 1 Then EqTpHL(a).EqTgAHor = Format$(TanAtab, "#0.00000")
                 ' Atab is remapped onto 0..360° here; the text fields above were already built
                 ' from the unmapped value.
-                If Atab < 0 Then Atab = 90 + Atab + 90
                 If AngHoraireFinal > 180 And Atab > 0 Then Atab = Atab + 180
+                If Atab < 0 Then Atab = 90 + Atab + 90
                 ' Infinite when Atab is 90° or 270° (division by zero gives Infinity), so the
                 ' horizon test cannot mark that line.
                 LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
@@ -270,7 +270,7 @@ Partial Public Class frmParamCadran
                 Tx1 = Int(Math.Abs(Atab)) : Distorigine = Int((Math.Abs(Atab) - Val(Tx1)) * 60) : Tx2 = Format$(Distorigine, "00")
                 Distorigine = Int(((Math.Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60) : Tx3 = Format$(Distorigine, "00")
                 If Atab < 0 Then EqTpHL(a).EqAhor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
-                If Tx1 = "0" Then EqTpHL(a).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
+                If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then EqTpHL(a).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 If Atab > 0 Then EqTpHL(a).EqAhor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 If Math.Abs(TanAtab) > 1 Then EqTpHL(a).EqTgAHor = Format$(1 / TanAtab, "#0.00000")
                 If Math.Abs(TanAtab) <= 1 Then EqTpHL(a).EqTgAHor = Format$(TanAtab, "#0.00000")

@@ -70,14 +70,6 @@ Partial Public Class frmParamCadran
                 CoorHori = -CoorHori
                 SensHori = False
             End If
-            Tx1 = Int(Hdem / 15)
-            Tx2 = Int((Hdem - Val(Tx1) * 15) * 4)
-            ' Seconds of time are the leftover arcminutes minus 15 per minute, times 4. Hdem =
-            ' 47.6 gives 3h 10m 24s. The 1e-8 stops Int from dropping a second when the product
-            ' lands just under a whole number.
-            Tx3 = ((Hdem - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001
-            Tx4 = Int(Tx3)
-            EqTpHL(i).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
             ' 0.1745 rad is 10°. Only within that longitude is the correction FLH added to the
             ' equation of time.
             If Abs(Longitude) <= 0.17453292519943278 Then
@@ -87,6 +79,14 @@ Partial Public Class frmParamCadran
             If Abs(Longitude) > 0.17453292519943278 Then
                 Hdem = HeureDemandée - CoorHori
             End If
+            Tx1 = Int(Hdem / 15)
+            Tx2 = Int((Hdem - Val(Tx1) * 15) * 4)
+            ' Seconds of time are the leftover arcminutes minus 15 per minute, times 4. Hdem =
+            ' 47.6 gives 3h 10m 24s. The 1e-8 stops Int from dropping a second when the product
+            ' lands just under a whole number.
+            Tx3 = ((Hdem - Val(Tx1) * 15) * 60 - Val(Tx2) * 15) * 4 + 0.00000001
+            Tx4 = Int(Tx3)
+            EqTpHL(i).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
             ' When Hori is exactly zero neither branch runs and EqCorrection keeps its input text.
             If Hori > 0 Then
                 Tx1 = Int(Hori / 15)
@@ -225,9 +225,9 @@ Partial Public Class frmParamCadran
                 If Atab < 0 Then
                     EqTpHL(i).EqAhor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 End If
-                ' Order matters here. Angles under 1° are rewritten unsigned, and the next test
+                ' Order matters here. Angles shown as zero are rewritten unsigned, and the next test
                 ' then restores "+" for positive ones only.
-                If Tx1 = "0" Then
+                If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                     EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 End If
                 If Atab > 0 Then
@@ -368,6 +368,9 @@ sasssasa:
                     EqTpHL(i).EqRpt = Format(Report, "#0.0000 ")
                 End If
                 If Gisement > 270 And Gisement <= 380 Then
+                    If Atab <= 0 And Atab >= -45 Then
+                        Report = TanAtab * Val(txtReport.Text)
+                    End If
                     If Atab < -45 Then
                         Report = -(1 / TanAtab * Val(txtReport.Text))
                     End If
@@ -382,7 +385,7 @@ sasssasa:
                 If Atab < 0 Then
                     EqTpHL(i).EqAhor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 End If
-                If Tx1 = "0" Then
+                If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
                     EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
                 End If
                 If Atab > 0 Then

@@ -194,6 +194,7 @@ Partial Public Class frmParamCadran
             End If
 
             If ((Gisement > 270) And (Gisement <= 380)) Then
+                If ((Atab <= 0) And (Atab >= -45)) Then Report = -(TanAtab * Val(txtReport.Text))
                 If (Atab < -45) Then Report = 1 / TanAtab * Val(txtReport.Text)
                 lgHr(i).Rpt = Format(Report, "#0.0000 ")
             End If
@@ -210,9 +211,9 @@ Partial Public Class frmParamCadran
                 lgHr(i).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
 
-            ' Order matters. When Tx1 is "0" (|Atab| below 1), this unsigned text replaces the "-"
+            ' Order matters. For an angle shown as zero, this unsigned text replaces the "-"
             ' form above. For Atab between 0 and 1, the "+" form below replaces it again.
-            If (Tx1 = "0") Then
+            If (Tx1 = "0" And Tx2 = "00" And Tx3 = "00") Then
                 lgHr(i).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
 
@@ -587,7 +588,7 @@ Partial Public Class frmParamCadran
             If (Gisement < 90) Then
                 If ((Atab <= 0) And (Atab <= -45)) Then Report = TanAtab * Val(txtReport.Text)
                 If (Atab > 45) Then Report = -(1 / TanAtab * Val(txtReport.Text))
-                If (Atab > 0) Then Report = -(TanAtab * Val(txtReport.Text))
+                If (Atab > 0 And Atab <= 45) Then Report = -(TanAtab * Val(txtReport.Text))
                 lgHr(i).Rpt = Format(Report, "#0.0000 ")
             End If
 
@@ -604,6 +605,7 @@ Partial Public Class frmParamCadran
             End If
 
             If ((Gisement > 270) And (Gisement <= 380)) Then
+                If ((Atab <= 0) And (Atab >= -45)) Then Report = -(TanAtab * Val(txtReport.Text))
                 If (Atab < -45) Then Report = 1 / TanAtab * Val(txtReport.Text)
                 lgHr(i).Rpt = Format(Report, "#0.0000 ")
             End If
@@ -619,7 +621,7 @@ Partial Public Class frmParamCadran
                 lgHr(i).Ahor = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
 
-            If (Tx1 = "0") Then
+            If (Tx1 = "0" And Tx2 = "00" And Tx3 = "00") Then
                 lgHr(i).Ahor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
 

@@ -53,8 +53,12 @@ Partial Public Class frmParamCadran
                 LiEqT = -LiEqT
                 Posi = False
             End If
-            ' This formats the hour angle left by the previous row; on the first row AriH is still
-            ' 0.
+            'calcul de l'heure légale
+            If Math.Abs(Longitude) <= 0.17453292519943278 Then
+                Lh = LiEqT + LgCorDeg
+                AriH = HeureDemandée - Lh
+            End If
+            If Math.Abs(Longitude) > 0.17453292519943278 Then AriH = HeureDemandée - LiEqT
             Tx1 = Int(AriH / 15)
             ' One degree is 4 minutes of time. The small constant keeps Int from rounding an exact
             ' value down, e.g. 47.5° gives 3h 10m 0s.
@@ -62,12 +66,6 @@ Partial Public Class frmParamCadran
             Tx3 = (((AriH - Val(Tx1) * 15) * 60) - (Val(Tx2) * 15)) * 4 + 0.00000001
             Tx4 = Int(Tx3)
             EqTpHL(a).EqHeure = Tx1 + "h " + Tx2 + "m " + Tx4 + "s"
-            'calcul de l'heure légale
-            If Math.Abs(Longitude) <= 0.17453292519943278 Then
-                Lh = LiEqT + LgCorDeg
-                AriH = HeureDemandée - Lh
-            End If
-            If Math.Abs(Longitude) > 0.17453292519943278 Then AriH = HeureDemandée - LiEqT
             ' When Lh is exactly 0, neither branch runs and EqCorrection keeps its text as read.
             If Lh > 0 Then
                 ' Only minutes and seconds are shown, so whole hours of a correction of 15° or
@@ -171,6 +169,7 @@ Partial Public Class frmParamCadran
                 EqTpHL(a).EqRpt = Format$(Report, "#0.0000 ")
             End If
             If Gisement > 270 And Gisement <= 380 Then
+                If Atab <= 0 And Atab >= -45 Then Report = -(TanAtab * Val(txtReport.Text))
                 If Atab < -45 Then Report = 1 / TanAtab * Val(txtReport.Text)
                 EqTpHL(a).EqRpt = Format$(Report, "#0.0000 ")
             End If
@@ -181,8 +180,8 @@ Partial Public Class frmParamCadran
             Tmp = Int(((Math.Abs(Atab) - Val(Tx1)) * 60 - Val(Tx2)) * 60)       'sauvegarde des secondes
             Tx3 = Format$(Tmp, "00")                        'conversion des secondes en 2 chiffres
             If Atab < 0 Then EqTpHL(a).EqAhor = "-" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
-            ' An angle under 1° is written without a sign.
-            If Tx1 = "0" Then EqTpHL(a).EqAhor = Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
+            ' An angle shown as zero is written without a sign.
+            If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then EqTpHL(a).EqAhor = Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             If Atab > 0 Then EqTpHL(a).EqAhor = "+" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             '     formattage de la tangente axiale
             If Math.Abs(TanAtab) > 1 Then EqTpHL(a).EqTgAHor = Format$(-(1 / TanAtab), "#0.00000")

@@ -77,6 +77,13 @@ Partial Public Class frmParamCadran
                 Correction = -Correction
                 ValBasse = False
             End If
+            If Abs(Longitude) <= 10 * PI / 180 Then
+                d2 = Correction + LgCorDeg
+                HeureDem = HeureDemandée - d2
+            End If
+            If Abs(Longitude) > 10 * PI / 180 Then
+                HeureDem = HeureDemandée - Correction
+            End If
             Tx1 = Int(HeureDem / 15)
             Tx2 = Int((HeureDem - Val(Tx1) * 15) * 4)
             ' The 1e-8 nudge keeps Int from dropping a whole second through rounding. Example:
@@ -85,13 +92,6 @@ Partial Public Class frmParamCadran
             Tx4 = Int(Tx3)
 
             EqTpHL(i).EqHeure = Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
-            If Abs(Longitude) <= 10 * PI / 180 Then
-                d2 = Correction + LgCorDeg
-                HeureDem = HeureDemandée - d2
-            End If
-            If Abs(Longitude) > 10 * PI / 180 Then
-                HeureDem = HeureDemandée - Correction
-            End If
             ' d2 is set only when |Longitude| is 10° or less. Otherwise it stays 0 and neither
             ' branch rewrites the correction text. When d2 is exactly 0, neither branch runs
             ' either.
@@ -211,6 +211,7 @@ Partial Public Class frmParamCadran
                     EqTpHL(i).EqRpt = Format$(Report, "#0.0000 ")
                 End If
                 If Gisement > 270 And Gisement <= 380 Then
+                    If Atab <= 0 And Atab >= -45 Then Report = -(TanAtab * Val(txtReport.Text))
                     If Atab < -45 Then Report = (1 / TanAtab) * Val(txtReport.Text)
                     EqTpHL(i).EqRpt = Format$(Report, "#0.0000 ")
                 End If
@@ -223,9 +224,9 @@ Partial Public Class frmParamCadran
                 Tx3 = Format$(Xx, "00")
 
                 If Atab < 0 Then EqTpHL(i).EqAhor = "-" & Tx1 & "°" & Tx2 & Chr(39) & Tx3 & "''"
-                ' Order matters: this replaces the "-" form for angles under 1°, and the next line
-                ' replaces it again for positive angles. Atab of exactly 0 gives "0°00'00''".
-                If Tx1 = "0" Then EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & Chr(39) & Tx3 & "''"
+                ' Order matters: this replaces the "-" form for an angle shown as zero, and the next
+                ' line replaces it again for positive angles. Atab of exactly 0 gives "0°00'00''".
+                If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & Chr(39) & Tx3 & "''"
                 If Atab > 0 Then EqTpHL(i).EqAhor = "+" & Tx1 & "°" & Tx2 & Chr(39) & Tx3 & "''"
 
                 ' The tangent or its reciprocal is shown, whichever has magnitude 1 or less, with
@@ -324,7 +325,7 @@ Partial Public Class frmParamCadran
                 If Gisement < 90 Then
                     If Atab <= 0 And Atab <= -45 Then Report = TanAtab * Val(txtReport.Text)
                     If Atab > 45 Then Report = -((1 / TanAtab) * Val(txtReport.Text))
-                    If Atab > 0 Then Report = -(TanAtab * Val(txtReport.Text))
+                    If Atab > 0 And Atab <= 45 Then Report = -(TanAtab * Val(txtReport.Text))
                     EqTpHL(i).EqRpt = Format$(Report, "#0.0000 ")
                 End If
                 If Gisement >= 90 And Gisement <= 180 Then
@@ -338,6 +339,7 @@ Partial Public Class frmParamCadran
                     EqTpHL(i).EqRpt = Format$(Report, "#0.0000 ")
                 End If
                 If Gisement > 270 And Gisement <= 380 Then
+                    If Atab <= 0 And Atab >= -45 Then Report = -(TanAtab * Val(txtReport.Text))
                     If Atab < -45 Then Report = (1 / TanAtab) * Val(txtReport.Text)
                     EqTpHL(i).EqRpt = Format$(Report, "#0.0000 ")
                 End If
@@ -348,7 +350,7 @@ Partial Public Class frmParamCadran
                 Tx3 = Format$(Xx, "00")
 
                 If Atab < 0 Then EqTpHL(i).EqAhor = "-" & Tx1 & "°" & Tx2 & Chr(39) & Tx3 & "''"
-                If Tx1 = "0" Then EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & Chr(39) & Tx3 & "''"
+                If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then EqTpHL(i).EqAhor = Tx1 & "°" & Tx2 & Chr(39) & Tx3 & "''"
                 If Atab > 0 Then EqTpHL(i).EqAhor = "+" & Tx1 & "°" & Tx2 & Chr(39) & Tx3 & "''"
 
                 If Abs(TanAtab) > 1 Then EqTpHL(i).EqTgAHor = Format(-(1 / TanAtab), "#0.00000")

@@ -248,14 +248,169 @@ Public Class BonusTests
                                   Assert.Equal("Droites d'azimuts.", c.lblAziHt.Text)
                                   ' From 80° east to 70° west, 10° apart; the south line passes through the centre.
                                   Assert.Equal(18, c.dgAziHt.ColumnCount)
-                                  Assert.Equal({"80° Est", "0° Sud", "70° Ouest"}, {c.dgAziHt.Rows(0).Cells(2).Value, c.dgAziHt.Rows(0).Cells(10).Value, c.dgAziHt.Rows(0).Cells(17).Value})
-                                  Assert.Equal("x= 0,0000", c.dgAziHt.Rows(1).Cells(10).Value)
+                                  Assert.Equal({"80° Est", "0° Sud", "70° Ouest"}, {c.dgAziHt.Rows(0).Cells(1).Value, c.dgAziHt.Rows(0).Cells(9).Value, c.dgAziHt.Rows(0).Cells(16).Value})
+                                  Assert.Equal("x= 0,0000", c.dgAziHt.Rows(1).Cells(9).Value)
                                   c.cmdImprimerAzimut.PerformClick()
                                   c.cmdCalculHt.PerformClick()
                                   Assert.Equal("Courbes de hauteurs.", c.lblAziHt.Text)
                                   Assert.True(c.dgAziHt.RowCount > 100)
                                   c.cmdImprimerHauteurs.PerformClick()
                               End Sub)
+    End Sub
+
+    ''' <summary>Computes the azimuth lines of a wall at 48°S 2°E declining 10° to the given side, on the table that Table frames, with the given origin; the main form is set back to the north after.</summary>
+    Private Shared Function AzimutsSud(côté As String, styleDroit As Boolean) As RenbeFen.frmCooHorizontales
+        Dim f = Calculé()
+        Try
+            Ui.Saisir(f, "48", "2", "10")
+            f.lblNordSud.Text = "Sud" : f.lblEstOuest.Text = côté : f.lblWE.Text = côté
+            f.cmdCalculer.PerformClick()
+            Dim b = RenbeFen.My.Forms.frmBonus
+            b.Show() : b.cmdHauteurAzimut.PerformClick()
+            Dim t = RenbeFen.My.Forms.frmTableParamètres
+            t.optCentre.Checked = True : t.optCentre.PerformClick()
+            t.txtLargeurTab.Text = "0.8" : t.txtHauteurTab.Text = "0.6" : t.txtCentreBG.Text = "0.3" : t.txtCentreBH.Text = "0.05"
+            t.CmdCalculer.PerformClick()
+            Activer(t) : t.cmdQuitter.PerformClick()
+            Dim c = RenbeFen.My.Forms.frmCooHorizontales
+            c.optXYCentre.Checked = Not styleDroit : c.optXYStyleDroit.Checked = styleDroit
+            c.cmdCalculAZi.PerformClick()
+            Return c
+        Finally
+            f.lblNordSud.Text = "Nord"
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub HiddenAzimuthPointsOfASouthernWestWallAreDrawnOffTheTable()
+        Ui.Run(Sub()
+                   Dim c = AzimutsSud("Ouest", styleDroit:=True)
+                   Assert.Equal("De 87° Ouest  à  0°Nord  et  70° Est", c.txtLimitAzi.Text)
+                   ' From 1° up a Y of 0 is a hidden point: its circle lies off the table.
+                   For i = 1 To RenbeFen.Module2.NColAzi
+                       For r = 4 To RenbeFen.Module1.upTBAzi
+                           Dim m = RenbeFen.Module2.DAzi(i, r - 2)
+                           If RenbeFen.Module1.TBAzi(i, r).CooY = 0 Then Assert.True(m.X < -RenbeFen.Module1.LargeurTable OrElse m.Y < -RenbeFen.Module1.HauteurTable, $"{i}, {r - 3}°")
+                       Next
+                   Next
+                   ' At 0° every Y is 0: the 80° Ouest line, seen from 0° up, keeps its circle there.
+                   Assert.Equal({"80° Ouest", "0,0000"}, {c.dgAziHt.Rows(0).Cells(1).Value, c.dgAziHt.Rows(3).Cells(1).Value})
+                   Assert.True(RenbeFen.Module2.DAzi(1, 1).X > -RenbeFen.Module1.LargeurTable)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AzimuthLinesOfASouthernEastWallKeepTheirPointsAlongTheWinterCurve()
+        Ui.Run(Sub()
+                   Dim c = AzimutsSud("Est", styleDroit:=False)
+                   Assert.Equal("De 68° Ouest  à  0°Nord  et  89° Est", c.txtLimitAzi.Text)
+                   ' The 30° Ouest line at 13°, inside the winter solstice curve.
+                   Assert.Equal({"30° Ouest", "13°", "-0,0942"}, {c.dgAziHt.Rows(0).Cells(4).Value, c.dgAziHt.Rows(16).Cells(0).Value, c.dgAziHt.Rows(16).Cells(4).Value})
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AltitudeCurvesOfANorthWestWallLeaveTheAzimuthLinesAsComputed()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   ' 48° N, a wall declining 100° west: one evening range.
+                   Ui.Saisir(f, "48", "2", "100")
+                   f.lblEstOuest.Text = "Ouest" : f.lblWE.Text = "Ouest"
+                   f.cmdCalculer.PerformClick()
+                   Dim b = RenbeFen.My.Forms.frmBonus
+                   b.Show() : b.cmdHauteurAzimut.PerformClick()
+                   Dim t = RenbeFen.My.Forms.frmTableParamètres
+                   t.optCentre.Checked = True : t.optCentre.PerformClick()
+                   t.txtLargeurTab.Text = "0.8" : t.txtHauteurTab.Text = "0.6" : t.txtCentreBG.Text = "0.6" : t.txtCentreBH.Text = "0.3"
+                   t.CmdCalculer.PerformClick()
+                   Activer(t) : t.cmdQuitter.PerformClick()
+                   Dim c = RenbeFen.My.Forms.frmCooHorizontales
+                   c.optXYStyleDroit.PerformClick()
+                   c.cmdCalculAZi.PerformClick()
+                   Dim azimuts = RenbeFen.Module1.TBAzi.Cast(Of RenbeFen.Module1.Azimut)().Select(Function(a) a.AziY).ToList()
+                   c.cmdCalculHt.PerformClick()
+                   Assert.Equal("Courbes de hauteurs.", c.lblAziHt.Text)
+                   ' The altitude filter blanks altitude points only.
+                   Assert.Equal(azimuts, RenbeFen.Module1.TBAzi.Cast(Of RenbeFen.Module1.Azimut)().Select(Function(a) a.AziY).ToList())
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AltitudeTableOfASouthernEastWallEndsAtItsAzimuthLimit()
+        Ui.Run(Sub()
+                   Dim c = AzimutsSud("Est", styleDroit:=True)
+                   Assert.Equal("De 68° Ouest  à  0°Nord  et  89° Est", c.txtLimitAzi.Text)
+                   c.cmdCalculHt.PerformClick()
+                   ' One row a degree from 68° west to 89° east, under the three title rows.
+                   Assert.Equal(3 + 158, c.dgAziHt.RowCount)
+                   Assert.Equal("89° Est", c.dgAziHt.Rows(c.dgAziHt.RowCount - 1).Cells(0).Value)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SouthernMorningAltitudeTableNamesAzimuthsPastTheSouthAsWest()
+        Ui.Run(Sub()
+                   Dim f = Ui.Principal()
+                   f.lblNordSud.Text = "Sud"
+                   Try
+                       ' 5° S, a wall declining 150° east: one morning range, from 74° east past the south (180°).
+                       Ui.Saisir(f, "5", "2", "150")
+                       f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Est"
+                       f.cmdCalculer.PerformClick()
+                       Dim b = RenbeFen.My.Forms.frmBonus
+                       b.Show()
+                       b.cmdHauteurAzimut.PerformClick()
+                       Dim t = RenbeFen.My.Forms.frmTableParamètres
+                       t.optCentre.Checked = True : t.optCentre.PerformClick()
+                       t.txtLargeurTab.Text = "0.8" : t.txtHauteurTab.Text = "0.6" : t.txtCentreBG.Text = "0.45" : t.txtCentreBH.Text = "0.2"
+                       t.CmdCalculer.PerformClick()
+                       Activer(t) : t.cmdQuitter.PerformClick()
+                       Dim c = RenbeFen.My.Forms.frmCooHorizontales
+                       Assert.True(c.Visible)
+                       c.optXYCentre.Checked = True
+                       c.cmdCalculAZi.PerformClick()
+                       c.cmdCalculHt.PerformClick()
+                       Assert.Equal("Courbes de hauteurs.", c.lblAziHt.Text)
+                       ' One row per degree: 181° is 179° west, as the azimuth lines name it.
+                       Dim azimuts = c.dgAziHt.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToList()
+                       Assert.Equal("179° Ouest", azimuts(azimuts.IndexOf("180° Sud") + 1))
+                   Finally
+                       f.lblNordSud.Text = "Nord"
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SouthernEveningAltitudeTableEndsAtItsAzimuthLimit()
+        Ui.Run(Sub()
+                   Dim f = Ui.Principal()
+                   f.lblNordSud.Text = "Sud"
+                   Try
+                       ' 5° S, a wall declining 150° west: one evening range, from 74° west past the south (180°).
+                       Ui.Saisir(f, "5", "2", "150")
+                       f.lblEstOuest.Text = "Ouest" : f.lblWE.Text = "Ouest"
+                       f.cmdCalculer.PerformClick()
+                       Dim b = RenbeFen.My.Forms.frmBonus
+                       b.Show()
+                       b.cmdHauteurAzimut.PerformClick()
+                       Dim t = RenbeFen.My.Forms.frmTableParamètres
+                       t.optCentre.Checked = True : t.optCentre.PerformClick()
+                       t.txtLargeurTab.Text = "0.8" : t.txtHauteurTab.Text = "0.6" : t.txtCentreBG.Text = "0.35" : t.txtCentreBH.Text = "0.2"
+                       t.CmdCalculer.PerformClick()
+                       Activer(t) : t.cmdQuitter.PerformClick()
+                       Dim c = RenbeFen.My.Forms.frmCooHorizontales
+                       Assert.True(c.Visible)
+                       c.optXYCentre.Checked = True
+                       c.cmdCalculAZi.PerformClick()
+                       Assert.Equal("De 74° Ouest  à  180° Sud  et  154° Est", c.txtLimitAzi.Text)
+                       c.cmdCalculHt.PerformClick()
+                       ' One row a degree from 74° west to 154° east (206°), under the three title rows.
+                       Assert.Equal(3 + 133, c.dgAziHt.RowCount)
+                       Assert.Equal("154° Est", c.dgAziHt.Rows(c.dgAziHt.RowCount - 1).Cells(0).Value)
+                   Finally
+                       f.lblNordSud.Text = "Nord"
+                   End Try
+               End Sub)
     End Sub
 
     <Fact>
@@ -286,6 +441,26 @@ Public Class BonusTests
                                   Assert.Equal({"5h50m", "262°40'", "V"}, {r(0).Value, r(3).Value, r(5).Value})
                                   a.cmdImprimer.PerformClick()
                               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AnniversaryReportOfANorthWestWallFollowsEachHourLine()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   ' A wall declining 120° west: on summer evenings its hour lines come within 45° of the vertical.
+                   Ui.Saisir(f, "48", "2", "120")
+                   f.lblWE.Text = "Ouest"
+                   f.cmdCalculer.PerformClick()
+                   RenbeFen.My.Forms.frmAnniversaire.Close()
+                   Dim b = RenbeFen.My.Forms.frmBonus
+                   b.Show() : b.cmdAnniversaire.PerformClick()
+                   Dim a = RenbeFen.My.Forms.frmAnniversaire
+                   a.cmbJours.Text = "14" : a.cmbMois.Text = "Juillet"
+                   a.cmdCalculer.PerformClick()
+                   ' At 19h the line is 40°42' from the vertical: its report is its tangent times the 0.1 m report.
+                   Dim r = a.dgvGrilleAn1.Rows.Cast(Of DataGridViewRow)().First(Function(x) CStr(x.Cells(0).Value) = "19h").Cells
+                   Assert.Equal({"-40°42'49''", "-0,86056", "-0,0861 "}, {r(1).Value, r(2).Value, r(4).Value})
+               End Sub)
     End Sub
 
     <Fact>
@@ -325,6 +500,25 @@ Public Class BonusTests
                                   e.cmdImprimer.PerformClick()
                                   Activer(ci) : ci.cmdQuitter.PerformClick()
                               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub InaccessibleCentreAltitudeTableOfANorthWestWallEndsAtItsAzimuthLimit()
+        ' Closes the forms an earlier test may have left open with other settings.
+        Inaccessible.Ranger()
+        Ui.Run(Sub()
+                   Dim ci = Inaccessible.Cadran("100", bordGauche:="0.65", côté:="Ouest")
+                   ci.cmdBonus.PerformClick()
+                   RenbeFen.My.Forms.frmBonus.cmdHauteurAzimut.PerformClick()
+                   Dim c = RenbeFen.My.Forms.frmCooHorizontales
+                   c.cmdCalculAZi.PerformClick()
+                   Assert.Equal("De 27° Ouest  à 128° Ouest", c.txtLimitAzi.Text)
+                   c.cmdCalculHt.PerformClick()
+                   ' One row a degree from 27° to 128° west, under the three title rows.
+                   Assert.Equal(3 + 102, c.dgAziHt.RowCount)
+                   Assert.Equal("128° Ouest", c.dgAziHt.Rows(c.dgAziHt.RowCount - 1).Cells(0).Value)
+                   Activer(ci) : ci.cmdQuitter.PerformClick()
+               End Sub)
     End Sub
 
     <Fact>

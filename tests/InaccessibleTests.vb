@@ -10,12 +10,13 @@ Friend NotInheritable Class Inaccessible
 
     ''' <summary>
     ''' Types the place and the wall on the main form and computes it, then sets the table and the
-    ''' style on FrmCentreInaccessible and computes the dial there.
+    ''' style on FrmCentreInaccessible and computes the dial there. The wall declines east unless
+    ''' côté says "Ouest".
     ''' </summary>
-    Public Shared Function Cadran(décli As String, Optional tronqué As Boolean = False, Optional bordGauche As String = "0.15", Optional largeur As String = "0.8", Optional hauteur As String = "0.6") As RenbeFen.FrmCentreInaccessible
+    Public Shared Function Cadran(décli As String, Optional tronqué As Boolean = False, Optional bordGauche As String = "0.15", Optional largeur As String = "0.8", Optional hauteur As String = "0.6", Optional côté As String = "Est") As RenbeFen.FrmCentreInaccessible
         Dim f = Ui.Principal()
         Ui.Saisir(f, "48", "2", décli)
-        f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Est"
+        f.lblEstOuest.Text = "Est" : f.lblWE.Text = côté
         f.txtLieuDit.Text = "Essai"
         f.cmdCalculer.PerformClick()
         ' Below 85° the main form asks through frmDécision; its choice of the straight style closes
@@ -215,6 +216,30 @@ Public Class InaccessibleCentreTests
     End Sub
 
     <Fact>
+    Public Sub LegalHourGivesEachDateItsOwnSolarTime()
+        Ui.Run(Sub()
+                   Dim ci = Inaccessible.Cadran("88")
+                   ci.txtHLégale.Text = "8" : ci.txtMLégales.Text = "30"
+                   ci.cmdHLégale.PerformClick()
+                   ' On 22 December 8h30 at 2° E is 8m later by the longitude and 1m27s by the
+                   ' equation of time.
+                   Assert.Equal("- 09m 27s", RenbeFen.Module1.EqTpHL(1).EqCorrection)
+                   Assert.Equal("8h 39m 27s", RenbeFen.Module1.EqTpHL(1).EqHeure)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CancellingThePrintDialogPrintsNothing()
+        Ui.Run(Sub()
+                   Dim ci = Inaccessible.Cadran("88")
+                   Assert.True(ci.cmdImprimer.Enabled)
+                   Ui.Réponse = DialogResult.Cancel
+                   ci.cmdImprimer.PerformClick()
+                   Assert.False(RenbeFen.Module1.flagImpStyleFait)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub LegalHourRefusesMoreThanSixtyMinutes()
         Ui.Run(Sub()
                    Dim ci = Inaccessible.Cadran("88")
@@ -263,6 +288,18 @@ Public Class InaccessibleCentreTests
     End Sub
 
     <Fact>
+    Public Sub PrintsTheTemporaryHourTableAboveTheBottomMargin()
+        Ui.Run(Sub()
+                   Dim ci = Inaccessible.Cadran("88")
+                   ci.cmdTemBabIta.PerformClick()
+                   ' A date row takes two lines, an hour row one: no row may reach the one inch margin.
+                   For Each p In Inaccessible.Pages(ci, "pd_imprimeHeuresAnciennes3")
+                       Assert.Equal(0, Ui.PixelsDessinés(p.Clone(New Rectangle(0, p.Height - 100, p.Width, 100), p.PixelFormat)))
+                   Next
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub LegalHourOfANorthWestWallPutsTheDateOnItsShadowLine()
         Ui.Run(Sub()
                    ' Toulouse, a wall declining 92° west; a table 0.6 x 0.6 whose straight style, 0.1 m
@@ -301,6 +338,27 @@ Public Class InaccessibleCentreTests
                    Dim écart = Function(px As String, py As String) Math.Abs((CDbl(px) - x) * (yC - y) - (CDbl(py) - y) * (xC - x)) / Math.Sqrt((xC - x) ^ 2 + (yC - y) ^ 2)
                    Assert.InRange(écart(d.Ax, d.Ay), 0, 0.0002)
                    Assert.InRange(écart(d.Bx, d.By), 0, 0.0002)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LegalHourOfASouthernEastWallGivesEachDateItsOwnSolarHour()
+        Ui.Run(Sub()
+                   Dim f = Ui.Principal()
+                   f.lblNordSud.Text = "Sud"
+                   Try
+                       Dim ci = Inaccessible.Cadran("88", bordGauche:="0.6")
+                       ci.txtHLégale.Text = "8" : ci.txtMLégales.Text = "0"
+                       ci.cmdHLégale.PerformClick()
+                       ' Each date's solar hour is 8h less that date's own correction.
+                       Dim d1 = RenbeFen.Module1.EqTpHL(1), d2 = RenbeFen.Module1.EqTpHL(2)
+                       Assert.Equal("- 09m 27s", d1.EqCorrection)
+                       Assert.Equal("8h 9m 27s", d1.EqHeure)
+                       Assert.Equal("- 08m 57s", d2.EqCorrection)
+                       Assert.Equal("8h 8m 57s", d2.EqHeure)
+                   Finally
+                       f.lblNordSud.Text = "Nord"
+                   End Try
                End Sub)
     End Sub
 End Class
