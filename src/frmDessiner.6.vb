@@ -42,29 +42,7 @@ Partial Public Class frmDessiner
                 tt = tt & "Vous devrez relancer les calculs."
                 MsgBox(tt, MsgBoxStyle.Exclamation, "                                                Avertissement.")
 
-                flagHTU_HTM = False
-                flagAC = False : flagHP = False : flagEA = False : flagAnT = False
-                flagHPT = False : flagEAT = False
-                flagDhT = False : flagMéT = False : flagSoT = False
-                mnuHTU_HTMAnnéeTable.Enabled = False
-                mnuHTU_HTMHiverPrintempsTable.Enabled = False
-                mnuHTM_HTUEtéAutomneTable.Enabled = False
-
-                mnuHTU_HTMDessinerDroites.Enabled = False
-
-                mnuHTU_HTMMéridienne.Enabled = False
-                mnuHTU_HTMSolstices.Enabled = False
-                mnuHTU_HTMEffacerHeures.Enabled = False
-
-                mnuHTU_HTMAnnéeComplète.Enabled = False
-                mnuHTM_HTUHiverPrintemps.Enabled = False
-                mnuHTU_HTMEtéAutomne.Enabled = False
-
-                ' Shrinking to one element (index 0,0) discards the computed hour-line data but
-                ' leaves the arrays non-Nothing, so later code can index them without a null
-                ' check.
-                ReDim LgHPbr(0, 0), LgHPhh(0, 0), lgEAbr(0, 0), lgEAhh(0, 0)
-                ReDim LgHPbr2(0, 0), LgHPhh2(0, 0), lgEAbr2(0, 0), lgEAhh2(0, 0)
+                EffacerHeuresTU()
                 ' g must already hold a Graphics here. If it is Nothing, Dispose throws and the
                 ' settings form below never opens.
                 picBase.Refresh() : g.Dispose()
@@ -178,26 +156,7 @@ Partial Public Class frmDessiner
                 flagHeuresSidéralesFait = False
                 frmHeuresSidérales.Close()
 
-                flagHTU_HTM = False
-                flagAC = False : flagHP = False : flagEA = False : flagAnT = False
-                flagHPT = False : flagEAT = False
-                flagDhT = False : flagMéT = False : flagSoT = False
-                mnuHTU_HTMAnnéeTable.Enabled = False
-                mnuHTU_HTMHiverPrintempsTable.Enabled = False
-                mnuHTM_HTUEtéAutomneTable.Enabled = False
-
-                mnuHTU_HTMDessinerDroites.Enabled = False
-
-                mnuHTU_HTMMéridienne.Enabled = False
-                mnuHTU_HTMSolstices.Enabled = False
-                mnuHTU_HTMEffacerHeures.Enabled = False
-
-                mnuHTU_HTMAnnéeComplète.Enabled = False
-                mnuHTM_HTUHiverPrintemps.Enabled = False
-                mnuHTU_HTMEtéAutomne.Enabled = False
-
-                ReDim LgHPbr(0, 0), LgHPhh(0, 0), lgEAbr(0, 0), lgEAhh(0, 0)
-                ReDim LgHPbr2(0, 0), LgHPhh2(0, 0), lgEAbr2(0, 0), lgEAhh2(0, 0)
+                EffacerHeuresTU()
 
                 mnuAnnée.Enabled = False : mnuHiverPrintemps.Enabled = False
                 mnuEtéAutomne.Enabled = False
@@ -220,17 +179,7 @@ Partial Public Class frmDessiner
                 tt = tt & "Vous devrez relancer les calculs."
                 MsgBox(tt, MsgBoxStyle.Exclamation, "                                                Avertissement.")
 
-                flagHTU_HTM = False
-                flagAC = False : flagHP = False : flagEA = False : flagAnT = False
-                flagHPT = False : flagEAT = False
-                flagDhT = False : flagMéT = False : flagSoT = False
-                mnuHTU_HTMAnnéeTable.Enabled = False : mnuHTU_HTMHiverPrintempsTable.Enabled = False
-                mnuHTM_HTUEtéAutomneTable.Enabled = False : mnuHTU_HTMDessinerDroites.Enabled = False
-                mnuHTU_HTMMéridienne.Enabled = False : mnuHTU_HTMSolstices.Enabled = False
-                mnuHTU_HTMEffacerHeures.Enabled = False : mnuHTU_HTMAnnéeComplète.Enabled = False
-                mnuHTM_HTUHiverPrintemps.Enabled = False : mnuHTU_HTMEtéAutomne.Enabled = False
-                ReDim LgHPbr(0, 0), LgHPhh(0, 0), lgEAbr(0, 0), lgEAhh(0, 0)
-                ReDim LgHPbr2(0, 0), LgHPhh2(0, 0), lgEAbr2(0, 0), lgEAhh2(0, 0)
+                EffacerHeuresTU()
 
                 flagHeuresSidéralesFait = False
                 frmHeuresSidérales.Close() : ReDim DS(0), DssS(0)
@@ -259,17 +208,7 @@ Partial Public Class frmDessiner
                 tt = tt & "Vous devrez relancer les calculs."
                 MsgBox(tt, MsgBoxStyle.Exclamation, "                                                Avertissement.")
 
-                flagHTU_HTM = False
-                flagAC = False : flagHP = False : flagEA = False : flagAnT = False
-                flagHPT = False : flagEAT = False
-                flagDhT = False : flagMéT = False : flagSoT = False
-                mnuHTU_HTMAnnéeTable.Enabled = False : mnuHTU_HTMHiverPrintempsTable.Enabled = False
-                mnuHTM_HTUEtéAutomneTable.Enabled = False : mnuHTU_HTMDessinerDroites.Enabled = False
-                mnuHTU_HTMMéridienne.Enabled = False : mnuHTU_HTMSolstices.Enabled = False
-                mnuHTU_HTMEffacerHeures.Enabled = False : mnuHTU_HTMAnnéeComplète.Enabled = False
-                mnuHTM_HTUHiverPrintemps.Enabled = False : mnuHTU_HTMEtéAutomne.Enabled = False
-                ReDim LgHPbr(0, 0), LgHPhh(0, 0), lgEAbr(0, 0), lgEAhh(0, 0)
-                ReDim LgHPbr2(0, 0), LgHPhh2(0, 0), lgEAbr2(0, 0), lgEAhh2(0, 0)
+                EffacerHeuresTU()
 
                 flagAzimutHauteurFait = False
                 frmCooHorizontales.Close()
@@ -302,6 +241,33 @@ Partial Public Class frmDessiner
         mnuTableDessiner.Text = "Dessiner la table"
         mnuTableFocus.Enabled = False
         flagTableDessin = False
+    End Sub
+
+    ''' <summary>Clears the UT / local-mean hour results and their menus, as every change of the table does.</summary>
+    Private Sub EffacerHeuresTU()
+        flagHTU_HTM = False
+        flagAC = False : flagHP = False : flagEA = False : flagAnT = False
+        flagHPT = False : flagEAT = False
+        flagDhT = False : flagMéT = False : flagSoT = False
+        mnuHTU_HTMAnnéeTable.Enabled = False
+        mnuHTU_HTMHiverPrintempsTable.Enabled = False
+        mnuHTM_HTUEtéAutomneTable.Enabled = False
+
+        mnuHTU_HTMDessinerDroites.Enabled = False
+
+        mnuHTU_HTMMéridienne.Enabled = False
+        mnuHTU_HTMSolstices.Enabled = False
+        mnuHTU_HTMEffacerHeures.Enabled = False
+
+        mnuHTU_HTMAnnéeComplète.Enabled = False
+        mnuHTM_HTUHiverPrintemps.Enabled = False
+        mnuHTU_HTMEtéAutomne.Enabled = False
+
+        ' Shrinking to one element (index 0,0) discards the computed hour-line data but
+        ' leaves the arrays non-Nothing, so later code can index them without a null
+        ' check.
+        ReDim LgHPbr(0, 0), LgHPhh(0, 0), lgEAbr(0, 0), lgEAhh(0, 0)
+        ReDim LgHPbr2(0, 0), LgHPhh2(0, 0), lgEAbr2(0, 0), lgEAhh2(0, 0)
     End Sub
 
     'GESTION des menus 
