@@ -258,159 +258,119 @@ Public Class BonusTests
                               End Sub)
     End Sub
 
-    ''' <summary>Computes the azimuth lines of a wall at 48°S 2°E declining 10° to the given side, on the table that Table frames, with the given origin; the main form is set back to the north after.</summary>
-    Private Shared Function AzimutsSud(côté As String, styleDroit As Boolean) As RenbeFen.frmCooHorizontales
+    ''' <summary>
+    ''' Computes the wall at the given latitude and hemisphere, 2°E, declining to the given side, frames
+    ''' a 0.8 x 0.6 m table from frmBonus's "Azimuts et hauteurs" with the centre at the given distances
+    ''' from the left and top edges, and runs the work on frmCooHorizontales; the main form is set back
+    ''' to the north after.
+    ''' </summary>
+    Private Shared Sub Azimuts(latitude As String, hémisphère As String, décli As String, côté As String, centreBG As String, centreBH As String, travail As Action(Of RenbeFen.frmCooHorizontales))
         Dim f = Calculé()
         Try
-            Ui.Saisir(f, "48", "2", "10")
-            f.lblNordSud.Text = "Sud" : f.lblEstOuest.Text = côté : f.lblWE.Text = côté
+            Ui.Saisir(f, latitude, "2", décli)
+            f.lblNordSud.Text = hémisphère : f.lblEstOuest.Text = côté : f.lblWE.Text = côté
             f.cmdCalculer.PerformClick()
             Dim b = RenbeFen.My.Forms.frmBonus
             b.Show() : b.cmdHauteurAzimut.PerformClick()
             Dim t = RenbeFen.My.Forms.frmTableParamètres
             t.optCentre.Checked = True : t.optCentre.PerformClick()
-            t.txtLargeurTab.Text = "0.8" : t.txtHauteurTab.Text = "0.6" : t.txtCentreBG.Text = "0.3" : t.txtCentreBH.Text = "0.05"
+            t.txtLargeurTab.Text = "0.8" : t.txtHauteurTab.Text = "0.6" : t.txtCentreBG.Text = centreBG : t.txtCentreBH.Text = centreBH
             t.CmdCalculer.PerformClick()
             Activer(t) : t.cmdQuitter.PerformClick()
-            Dim c = RenbeFen.My.Forms.frmCooHorizontales
-            c.optXYCentre.Checked = Not styleDroit : c.optXYStyleDroit.Checked = styleDroit
-            c.cmdCalculAZi.PerformClick()
-            Return c
+            travail(RenbeFen.My.Forms.frmCooHorizontales)
         Finally
             f.lblNordSud.Text = "Nord"
         End Try
-    End Function
+    End Sub
+
+    ''' <summary>The azimuth lines of a wall at 48°S declining 10° to the given side, on the table that Table frames, with the given origin.</summary>
+    Private Shared Sub AzimutsSud(côté As String, styleDroit As Boolean, travail As Action(Of RenbeFen.frmCooHorizontales))
+        Azimuts("48", "Sud", "10", côté, "0.3", "0.05", Sub(c)
+                                                              c.optXYCentre.Checked = Not styleDroit : c.optXYStyleDroit.Checked = styleDroit
+                                                              c.cmdCalculAZi.PerformClick()
+                                                              travail(c)
+                                                          End Sub)
+    End Sub
 
     <Fact>
     Public Sub HiddenAzimuthPointsOfASouthernWestWallAreDrawnOffTheTable()
-        Ui.Run(Sub()
-                   Dim c = AzimutsSud("Ouest", styleDroit:=True)
-                   Assert.Equal("De 87° Ouest  à  0°Nord  et  70° Est", c.txtLimitAzi.Text)
-                   ' From 1° up a Y of 0 is a hidden point: its circle lies off the table.
-                   For i = 1 To RenbeFen.Module2.NColAzi
-                       For r = 4 To RenbeFen.Module1.upTBAzi
-                           Dim m = RenbeFen.Module2.DAzi(i, r - 2)
-                           If RenbeFen.Module1.TBAzi(i, r).CooY = 0 Then Assert.True(m.X < -RenbeFen.Module1.LargeurTable OrElse m.Y < -RenbeFen.Module1.HauteurTable, $"{i}, {r - 3}°")
-                       Next
-                   Next
-                   ' At 0° every Y is 0: the 80° Ouest line, seen from 0° up, keeps its circle there.
-                   Assert.Equal({"80° Ouest", "0,0000"}, {c.dgAziHt.Rows(0).Cells(1).Value, c.dgAziHt.Rows(3).Cells(1).Value})
-                   Assert.True(RenbeFen.Module2.DAzi(1, 1).X > -RenbeFen.Module1.LargeurTable)
-               End Sub)
+        Ui.Run(Sub() AzimutsSud("Ouest", True, Sub(c)
+                                                  Assert.Equal("De 87° Ouest  à  0°Nord  et  70° Est", c.txtLimitAzi.Text)
+                                                  ' From 1° up a Y of 0 is a hidden point: its circle lies off the table.
+                                                  For i = 1 To RenbeFen.Module2.NColAzi
+                                                      For r = 4 To RenbeFen.Module1.upTBAzi
+                                                          Dim m = RenbeFen.Module2.DAzi(i, r - 2)
+                                                          If RenbeFen.Module1.TBAzi(i, r).CooY = 0 Then Assert.True(m.X < -RenbeFen.Module1.LargeurTable OrElse m.Y < -RenbeFen.Module1.HauteurTable, $"{i}, {r - 3}°")
+                                                      Next
+                                                  Next
+                                                  ' At 0° every Y is 0: the 80° Ouest line, seen from 0° up, keeps its circle there.
+                                                  Assert.Equal({"80° Ouest", "0,0000"}, {c.dgAziHt.Rows(0).Cells(1).Value, c.dgAziHt.Rows(3).Cells(1).Value})
+                                                  Assert.True(RenbeFen.Module2.DAzi(1, 1).X > -RenbeFen.Module1.LargeurTable)
+                                              End Sub))
     End Sub
 
     <Fact>
     Public Sub AzimuthLinesOfASouthernEastWallKeepTheirPointsAlongTheWinterCurve()
-        Ui.Run(Sub()
-                   Dim c = AzimutsSud("Est", styleDroit:=False)
-                   Assert.Equal("De 68° Ouest  à  0°Nord  et  89° Est", c.txtLimitAzi.Text)
-                   ' The 30° Ouest line at 13°, inside the winter solstice curve.
-                   Assert.Equal({"30° Ouest", "13°", "-0,0942"}, {c.dgAziHt.Rows(0).Cells(4).Value, c.dgAziHt.Rows(16).Cells(0).Value, c.dgAziHt.Rows(16).Cells(4).Value})
-               End Sub)
+        Ui.Run(Sub() AzimutsSud("Est", False, Sub(c)
+                                                Assert.Equal("De 68° Ouest  à  0°Nord  et  89° Est", c.txtLimitAzi.Text)
+                                                ' The 30° Ouest line at 13°, inside the winter solstice curve.
+                                                Assert.Equal({"30° Ouest", "13°", "-0,0942"}, {c.dgAziHt.Rows(0).Cells(4).Value, c.dgAziHt.Rows(16).Cells(0).Value, c.dgAziHt.Rows(16).Cells(4).Value})
+                                            End Sub))
     End Sub
 
     <Fact>
     Public Sub AltitudeCurvesOfANorthWestWallLeaveTheAzimuthLinesAsComputed()
-        Ui.Run(Sub()
-                   Dim f = Calculé()
-                   ' 48° N, a wall declining 100° west: one evening range.
-                   Ui.Saisir(f, "48", "2", "100")
-                   f.lblEstOuest.Text = "Ouest" : f.lblWE.Text = "Ouest"
-                   f.cmdCalculer.PerformClick()
-                   Dim b = RenbeFen.My.Forms.frmBonus
-                   b.Show() : b.cmdHauteurAzimut.PerformClick()
-                   Dim t = RenbeFen.My.Forms.frmTableParamètres
-                   t.optCentre.Checked = True : t.optCentre.PerformClick()
-                   t.txtLargeurTab.Text = "0.8" : t.txtHauteurTab.Text = "0.6" : t.txtCentreBG.Text = "0.6" : t.txtCentreBH.Text = "0.3"
-                   t.CmdCalculer.PerformClick()
-                   Activer(t) : t.cmdQuitter.PerformClick()
-                   Dim c = RenbeFen.My.Forms.frmCooHorizontales
-                   c.optXYStyleDroit.PerformClick()
-                   c.cmdCalculAZi.PerformClick()
-                   Dim azimuts = RenbeFen.Module1.TBAzi.Cast(Of RenbeFen.Module1.Azimut)().Select(Function(a) a.AziY).ToList()
-                   c.cmdCalculHt.PerformClick()
-                   Assert.Equal("Courbes de hauteurs.", c.lblAziHt.Text)
-                   ' The altitude filter blanks altitude points only.
-                   Assert.Equal(azimuts, RenbeFen.Module1.TBAzi.Cast(Of RenbeFen.Module1.Azimut)().Select(Function(a) a.AziY).ToList())
-               End Sub)
+        ' 48° N, a wall declining 100° west: one evening range.
+        Ui.Run(Sub() Azimuts("48", "Nord", "100", "Ouest", "0.6", "0.3", Sub(c)
+                                                                              c.optXYStyleDroit.PerformClick()
+                                                                              c.cmdCalculAZi.PerformClick()
+                                                                              Dim azimuts = RenbeFen.Module1.TBAzi.Cast(Of RenbeFen.Module1.Azimut)().Select(Function(a) a.AziY).ToList()
+                                                                              c.cmdCalculHt.PerformClick()
+                                                                              Assert.Equal("Courbes de hauteurs.", c.lblAziHt.Text)
+                                                                              ' The altitude filter blanks altitude points only.
+                                                                              Assert.Equal(azimuts, RenbeFen.Module1.TBAzi.Cast(Of RenbeFen.Module1.Azimut)().Select(Function(a) a.AziY).ToList())
+                                                                          End Sub))
     End Sub
 
     <Fact>
     Public Sub AltitudeTableOfASouthernEastWallEndsAtItsAzimuthLimit()
-        Ui.Run(Sub()
-                   Dim c = AzimutsSud("Est", styleDroit:=True)
-                   Assert.Equal("De 68° Ouest  à  0°Nord  et  89° Est", c.txtLimitAzi.Text)
-                   c.cmdCalculHt.PerformClick()
-                   ' One row a degree from 68° west to 89° east, under the three title rows.
-                   Assert.Equal(3 + 158, c.dgAziHt.RowCount)
-                   Assert.Equal("89° Est", c.dgAziHt.Rows(c.dgAziHt.RowCount - 1).Cells(0).Value)
-               End Sub)
+        Ui.Run(Sub() AzimutsSud("Est", True, Sub(c)
+                                               Assert.Equal("De 68° Ouest  à  0°Nord  et  89° Est", c.txtLimitAzi.Text)
+                                               c.cmdCalculHt.PerformClick()
+                                               ' One row a degree from 68° west to 89° east, under the three title rows.
+                                               Assert.Equal(3 + 158, c.dgAziHt.RowCount)
+                                               Assert.Equal("89° Est", c.dgAziHt.Rows(c.dgAziHt.RowCount - 1).Cells(0).Value)
+                                           End Sub))
     End Sub
 
     <Fact>
     Public Sub SouthernMorningAltitudeTableNamesAzimuthsPastTheSouthAsWest()
-        Ui.Run(Sub()
-                   Dim f = Ui.Principal()
-                   f.lblNordSud.Text = "Sud"
-                   Try
-                       ' 5° S, a wall declining 150° east: one morning range, from 74° east past the south (180°).
-                       Ui.Saisir(f, "5", "2", "150")
-                       f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Est"
-                       f.cmdCalculer.PerformClick()
-                       Dim b = RenbeFen.My.Forms.frmBonus
-                       b.Show()
-                       b.cmdHauteurAzimut.PerformClick()
-                       Dim t = RenbeFen.My.Forms.frmTableParamètres
-                       t.optCentre.Checked = True : t.optCentre.PerformClick()
-                       t.txtLargeurTab.Text = "0.8" : t.txtHauteurTab.Text = "0.6" : t.txtCentreBG.Text = "0.45" : t.txtCentreBH.Text = "0.2"
-                       t.CmdCalculer.PerformClick()
-                       Activer(t) : t.cmdQuitter.PerformClick()
-                       Dim c = RenbeFen.My.Forms.frmCooHorizontales
-                       Assert.True(c.Visible)
-                       c.optXYCentre.Checked = True
-                       c.cmdCalculAZi.PerformClick()
-                       c.cmdCalculHt.PerformClick()
-                       Assert.Equal("Courbes de hauteurs.", c.lblAziHt.Text)
-                       ' One row per degree: 181° is 179° west, as the azimuth lines name it.
-                       Dim azimuts = c.dgAziHt.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToList()
-                       Assert.Equal("179° Ouest", azimuts(azimuts.IndexOf("180° Sud") + 1))
-                   Finally
-                       f.lblNordSud.Text = "Nord"
-                   End Try
-               End Sub)
+        ' 5° S, a wall declining 150° east: one morning range, from 74° east past the south (180°).
+        Ui.Run(Sub() Azimuts("5", "Sud", "150", "Est", "0.45", "0.2", Sub(c)
+                                                                           Assert.True(c.Visible)
+                                                                           c.optXYCentre.Checked = True
+                                                                           c.cmdCalculAZi.PerformClick()
+                                                                           c.cmdCalculHt.PerformClick()
+                                                                           Assert.Equal("Courbes de hauteurs.", c.lblAziHt.Text)
+                                                                           ' One row per degree: 181° is 179° west, as the azimuth lines name it.
+                                                                           Dim azimuts = c.dgAziHt.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToList()
+                                                                           Assert.Equal("179° Ouest", azimuts(azimuts.IndexOf("180° Sud") + 1))
+                                                                       End Sub))
     End Sub
 
     <Fact>
     Public Sub SouthernEveningAltitudeTableEndsAtItsAzimuthLimit()
-        Ui.Run(Sub()
-                   Dim f = Ui.Principal()
-                   f.lblNordSud.Text = "Sud"
-                   Try
-                       ' 5° S, a wall declining 150° west: one evening range, from 74° west past the south (180°).
-                       Ui.Saisir(f, "5", "2", "150")
-                       f.lblEstOuest.Text = "Ouest" : f.lblWE.Text = "Ouest"
-                       f.cmdCalculer.PerformClick()
-                       Dim b = RenbeFen.My.Forms.frmBonus
-                       b.Show()
-                       b.cmdHauteurAzimut.PerformClick()
-                       Dim t = RenbeFen.My.Forms.frmTableParamètres
-                       t.optCentre.Checked = True : t.optCentre.PerformClick()
-                       t.txtLargeurTab.Text = "0.8" : t.txtHauteurTab.Text = "0.6" : t.txtCentreBG.Text = "0.35" : t.txtCentreBH.Text = "0.2"
-                       t.CmdCalculer.PerformClick()
-                       Activer(t) : t.cmdQuitter.PerformClick()
-                       Dim c = RenbeFen.My.Forms.frmCooHorizontales
-                       Assert.True(c.Visible)
-                       c.optXYCentre.Checked = True
-                       c.cmdCalculAZi.PerformClick()
-                       Assert.Equal("De 74° Ouest  à  180° Sud  et  154° Est", c.txtLimitAzi.Text)
-                       c.cmdCalculHt.PerformClick()
-                       ' One row a degree from 74° west to 154° east (206°), under the three title rows.
-                       Assert.Equal(3 + 133, c.dgAziHt.RowCount)
-                       Assert.Equal("154° Est", c.dgAziHt.Rows(c.dgAziHt.RowCount - 1).Cells(0).Value)
-                   Finally
-                       f.lblNordSud.Text = "Nord"
-                   End Try
-               End Sub)
+        ' 5° S, a wall declining 150° west: one evening range, from 74° west past the south (180°).
+        Ui.Run(Sub() Azimuts("5", "Sud", "150", "Ouest", "0.35", "0.2", Sub(c)
+                                                                             Assert.True(c.Visible)
+                                                                             c.optXYCentre.Checked = True
+                                                                             c.cmdCalculAZi.PerformClick()
+                                                                             Assert.Equal("De 74° Ouest  à  180° Sud  et  154° Est", c.txtLimitAzi.Text)
+                                                                             c.cmdCalculHt.PerformClick()
+                                                                             ' One row a degree from 74° west to 154° east (206°), under the three title rows.
+                                                                             Assert.Equal(3 + 133, c.dgAziHt.RowCount)
+                                                                             Assert.Equal("154° Est", c.dgAziHt.Rows(c.dgAziHt.RowCount - 1).Cells(0).Value)
+                                                                         End Sub))
     End Sub
 
     <Fact>
