@@ -21,6 +21,8 @@ Partial Public Class frmDessinerInaccessible
     Private Sub picStyle_Paint(sender As Object, e As PaintEventArgs) Handles picStyle.Paint
         Dim g As Graphics = e.Graphics
         Dim FontReg As New Font("Arial", 8)
+        Dim FontTexte As New Font("Arial", 9)
+        Dim FontSD As New Font("Arial", 10)
         Dim H As Single
         ' Line height of Arial 8 on this surface, used below as the spacing unit for the
         ' wide-style number labels.
@@ -89,7 +91,7 @@ Partial Public Class frmDessinerInaccessible
             ' In this style the text positions are fixed drawing units, not StStSt entries, so
             ' they scale with Coef but not with the pattern's computed geometry.
             textY = Ybi - (dy + 16 * Coef)
-            g.DrawString("Table", New Font("Arial", 9), Brushes.Red, TextX, textY)
+            g.DrawString("Table", FontTexte, Brushes.Red, TextX, textY)
 
             ' Only the length of this template matters: 31 characters * 3 = 93 px raise, whatever
             ' value is actually printed.
@@ -97,26 +99,26 @@ Partial Public Class frmDessinerInaccessible
             Dim strW = Len(StrText3)
             TextX = dx + 68 * Coef
             textY = Ybi - (dy + 58 * Coef)
-            g.DrawString("Hauteur du style droit = " + Format(StyleDroitinac, "0.0000"), New Font("Arial", 9), Brushes.Cyan, TextX, textY - strW * 3, StFormat)
+            g.DrawString("Hauteur du style droit = " + Format(StyleDroitinac, "0.0000"), FontTexte, Brushes.Cyan, TextX, textY - strW * 3, StFormat)
 
             TextX = dx + 7 * Coef
             textY = Ybi - (dy + 24 * Coef)
-            g.DrawString("Avec un compas à pointe sèche centré sur le point SD,", New Font("Arial", 9), Brushes.Yellow, TextX, textY)
+            g.DrawString("Avec un compas à pointe sèche centré sur le point SD,", FontTexte, Brushes.Yellow, TextX, textY)
 
             ' Note lines step down by 1.5 drawing units, so line spacing grows with Coef while the
             ' font size stays fixed.
             textY = Ybi - (dy + (24 - 1.5) * Coef)
-            g.DrawString("faire une gravure légère sur la table pour l'ajustement", New Font("Arial", 9), Brushes.Yellow, TextX, textY)
+            g.DrawString("faire une gravure légère sur la table pour l'ajustement", FontTexte, Brushes.Yellow, TextX, textY)
             textY = Ybi - (dy + (24 - 3) * Coef)
-            g.DrawString("du STYLE DROIT après perçage.", New Font("Arial", 9), Brushes.Yellow, TextX, textY)
+            g.DrawString("du STYLE DROIT après perçage.", FontTexte, Brushes.Yellow, TextX, textY)
             textY = Ybi - (dy + (24 - 4.5) * Coef)
-            g.DrawString("Diamètre gravure = diamètre style + 1mm.", New Font("Arial", 9), Brushes.Yellow, TextX, textY)
+            g.DrawString("Diamètre gravure = diamètre style + 1mm.", FontTexte, Brushes.Yellow, TextX, textY)
 
             TextX = dx + 11 * Coef
             textY = Ybi - (dy + (12 - 4.5) * Coef)
-            g.DrawString("Perçage de la table = diamètre du style + 1mm", New Font("Arial", 9), Brushes.Yellow, TextX, textY)
+            g.DrawString("Perçage de la table = diamètre du style + 1mm", FontTexte, Brushes.Yellow, TextX, textY)
             textY = Ybi - (dy + (12 - 6) * Coef)
-            g.DrawString("pour ajustement.", New Font("Arial", 9), Brushes.Yellow, TextX, textY)
+            g.DrawString("pour ajustement.", FontTexte, Brushes.Yellow, TextX, textY)
 
         End If
 
@@ -137,7 +139,7 @@ Partial Public Class frmDessinerInaccessible
             ' In this style, text entries use x1/y1 as the anchor and x2 as the value printed.
             TextX = (dx + StStSt(5).x1 * Coef)
             textY = Ybi - (dy + StStSt(5).y1 * Coef)
-            g.DrawString("Table", New Font("Arial", 9), Brushes.Red, TextX, textY + 5)
+            g.DrawString("Table", FontTexte, Brushes.Red, TextX, textY + 5)
 
             ' Hemisphere and morning/evening together pick the side name: north with flagMatinSoir
             ' False reads "Côté nord", and either flag flipped reads "Côté sud". The value is
@@ -147,10 +149,10 @@ Partial Public Class frmDessinerInaccessible
                 textY = Ybi - (dy + StStSt(6).y1 * Coef)
                 Dim StrText1 As String = "Côté nord = 0.0000"
                 Dim strW3 = Len(StrText1)
-                If (flagMatinSoir = False) Then g.DrawString("Côté nord = " + Format(StStSt(6).x2, "0.0000"), New Font("Arial", 9), Brushes.White, TextX, textY - strW3 * 3, StFormat)
+                If (flagMatinSoir = False) Then g.DrawString("Côté nord = " + Format(StStSt(6).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW3 * 3, StFormat)
                 Dim StrText2 As String = "Côté sud = 0.0000"
                 Dim strW4 = Len(StrText2)
-                If (flagMatinSoir = True) Then g.DrawString("Côté sud = " + Format(StStSt(6).x2, "0.0000"), New Font("Arial", 9), Brushes.White, TextX, textY - strW4 * 3, StFormat)
+                If (flagMatinSoir = True) Then g.DrawString("Côté sud = " + Format(StStSt(6).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW4 * 3, StFormat)
                 ' Moves the anchor to entry 7 for the "Style droit" label below. If neither
                 ' hemisphere flag is set, that label keeps the table label's position.
                 TextX = dx + StStSt(7).x1 * Coef + 5
@@ -161,24 +163,24 @@ Partial Public Class frmDessinerInaccessible
                 textY = Ybi - (dy + StStSt(6).y1 * Coef)
                 Dim StrText1 As String = "Côté sud = 0.0000"
                 Dim strW3 = Len(StrText1)
-                If (flagMatinSoir = False) Then g.DrawString("Côté sud = " + Format(StStSt(6).x2, "0.0000"), New Font("Arial", 9), Brushes.White, TextX, textY - strW3 * 3, StFormat)
+                If (flagMatinSoir = False) Then g.DrawString("Côté sud = " + Format(StStSt(6).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW3 * 3, StFormat)
                 Dim StrText2 As String = "Côté nord = 0.0000"
                 Dim strW4 = Len(StrText2)
-                If (flagMatinSoir = True) Then g.DrawString("Côté nord = " + Format(StStSt(6).x2, "0.0000"), New Font("Arial", 9), Brushes.White, TextX, textY - strW4 * 3, StFormat)
+                If (flagMatinSoir = True) Then g.DrawString("Côté nord = " + Format(StStSt(6).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW4 * 3, StFormat)
                 TextX = dx + StStSt(7).x1 * Coef + 5
                 textY = Ybi - (dy + StStSt(7).y1 * Coef)
             End If
 
             Dim StrText As String = "Style droit = 0.0000"
             Dim strW = Len(StrText)
-            g.DrawString("Style droit = " + Format(StStSt(7).x2, "0.0000"), New Font("Arial", 9), Brushes.White, TextX, textY - strW * 3, StFormat)
+            g.DrawString("Style droit = " + Format(StStSt(7).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW * 3, StFormat)
 
             TextX = dx + StStSt(8).x1 * Coef + 5
             textY = Ybi - (dy + StStSt(8).y1 * Coef - 5)
             Dim StrText5 As String = "Style = 0.0000"
             Dim strW2 = Len(StrText5)
             ' A horizontal label, shifted left by 14 * 3 = 42 px from the template length.
-            g.DrawString("Style = " + Format(StStSt(8).x2, "0.0000"), New Font("Arial", 9), Brushes.White, TextX - strW2 * 3, textY)
+            g.DrawString("Style = " + Format(StStSt(8).x2, "0.0000"), FontTexte, Brushes.White, TextX - strW2 * 3, textY)
 
             TextX = dx + StStSt(9).x1 * Coef
             Dim StrText4 As String = "Sous stylaire = 0.0000"
@@ -186,7 +188,7 @@ Partial Public Class frmDessinerInaccessible
             ' The 17 px drop is in screen pixels, so the gap below entry 9 does not scale with
             ' Coef.
             textY = Ybi - (dy + StStSt(9).y1 * Coef + 17)
-            g.DrawString("Sous stylaire = " + Format(StStSt(9).x2, "0.0000"), New Font("Arial", 9), Brushes.White, TextX - strW5 * 3, textY)
+            g.DrawString("Sous stylaire = " + Format(StStSt(9).x2, "0.0000"), FontTexte, Brushes.White, TextX - strW5 * 3, textY)
 
 
             Dim PenJNeClair As New Pen(Color.Yellow, 2)
@@ -201,9 +203,10 @@ Partial Public Class frmDessinerInaccessible
             Dim CroixV2 As New PointF(dx + XX * Coef, Ybi - (dy + YY * Coef) + 12) 'Croix2 = pointe centre vertical pour style droit
             g.DrawLine(PenJNeClair, CroixN1, CroixN2)
             g.DrawLine(PenJNeClair, CroixV1, CroixV2)
+            PenJNeClair.Dispose()
             '-------------------------------------------------
             'Ajouter texte SD en blanc
-            g.DrawString("SD", New Font("Arial", 10), Brushes.White, New PointF(dx + XX * Coef, Ybi + 3 - (dy + YY * Coef)))
+            g.DrawString("SD", FontSD, Brushes.White, New PointF(dx + XX * Coef, Ybi + 3 - (dy + YY * Coef)))
         End If
 
         '===================================
@@ -228,7 +231,7 @@ Partial Public Class frmDessinerInaccessible
             'Ajoute texte Table
             TextX = (dx + StStSt(5).x1 * Coef)
             textY = Ybi - (dy + StStSt(5).y1 * Coef)
-            g.DrawString("Table", New Font("Arial", 9), Brushes.Red, TextX, textY + 5)
+            g.DrawString("Table", FontTexte, Brushes.Red, TextX, textY + 5)
 
             ' The swap rule matches the truncated style, but here two values are shown: entry 7
             ' gets the first side name and entry 8 the opposite one.
@@ -238,26 +241,26 @@ Partial Public Class frmDessinerInaccessible
                     textY = Ybi - (dy + StStSt(7).y1 * Coef)
                     Dim StrText1 As String = "Côté nord = 0.0000"
                     Dim strW3 = Len(StrText1)
-                    g.DrawString("Côté nord = " + Format(StStSt(7).x2, "0.0000"), New Font("Arial", 9), Brushes.White, TextX, textY - strW3 * 3, StFormat)
+                    g.DrawString("Côté nord = " + Format(StStSt(7).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW3 * 3, StFormat)
 
                     TextX = dx + StStSt(8).x1 * Coef + 5
                     textY = Ybi - (dy + StStSt(8).y1 * Coef)
                     Dim StrText2 As String = "Côté sud = 0.0000"
                     Dim strW4 = Len(StrText2)
-                    g.DrawString("Côté sud = " + Format(StStSt(8).x2, "0.0000"), New Font("Arial", 9), Brushes.White, TextX, textY - strW4 * 3, StFormat)
+                    g.DrawString("Côté sud = " + Format(StStSt(8).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW4 * 3, StFormat)
                 End If
                 If (flagMatinSoir = True) Then
                     TextX = dx + StStSt(7).x1 * Coef + 5
                     textY = Ybi - (dy + StStSt(7).y1 * Coef)
                     Dim StrText1 As String = "Côté sud = 0.0000"
                     Dim strW3 = Len(StrText1)
-                    g.DrawString("Côté sud = " + Format(StStSt(7).x2, "0.0000"), New Font("Arial", 9), Brushes.White, TextX, textY - strW3 * 3, StFormat)
+                    g.DrawString("Côté sud = " + Format(StStSt(7).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW3 * 3, StFormat)
 
                     TextX = dx + StStSt(8).x1 * Coef + 5
                     textY = Ybi - (dy + StStSt(8).y1 * Coef)
                     Dim StrText2 As String = "Côté nord = 0.0000"
                     Dim strW4 = Len(StrText2)
-                    g.DrawString("Côté nord = " + Format(StStSt(8).x2, "0.0000"), New Font("Arial", 9), Brushes.White, TextX, textY - strW4 * 3, StFormat)
+                    g.DrawString("Côté nord = " + Format(StStSt(8).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW4 * 3, StFormat)
                 End If
 
             End If
@@ -267,26 +270,26 @@ Partial Public Class frmDessinerInaccessible
                     textY = Ybi - (dy + StStSt(7).y1 * Coef)
                     Dim StrText1 As String = "Côté sud = 0.0000"
                     Dim strW3 = Len(StrText1)
-                    g.DrawString("Côté sud = " + Format(StStSt(7).x2, "0.0000"), New Font("Arial", 9), Brushes.White, TextX, textY - strW3 * 3, StFormat)
+                    g.DrawString("Côté sud = " + Format(StStSt(7).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW3 * 3, StFormat)
 
                     TextX = dx + StStSt(8).x1 * Coef + 5
                     textY = Ybi - (dy + StStSt(8).y1 * Coef)
                     Dim StrText2 As String = "Côté nord = 0.0000"
                     Dim strW4 = Len(StrText2)
-                    g.DrawString("Côté nord = " + Format(StStSt(8).x2, "0.0000"), New Font("Arial", 9), Brushes.White, TextX, textY - strW4 * 3, StFormat)
+                    g.DrawString("Côté nord = " + Format(StStSt(8).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW4 * 3, StFormat)
                 End If
                 If (flagMatinSoir = True) Then
                     TextX = dx + StStSt(7).x1 * Coef + 5
                     textY = Ybi - (dy + StStSt(7).y1 * Coef)
                     Dim StrText1 As String = "Côté nord = 0.0000"
                     Dim strW3 = Len(StrText1)
-                    g.DrawString("Côté nord = " + Format(StStSt(7).x2, "0.0000"), New Font("Arial", 9), Brushes.White, TextX, textY - strW3 * 3, StFormat)
+                    g.DrawString("Côté nord = " + Format(StStSt(7).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW3 * 3, StFormat)
 
                     TextX = dx + StStSt(8).x1 * Coef + 5
                     textY = Ybi - (dy + StStSt(8).y1 * Coef)
                     Dim StrText2 As String = "Côté sud = 0.0000"
                     Dim strW4 = Len(StrText2)
-                    g.DrawString("Côté sud = " + Format(StStSt(8).x2, "0.0000"), New Font("Arial", 9), Brushes.White, TextX, textY - strW4 * 3, StFormat)
+                    g.DrawString("Côté sud = " + Format(StStSt(8).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW4 * 3, StFormat)
                 End If
 
             End If
@@ -295,7 +298,7 @@ Partial Public Class frmDessinerInaccessible
             ' The -5 inside the bracket places this label 5 px lower on screen than entry 9's
             ' anchor.
             textY = Ybi - (dy + StStSt(9).y1 * Coef - 5)
-            g.DrawString("Style = " + Format(StStSt(9).x2, "0.0000"), New Font("Arial", 9), Brushes.White, New PointF(TextX, textY))
+            g.DrawString("Style = " + Format(StStSt(9).x2, "0.0000"), FontTexte, Brushes.White, New PointF(TextX, textY))
 
             TextX = dx + StStSt(10).x1 * Coef
             textY = Ybi - (dy + StStSt(10).y1 * Coef)
@@ -303,34 +306,34 @@ Partial Public Class frmDessinerInaccessible
             Dim strW6 = Len(StrText6)
             ' Raised 1.3 line heights so the text clears entry 10's anchor point, and shifted 22 *
             ' 3 = 66 px left.
-            g.DrawString("Sous stylaire = " + Format(StStSt(10).x2, "0.0000"), New Font("Arial", 9), Brushes.White, TextX - strW6 * 3, textY - H * 1.3)
+            g.DrawString("Sous stylaire = " + Format(StStSt(10).x2, "0.0000"), FontTexte, Brushes.White, TextX - strW6 * 3, textY - H * 1.3)
 
             TextX = dx + StStSt(11).x1 * Coef + 5
             textY = Ybi - (dy + StStSt(11).y1 * Coef)
             ' The vertical raise uses the "Sous stylaire" template length: 22 * 3 = 66 px.
-            g.DrawString("Style droit = " + Format(StStSt(11).x2, "0.0000"), New Font("Arial", 9), Brushes.Yellow, TextX, textY - strW6 * 3, StFormat)
+            g.DrawString("Style droit = " + Format(StStSt(11).x2, "0.0000"), FontTexte, Brushes.Yellow, TextX, textY - strW6 * 3, StFormat)
 
             TextX = dx + StStSt(12).x1 * Coef
             textY = Ybi - (dy + StStSt(12).y1 * Coef)
             ' Six characters * 3 = 18 px left shift. Entries 12 and 13 are raised 3 line heights,
             ' while entries 14 and 15 below are lowered 2.
             Dim StrText = Len("0.0000")
-            g.DrawString(Format(StStSt(12).x2, "0.0000"), New Font("Arial", 9), Brushes.Yellow, New PointF(TextX - StrText * 3, textY - H * 3))
+            g.DrawString(Format(StStSt(12).x2, "0.0000"), FontTexte, Brushes.Yellow, New PointF(TextX - StrText * 3, textY - H * 3))
 
             TextX = dx + StStSt(13).x1 * Coef
             textY = Ybi - (dy + StStSt(13).y1 * Coef)
             StrText = Len("0.0000")
-            g.DrawString(Format(StStSt(13).x2, "0.0000"), New Font("Arial", 9), Brushes.Yellow, New PointF(TextX - StrText * 3, textY - H * 3))
+            g.DrawString(Format(StStSt(13).x2, "0.0000"), FontTexte, Brushes.Yellow, New PointF(TextX - StrText * 3, textY - H * 3))
 
             TextX = dx + StStSt(14).x1 * Coef
             textY = Ybi - (dy + StStSt(14).y1 * Coef)
             StrText = Len("0.0000")
-            g.DrawString(Format(StStSt(14).x2, "0.0000"), New Font("Arial", 9), Brushes.Yellow, New PointF(TextX - StrText * 3, textY + H * 2))
+            g.DrawString(Format(StStSt(14).x2, "0.0000"), FontTexte, Brushes.Yellow, New PointF(TextX - StrText * 3, textY + H * 2))
 
             TextX = dx + StStSt(15).x1 * Coef
             textY = Ybi - (dy + StStSt(15).y1 * Coef)
             StrText = Len("0.0000")
-            g.DrawString(Format(StStSt(15).x2, "0.0000"), New Font("Arial", 9), Brushes.Yellow, New PointF(TextX - StrText * 3, textY + H * 2))
+            g.DrawString(Format(StStSt(15).x2, "0.0000"), FontTexte, Brushes.Yellow, New PointF(TextX - StrText * 3, textY + H * 2))
 
             'Cercle avec segments
             For i = 16 To 19
@@ -343,7 +346,7 @@ Partial Public Class frmDessinerInaccessible
             TextX = dx + StStSt(20).x1 * Coef
             textY = Ybi - (dy + StStSt(20).y1 * Coef)
             ' Drawn vertically and pulled 1.5 line heights to the left of entry 20.
-            g.DrawString("Echancrure", New Font("Arial", 8), Brushes.LightGreen, TextX - H * 1.5, textY, StFormat)
+            g.DrawString("Echancrure", FontReg, Brushes.LightGreen, TextX - H * 1.5, textY, StFormat)
 
             Dim PenJCyan As New Pen(Color.Cyan, 2)
             '-------------------------- Dessin position SD
@@ -355,9 +358,10 @@ Partial Public Class frmDessinerInaccessible
             Dim CroixV7 As New PointF(dx + XX6 * Coef, Ybi - (dy + YY6 * Coef) + 12) 'Croix2 = pointe centre vertical 
             g.DrawLine(PenJCyan, CroixN6, CroixN7)
             g.DrawLine(PenJCyan, CroixV6, CroixV7)
+            PenJCyan.Dispose()
             '-------------------------------------------------
             'Ajouter texte SD en blanc
-            g.DrawString("SD", New Font("Arial", 10), Brushes.White, New PointF(dx + XX6 * Coef, Ybi + 3 - (dy + YY6 * Coef)))
+            g.DrawString("SD", FontSD, Brushes.White, New PointF(dx + XX6 * Coef, Ybi + 3 - (dy + YY6 * Coef)))
         End If
         '===========================================
 
@@ -379,6 +383,14 @@ Partial Public Class frmDessinerInaccessible
         ' Printing is only enabled once a paint has run, so the pattern exists before it can be
         ' printed.
         mnuImprimeEpure.Enabled = True
+        FontReg.Dispose()
+        FontTexte.Dispose()
+        FontSD.Dispose()
+        PenRouge.Dispose()
+        PenBlanc.Dispose()
+        PenCyan.Dispose()
+        PenJaune.Dispose()
+        StFormat.Dispose()
     End Sub
 
 End Class
