@@ -1,6 +1,11 @@
 Partial Public Class frmDessinerInaccessible
     Inherits System.Windows.Forms.Form
 
+    Private Shared ReadOnly policeArial8 As New Font("Arial", 8)
+    Private Shared ReadOnly policeArial10 As New Font("Arial", 10)
+    Private Shared ReadOnly policeArial11 As New Font("Arial", 11)
+    Private Shared ReadOnly policeArial12 As New Font("Arial", 12)
+
 #Region "Heures temporaires, babyloniques, italiques"
 
     ''' <summary>
@@ -25,6 +30,7 @@ Partial Public Class frmDessinerInaccessible
             Dim Point2 As New PointF(dx + DssTB(i).x2 * Coef, Ybi - (dy + DssTB(i).y2 * Coef))
             formGraphics.DrawLine(stylo09, Point1, Point2)
         Next 'i
+        stylo09.Dispose()
 #End Region
 
 #Region "dessinerDécoursTemp"
@@ -54,6 +60,7 @@ Partial Public Class frmDessinerInaccessible
                         formGraphics.DrawEllipse(stylo07, rec07)
                     End If
                 Next j
+                stylo07.Dispose()
 
             Next i
 
@@ -85,8 +92,9 @@ Partial Public Class frmDessinerInaccessible
                 On Error Resume Next
                 formGraphics.DrawLine(stylo15, Point1, Point2)
 
-                formGraphics.DrawString(HeureXY(i).Heure, New Font("Arial", 12), Brushes.Gray, New PointF(HrX + PoL, HrY))
+                formGraphics.DrawString(HeureXY(i).Heure, policeArial12, Brushes.Gray, New PointF(HrX + PoL, HrY))
             Next
+            stylo15.Dispose()
 
         End If
 #End Region
@@ -111,13 +119,14 @@ Partial Public Class frmDessinerInaccessible
                 Dim Point2 As New PointF(hW2, hH2)
 
                 formGraphics.DrawLine(stylo06, Point1, Point2)
+                stylo06.Dispose()
 
                 ' The hour label is placed at the segment's midpoint. For example, (100, 40) and
                 ' (200, 80) give (150, 60).
                 HrX = (hX + hW2) / 2
                 HrY = (hY + hH2) / 2
 
-                formGraphics.DrawString(HTempo(i, 0).NH, New Font("Arial", 11), Brushes.White, New PointF(HrX, HrY))
+                formGraphics.DrawString(HTempo(i, 0).NH, policeArial11, Brushes.White, New PointF(HrX, HrY))
             Next
         End If
 
@@ -126,7 +135,7 @@ Partial Public Class frmDessinerInaccessible
         'Periode où les heures sont de durée variable tous les jours (mais sont toutes égales entre elles dans une même journée)
         '-----------------------------------------------------------------------------------------------------------------------
         If ValLATITUDE > 58 And flagCleanTempo = False Then
-            Dim varPointC As Integer, varPointD As Integer
+            Dim varPointC(12) As Integer, varPointD As Integer
 
             '1) dessiner toutes les lignes, mois par mois, jour par jour, heure par heure
             '   et obtenir la 1ère et la dernière abscisse de chaque ligne
@@ -149,6 +158,7 @@ Partial Public Class frmDessinerInaccessible
                             Dim Point2 As New PointF(hX2, hY2)
 
                             formGraphics.DrawLine(stylo06, Point1, Point2)
+                            stylo06.Dispose()
 
                         End If
                     End If
@@ -162,11 +172,11 @@ Partial Public Class frmDessinerInaccessible
                 ' already starts at column 0 gives 0.
                 For j = 0 To 186
                     If HTempo(i, 0).x1 <> 0 Then
-                        varPointC = 0
+                        varPointC(i) = 0
                         Exit For
                     Else
                         If (HTempo(i, j).x1 <> 0) And (HTempo(i, j + 1).x1 <> 0) Then
-                            varPointC = j
+                            varPointC(i) = j
                             Exit For
                         End If
                     End If
@@ -194,7 +204,7 @@ Partial Public Class frmDessinerInaccessible
                 ' The label goes on the point halfway between the first and last usable indices.
                 ' CInt rounds halves to even, so (0 + 186) / 2 gives 93, (3 + 8) / 2 = 5.5 gives
                 ' 6, and (3 + 4) / 2 = 3.5 gives 4.
-                j = CInt((varPointC + varPointD) / 2)
+                j = CInt((varPointC(i) + varPointD) / 2)
 
                 Dim NH As String
                 ' When the middle index has no point, that line gets no label.
@@ -205,7 +215,7 @@ Partial Public Class frmDessinerInaccessible
                     HrY = Ybi - (dy + HTempo(i, j).y1 * Coef)
                     ' Column 188 of each row holds the line's label text, not a point.
                     NH = HTempo(i, 188).NH
-                    formGraphics.DrawString(NH, New Font("Arial", 11), Brushes.White, New PointF(HrX, HrY))
+                    formGraphics.DrawString(NH, policeArial11, Brushes.White, New PointF(HrX, HrY))
                 End If
             Next i
 
@@ -249,6 +259,7 @@ Partial Public Class frmDessinerInaccessible
                 formGraphics.DrawLine(stylo13, Point1, Point2)
 
             Next I1
+            stylo13.Dispose()
 
 
         End If
@@ -265,11 +276,12 @@ Partial Public Class frmDessinerInaccessible
         Dim ESu1 As New PointF(dx + DssSty(0).x1 * Coef, Ybi - (dy + DssSty(0).y1 * Coef))
         Dim ESu2 As New PointF(dx + DssSty(1).x1 * Coef, Ybi - (dy + DssSty(1).y1 * Coef))
         formGraphics.DrawLine(stylo12, ESu1, ESu2)
+        stylo12.Dispose()
 
-        formGraphics.DrawString(DssSty(2).Su, New Font("Arial", 8), Brushes.Lime, New PointF(dx + DssSty(2).x1 * Coef, Ybi - (dy + DssSty(2).y1 * Coef)))
+        formGraphics.DrawString(DssSty(2).Su, policeArial8, Brushes.Lime, New PointF(dx + DssSty(2).x1 * Coef, Ybi - (dy + DssSty(2).y1 * Coef)))
 
         '*** Solstice d'hiver
-        formGraphics.DrawString(DssSty(3).No, New Font("Arial", 8), Brushes.Lime, New PointF(dx + DssSty(3).x1 * Coef, Ybi - (dy + DssSty(3).y1 * Coef)))
+        formGraphics.DrawString(DssSty(3).No, policeArial8, Brushes.Lime, New PointF(dx + DssSty(3).x1 * Coef, Ybi - (dy + DssSty(3).y1 * Coef)))
 
         'Le Sud
         '------
@@ -284,8 +296,9 @@ Partial Public Class frmDessinerInaccessible
         formGraphics.DrawLine(stylo10, SD1, SD2)
 
         formGraphics.DrawLine(stylo10, SD3, SD4)
+        stylo10.Dispose()
 
-        formGraphics.DrawString("SD", New Font("Arial", 10), Brushes.White, New PointF(dx + (XSdC * Coef), Ybi - (dy + YSdC * Coef) - 15))
+        formGraphics.DrawString("SD", policeArial10, Brushes.White, New PointF(dx + (XSdC * Coef), Ybi - (dy + YSdC * Coef) - 15))
 
         'Label indicateur de choix du type de cadran
         lblCadranType.Text = "Heures temporaires"
@@ -319,6 +332,7 @@ Partial Public Class frmDessinerInaccessible
             Dim Point2 As New PointF(dx + DssTB(i).x2 * Coef, Ybi - (dy + DssTB(i).y2 * Coef))
             formGraphics.DrawLine(stylo09, Point1, Point2)
         Next i
+        stylo09.Dispose()
 #End Region
 
 #Region "dessinerDécoursBabylo"
@@ -342,6 +356,7 @@ Partial Public Class frmDessinerInaccessible
                         formGraphics.DrawEllipse(stylo07, rec07)
                     End If
                 Next j
+                stylo07.Dispose()
             Next i
 
             Dim stylo15 As Pen
@@ -369,8 +384,9 @@ Partial Public Class frmDessinerInaccessible
 
                 formGraphics.DrawLine(stylo15, Point1, Point2)
 
-                formGraphics.DrawString(HeureXY(i).Heure, New Font("Arial", 12), Brushes.Gray, New PointF(HrX + PoL, HrY))
+                formGraphics.DrawString(HeureXY(i).Heure, policeArial12, Brushes.Gray, New PointF(HrX + PoL, HrY))
             Next
+            stylo15.Dispose()
         End If
 #End Region
 
@@ -391,11 +407,12 @@ Partial Public Class frmDessinerInaccessible
             Dim Point2 As New PointF(hW2, hH2)
 
             formGraphics.DrawLine(stylo06, Point1, Point2)
+            stylo06.Dispose()
 
             HrX = (hX + hW2) / 2
             HrY = (hY + hH2) / 2
 
-            formGraphics.DrawString(HBabylo(i, 0).NH, New Font("Arial", 11), Brushes.White, New PointF(HrX, HrY))
+            formGraphics.DrawString(HBabylo(i, 0).NH, policeArial11, Brushes.White, New PointF(HrX, HrY))
         Next
 
         '*/////////*
@@ -437,6 +454,7 @@ Partial Public Class frmDessinerInaccessible
 
                 formGraphics.DrawLine(stylo13, Point1, Point2)
             Next I1
+            stylo13.Dispose()
 
         End If
 #End Region
@@ -449,11 +467,12 @@ Partial Public Class frmDessinerInaccessible
         Dim ESu1 As New PointF(dx + DssSty(0).x1 * Coef, Ybi - (dy + DssSty(0).y1 * Coef))
         Dim ESu2 As New PointF(dx + DssSty(1).x1 * Coef, Ybi - (dy + DssSty(1).y1 * Coef))
         formGraphics.DrawLine(stylo12, ESu1, ESu2)
+        stylo12.Dispose()
 
-        formGraphics.DrawString(DssSty(2).Su, New Font("Arial", 8), Brushes.Lime, New PointF(dx + DssSty(2).x1 * Coef, Ybi - (dy + DssSty(2).y1 * Coef)))
+        formGraphics.DrawString(DssSty(2).Su, policeArial8, Brushes.Lime, New PointF(dx + DssSty(2).x1 * Coef, Ybi - (dy + DssSty(2).y1 * Coef)))
 
         '*** Solstice d'hiver
-        formGraphics.DrawString(DssSty(3).No, New Font("Arial", 8), Brushes.Lime, New PointF(dx + DssSty(3).x1 * Coef, Ybi - (dy + DssSty(3).y1 * Coef)))
+        formGraphics.DrawString(DssSty(3).No, policeArial8, Brushes.Lime, New PointF(dx + DssSty(3).x1 * Coef, Ybi - (dy + DssSty(3).y1 * Coef)))
 
         'Le Sud
         '------
@@ -466,8 +485,9 @@ Partial Public Class frmDessinerInaccessible
         formGraphics.DrawLine(stylo10, SD1, SD2)
 
         formGraphics.DrawLine(stylo10, SD3, SD4)
+        stylo10.Dispose()
 
-        formGraphics.DrawString("SD", New Font("Arial", 10), Brushes.White, New PointF(dx + (XSdC * Coef), Ybi - (dy + YSdC * Coef) - 15))
+        formGraphics.DrawString("SD", policeArial10, Brushes.White, New PointF(dx + (XSdC * Coef), Ybi - (dy + YSdC * Coef) - 15))
 
         'Label indicateur de choix du type de cadran
         lblCadranType.Text = "Heures babyloniques"
@@ -497,6 +517,7 @@ Partial Public Class frmDessinerInaccessible
             Dim Point2 As New PointF(dx + DssTB(i).x2 * Coef, Ybi - (dy + DssTB(i).y2 * Coef))
             formGraphics.DrawLine(stylo09, Point1, Point2)
         Next i
+        stylo09.Dispose()
 #End Region
 
 #Region "dessinerDécoursItaliq"
@@ -520,6 +541,7 @@ Partial Public Class frmDessinerInaccessible
                         formGraphics.DrawEllipse(stylo07, rec07)
                     End If
                 Next j
+                stylo07.Dispose()
             Next i
 
             Dim stylo15 As Pen
@@ -547,9 +569,10 @@ Partial Public Class frmDessinerInaccessible
 
                 formGraphics.DrawLine(stylo15, Point1, Point2)
 
-                formGraphics.DrawString(HeureXY(i).Heure, New Font("Arial", 12), Brushes.Gray, New PointF(HrX + PoL, HrY))
+                formGraphics.DrawString(HeureXY(i).Heure, policeArial12, Brushes.Gray, New PointF(HrX + PoL, HrY))
 
             Next
+            stylo15.Dispose()
         End If
 #End Region
 
@@ -569,11 +592,12 @@ Partial Public Class frmDessinerInaccessible
             Dim Point2 As New PointF(hW2, hH2)
 
             formGraphics.DrawLine(stylo06, Point1, Point2)
+            stylo06.Dispose()
 
             HrX = (hX + hW2) / 2
             HrY = (hY + hH2) / 2
 
-            formGraphics.DrawString(HItaliq(i, 0).NH, New Font("Arial", 11), Brushes.White, New PointF(HrX, HrY))
+            formGraphics.DrawString(HItaliq(i, 0).NH, policeArial11, Brushes.White, New PointF(HrX, HrY))
         Next
 
         '*/////////*
@@ -614,6 +638,7 @@ Partial Public Class frmDessinerInaccessible
 
                 formGraphics.DrawLine(stylo13, Point1, Point2)
             Next I1
+            stylo13.Dispose()
 
         End If
 #End Region
@@ -626,11 +651,12 @@ Partial Public Class frmDessinerInaccessible
         Dim ESu1 As New PointF(dx + DssSty(0).x1 * Coef, Ybi - (dy + DssSty(0).y1 * Coef))
         Dim ESu2 As New PointF(dx + DssSty(1).x1 * Coef, Ybi - (dy + DssSty(1).y1 * Coef))
         formGraphics.DrawLine(stylo12, ESu1, ESu2)
+        stylo12.Dispose()
 
-        formGraphics.DrawString(DssSty(2).Su, New Font("Arial", 8), Brushes.Lime, New PointF(dx + DssSty(2).x1 * Coef, Ybi - (dy + DssSty(2).y1 * Coef)))
+        formGraphics.DrawString(DssSty(2).Su, policeArial8, Brushes.Lime, New PointF(dx + DssSty(2).x1 * Coef, Ybi - (dy + DssSty(2).y1 * Coef)))
 
         '*** Solstice d'hiver
-        formGraphics.DrawString(DssSty(3).No, New Font("Arial", 8), Brushes.Lime, New PointF(dx + DssSty(3).x1 * Coef, Ybi - (dy + DssSty(3).y1 * Coef)))
+        formGraphics.DrawString(DssSty(3).No, policeArial8, Brushes.Lime, New PointF(dx + DssSty(3).x1 * Coef, Ybi - (dy + DssSty(3).y1 * Coef)))
 
         'Le Sud
         '------
@@ -643,8 +669,9 @@ Partial Public Class frmDessinerInaccessible
         formGraphics.DrawLine(stylo10, SD1, SD2)
 
         formGraphics.DrawLine(stylo10, SD3, SD4)
+        stylo10.Dispose()
 
-        formGraphics.DrawString("SD", New Font("Arial", 10), Brushes.White, New PointF(dx + (XSdC * Coef), Ybi - (dy + YSdC * Coef) - 15))
+        formGraphics.DrawString("SD", policeArial10, Brushes.White, New PointF(dx + (XSdC * Coef), Ybi - (dy + YSdC * Coef) - 15))
 
         'Label indicateur de choix du type de cadran
         lblCadranType.Text = "Heures italiques"
