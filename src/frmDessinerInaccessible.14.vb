@@ -17,6 +17,8 @@ Partial Public Class frmDessinerInaccessible
         YTitreAz = -8
         Dim g As Graphics
         Dim CrayonBlanc As New Pen(Color.White, 2)
+        Dim PoliceArial8 As New Font("Arial", 8)
+        Dim PoliceArial10 As New Font("Arial", 10)
         Dim x1, y1, x2, y2 As Single
         ' 1/ Rotations:
         'lignes équinoxiales ou caustiques équinoxiales
@@ -57,6 +59,7 @@ Partial Public Class frmDessinerInaccessible
                 Dim P6 As New PointF(x2, y2)
                 g.DrawLine(C1, P5, P6)
             Next
+            C1.Dispose()
         End If
         ' The three grid flags are tested separately. If more than one is True, the same circles
         ' are drawn again on top.
@@ -67,7 +70,7 @@ Partial Public Class frmDessinerInaccessible
                 ' Azimuth titles are taken from row 1 of TDAzi, one per column 1 to NColAzi.
                 x1 = Coef * TDAzi(i, 1).pAzX + dx
                 y1 = Ybi - (TDAzi(i, 1).pAzY * Coef + dy)
-                g.DrawString(TDAzi(i, 1).Titre, New Font("Arial", 8), Brushes.YellowGreen, New PointF(x1, y1))
+                g.DrawString(TDAzi(i, 1).Titre, PoliceArial8, Brushes.YellowGreen, New PointF(x1, y1))
             Next
             ' Azimuth rows start at 1, while height rows below start at 0.
             For j = 1 To upDAzi
@@ -85,6 +88,7 @@ Partial Public Class frmDessinerInaccessible
                     g.DrawEllipse(CAzim, R1)
 
                 Next i
+                CAzim.Dispose()
             Next j
             'AZIMUT AUTRES PLAGES -----------------------------
             If flag1plage Then
@@ -94,7 +98,7 @@ Partial Public Class frmDessinerInaccessible
                     ' circles below are drawn either way.
                     x1 = Coef * TiDHaut(1, i).X + dx
                     y1 = Ybi - (TiDHaut(1, i).Y * Coef + dy)
-                    g.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(x1, y1))
+                    g.DrawString(TiDHaut(1, i).Titre, PoliceArial8, Brushes.Aqua, New PointF(x1, y1))
                 Next i
             End If
 
@@ -109,6 +113,7 @@ Partial Public Class frmDessinerInaccessible
                     Dim R2 As New RectangleF(x1, y1, x2, y2)
                     g.DrawEllipse(CHaut, R2)
                 Next i
+                CHaut.Dispose()
             Next j
         End If
         If flagCHAzi Then
@@ -116,7 +121,7 @@ Partial Public Class frmDessinerInaccessible
             For i = 1 To NColAzi
                 x1 = Coef * TDAzi(i, 1).pAzX + dx
                 y1 = Ybi - (TDAzi(i, 1).pAzY * Coef + dy)
-                g.DrawString(TDAzi(i, 1).Titre, New Font("Arial", 8), Brushes.YellowGreen, New PointF(x1, y1))
+                g.DrawString(TDAzi(i, 1).Titre, PoliceArial8, Brushes.YellowGreen, New PointF(x1, y1))
             Next
             For j = 1 To upDAzi
                 Dim CAzim As New Pen(Color.Green, 1)
@@ -129,6 +134,7 @@ Partial Public Class frmDessinerInaccessible
                     Dim R1 As New RectangleF(x1, y1, x2, y2)
                     g.DrawEllipse(CAzim, R1)
                 Next i
+                CAzim.Dispose()
             Next j
         End If
         If flagCHHauteur Then
@@ -136,7 +142,7 @@ Partial Public Class frmDessinerInaccessible
             For i = 1 To upTiDHaut
                 x1 = Coef * TiDHaut(1, i).X + dx
                 y1 = Ybi - (TiDHaut(1, i).Y * Coef + dy)
-                g.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(x1, y1))
+                g.DrawString(TiDHaut(1, i).Titre, PoliceArial8, Brushes.Aqua, New PointF(x1, y1))
             Next i
             For j = 0 To upDHaut
                 Dim CHaut As New Pen(Color.Aquamarine, 1)
@@ -148,6 +154,7 @@ Partial Public Class frmDessinerInaccessible
                     Dim R2 As New RectangleF(x1, y1, x2, y2)
                     g.DrawEllipse(CHaut, R2)
                 Next i
+                CHaut.Dispose()
             Next j
         End If
         ' 2/ Translation:
@@ -172,6 +179,7 @@ Partial Public Class frmDessinerInaccessible
             Dim P7 As New PointF(x1, y1)
             Dim P8 As New PointF(x2, y2)
             g.DrawLine(CrayonRouge, P7, P8)
+            CrayonRouge.Dispose()
         End If
 
         'DROITE SOLSTICIALE D'ETE-------------------------------------------
@@ -186,8 +194,8 @@ Partial Public Class frmDessinerInaccessible
         ' DssSty needs entries 0 to 3: 0 and 1 give the line, 2 and 3 place the Su and No labels.
         SuD1 = New PointF(Coef * (DssSty(2).x1 - XSdC) + dx, Ybi - (Coef * (DssSty(2).y1 - YSdC) + dy))
         NoD1 = New PointF(Coef * (DssSty(3).x1 - XSdC) + dx, Ybi - (Coef * (DssSty(3).y1 - YSdC) + dy))
-        g.DrawString(DssSty(2).Su, New Font("Arial", 8), Brushes.Lime, SuD1)
-        g.DrawString(DssSty(3).No, New Font("Arial", 8), Brushes.Lime, NoD1)
+        g.DrawString(DssSty(2).Su, PoliceArial8, Brushes.Lime, SuD1)
+        g.DrawString(DssSty(3).No, PoliceArial8, Brushes.Lime, NoD1)
         '4/ Centre solstice d'Eté
         Dim CrayonBlanc1 As New Pen(Color.White)
 
@@ -200,7 +208,12 @@ Partial Public Class frmDessinerInaccessible
         DF14 = New PointF(dx, (Ybi - dy) + 8)
         g.DrawLine(CrayonBlanc1, DF11, DF12)
         g.DrawLine(CrayonBlanc1, DF13, DF14)
-        g.DrawString("SD", New Font("Arial", 10), Brushes.White, New PointF(dx + 2, Ybi - dy - 16))
+        g.DrawString("SD", PoliceArial10, Brushes.White, New PointF(dx + 2, Ybi - dy - 16))
+        CrayonBlanc.Dispose()
+        CrayonVertPoisD1.Dispose()
+        CrayonBlanc1.Dispose()
+        PoliceArial8.Dispose()
+        PoliceArial10.Dispose()
 
         ' If several flags are True, the last test wins, so heights beat azimuths, which beat
         ' both. If none is True, the label keeps its previous text.
@@ -235,6 +248,8 @@ Partial Public Class frmDessinerInaccessible
         YTitreAz = -8
         Dim g As Graphics
         Dim CrayonBlanc As New Pen(Color.White, 2)
+        Dim PoliceArial8 As New Font("Arial", 8)
+        Dim PoliceArial10 As New Font("Arial", 10)
         Dim x1, y1, x2, y2, z1, w1, z2, W2 As Single
         ' 1/ Rotations:
         'lignes équinoxiales ou caustiques équinoxiales
@@ -271,6 +286,7 @@ Partial Public Class frmDessinerInaccessible
                 Dim P6 As New PointF(x2, y2)
                 g.DrawLine(C1, P5, P6)
             Next
+            C1.Dispose()
         End If
         ' The frame is drawn only while flagHSEffacerCadre is False, and uses the four segments
         ' DssCad(4) to DssCad(7).
@@ -286,6 +302,7 @@ Partial Public Class frmDessinerInaccessible
                 Dim PC2 As New PointF(z2, W2)
                 g.DrawLine(CrayonGris1, PC1, PC2)
             Next
+            CrayonGris1.Dispose()
         End If
 
         '   HEURES SIDERALES
@@ -309,14 +326,15 @@ Partial Public Class frmDessinerInaccessible
                     Dim P1 As New PointF(x1, y1)
                     Dim P2 As New PointF(x2, y2)
                     g.DrawLine(CrayonDoreN01, P1, P2)
-                    g.DrawString(DssS(j).Heure, New Font("Arial", 10), Brushes.White, New PointF(Coef * HrX + dx - 9, (Ybi - (Coef * HrY + dy)) - 8))
+                    g.DrawString(DssS(j).Heure, PoliceArial10, Brushes.White, New PointF(Coef * HrX + dx - 9, (Ybi - (Coef * HrY + dy)) - 8))
                 Next
+                CrayonDoreN01.Dispose()
             End If
             ' HIVER en rouge:
             If flagHSEpure2 Then
                 Dim Crayon1 As New Pen(Color.OrangeRed, 1)
                 For j = 0 To 11
-                    If DssS(j).Flag = 0 Then j += 1
+                    If DssS(j).Flag = 0 Then Continue For
                     HrX = (DssS(j).x1 + DssS(j).x2) / 2
                     HrY = (DssS(j).y1 + DssS(j).y2) / 2
                     x1 = DssS(j).x1 * Coef + dx
@@ -326,8 +344,9 @@ Partial Public Class frmDessinerInaccessible
                     Dim P1 As New PointF(x1, y1)
                     Dim P2 As New PointF(x2, y2)
                     g.DrawLine(Crayon1, P1, P2)
-                    g.DrawString(DssS(j).Heure, New Font("Arial", 10), Brushes.White, New PointF(Coef * HrX + dx - 9, (Ybi - (Coef * HrY + dy)) - 8))
+                    g.DrawString(DssS(j).Heure, PoliceArial10, Brushes.White, New PointF(Coef * HrX + dx - 9, (Ybi - (Coef * HrY + dy)) - 8))
                 Next
+                Crayon1.Dispose()
             End If
             If flagHSEpure3 Then
                 Dim Crayon1 As New Pen(Color.Gold, 1)
@@ -342,11 +361,11 @@ Partial Public Class frmDessinerInaccessible
                     Dim P1 As New PointF(x1, y1)
                     Dim P2 As New PointF(x2, y2)
                     g.DrawLine(Crayon1, P1, P2)
-                    g.DrawString(DssS(j).Heure, New Font("Arial", 10), Brushes.White, New PointF(Coef * HrX + dx - 9, (Ybi - (Coef * HrY + dy)) - 8))
+                    g.DrawString(DssS(j).Heure, PoliceArial10, Brushes.White, New PointF(Coef * HrX + dx - 9, (Ybi - (Coef * HrY + dy)) - 8))
                 Next
                 Dim Crayon2 As New Pen(Color.OrangeRed, 1)
                 For j = 0 To 11
-                    If DssS(j).Flag = 0 Then j += 1
+                    If DssS(j).Flag = 0 Then Continue For
                     HrX = (DssS(j).x1 + DssS(j).x2) / 2
                     HrY = (DssS(j).y1 + DssS(j).y2) / 2
                     x1 = DssS(j).x1 * Coef + dx
@@ -356,8 +375,10 @@ Partial Public Class frmDessinerInaccessible
                     Dim P1 As New PointF(x1, y1)
                     Dim P2 As New PointF(x2, y2)
                     g.DrawLine(Crayon2, P1, P2)
-                    g.DrawString(DssS(j).Heure, New Font("Arial", 10), Brushes.White, New PointF(Coef * HrX + dx - 9, (Ybi - (Coef * HrY + dy)) - 8))
+                    g.DrawString(DssS(j).Heure, PoliceArial10, Brushes.White, New PointF(Coef * HrX + dx - 9, (Ybi - (Coef * HrY + dy)) - 8))
                 Next
+                Crayon1.Dispose()
+                Crayon2.Dispose()
             End If
 
 
@@ -370,7 +391,7 @@ Partial Public Class frmDessinerInaccessible
                 Dim Crayon1 As New Pen(Color.OrangeRed, 1)
                 For j = 0 To 11
 
-                    If DssS(j).Flag = 0 Then j += 1
+                    If DssS(j).Flag = 0 Then Continue For
                     HrX = (DssS(j).x1 + DssS(j).x2) / 2
                     HrY = (DssS(j).y1 + DssS(j).y2) / 2
                     x1 = DssS(j).x1 * Coef + dx
@@ -380,8 +401,9 @@ Partial Public Class frmDessinerInaccessible
                     Dim P1 As New PointF(x1, y1)
                     Dim P2 As New PointF(x2, y2)
                     g.DrawLine(Crayon1, P1, P2)
-                    g.DrawString(DssS(j).Heure, New Font("Arial", 10), Brushes.White, New PointF(Coef * HrX + dx - 9, (Ybi - (Coef * HrY + dy)) - 8))
+                    g.DrawString(DssS(j).Heure, PoliceArial10, Brushes.White, New PointF(Coef * HrX + dx - 9, (Ybi - (Coef * HrY + dy)) - 8))
                 Next
+                Crayon1.Dispose()
             End If
 
             ' ÉTÉ en doré:--------------------------------------------
@@ -398,8 +420,9 @@ Partial Public Class frmDessinerInaccessible
                     Dim P1 As New PointF(x1, y1)
                     Dim P2 As New PointF(x2, y2)
                     g.DrawLine(CrayonDoreN01, P1, P2)
-                    g.DrawString(DssS(j).Heure, New Font("Arial", 10), Brushes.White, New PointF(Coef * HrX + dx - 9, (Ybi - (Coef * HrY + dy)) - 8))
+                    g.DrawString(DssS(j).Heure, PoliceArial10, Brushes.White, New PointF(Coef * HrX + dx - 9, (Ybi - (Coef * HrY + dy)) - 8))
                 Next
+                CrayonDoreN01.Dispose()
             End If
             If flagHSEpure3 Then
                 Dim CrayonDoreN01 As New Pen(Color.Gold, 1)
@@ -414,11 +437,11 @@ Partial Public Class frmDessinerInaccessible
                     Dim P1 As New PointF(x1, y1)
                     Dim P2 As New PointF(x2, y2)
                     g.DrawLine(CrayonDoreN01, P1, P2)
-                    g.DrawString(DssS(j).Heure, New Font("Arial", 10), Brushes.White, New PointF(Coef * HrX + dx - 9, (Ybi - (Coef * HrY + dy)) - 8))
+                    g.DrawString(DssS(j).Heure, PoliceArial10, Brushes.White, New PointF(Coef * HrX + dx - 9, (Ybi - (Coef * HrY + dy)) - 8))
                 Next
                 Dim Crayon1 As New Pen(Color.OrangeRed, 1)
                 For j = 0 To 11
-                    If DssS(j).Flag = 0 Then j += 1
+                    If DssS(j).Flag = 0 Then Continue For
                     HrX = (DssS(j).x1 + DssS(j).x2) / 2
                     HrY = (DssS(j).y1 + DssS(j).y2) / 2
                     x1 = DssS(j).x1 * Coef + dx
@@ -428,8 +451,10 @@ Partial Public Class frmDessinerInaccessible
                     Dim P1 As New PointF(x1, y1)
                     Dim P2 As New PointF(x2, y2)
                     g.DrawLine(Crayon1, P1, P2)
-                    g.DrawString(DssS(j).Heure, New Font("Arial", 10), Brushes.White, New PointF(Coef * HrX + dx - 9, (Ybi - (Coef * HrY + dy)) - 8))
+                    g.DrawString(DssS(j).Heure, PoliceArial10, Brushes.White, New PointF(Coef * HrX + dx - 9, (Ybi - (Coef * HrY + dy)) - 8))
                 Next
+                CrayonDoreN01.Dispose()
+                Crayon1.Dispose()
             End If
         End If
 
@@ -444,8 +469,8 @@ Partial Public Class frmDessinerInaccessible
         Dim SuD1, NoD1 As PointF
         SuD1 = New PointF(Coef * DssSty(2).x1 + dx, Ybi - (Coef * DssSty(2).y1 + dy))
         NoD1 = New PointF(Coef * DssSty(3).x1 + dx, Ybi - (Coef * DssSty(3).y1 + dy))
-        g.DrawString(DssSty(2).Su, New Font("Arial", 8), Brushes.Lime, SuD1)
-        g.DrawString(DssSty(3).No, New Font("Arial", 8), Brushes.Lime, NoD1)
+        g.DrawString(DssSty(2).Su, PoliceArial8, Brushes.Lime, SuD1)
+        g.DrawString(DssSty(3).No, PoliceArial8, Brushes.Lime, NoD1)
         '4/ Centre solstice d'Eté
         Dim CrayonBlanc1 As New Pen(Color.White)
 
@@ -457,7 +482,12 @@ Partial Public Class frmDessinerInaccessible
         DF14 = New PointF(Coef * XSdC + dx, (Ybi - (Coef * YSdC + dy)) + 8)
         g.DrawLine(CrayonBlanc1, DF11, DF12)
         g.DrawLine(CrayonBlanc1, DF13, DF14)
-        g.DrawString("SD", New Font("Arial", 10), Brushes.White, New PointF(Coef * XSdC + dx, Ybi - (Coef * YSdC + dy) - 15))
+        g.DrawString("SD", PoliceArial10, Brushes.White, New PointF(Coef * XSdC + dx, Ybi - (Coef * YSdC + dy) - 15))
+        CrayonBlanc.Dispose()
+        CrayonVertPoisD1.Dispose()
+        CrayonBlanc1.Dispose()
+        PoliceArial8.Dispose()
+        PoliceArial10.Dispose()
 
         ' If several are True, the last test wins: Epure3, then Epure2, then Epure1. If none is
         ' True, the text is left unchanged.
