@@ -30,6 +30,7 @@ Partial Public Class frmDessinerInaccessible
             picBaseInaccessible.Visible = True : picBaseInaccessible.Enabled = True
             picBaseInaccessible.Refresh()
             flagDisplay_1_fait = True
+            If Not (flagDisplay_2 Or flagDisplay_3 Or flagDisplay_4 Or flagDisplay_5 Or flagDisplay_6 Or flagDisplay_7) Then flagDisplay_1_fait = False
 
         Else
             If flagDisplay_1_fait = True Then
