@@ -89,6 +89,7 @@ Partial Public Class frmDessinerInaccessible
             ' 9.375, and the 80-wide table spans 750 of the 827 available.
             Dim Espace As Single = 5 - (LargeurTable * Rap4 - 1) * Rap3
             A4 = Ht_Papier / (HauteurTable + HauteurTable / Espace)
+            If A4 < Lg_Papier / (LargeurTable + LargeurTable / 5) Or LargeurTable * A4 > Lg_Papier Then A4 = Lg_Papier / (LargeurTable + LargeurTable / 5)
             Xc = Lg_Papier / 2 - (maxX + minX) / 2 * A4 - Height
             Yc = Ht_Papier / 2 + (maxY + minY) / 2 * A4
         End If
@@ -482,7 +483,9 @@ Partial Public Class frmDessinerInaccessible
             ' continues with the next one, including drawing calls and array reads.
             On Error Resume Next
             g.DrawLine(noir1T, P1, P2)
-            g.DrawString(HeureXY(i).Heure, New Font("Arial", 12), Brushes.Black, New PointF(HrX + v, HrY))
+            Dim FontHeure As New Font("Arial", 12)
+            g.DrawString(HeureXY(i).Heure, FontHeure, Brushes.Black, New PointF(HrX + v, HrY))
+            FontHeure.Dispose()
         Next
         If flagHeurestemporaires = True Then
             ' Up to latitude 58, each temporary hour is one straight segment from column 0's start
@@ -506,7 +509,7 @@ Partial Public Class frmDessinerInaccessible
                     ay = HTempo(i, 1).Ny
                     ax = ax * A4 + Xc
                     ay = ay * -A4 + Yc
-                    g.DrawString(HTempo(i, 0).NH, New Font("Arial", 8), Brushes.Orange, New PointF(ax, ay))
+                    g.DrawString(HTempo(i, 0).NH, Font, Brushes.Orange, New PointF(ax, ay))
                 Next
             End If
             If ValLATITUDE > 58 Then
@@ -539,7 +542,7 @@ Partial Public Class frmDessinerInaccessible
                         ay = HTempo(i, 188).Ny
                         ax = ax * A4 + Xc
                         ay = ay * -A4 + Yc
-                        g.DrawString(HTempo(i, 188).NH, New Font("Arial", 8), Brushes.Orange, New PointF(ax, ay))
+                        g.DrawString(HTempo(i, 188).NH, Font, Brushes.Orange, New PointF(ax, ay))
                     Else
                         For j = 1 To 188
                             If HTempo(i, j).x1 = 0 And HTempo(i, j - 1).y1 <> 0 Then
@@ -547,7 +550,7 @@ Partial Public Class frmDessinerInaccessible
                                 ay = HTempo(i, j - 1).y1
                                 ax = ax * A4 + Xc
                                 ay = ay * -A4 + Yc
-                                g.DrawString(HTempo(i, 188).NH, New Font("Arial", 8), Brushes.Orange, New PointF(ax, ay))
+                                g.DrawString(HTempo(i, 188).NH, Font, Brushes.Orange, New PointF(ax, ay))
                             End If
                         Next
                     End If
@@ -573,7 +576,7 @@ Partial Public Class frmDessinerInaccessible
                 ay = HBabylo(i, 0).Ny
                 ax = ax * A4 + Xc
                 ay = ay * -A4 + Yc
-                g.DrawString(HBabylo(i, 0).NH, New Font("Arial", 8), Brushes.Turquoise, New PointF(ax, ay))
+                g.DrawString(HBabylo(i, 0).NH, Font, Brushes.Turquoise, New PointF(ax, ay))
             Next
         End If
         If flagHeuresItaliques = True Then
@@ -595,7 +598,7 @@ Partial Public Class frmDessinerInaccessible
                 ay = HItaliq(i, 0).Ny
                 ax = ax * A4 + Xc
                 ay = ay * -A4 + Yc
-                g.DrawString(HItaliq(i, 0).NH, New Font("Arial", 8), Brushes.Magenta, New PointF(ax, ay))
+                g.DrawString(HItaliq(i, 0).NH, Font, Brushes.Magenta, New PointF(ax, ay))
             Next
         End If
         '------------------------Affichage des Angles horaires du temps moyen ---------------------------------------------
@@ -622,6 +625,7 @@ Partial Public Class frmDessinerInaccessible
                     by = by * -A4 + Yc
                     Dim P2 As New PointF(bx, by)
                     g.DrawLine(Couleur, P1, P2)
+                    Couleur.Dispose()
                 End If
             Next
             For i = 1 To upMEA - 1
@@ -641,6 +645,7 @@ Partial Public Class frmDessinerInaccessible
                     by = by * -A4 + Yc
                     Dim P2 As New PointF(bx, by)
                     g.DrawLine(Couleur, P1, P2)
+                    Couleur.Dispose()
                 End If
             Next
             '------------------------Jointure  du crépuscule matin et soir ---------------------------------------------
@@ -718,10 +723,10 @@ Partial Public Class frmDessinerInaccessible
                 ' Labels whose angle P is below π go 4 units to the right of their point. All
                 ' others go 28 units to the left.
                 If DCMéri(i).P < 3.14159265358979 Then
-                    g.DrawString(DCMéri(i).D, New Font("Arial", 8), Brushes.Gray, New PointF(bx + a, by))
+                    g.DrawString(DCMéri(i).D, Font, Brushes.Gray, New PointF(bx + a, by))
                 End If
                 If DCMéri(i).P >= 3.14159265358979 Then
-                    g.DrawString(DCMéri(i).D, New Font("Arial", 8), Brushes.Gray, New PointF(bx - a * 7, by))
+                    g.DrawString(DCMéri(i).D, Font, Brushes.Gray, New PointF(bx - a * 7, by))
                 End If
                 ' Subtracting R/2 from x and adding R/2 to y, before the flip, centres the circle
                 ' on its stored point.
@@ -784,6 +789,7 @@ Partial Public Class frmDessinerInaccessible
                         by = by * -A4 + Yc
                         Dim P2 As New PointF(bx, by)
                         g.DrawLine(Couleur, P1, P2)
+                        Couleur.Dispose()
                     End If
                 Next
                 For i = 1 To upLgEA - 1
@@ -803,6 +809,7 @@ Partial Public Class frmDessinerInaccessible
                         by = by * -A4 + Yc
                         Dim P2 As New PointF(bx, by)
                         g.DrawLine(Couleur, P1, P2)
+                        Couleur.Dispose()
                     End If
                 Next
                 ' Exactly six circles, at indexes 1 to 6, are drawn. Like the date marks, each
@@ -847,6 +854,7 @@ Partial Public Class frmDessinerInaccessible
                             by = by * -A4 + Yc
                             Dim P2 As New PointF(bx, by)
                             g.DrawLine(Couleur, P1, P2)
+                            Couleur.Dispose()
                         End If
                     Next
                     For i = 1 To 6
@@ -878,6 +886,7 @@ Partial Public Class frmDessinerInaccessible
                             by = by * -A4 + Yc
                             Dim P2 As New PointF(bx, by)
                             g.DrawLine(Couleur, P1, P2)
+                            Couleur.Dispose()
                         End If
                     Next
                     For i = 1 To 6
@@ -934,6 +943,7 @@ Partial Public Class frmDessinerInaccessible
                         by = by * -A4 + Yc
                         Dim P2 As New PointF(bx, by)
                         g.DrawLine(Couleur, P1, P2)
+                        Couleur.Dispose()
                     End If
                 Next
             Next
@@ -955,6 +965,7 @@ Partial Public Class frmDessinerInaccessible
                         by = by * -A4 + Yc
                         Dim P2 As New PointF(bx, by)
                         g.DrawLine(Couleur, P1, P2)
+                        Couleur.Dispose()
                     End If
                 Next
             Next
@@ -981,6 +992,7 @@ Partial Public Class frmDessinerInaccessible
                             by = by * -A4 + Yc
                             Dim P2 As New PointF(bx, by)
                             g.DrawLine(Couleur, P1, P2)
+                            Couleur.Dispose()
                         End If
                     Next
                 End If
@@ -1002,6 +1014,7 @@ Partial Public Class frmDessinerInaccessible
                             by = by * -A4 + Yc
                             Dim P2 As New PointF(bx, by)
                             g.DrawLine(Couleur, P1, P2)
+                            Couleur.Dispose()
                         End If
                     Next
                 End If
@@ -1027,6 +1040,7 @@ Partial Public Class frmDessinerInaccessible
                             by = by * -A4 + Yc
                             Dim P2 As New PointF(bx, by)
                             g.DrawLine(Couleur, P1, P2)
+                            Couleur.Dispose()
                         End If
                     Next
                 End If
@@ -1048,6 +1062,7 @@ Partial Public Class frmDessinerInaccessible
                             by = by * -A4 + Yc
                             Dim P2 As New PointF(bx, by)
                             g.DrawLine(Couleur, P1, P2)
+                            Couleur.Dispose()
                         End If
                     Next
                 End If
