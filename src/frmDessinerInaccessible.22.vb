@@ -23,6 +23,7 @@ Partial Public Class frmDessinerInaccessible
         nbPXW = ev.PageSettings.PaperSize.Width ' largeur complete A4 portrait '(hor)
         nbPXH = ev.PageSettings.PaperSize.Height ' hauteur complete A4 portrait '(vert)
         Dim fontTitre As System.Drawing.Font = New System.Drawing.Font("Arial", 8)
+        Dim fontLieuDit As System.Drawing.Font = New System.Drawing.Font("Arial", 9)
         Dim hauteurLignes As Single
         ' This is the line height of the 8-point font, used as the spacing unit for the header and
         ' footer.
@@ -67,7 +68,8 @@ Partial Public Class frmDessinerInaccessible
             ' branch. k falls as the table widens, and stays positive only while rap1/rap2 < 1 +
             ' 5/rap3 (about 1.69 on A4).
             k = 5 - (LargeurTable * v - 1) * rap3
-            A4 = nbPXH / (HauteurTable + HauteurTable / k)
+            A4 = nbPXW / (LargeurTable + LargeurTable / 5)
+            If k > 0 Then A4 = Max(A4, nbPXH / (HauteurTable + HauteurTable / k))
             '                     dessin en mode Landscape (paysage): soit bord droit soit bord haut(non imprimable sur l'imprimante)
             x0 = nbPXW / 2 - ((maxX + minX) / 2 + XSdC) * A4 - hauteurLignes
             y0 = nbPXH / 2 + ((maxY + minY) / 2 + YSdC) * A4
@@ -86,10 +88,10 @@ Partial Public Class frmDessinerInaccessible
         Dim CrayonSol3 As Pen = New Pen(Color.YellowGreen, 1.0F)
         ' Header lines stack one line height apart starting one line down, indented by two line
         ' heights.
-        gr.DrawString(frmParamCadran.txtLieuDit.Text, New System.Drawing.Font("Arial", 9), Brushes.Black, hauteurLignes * 2, hauteurLignes)
-        gr.DrawString(lblLatitude.Text + "     " + lblLongitude.Text + "     " + lblDéclinaison.Text, New System.Drawing.Font("Arial", 8), Brushes.Black, hauteurLignes * 2, hauteurLignes * 2)
-        gr.DrawString("Hauteur du style droit:  " + FrmCentreInaccessible.txtDimStyleDroit.Text, New System.Drawing.Font("Arial", 8), Brushes.Black, hauteurLignes * 2, hauteurLignes * 3)
-        gr.DrawString("Coordonnées horizontales.", New System.Drawing.Font("Arial", 8), Brushes.DodgerBlue, hauteurLignes * 2, hauteurLignes * 4)
+        gr.DrawString(frmParamCadran.txtLieuDit.Text, fontLieuDit, Brushes.Black, hauteurLignes * 2, hauteurLignes)
+        gr.DrawString(lblLatitude.Text + "     " + lblLongitude.Text + "     " + lblDéclinaison.Text, fontTitre, Brushes.Black, hauteurLignes * 2, hauteurLignes * 2)
+        gr.DrawString("Hauteur du style droit:  " + FrmCentreInaccessible.txtDimStyleDroit.Text, fontTitre, Brushes.Black, hauteurLignes * 2, hauteurLignes * 3)
+        gr.DrawString("Coordonnées horizontales.", fontTitre, Brushes.DodgerBlue, hauteurLignes * 2, hauteurLignes * 4)
 
 
         '*************************************************Table Bas*********************************************
@@ -147,7 +149,7 @@ Partial Public Class frmDessinerInaccessible
                 y = TDAzi(i, 1).pAzY
                 x = CSng(x * A4 + x1)
                 y = CSng(y * -A4 + y1)
-                gr.DrawString(TDAzi(i, 1).Titre, New System.Drawing.Font("Arial", 8), Brushes.YellowGreen, New PointF(x, y))
+                gr.DrawString(TDAzi(i, 1).Titre, fontTitre, Brushes.YellowGreen, New PointF(x, y))
             Next i
             For j = 1 To upDAzi
                 For i = 1 To NColAzi
@@ -172,7 +174,7 @@ Partial Public Class frmDessinerInaccessible
                     y = TiDHaut(1, i).Y
                     x = CSng(x * A4 + x1)
                     y = CSng(y * -A4 + y1)
-                    gr.DrawString(TiDHaut(1, i).Titre, New System.Drawing.Font("Arial", 8), Brushes.Aqua, New PointF(x, y))
+                    gr.DrawString(TiDHaut(1, i).Titre, fontTitre, Brushes.Aqua, New PointF(x, y))
                 Next i
             End If
             ' Height rows start at 0, while azimuth rows start at 1.
@@ -197,7 +199,7 @@ Partial Public Class frmDessinerInaccessible
                 y = TDAzi(i, 1).pAzY
                 x = CSng(x * A4 + x1)
                 y = CSng(y * -A4 + y1)
-                gr.DrawString(TDAzi(i, 1).Titre, New System.Drawing.Font("Arial", 8), Brushes.YellowGreen, New PointF(x, y))
+                gr.DrawString(TDAzi(i, 1).Titre, fontTitre, Brushes.YellowGreen, New PointF(x, y))
             Next i
             '*************************************************Droites d'azimut*********************************************
             For j = 1 To upDAzi
@@ -223,7 +225,7 @@ Partial Public Class frmDessinerInaccessible
                 y = TiDHaut(1, i).Y
                 x = CSng(x * A4 + x1)
                 y = CSng(y * -A4 + y1)
-                gr.DrawString(TiDHaut(1, i).Titre, New System.Drawing.Font("Arial", 8), Brushes.Aqua, New PointF(x, y))
+                gr.DrawString(TiDHaut(1, i).Titre, fontTitre, Brushes.Aqua, New PointF(x, y))
             Next i
             For j = 0 To upDHaut
                 For i = 1 To NColHaut
@@ -287,12 +289,12 @@ Partial Public Class frmDessinerInaccessible
         x = CSng(x * A4 + x1)
         y = CSng(y * -A4 + y1)
 
-        gr.DrawString(DssSty(2).Su, New System.Drawing.Font("Arial", 8), Brushes.Lime, New PointF(x, y))
+        gr.DrawString(DssSty(2).Su, fontTitre, Brushes.Lime, New PointF(x, y))
         zx = DssSty(3).x1 - XSdC
         zy = DssSty(3).y1 - YSdC
         zx = CSng(zx * A4 + x1)
         zy = CSng(zy * -A4 + y1)
-        gr.DrawString(DssSty(3).No, New System.Drawing.Font("Arial", 8), Brushes.Lime, New PointF(zx, zy))
+        gr.DrawString(DssSty(3).No, fontTitre, Brushes.Lime, New PointF(zx, zy))
 
         '*************************************************Etiquettes styles*********************************************
 
@@ -308,7 +310,7 @@ Partial Public Class frmDessinerInaccessible
         Dim ptB As PointF = New PointF(x, y + 8)
         gr.DrawLine(CrayonAxes, ptL, ptR)
         gr.DrawLine(CrayonAxes, ptT, ptB)
-        gr.DrawString("SD", New System.Drawing.Font("Arial", 8), Brushes.Black, New PointF(x, y - 15))
+        gr.DrawString("SD", fontTitre, Brushes.Black, New PointF(x, y - 15))
 
         '*************************************** titres ********************************************
 
@@ -321,21 +323,32 @@ Partial Public Class frmDessinerInaccessible
             longTitre = Len(texteTitre)
             ' The title is roughly centred by counting 5.8 page units per character. The
             ' 44-character azimuth title is shifted 127.6 units left.
-            gr.DrawString(texteTitre, New System.Drawing.Font("Arial", 8), Brushes.Aquamarine, x - longTitre * 2.9, y + hauteurLignes)
+            gr.DrawString(texteTitre, fontTitre, Brushes.Aquamarine, x - longTitre * 2.9, y + hauteurLignes)
         End If
         '*************************************************Les E/S*********************************************
         If flagCHAzi Then
             texteTitre = "Coordonnées horizontales: droites d'azimuts."
             longTitre = Len(texteTitre)
-            gr.DrawString(texteTitre, New System.Drawing.Font("Arial", 8), Brushes.Aquamarine, x - longTitre * 2.9, y + hauteurLignes)
+            gr.DrawString(texteTitre, fontTitre, Brushes.Aquamarine, x - longTitre * 2.9, y + hauteurLignes)
         End If
         If flagCHHauteur Then
             texteTitre = "Coordonnées horizontales: courbes de hauteurs."
             longTitre = Len(texteTitre)
-            gr.DrawString(texteTitre, New System.Drawing.Font("Arial", 8), Brushes.Aquamarine, x - longTitre * 2.9, y + hauteurLignes)
+            gr.DrawString(texteTitre, fontTitre, Brushes.Aquamarine, x - longTitre * 2.9, y + hauteurLignes)
         End If
         ' The footer sits four line heights above the bottom edge of the sheet.
-        gr.DrawString(lblTable.Text + "               " + lblDistances.Text, New System.Drawing.Font("Arial", 8), Brushes.Black, hauteurLignes * 2, nbPXH - hauteurLignes * 4)
+        gr.DrawString(lblTable.Text + "               " + lblDistances.Text, fontTitre, Brushes.Black, hauteurLignes * 2, nbPXH - hauteurLignes * 4)
+        CrayonDetailInac.Dispose()
+        CrayonAxes.Dispose()
+        CrayonLimites.Dispose()
+        CrayonBasDet1.Dispose()
+        CrayonBasDet3.Dispose()
+        CrayonCarEqui.Dispose()
+        CrayonEqui4.Dispose()
+        CrayonSol1.Dispose()
+        CrayonSol3.Dispose()
+        fontTitre.Dispose()
+        fontLieuDit.Dispose()
 
         picCooHori.Focus()
         Me.BringToFront()
