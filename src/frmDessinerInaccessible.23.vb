@@ -66,11 +66,11 @@ Partial Public Class frmDessinerInaccessible
         rapporAB = largpaysheet / hautpaysheet 'si marge normales :rapporA4P = 210 / 297 = 0.707
         Dim rapporR As Single = hautpaysheet / largpaysheet
         Dim RapporDessinAB As Single = hautpaysheet / largpaysheet / HauteurTable
-        ' A table between the sheet ratio and square gets A4 = hautpaysheet /
+        ' A table at or above the sheet ratio gets A4 = hautpaysheet /
         ' (2.3077·HauteurTable). Example: hautpaysheet 1169 and HauteurTable 100 give A4 ≈ 5.07.
-        ' When Coeff is above 1 neither block runs, so A4 keeps the value it already held and
-        ' DecalX and DecalY stay 0.
-        If Coeff <= 1 And Coeff >= rapporAB Then
+        ' Every Coeff falls in exactly one of the two blocks, so A4, DecalX and DecalY are
+        ' always set for this page.
+        If Coeff >= rapporAB Then
             Facteurreduc = 4 / 3
             A4 = hautpaysheet / (HauteurTable + (HauteurTable / 1.3))
             ' Page x comes from model y, so the horizontal centring uses minY and maxY and the
