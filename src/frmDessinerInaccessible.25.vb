@@ -163,8 +163,8 @@ Partial Public Class frmDessinerInaccessible
                 Dim ppg As New PointF(xt, yt)
                 HrX = HeureXY(ndj).x3 + xCe
                 HrY = HeureXY(ndj).y3 + yCe
-                lg = x1 * A4
-                vg = y1 * -A4
+                lg = HrX * A4
+                vg = HrY * -A4
                 HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
                 HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
                 ' Once this runs, it stays in force for the rest of the procedure. A run-time
