@@ -90,10 +90,10 @@ Partial Public Class frmDessinerInaccessible
             If Not flagFocusMéri Or Not flagFocusLégal Then
                 flagBaCercles = False
                 flagPastilles = False
+                CadranParamètres()
                 picBaseInaccessible.Visible = True
                 picBaseInaccessible.Enabled = True
                 picBaseInaccessible.Refresh()
-                CadranParamètres()
                 g.Dispose()
             End If
         End If
@@ -542,6 +542,7 @@ Partial Public Class frmDessinerInaccessible
             flagEffacerHeureLégale = True
 
             flagLégalHiverPrintemps = False
+            flagLégalEtéAutomne = False
 
             ' The meridian menus are re-enabled only if the meridian was drawn and not erased. The
             ' minutes menu stays disabled because only the meridian focus command enables it.
