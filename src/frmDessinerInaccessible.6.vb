@@ -259,7 +259,7 @@ Partial Public Class frmDessinerInaccessible
         ' This "draw" label is paired with flagHTU_HTMDroitesHoraires = False below, so the next
         ' click on the hour lines draws them.
         mnuHTU_HTMDessinerDroites.Text = "Dessiner les droites horaires"
-        mnuHTU_HTMEffacerCadre.Text = "Effacer le cadran des heures moyennes locales"
+        mnuHTU_HTMEffacerCadre.Text = "Effacer le cadre"
         mnuHTU_HTMEffacerSolstices.Text = "Effacer les courbes des solstices"
         flagHTU_HTMDroitesHoraires = False
 
