@@ -115,6 +115,7 @@ Partial Public Class frmDessinerInaccessible
                 Grph.DrawLine(Cadre, P3, P4)
 
             Next n
+            Cadre.Dispose()
         End If
 
 
@@ -177,6 +178,7 @@ Partial Public Class frmDessinerInaccessible
 
 Suite:
                 Next j
+                CrayonBlanc.Dispose()
 
             Next n
 
@@ -232,6 +234,7 @@ Suite:
                     End If
 
 Suite2:
+                    BrushPastille.Dispose()
                 Next j
 
             Next n
@@ -354,11 +357,15 @@ Suite2:
                 If FlagHemiSud = True And flagColorVar = True Then Grph.DrawLine(PenAzurSud, P3, P4)
 
             Next n
+            CrayonRouge.Dispose()
 
         End If
 
         'Heures Solstices --------------------------------------------------
         Dim CrayonBlank As Pen = New Pen(Color.White, 1)
+
+        Dim PoliceHeure As New Drawing.Font("Arial", 12)
+        Dim PoliceEtiquette As New Drawing.Font("Arial", 8)
 
         ' For each hour, the line runs from (x1, y1) to (x2, y2), and the label is anchored at
         ' (x3, y3).
@@ -390,9 +397,11 @@ Suite2:
 
             Grph.DrawLine(CrayonBlank, P1, P2)
 
-            Grph.DrawString(HeureXY(n).Heure, New Drawing.Font("Arial", 12), Brushes.White, New PointF(HrX + LongNHeure, HrY))
+            Grph.DrawString(HeureXY(n).Heure, PoliceHeure, Brushes.White, New PointF(HrX + LongNHeure, HrY))
 
         Next n
+
+        CrayonBlank.Dispose()
 
         'Heures temporaires-----------------------------------------------
         Dim CrayonHrTempo As Pen
@@ -418,6 +427,7 @@ Suite2:
                     P2 = New PointF(xb, yb)
 
                     Grph.DrawLine(CrayonHrTempo, P1, P2)
+                    CrayonHrTempo.Dispose()
 
                 Next n
 
@@ -426,7 +436,7 @@ Suite2:
                     xa = dx + HTempo(n, 1).Nx * Coef
                     ya = Ybi - (dy + HTempo(n, 1).Ny * Coef)
 
-                    Grph.DrawString(HTempo(n, 0).NH, New Drawing.Font("Arial", 8), Brushes.Gold, New PointF(xa, ya))
+                    Grph.DrawString(HTempo(n, 0).NH, PoliceEtiquette, Brushes.Gold, New PointF(xa, ya))
 
                 Next n
             End If
@@ -455,6 +465,7 @@ Suite2:
                         P2 = New PointF(xb, yb)
 
                         Grph.DrawLine(CrayonHrTempo, P1, P2)
+                        CrayonHrTempo.Dispose()
 SautTmp:
                     Next i
 
@@ -472,7 +483,7 @@ SautTmp:
                     xa = dx + HTempo(n, 188).Nx * Coef
                     ya = Ybi - (dy + HTempo(n, 188).Ny * Coef)
 
-                    Grph.DrawString(HTempo(n, 188).NH, New Drawing.Font("Arial", 8), Brushes.Gold, New PointF(xa, ya))
+                    Grph.DrawString(HTempo(n, 188).NH, PoliceEtiquette, Brushes.Gold, New PointF(xa, ya))
 
                     GoTo Plusloin
 
@@ -484,7 +495,7 @@ SautTmp2:
 
                             xa = dx + HTempo(n, i - 1).x1 * Coef
                             ya = Ybi - (dy + HTempo(n, i - 1).y1 * Coef)
-                            Grph.DrawString(HTempo(n, 188).NH, New Drawing.Font("Arial", 8), Brushes.Gold, New PointF(xa, ya))
+                            Grph.DrawString(HTempo(n, 188).NH, PoliceEtiquette, Brushes.Gold, New PointF(xa, ya))
 
                         End If
 
@@ -517,6 +528,7 @@ Plusloin:
                 P2 = New PointF(xb, yb)
 
                 Grph.DrawLine(CrayonHrBaby, P1, P2)
+                CrayonHrBaby.Dispose()
 
             Next n
 
@@ -525,7 +537,7 @@ Plusloin:
                 xa = dx + HBabylo(n, 0).Nx * Coef
                 ya = Ybi - (dy + HBabylo(n, 0).Ny * Coef)
 
-                Grph.DrawString(HBabylo(n, 0).NH, New Drawing.Font("Arial", 8), Brushes.Turquoise, New PointF(xa, ya))
+                Grph.DrawString(HBabylo(n, 0).NH, PoliceEtiquette, Brushes.Turquoise, New PointF(xa, ya))
 
             Next n
 
@@ -550,6 +562,7 @@ Plusloin:
                 P2 = New PointF(xb, yb)
 
                 Grph.DrawLine(CrayonHrItali, P1, P2)
+                CrayonHrItali.Dispose()
 
             Next n
 
@@ -558,7 +571,7 @@ Plusloin:
                 xa = dx + HItaliq(n, 0).Nx * Coef
                 ya = Ybi - (dy + HItaliq(n, 0).Ny * Coef)
 
-                Grph.DrawString(HItaliq(n, 0).NH, New Drawing.Font("Arial", 8), Brushes.Magenta, New PointF(xa, ya))
+                Grph.DrawString(HItaliq(n, 0).NH, PoliceEtiquette, Brushes.Magenta, New PointF(xa, ya))
 
             Next n
 
@@ -592,6 +605,7 @@ Plusloin:
                 P2 = New PointF(xb, yb)
 
                 Grph.DrawLine(crayonIVMéri, P1, P2)
+                crayonIVMéri.Dispose()
 Suivant:
             Next n
 
@@ -615,6 +629,7 @@ Suivant:
                 P2 = New PointF(xb, yb)
 
                 Grph.DrawLine(CrayonIIIMéri, P1, P2)
+                CrayonIIIMéri.Dispose()
 Suivant2:
             Next n
 
@@ -635,6 +650,7 @@ Suivant2:
                 P2 = New PointF(xb, yb)
 
                 Grph.DrawLine(crayonIBMéri, P1, P2)
+                crayonIBMéri.Dispose()
 
                 ' The red closing segment is drawn only when point 182 exists on both curves. Both
                 ' arrays must therefore have at least 183 entries.
@@ -652,6 +668,7 @@ Suivant2:
                     P2 = New PointF(xb, yb)
 
                     Grph.DrawLine(crayonIIBMéri, P1, P2)
+                    crayonIIBMéri.Dispose()
 
                 End If
 
@@ -671,6 +688,7 @@ Suivant2:
                 P2 = New PointF(xb, yb)
 
                 Grph.DrawLine(crayonIBMéri, P1, P2)
+                crayonIBMéri.Dispose()
 
                 If Not MHP(182).Y = 0 And Not MEA(182).Y = 0 Then
 
@@ -686,6 +704,7 @@ Suivant2:
                     P2 = New PointF(xb, yb)
 
                     Grph.DrawLine(crayonIIBMéri, P1, P2)
+                    crayonIIBMéri.Dispose()
 
                 End If
 
@@ -706,13 +725,13 @@ Suivant2:
 
                 If DCMéri(n).P < 3.14159265358979 Then
 
-                    Grph.DrawString(DCMéri(n).D, New Drawing.Font("Arial", 8), Brushes.LightGray, New PointF(xb + u, yb))
+                    Grph.DrawString(DCMéri(n).D, PoliceEtiquette, Brushes.LightGray, New PointF(xb + u, yb))
 
                 End If
 
                 If DCMéri(n).P >= 3.14159265358979 Then
 
-                    Grph.DrawString(DCMéri(n).D, New Drawing.Font("Arial", 8), Brushes.LightGray, New PointF(xb - u * 7, yb))
+                    Grph.DrawString(DCMéri(n).D, PoliceEtiquette, Brushes.LightGray, New PointF(xb - u * 7, yb))
 
                 End If
 
@@ -730,6 +749,7 @@ Suivant2:
                 Grph.DrawEllipse(crayonMER, CRayonDCMéri)
 
             Next n
+            crayonMER.Dispose()
 
             ' This sets a shared flag during painting, and the flag stays True after the paint
             ' ends. It is only reached when the mean-time block runs.
@@ -756,12 +776,13 @@ Suivant2:
                     P2 = New PointF(xb, yb)
 
                     Grph.DrawLine(CrayonMéridien, P1, P2)
+                    CrayonMéridien.Dispose()
 
                     ya = Ybi - (dy + DssCad(3).y1 * Coef)
 
                     ' Puts the letter 9 px left of the line and 40 px above the frame edge, so it
                     ' sits outside the frame.
-                    Grph.DrawString("M", New Drawing.Font("Arial", 12), Brushes.DodgerBlue, New PointF(xb - 9, ya - 40))
+                    Grph.DrawString("M", PoliceHeure, Brushes.DodgerBlue, New PointF(xb - 9, ya - 40))
 
                 End If
 
@@ -796,6 +817,7 @@ Suivant2:
                     P2 = New PointF(xb, yb)
 
                     Grph.DrawLine(CrayonIV, P1, P2)
+                    CrayonIV.Dispose()
 
 SautHiverPrintps:
                 Next n
@@ -820,6 +842,7 @@ SautHiverPrintps:
                     P2 = New PointF(xb, yb)
 
                     Grph.DrawLine(CrayonIII, P1, P2)
+                    CrayonIII.Dispose()
 
 SautEtéAutomne:
                 Next n
@@ -855,6 +878,7 @@ SautEtéAutomne:
                     Grph.DrawEllipse(CrayonEffHrLeg, CRayonHegHrLeg)
 
                 Next n
+                CrayonEffHrLeg.Dispose()
 
             End If
 
@@ -884,6 +908,7 @@ SautEtéAutomne:
                         P2 = New PointF(xb, yb)
 
                         Grph.DrawLine(CrayonIV, P1, P2)
+                        CrayonIV.Dispose()
 
 SautLegDateHiver:
                     Next n
@@ -903,6 +928,7 @@ SautLegDateHiver:
                         Grph.DrawEllipse(CrayonEffHrLeg, CRayonHegHrLeg)
 
                     Next n
+                    CrayonEffHrLeg.Dispose()
                 End If
 
                 '20) Heures légales été automne -----------------
@@ -928,6 +954,7 @@ SautLegDateHiver:
                         P2 = New PointF(xb, yb)
 
                         Grph.DrawLine(CrayonIII, P1, P2)
+                        CrayonIII.Dispose()
 
 SautLegDateEté:
                     Next n
@@ -947,6 +974,7 @@ SautLegDateEté:
                         Grph.DrawEllipse(CrayonEffHrLeg, CRayonHegHrLeg)
 
                     Next n
+                    CrayonEffHrLeg.Dispose()
                 End If
 
             End If
@@ -980,6 +1008,7 @@ SautLegDateEté:
 
 SautAni:
             Next n
+            CrayonMéridien.Dispose()
 
         End If
 
@@ -1010,6 +1039,7 @@ SautAni:
                     P2 = New PointF(xb, yb)
 
                     Grph.DrawLine(CrayonIV, P1, P2)
+                    CrayonIV.Dispose()
 DBSuivant1:
 
                 Next i
@@ -1038,6 +1068,7 @@ DBSuivant1:
                     P2 = New PointF(xb, yb)
 
                     Grph.DrawLine(CrayonIII, P1, P2)
+                    CrayonIII.Dispose()
 
 dbSuivant2:
                 Next i
@@ -1074,6 +1105,7 @@ dbSuivant2:
                         P2 = New PointF(xb, yb)
 
                         Grph.DrawLine(CrayonIV, P1, P2)
+                        CrayonIV.Dispose()
 
 SautLgHP1:
                     Next i
@@ -1103,6 +1135,7 @@ SautLgHP1:
                         P2 = New PointF(xb, yb)
 
                         Grph.DrawLine(CrayonIII, P1, P2)
+                        CrayonIII.Dispose()
 
 Sautlga1:
                     Next i
@@ -1139,6 +1172,7 @@ Sautlga1:
                         P2 = New PointF(xb, yb)
 
                         Grph.DrawLine(CrayonIII, P1, P2)
+                        CrayonIII.Dispose()
 
 SautEADB1:
                     Next i
@@ -1167,6 +1201,7 @@ SautEADB1:
                         P2 = New PointF(xb, yb)
 
                         Grph.DrawLine(CrayonIV, P1, P2)
+                        CrayonIV.Dispose()
 SautLgHP3:
                     Next i
 
@@ -1179,6 +1214,7 @@ SautLgHP3:
         '30) Ligne du Style ----------------------------------------------------------
 
         Dim CrayonLgSty As New Pen(Color.Lime, 1)
+        Dim PoliceSuNo As New Drawing.Font("Arial", 11)
 
         ' The style line joins entries 0 and 1. Entries 2 and 3 are used only as text anchors for
         ' the Su and No labels.
@@ -1186,14 +1222,16 @@ SautLgHP3:
         Dim P6 As New PointF(dx + DssSty(1).x1 * Coef, Ybi - (dy + DssSty(1).y1 * Coef))
 
         Grph.DrawLine(CrayonLgSty, P5, P6)
+        CrayonLgSty.Dispose()
 
-        Grph.DrawString(DssSty(2).Su, New Drawing.Font("Arial", 11), Brushes.Lime, New PointF(dx + DssSty(2).x1 * Coef, Ybi - (dy + DssSty(2).y1 * Coef)))
+        Grph.DrawString(DssSty(2).Su, PoliceSuNo, Brushes.Lime, New PointF(dx + DssSty(2).x1 * Coef, Ybi - (dy + DssSty(2).y1 * Coef)))
 
-        Grph.DrawString(DssSty(3).No, New Drawing.Font("Arial", 11), Brushes.Lime, New PointF(dx + DssSty(3).x1 * Coef, Ybi - (dy + DssSty(3).y1 * Coef)))
+        Grph.DrawString(DssSty(3).No, PoliceSuNo, Brushes.Lime, New PointF(dx + DssSty(3).x1 * Coef, Ybi - (dy + DssSty(3).y1 * Coef)))
 
         '31) Coeur -------------------------------------------------------------------
 
         Dim CrayonCoeur As New Pen(Color.White)
+        Dim PoliceSD As New Drawing.Font("Arial", 10)
 
         ' The centre cross is a fixed 16 px in each direction, whatever Coef is, so it stays
         ' visible at any scale.
@@ -1204,8 +1242,9 @@ SautLgHP3:
 
         Grph.DrawLine(CrayonCoeur, CrX, CrXp)
         Grph.DrawLine(CrayonCoeur, CrY, CrYp)
+        CrayonCoeur.Dispose()
         ' 201) Informations -------------------------
-        Grph.DrawString("SD", New Drawing.Font("Arial", 10), Brushes.White, New PointF(dx + XSdC * Coef, Ybi - (dy + YSdC * Coef) - 15))
+        Grph.DrawString("SD", PoliceSD, Brushes.White, New PointF(dx + XSdC * Coef, Ybi - (dy + YSdC * Coef) - 15))
 
         'Text complémentaire---------------------------------------
         lblCadranType.Text = "Données brutes"
@@ -1217,6 +1256,17 @@ SautLgHP3:
 
         ' Printing becomes available only after a full paint has run.
         mnuImprimeEpure.Enabled = True
+
+        PenAzur.Dispose() : PenBleuCiel.Dispose() : PenVertEau.Dispose() : PenVertMer.Dispose()
+        PenVertPomme.Dispose() : PenOrangeCit.Dispose() : PenRouge.Dispose()
+        BrushAzur.Dispose() : BrushBleuCiel.Dispose() : BrushVertEau.Dispose() : BrushVertMer.Dispose()
+        BrushVertPomme.Dispose() : BrushOrangeCit.Dispose() : BrushRouge.Dispose()
+        PenRougeSud.Dispose() : PenOrangeSud.Dispose() : PenJauneVertSud.Dispose() : PenVertMerSud.Dispose()
+        PenVertEauSud.Dispose() : PenBleuCielSud.Dispose() : PenAzurSud.Dispose()
+        BrushAzurSud.Dispose() : BrushBleuCielSud.Dispose() : BrushVertEauSud.Dispose() : BrushVertMerSud.Dispose()
+        BrushVertPommeSud.Dispose() : BrushOrangeCitSud.Dispose() : BrushRougeSud.Dispose()
+        Crayon.Dispose()
+        PoliceHeure.Dispose() : PoliceEtiquette.Dispose() : PoliceSuNo.Dispose() : PoliceSD.Dispose()
 
 
     End Sub
