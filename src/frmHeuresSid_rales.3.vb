@@ -59,13 +59,13 @@ Partial Public Class frmHeuresSidérales
             ' There is one line every 15 degrees of hour angle, so J = 0..23 covers 0 to 345
             ' degrees.
             D = J * 15 * 0.017453292519943278
-            U = (SinOmegaTOTAL * Math.Sin(D - AngleA) + SinLat * CosDec * Math.Cos(D - AngleA) - CosLat * CosDec * J_ * Math.Sin(AngleA))
-            V = (CosDec * Math.Sin(D - AngleA) - SinLat * SinOmegaTOTAL * Math.Cos(D - AngleA) + CosLat * SinOmegaTOTAL * J_ * Math.Sin(AngleA))
+            U = (SinOmegaTOTAL * Math.Sin(D - AngleA) + SinLat * CosOmegaTOTAL * Math.Cos(D - AngleA) - CosLat * CosOmegaTOTAL * J_ * Math.Sin(AngleA))
+            V = (CosOmegaTOTAL * Math.Sin(D - AngleA) - SinLat * SinOmegaTOTAL * Math.Cos(D - AngleA) + CosLat * SinOmegaTOTAL * J_ * Math.Sin(AngleA))
             W = (-CosLat * Math.Cos(D - AngleA) - SinLat * J_ * Math.Sin(AngleA))
             A0 = (SD * (V / U)) + SDx
             B0 = (SD * (W / U)) + SDy
-            X = (SinOmegaTOTAL * Math.Sin(D - AngleC) + SinLat * CosDec * Math.Cos(D - AngleC) - CosLat * CosDec * J_ * Math.Sin(AngleC))
-            Y = (CosDec * Math.Sin(D - AngleC) - SinLat * SinOmegaTOTAL * Math.Cos(D - AngleC) + CosLat * SinOmegaTOTAL * J_ * Math.Sin(AngleC))
+            X = (SinOmegaTOTAL * Math.Sin(D - AngleC) + SinLat * CosOmegaTOTAL * Math.Cos(D - AngleC) - CosLat * CosOmegaTOTAL * J_ * Math.Sin(AngleC))
+            Y = (CosOmegaTOTAL * Math.Sin(D - AngleC) - SinLat * SinOmegaTOTAL * Math.Cos(D - AngleC) + CosLat * SinOmegaTOTAL * J_ * Math.Sin(AngleC))
             Z = (-CosLat * Math.Cos(D - AngleC) - SinLat * J_ * Math.Sin(AngleC))
             C0 = (SD * (Y / X)) + SDx
             D0 = (SD * (Z / X)) + SDy
@@ -221,6 +221,7 @@ Partial Public Class frmHeuresSidérales
             ' it would pass below DDy.
             If E0 >= 0 And F0 < 0 Then
                 DS(K).My = "/"
+                DssS(K).Heure = Heure
                 M0 = 0.00000 : M1 = B0 + (AAx - A0) * I0
                 If M1 <= BBy Then
                     DS(K).Dx1 = Format(M0, "#0.0000") : DssS(K).x1 = CSng(M0)
@@ -478,8 +479,8 @@ Partial Public Class frmHeuresSidérales
         ReDim DssS(upDS)
         For i = 1 To upDS
             D = J * 15 * 0.017453292519943278
-            ' Here the cosine factor is CosOmegaTOTAL in the places where
-            ' FormulesSavoieNORDNORD uses CosDec.
+            ' Here the cosine factor is CosOmegaTOTAL, as in
+            ' FormulesSavoieNORDNORD.
             U = (SinOmegaTOTAL * Math.Sin(D - AngleA) + SinLat * CosOmegaTOTAL * Math.Cos(D - AngleA) - CosLat * CosOmegaTOTAL * J_ * Math.Sin(AngleA))
             V = (CosOmegaTOTAL * Math.Sin(D - AngleA) - SinLat * SinOmegaTOTAL * Math.Cos(D - AngleA) + CosLat * SinOmegaTOTAL * J_ * Math.Sin(AngleA))
             W = (-CosLat * Math.Cos(D - AngleA) - SinLat * J_ * Math.Sin(AngleA))
