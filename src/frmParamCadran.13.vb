@@ -790,8 +790,10 @@ Partial Public Class frmParamCadran
             H = Math.Sqrt((I ^ 2) + (Sd) ^ 2)
             pointsclcl = Math.Abs(Math.Atan(H / J))
             '
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                pointsclcl = 3.14159265358979 - pointsclcl
+            If Math.Abs(RécupPosStyle - Gisement) <= 270 Then
+                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
+                    pointsclcl = 3.14159265358979 - pointsclcl
+                End If
             End If
             'calcul et insert r ddtq dlgHr(IndTabLgHr).Decleignes 22 décembre
             lph = pointsclcl - (JP_DECE * (3.14159265358979 / 200))
