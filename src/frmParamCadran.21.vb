@@ -161,9 +161,9 @@ Partial Public Class frmParamCadran
         HHLCad = YHLMax - YHLMin
         Dim Rayon As Single
         ' The marker size is 6/1000 of the larger side: width 500 and height 300 give 3. When the
-        ' sides are equal, neither test holds and Rayon stays 0.
+        ' sides are equal, the height is used.
         If LHLCad > HHLCad Then Rayon = LHLCad / 1000
-        If HHLCad > LHLCad Then Rayon = HHLCad / 1000
+        If HHLCad >= LHLCad Then Rayon = HHLCad / 1000
         Rayon = Rayon * 6
         i = 1
         Do Until i > 6
@@ -232,18 +232,18 @@ Partial Public Class frmParamCadran
 
 		nu1 = LgMinTrans
 		nu2 = LgMaxTrans
-        ' Both branches give the same result, so nu1 always becomes the next multiple of 1500
-        ' above its truncated value: 4200 gives 4500, and 4500 gives 6000.
+        ' Here nu1 is rounded up to a multiple of 1500, and an exact multiple is kept:
+        ' 4200 gives 4500, and 4500 stays 4500.
         Dim a1 As Double = Truncate(nu1 / 1500)
         a1 = a1 * 1500
-        If a1 < (nu1 / 1500) Then nu1 = (Truncate(nu1 / 1500) * 1500) + 1500
-        If a1 >= (nu1 / 1500) Then nu1 = (Truncate(nu1 / 1500) * 1500) + 1500
+        If a1 < nu1 Then nu1 = (Truncate(nu1 / 1500) * 1500) + 1500
+        If a1 >= nu1 Then nu1 = Truncate(nu1 / 1500) * 1500
 
 
         Dim b1 As Double = Truncate(nu2 / 1500)
         b1 = b1 * 1500
-        ' Here nu2 is rounded down to a multiple of 1500, but an exact multiple is moved up by
-        ' 1500: 19000 gives 18000, and 18000 gives 19500.
+        ' Both tests run, so nu2 always ends one hour above its truncated multiple, which forces
+        ' the last hour to be computed: 19000 and 18000 both give 19500. That hour gets no number.
         If b1 < nu2 Then nu2 = Truncate(nu2 / 1500) * 1500
         If b1 >= nu2 Then nu2 = (Truncate(nu2 / 1500) * 1500) + 1500
 
