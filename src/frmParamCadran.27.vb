@@ -358,7 +358,7 @@ Partial Public Class frmParamCadran
                     If Atab > 0 Then Atab = -(PI - Atab)
                     If AngHor <= PI And Atab < 0 Then Atab = Atab + PI
 
-                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * (PI / 180)))
+                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
 
                     Theta1 = AtSst - Atab
                     Ha = Sst * Sin(Theta1)
@@ -468,6 +468,7 @@ Partial Public Class frmParamCadran
                     'Hori et AngA1 les angles horaires sur l'horizon de chaque côté du méridien
                     Pas = Abs(AngA1 - Hori) / 12 'HORIzon CORRIGE horaire
                     AngHor = Hori * (PI / 180) + Pas * J * (PI / 180)
+                    If J = 6 Then AngHor = AngHor + 0.00001
                     CotAnHo = 1 / Tan(AngHor)
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                     LimHoraire = CInt(Fix((LGmaxRad - LGminRad) * (180 / PI) / Pas))
@@ -480,7 +481,7 @@ Partial Public Class frmParamCadran
                     If Atab > 0 Then Atab = -(PI - Atab)
                     If AngHor <= PI And Atab < 0 Then Atab = Atab + PI
 
-                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * (PI / 180)))
+                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
 
                     Theta1 = AtSst - Atab
                     Ha = Sst * Sin(Theta1)
