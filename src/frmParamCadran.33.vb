@@ -116,7 +116,10 @@ Partial Public Class frmParamCadran
                     LgStyleMax = lgHr(i).PtocMax
                     HeureXY(Ind).LMax = lgHr(i).PtocMax
                 End If
-                If LgStyleMax < G Then LgStyleMax = G
+                If LgStyleMax < G Then
+                    LgStyleMax = lgHr(i).PtocMax
+                    HeureXY(Ind).LMax = lgHr(i).PtocMax
+                End If
 
                 ' A zero length in any style forces LMax to PtocMax, whatever the comparisons
                 ' above gave.
