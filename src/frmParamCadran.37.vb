@@ -245,7 +245,7 @@ Partial Public Class frmParamCadran
             ElseIf TanH < 0 = True Then
                 lgHr(j).Dec22 = "    |    "
                 lgHr(j).A = 0
-            ElseIf TanH + HsSd < LimiteHorizon = True Then 'faux pour les solstices
+            ElseIf TanH < LimiteHorizon = True Then 'faux pour les solstices
                 lgHr(j).Dec22 = "    o    "
                 lgHr(j).A = 0
             Else
