@@ -140,9 +140,8 @@ Partial Public Class frmParamCadran
         txtHLégale.Text = "" : txtMLégales.Text = ""
         lblPremièreHeure.Text = "Première heure" : lblDernièreHeure.Text = "Dernière heure"
 
-        ' This stops only when both boxes are empty. An empty latitude with a filled last hour
-        ' passes, and Val reads the empty text as 0.
-        If (txtLatDeg.Text = "") And (txtDernièreHeure.Text = "") Then
+        ' This stops whenever the latitude box is empty, whatever the last hour box holds.
+        If (txtLatDeg.Text = "") Then
             MsgBox("Pour démarrer un calcul, vous devez renseigner les 3 zones de textes en vert foncé:  Latitude,  Longueur du style  et  Valeur pour le report des tangentes.", 16, "Saisie des valeurs de départ incomplète.")
             Exit Sub
         End If
