@@ -189,7 +189,7 @@ Partial Public Class frmParamCadran
             ' one, and a positive Atab then overrides it again with "+". Atab of exactly 0 gets
             ' only this form.
             If Tx1 = "0" And Tx2 = "00" And Tx3 = "00" Then
-                EqTp(i).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "'"
+                EqTp(i).EqAhor = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             End If
             If Atab > 0 Then
                 EqTp(i).EqAhor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
