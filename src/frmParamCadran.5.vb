@@ -298,6 +298,7 @@ Partial Public Class frmParamCadran
         lblOrdre2.Enabled = False
         lblOrdre3.Visible = False
         lblOrdre3.Enabled = False
+        flagTableauTemBabItaFait = False
         flag1plage = False
         flag2PlagesHr = False
         flag2plages = False
