@@ -32,15 +32,16 @@ Partial Public Class frmParamCadran
         'l'heure demandée sera du type -5: puis pas de 29 min 59 s
         LgMinT = LgMinTrans 'valeur initiale en degrés
         LgMaxT = LgMaxTrans 'valeur initiale en degrés
-        ' Both tests below end the same way: LgMinT moves to the next multiple of 1500 above its
+        ' A LgMinT that is not a multiple of 1500 moves to the next multiple of 1500 above its
         ' truncated quotient. For example, 4200 gives Truncate(2.8) = 2, so 3000 + 1500 = 4500.
+        ' An exact multiple is kept as it is.
         Xm = Math.Truncate(LgMinT / 1500) * 1500
-        If Xm < LgMinT / 1500 Then
+        If Xm < LgMinT Then
             LgMinT = CLng(Math.Truncate(LgMinT / 1500) * 1500) + 1500
             NbHeures = (LgMaxT - LgMinT) / 1500 + 1
         End If
-        If Xm >= LgMinT / 1500 Then
-            LgMinT = CLng(Math.Truncate(LgMinT / 1500) * 1500) + 1500
+        If Xm >= LgMinT Then
+            LgMinT = CLng(Math.Truncate(LgMinT / 1500) * 1500)
             NbHeures = (LgMaxT - LgMinT) / 1500 + 1
         End If
         Ss = Math.Truncate(LgMaxT / 1500) * 1500
@@ -291,7 +292,7 @@ Partial Public Class frmParamCadran
         ReDim NHH(upNHH)
         ' All calendar hour points use the single declination JP_JAN_NOV.
         DeclSolaire = JP_JAN_NOV * cMaE
-        For It = 1 To NbHeures - 1
+        For It = 1 To NbHeures
             HeureDemandée = ((LgMinT + 1500 * (It - 1)) / 1500) * 15 ' heure décimale exacte
             LgCorDeg = LgCor * 57.29577951308238
             If Math.Abs(Longitude) <= 0.17453292519943278 Then '10°
