@@ -52,15 +52,15 @@ Partial Public Class frmParamCadran
         LgMax = LgMaxTrans
 
         Dim RefHLmin, RefHLmax As Double
-        ' 1500 units make one hour. Both branches below give the same result, so LgMin always
-        ' becomes the truncated multiple plus 1500: 4200 becomes 4500, and 4500 becomes 6000.
+        ' 1500 units make one hour. LgMin is raised to the next multiple of 1500 unless it
+        ' already is one: 4200 becomes 4500, and 4500 stays 4500.
         RefHLmin = Truncate(LgMin / 1500) * 1500
-        If RefHLmin < LgMin / 1500 Then
+        If RefHLmin < LgMin Then
             LgMin = Truncate(LgMin / 1500) * 1500 + 1500
             NbHeures = ((LgMax - LgMin) / 1500) + 1
         End If
-        If RefHLmin >= LgMin / 1500 Then
-            LgMin = Truncate(LgMin / 1500) * 1500 + 1500
+        If RefHLmin >= LgMin Then
+            LgMin = Truncate(LgMin / 1500) * 1500
             NbHeures = ((LgMax - LgMin) / 1500) + 1
         End If
         ' LgMax that is not a multiple of 1500 is truncated down and NbHeures is recomputed. An
@@ -154,8 +154,8 @@ Partial Public Class frmParamCadran
                 Atab = -Atan(TanAtab) * Raddeg
 
                 ' Atan only returns -90 to 90. The nudge keeps noon off zero, and Origine chooses
-                ' the half-plane. When HeureTs <= 180 and Atab <= 0 away from noon, Origine keeps
-                ' the value from the previous point.
+                ' the half-plane. Before noon, Atab <= 0 takes Origine 360 so the gisement lies
+                ' beyond 270.
                 If HeureTs = 180 Then ' Midi
                     Atab = Atab + 0.0003
                     Origine = 180.0
@@ -163,6 +163,7 @@ Partial Public Class frmParamCadran
                 If HeureTs <= 180 And Atab > 0 Then Origine = 180.0
                 If HeureTs > 180 And Atab < 0 Then Origine = 180.0
                 If HeureTs > 180 And Atab >= 0 Then Origine = 0.0
+                If HeureTs < 180 And Atab <= 0 Then Origine = 360.0
 
                 Gisement = Origine + Atab
                 ' Kept in Tx1 for the 270-degree horizon test below.
@@ -321,6 +322,7 @@ Partial Public Class frmParamCadran
                 If HeureTs <= 180 And Atab > 0 Then Origine = 180.0
                 If HeureTs > 180 And Atab < 0 Then Origine = 180.0
                 If HeureTs > 180 And Atab >= 0 Then Origine = 0.0
+                If HeureTs < 180 And Atab <= 0 Then Origine = 360.0
 
                 Gisement = Origine + Atab
                 Tx1 = Int(Abs(Gisement))
@@ -403,7 +405,7 @@ Partial Public Class frmParamCadran
         ' A single declination, in degrees, places every hour number.
         Sens = JP_JAN_NOV * cMaE                               ' 0 à 14.8964054
 
-        For I = 1 To NbHeures - 1
+        For I = 1 To NbHeures
 
             HeureDemandée = ((((LgMin + 1500 * (I - 1)) / 1500) * 15))      ' Heures légales entre 0 et 24
             Phi = LgCor * Raddeg
@@ -430,6 +432,7 @@ Partial Public Class frmParamCadran
             If HeureTs <= 180 And Atab > 0 Then Origine = 180.0
             If HeureTs > 180 And Atab < 0 Then Origine = 180.0
             If HeureTs > 180 And Atab >= 0 Then Origine = 0.0
+            If HeureTs < 180 And Atab <= 0 Then Origine = 360.0
 
             Gisement = Origine + Atab
 
