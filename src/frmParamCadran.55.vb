@@ -659,9 +659,10 @@ Partial Public Class frmParamCadran
 
                 Atab = (-Math.Atan(TanAtab)) * 57.29577951308238
 
-                ' Unlike the first range, there is no Origine for HeureTu <= 180 with Atab <= 0.
-                ' Origine then keeps whatever value it last held.
+                ' As in the first range, HeureTu <= 180 with Atab <= 0 gives Origine 360.
+                ' Origine is therefore set for every case.
                 If HeureTu <= 180 And Atab > 0 Then Origine = 180
+                If HeureTu <= 180 And Atab <= 0 Then Origine = 360
                 If HeureTu > 180 And Atab < 0 Then Origine = 180
                 If HeureTu > 180 And Atab >= 0 Then Origine = 0
 
@@ -833,6 +834,7 @@ Partial Public Class frmParamCadran
 
                 If HeureTu <= 180 And Atab > 0 Then Origine = 180
 
+                If HeureTu <= 180 And Atab <= 0 Then Origine = 360
                 If HeureTu > 180 And Atab < 0 Then Origine = 180
                 If HeureTu > 180 And Atab >= 0 Then Origine = 0
 
@@ -953,6 +955,7 @@ Partial Public Class frmParamCadran
 
             Atab = (-Math.Atan(TanAtab)) * 57.29577951308238
             If HeureTu <= 180 And Atab > 0 Then Origine = 180
+            If HeureTu <= 180 And Atab <= 0 Then Origine = 360
             If HeureTu > 180 And Atab < 0 Then Origine = 180
             If HeureTu > 180 And Atab >= 0 Then Origine = 0
 
