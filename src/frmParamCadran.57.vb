@@ -721,7 +721,7 @@ Partial Public Class frmParamCadran
                     Gisement = (Origine - (Atab * 57.29577951308238)) * 0.017453292519943278
 
                     ' Ajout Le 10/05/2007
-                    LimiteHorizon = System.Math.Abs(DeltaHorizon / System.Math.Cos(Atab * 0.017453292519943278))
+                    LimiteHorizon = System.Math.Abs(DeltaHorizon / System.Math.Cos(Atab) - 0.01)
 
                     ' On soustrait Atab car l'horizontc7 étant oblique à la verticale,  
                     ' les longueurs des numérateurs changent.   
