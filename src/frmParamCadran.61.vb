@@ -333,7 +333,7 @@ Partial Public Class frmParamCadran
                     Atab = Atab + 3.14159265358979
                 End If
 
-                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * 0.017453292519943278))
+                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
 
                 'L ARETE
                 Deltaataab = AtSst - Atab
@@ -573,7 +573,7 @@ Partial Public Class frmParamCadran
                         Atab = Atab + 3.14159265358979
                     End If
 
-                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * 0.017453292519943278))
+                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
 
                 End If
 
@@ -783,7 +783,7 @@ Partial Public Class frmParamCadran
                     Atab = Atab + 3.14159265358979
                 End If
 
-                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * 0.017453292519943278))
+                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
 
                 'L' ARETE
                 Deltaataab = STYLEPARCOUREAUST - Atab
