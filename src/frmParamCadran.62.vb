@@ -434,7 +434,7 @@ Partial Public Class frmParamCadran
                 If Atab < 0 Then Atab = Atab + PI
                 If Fin > PI And Atab > 0 Then Atab = Atab + PI
 
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (PI / 180)))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
 
                 AngleSst = AtSst - Atab
                 Gis1 = Sst * Math.Sin(AngleSst)
@@ -616,7 +616,7 @@ Partial Public Class frmParamCadran
                 If Fin <= PI And Atab < 0 Then Atab = Atab + PI
                 If Fin = PI Then Atab = Atab + PI
 
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (PI / 180)))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
 
                 AngleSst = AtSst - Atab
                 Gis1 = Sst * Math.Sin(AngleSst)
