@@ -208,10 +208,10 @@ Partial Public Class frmParamCadran
                     TabTempo(iCol).y2 = oY2
                     iCol += 1
                 End If
-                ' A segment lying wholly below the frame is kept as an all-zero entry instead of
-                ' being dropped, so later entries keep their positions. Its label is cleared
-                ' further down.
-                If oY1 <= yBas And oY2 < yBas Then
+                ' A segment lying wholly below or above the frame is kept as an all-zero entry
+                ' instead of being dropped, so later entries keep their positions. Its label is
+                ' cleared further down.
+                If (oY1 <= yBas And oY2 < yBas) Or (oY1 >= yTop And oY2 > yTop) Then
                     TabTempo(iCol).x1 = Nothing
                     TabTempo(iCol).y1 = Nothing
                     TabTempo(iCol).x2 = Nothing
@@ -462,7 +462,7 @@ Partial Public Class frmParamCadran
                     Next j
                     For j = 186 To 0 Step -1
                         If TabHTL(i, j).heure <> Nothing And TabHTL(i, j + 1).heure <> Nothing Then
-                            TabTempo(i).heure = TabHTL(i, j - 1).heure
+                            TabTempo(i).heure = TabHTL(i, j).heure
                             TabTempo(i).x2 = TabHTL(i, j).x
                             TabTempo(i).y2 = TabHTL(i, j).y
                             upTabTempo = upTabTempo + 1
