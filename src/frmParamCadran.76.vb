@@ -32,7 +32,7 @@ Partial Public Class frmParamCadran
         ' From here on, mAn holds the chosen year. flagBissextile decides whether February gets 28
         ' or 29 real entries below.
         mAn = Val(Module1.Année)
-        If IEEERemainder(mAn, 4.0) = 0 Then
+        If IEEERemainder(mAn, 4.0) = 0 And (IEEERemainder(mAn, 100.0) <> 0 Or IEEERemainder(mAn, 400.0) = 0) Then
             Module1.flagBissextile = True
         End If
 
