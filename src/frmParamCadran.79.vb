@@ -144,7 +144,7 @@ Partial Public Class frmParamCadran
                     TabBabylo(Ixx).Apos2 = Tx1 + "°" + Tx2 + "'"
                 End If
                 If flagOptDegSex = False Then TabBabylo(Ixx).Apos2 = Format(Gisem * (200 / 3.14159265358979), "#0.00")
-                If PtoCx = 0 Then TabBabylo(Ixx).heure = Nothing
+                If PtoCy = 0 Then TabBabylo(Ixx).heure = Nothing
 
             Next Ixx
 
@@ -264,7 +264,7 @@ Partial Public Class frmParamCadran
                     TabItali(Ixx).Apos2 = Tx1 + "°" + Tx2 + "'"
                 End If
                 If flagOptDegSex = False Then TabItali(Ixx).Apos2 = Format(Gisem * (200 / 3.14159265358979), "#0.00")
-                If PtoCx = 0 Then TabItali(Ixx).heure = Nothing
+                If PtoCy = 0 Then TabItali(Ixx).heure = Nothing
             Next Ixx
         End If
 
