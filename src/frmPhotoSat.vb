@@ -171,6 +171,8 @@ Public Class frmPhotoSat
 
         End If
 
+        Dessin.Dispose()
+
         e.Dispose()
 
     End Sub
@@ -224,7 +226,9 @@ Public Class frmPhotoSat
         flagP3 = True
 
         ' Refresh comes first so the line is drawn before the result is computed.
+        Dim Q1x As Single = Px1, Q1y As Single = Py1, Q2x As Single = Px2, Q2y As Single = Py2
         CalculOrientation()
+        Px1 = Q1x : Py1 = Q1y : Px2 = Q2x : Py2 = Q2y
 
     End Sub
 
@@ -243,6 +247,8 @@ Public Class frmPhotoSat
             e.Graphics.DrawLine(Dessin, X, Y)
 
         End If
+
+        Dessin.Dispose()
 
         e.Dispose()
 
@@ -281,7 +287,7 @@ Public Class frmPhotoSat
         P1x = Px1 : P1y = Py1 : P2x = Px2 : P2y = Py2
 
         '' P1 doit être le point se trouvant à l'Ouest
-        If Px2 < Px1 Then Px1 = P2x : Py1 = P2y : Px2 = P1x : Py2 = P1y
+        If Px2 < Px1 Or (Px2 = Px1 And Py2 > Py1) Then Px1 = P2x : Py1 = P2y : Px2 = P1x : Py2 = P1y
 
         ' After the swap dx >= 0, so alpha, the wall bearing from its west end, lies between 0 and
         ' π.
@@ -386,7 +392,7 @@ Public Class frmPhotoSat
 
                     ValDécli = alpha - (Math.PI / 2)
 
-                    If (ValDécli < (Math.PI / 2)) Then EstOuOuest = " EST."
+                    If (ValDécli <= (Math.PI / 2)) Then EstOuOuest = " EST."
 
                 End If
 
@@ -447,7 +453,7 @@ Public Class frmPhotoSat
 
             End If
 
-            If Tx2 <> "59" Then Tx2 = Int((Angle - Val(Tx1)) * 60) + 1
+            If Tx2 <> "59" Then Tx2 = Format(Int((Angle - Val(Tx1)) * 60) + 1, "00")
 
         End If
 
@@ -521,7 +527,7 @@ Public Class frmPhotoSat
 
                 End If
 
-                If Tx2 <> "59" Then Tx2 = Int((Angle - Val(Tx1)) * 60) + 1
+                If Tx2 <> "59" Then Tx2 = Format(Int((Angle - Val(Tx1)) * 60) + 1, "00")
 
             End If
 
@@ -556,7 +562,7 @@ Public Class frmPhotoSat
 
                 End If
 
-                If Tx2 <> "59" Then Tx2 = Int((Angle - Val(Tx1)) * 60) + 1
+                If Tx2 <> "59" Then Tx2 = Format(Int((Angle - Val(Tx1)) * 60) + 1, "00")
 
             End If
 
@@ -612,7 +618,7 @@ Public Class frmPhotoSat
 
                 End If
 
-                If Tx2 <> "59" Then Tx2 = Int((Angle - Val(Tx1)) * 60) + 1
+                If Tx2 <> "59" Then Tx2 = Format(Int((Angle - Val(Tx1)) * 60) + 1, "00")
 
             End If
 
@@ -645,7 +651,7 @@ Public Class frmPhotoSat
 
                 End If
 
-                If Tx2 <> "59" Then Tx2 = Int((Angle - Val(Tx1)) * 60) + 1
+                If Tx2 <> "59" Then Tx2 = Format(Int((Angle - Val(Tx1)) * 60) + 1, "00")
 
             End If
 
@@ -701,7 +707,7 @@ Public Class frmPhotoSat
 
                 End If
 
-                If Tx2 <> "59" Then Tx2 = Int((Angle - Val(Tx1)) * 60) + 1
+                If Tx2 <> "59" Then Tx2 = Format(Int((Angle - Val(Tx1)) * 60) + 1, "00")
 
             End If
 
@@ -781,7 +787,7 @@ Public Class frmPhotoSat
         End If
 
         ' The four blocks overlap on the axes and run in order, so the last matching block wins.
-        ' dx = 0 with dy > 0 goes through the first block as 0, then ends as 2π here. The other
+        ' dx = 0 with dy > 0 goes through the first block only, and stays 0. The other
         ' axis cases give the same value in both blocks.
         If dx >= 0 And dy <= 0 Then
             ''       90       x +
@@ -816,7 +822,7 @@ Public Class frmPhotoSat
         End If
 
 
-        If dx <= 0 And dy >= 0 Then
+        If dx < 0 And dy >= 0 Then
             ''                                    y
             ''         x              /(dy/-dx)
             ''    -dx__\_____0___dy_+____      Si dy < -dx, Gisem = (3 * (Math.PI / 2)) - Math.Atan(dy / dx)
