@@ -433,7 +433,7 @@ Public Class frmTableParamètres
                     If LargeurTable / HauteurTable >= 3 Or LargeurTable / HauteurTable <= 0.33333 Then MsgBox("La différence entre la largeur et la hauteur de la table semble un peu grande ?" & vbCr & "                           Le calcul peut continuer.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "Vérification à faire.")
                 End If
             End If
-            If flagAustral = False Then
+            If flagAustral = False And flagSeptentrional = True Then
                 If flag2plagesOK = False Then
                     If LargeurTable / HauteurTable >= 3 Or LargeurTable / HauteurTable <= 0.33333 Then MsgBox("La différence entre la largeur et la hauteur de la table semble un peu grande ?" & vbCr & "                           Le calcul peut continuer.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "Vérification à faire.")
                 End If
@@ -561,6 +561,7 @@ Public Class frmTableParamètres
                             Tt = Tt + "Soit_augmenter la largeur de la table." & vbCr
                             Tt = Tt + "Le calcul est refusé."
                             MsgBox(Tt, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Style trop long pour cette largeur de table.")
+                            cmdQuitter.Enabled = False
                             Exit Sub
                         End If
                         Tt = "La distance au bord GAUCHE de la table est trop grande." & vbCr
@@ -659,6 +660,7 @@ Public Class frmTableParamètres
                             Tt = Tt + "Soit_augmenter la largeur de la table." & vbCr
                             Tt = Tt + "Le calcul est refusé."
                             MsgBox(Tt, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Style trop long pour cette largeur de table.")
+                            cmdQuitter.Enabled = False
                             Exit Sub
                         End If
                         Tt = "La distance au bord GAUCHE de la table est trop grande." & vbCr
@@ -2050,7 +2052,7 @@ Public Class frmTableParamètres
                 TabDCMéri(i).Y = DCMéri(i).Y
                 If DCMéri(i).Y < yBas Or DCMéri(i).X < xGauche Or DCMéri(i).X > xDroite Then
                     TabDCMéri(i).X = (St * 50)
-                    TabDCMéri(i).X = (St * 50)
+                    TabDCMéri(i).Y = (St * 50)
                 End If
                 TabDCMéri(i).R = DCMéri(i).R
             End If
