@@ -478,7 +478,7 @@ Public Class frmTransfoAngulaires
         lbl9.BackColor = Color.Silver
         lbl10.BackColor = Color.Silver
         lbl11.BackColor = Color.Silver
-        flagHms = False : flagDm = False : flagDd = False : flagRa = False : flagGr = False : flagHms = False
+        flagDms = False : flagDm = False : flagDd = False : flagRa = False : flagGr = False : flagHms = False
         flagCalcul = 0
     End Sub
 
@@ -597,7 +597,7 @@ Public Class frmTransfoAngulaires
                     txtA0.Text = ""
                     txtA0.Focus()
                     Exit Sub
-                Else : If Val(txtA0.Text) * 54000 + Val(txtA1.Text) * 60 + Val(txtA2.Text) * 60 > 1296000 Then
+                Else : If Val(txtA0.Text) * 54000 + Val(txtA1.Text) * 900 + Val(txtA2.Text) * 15 > 1296000 Then
                         MsgBox("La valeur totale des saisies est plus grande que ( 24 heures ).", MsgBoxStyle.Critical, "Erreur de saisie")
                         txtA0.Text = ""
                         txtA1.Text = ""
