@@ -196,7 +196,7 @@ Partial Public Class frmDessinerInaccessible
                 For I = 12 To upDS - 1
                     ' Only one entry is skipped. The entry after it is drawn without its Flag
                     ' being checked, and Next steps past it. A flagged last index reads
-                    ' DssS(upDS), or DssS(12) for the 0 to 11 range.
+                    ' DssS(upDS).
                     If DssS(I).Flag = 0 Then I = I + 1
 
                     ' The hour label sits at the midpoint of its segment. Example: (0,0) to (10,4)
@@ -237,7 +237,7 @@ Partial Public Class frmDessinerInaccessible
 
             If flagHSEpure2 = True Then
                 For I = 0 To 11
-                    If DssS(I).Flag = 0 Then I = I + 1
+                    If DssS(I).Flag = 0 Then Continue For
 
                     HrX = DssS(I).x1 + DssS(I).x2
                     HrX /= 2
@@ -308,7 +308,7 @@ Partial Public Class frmDessinerInaccessible
                                    New PointF(HrX, HrY))
                 Next
                 For I = 0 To 11
-                    If DssS(I).Flag = 0 Then I = I + 1
+                    If DssS(I).Flag = 0 Then Continue For
                     HrX = DssS(I).x1 + DssS(I).x2
                     HrX /= 2
                     HrY = DssS(I).y1 + DssS(I).y2
@@ -346,7 +346,7 @@ Partial Public Class frmDessinerInaccessible
             If flagHSEpure1 = True Then
 
                 For I = 0 To 11
-                    If DssS(I).Flag = 0 Then I = I + 1
+                    If DssS(I).Flag = 0 Then Continue For
 
                     HrX = DssS(I).x1 + DssS(I).x2
                     HrX /= 2
@@ -454,7 +454,7 @@ Partial Public Class frmDessinerInaccessible
                                    New PointF(HrX, HrY))
                 Next
                 For I = 0 To 11
-                    If DssS(I).Flag = 0 Then I = I + 1
+                    If DssS(I).Flag = 0 Then Continue For
 
                     HrX = DssS(I).x1 + DssS(I).x2
                     HrX /= 2
