@@ -258,7 +258,7 @@ Partial Public Class frmDessinerInaccessible
             If flagHSEpure2 = True Then
                 'Traitement de l'été et de l'automne 
                 For i = 0 To 11
-                    If DssS(i).Flag = 0 Then i += 1
+                    If DssS(i).Flag = 0 Then Continue For
                     'Point pour heure
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
@@ -327,7 +327,7 @@ Partial Public Class frmDessinerInaccessible
                 Next i
                 'Traitement de l'été et de l'automne 
                 For i = 0 To 11
-                    If DssS(i).Flag = 0 Then i += 1
+                    If DssS(i).Flag = 0 Then Continue For
                     'Point pour heure
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
@@ -371,7 +371,7 @@ Partial Public Class frmDessinerInaccessible
             If flagHSEpure1 = True Then
                 'Traitement de l'été et de l'automne 
                 For i = 0 To 11
-                    If DssS(i).Flag = 0 Then i += 1
+                    If DssS(i).Flag = 0 Then Continue For
                     'Point pour heure
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
@@ -483,7 +483,7 @@ Partial Public Class frmDessinerInaccessible
                 Next i
                 'Traitement de l'été et de l'automne 
                 For i = 0 To 11
-                    If DssS(i).Flag = 0 Then i += 1
+                    If DssS(i).Flag = 0 Then Continue For
                     'Point pour heure
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
