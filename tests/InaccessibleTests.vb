@@ -492,4 +492,50 @@ Public Class InaccessibleDrawingTests
                    Assert.False(Inaccessible.Contient(p, Color.Orange))
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub TemporaryHourLabelsAboveFiftyEightDegreesSitHalfwayAlongTheirOwnLines()
+        Ui.Run(Sub()
+                   ' Helsinki, 60°10' N 24°56' E: beyond 58° each temporary hour is a curve, and the
+                   ' curves start and end at different points of the year.
+                   Dim f = Ui.Principal()
+                   Ui.Saisir(f, "60", "24", "88")
+                   f.txtLatMin.Text = "10" : f.txtLongMin.Text = "56"
+                   f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Est"
+                   f.cmdCalculer.PerformClick()
+                   Dim décision = Application.OpenForms.OfType(Of RenbeFen.frmDécision)().FirstOrDefault()
+                   If décision IsNot Nothing Then décision.Close() : RenbeFen.My.Forms.FrmCentreInaccessible.Show()
+                   Dim ci = RenbeFen.My.Forms.FrmCentreInaccessible
+                   ci.cmdParamètrerLaTable.PerformClick()
+                   Dim t = RenbeFen.My.Forms.frmTableParamètres
+                   t.txtLargeurTab.Text = "0.8" : t.txtHauteurTab.Text = "0.6" : t.txtDSTBG.Text = "0.15" : t.txtDSTBH.Text = "0.1"
+                   t.CmdCalculer.PerformClick()
+                   t.cmdQuitter.PerformClick()
+                   ci.optStyleDroit.PerformClick()
+                   ci.txtStyleDroit.Text = "0.2"
+                   ci.cmdCalculer.PerformClick()
+                   ci.cmdTemBabIta.PerformClick()
+                   Dim d = Inaccessible.Epure(ci)
+                   d.mnuDessinerTemporaires.PerformClick()
+                   Dim pic = d.Controls.Find("picTemporaires", True).Single()
+                   Dim b As New Bitmap(pic.Width, pic.Height)
+                   pic.DrawToBitmap(b, New Rectangle(0, 0, b.Width, b.Height))
+                   Dim champ = Function(nom As String) CSng(d.GetType().GetField(nom, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
+                   Dim H = RenbeFen.Module2.HTempo, courbes = 0, sansNuméro As New List(Of Integer)
+                   For i = 0 To 12
+                       ' Each hour's white number is written halfway between the first and the last
+                       ' segment of its own curve.
+                       Dim traits = Enumerable.Range(0, 187).Where(Function(j) H(i, j).x1 <> 0 And H(i, j + 1).x1 <> 0).ToList()
+                       If traits.Count = 0 Then Continue For
+                       courbes += 1
+                       Dim m = CInt((traits.First() + traits.Last()) / 2)
+                       Dim x = CInt(champ("dx") + H(i, m).x1 * champ("Coef")), y = CInt(champ("Ybi") - (champ("dy") + H(i, m).y1 * champ("Coef")))
+                       Dim blanc = Function(px As Integer, py As Integer) px >= 0 AndAlso py >= 0 AndAlso px < b.Width AndAlso py < b.Height AndAlso Math.Min(b.GetPixel(px, py).R, Math.Min(b.GetPixel(px, py).G, b.GetPixel(px, py).B)) > 200
+                       If Not Enumerable.Range(x, 10).Any(Function(px) Enumerable.Range(y, 17).Any(Function(py) blanc(px, py))) Then sansNuméro.Add(i)
+                   Next
+                   ' The hours 0 to 5 reach the table.
+                   Assert.Equal(6, courbes)
+                   Assert.Empty(sansNuméro)
+               End Sub)
+    End Sub
 End Class
