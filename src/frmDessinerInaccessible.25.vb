@@ -23,7 +23,7 @@ Partial Public Class frmDessinerInaccessible
         Dim imprPolice As New Font("Arial", 8)
         Dim imprHt As Single = imprPolice.GetHeight(eg)
         ' dfe is the table's height over its width. A zero LargeurTable gives infinity in Single
-        ' arithmetic rather than an exception, and then neither scaling case below applies.
+        ' arithmetic rather than an exception, and then the first scaling case below applies.
         Dim dfe As Single = HauteurTable / LargeurTable
         Dim bph As Single = largeurDeLaFeuille / hauteurDeLaFeuille
         Dim bpl As Single = hauteurDeLaFeuille / largeurDeLaFeuille
@@ -33,12 +33,11 @@ Partial Public Class frmDessinerInaccessible
         Dim yCe As Single = CSng(Module1.yCe)
         If flagMatin Or flagSoir Or flag2plagesOK Or flagSeptentrional Or flagAustral Then yCe = CSng(Module1.yCe)
 
-        ' This case covers a table between the sheet's own proportion and square. Here A4 =
+        ' This case covers a table at or above the sheet's own proportion. Here A4 =
         ' hauteurDeLaFeuille / (HauteurTable × 2.3 / 1.3), about 0.565 × sheet height / table
         ' height. With a height of 1169 and HauteurTable = 100, A4 ≈ 6.61. dfe = bph exactly lands
-        ' here only, because the next test is strict. A table taller than wide (dfe > 1) matches
-        ' neither test: A4 keeps whatever value it held before this call, and rzpx, rzpy stay 0.
-        If dfe <= 1 And dfe >= bph Then
+        ' here only, because the next test is strict.
+        If dfe >= bph Then
             Ktab = 4 / 3
             ' A4 is not declared in this procedure, so the scale set here outlives the call and is
             ' shared with other code.
