@@ -56,11 +56,10 @@ Partial Public Class frmDessinerInaccessible
         IAspectRatioPage = A4ImprY / A4ImprX
         unitCadran = A4ImprY / A4ImprX / HauteurTable
 
-        ' Case for AspectRatio between the paper's width/height ratio and 1: A4 = A4ImprY / (H ×
+        ' Case for AspectRatio at or above the paper's width/height ratio: A4 = A4ImprY / (H ×
         ' (1 + 1/1.3)). For example, A4ImprY 1169 and HauteurTable 100 give 1169 / 176.9 ≈ 6.61
-        ' page units per model unit. When AspectRatio is above 1 neither branch runs, so A4 keeps
-        ' the value already in the field and both offsets stay 0.
-        If AspectRatio <= 1 And AspectRatio >= AspectRatioPage Then
+        ' page units per model unit.
+        If AspectRatio >= AspectRatioPage Then
             cadran = 1.3333334
             A4 = A4ImprY / (HauteurTable + (HauteurTable / 1.3))
             ' ajoutY is added to page x and ajoutX to page y, because the quarter turn swaps axes.
