@@ -53,10 +53,8 @@ Partial Public Class frmDessinerInaccessible
         FormatInverse = hauteurPage / largeurPage
 
         Dim ECheck As Single = hauteurPage / largeurPage / HauteurTable
-        ' First case: the table is no taller than wide but at least as tall, relative to its
-        ' width, as the paper ratio. When FacteurEchelle > 1, neither branch runs and A4, RepereX
-        ' and RepereY are not set here.
-        If FacteurEchelle <= 1 And FacteurEchelle >= Format Then
+        ' First case: the table is at least as tall, relative to its width, as the paper ratio.
+        If FacteurEchelle >= Format Then
             Coef = 4 / 3 '1.33
 
             ' The table height plus a margin of 1/1.3 of it fills the page height. Example:
