@@ -30,7 +30,7 @@ Partial Public Class frmDessinerInaccessible
         Dim Ny As Single = YSdC
         Dim avance, recule, CentreDessinX, CentreDessinY As Single
         'Legendes      constantes, le centre est le point milieu ou le style coupe le plan horizontal
-        If LCadran <= 1 And LCadran >= Lpage Then
+        If LCadran >= Lpage Then
             TLongCerclesAContre = 4 / 3
             A4 = pHautPage / (HauteurTable + HauteurTable / 1.3)
             ' This puts the middle of the minX..maxX, minY..maxY box, shifted by XSdC and YSdC, at
