@@ -108,7 +108,7 @@ Partial Public Class frmDessinerInaccessible
             If RWH <= 1 And RWH <= wf / hf Then A4 = hf / (HauteurTable + HauteurTable / 5)
             If RWH > wf / hf Then A4 = hf / (HauteurTable + HauteurTable / (5 - (LargeurTable * hf / wf / HauteurTable - 1) * 3 / (hf / wf - 1)))
         Else
-            If 1 / RWH <= 1 And 1 / RWH >= hf / wf Then A4 = wf / (HauteurTable + HauteurTable / 1.3)
+            If 1 / RWH >= hf / wf Then A4 = wf / (HauteurTable + HauteurTable / 1.3)
             If 1 / RWH < hf / wf Then
                 Cadran = 0.3 + (1 / RWH - 0.25) / (hf / wf - 0.25)
                 A4 = wf / (HauteurTable + HauteurTable / Cadran)
