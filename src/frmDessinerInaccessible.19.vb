@@ -61,6 +61,7 @@ Partial Public Class frmDessinerInaccessible
             ' Reste stays positive only while imgRatio / pageRatio is below 1 + 5 / Marge, which
             ' is about 1.69 on A4.
             A4 = hPage / (HauteurTable + HauteurTable / Reste)
+            If A4 < wPage / (LargeurTable + LargeurTable / 5) Or LargeurTable * A4 > wPage Then A4 = wPage / (LargeurTable + LargeurTable / 5)
             Ohp = (wPage / 2 - (maxX + minX) / 2 * A4) - interligne
             OvP = hPage / 2 + (maxY + minY) / 2 * A4
         End If
