@@ -41,6 +41,7 @@ Partial Public Class frmDessinerInaccessible
             ' A4 paper with RWH = 0.8: (1.131 - 1) * 7.26 is about 0.95, so Alpha is about 4.05.
             Alpha = 5 - (LargeurTable * AlphaHf - 1) * LargeurTransparence
             A4 = hf / (HauteurTable + HauteurTable / Alpha)
+            If A4 < wf / (LargeurTable + LargeurTable / 5) Or LargeurTable * A4 > wf Then A4 = wf / (LargeurTable + LargeurTable / 5)
             DecalX = wf / 2 - (maxX + minX) / 2 * A4 - hs
             DecalY = hf / 2 + (maxY + minY) / 2 * A4
         End If
@@ -261,6 +262,7 @@ Partial Public Class frmDessinerInaccessible
             ' gets wider.
             Alpha = 5 - (LargeurTable * AlphaHf - 1) * LargeurTransparence
             A4 = hf / (HauteurTable + HauteurTable / Alpha)
+            If A4 < wf / (LargeurTable + LargeurTable / 5) Or LargeurTable * A4 > wf Then A4 = wf / (LargeurTable + LargeurTable / 5)
             DecalX = wf / 2 - (maxX + minX) / 2 * A4 - hs
             DecalY = hf / 2 + (maxY + minY) / 2 * A4
         End If
