@@ -59,6 +59,7 @@ Partial Public Class frmDessinerInaccessible
             ' branch uses.
             upTABouleA4 = CSng(5 - ((LargeurTable * ProportionT) - 1) * EcartJustifié)
             A4 = CSng(heightAv / (HauteurTable + HauteurTable / upTABouleA4))
+            If A4 < widthAv / (LargeurTable + LargeurTable / 5) Or LargeurTable * A4 > widthAv Then A4 = CSng(widthAv / (LargeurTable + LargeurTable / 5))
 
             MargeX = CSng((widthAv / 2) - ((((maxX + minX) / 2) + XSdC) * A4)) - HaPolice
             MargeY = CSng((heightAv / 2) + (((maxY + minY) / 2) + YSdC) * A4)
