@@ -107,6 +107,7 @@ Partial Public Class frmDessinerInaccessible
         If wf <= hf Then
             If RWH <= 1 And RWH <= wf / hf Then A4 = hf / (HauteurTable + HauteurTable / 5)
             If RWH > wf / hf Then A4 = hf / (HauteurTable + HauteurTable / (5 - (LargeurTable * hf / wf / HauteurTable - 1) * 3 / (hf / wf - 1)))
+            If RWH > wf / hf And (A4 < wf / (LargeurTable + LargeurTable / 5) Or LargeurTable * A4 > wf) Then A4 = wf / (LargeurTable + LargeurTable / 5)
         Else
             If 1 / RWH >= hf / wf Then A4 = wf / (HauteurTable + HauteurTable / 1.3)
             If 1 / RWH < hf / wf Then
