@@ -538,4 +538,17 @@ Public Class InaccessibleDrawingTests
                    Assert.Empty(sansNuméro)
                End Sub)
     End Sub
+
+    ''' <summary>With the dial alone shown by the keys, a key brings it back from the style view.</summary>
+    <Fact>
+    Public Sub AKeyShowsTheDialAgainFromTheStyle()
+        Ui.Run(Sub()
+                   Dim d = Inaccessible.Epure(Inaccessible.Cadran("88"))
+                   Inaccessible.Appeler(d, "OnKeyPress", New KeyPressEventArgs(" "c))
+                   d.mnuStyleConique.PerformClick()
+                   Assert.False(d.picBaseInaccessible.Visible)
+                   Inaccessible.Appeler(d, "OnKeyPress", New KeyPressEventArgs(" "c))
+                   Assert.True(d.picBaseInaccessible.Visible)
+               End Sub)
+    End Sub
 End Class
