@@ -297,7 +297,7 @@ Partial Public Class frmParamCadran
                         EqTpHL(a).EqIntersection = "    |    "
                         EqTpHL(a).S = 0
                     Else
-                        If SDECfinal > LimiteHorizon And CInt(Tx1) >= 270 Then 'habillage Sud de l'est
+                        If SDECfinal > LimiteHorizon And Int(Math.Abs(GISEMENT)) >= 270 Then 'habillage Sud de l'est
                             EqTpHL(a).EqIntersection = "    o    "
                             EqTpHL(a).S = 0
                         Else
