@@ -331,7 +331,7 @@ Partial Public Class frmParamCadran
                 EqTpHL(Éq).EqIntersection = "    |    "
                 EqTpHL(Éq).S = 0
 
-            ElseIf Sfinale2 > LimiteHorizon And CInt(Tx1) >= 270 Then
+            ElseIf Sfinale2 > LimiteHorizon And Int(Math.Abs(Gisement)) >= 270 Then
                 EqTpHL(Éq).EqIntersection = "    o    "
                 EqTpHL(Éq).S = 0
 
