@@ -413,8 +413,10 @@ sasssasa:
 
                 Smod = Sqrt(YLoc ^ 2 + Sd ^ 2)
                 Dim Alpha As Double = Abs(Atan(Smod / XLoc))
-                If Abs(RécupPosStyle - Gisement) >= 90 Then
-                    Alpha = 3.14159265358979 - Alpha
+                If Abs(RécupPosStyle - Gisement) <= 270 Then
+                    If Abs(RécupPosStyle - Gisement) >= 90 Then
+                        Alpha = 3.14159265358979 - Alpha
+                    End If
                 End If
                 Dim beta As Double = Alpha - Y * 0.017453292519943278
                 Dim S1 As Double = Smod * Tan(beta) + XLoc
