@@ -210,7 +210,7 @@ Partial Public Class frmParamCadran
                 EqTpHL(j).S = 0
                 GoTo passage 'Rendre compatible avec les cas hors cadre
             End If
-            If Psi > LimiteHorizon And CInt(Tx1) >= 270 Then
+            If Psi > LimiteHorizon And Int(Math.Abs(Gisement)) >= 270 Then
                 EqTpHL(j).EqIntersection = "    o    "
                 EqTpHL(j).S = 0
                 GoTo passage
