@@ -322,7 +322,7 @@ Partial Public Class frmParamCadran
             ElseIf SINdeltaA < 0 Then
                 EqTpHL(i).EqIntersection = "    |    "
                 EqTpHL(i).S = 0
-            ElseIf SINdeltaA > LimiteHorizon And CInt(Tx1) >= 270 Then
+            ElseIf SINdeltaA > LimiteHorizon And Int(Math.Abs(Gisement)) >= 270 Then
                 EqTpHL(i).EqIntersection = "    o    "
                 EqTpHL(i).S = 0
             ElseIf SINdeltaA > LimiteHorizon And HLeg(i).P > 270 * JP_DDR Then
