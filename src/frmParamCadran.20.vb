@@ -281,7 +281,7 @@ Partial Public Class frmParamCadran
                     EqTpHL(i).S = 0
                     GoTo sasssasa
                 End If
-                If S1 > LimiteHorizon And CInt(Tx1) >= 270 Then
+                If S1 > LimiteHorizon And Int(Abs(Gisement)) >= 270 Then
                     EqTpHL(i).EqIntersection = "    o    "
                     EqTpHL(i).S = 0
                     GoTo sasssasa
