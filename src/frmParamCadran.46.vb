@@ -214,7 +214,7 @@ Partial Public Class frmParamCadran
             ElseIf LisThéDec < 0 Then
                 EqTpHL(a).EqIntersection = "    |    "
                 EqTpHL(a).S = 0
-            ElseIf LisThéDec > LimiteHorizon And CInt(Tx1) >= 270 Then
+            ElseIf LisThéDec > LimiteHorizon And Int(Math.Abs(Gisement)) >= 270 Then
                 EqTpHL(a).EqIntersection = "    o    "
                 EqTpHL(a).S = 0
             ElseIf LisThéDec > LimiteHorizon And HLeg(a).P > 4.712388980384685 Then
