@@ -272,7 +272,7 @@ Partial Public Class frmParamCadran
                 ElseIf ZZ < 0 Then
                     EqTpHL(i).EqIntersection = "    |    "
                     EqTpHL(i).S = 0
-                ElseIf ZZ > LimiteHorizon And CInt(Tx1) >= 270 Then
+                ElseIf ZZ > LimiteHorizon And Int(Abs(Gisement)) >= 270 Then
                     EqTpHL(i).EqIntersection = "    o    "
                     EqTpHL(i).S = 0
                 ElseIf ZZ > LimiteHorizon And HLeg(i).P > 270 * PI / 180 Then
@@ -385,7 +385,7 @@ Partial Public Class frmParamCadran
                 ElseIf ZZ < 0 Then
                     EqTpHL(i).EqIntersection = "    |    "
                     EqTpHL(i).S = 0
-                ElseIf ZZ > LimiteHorizon And CInt(Tx1) >= 270 Then
+                ElseIf ZZ > LimiteHorizon And Int(Abs(Gisement)) >= 270 Then
                     EqTpHL(i).EqIntersection = "    o    "
                     EqTpHL(i).S = 0
                 ElseIf ZZ > LimiteHorizon And HLeg(i).P < 90 * PI / 180 Then
