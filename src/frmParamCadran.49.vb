@@ -213,7 +213,7 @@ Partial Public Class frmParamCadran
                     ' Réduction racine du style 
                     EqTpHL(i).EqIntersection = "    |    "
                     EqTpHL(i).S = 0
-                ElseIf (Alt1 > LimiteHorizon) And (CInt(Tx1) >= 270) Then
+                ElseIf (Alt1 > LimiteHorizon) And (Int(Abs(Gisement)) >= 270) Then
                     'intersection située au delà de limite d'horizon
                     EqTpHL(i).EqIntersection = "    o    "
                     EqTpHL(i).S = 0
@@ -322,7 +322,7 @@ Partial Public Class frmParamCadran
                     ' Réduction racine du style 
                     EqTpHL(i).EqIntersection = "    |    "
                     EqTpHL(i).S = 0
-                ElseIf (Alt1 > LimiteHorizon) And (CInt(Tx1) >= 270) Then
+                ElseIf (Alt1 > LimiteHorizon) And (Int(Abs(Gisement)) >= 270) Then
                     'intersection située au delà de limite d'horizon
                     EqTpHL(i).EqIntersection = "    o    "
                     EqTpHL(i).S = 0
