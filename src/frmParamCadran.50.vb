@@ -360,14 +360,13 @@ Partial Public Class frmParamCadran
                 If w > LimRDec Then
                     ' The first matching test wins. "x" means beyond LimRDec, "|" means negative,
                     ' and "o" means beyond the horizon limit. Marker entries store S = 0, so only
-                    ' a plotted point carries a value. Tx1 still holds the whole degrees of |Atab|
-                    ' from the script step.
+                    ' a plotted point carries a value.
                     EqTpHL(i).EqIntersection = "    x    "
                     EqTpHL(i).S = 0
                 ElseIf w < 0 Then
                     EqTpHL(i).EqIntersection = "    |    "
                     EqTpHL(i).S = 0
-                ElseIf w > LimiteHorizon And CInt(Tx1) >= 270 Then
+                ElseIf w > LimiteHorizon And Int(Abs(Gisement)) >= 270 Then
                     EqTpHL(i).EqIntersection = "    o    "
                     EqTpHL(i).S = 0
                 ElseIf w > LimiteHorizon And HLeg(i).P > 3 * pi / 2 Then
@@ -568,7 +567,7 @@ Partial Public Class frmParamCadran
                 ElseIf w < 0 Then
                     EqTpHL(i).EqIntersection = "    |    "
                     EqTpHL(i).S = 0
-                ElseIf w > LimiteHorizon And CInt(Tx1) >= 270 Then
+                ElseIf w > LimiteHorizon And Int(Abs(Gisement)) >= 270 Then
                     EqTpHL(i).EqIntersection = "    o    "
                     EqTpHL(i).S = 0
                 ElseIf w > LimiteHorizon And HLeg(i).P < (pi / 2) Then
