@@ -116,9 +116,8 @@ Partial Public Class frmParamCadran
                 If Atab < 0 Then Origine = 180
                 If Heure > 180 And Atab > 0 Then Origine = 180
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
-                ' Atab is remapped after Gisement is taken, e.g. -30 becomes 150; Tx1 above still
-                ' holds the unmapped magnitude.
+                Tx1 = Int(Math.Abs(Gisement))
+                ' Atab is remapped after Gisement is taken, e.g. -30 becomes 150.
                 If Heure > 180 And Atab > 0 Then Atab = 180 + Atab
                 If Atab < 0 Then Atab = 90 + Atab + 90
                 ' Near Atab = 90 the cosine is close to zero, so LimiteHorizon becomes very large
@@ -236,7 +235,7 @@ Partial Public Class frmParamCadran
                 If Atab < 0 Then Origine = 180
                 If Heure > 180 And Atab > 0 Then Origine = 180
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
                 If Heure > 180 And Atab > 0 Then Atab = 180 + Atab
                 If Atab < 0 Then Atab = 90 + Atab + 90
                 LimiteHorizon = (Math.Abs(DeltaHorizon / (Math.Cos(Atab * JP_Pi / 180))))
