@@ -143,9 +143,8 @@ Partial Public Class frmParamCadran
                 If Atab >= 0 Then Origine = 180
 
                 Gisement = Origine + Atab
-                ' Tx1 keeps |Atab| before the fold below changes Atab, and the CInt(Tx1) test
-                ' further down reads it.
-                Tx1 = Int(Math.Abs(Atab))
+                ' Tx1 keeps the whole degrees of Gisement for the CInt(Tx1) test further down.
+                Tx1 = Int(Math.Abs(Gisement))
                 ' Folds Atab by hour side. At Hdem 100, 30 → −150 → 30 and −30 → 150. At Hdem 200,
                 ' 30 → −150 and −30 stays. At exactly 180 it ends near 180.0003.
                 If Atab > 0 Then Atab = -(90 + (90 - Atab))
@@ -323,7 +322,7 @@ Partial Public Class frmParamCadran
                 If Atab >= 0 Then Origine = 180
 
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
                 If Atab > 0 Then Atab = -(90 + (90 - Atab))
                 If Hdem <= 180 And Atab < 0 Then Atab = Atab + 180
                 If Hdem = 180 Then Atab = Atab + 180
