@@ -224,9 +224,8 @@ Partial Public Class frmParamCadran
                 If HeureDemandée1 < 180 And Atab < 0 Then Origine = 180 'style  
 
                 Gisement = Origine + Atab
-                ' Tx1 takes the truncated size of Atab before Atab is remapped just below. The
-                ' horizon test reads Tx1, so this line must stay above the remap.
-                Tx1 = Int(Math.Abs(Atab))
+                ' Tx1 takes the whole degrees of Gisement, which the horizon test reads.
+                Tx1 = Int(Math.Abs(Gisement))
 
                 ' Together with the next line: for HeureDemandée1 up to 180, a positive Atab
                 ' returns to its own value (30 -> -150 -> 30) and a negative one gains 180 (-30 ->
@@ -426,7 +425,7 @@ Partial Public Class frmParamCadran
                 If HeureDemandée1 < 180 And Atab < 0 Then Origine = 180 'style  
 
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
 
 
                 If Atab > 0 Then Atab = -(90 + (90 - Atab))
@@ -750,7 +749,7 @@ Partial Public Class frmParamCadran
                 If Atab >= 0 Then Origine = 180 'style 
 
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
 
 
                 If Atab > 0 Then Atab = -(90 + (90 - Atab))
@@ -932,7 +931,7 @@ Partial Public Class frmParamCadran
                 If Atab >= 0 Then Origine = 180 'style
 
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
 
 
                 If Atab > 0 Then Atab = -(90 + (90 - Atab))
