@@ -196,9 +196,8 @@ Partial Public Class frmParamCadran
                 End If
                 Gisement = Origine + Atab
 
-                ' Tx1 is taken before Atab is remapped, so it holds the whole degrees of the raw
-                ' angle, 0 to 90.
-                Tx1 = Int(Math.Abs(Atab))
+                ' Tx1 holds the whole degrees of Gisement for the horizon test.
+                Tx1 = Int(Math.Abs(Gisement))
                 If Atab < 0 Then
                     ' The order matters here. This step makes every negative Atab positive, so the
                     ' next test also adds 180 to it when HeureVraie is above 180, turning -30 into
@@ -418,7 +417,7 @@ Partial Public Class frmParamCadran
                 End If
                 Gisement = Origine + Atab
 
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
                 If Atab < 0 Then
                     Atab = 90 + Atab + 90
                 End If
@@ -779,7 +778,7 @@ Partial Public Class frmParamCadran
                 ' variables finales
                 If Atab >= 0 Then Origine = 180
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
 
                 ' The remapping order matters. A positive Atab first becomes -(180 - Atab), so 30
                 ' becomes -150. With HeureVraie up to 180, 180 is then added (-150 back to 30, -30
@@ -994,7 +993,7 @@ Partial Public Class frmParamCadran
                 If Atab >= 0 Then Origine = 180
                 Gisement = Origine + Atab
 
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
 
                 If Atab > 0 Then Atab = -(90 + (90 - Atab))
                 If HeureVraie <= 180 And Atab < 0 Then
