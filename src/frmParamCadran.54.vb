@@ -151,7 +151,7 @@ Partial Public Class frmParamCadran
                 If Horaire > 180 And AtaB < 0 Then Origine = 180
                 Gisement = Origine + AtaB
 
-                Tx1 = Int(Math.Abs(AtaB))
+                Tx1 = Int(Math.Abs(Gisement))
                 AtaB = -AtaB
                 ' AtSst uses only fields, so it is the same for every entry and hour. It is in
                 ' radians, while AtaB is in degrees until converted in fi.
@@ -286,7 +286,7 @@ Partial Public Class frmParamCadran
                 If Horaire > 180 And AtaB < 0 Then Origine = 180
                 Gisement = Origine + AtaB
 
-                Tx1 = Int(Math.Abs(AtaB))
+                Tx1 = Int(Math.Abs(Gisement))
                 AtaB = -AtaB
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))
                 If AtaB < 0 Then AtaB = 90 + AtaB + 90
@@ -501,7 +501,7 @@ Partial Public Class frmParamCadran
                 If Horaire > 180 And AtaB <= 0 Then Origine = 180
                 Gisement = Origine + AtaB
 
-                Tx1 = Int(Math.Abs(AtaB))
+                Tx1 = Int(Math.Abs(Gisement))
                 AtaB = -AtaB
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))
                 If AtaB < 0 Then AtaB = 90 + AtaB + 90
@@ -621,7 +621,7 @@ Partial Public Class frmParamCadran
                 If Horaire > 180 And AtaB <= 0 Then Origine = 180
                 Gisement = Origine + AtaB
 
-                Tx1 = Int(Math.Abs(AtaB))
+                Tx1 = Int(Math.Abs(Gisement))
                 AtaB = -AtaB
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))
                 If AtaB < 0 Then AtaB = 90 + AtaB + 90
