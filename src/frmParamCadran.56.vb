@@ -144,9 +144,8 @@ Partial Public Class frmParamCadran
                     FlagRapporteurExtraM = True
                 End If
                 Gisement = Origine + Atab
-                ' Tx1 is taken before the sign flip and holds the whole degrees of |Atab|; the
-                ' horizon tests below read it.
-                Tx1 = Int(Math.Abs(Atab))
+                ' Tx1 holds the whole degrees of Gisement; the horizon tests below read it.
+                Tx1 = Int(Math.Abs(Gisement))
                 Atab = -Atab
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))  'EN RADIANS
                 ' After the flip, negative angles are moved up by 180 degrees. Example: -30
@@ -301,7 +300,7 @@ Partial Public Class frmParamCadran
                     FlagRapporteurExtraM = True
                 End If
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
                 Atab = -Atab
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))  'EN RADIANS
                 If Atab < 0 Then Atab = 90 + Atab + 90
@@ -543,7 +542,7 @@ Partial Public Class frmParamCadran
                 If HAHo2 > 180 And Atab < 0 Then Origine = 180
                 If HAHo2 > 180 And Atab >= 0 Then Origine = 0
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
                 Atab = -Atab
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))  'EN RADIANS
                 ' Past 180 degrees, a positive angle is folded to the negative side. Example: 30
@@ -676,7 +675,7 @@ Partial Public Class frmParamCadran
                 If HAHo2 > 180 And Atab < 0 Then Origine = 180
                 If HAHo2 > 180 And Atab >= 0 Then Origine = 0
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
                 Atab = -Atab
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))  'EN RADIANS
                 If HAHo2 > 180 And Atab > 0 Then Atab = -((90) + ((90) - Atab))
