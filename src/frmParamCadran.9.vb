@@ -255,13 +255,13 @@ Partial Public Class frmParamCadran
             If flagLgminSup And i = CLng(LGmax) Then
                 If flagOptDegSex Then
                     lgHr(j).APosition = "90°00'"
-                    lgHr(j).Ahor = "+90°00'00'"
+                    lgHr(j).Ahor = "+90°00'00''"
                 Else
                     If flagOptDegSex = False Then
                         'Conv en décimales
                         Tx4 = Gisement * (10 / 9)
                         lgHr(j).APosition = "100.00"
-                        lgHr(j).Ahor = "+90°00'00'"
+                        lgHr(j).Ahor = "+90°00'00''"
                     End If
                 End If
             End If
