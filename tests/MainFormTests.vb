@@ -202,4 +202,34 @@ Public Class MainFormTests
                    Assert.Equal({"A propos de RenbeFen."}, Ui.Messages)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub HourLineTableSignsTheAnglesNearNoonAndMarksTheSecondsOf90Degrees()
+        Ui.Run(Sub()
+                   Dim f = Ui.Principal()
+                   Ui.Saisir(f, "48", "2", "0")
+                   f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Est"
+                   f.cmdCalculer.PerformClick()
+                   ' A south wall: the 11h55 line lies 0°50' on the morning side of noon, the 18h line is horizontal.
+                   Dim angle = Function(h As String) lgHr.First(Function(l) l.Heure = h).Ahor
+                   Assert.Equal("-0°50'11''", angle("11h55m"))
+                   Assert.Equal("+90°00'00''", angle("18h"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub HeureLégaleOnANorthWestWallGivesEachDateItsOwnSolarTime()
+        Ui.Run(Sub()
+                   Dim f = Ui.Principal()
+                   Ui.Saisir(f, "48", "2", "120")
+                   f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Ouest"
+                   f.cmdCalculer.PerformClick()
+                   f.txtHLégale.Text = "17" : f.txtMLégales.Text = "0"
+                   f.cmdHlégale.PerformClick()
+                   ' 22 December: the correction is -9m27s, so legal 17h is solar 17h9m27s; a day later -8m57s.
+                   Assert.Equal("- 09m 27s", EqTpHL(1).EqCorrection)
+                   Assert.Equal("17h 9m 27s", EqTpHL(1).EqHeure)
+                   Assert.Equal("17h 8m 57s", EqTpHL(2).EqHeure)
+               End Sub)
+    End Sub
 End Class
