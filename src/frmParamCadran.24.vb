@@ -253,7 +253,7 @@ Partial Public Class frmParamCadran
                 Gama1 = Math.Abs(Math.Atan(NumSst1 / Denomsst1))
 
                 ' The supplement is used only when the bearing differs from RécupPosStyle by 90 to
-                ' 270 degrees inclusive. The second range tests only the lower bound.
+                ' 270 degrees inclusive.
                 If Math.Abs(RécupPosStyle - Gisement) <= 270 Then   'RécupPosStyle est variable
                     If Math.Abs(RécupPosStyle - Gisement) >= 90 Then 'Voir tableau Excel ParCad5bx.xls - HeuresLégales
                         Gama1 = (Pi - Gama1)      'Selon les cas
@@ -769,10 +769,11 @@ Partial Public Class frmParamCadran
                 Denomsst1 = Sst * Math.Cos(AtSst1)
                 NumSst1 = Math.Sqrt((Sst1 ^ 2) + (Sd ^ 2))
                 Gama1 = Math.Abs(Math.Atan(NumSst1 / Denomsst1))
-                ' Unlike the first range, there is no upper bound at 270 here, so any difference
-                ' of 90 or more takes the supplement.
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                    Gama1 = (Pi - Gama1)
+                ' As in the first range, only a difference of 90 to 270 takes the supplement.
+                If Math.Abs(RécupPosStyle - Gisement) <= 270 Then
+                    If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
+                        Gama1 = (Pi - Gama1)
+                    End If
                 End If
                 Arg1 = Gama1 - Dech2 * (Pi / 180)
 
@@ -946,8 +947,10 @@ Partial Public Class frmParamCadran
                 Denomsst1 = Sst * Math.Cos(AtSst1)
                 NumSst1 = Math.Sqrt((Sst1 ^ 2) + (Sd ^ 2))
                 Gama1 = Math.Abs(Math.Atan(NumSst1 / Denomsst1))
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                    Gama1 = (Pi - Gama1)
+                If Math.Abs(RécupPosStyle - Gisement) <= 270 Then
+                    If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
+                        Gama1 = (Pi - Gama1)
+                    End If
                 End If
                 Arg1 = Gama1 - Dech2 * (Pi / 180)
 
@@ -1069,8 +1072,10 @@ Partial Public Class frmParamCadran
             Denomsst1 = Sst * Math.Cos(AtSst1)
             NumSst1 = Math.Sqrt((Sst1 ^ 2) + (Sd ^ 2))
             Gama1 = Math.Abs(Math.Atan(NumSst1 / Denomsst1))
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                Gama1 = (Pi - Gama1)
+            If Math.Abs(RécupPosStyle - Gisement) <= 270 Then
+                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
+                    Gama1 = (Pi - Gama1)
+                End If
             End If
             Arg1 = Gama1 - Dech2 * (Pi / 180)
 
