@@ -132,9 +132,9 @@ Partial Public Class frmParamCadran
         Dim Ec As Single
 
         ' The label size is 6/1000 of the larger frame dimension, so a 500-wide frame gives Ec =
-        ' 3. When width equals height, Ec stays 0.
+        ' 3. When width equals height, the height is used.
         If LHLCad > HHLCad Then Ec = (LHLCad / 1000)
-        If HHLCad > LHLCad Then Ec = (HHLCad / 1000)
+        If HHLCad >= LHLCad Then Ec = (HHLCad / 1000)
 
         Ec = Ec * 6
 
