@@ -194,14 +194,14 @@ Partial Public Class frmParamCadran
         Dim X, Y As Double
         Dim u As Double
 
-        ' Either branch moves LgMin to the multiple of 1500 just above the truncated quotient. For
-        ' example, 4200 becomes 4500 and 4500 becomes 6000.
+        ' LgMin rises to the next multiple of 1500 unless it already is one. For example, 4200
+        ' becomes 4500 and 4500 stays 4500.
         u = Math.Truncate(LgMin / 1500) * 1500
-        If u < LgMin / 1500 Then
+        If u < LgMin Then
             LgMin = CLng((Math.Truncate(LgMin / 1500)) * 1500) + 1500
         End If
-        If u >= LgMin / 1500 Then
-            LgMin = CLng((Math.Truncate(LgMin / 1500)) * 1500) + 1500
+        If u >= LgMin Then
+            LgMin = CLng((Math.Truncate(LgMin / 1500)) * 1500)
         End If
 
         Dim v As Double
