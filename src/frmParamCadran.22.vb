@@ -29,15 +29,15 @@ Partial Public Class frmParamCadran
         MiseAJourTableauHeuresLégales()
         AnHo = CLng(LgMinTrans)
         Ho1 = CLng(LgMaxTrans)
-        ' Both tests below are complementary, so AnHo always ends at Fix(AnHo/1500)*1500 + 1500,
-        ' e.g. 10200 -> 10500 and also 9000 -> 10500.
+        ' AnHo rises to the next multiple of 1500 unless it already is one, e.g. 10200 -> 10500
+        ' while 9000 stays 9000.
         Dim UpAnho As Double = Fix(AnHo / 1500) * 1500
-        If UpAnho < AnHo / 1500 Then
+        If UpAnho < AnHo Then
             AnHo = CLng(Fix(AnHo / 1500) * 1500) + 1500
             NbHeures = (Ho1 - AnHo) / 1500 + 1
         End If
-        If UpAnho >= AnHo / 1500 Then
-            AnHo = CLng(Fix(AnHo / 1500) * 1500) + 1500
+        If UpAnho >= AnHo Then
+            AnHo = CLng(Fix(AnHo / 1500) * 1500)
             NbHeures = (Ho1 - AnHo) / 1500 + 1
         End If
         ' Ho1 is truncated down only when it is not a multiple of 1500. When it already is one, it
