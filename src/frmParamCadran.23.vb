@@ -31,17 +31,16 @@ Partial Public Class frmParamCadran
         iii = CLng(LgMinTrans)
         kkk = CLng(LgMaxTrans)
         Dim LgMinTr, LgMaxTr As Double
-        ' Whichever branch runs, iii ends one whole hour above its truncated value, for any
-        ' non-negative start: 9800 and 9000 both become 10500. The second test reads the updated
-        ' iii, yet the arithmetic makes only one bump happen.
+        ' iii rises to the next multiple of 1500 unless it already is one: 9800 becomes 10500
+        ' and 9000 stays 9000.
         LgMinTr = Math.Truncate(iii / 1500) * 1500
-        If LgMinTr < (iii / 1500) Then
+        If LgMinTr < iii Then
             iii = CLng(Math.Truncate(iii / 1500) * 1500) + 1500
             NbHeures = (kkk - iii) / 1500 + 1
         End If
 
-        If LgMinTr >= (iii / 1500) Then
-            iii = CLng(Math.Truncate(iii / 1500) * 1500) + 1500
+        If LgMinTr >= iii Then
+            iii = CLng(Math.Truncate(iii / 1500) * 1500)
             NbHeures = (kkk - iii) / 1500 + 1
         End If
 
