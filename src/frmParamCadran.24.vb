@@ -80,17 +80,14 @@ Partial Public Class frmParamCadran
         LgTravMin = LgMinTrans1
         LgTravMax = LgMaxTrans1
         I_Hmin = Math.Truncate(LgTravMin / 1500) * 1500   'entier inférieur de Lgmin Pour 1 heure = 1500 minutes
-        ' Whichever of the two tests runs, LgTravMin ends as Truncate(LgTravMin / 1500) * 1500 +
-        ' 1500, one step above the truncated multiple, even when it already was a multiple.
-        ' Example: 2000 gives I_Hmin = 1500 and a quotient of 1.33, so only the second branch runs
-        ' and LgTravMin becomes 3000. 3000 becomes 4500. Truncate goes toward zero, so -2000
-        ' becomes 0.
-        If I_Hmin < LgTravMin / 1500 Then
+        ' LgTravMin rises to the next multiple of 1500 unless it already is one. Example: 2000
+        ' becomes 3000 and 3000 stays 3000. Truncate goes toward zero, so -2000 becomes -1500.
+        If I_Hmin < LgTravMin Then
             LgTravMin = Math.Truncate(LgTravMin / 1500) * 1500 + 1500
             NbHeures = (LgTravMax - LgTravMin) / 1500 + 1
         End If
-        If I_Hmin >= LgTravMin / 1500 Then
-            LgTravMin = (Math.Truncate(LgTravMin / 1500) * 1500) + 1500
+        If I_Hmin >= LgTravMin Then
+            LgTravMin = (Math.Truncate(LgTravMin / 1500) * 1500)
             NbHeures = ((LgTravMax - LgTravMin) / 1500) + 1   'ATTENTION AUX BORNES
         End If
 
@@ -640,12 +637,12 @@ Partial Public Class frmParamCadran
         ' the same as above.
         I_Hmin = Math.Truncate(LgTravMin / 1500) * 1500   'entier inférieur de Lgmin Pour 1 heure = 1500 minutes
 
-        If I_Hmin < LgTravMin / 1500 Then
+        If I_Hmin < LgTravMin Then
             LgTravMin = Math.Truncate(LgTravMin / 1500) * 1500 + 1500
             NbHeures2 = (LgTravMax - LgTravMin) / 1500 + 1
         End If
-        If I_Hmin >= LgTravMin / 1500 Then
-            LgTravMin = (Math.Truncate(LgTravMin / 1500) * 1500) + 1500
+        If I_Hmin >= LgTravMin Then
+            LgTravMin = (Math.Truncate(LgTravMin / 1500) * 1500)
             NbHeures2 = ((LgTravMax - LgTravMin) / 1500) + 1   'ATTENTION AUX BORNES
         End If
 
