@@ -52,16 +52,15 @@ Partial Public Class frmParamCadran
 
         a1000 = Math.Truncate(LimiteInférieureHT / 1500) * 1500
 
-        ' Whichever of this branch or the next one runs, the lower limit becomes the next multiple
-        ' of 1500 strictly above it. A value already on a whole hour is pushed up a full hour:
-        ' 10200 becomes 10500, and 10500 becomes 12000.
-        If a1000 < LimiteInférieureHT / 1500 Then
+        ' The lower limit rises to the next multiple of 1500 unless it already is one: 10200
+        ' becomes 10500, and 10500 stays 10500.
+        If a1000 < LimiteInférieureHT Then
             LimiteInférieureHT = Math.Truncate(LimiteInférieureHT / 1500) * 1500 + 1500
             NbHeures = (LimiteSupérieureHT - LimiteInférieureHT) / 1500 + 1
         End If
 
-        If (a1000 >= LimiteInférieureHT / 1500) Then
-            LimiteInférieureHT = Math.Truncate(LimiteInférieureHT / 1500) * 1500 + 1500
+        If (a1000 >= LimiteInférieureHT) Then
+            LimiteInférieureHT = Math.Truncate(LimiteInférieureHT / 1500) * 1500
             NbHeures = (LimiteSupérieureHT - LimiteInférieureHT) / 1500 + 1
         End If
 
@@ -665,8 +664,9 @@ Partial Public Class frmParamCadran
         LimiteInférieureHT = LgMinTrans2
         LimiteSupérieureHT = LgMaxTrans2
 
-        ' Same rounding as for the first side, applied to LgMinTrans2 and LgMaxTrans2, with the
-        ' count kept in NbHeures2.
+        ' The same rounding for LgMinTrans2 and LgMaxTrans2, counted in NbHeures2, except that the
+        ' lower limit always moves up a full hour: where this side starts at noon, the first side
+        ' has already drawn that hour.
         a1000 = Math.Truncate(LimiteInférieureHT / 1500) * 1500
 
         If a1000 < LimiteInférieureHT / 1500 Then
