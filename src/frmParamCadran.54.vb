@@ -39,16 +39,16 @@ Partial Public Class frmParamCadran
         '++++++++++           ... partie BR HP ...
         LgMin = LgMinTrans1
         LgMax = LgMaxTrans1
-        ' Both branches set LgMin the same way, to Fix(LgMin / 1500) * 1500 + 1500. So 10000
-        ' becomes 10500, and an exact multiple such as 9000 still moves up to 10500.
+        ' LgMin rises to the next multiple of 1500 unless it already is one. So 10000 becomes
+        ' 10500, and an exact multiple such as 9000 stays 9000.
         UB = Fix(LgMin / 1500) * 1500
-        If UB < LgMin / 1500 Then
+        If UB < LgMin Then
             LgMin = Fix(LgMin / 1500) * 1500 + 1500
             NbHeures = (LgMax - LgMin) / 1500 + 1
         End If
 
-        If UB >= LgMin / 1500 Then
-            LgMin = Fix(LgMin / 1500) * 1500 + 1500
+        If UB >= LgMin Then
+            LgMin = Fix(LgMin / 1500) * 1500
             NbHeures = (LgMax - LgMin) / 1500 + 1
         End If
 
@@ -421,13 +421,13 @@ Partial Public Class frmParamCadran
         ' done.
         LgMax = LgMaxTrans2
         UB = Fix(LgMin / 1500) * 1500
-        If UB < LgMin / 1500 Then
+        If UB < LgMin Then
             LgMin = Fix(LgMin / 1500) * 1500 + 1500
             NbHeures2 = (LgMax - LgMin) / 1500 + 1
         End If
 
-        If UB >= LgMin / 1500 Then
-            LgMin = Fix(LgMin / 1500) * 1500 + 1500
+        If UB >= LgMin Then
+            LgMin = Fix(LgMin / 1500) * 1500
             NbHeures2 = (LgMax - LgMin) / 1500 + 1
         End If
 
