@@ -53,17 +53,16 @@ Partial Public Class frmParamCadran
 
         HC = CLng(LgMinTrans1)
         HF = CLng(LgMaxTrans1)
-        ' HC ends as Truncate(HC / 1500) * 1500 + 1500 whichever branch runs, so an exact multiple
-        ' still moves up a full step: 4000 becomes 4500 and 4500 becomes 6000. The second test
-        ' reads the updated HC, so the two branches never both add 1500.
+        ' HC rises to the next multiple of 1500 unless it already is one: 4000 becomes 4500 and
+        ' 4500 stays 4500.
         rap = Math.Truncate(HC / 1500) * 1500
-        If rap < HC / 1500 Then
+        If rap < HC Then
             HC = CLng(Math.Truncate(HC / 1500) * 1500) + 1500
             NbHeures = CInt(((HF - HC) / 1500) + 1)
         End If
 
-        If rap >= HC / 1500 Then
-            HC = CLng(Math.Truncate(HC / 1500) * 1500) + 1500
+        If rap >= HC Then
+            HC = CLng(Math.Truncate(HC / 1500) * 1500)
             NbHeures = CInt(((HF - HC) / 1500) + 1)
         End If
         rap = Math.Truncate(HF / 1500) * 1500
@@ -575,13 +574,13 @@ Partial Public Class frmParamCadran
         HC = CLng(LgMinTrans2)
         HF = CLng(LgMaxTrans2)
         rap = Math.Truncate(HC / 1500) * 1500
-        If rap < HC / 1500 Then
+        If rap < HC Then
             HC = CLng(Math.Truncate(HC / 1500) * 1500) + 1500
             NbHeures2 = CInt(((HF - HC) / 1500) + 1)
         End If
 
-        If rap >= HC / 1500 Then
-            HC = CLng(Math.Truncate(HC / 1500) * 1500) + 1500
+        If rap >= HC Then
+            HC = CLng(Math.Truncate(HC / 1500) * 1500)
             NbHeures2 = CInt(((HF - HC) / 1500) + 1)
         End If
         rap = Math.Truncate(HF / 1500) * 1500
