@@ -32,16 +32,15 @@ Partial Public Class frmParamCadran
 
         n1 = LgMinTrans1
         n2 = LgMaxTrans1
-        ' Both branches below do the same thing, so n1 always moves up to the next multiple of
-        ' 1500 strictly above it, even when it already is one. Example: n1 = 10500 and n1 = 10700
-        ' both give 12000.
+        ' n1 moves up to the next multiple of 1500 unless it already is one. Example: n1 = 10700
+        ' gives 12000 and n1 = 10500 stays 10500.
         ModRapp1 = System.Math.Truncate((n1) / 1500) * 1500!
-        If ModRapp1 < (n1) / 1500 Then
+        If ModRapp1 < (n1) Then
             n1 = CLng(System.Math.Truncate(n1 / 1500) * 1500!) + 1500
             NbHeures = CInt((n2 - n1) / 1500 + 1)
         End If
-        If ModRapp1 >= n1 / 1500 Then
-            n1 = CLng(System.Math.Truncate(n1 / 1500) * 1500!) + 1500
+        If ModRapp1 >= n1 Then
+            n1 = CLng(System.Math.Truncate(n1 / 1500) * 1500!)
             NbHeures = CInt((n2 - n1) / 1500 + 1)
         End If
         ModRapp2 = System.Math.Truncate((n2) / 1500) * 1500!
