@@ -295,11 +295,11 @@ Partial Public Class frmParamCadran
         Next
         'Création des indications de l'heure: base du calcul JP_MAI_JUIL
         upNHH = NbHeures
-        ' Only indices 1..NbHeures-1 are written; index 0 and the last index keep Heure = Nothing.
+        ' Indices 1..NbHeures are written, one per hour line; index 0 keeps Heure = Nothing.
         ReDim NHH(0 To upNHH)
         ' Calculer le tableau de données en Hémisphère nord.
         cH = JP_MAI_JUIL * cMaE
-        For i = 1 To NbHeures - 1 'On s'arrête au dernier alignement d'heure : la dernière heure affichée moins une heure
+        For i = 1 To NbHeures
             HeureDemandée = (AnHo + 1500 * (i - 1)) / 1500 * 15
             tDec = LgCor * 180 / JP_Pi 'tDec est nécessaire uniquement si Longitude<>0
             If Math.Abs(Longitude) <= 10 / 180 * JP_Pi Then
