@@ -417,8 +417,8 @@ Partial Public Class frmParamCadran
         ' Labels use this one fixed declination instead of the table rows, and they skip the Ls
         ' and horizon tests.
         DecV = JP_MAI_JUIL * cMaE
-        ' The last hour gets no label, and NHH(NbHeures) keeps its default.
-        For i = 1 To NbHeures - 1
+        ' Every hour, the last one included, gets a label.
+        For i = 1 To NbHeures
             HeureDemandée = (CLng(iii + (1500 * (i - 1))) / 1500) * 15
 
             LgCorDeg = LgCor * 57.29577951308238
