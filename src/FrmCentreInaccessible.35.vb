@@ -168,9 +168,9 @@ Partial Public Class FrmCentreInaccessible
         LCad = XcadMax - XcadMin
         HCad = YcadMax - YcadMin
         ' The marker unit is a thousandth of the larger side. For example, 400 by 250 gives uBaCx
-        ' = 0.4. When both sides are equal, neither test holds and uBaCx keeps its previous value.
+        ' = 0.4. When both sides are equal, the height is used.
         If LCad > HCad Then uBaCx = LCad / 1000
-        If HCad > LCad Then uBaCx = HCad / 1000
+        If HCad >= LCad Then uBaCx = HCad / 1000
         Dim decA As Single
         Dim decB As Single
         Dim decC As Single
