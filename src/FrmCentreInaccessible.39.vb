@@ -139,7 +139,7 @@ Partial Public Class FrmCentreInaccessible
         ' Marker size is 6/1000 of the larger drawing side. A width of 2000 and a height of 1500
         ' give R2 = 2, then 12.
         If LHLCad > HHLCad Then R2 = LHLCad / 1000!
-        If HHLCad > LHLCad Then R2 = HHLCad / 1000!
+        If HHLCad >= LHLCad Then R2 = HHLCad / 1000!
 
         R2 = 6 * R2
         J = 1 : Do
@@ -299,7 +299,7 @@ Partial Public Class FrmCentreInaccessible
         HHLCad = YHLMax - YHLMin
         Dim R2 As Single
         If LHLCad > HHLCad Then R2 = LHLCad / 1000!
-        If HHLCad > LHLCad Then R2 = HHLCad / 1000!
+        If HHLCad >= LHLCad Then R2 = HHLCad / 1000!
 
         R2 = 6 * R2
         J = 1 : Do
@@ -459,7 +459,7 @@ Partial Public Class FrmCentreInaccessible
         HHLCad = YHLMax - YHLMin
         Dim R2 As Single
         If LHLCad > HHLCad Then R2 = LHLCad / 1000!
-        If HHLCad > LHLCad Then R2 = HHLCad / 1000!
+        If HHLCad >= LHLCad Then R2 = HHLCad / 1000!
 
         R2 = 6 * R2
         J = 1 : Do
