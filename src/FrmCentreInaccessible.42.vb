@@ -391,10 +391,9 @@ Partial Public Class FrmCentreInaccessible
         LHLCad = XHLMax - XHLMin
         HHLCad = YHLMax - YHLMin
 
-        ' Both tests are strict, so when the width equals the height neither branch runs and D3
-        ' stays 0.
+        ' When the width equals the height, the height is used.
         If LHLCad > HHLCad Then D3 = LHLCad / 1000
-        If HHLCad > LHLCad Then D3 = HHLCad / 1000
+        If HHLCad >= LHLCad Then D3 = HHLCad / 1000
 
 
         D3 = D3 * 6
@@ -566,7 +565,7 @@ Partial Public Class FrmCentreInaccessible
         HHLCad = YHLMax - YHLMin
 
         If LHLCad > HHLCad Then D3 = LHLCad / 1000
-        If HHLCad > LHLCad Then D3 = HHLCad / 1000
+        If HHLCad >= LHLCad Then D3 = HHLCad / 1000
 
 
         D3 = D3 * 6
