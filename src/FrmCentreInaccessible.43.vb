@@ -151,9 +151,9 @@ Partial Public Class FrmCentreInaccessible
 
         r = 0
         ' r is the larger side divided by 1000, then multiplied by 6. For example, sides 0.5 and
-        ' 0.3 give r = 0.0005*6 = 0.003. Equal sides leave r at 0.
+        ' 0.3 give r = 0.0005*6 = 0.003. Equal sides use the height.
         If LHLCad > HHLCad Then r = LHLCad / 1000
-        If HHLCad > LHLCad Then r = HHLCad / 1000
+        If HHLCad >= LHLCad Then r = HHLCad / 1000
 
         r = r * 6
 
