@@ -232,4 +232,69 @@ Public Class MainFormTests
                    Assert.Equal("17h 8m 57s", EqTpHL(2).EqHeure)
                End Sub)
     End Sub
+
+    ' --- The legal hours of a southern wall, and the latitude check (frmParamCadran.4, .52, .53) ---
+
+    ''' <summary>
+    ''' A southern wall declining 100° east or west, computed, framed by a 0.6 x 0.4 m table with the
+    ''' style's foot 0.2 m from the top, then its épure opened with the mean time hours (Bonus). The
+    ''' main form is put back to north and east.
+    ''' </summary>
+    Private Shared Sub HeuresMoyennesAuSud(lat As String, lng As String, côté As String, bg As String)
+        Dim f = Ui.Principal()
+        Try
+            Ui.Saisir(f, lat, lng, "100")
+            f.lblNordSud.Text = "Sud" : f.lblEstOuest.Text = "Est" : f.lblWE.Text = côté
+            f.cmdCalculer.PerformClick()
+            f.cmdParamTable.PerformClick()
+            Dim t = RenbeFen.My.Forms.frmTableParamètres
+            t.optCentre.PerformClick()
+            t.txtLargeurTab.Text = "0.6" : t.txtHauteurTab.Text = "0.4" : t.txtCentreBG.Text = bg : t.txtCentreBH.Text = "0.2"
+            t.CmdCalculer.PerformClick()
+            t.cmdQuitter.PerformClick()
+            ' The hours form is closed first, so that it loads again as after its OK.
+            RenbeFen.My.Forms.frmHTU_HTM.Close()
+            f.cmdBonus.PerformClick()
+            RenbeFen.My.Forms.frmBonus.cmdHTU_HTM.PerformClick()
+            RenbeFen.My.Forms.frmHTU_HTM.cmdOK.PerformClick()
+            f.cmdEpure.PerformClick()
+            RenbeFen.My.Forms.frmDessiner.Close()
+        Finally
+            f.lblNordSud.Text = "Nord" : f.lblWE.Text = "Est"
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MeanHoursOfASouthernMorningWallKeepTheWholeFirstHourAndNumberTheLast()
+        Ui.Run(Sub()
+                   ' Maseru, 29° S: the wall gets the sun from 5h solar (LgMinTrans = 5 × 1500).
+                   HeuresMoyennesAuSud("29", "27", "Est", "0.5")
+                   Assert.Equal(7500.0, LgMinTrans)
+                   ' The 5h line is drawn in the second half of the year; its number falls off the table.
+                   Assert.Contains(Enumerable.Range(1, 49), Function(i) RenbeFen.Module2.lgEAhh(1, i).X <> 0)
+                   Assert.Equal({Nothing, "6", "7", "8", "9", "10", "11"}, RenbeFen.Module2.NHH.Skip(1).Select(Function(n) n.Heure))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MeanHoursOfASouthernEveningWallNumberTheLastHour()
+        Ui.Run(Sub()
+                   ' Johannesburg, 26° S: the last hour line, 18h, is drawn and numbered.
+                   HeuresMoyennesAuSud("26", "28", "Ouest", "0.1")
+                   Assert.Contains(Enumerable.Range(1, 48), Function(i) RenbeFen.Module2.LgHPhh(NbHeures, i).X <> 0)
+                   Assert.Equal("18", RenbeFen.Module2.NHH(NbHeures).Heure)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CalculerRefusesALatitudeEmptiedAfterACalculation()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   Assert.Equal("17h.30m.", f.txtDernièreHeure.Text)
+                   ' Emptied from the keyboard, not by a click that would clear the results.
+                   f.txtLatDeg.Text = ""
+                   f.cmdCalculer.PerformClick()
+                   Assert.Equal({"Saisie des valeurs de départ incomplète."}, Ui.Messages)
+               End Sub)
+    End Sub
 End Class
