@@ -474,7 +474,7 @@ Partial Public Class FrmCentreInaccessible
                 If Atab > 0 Then Atab = -(JP_Pi - Atab)
                 If TempRad <= JP_Pi And Atab < 0 Then Atab += JP_Pi
                 If TempRad = JP_Pi Then Atab += JP_Pi
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * ConvdegRAD))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
                 Dim DeltaVert As Double = AtSst - Atab
                 Dim GrandV As Double = SousStyleinac * Math.Sin(DeltaVert)
                 Dim SmallV As Double = SousStyleinac * Math.Cos(DeltaVert)
