@@ -533,7 +533,7 @@ Partial Public Class FrmCentreInaccessible
                 If Sd <= 3.14159265358979 And Atab < 0 Then Atab = Atab + 3.14159265358979
                 If Sd = 3.14159265358979 Then Atab = Atab + 3.14159265358979
 
-                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * 0.017453292519943278))
+                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
                 SdRad = AtSst - Atab
                 Ssd = SousStyleinac * Sin(SdRad)
                 Sh = SousStyleinac * Cos(SdRad)
