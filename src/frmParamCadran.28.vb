@@ -61,7 +61,7 @@ Partial Public Class frmParamCadran
                     Gisement = (Origine) + Atab
                     If AngleGisement < Pi And Atab < 0 Then Atab = Atab + (Pi)
                     If AngleGisement > Pi And Atab > 0 Then Atab = Atab + (Pi)
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
                     Hs = AtSst - Atab
                     HtCoupe = Sst * Math.Sin(Hs)
                     Alpha2 = Sst * Math.Cos(Hs)
@@ -186,7 +186,7 @@ Partial Public Class frmParamCadran
                     Gisement = (Origine) + Atab
                     If AngleGisement < Pi And Atab < 0 Then Atab = Atab + (Pi)
                     If AngleGisement > Pi And Atab > 0 Then Atab = Atab + (Pi)
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
                     Hs = AtSst - Atab
                     HtCoupe = Sst * Math.Sin(Hs)
                     Alpha2 = Sst * Math.Cos(Hs)
@@ -328,7 +328,7 @@ Partial Public Class frmParamCadran
                         If Atab > 0 Then Atab = -((Pi) - Atab)
                         If AngleGisement <= Pi And Atab < 0 Then Atab = Atab + (Pi)
                         If AngleGisement = Pi Then Atab = Atab + (Pi)
-                        LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+                        LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
                     End If
                     Hs = AtSst - Atab
                     HtCoupe = Sst * Math.Sin(Hs)
@@ -449,7 +449,7 @@ Partial Public Class frmParamCadran
                         If Atab > 0 Then Atab = -((Pi) - Atab)
                         If AngleGisement <= Pi And Atab < 0 Then Atab = Atab + (Pi)
                         If AngleGisement = Pi Then Atab = Atab + (Pi)
-                        LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+                        LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
                     End If
                     Hs = AtSst - Atab
                     HtCoupe = Sst * Math.Sin(Hs)
