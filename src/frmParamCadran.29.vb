@@ -72,7 +72,7 @@ Partial Public Class frmParamCadran
                     If AzHTempo > Pi And Atab > 0 Then
                         Atab = Atab + Pi
                     End If
-                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
+                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
 Avant:
                     Dim Diff As Double = AtSst - Atab
                     Dim x1 = Sst * Sin(Diff)
@@ -226,7 +226,7 @@ Avant:
                     If AzHTempo > Pi And Atab > 0 Then
                         Atab = Atab + Pi
                     End If
-                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
+                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
 Recalc:             Dim Diff As Double = AtSst - Atab
                     Dim x1 = Sst * Sin(Diff)
                     Dim y1 = Sst * Cos(Diff)
