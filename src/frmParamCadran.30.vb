@@ -71,7 +71,7 @@ Partial Public Class frmParamCadran
                 If Atab > 0 Then Atab = -(180 * JP_DDR - Atab)
                 If AHaPrendre <= Math.PI And Atab < 0 Then Atab = Atab + 180 * JP_DDR
                 If AHaPrendre = Math.PI Then Atab = Atab + (180 * JP_DDR)
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
 
                 ' x9 and y8 split the Sst offset into parts along and across the direction Atab,
                 ' and x10 combines the across part with Sd. For example, Sst = 2 and x8 = 30° give
@@ -256,7 +256,7 @@ Partial Public Class frmParamCadran
 
                 If AHaPrendre < Math.PI And Atab < 0 Then Atab = Atab + (180 * JP_DDR)
                 If AHaPrendre > Math.PI And Atab > 0 Then Atab = Atab + (180 * JP_DDR)
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
 
                 Dim x8 As Double = AtSst - Atab
                 Dim y8 As Double = Sst * Math.Sin(x8)
@@ -453,7 +453,7 @@ Partial Public Class frmParamCadran
                     If Atab > 0 Then Atab = -(180 * JP_DDR - Atab)
                     If AHaPrendre <= Math.PI And Atab < 0 Then Atab = Atab + 180 * JP_DDR
                     If AHaPrendre = Math.PI Then Atab = Atab + (180 * JP_DDR)
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
 
                 End If
 
@@ -635,7 +635,7 @@ Partial Public Class frmParamCadran
 
                 If AHaPrendre > Math.PI And Atab > 0 Then Atab = Atab + (180 * JP_DDR)
 
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
 
                 Dim x8 As Double = AtSst - Atab
                 Dim y8 As Double = Sst * Math.Sin(x8)
