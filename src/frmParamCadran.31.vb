@@ -617,7 +617,7 @@ Partial Public Class frmParamCadran
                     Atab = Atab + JP_Pi
                 End If
 
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * (JP_Pi / 180)))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
                 anglehorizon = AtSst - Atab
                 aSSTx = Sst * Math.Sin(anglehorizon)
                 BSSTy = Sst * Math.Cos(anglehorizon)
