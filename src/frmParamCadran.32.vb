@@ -168,7 +168,7 @@ Partial Public Class frmParamCadran
 
                 'ENDPAS3
 
-                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
+                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
 
                 'DEBUTPAS4
                 Gam = AtSst - Atab
@@ -539,7 +539,7 @@ Partial Public Class frmParamCadran
                     If HA = Pi Then
                         Atab = Atab + Pi
                     End If
-                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
+                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
                     'Coordonnees du point mais repere moins x implicite Ok avec le sens trigo 
                     'm est le rayon de la base chercée, le rayon du cercle de base
                 End If
@@ -845,7 +845,7 @@ Partial Public Class frmParamCadran
 
                 'ENDPAS3
 
-                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
+                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
 
                 'DEBUTPAS4
                 Gam = AtSst - Atab
