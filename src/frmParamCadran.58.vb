@@ -442,7 +442,7 @@ Partial Public Class frmParamCadran
                         Atab += pi
                     End If
 
-                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
+                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
 
                     LAtsst = AtSst - Atab
                     LS2 = Sst * Sin(LAtsst)
@@ -568,7 +568,7 @@ Partial Public Class frmParamCadran
                     End If
 
                     ' Limitation de la droite d'horizon à x2 (DeltaX2) dimensions du diagramme
-                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
+                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
 
                     LAtsst = AtSst - Atab
                     LS2 = Sst * Sin(LAtsst)
