@@ -84,7 +84,7 @@ Partial Public Class frmParamCadran
                     If AxeHtempo < JP_Pi And Atab < 0 Then Atab = Atab + JP_Pi
                     If AxeHtempo > JP_Pi And Atab > 0 Then Atab = Atab + JP_Pi
                     '=====================================================
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
                     x0 = AtSst - Atab
                     x1 = Sst * Math.Sin(x0)
                     x2 = Sst * Math.Cos(x0)
@@ -236,7 +236,7 @@ Partial Public Class frmParamCadran
                     If AxeHtempo < JP_Pi And Atab < 0 Then Atab = Atab + JP_Pi
                     If AxeHtempo > JP_Pi And Atab > 0 Then Atab = Atab + JP_Pi
                     ' *****************************************************
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
                     x0 = AtSst - Atab
                     x1 = Sst * Math.Sin(x0)
                     x2 = Sst * Math.Cos(x0)
@@ -430,7 +430,7 @@ Partial Public Class frmParamCadran
                         If AxeHtempo <= JP_Pi And Atab < 0 Then Atab = Atab + JP_Pi
                         If AxeHtempo = JP_Pi Then Atab = Atab + JP_Pi
 
-                        LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+                        LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
                     End If
 
 
@@ -599,7 +599,7 @@ Partial Public Class frmParamCadran
                         If AxeHtempo <= JP_Pi And Atab < 0 Then Atab = Atab + JP_Pi
                         If AxeHtempo = JP_Pi Then Atab = Atab + JP_Pi
 
-                        LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+                        LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
                     End If
                     ' *****************************************************
 
