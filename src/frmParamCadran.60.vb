@@ -81,7 +81,7 @@ Partial Public Class frmParamCadran
                     If RHeureDistanceQuelconque < JP_Pi And Atab < 0 Then Atab = Atab + JP_Pi
                     If RHeureDistanceQuelconque > JP_Pi And Atab > 0 Then Atab = Atab + JP_Pi
 
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
 
                     RangleBZS = RBasesNS - Atab
                     RPointX = Sst * Math.Sin(RangleBZS)
@@ -234,7 +234,7 @@ Partial Public Class frmParamCadran
                     If RHeureDistanceQuelconque < JP_Pi And Atab < 0 Then Atab = Atab + JP_Pi
                     If RHeureDistanceQuelconque > JP_Pi And Atab > 0 Then Atab = Atab + JP_Pi
 
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
 
                     RangleBZS = RBasesNS - Atab
                     RPointX = Sst * Math.Sin(RangleBZS)
