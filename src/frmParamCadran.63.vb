@@ -71,7 +71,7 @@ Partial Public Class frmParamCadran
                 ' above the Gisement line would change the bearing.
                 If (DeclOrig < Pi And Atab < 0) Then Atab = Atab + Pi
                 If (DeclOrig > Pi And Atab > 0) Then Atab = Atab + Pi
-                LimiteHorizon = Abs(DeltaHorizon / (Cos(Atab * JP_DDR)))
+                LimiteHorizon = Abs(DeltaHorizon / (Cos(Atab)))
 
                 BetaV = AtSst - Atab
                 AT = Sst * Sin(BetaV)
@@ -209,7 +209,7 @@ Partial Public Class frmParamCadran
                     If Atab > 0 Then Atab = -(Pi - Atab)
                     If (DeclOrig <= Pi And Atab < 0) Then Atab = Atab + Pi
                     If DeclOrig = Pi Then Atab = Atab + Pi
-                    LimiteHorizon = Abs(DeltaHorizon / (Cos(Atab * JP_DDR)))
+                    LimiteHorizon = Abs(DeltaHorizon / (Cos(Atab)))
                 End If
 
                 BetaV = AtSst - Atab
@@ -323,7 +323,7 @@ Partial Public Class frmParamCadran
                 Gisement = Origine + Atab
                 If (DeclOrig < Pi And Atab < 0) Then Atab = Atab + Pi
                 If (DeclOrig > Pi And Atab > 0) Then Atab = Atab + Pi
-                LimiteHorizon = Abs(DeltaHorizon / (Cos(Atab * JP_DDR)))
+                LimiteHorizon = Abs(DeltaHorizon / (Cos(Atab)))
 
                 BetaV = AzStyle - Atab
                 AT = Sst * Sin(BetaV)
