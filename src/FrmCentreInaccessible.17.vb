@@ -730,6 +730,7 @@ Partial Public Class FrmCentreInaccessible
                     Diff = (Math.Abs(Hmin - Hmax) / 12)
 
                     Lt = (Hmax * JP_DDR + Diff * Dec * JP_DDR)
+                    If Dec = 6 Then Lt = Lt + 0.00001
 
                     CotAnHo = 1 / Math.Tan(Lt)
 
