@@ -601,6 +601,7 @@ Partial Public Class FrmCentreInaccessible
 
                     SigmaDEST = Math.Abs(Jo - Atas) / 12
                     Latste = Atas * 0.017453292519943278 + (SigmaDEST * Grav * 0.017453292519943278)
+                    If Grav = 6 Then Latste = Latste + 0.00001
 
                     '*calcul du gisement de l'ombre portee
                     CotAnHo = 1 / Math.Tan(Latste)
