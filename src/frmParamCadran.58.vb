@@ -544,6 +544,7 @@ Partial Public Class frmParamCadran
                     LMaxEst = (360 - (Acos(CosAnHo) * JP_RDD))
                     PasCotAn = (Abs(LMaxEst - LMinEst) / 12)
                     LMi12 = LMinEst * JP_DDR + PasCotAn * L * JP_DDR
+                    If L = 6 Then LMi12 += 0.00001
                     CotAnHo = 1 / Tan(LMi12)
 
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
