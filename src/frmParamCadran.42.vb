@@ -687,6 +687,7 @@ Partial Public Class frmParamCadran
 			'ORIGINES HORIZONTALES DES ANGLES Alphatab.
 			'Dessin de la moitié de cadran
 			If RécupSec <= 180 And Atab > 0 Then Origine = 180
+			If RécupSec <= 180 And Atab <= 0 Then Origine = 360
 			'Dessin de la deuxième moitié de cadran
 			If RécupSec > 180 And Atab < 0 Then Origine = 180
 			If RécupSec > 180 And Atab >= 0 Then Origine = 0
