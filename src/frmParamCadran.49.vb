@@ -235,6 +235,7 @@ Partial Public Class frmParamCadran
                 Atab = -Atan(TanAtab) * CDbl(JP_RDD)
 
                 If hg <= 180 And Atab > 0 Then Origine = 180
+                If hg <= 180 And Atab <= 0 Then Origine = 360
                 If hg > 180 And Atab < 0 Then Origine = 180
                 If hg > 180 And Atab >= 0 Then Origine = 0
 
