@@ -136,9 +136,8 @@ Partial Public Class frmAnniversaire
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             Atab = -Atan(TanAtab) * 57.29577951308238
 
-            ' Origine is set only in these cases. For Deg <= 180 with Atab <= 0, it keeps the
-            ' value from the previous row.
             If (Deg <= 180) And (Atab > 0) Then Origine = 180
+            If (Deg <= 180) And (Atab <= 0) Then Origine = 360
             If (Deg > 180) And (Atab < 0) Then Origine = 180
             If (Deg > 180) And (Atab >= 0) Then Origine = 0
             Gisement = Origine + Atab
