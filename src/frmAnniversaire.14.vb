@@ -367,9 +367,9 @@ Partial Public Class frmAnniversaire
             End If
             TanAtab = CosLat / (Module1.CosDec * CotAnHo + SinDec * SinLat)
             Atab = -(Math.Atan(TanAtab) * 57.29577951308238)
-            ' These quadrant rules differ from the first range: here a > 180 with Atab ≥ 0 takes
-            ' origin 0. Combinations not listed keep the previous Origine.
+            ' Every half turn and sign of Atab sets Origine.
             If a <= 180 And Atab > 0 Then Origine = 180
+            If a <= 180 And Atab <= 0 Then Origine = 360
             If a > 180 And Atab < 0 Then Origine = 180
             If a > 180 And Atab >= 0 Then Origine = 0
             Gisement = Origine + Atab 'Gisement er en angle d'apres le reel tandis que azimut et le complement à 180 degre
