@@ -176,6 +176,7 @@ Partial Public Class frmAnniversaire
                 Origine = 3.14159265358979
             End If
             If Hloc <= 180 And Atab > 0 Then Origine = 3.14159265358979
+            If Hloc < 180 And Atab <= 0 Then Origine = 6.28318530717958
             If Hloc > 180 And Atab < 0 Then Origine = 3.14159265358979
             If Hloc > 180 And Atab >= 0 Then Origine = 0
             '
