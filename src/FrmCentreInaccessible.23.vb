@@ -110,6 +110,7 @@ Partial Public Class FrmCentreInaccessible
                 Origine = 3.14159265358979
             End If
             If Déplacement <= 180 And Atab > 0 Then Origine = 3.14159265358979
+            If Déplacement < 180 And Atab <= 0 Then Origine = 6.28318530717958
             If Déplacement > 180 And Atab < 0 Then Origine = 3.14159265358979
             If Déplacement > 180 And Atab >= 0 Then Origine = 0
 
