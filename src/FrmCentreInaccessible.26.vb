@@ -98,6 +98,7 @@ Partial Public Class FrmCentreInaccessible
       If AngleHoraire = 180 Then Atab = Atab + 5.0E-06 : Origine = JP_Pi
       ' Atan only spans ±90°; Origine adds 0° or 180° to place Azimuth in the correct half-turn.
       If AngleHoraire <= 180 And Atab > 0.0 Then Origine = JP_Pi
+      If AngleHoraire <= 180 And Atab <= 0.0 Then Origine = 2 * JP_Pi
       If AngleHoraire > 180 And Atab < 0.0 Then Origine = JP_Pi
       If AngleHoraire > 180 And Atab >= 0.0 Then Origine = 0.0
       Azimuth = Origine + Atab ' Correction Septembre 2020
