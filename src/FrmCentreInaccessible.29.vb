@@ -143,6 +143,7 @@ Partial Public Class FrmCentreInaccessible
                     Origine = 3.14159265358979
                 End If
                 If HeureSolaire <= 180 And Atab > 0 Then Origine = 3.14159265358979
+                If HeureSolaire <= 180 And Atab <= 0 Then Origine = 6.28318530717958
                 If HeureSolaire > 180 And Atab < 0 Then Origine = 3.14159265358979
                 If HeureSolaire > 180 And Atab >= 0 Then Origine = 0
                 ' Azimuth is taken before Atab is negated and unwrapped. The 6-hour inversion
@@ -307,6 +308,7 @@ Partial Public Class FrmCentreInaccessible
                     Origine = 3.14159265358979
                 End If
                 If HeureSolaire <= 180 And Atab > 0 Then Origine = 3.14159265358979
+                If HeureSolaire <= 180 And Atab <= 0 Then Origine = 6.28318530717958
                 If HeureSolaire > 180 And Atab < 0 Then Origine = 3.14159265358979
                 If HeureSolaire > 180 And Atab >= 0 Then Origine = 0
                 Azimuth = (Origine + Atab)
@@ -417,6 +419,7 @@ Partial Public Class FrmCentreInaccessible
                 Origine = 3.14159265358979
             End If
             If HeureSolaire <= 180 And Atab > 0 Then Origine = 3.14159265358979
+            If HeureSolaire <= 180 And Atab <= 0 Then Origine = 6.28318530717958
             If HeureSolaire > 180 And Atab < 0 Then Origine = 3.14159265358979
             If HeureSolaire > 180 And Atab >= 0 Then Origine = 0
             Azimuth = (Origine + Atab)
