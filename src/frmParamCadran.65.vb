@@ -76,7 +76,7 @@ Partial Public Class frmParamCadran
                 If c3 < td1 Then c3 = lgHr(j).PtocMax : HeureXY(i).LMax = lgHr(j).PtocMax
                 If c3 < tc1 Then c3 = lgHr(j).PtocMax : HeureXY(i).LMax = lgHr(j).PtocMax
                 If c3 < tb1 Then c3 = lgHr(j).PtocMax : HeureXY(i).LMax = lgHr(j).PtocMax
-                If c3 < TA1 Then c3 = TA1
+                If c3 < TA1 Then c3 = lgHr(j).PtocMax : HeureXY(i).LMax = lgHr(j).PtocMax
                 ' Any zero radius among the scaled A to G also sets the line length to PtocMax.
                 ' HeureXY was reallocated at the top, so LMax starts at 0. A 0 left here falls
                 ' back below to a length derived from St.
