@@ -559,8 +559,7 @@ Partial Public Class frmParamCadran
                         TabTempo(p).Apos2 = Format(Gisem * 63.6619772367582, "#0.00")
                     End If
 
-                    ' This tests cotVert1 from the first endpoint, so cotHor1 never affects heure.
-                    If cotVert1 = 0 Then
+                    If cotHor1 = 0 Then
                         TabTempo(p).heure = Nothing
                     End If
 
@@ -740,7 +739,7 @@ Partial Public Class frmParamCadran
                                 TabTempo(p).Apos2 = Format(Gisem * 63.6619772367582, "#0.00")
                             End If
 
-                            If cotVert1 = 0 Then
+                            If cotHor1 = 0 Then
                                 TabTempo(p).heure = Nothing
                             End If
 
