@@ -505,4 +505,22 @@ Public Class BonusTests
                    Assert.True(RenbeFen.My.Forms.frmTableParamètres.Visible)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub SouthernDialLeavesTheDecemberPointBeforeSunriseBeyondTheHorizon()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   Try
+                       ' 34° S, 151° E, a wall declining 60° east: on 22 December the sun rises at about
+                       ' 4h52m solar time, so at 4h50m the point lies beyond the horizon, at 4h55m on the dial.
+                       Ui.Saisir(f, "34", "151", "60")
+                       f.lblNordSud.Text = "Sud"
+                       f.cmdCalculer.PerformClick()
+                       Dim décembre = Function(h As String) RenbeFen.Module1.lgHr.First(Function(r) r.Heure = h).Dec22.Trim()
+                       Assert.Equal({"o", "0,1499"}, {décembre("4h50m"), décembre("4h55m")})
+                   Finally
+                       f.lblNordSud.Text = "Nord"
+                   End Try
+               End Sub)
+    End Sub
 End Class
