@@ -875,6 +875,7 @@ Partial Public Class frmHeuresSidérales
                 ' DDx and moved to the bottom DDy if below it.
                 AzyMer = PtBGy + ((CEx - PtBGx) * S1)
                 DS(B).My = Format(AzyMer, "#0.0000")
+                DssS(B).Heure = ChaineSt
 
                 '1) DxB=0 , DyB=CodY2+((DxB-CodX2)*S1)
                 'Sera-t-il sur la droite d'origine ?
