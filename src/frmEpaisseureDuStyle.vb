@@ -179,7 +179,7 @@ Public Class frmEpaisseureDuStyle
         End If
 
     End Sub
-    Private Sub txtEpaisseur_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtEpaisseur.Click
+    Private Sub txtEpaisseur_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtEpaisseur.Click, txtEpaisseur.Enter
         'efface tracé sur l'image
         g.Dispose()
         PicAAA.Enabled = False
@@ -201,8 +201,8 @@ Public Class frmEpaisseureDuStyle
     ''' used as magnitudes, and √(Ex² + Ey²) equals the thickness in every branch.
     ''' </summary>
     Private Sub cmdCalculer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCalculer.Click
-        ' After a successful calculation this button does nothing until txtEpaisseur is clicked,
-        ' which clears FlagCalculEp_OK.
+        ' After a successful calculation this button does nothing until txtEpaisseur is clicked
+        ' or tabbed into, which clears FlagCalculEp_OK.
         If FlagCalculEp_OK Then Exit Sub
         g.Dispose()
         PicAAA.Enabled = False
