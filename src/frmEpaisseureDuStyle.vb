@@ -392,7 +392,7 @@ Public Class frmEpaisseureDuStyle
                 'calculs.
                 Ex = e2
                 Ey = 0
-                txtX.Text = "- " & Format(Ex, "#0.0000")
+                txtX.Text = "+ " & Format(Ex, "#0.0000")
                 txtY.Text = Format(Ey, "#0.0000") & ""
             End If
 
