@@ -486,15 +486,16 @@ Public Class frmEpaisseureDuStyle
         Dim Apen As New Pen(Color.White, 1)
         Dim Limpen As New Pen(Color.DodgerBlue, 1)
         Dim StyleCadranpen As New Pen(Color.Lime, 1)
+        Dim f8 As New Font("Arial", 8)
         'dessin de la ligne nord sud géographique du cadran
         Dim p1 As New PointF(M1x, M1y)
         Dim p2 As New PointF(M2x, M2y)
         grf.DrawLine(Limpen, p1, p2)
-        grf.DrawString(Zénith, New Font("Arial", 8), Brushes.DodgerBlue, New PointF(xZé, yZé))
-        grf.DrawString(aZénith, New Font("Arial", 8), Brushes.DodgerBlue, New PointF(xaZé, yaZé))
+        grf.DrawString(Zénith, f8, Brushes.DodgerBlue, New PointF(xZé, yZé))
+        grf.DrawString(aZénith, f8, Brushes.DodgerBlue, New PointF(xaZé, yaZé))
         Dim sf As New StringFormat()
         sf.FormatFlags = StringFormatFlags.DirectionVertical
-        grf.DrawString(MMéridienne, New Font("Arial", 8), Brushes.DodgerBlue, xMMé, yMMé, sf)
+        grf.DrawString(MMéridienne, f8, Brushes.DodgerBlue, xMMé, yMMé, sf)
         'points C1 puis C2 et axes le trait horizontal est dessiné de C1 à C2.
         Dim C1 As New PointF(C1x, C1y)
         Dim A1 As New PointF(C1x - 8, C1y)
@@ -505,14 +506,14 @@ Public Class frmEpaisseureDuStyle
         grf.DrawLine(Apen, A3, A4)
         'affichage Centre1 
         If StyleGis >= Pi Then
-            If StyleGis <= (270 * Pi / 180) Then grf.DrawString(Centre1, New Font("Arial", 8), Brushes.White, New PointF(C1x + 10, C1y - 6))
-            If StyleGis > (270 * Pi / 180) Then grf.DrawString(Centre1, New Font("Arial", 8), Brushes.White, New PointF(C1x - 80, C1y - 6))
+            If StyleGis <= (270 * Pi / 180) Then grf.DrawString(Centre1, f8, Brushes.White, New PointF(C1x + 10, C1y - 6))
+            If StyleGis > (270 * Pi / 180) Then grf.DrawString(Centre1, f8, Brushes.White, New PointF(C1x - 80, C1y - 6))
 
         End If
 
         If StyleGis < Pi Then
-            If StyleGis <= (90 * Pi / 180) Then grf.DrawString(Centre1, New Font("Arial", 8), Brushes.White, New PointF(C1x + 10, C1y - 6))
-            If StyleGis > (90 * Pi / 180) Then grf.DrawString(Centre1, New Font("Arial", 8), Brushes.White, New PointF(C1x - 80, C1y - 6))
+            If StyleGis <= (90 * Pi / 180) Then grf.DrawString(Centre1, f8, Brushes.White, New PointF(C1x + 10, C1y - 6))
+            If StyleGis > (90 * Pi / 180) Then grf.DrawString(Centre1, f8, Brushes.White, New PointF(C1x - 80, C1y - 6))
         End If
         'tracé de Limite du style (trait) 
         If Sd / Sst < 50 Then
@@ -531,12 +532,12 @@ Public Class frmEpaisseureDuStyle
             grf.DrawLine(Apen, A7, A8)
             'affichage Centre2
             If StyleGis >= Pi Then
-                If StyleGis <= (270 * Pi / 180) Then grf.DrawString(Centre2, New Font("Arial", 8), Brushes.Lime, New PointF(C2x - 75, C2y - 15))
-                If StyleGis > (270 * Pi / 180) Then grf.DrawString(Centre2, New Font("Arial", 8), Brushes.Lime, New PointF(C2x + 5, C2y - 15))
+                If StyleGis <= (270 * Pi / 180) Then grf.DrawString(Centre2, f8, Brushes.Lime, New PointF(C2x - 75, C2y - 15))
+                If StyleGis > (270 * Pi / 180) Then grf.DrawString(Centre2, f8, Brushes.Lime, New PointF(C2x + 5, C2y - 15))
             End If
             If StyleGis < Pi Then
-                If StyleGis <= (90 * Pi / 180) Then grf.DrawString(Centre2, New Font("Arial", 8), Brushes.Lime, New PointF(C2x - 75, C2y - 15))
-                If StyleGis > (90 * Pi / 180) Then grf.DrawString(Centre2, New Font("Arial", 8), Brushes.Lime, New PointF(C2x + 5, C2y - 15))
+                If StyleGis <= (90 * Pi / 180) Then grf.DrawString(Centre2, f8, Brushes.Lime, New PointF(C2x - 75, C2y - 15))
+                If StyleGis > (90 * Pi / 180) Then grf.DrawString(Centre2, f8, Brushes.Lime, New PointF(C2x + 5, C2y - 15))
 
             End If
             'tracé de C1C2
@@ -547,6 +548,10 @@ Public Class frmEpaisseureDuStyle
 
         End If
 
+        f8.Dispose()
+        Apen.Dispose()
+        Limpen.Dispose()
+        StyleCadranpen.Dispose()
     End Sub
     'calculs pour dessin de l'imprimé
     Private Sub ParamètresGraphiquesImprim()
