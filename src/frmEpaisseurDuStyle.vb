@@ -38,7 +38,7 @@ Public Class frmEpaisseurDuStyle
     Private StyleGis As Double
     ''' <summary>
     ''' True once a thickness has been accepted. It stops a second calculation and lets the paint
-    ''' handler draw frame (2). Only a click in txtEpaisseur or closing the form clears it.
+    ''' handler draw frame (2). Only entering txtEpaisseur or closing the form clears it.
     ''' </summary>
     Private FlagCalculEp_OK As Boolean
     'Les variables communes pour l'impression A4
@@ -84,7 +84,7 @@ Public Class frmEpaisseurDuStyle
 
     'cette Procedure réinitalise les valeurs et efface les inscriptions au cas où il s'agit d'un "changement d'avis " et on recommence
     ' les calculs avec une autre epaisseur.
-    Private Sub txtEpaisseur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtEpaisseur.Click
+    Private Sub txtEpaisseur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtEpaisseur.Click, txtEpaisseur.Enter
         g.Dispose() 'efface l'image avec l'éventuel(le) 1er style et ou graphique
         picAAA.Enabled = False 'désactive la zone graphique
         ' Clears the accepted state so cmdCalculer can run again with a new thickness. Printing
@@ -104,7 +104,7 @@ Public Class frmEpaisseurDuStyle
     'On  y met en place tous les éléments du cadran à fabriquer
     Private Sub cmdCalculer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCalculer.Click
         ' Only the first calculation after a reset is done. Further clicks do nothing until
-        ' txtEpaisseur is clicked.
+        ' txtEpaisseur is clicked or tabbed into.
         If FlagCalculEp_OK Then
             Exit Sub 'on a déjà fait
         Else 'premier calcul donc OK
