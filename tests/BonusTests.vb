@@ -523,4 +523,32 @@ Public Class BonusTests
                    End Try
                End Sub)
     End Sub
+
+    ''' <summary>The hours of the sidereal lines drawn (Flag 1) for a wall at 48°N 2°E declining to the given side, on a 0.3 x 0.2 m table framed from frmBonus with the centre at the given distances from the left and top edges.</summary>
+    Private Shared Function HeuresSidéralesTracées(décli As String, côté As String, centreBG As String, centreBH As String) As String
+        Dim f = Calculé()
+        Ui.Saisir(f, "48", "2", décli)
+        f.lblEstOuest.Text = côté : f.lblWE.Text = côté
+        f.cmdCalculer.PerformClick()
+        Dim b = RenbeFen.My.Forms.frmBonus
+        b.Show() : b.cmdSidérales.PerformClick()
+        Dim t = RenbeFen.My.Forms.frmTableParamètres
+        t.optCentre.Checked = True : t.optCentre.PerformClick()
+        t.txtLargeurTab.Text = "0.3" : t.txtHauteurTab.Text = "0.2" : t.txtCentreBG.Text = centreBG : t.txtCentreBH.Text = centreBH
+        t.CmdCalculer.PerformClick()
+        Activer(t) : t.cmdQuitter.PerformClick()
+        Dim s = RenbeFen.My.Forms.frmHeuresSidérales
+        s.Show() : s.cmdCalculer.PerformClick()
+        Return String.Join(" ", RenbeFen.Module2.DssS.Where(Function(l) l.Flag = 1).Select(Function(l) If(l.Heure, "?")))
+    End Function
+
+    <Fact>
+    Public Sub SiderealLinesThatFallKeepTheirHourAfterALineOffTheTable()
+        Ui.Run(Sub()
+                   ' On a small table some lines miss it; each falling line drawn after one still shows its hour.
+                   Assert.Equal("7 8 9 10 11 12 13 14 15 16 17 18 19 20 21 22 23 0 1 2 3", HeuresSidéralesTracées("10", "Est", "0.15", "0.02"))
+                   ' The same on a morning wall declining 135° east, whose lines another routine computes.
+                   Assert.Equal("18 17 16 11 10 9 8 7 6 5 4 3 2 1 24 23 22 21 20 19", HeuresSidéralesTracées("135", "Est", "0.05", "0.1"))
+               End Sub)
+    End Sub
 End Class
