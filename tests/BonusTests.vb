@@ -551,4 +551,27 @@ Public Class BonusTests
                    Assert.Equal("18 17 16 11 10 9 8 7 6 5 4 3 2 1 24 23 22 21 20 19", HeuresSidéralesTracées("135", "Est", "0.05", "0.1"))
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub StyleThicknessOfAFullSouthWallIsToTheRightAndIsComputedAgainAfterTabbingIntoTheBox()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   Ui.Saisir(f, "48", "2", "0")
+                   f.cmdCalculer.PerformClick()
+                   RenbeFen.My.Forms.frmEpaisseureDuStyle.Close()
+                   Dim e = RenbeFen.My.Forms.frmEpaisseureDuStyle
+                   e.Show()
+                   e.txtEpaisseur.Text = "0.02"
+                   e.cmdCalculer.PerformClick()
+                   ' C(2) is drawn right of C(1), so X is positive as in the other sectors.
+                   Assert.Equal({"+ 0,0200", "0,0000"}, {e.txtX.Text, e.txtY.Text})
+                   ' Coming back into the box, by the keyboard as by a click, starts a new entry.
+                   Activer(e) : e.txtEpaisseur.Focus()
+                   Assert.Equal("", e.txtEpaisseur.Text)
+                   e.txtEpaisseur.Text = "0.01"
+                   e.cmdCalculer.PerformClick()
+                   Assert.Equal("+ 0,0100", e.txtX.Text)
+                   e.cmdFermer.PerformClick()
+               End Sub)
+    End Sub
 End Class
