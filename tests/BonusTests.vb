@@ -574,4 +574,107 @@ Public Class BonusTests
                    e.cmdFermer.PerformClick()
                End Sub)
     End Sub
+
+    ''' <summary>Pastes a 1000 x 700 picture into a new frmPhotoSat, draws the wall from (x1, y1) to (x2, y2) and clicks its sun side at (x3, y3).</summary>
+    Private Shared Function Photo(x1 As Integer, y1 As Integer, x2 As Integer, y2 As Integer, x3 As Integer, y3 As Integer) As RenbeFen.frmPhotoSat
+        RenbeFen.My.Forms.frmPhotoSat = Nothing
+        Clipboard.SetImage(New Bitmap(1000, 700))
+        Dim u = RenbeFen.My.Forms.frmUtilitaires
+        u.Show() : u.cmdGoogle.PerformClick()
+        Dim ps = RenbeFen.My.Forms.frmPhotoSat
+        ps.mnuColler.PerformClick()
+        Souris(ps.picSat, x1, y1, "OnClick")
+        Souris(ps.picSat, x2, y2, "OnClick")
+        Souris(ps.picSat, x2, y2 + 10, "OnMouseMove")
+        Souris(ps.picAAA, x3, y3, "OnClick")
+        Return ps
+    End Function
+
+    <Fact>
+    Public Sub SatelliteDeclinationCarriesRoundedSecondsAndKeepsTheWallDrawn()
+        Ui.Run(Sub()
+                   Calculé()
+                   ' A wall rising 70 pixels over 121 declines 30° 02' 59.7'' east.
+                   Dim ps = Photo(100, 300, 221, 230, 221, 400)
+                   Assert.Equal("(1/4)    Hémisphère NORD:   Déclinaison = 30° 03' 00''  EST.", ps.LblDéclinaison.Text)
+                   Assert.True(Dessin(ps.picAAA) > 20)
+                   RenbeFen.My.Forms.frmPhotoSat = Nothing
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SatelliteDeclinationOfANorthSouthWallFollowsTheClickedSide()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   Try
+                       ' The wall drawn upwards, the sun on its west side, then in the south on its east side.
+                       Assert.Equal("(1/4)    Hémisphère NORD:   Déclinaison = 90° 00' 00''  OUEST.", Photo(200, 400, 200, 100, 100, 250).LblDéclinaison.Text)
+                       f.lblNordSud.Text = "Sud"
+                       Assert.Equal("(1/4)    Hémisphère SUD:   Déclinaison = 90° 00' 00''  EST.", Photo(200, 400, 200, 100, 300, 250).LblDéclinaison.Text)
+                   Finally
+                       f.lblNordSud.Text = "Nord"
+                       RenbeFen.My.Forms.frmPhotoSat = Nothing
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AWideTableIsQuestionedOnce()
+        Ui.Run(Sub()
+                   Calculé()
+                   Dim b = RenbeFen.My.Forms.frmBonus
+                   b.Show() : b.cmdHauteurAzimut.PerformClick()
+                   Dim t = RenbeFen.My.Forms.frmTableParamètres
+                   t.optCentre.Checked = True : t.optCentre.PerformClick()
+                   t.txtLargeurTab.Text = "0.9" : t.txtHauteurTab.Text = "0.25" : t.txtCentreBG.Text = "0.3" : t.txtCentreBH.Text = "0.05"
+                   Ui.Messages.Clear()
+                   t.CmdCalculer.PerformClick()
+                   Assert.Equal({"Vérification à faire."}, Ui.Messages)
+                   Activer(t) : t.cmdQuitter.PerformClick()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ClearedAnglesAreNotCheckedAsTheLastFormatAndMoreThan24HoursAreRefused()
+        Ui.Run(Sub()
+                   Calculé()
+                   Dim t = RenbeFen.My.Forms.frmTransfoAngulaires
+                   t.Show()
+                   t.cmdEffacer.PerformClick()
+                   t.cmdDd.PerformClick()
+                   t.txtA0.Text = "12.51"
+                   t.cmdDms.PerformClick()
+                   t.cmdEffacer.PerformClick()
+                   ' No format is chosen yet, so 75 is not taken for minutes of the last one.
+                   t.txtA1.Text = "75"
+                   Souris(t.txtA2, 0, 0, "OnClick")
+                   Assert.Empty(Ui.Messages)
+                   t.cmdHms.PerformClick()
+                   ' 23 h 60 m 60 s is 24 h 1 m.
+                   t.txtA0.Text = "23" : t.txtA1.Text = "60" : t.txtA2.Text = "60"
+                   t.cmdDms.PerformClick()
+                   Assert.Equal({"Erreur de saisie"}, Ui.Messages)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ATableTooNarrowForTheStyleLeavesNothingToValidate()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   ' 48° N, a wall declining 100° east: a morning dial, framed 0.8 m wide, then 0.1 m.
+                   Ui.Saisir(f, "48", "2", "100")
+                   f.cmdCalculer.PerformClick()
+                   Dim b = RenbeFen.My.Forms.frmBonus
+                   b.Show() : b.cmdHauteurAzimut.PerformClick()
+                   Dim t = RenbeFen.My.Forms.frmTableParamètres
+                   For Each largeur In {"0.8", "0.1"}
+                       t.optCentre.Checked = True : t.optCentre.PerformClick()
+                       t.txtLargeurTab.Text = largeur : t.txtHauteurTab.Text = "0.3" : t.txtCentreBG.Text = "0.05" : t.txtCentreBH.Text = "0.1"
+                       t.CmdCalculer.PerformClick()
+                   Next
+                   Assert.Equal("Style trop long pour cette largeur de table.", Ui.Messages.Last())
+                   Assert.False(t.cmdQuitter.Enabled)
+                   t.Close()
+               End Sub)
+    End Sub
 End Class
