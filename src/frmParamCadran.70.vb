@@ -382,7 +382,7 @@ Partial Public Class frmParamCadran
             If DCMéri(K).Y > yBas Then
                 TabDCMéri(K).D = DCMéri(K).D : TabDCMéri(K).X = DCMéri(K).X : TabDCMéri(K).Y = DCMéri(K).Y
                 If DCMéri(K).Y < yBas Or DCMéri(K).X < xGauche Or DCMéri(K).X > xDroite Then
-                    TabDCMéri(K).X = St * 50 : TabDCMéri(K).X = St * 50
+                    TabDCMéri(K).X = St * 50 : TabDCMéri(K).Y = St * 50
                 End If
                 TabDCMéri(K).R = DCMéri(K).R
             End If
