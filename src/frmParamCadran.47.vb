@@ -154,12 +154,13 @@ Partial Public Class frmParamCadran
 
             End If
 
-            ' When HeureLégale is at most 180 and Atab is not positive, Origine and
-            ' FlagRapporteurExtraS keep their earlier values.
             If HeureLégale <= 180 And Atab > 0 Then
                 Origine = 180
                 FlagRapporteurExtraS = True
 
+            End If
+            If HeureLégale < 180 And Atab <= 0 Then
+                Origine = 360
             End If
 
             If HeureLégale > 180 And Atab < 0 Then
