@@ -162,9 +162,9 @@ Partial Public Class frmParamCadran
                 TabBabylo(Ah).x2 = ax2 : TabBabylo(Ah).y2 = ay2
                 Ah += 1
             End If
-            ' A segment lying wholly below the bottom edge is stored as an all-zero placeholder.
+            ' A segment lying wholly below or above the frame is stored as an all-zero placeholder.
             ' Its label hour is cleared at the end of the method because its midpoint is (0,0).
-            If ay1 <= yBas And ay2 < yBas Then
+            If (ay1 <= yBas And ay2 < yBas) Or (ay1 >= yTop And ay2 > yTop) Then
                 TabBabylo(Ah).x1 = 0 : TabBabylo(Ah).y1 = 0
                 TabBabylo(Ah).x2 = 0 : TabBabylo(Ah).y2 = 0
                 Ah += 1
@@ -321,7 +321,7 @@ Partial Public Class frmParamCadran
                 TabItali(Ah).x2 = ax2 : TabItali(Ah).y2 = ay2
                 Ah += 1
             End If
-            If ay1 <= yBas And ay2 < yBas Then
+            If (ay1 <= yBas And ay2 < yBas) Or (ay1 >= yTop And ay2 > yTop) Then
                 TabItali(Ah).x1 = 0 : TabItali(Ah).y1 = 0
                 TabItali(Ah).x2 = 0 : TabItali(Ah).y2 = 0
                 Ah += 1
