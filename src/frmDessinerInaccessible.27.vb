@@ -53,10 +53,8 @@ Partial Public Class frmDessinerInaccessible
         FormatInverse = hauteurPage / largeurPage
 
         Dim ECheck As Single = hauteurPage / largeurPage / HauteurTable
-        ' First case: the table is no taller than wide but at least as tall, relative to its
-        ' width, as the paper ratio. When FacteurEchelle > 1, neither branch runs and A4, RepereX
-        ' and RepereY are not set here.
-        If FacteurEchelle <= 1 And FacteurEchelle >= Format Then
+        ' First case: the table is at least as tall, relative to its width, as the paper ratio.
+        If FacteurEchelle >= Format Then
             Coef = 4 / 3 '1.33
 
             ' The table height plus a margin of 1/1.3 of it fills the page height. Example:
@@ -258,7 +256,7 @@ Partial Public Class frmDessinerInaccessible
             If flagHSEpure2 = True Then
                 'Traitement de l'été et de l'automne 
                 For i = 0 To 11
-                    If DssS(i).Flag = 0 Then i += 1
+                    If DssS(i).Flag = 0 Then Continue For
                     'Point pour heure
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
@@ -327,7 +325,7 @@ Partial Public Class frmDessinerInaccessible
                 Next i
                 'Traitement de l'été et de l'automne 
                 For i = 0 To 11
-                    If DssS(i).Flag = 0 Then i += 1
+                    If DssS(i).Flag = 0 Then Continue For
                     'Point pour heure
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
@@ -371,7 +369,7 @@ Partial Public Class frmDessinerInaccessible
             If flagHSEpure1 = True Then
                 'Traitement de l'été et de l'automne 
                 For i = 0 To 11
-                    If DssS(i).Flag = 0 Then i += 1
+                    If DssS(i).Flag = 0 Then Continue For
                     'Point pour heure
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
@@ -483,7 +481,7 @@ Partial Public Class frmDessinerInaccessible
                 Next i
                 'Traitement de l'été et de l'automne 
                 For i = 0 To 11
-                    If DssS(i).Flag = 0 Then i += 1
+                    If DssS(i).Flag = 0 Then Continue For
                     'Point pour heure
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2

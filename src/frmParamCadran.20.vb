@@ -281,7 +281,7 @@ Partial Public Class frmParamCadran
                     EqTpHL(i).S = 0
                     GoTo sasssasa
                 End If
-                If S1 > LimiteHorizon And CInt(Tx1) >= 270 Then
+                If S1 > LimiteHorizon And Int(Abs(Gisement)) >= 270 Then
                     EqTpHL(i).EqIntersection = "    o    "
                     EqTpHL(i).S = 0
                     GoTo sasssasa
@@ -413,8 +413,10 @@ sasssasa:
 
                 Smod = Sqrt(YLoc ^ 2 + Sd ^ 2)
                 Dim Alpha As Double = Abs(Atan(Smod / XLoc))
-                If Abs(RécupPosStyle - Gisement) >= 90 Then
-                    Alpha = 3.14159265358979 - Alpha
+                If Abs(RécupPosStyle - Gisement) <= 270 Then
+                    If Abs(RécupPosStyle - Gisement) >= 90 Then
+                        Alpha = 3.14159265358979 - Alpha
+                    End If
                 End If
                 Dim beta As Double = Alpha - Y * 0.017453292519943278
                 Dim S1 As Double = Smod * Tan(beta) + XLoc

@@ -29,15 +29,15 @@ Partial Public Class frmParamCadran
         MiseAJourTableauHeuresLégales()
         AnHo = CLng(LgMinTrans)
         Ho1 = CLng(LgMaxTrans)
-        ' Both tests below are complementary, so AnHo always ends at Fix(AnHo/1500)*1500 + 1500,
-        ' e.g. 10200 -> 10500 and also 9000 -> 10500.
+        ' AnHo rises to the next multiple of 1500 unless it already is one, e.g. 10200 -> 10500
+        ' while 9000 stays 9000.
         Dim UpAnho As Double = Fix(AnHo / 1500) * 1500
-        If UpAnho < AnHo / 1500 Then
+        If UpAnho < AnHo Then
             AnHo = CLng(Fix(AnHo / 1500) * 1500) + 1500
             NbHeures = (Ho1 - AnHo) / 1500 + 1
         End If
-        If UpAnho >= AnHo / 1500 Then
-            AnHo = CLng(Fix(AnHo / 1500) * 1500) + 1500
+        If UpAnho >= AnHo Then
+            AnHo = CLng(Fix(AnHo / 1500) * 1500)
             NbHeures = (Ho1 - AnHo) / 1500 + 1
         End If
         ' Ho1 is truncated down only when it is not a multiple of 1500. When it already is one, it
@@ -116,9 +116,8 @@ Partial Public Class frmParamCadran
                 If Atab < 0 Then Origine = 180
                 If Heure > 180 And Atab > 0 Then Origine = 180
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
-                ' Atab is remapped after Gisement is taken, e.g. -30 becomes 150; Tx1 above still
-                ' holds the unmapped magnitude.
+                Tx1 = Int(Math.Abs(Gisement))
+                ' Atab is remapped after Gisement is taken, e.g. -30 becomes 150.
                 If Heure > 180 And Atab > 0 Then Atab = 180 + Atab
                 If Atab < 0 Then Atab = 90 + Atab + 90
                 ' Near Atab = 90 the cosine is close to zero, so LimiteHorizon becomes very large
@@ -236,7 +235,7 @@ Partial Public Class frmParamCadran
                 If Atab < 0 Then Origine = 180
                 If Heure > 180 And Atab > 0 Then Origine = 180
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
                 If Heure > 180 And Atab > 0 Then Atab = 180 + Atab
                 If Atab < 0 Then Atab = 90 + Atab + 90
                 LimiteHorizon = (Math.Abs(DeltaHorizon / (Math.Cos(Atab * JP_Pi / 180))))
@@ -296,11 +295,11 @@ Partial Public Class frmParamCadran
         Next
         'Création des indications de l'heure: base du calcul JP_MAI_JUIL
         upNHH = NbHeures
-        ' Only indices 1..NbHeures-1 are written; index 0 and the last index keep Heure = Nothing.
+        ' Indices 1..NbHeures are written, one per hour line; index 0 keeps Heure = Nothing.
         ReDim NHH(0 To upNHH)
         ' Calculer le tableau de données en Hémisphère nord.
         cH = JP_MAI_JUIL * cMaE
-        For i = 1 To NbHeures - 1 'On s'arrête au dernier alignement d'heure : la dernière heure affichée moins une heure
+        For i = 1 To NbHeures
             HeureDemandée = (AnHo + 1500 * (i - 1)) / 1500 * 15
             tDec = LgCor * 180 / JP_Pi 'tDec est nécessaire uniquement si Longitude<>0
             If Math.Abs(Longitude) <= 10 / 180 * JP_Pi Then

@@ -31,17 +31,16 @@ Partial Public Class frmParamCadran
         iii = CLng(LgMinTrans)
         kkk = CLng(LgMaxTrans)
         Dim LgMinTr, LgMaxTr As Double
-        ' Whichever branch runs, iii ends one whole hour above its truncated value, for any
-        ' non-negative start: 9800 and 9000 both become 10500. The second test reads the updated
-        ' iii, yet the arithmetic makes only one bump happen.
+        ' iii rises to the next multiple of 1500 unless it already is one: 9800 becomes 10500
+        ' and 9000 stays 9000.
         LgMinTr = Math.Truncate(iii / 1500) * 1500
-        If LgMinTr < (iii / 1500) Then
+        If LgMinTr < iii Then
             iii = CLng(Math.Truncate(iii / 1500) * 1500) + 1500
             NbHeures = (kkk - iii) / 1500 + 1
         End If
 
-        If LgMinTr >= (iii / 1500) Then
-            iii = CLng(Math.Truncate(iii / 1500) * 1500) + 1500
+        If LgMinTr >= iii Then
+            iii = CLng(Math.Truncate(iii / 1500) * 1500)
             NbHeures = (kkk - iii) / 1500 + 1
         End If
 
@@ -143,9 +142,8 @@ Partial Public Class frmParamCadran
                 If Atab >= 0 Then Origine = 180
 
                 Gisement = Origine + Atab
-                ' Tx1 keeps |Atab| before the fold below changes Atab, and the CInt(Tx1) test
-                ' further down reads it.
-                Tx1 = Int(Math.Abs(Atab))
+                ' Tx1 keeps the whole degrees of Gisement for the CInt(Tx1) test further down.
+                Tx1 = Int(Math.Abs(Gisement))
                 ' Folds Atab by hour side. At Hdem 100, 30 → −150 → 30 and −30 → 150. At Hdem 200,
                 ' 30 → −150 and −30 stays. At exactly 180 it ends near 180.0003.
                 If Atab > 0 Then Atab = -(90 + (90 - Atab))
@@ -323,7 +321,7 @@ Partial Public Class frmParamCadran
                 If Atab >= 0 Then Origine = 180
 
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
                 If Atab > 0 Then Atab = -(90 + (90 - Atab))
                 If Hdem <= 180 And Atab < 0 Then Atab = Atab + 180
                 If Hdem = 180 Then Atab = Atab + 180
@@ -419,8 +417,8 @@ Partial Public Class frmParamCadran
         ' Labels use this one fixed declination instead of the table rows, and they skip the Ls
         ' and horizon tests.
         DecV = JP_MAI_JUIL * cMaE
-        ' The last hour gets no label, and NHH(NbHeures) keeps its default.
-        For i = 1 To NbHeures - 1
+        ' Every hour, the last one included, gets a label.
+        For i = 1 To NbHeures
             HeureDemandée = (CLng(iii + (1500 * (i - 1))) / 1500) * 15
 
             LgCorDeg = LgCor * 57.29577951308238

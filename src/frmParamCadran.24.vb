@@ -80,17 +80,14 @@ Partial Public Class frmParamCadran
         LgTravMin = LgMinTrans1
         LgTravMax = LgMaxTrans1
         I_Hmin = Math.Truncate(LgTravMin / 1500) * 1500   'entier inférieur de Lgmin Pour 1 heure = 1500 minutes
-        ' Whichever of the two tests runs, LgTravMin ends as Truncate(LgTravMin / 1500) * 1500 +
-        ' 1500, one step above the truncated multiple, even when it already was a multiple.
-        ' Example: 2000 gives I_Hmin = 1500 and a quotient of 1.33, so only the second branch runs
-        ' and LgTravMin becomes 3000. 3000 becomes 4500. Truncate goes toward zero, so -2000
-        ' becomes 0.
-        If I_Hmin < LgTravMin / 1500 Then
+        ' LgTravMin rises to the next multiple of 1500 unless it already is one. Example: 2000
+        ' becomes 3000 and 3000 stays 3000. Truncate goes toward zero, so -2000 becomes -1500.
+        If I_Hmin < LgTravMin Then
             LgTravMin = Math.Truncate(LgTravMin / 1500) * 1500 + 1500
             NbHeures = (LgTravMax - LgTravMin) / 1500 + 1
         End If
-        If I_Hmin >= LgTravMin / 1500 Then
-            LgTravMin = (Math.Truncate(LgTravMin / 1500) * 1500) + 1500
+        If I_Hmin >= LgTravMin Then
+            LgTravMin = (Math.Truncate(LgTravMin / 1500) * 1500)
             NbHeures = ((LgTravMax - LgTravMin) / 1500) + 1   'ATTENTION AUX BORNES
         End If
 
@@ -224,9 +221,8 @@ Partial Public Class frmParamCadran
                 If HeureDemandée1 < 180 And Atab < 0 Then Origine = 180 'style  
 
                 Gisement = Origine + Atab
-                ' Tx1 takes the truncated size of Atab before Atab is remapped just below. The
-                ' horizon test reads Tx1, so this line must stay above the remap.
-                Tx1 = Int(Math.Abs(Atab))
+                ' Tx1 takes the whole degrees of Gisement, which the horizon test reads.
+                Tx1 = Int(Math.Abs(Gisement))
 
                 ' Together with the next line: for HeureDemandée1 up to 180, a positive Atab
                 ' returns to its own value (30 -> -150 -> 30) and a negative one gains 180 (-30 ->
@@ -254,7 +250,7 @@ Partial Public Class frmParamCadran
                 Gama1 = Math.Abs(Math.Atan(NumSst1 / Denomsst1))
 
                 ' The supplement is used only when the bearing differs from RécupPosStyle by 90 to
-                ' 270 degrees inclusive. The second range tests only the lower bound.
+                ' 270 degrees inclusive.
                 If Math.Abs(RécupPosStyle - Gisement) <= 270 Then   'RécupPosStyle est variable
                     If Math.Abs(RécupPosStyle - Gisement) >= 90 Then 'Voir tableau Excel ParCad5bx.xls - HeuresLégales
                         Gama1 = (Pi - Gama1)      'Selon les cas
@@ -426,7 +422,7 @@ Partial Public Class frmParamCadran
                 If HeureDemandée1 < 180 And Atab < 0 Then Origine = 180 'style  
 
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
 
 
                 If Atab > 0 Then Atab = -(90 + (90 - Atab))
@@ -641,12 +637,12 @@ Partial Public Class frmParamCadran
         ' the same as above.
         I_Hmin = Math.Truncate(LgTravMin / 1500) * 1500   'entier inférieur de Lgmin Pour 1 heure = 1500 minutes
 
-        If I_Hmin < LgTravMin / 1500 Then
+        If I_Hmin < LgTravMin Then
             LgTravMin = Math.Truncate(LgTravMin / 1500) * 1500 + 1500
             NbHeures2 = (LgTravMax - LgTravMin) / 1500 + 1
         End If
-        If I_Hmin >= LgTravMin / 1500 Then
-            LgTravMin = (Math.Truncate(LgTravMin / 1500) * 1500) + 1500
+        If I_Hmin >= LgTravMin Then
+            LgTravMin = (Math.Truncate(LgTravMin / 1500) * 1500)
             NbHeures2 = ((LgTravMax - LgTravMin) / 1500) + 1   'ATTENTION AUX BORNES
         End If
 
@@ -750,7 +746,7 @@ Partial Public Class frmParamCadran
                 If Atab >= 0 Then Origine = 180 'style 
 
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
 
 
                 If Atab > 0 Then Atab = -(90 + (90 - Atab))
@@ -770,10 +766,11 @@ Partial Public Class frmParamCadran
                 Denomsst1 = Sst * Math.Cos(AtSst1)
                 NumSst1 = Math.Sqrt((Sst1 ^ 2) + (Sd ^ 2))
                 Gama1 = Math.Abs(Math.Atan(NumSst1 / Denomsst1))
-                ' Unlike the first range, there is no upper bound at 270 here, so any difference
-                ' of 90 or more takes the supplement.
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                    Gama1 = (Pi - Gama1)
+                ' As in the first range, only a difference of 90 to 270 takes the supplement.
+                If Math.Abs(RécupPosStyle - Gisement) <= 270 Then
+                    If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
+                        Gama1 = (Pi - Gama1)
+                    End If
                 End If
                 Arg1 = Gama1 - Dech2 * (Pi / 180)
 
@@ -932,7 +929,7 @@ Partial Public Class frmParamCadran
                 If Atab >= 0 Then Origine = 180 'style
 
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
 
 
                 If Atab > 0 Then Atab = -(90 + (90 - Atab))
@@ -947,8 +944,10 @@ Partial Public Class frmParamCadran
                 Denomsst1 = Sst * Math.Cos(AtSst1)
                 NumSst1 = Math.Sqrt((Sst1 ^ 2) + (Sd ^ 2))
                 Gama1 = Math.Abs(Math.Atan(NumSst1 / Denomsst1))
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                    Gama1 = (Pi - Gama1)
+                If Math.Abs(RécupPosStyle - Gisement) <= 270 Then
+                    If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
+                        Gama1 = (Pi - Gama1)
+                    End If
                 End If
                 Arg1 = Gama1 - Dech2 * (Pi / 180)
 
@@ -1070,8 +1069,10 @@ Partial Public Class frmParamCadran
             Denomsst1 = Sst * Math.Cos(AtSst1)
             NumSst1 = Math.Sqrt((Sst1 ^ 2) + (Sd ^ 2))
             Gama1 = Math.Abs(Math.Atan(NumSst1 / Denomsst1))
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                Gama1 = (Pi - Gama1)
+            If Math.Abs(RécupPosStyle - Gisement) <= 270 Then
+                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
+                    Gama1 = (Pi - Gama1)
+                End If
             End If
             Arg1 = Gama1 - Dech2 * (Pi / 180)
 

@@ -52,16 +52,15 @@ Partial Public Class frmParamCadran
 
         a1000 = Math.Truncate(LimiteInférieureHT / 1500) * 1500
 
-        ' Whichever of this branch or the next one runs, the lower limit becomes the next multiple
-        ' of 1500 strictly above it. A value already on a whole hour is pushed up a full hour:
-        ' 10200 becomes 10500, and 10500 becomes 12000.
-        If a1000 < LimiteInférieureHT / 1500 Then
+        ' The lower limit rises to the next multiple of 1500 unless it already is one: 10200
+        ' becomes 10500, and 10500 stays 10500.
+        If a1000 < LimiteInférieureHT Then
             LimiteInférieureHT = Math.Truncate(LimiteInférieureHT / 1500) * 1500 + 1500
             NbHeures = (LimiteSupérieureHT - LimiteInférieureHT) / 1500 + 1
         End If
 
-        If (a1000 >= LimiteInférieureHT / 1500) Then
-            LimiteInférieureHT = Math.Truncate(LimiteInférieureHT / 1500) * 1500 + 1500
+        If (a1000 >= LimiteInférieureHT) Then
+            LimiteInférieureHT = Math.Truncate(LimiteInférieureHT / 1500) * 1500
             NbHeures = (LimiteSupérieureHT - LimiteInférieureHT) / 1500 + 1
         End If
 
@@ -196,9 +195,8 @@ Partial Public Class frmParamCadran
                 End If
                 Gisement = Origine + Atab
 
-                ' Tx1 is taken before Atab is remapped, so it holds the whole degrees of the raw
-                ' angle, 0 to 90.
-                Tx1 = Int(Math.Abs(Atab))
+                ' Tx1 holds the whole degrees of Gisement for the horizon test.
+                Tx1 = Int(Math.Abs(Gisement))
                 If Atab < 0 Then
                     ' The order matters here. This step makes every negative Atab positive, so the
                     ' next test also adds 180 to it when HeureVraie is above 180, turning -30 into
@@ -418,7 +416,7 @@ Partial Public Class frmParamCadran
                 End If
                 Gisement = Origine + Atab
 
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
                 If Atab < 0 Then
                     Atab = 90 + Atab + 90
                 End If
@@ -666,8 +664,9 @@ Partial Public Class frmParamCadran
         LimiteInférieureHT = LgMinTrans2
         LimiteSupérieureHT = LgMaxTrans2
 
-        ' Same rounding as for the first side, applied to LgMinTrans2 and LgMaxTrans2, with the
-        ' count kept in NbHeures2.
+        ' The same rounding for LgMinTrans2 and LgMaxTrans2, counted in NbHeures2, except that the
+        ' lower limit always moves up a full hour: where this side starts at noon, the first side
+        ' has already drawn that hour.
         a1000 = Math.Truncate(LimiteInférieureHT / 1500) * 1500
 
         If a1000 < LimiteInférieureHT / 1500 Then
@@ -779,7 +778,7 @@ Partial Public Class frmParamCadran
                 ' variables finales
                 If Atab >= 0 Then Origine = 180
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
 
                 ' The remapping order matters. A positive Atab first becomes -(180 - Atab), so 30
                 ' becomes -150. With HeureVraie up to 180, 180 is then added (-150 back to 30, -30
@@ -994,7 +993,7 @@ Partial Public Class frmParamCadran
                 If Atab >= 0 Then Origine = 180
                 Gisement = Origine + Atab
 
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
 
                 If Atab > 0 Then Atab = -(90 + (90 - Atab))
                 If HeureVraie <= 180 And Atab < 0 Then

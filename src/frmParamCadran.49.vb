@@ -213,7 +213,7 @@ Partial Public Class frmParamCadran
                     ' Réduction racine du style 
                     EqTpHL(i).EqIntersection = "    |    "
                     EqTpHL(i).S = 0
-                ElseIf (Alt1 > LimiteHorizon) And (CInt(Tx1) >= 270) Then
+                ElseIf (Alt1 > LimiteHorizon) And (Int(Abs(Gisement)) >= 270) Then
                     'intersection située au delà de limite d'horizon
                     EqTpHL(i).EqIntersection = "    o    "
                     EqTpHL(i).S = 0
@@ -235,6 +235,7 @@ Partial Public Class frmParamCadran
                 Atab = -Atan(TanAtab) * CDbl(JP_RDD)
 
                 If hg <= 180 And Atab > 0 Then Origine = 180
+                If hg <= 180 And Atab <= 0 Then Origine = 360
                 If hg > 180 And Atab < 0 Then Origine = 180
                 If hg > 180 And Atab >= 0 Then Origine = 0
 
@@ -322,7 +323,7 @@ Partial Public Class frmParamCadran
                     ' Réduction racine du style 
                     EqTpHL(i).EqIntersection = "    |    "
                     EqTpHL(i).S = 0
-                ElseIf (Alt1 > LimiteHorizon) And (CInt(Tx1) >= 270) Then
+                ElseIf (Alt1 > LimiteHorizon) And (Int(Abs(Gisement)) >= 270) Then
                     'intersection située au delà de limite d'horizon
                     EqTpHL(i).EqIntersection = "    o    "
                     EqTpHL(i).S = 0

@@ -132,9 +132,9 @@ Partial Public Class frmParamCadran
         Dim Ec As Single
 
         ' The label size is 6/1000 of the larger frame dimension, so a 500-wide frame gives Ec =
-        ' 3. When width equals height, Ec stays 0.
+        ' 3. When width equals height, the height is used.
         If LHLCad > HHLCad Then Ec = (LHLCad / 1000)
-        If HHLCad > LHLCad Then Ec = (HHLCad / 1000)
+        If HHLCad >= LHLCad Then Ec = (HHLCad / 1000)
 
         Ec = Ec * 6
 
@@ -194,14 +194,14 @@ Partial Public Class frmParamCadran
         Dim X, Y As Double
         Dim u As Double
 
-        ' Either branch moves LgMin to the multiple of 1500 just above the truncated quotient. For
-        ' example, 4200 becomes 4500 and 4500 becomes 6000.
+        ' LgMin rises to the next multiple of 1500 unless it already is one. For example, 4200
+        ' becomes 4500 and 4500 stays 4500.
         u = Math.Truncate(LgMin / 1500) * 1500
-        If u < LgMin / 1500 Then
+        If u < LgMin Then
             LgMin = CLng((Math.Truncate(LgMin / 1500)) * 1500) + 1500
         End If
-        If u >= LgMin / 1500 Then
-            LgMin = CLng((Math.Truncate(LgMin / 1500)) * 1500) + 1500
+        If u >= LgMin Then
+            LgMin = CLng((Math.Truncate(LgMin / 1500)) * 1500)
         End If
 
         Dim v As Double

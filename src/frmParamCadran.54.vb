@@ -39,16 +39,16 @@ Partial Public Class frmParamCadran
         '++++++++++           ... partie BR HP ...
         LgMin = LgMinTrans1
         LgMax = LgMaxTrans1
-        ' Both branches set LgMin the same way, to Fix(LgMin / 1500) * 1500 + 1500. So 10000
-        ' becomes 10500, and an exact multiple such as 9000 still moves up to 10500.
+        ' LgMin rises to the next multiple of 1500 unless it already is one. So 10000 becomes
+        ' 10500, and an exact multiple such as 9000 stays 9000.
         UB = Fix(LgMin / 1500) * 1500
-        If UB < LgMin / 1500 Then
+        If UB < LgMin Then
             LgMin = Fix(LgMin / 1500) * 1500 + 1500
             NbHeures = (LgMax - LgMin) / 1500 + 1
         End If
 
-        If UB >= LgMin / 1500 Then
-            LgMin = Fix(LgMin / 1500) * 1500 + 1500
+        If UB >= LgMin Then
+            LgMin = Fix(LgMin / 1500) * 1500
             NbHeures = (LgMax - LgMin) / 1500 + 1
         End If
 
@@ -151,7 +151,7 @@ Partial Public Class frmParamCadran
                 If Horaire > 180 And AtaB < 0 Then Origine = 180
                 Gisement = Origine + AtaB
 
-                Tx1 = Int(Math.Abs(AtaB))
+                Tx1 = Int(Math.Abs(Gisement))
                 AtaB = -AtaB
                 ' AtSst uses only fields, so it is the same for every entry and hour. It is in
                 ' radians, while AtaB is in degrees until converted in fi.
@@ -286,7 +286,7 @@ Partial Public Class frmParamCadran
                 If Horaire > 180 And AtaB < 0 Then Origine = 180
                 Gisement = Origine + AtaB
 
-                Tx1 = Int(Math.Abs(AtaB))
+                Tx1 = Int(Math.Abs(Gisement))
                 AtaB = -AtaB
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))
                 If AtaB < 0 Then AtaB = 90 + AtaB + 90
@@ -421,13 +421,13 @@ Partial Public Class frmParamCadran
         ' done.
         LgMax = LgMaxTrans2
         UB = Fix(LgMin / 1500) * 1500
-        If UB < LgMin / 1500 Then
+        If UB < LgMin Then
             LgMin = Fix(LgMin / 1500) * 1500 + 1500
             NbHeures2 = (LgMax - LgMin) / 1500 + 1
         End If
 
-        If UB >= LgMin / 1500 Then
-            LgMin = Fix(LgMin / 1500) * 1500 + 1500
+        If UB >= LgMin Then
+            LgMin = Fix(LgMin / 1500) * 1500
             NbHeures2 = (LgMax - LgMin) / 1500 + 1
         End If
 
@@ -501,7 +501,7 @@ Partial Public Class frmParamCadran
                 If Horaire > 180 And AtaB <= 0 Then Origine = 180
                 Gisement = Origine + AtaB
 
-                Tx1 = Int(Math.Abs(AtaB))
+                Tx1 = Int(Math.Abs(Gisement))
                 AtaB = -AtaB
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))
                 If AtaB < 0 Then AtaB = 90 + AtaB + 90
@@ -621,7 +621,7 @@ Partial Public Class frmParamCadran
                 If Horaire > 180 And AtaB <= 0 Then Origine = 180
                 Gisement = Origine + AtaB
 
-                Tx1 = Int(Math.Abs(AtaB))
+                Tx1 = Int(Math.Abs(Gisement))
                 AtaB = -AtaB
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))
                 If AtaB < 0 Then AtaB = 90 + AtaB + 90

@@ -53,17 +53,16 @@ Partial Public Class frmParamCadran
 
         HC = CLng(LgMinTrans1)
         HF = CLng(LgMaxTrans1)
-        ' HC ends as Truncate(HC / 1500) * 1500 + 1500 whichever branch runs, so an exact multiple
-        ' still moves up a full step: 4000 becomes 4500 and 4500 becomes 6000. The second test
-        ' reads the updated HC, so the two branches never both add 1500.
+        ' HC rises to the next multiple of 1500 unless it already is one: 4000 becomes 4500 and
+        ' 4500 stays 4500.
         rap = Math.Truncate(HC / 1500) * 1500
-        If rap < HC / 1500 Then
+        If rap < HC Then
             HC = CLng(Math.Truncate(HC / 1500) * 1500) + 1500
             NbHeures = CInt(((HF - HC) / 1500) + 1)
         End If
 
-        If rap >= HC / 1500 Then
-            HC = CLng(Math.Truncate(HC / 1500) * 1500) + 1500
+        If rap >= HC Then
+            HC = CLng(Math.Truncate(HC / 1500) * 1500)
             NbHeures = CInt(((HF - HC) / 1500) + 1)
         End If
         rap = Math.Truncate(HF / 1500) * 1500
@@ -575,13 +574,13 @@ Partial Public Class frmParamCadran
         HC = CLng(LgMinTrans2)
         HF = CLng(LgMaxTrans2)
         rap = Math.Truncate(HC / 1500) * 1500
-        If rap < HC / 1500 Then
+        If rap < HC Then
             HC = CLng(Math.Truncate(HC / 1500) * 1500) + 1500
             NbHeures2 = CInt(((HF - HC) / 1500) + 1)
         End If
 
-        If rap >= HC / 1500 Then
-            HC = CLng(Math.Truncate(HC / 1500) * 1500) + 1500
+        If rap >= HC Then
+            HC = CLng(Math.Truncate(HC / 1500) * 1500)
             NbHeures2 = CInt(((HF - HC) / 1500) + 1)
         End If
         rap = Math.Truncate(HF / 1500) * 1500
@@ -659,9 +658,10 @@ Partial Public Class frmParamCadran
 
                 Atab = (-Math.Atan(TanAtab)) * 57.29577951308238
 
-                ' Unlike the first range, there is no Origine for HeureTu <= 180 with Atab <= 0.
-                ' Origine then keeps whatever value it last held.
+                ' As in the first range, HeureTu <= 180 with Atab <= 0 gives Origine 360.
+                ' Origine is therefore set for every case.
                 If HeureTu <= 180 And Atab > 0 Then Origine = 180
+                If HeureTu <= 180 And Atab <= 0 Then Origine = 360
                 If HeureTu > 180 And Atab < 0 Then Origine = 180
                 If HeureTu > 180 And Atab >= 0 Then Origine = 0
 
@@ -833,6 +833,7 @@ Partial Public Class frmParamCadran
 
                 If HeureTu <= 180 And Atab > 0 Then Origine = 180
 
+                If HeureTu <= 180 And Atab <= 0 Then Origine = 360
                 If HeureTu > 180 And Atab < 0 Then Origine = 180
                 If HeureTu > 180 And Atab >= 0 Then Origine = 0
 
@@ -953,6 +954,7 @@ Partial Public Class frmParamCadran
 
             Atab = (-Math.Atan(TanAtab)) * 57.29577951308238
             If HeureTu <= 180 And Atab > 0 Then Origine = 180
+            If HeureTu <= 180 And Atab <= 0 Then Origine = 360
             If HeureTu > 180 And Atab < 0 Then Origine = 180
             If HeureTu > 180 And Atab >= 0 Then Origine = 0
 

@@ -32,16 +32,15 @@ Partial Public Class frmParamCadran
 
         n1 = LgMinTrans1
         n2 = LgMaxTrans1
-        ' Both branches below do the same thing, so n1 always moves up to the next multiple of
-        ' 1500 strictly above it, even when it already is one. Example: n1 = 10500 and n1 = 10700
-        ' both give 12000.
+        ' n1 moves up to the next multiple of 1500 unless it already is one. Example: n1 = 10700
+        ' gives 12000 and n1 = 10500 stays 10500.
         ModRapp1 = System.Math.Truncate((n1) / 1500) * 1500!
-        If ModRapp1 < (n1) / 1500 Then
+        If ModRapp1 < (n1) Then
             n1 = CLng(System.Math.Truncate(n1 / 1500) * 1500!) + 1500
             NbHeures = CInt((n2 - n1) / 1500 + 1)
         End If
-        If ModRapp1 >= n1 / 1500 Then
-            n1 = CLng(System.Math.Truncate(n1 / 1500) * 1500!) + 1500
+        If ModRapp1 >= n1 Then
+            n1 = CLng(System.Math.Truncate(n1 / 1500) * 1500!)
             NbHeures = CInt((n2 - n1) / 1500 + 1)
         End If
         ModRapp2 = System.Math.Truncate((n2) / 1500) * 1500!
@@ -144,9 +143,8 @@ Partial Public Class frmParamCadran
                     FlagRapporteurExtraM = True
                 End If
                 Gisement = Origine + Atab
-                ' Tx1 is taken before the sign flip and holds the whole degrees of |Atab|; the
-                ' horizon tests below read it.
-                Tx1 = Int(Math.Abs(Atab))
+                ' Tx1 holds the whole degrees of Gisement; the horizon tests below read it.
+                Tx1 = Int(Math.Abs(Gisement))
                 Atab = -Atab
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))  'EN RADIANS
                 ' After the flip, negative angles are moved up by 180 degrees. Example: -30
@@ -301,7 +299,7 @@ Partial Public Class frmParamCadran
                     FlagRapporteurExtraM = True
                 End If
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
                 Atab = -Atab
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))  'EN RADIANS
                 If Atab < 0 Then Atab = 90 + Atab + 90
@@ -543,7 +541,7 @@ Partial Public Class frmParamCadran
                 If HAHo2 > 180 And Atab < 0 Then Origine = 180
                 If HAHo2 > 180 And Atab >= 0 Then Origine = 0
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
                 Atab = -Atab
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))  'EN RADIANS
                 ' Past 180 degrees, a positive angle is folded to the negative side. Example: 30
@@ -676,7 +674,7 @@ Partial Public Class frmParamCadran
                 If HAHo2 > 180 And Atab < 0 Then Origine = 180
                 If HAHo2 > 180 And Atab >= 0 Then Origine = 0
                 Gisement = Origine + Atab
-                Tx1 = Int(Math.Abs(Atab))
+                Tx1 = Int(Math.Abs(Gisement))
                 Atab = -Atab
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))  'EN RADIANS
                 If HAHo2 > 180 And Atab > 0 Then Atab = -((90) + ((90) - Atab))

@@ -442,7 +442,7 @@ Partial Public Class frmParamCadran
                         Atab += pi
                     End If
 
-                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
+                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
 
                     LAtsst = AtSst - Atab
                     LS2 = Sst * Sin(LAtsst)
@@ -544,6 +544,7 @@ Partial Public Class frmParamCadran
                     LMaxEst = (360 - (Acos(CosAnHo) * JP_RDD))
                     PasCotAn = (Abs(LMaxEst - LMinEst) / 12)
                     LMi12 = LMinEst * JP_DDR + PasCotAn * L * JP_DDR
+                    If L = 6 Then LMi12 += 0.00001
                     CotAnHo = 1 / Tan(LMi12)
 
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
@@ -568,7 +569,7 @@ Partial Public Class frmParamCadran
                     End If
 
                     ' Limitation de la droite d'horizon à x2 (DeltaX2) dimensions du diagramme
-                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
+                    LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
 
                     LAtsst = AtSst - Atab
                     LS2 = Sst * Sin(LAtsst)

@@ -505,4 +505,176 @@ Public Class BonusTests
                    Assert.True(RenbeFen.My.Forms.frmTableParamètres.Visible)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub SouthernDialLeavesTheDecemberPointBeforeSunriseBeyondTheHorizon()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   Try
+                       ' 34° S, 151° E, a wall declining 60° east: on 22 December the sun rises at about
+                       ' 4h52m solar time, so at 4h50m the point lies beyond the horizon, at 4h55m on the dial.
+                       Ui.Saisir(f, "34", "151", "60")
+                       f.lblNordSud.Text = "Sud"
+                       f.cmdCalculer.PerformClick()
+                       Dim décembre = Function(h As String) RenbeFen.Module1.lgHr.First(Function(r) r.Heure = h).Dec22.Trim()
+                       Assert.Equal({"o", "0,1499"}, {décembre("4h50m"), décembre("4h55m")})
+                   Finally
+                       f.lblNordSud.Text = "Nord"
+                   End Try
+               End Sub)
+    End Sub
+
+    ''' <summary>The hours of the sidereal lines drawn (Flag 1) for a wall at 48°N 2°E declining to the given side, on a 0.3 x 0.2 m table framed from frmBonus with the centre at the given distances from the left and top edges.</summary>
+    Private Shared Function HeuresSidéralesTracées(décli As String, côté As String, centreBG As String, centreBH As String) As String
+        Dim f = Calculé()
+        Ui.Saisir(f, "48", "2", décli)
+        f.lblEstOuest.Text = côté : f.lblWE.Text = côté
+        f.cmdCalculer.PerformClick()
+        Dim b = RenbeFen.My.Forms.frmBonus
+        b.Show() : b.cmdSidérales.PerformClick()
+        Dim t = RenbeFen.My.Forms.frmTableParamètres
+        t.optCentre.Checked = True : t.optCentre.PerformClick()
+        t.txtLargeurTab.Text = "0.3" : t.txtHauteurTab.Text = "0.2" : t.txtCentreBG.Text = centreBG : t.txtCentreBH.Text = centreBH
+        t.CmdCalculer.PerformClick()
+        Activer(t) : t.cmdQuitter.PerformClick()
+        Dim s = RenbeFen.My.Forms.frmHeuresSidérales
+        s.Show() : s.cmdCalculer.PerformClick()
+        Return String.Join(" ", RenbeFen.Module2.DssS.Where(Function(l) l.Flag = 1).Select(Function(l) If(l.Heure, "?")))
+    End Function
+
+    <Fact>
+    Public Sub SiderealLinesThatFallKeepTheirHourAfterALineOffTheTable()
+        Ui.Run(Sub()
+                   ' On a small table some lines miss it; each falling line drawn after one still shows its hour.
+                   Assert.Equal("7 8 9 10 11 12 13 14 15 16 17 18 19 20 21 22 23 0 1 2 3", HeuresSidéralesTracées("10", "Est", "0.15", "0.02"))
+                   ' The same on a morning wall declining 135° east, whose lines another routine computes.
+                   Assert.Equal("18 17 16 11 10 9 8 7 6 5 4 3 2 1 24 23 22 21 20 19", HeuresSidéralesTracées("135", "Est", "0.05", "0.1"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StyleThicknessOfAFullSouthWallIsToTheRightAndIsComputedAgainAfterTabbingIntoTheBox()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   Ui.Saisir(f, "48", "2", "0")
+                   f.cmdCalculer.PerformClick()
+                   RenbeFen.My.Forms.frmEpaisseureDuStyle.Close()
+                   Dim e = RenbeFen.My.Forms.frmEpaisseureDuStyle
+                   e.Show()
+                   e.txtEpaisseur.Text = "0.02"
+                   e.cmdCalculer.PerformClick()
+                   ' C(2) is drawn right of C(1), so X is positive as in the other sectors.
+                   Assert.Equal({"+ 0,0200", "0,0000"}, {e.txtX.Text, e.txtY.Text})
+                   ' Coming back into the box, by the keyboard as by a click, starts a new entry.
+                   Activer(e) : e.txtEpaisseur.Focus()
+                   Assert.Equal("", e.txtEpaisseur.Text)
+                   e.txtEpaisseur.Text = "0.01"
+                   e.cmdCalculer.PerformClick()
+                   Assert.Equal("+ 0,0100", e.txtX.Text)
+                   e.cmdFermer.PerformClick()
+               End Sub)
+    End Sub
+
+    ''' <summary>Pastes a 1000 x 700 picture into a new frmPhotoSat, draws the wall from (x1, y1) to (x2, y2) and clicks its sun side at (x3, y3).</summary>
+    Private Shared Function Photo(x1 As Integer, y1 As Integer, x2 As Integer, y2 As Integer, x3 As Integer, y3 As Integer) As RenbeFen.frmPhotoSat
+        RenbeFen.My.Forms.frmPhotoSat = Nothing
+        Clipboard.SetImage(New Bitmap(1000, 700))
+        Dim u = RenbeFen.My.Forms.frmUtilitaires
+        u.Show() : u.cmdGoogle.PerformClick()
+        Dim ps = RenbeFen.My.Forms.frmPhotoSat
+        ps.mnuColler.PerformClick()
+        Souris(ps.picSat, x1, y1, "OnClick")
+        Souris(ps.picSat, x2, y2, "OnClick")
+        Souris(ps.picSat, x2, y2 + 10, "OnMouseMove")
+        Souris(ps.picAAA, x3, y3, "OnClick")
+        Return ps
+    End Function
+
+    <Fact>
+    Public Sub SatelliteDeclinationCarriesRoundedSecondsAndKeepsTheWallDrawn()
+        Ui.Run(Sub()
+                   Calculé()
+                   ' A wall rising 70 pixels over 121 declines 30° 02' 59.7'' east.
+                   Dim ps = Photo(100, 300, 221, 230, 221, 400)
+                   Assert.Equal("(1/4)    Hémisphère NORD:   Déclinaison = 30° 03' 00''  EST.", ps.LblDéclinaison.Text)
+                   Assert.True(Dessin(ps.picAAA) > 20)
+                   RenbeFen.My.Forms.frmPhotoSat = Nothing
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SatelliteDeclinationOfANorthSouthWallFollowsTheClickedSide()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   Try
+                       ' The wall drawn upwards, the sun on its west side, then in the south on its east side.
+                       Assert.Equal("(1/4)    Hémisphère NORD:   Déclinaison = 90° 00' 00''  OUEST.", Photo(200, 400, 200, 100, 100, 250).LblDéclinaison.Text)
+                       f.lblNordSud.Text = "Sud"
+                       Assert.Equal("(1/4)    Hémisphère SUD:   Déclinaison = 90° 00' 00''  EST.", Photo(200, 400, 200, 100, 300, 250).LblDéclinaison.Text)
+                   Finally
+                       f.lblNordSud.Text = "Nord"
+                       RenbeFen.My.Forms.frmPhotoSat = Nothing
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AWideTableIsQuestionedOnce()
+        Ui.Run(Sub()
+                   Calculé()
+                   Dim b = RenbeFen.My.Forms.frmBonus
+                   b.Show() : b.cmdHauteurAzimut.PerformClick()
+                   Dim t = RenbeFen.My.Forms.frmTableParamètres
+                   t.optCentre.Checked = True : t.optCentre.PerformClick()
+                   t.txtLargeurTab.Text = "0.9" : t.txtHauteurTab.Text = "0.25" : t.txtCentreBG.Text = "0.3" : t.txtCentreBH.Text = "0.05"
+                   Ui.Messages.Clear()
+                   t.CmdCalculer.PerformClick()
+                   Assert.Equal({"Vérification à faire."}, Ui.Messages)
+                   Activer(t) : t.cmdQuitter.PerformClick()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ClearedAnglesAreNotCheckedAsTheLastFormatAndMoreThan24HoursAreRefused()
+        Ui.Run(Sub()
+                   Calculé()
+                   Dim t = RenbeFen.My.Forms.frmTransfoAngulaires
+                   t.Show()
+                   t.cmdEffacer.PerformClick()
+                   t.cmdDd.PerformClick()
+                   t.txtA0.Text = "12.51"
+                   t.cmdDms.PerformClick()
+                   t.cmdEffacer.PerformClick()
+                   ' No format is chosen yet, so 75 is not taken for minutes of the last one.
+                   t.txtA1.Text = "75"
+                   Souris(t.txtA2, 0, 0, "OnClick")
+                   Assert.Empty(Ui.Messages)
+                   t.cmdHms.PerformClick()
+                   ' 23 h 60 m 60 s is 24 h 1 m.
+                   t.txtA0.Text = "23" : t.txtA1.Text = "60" : t.txtA2.Text = "60"
+                   t.cmdDms.PerformClick()
+                   Assert.Equal({"Erreur de saisie"}, Ui.Messages)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ATableTooNarrowForTheStyleLeavesNothingToValidate()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   ' 48° N, a wall declining 100° east: a morning dial, framed 0.8 m wide, then 0.1 m.
+                   Ui.Saisir(f, "48", "2", "100")
+                   f.cmdCalculer.PerformClick()
+                   Dim b = RenbeFen.My.Forms.frmBonus
+                   b.Show() : b.cmdHauteurAzimut.PerformClick()
+                   Dim t = RenbeFen.My.Forms.frmTableParamètres
+                   For Each largeur In {"0.8", "0.1"}
+                       t.optCentre.Checked = True : t.optCentre.PerformClick()
+                       t.txtLargeurTab.Text = largeur : t.txtHauteurTab.Text = "0.3" : t.txtCentreBG.Text = "0.05" : t.txtCentreBH.Text = "0.1"
+                       t.CmdCalculer.PerformClick()
+                   Next
+                   Assert.Equal("Style trop long pour cette largeur de table.", Ui.Messages.Last())
+                   Assert.False(t.cmdQuitter.Enabled)
+                   t.Close()
+               End Sub)
+    End Sub
 End Class
