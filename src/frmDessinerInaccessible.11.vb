@@ -20,13 +20,11 @@ Partial Public Class frmDessinerInaccessible
     ''' </summary>
     Private Sub picStyle_Paint(sender As Object, e As PaintEventArgs) Handles picStyle.Paint
         Dim g As Graphics = e.Graphics
-        Dim FontReg As New Font("Arial", 8)
         Dim FontTexte As New Font("Arial", 9)
-        Dim FontSD As New Font("Arial", 10)
         Dim H As Single
         ' Line height of Arial 8 on this surface, used below as the spacing unit for the
         ' wide-style number labels.
-        H = FontReg.GetHeight(g)
+        H = policeArial8.GetHeight(g)
         Dim TextX As Single
         Dim textY As Single
         Dim PenRouge As New Pen(Color.Red, 3)
@@ -206,7 +204,7 @@ Partial Public Class frmDessinerInaccessible
             PenJNeClair.Dispose()
             '-------------------------------------------------
             'Ajouter texte SD en blanc
-            g.DrawString("SD", FontSD, Brushes.White, New PointF(dx + XX * Coef, Ybi + 3 - (dy + YY * Coef)))
+            g.DrawString("SD", policeArial10, Brushes.White, New PointF(dx + XX * Coef, Ybi + 3 - (dy + YY * Coef)))
         End If
 
         '===================================
@@ -346,7 +344,7 @@ Partial Public Class frmDessinerInaccessible
             TextX = dx + StStSt(20).x1 * Coef
             textY = Ybi - (dy + StStSt(20).y1 * Coef)
             ' Drawn vertically and pulled 1.5 line heights to the left of entry 20.
-            g.DrawString("Echancrure", FontReg, Brushes.LightGreen, TextX - H * 1.5, textY, StFormat)
+            g.DrawString("Echancrure", policeArial8, Brushes.LightGreen, TextX - H * 1.5, textY, StFormat)
 
             Dim PenJCyan As New Pen(Color.Cyan, 2)
             '-------------------------- Dessin position SD
@@ -361,7 +359,7 @@ Partial Public Class frmDessinerInaccessible
             PenJCyan.Dispose()
             '-------------------------------------------------
             'Ajouter texte SD en blanc
-            g.DrawString("SD", FontSD, Brushes.White, New PointF(dx + XX6 * Coef, Ybi + 3 - (dy + YY6 * Coef)))
+            g.DrawString("SD", policeArial10, Brushes.White, New PointF(dx + XX6 * Coef, Ybi + 3 - (dy + YY6 * Coef)))
         End If
         '===========================================
 
@@ -383,9 +381,7 @@ Partial Public Class frmDessinerInaccessible
         ' Printing is only enabled once a paint has run, so the pattern exists before it can be
         ' printed.
         mnuImprimeEpure.Enabled = True
-        FontReg.Dispose()
         FontTexte.Dispose()
-        FontSD.Dispose()
         PenRouge.Dispose()
         PenBlanc.Dispose()
         PenCyan.Dispose()

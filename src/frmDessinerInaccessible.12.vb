@@ -12,7 +12,6 @@ Partial Public Class frmDessinerInaccessible
         Dim X1, Y1, X2, Y2 As Single
         Dim R, V, B As Integer
         Dim Pen2 As Pen
-        Dim FontArial10 As New Font("Arial", 10)
 
         ' Tracé du cadran
         For J = 0 To upDssTB
@@ -39,7 +38,6 @@ Partial Public Class frmDessinerInaccessible
         ' Tracé des lignes horaires
         If flagHTU_HTMDroitesHoraires Then
             Dim Pen3 As New Pen(Color.Red, 1)
-            Dim FontArial12 As New Font("Arial", 12)
             For J = 0 To upHeureXY
                 ' Labels are pulled left by 7 pixels per character, so their text ends near the
                 ' anchor. A three-character hour gives Sft = -21.
@@ -58,10 +56,9 @@ Partial Public Class frmDessinerInaccessible
                 ' whenever this layer is off, such errors still raise.
                 On Error Resume Next
                 g.DrawLine(Pen3, point_d, point_h)
-                g.DrawString(HeureXY(J).Heure, FontArial12, Brushes.Red, New PointF(HrX + Sft, HrY))
+                g.DrawString(HeureXY(J).Heure, policeArial12, Brushes.Red, New PointF(HrX + Sft, HrY))
             Next J
             Pen3.Dispose()
-            FontArial12.Dispose()
         End If
         ' Tracé des lignes des solstices
         ' ------------------------------
@@ -152,7 +149,7 @@ Partial Public Class frmDessinerInaccessible
                     If Déclinaison < 0 Then Sft = -3 * Dec
                     HrX = dx + NHH(I).x * Coef
                     HrY = Ybi - (dy + NHH(I).y * Coef)
-                    g.DrawString(NHH(I).Heure, FontArial10, Brushes.White, New PointF(HrX + Sft, HrY))
+                    g.DrawString(NHH(I).Heure, policeArial10, Brushes.White, New PointF(HrX + Sft, HrY))
                 End If
                 ' Northern morning and southern evening labels go to the left. The two opposite
                 ' cases below go to the right.
@@ -161,28 +158,28 @@ Partial Public Class frmDessinerInaccessible
                     Sft = -7 * Dec
                     HrX = dx + NHH(I).x * Coef
                     HrY = Ybi - (dy + NHH(I).y * Coef)
-                    g.DrawString(NHH(I).Heure, FontArial10, Brushes.White, New PointF(HrX + Sft, HrY))
+                    g.DrawString(NHH(I).Heure, policeArial10, Brushes.White, New PointF(HrX + Sft, HrY))
                 End If
                 If FlagHemiSud And flagSoir Then
                     Dec = Len(NHH(I).Heure)
                     Sft = -7 * Dec
                     HrX = dx + NHH(I).x * Coef
                     HrY = Ybi - (dy + NHH(I).y * Coef)
-                    g.DrawString(NHH(I).Heure, FontArial10, Brushes.White, New PointF(HrX + Sft, HrY))
+                    g.DrawString(NHH(I).Heure, policeArial10, Brushes.White, New PointF(HrX + Sft, HrY))
                 End If
                 If FlagHemiNord And flagSoir Then
                     Dec = Len(NHH(I).Heure)
                     Sft = -3 * Dec
                     HrX = dx + NHH(I).x * Coef
                     HrY = Ybi - (dy + NHH(I).y * Coef)
-                    g.DrawString(NHH(I).Heure, FontArial10, Brushes.White, New PointF(HrX + Sft, HrY))
+                    g.DrawString(NHH(I).Heure, policeArial10, Brushes.White, New PointF(HrX + Sft, HrY))
                 End If
                 If FlagHemiSud And flagMatin Then
                     Dec = Len(NHH(I).Heure)
                     Sft = -3 * Dec
                     HrX = dx + NHH(I).x * Coef
                     HrY = Ybi - (dy + NHH(I).y * Coef)
-                    g.DrawString(NHH(I).Heure, FontArial10, Brushes.White, New PointF(HrX + Sft, HrY))
+                    g.DrawString(NHH(I).Heure, policeArial10, Brushes.White, New PointF(HrX + Sft, HrY))
                 End If
             Next I
             ' Longitude is in radians, and 10° is about 0.1745. A non-zero longitude within that
@@ -255,35 +252,35 @@ Partial Public Class frmDessinerInaccessible
                     If Déclinaison < 0 Then Sft = -3 * Dec
                     HrX = dx + NHH(I).x * Coef
                     HrY = Ybi - (dy + NHH(I).y * Coef)
-                    g.DrawString(NHH(I).Heure, FontArial10, Brushes.White, New PointF(HrX + Sft, HrY))
+                    g.DrawString(NHH(I).Heure, policeArial10, Brushes.White, New PointF(HrX + Sft, HrY))
                 End If
                 If FlagHemiNord And flagMatin Then
                     Dec = Len(NHH(I).Heure)
                     Sft = -7 * Dec
                     HrX = dx + NHH(I).x * Coef
                     HrY = Ybi - (dy + NHH(I).y * Coef)
-                    g.DrawString(NHH(I).Heure, FontArial10, Brushes.White, New PointF(HrX + Sft, HrY))
+                    g.DrawString(NHH(I).Heure, policeArial10, Brushes.White, New PointF(HrX + Sft, HrY))
                 End If
                 If FlagHemiSud And flagSoir Then
                     Dec = Len(NHH(I).Heure)
                     Sft = -7 * Dec
                     HrX = dx + NHH(I).x * Coef
                     HrY = Ybi - (dy + NHH(I).y * Coef)
-                    g.DrawString(NHH(I).Heure, FontArial10, Brushes.White, New PointF(HrX + Sft, HrY))
+                    g.DrawString(NHH(I).Heure, policeArial10, Brushes.White, New PointF(HrX + Sft, HrY))
                 End If
                 If FlagHemiNord And flagSoir Then
                     Dec = Len(NHH(I).Heure)
                     Sft = -3 * Dec
                     HrX = dx + NHH(I).x * Coef
                     HrY = Ybi - (dy + NHH(I).y * Coef)
-                    g.DrawString(NHH(I).Heure, FontArial10, Brushes.White, New PointF(HrX + Sft, HrY))
+                    g.DrawString(NHH(I).Heure, policeArial10, Brushes.White, New PointF(HrX + Sft, HrY))
                 End If
                 If FlagHemiSud And flagMatin Then
                     Dec = Len(NHH(I).Heure)
                     Sft = -3 * Dec
                     HrX = dx + NHH(I).x * Coef
                     HrY = Ybi - (dy + NHH(I).y * Coef)
-                    g.DrawString(NHH(I).Heure, FontArial10, Brushes.White, New PointF(HrX + Sft, HrY))
+                    g.DrawString(NHH(I).Heure, policeArial10, Brushes.White, New PointF(HrX + Sft, HrY))
                 End If
             Next I
             ' Same longitude rule as the raw-data layer, with the season named in front.
@@ -351,35 +348,35 @@ Partial Public Class frmDessinerInaccessible
                     If Déclinaison < 0 Then Sft = -3 * Dec
                     HrX = dx + NHH(I).x * Coef
                     HrY = Ybi - (dy + NHH(I).y * Coef)
-                    g.DrawString(NHH(I).Heure, FontArial10, Brushes.White, New PointF(HrX + Sft, HrY))
+                    g.DrawString(NHH(I).Heure, policeArial10, Brushes.White, New PointF(HrX + Sft, HrY))
                 End If
                 If FlagHemiNord And flagMatin Then
                     Dec = Len(NHH(I).Heure)
                     Sft = -7 * Dec
                     HrX = dx + NHH(I).x * Coef
                     HrY = Ybi - (dy + NHH(I).y * Coef)
-                    g.DrawString(NHH(I).Heure, FontArial10, Brushes.White, New PointF(HrX + Sft, HrY))
+                    g.DrawString(NHH(I).Heure, policeArial10, Brushes.White, New PointF(HrX + Sft, HrY))
                 End If
                 If FlagHemiSud And flagSoir Then
                     Dec = Len(NHH(I).Heure)
                     Sft = -7 * Dec
                     HrX = dx + NHH(I).x * Coef
                     HrY = Ybi - (dy + NHH(I).y * Coef)
-                    g.DrawString(NHH(I).Heure, FontArial10, Brushes.White, New PointF(HrX + Sft, HrY))
+                    g.DrawString(NHH(I).Heure, policeArial10, Brushes.White, New PointF(HrX + Sft, HrY))
                 End If
                 If FlagHemiNord And flagSoir Then
                     Dec = Len(NHH(I).Heure)
                     Sft = -3 * Dec
                     HrX = dx + NHH(I).x * Coef
                     HrY = Ybi - (dy + NHH(I).y * Coef)
-                    g.DrawString(NHH(I).Heure, FontArial10, Brushes.White, New PointF(HrX + Sft, HrY))
+                    g.DrawString(NHH(I).Heure, policeArial10, Brushes.White, New PointF(HrX + Sft, HrY))
                 End If
                 If FlagHemiSud And flagMatin Then
                     Dec = Len(NHH(I).Heure)
                     Sft = -3 * Dec
                     HrX = dx + NHH(I).x * Coef
                     HrY = Ybi - (dy + NHH(I).y * Coef)
-                    g.DrawString(NHH(I).Heure, FontArial10, Brushes.White, New PointF(HrX + Sft, HrY))
+                    g.DrawString(NHH(I).Heure, policeArial10, Brushes.White, New PointF(HrX + Sft, HrY))
                 End If
             Next I
             ' Same longitude rule as the raw-data layer, with the season named in front.
@@ -395,14 +392,13 @@ Partial Public Class frmDessinerInaccessible
         '' Trace des DssSty
         '' ------------------------
         Dim PenSty As New Pen(Color.Lime, 1)
-        Dim FontArial11 As New Font("Arial", 11)
         ' The style line runs between the x1, y1 of entries 0 and 1. Entries 2 and 3 carry only
         ' label positions and the Su and No texts, so DssSty must hold at least four entries.
         Dim ptA1 As New PointF(dx + DssSty(0).x1 * Coef, Ybi - (dy + DssSty(0).y1 * Coef))
         Dim ptA2 As New PointF(dx + DssSty(1).x1 * Coef, Ybi - (dy + DssSty(1).y1 * Coef))
         g.DrawLine(PenSty, ptA1, ptA2)
-        g.DrawString(DssSty(2).Su, FontArial11, Brushes.Lime, New PointF(dx + DssSty(2).x1 * Coef, Ybi - (dy + DssSty(2).y1 * Coef)))
-        g.DrawString(DssSty(3).No, FontArial11, Brushes.Lime, New PointF(dx + DssSty(3).x1 * Coef, Ybi - (dy + DssSty(3).y1 * Coef)))
+        g.DrawString(DssSty(2).Su, policeArial11, Brushes.Lime, New PointF(dx + DssSty(2).x1 * Coef, Ybi - (dy + DssSty(2).y1 * Coef)))
+        g.DrawString(DssSty(3).No, policeArial11, Brushes.Lime, New PointF(dx + DssSty(3).x1 * Coef, Ybi - (dy + DssSty(3).y1 * Coef)))
         ' ----------------------------------------------------------
         ' Trace de la croix du sud de la Terre
         ' ----------------------------------------------------------
@@ -415,13 +411,11 @@ Partial Public Class frmDessinerInaccessible
         Dim ptSD4 As New PointF(dx + XSdC * Coef, Ybi - (dy + YSdC * Coef) + 8)
         g.DrawLine(PenSD, ptSD1, ptSD2)
         g.DrawLine(PenSD, ptSD3, ptSD4)
-        g.DrawString("SD", FontArial10, Brushes.White, New PointF(dx + XSdC * Coef, Ybi - (dy + YSdC * Coef) - 15))
+        g.DrawString("SD", policeArial10, Brushes.White, New PointF(dx + XSdC * Coef, Ybi - (dy + YSdC * Coef) - 15))
         ' This line is reached only once every layer of this paint has run, so printing becomes
         ' available after the diagram has been drawn.
         mnuImprimeEpure.Enabled = True
         PenSty.Dispose()
         PenSD.Dispose()
-        FontArial11.Dispose()
-        FontArial10.Dispose()
     End Sub
 End Class

@@ -17,8 +17,6 @@ Partial Public Class frmDessinerInaccessible
         YTitreAz = -8
         Dim g As Graphics
         Dim CrayonBlanc As New Pen(Color.White, 2)
-        Dim PoliceArial8 As New Font("Arial", 8)
-        Dim PoliceArial10 As New Font("Arial", 10)
         Dim x1, y1, x2, y2 As Single
         ' 1/ Rotations:
         'lignes équinoxiales ou caustiques équinoxiales
@@ -212,8 +210,6 @@ Partial Public Class frmDessinerInaccessible
         CrayonBlanc.Dispose()
         CrayonVertPoisD1.Dispose()
         CrayonBlanc1.Dispose()
-        PoliceArial8.Dispose()
-        PoliceArial10.Dispose()
 
         ' If several flags are True, the last test wins, so heights beat azimuths, which beat
         ' both. If none is True, the label keeps its previous text.
@@ -248,8 +244,6 @@ Partial Public Class frmDessinerInaccessible
         YTitreAz = -8
         Dim g As Graphics
         Dim CrayonBlanc As New Pen(Color.White, 2)
-        Dim PoliceArial8 As New Font("Arial", 8)
-        Dim PoliceArial10 As New Font("Arial", 10)
         Dim x1, y1, x2, y2, z1, w1, z2, W2 As Single
         ' 1/ Rotations:
         'lignes équinoxiales ou caustiques équinoxiales
@@ -486,8 +480,6 @@ Partial Public Class frmDessinerInaccessible
         CrayonBlanc.Dispose()
         CrayonVertPoisD1.Dispose()
         CrayonBlanc1.Dispose()
-        PoliceArial8.Dispose()
-        PoliceArial10.Dispose()
 
         ' If several are True, the last test wins: Epure3, then Epure2, then Epure1. If none is
         ' True, the text is left unchanged.

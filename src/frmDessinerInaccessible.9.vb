@@ -364,9 +364,6 @@ Suite2:
         'Heures Solstices --------------------------------------------------
         Dim CrayonBlank As Pen = New Pen(Color.White, 1)
 
-        Dim PoliceHeure As New Drawing.Font("Arial", 12)
-        Dim PoliceEtiquette As New Drawing.Font("Arial", 8)
-
         ' For each hour, the line runs from (x1, y1) to (x2, y2), and the label is anchored at
         ' (x3, y3).
         For n = 0 To upHeureXY
@@ -397,7 +394,7 @@ Suite2:
 
             Grph.DrawLine(CrayonBlank, P1, P2)
 
-            Grph.DrawString(HeureXY(n).Heure, PoliceHeure, Brushes.White, New PointF(HrX + LongNHeure, HrY))
+            Grph.DrawString(HeureXY(n).Heure, policeArial12, Brushes.White, New PointF(HrX + LongNHeure, HrY))
 
         Next n
 
@@ -436,7 +433,7 @@ Suite2:
                     xa = dx + HTempo(n, 1).Nx * Coef
                     ya = Ybi - (dy + HTempo(n, 1).Ny * Coef)
 
-                    Grph.DrawString(HTempo(n, 0).NH, PoliceEtiquette, Brushes.Gold, New PointF(xa, ya))
+                    Grph.DrawString(HTempo(n, 0).NH, policeArial8, Brushes.Gold, New PointF(xa, ya))
 
                 Next n
             End If
@@ -483,7 +480,7 @@ SautTmp:
                     xa = dx + HTempo(n, 188).Nx * Coef
                     ya = Ybi - (dy + HTempo(n, 188).Ny * Coef)
 
-                    Grph.DrawString(HTempo(n, 188).NH, PoliceEtiquette, Brushes.Gold, New PointF(xa, ya))
+                    Grph.DrawString(HTempo(n, 188).NH, policeArial8, Brushes.Gold, New PointF(xa, ya))
 
                     GoTo Plusloin
 
@@ -495,7 +492,7 @@ SautTmp2:
 
                             xa = dx + HTempo(n, i - 1).x1 * Coef
                             ya = Ybi - (dy + HTempo(n, i - 1).y1 * Coef)
-                            Grph.DrawString(HTempo(n, 188).NH, PoliceEtiquette, Brushes.Gold, New PointF(xa, ya))
+                            Grph.DrawString(HTempo(n, 188).NH, policeArial8, Brushes.Gold, New PointF(xa, ya))
 
                         End If
 
@@ -537,7 +534,7 @@ Plusloin:
                 xa = dx + HBabylo(n, 0).Nx * Coef
                 ya = Ybi - (dy + HBabylo(n, 0).Ny * Coef)
 
-                Grph.DrawString(HBabylo(n, 0).NH, PoliceEtiquette, Brushes.Turquoise, New PointF(xa, ya))
+                Grph.DrawString(HBabylo(n, 0).NH, policeArial8, Brushes.Turquoise, New PointF(xa, ya))
 
             Next n
 
@@ -571,7 +568,7 @@ Plusloin:
                 xa = dx + HItaliq(n, 0).Nx * Coef
                 ya = Ybi - (dy + HItaliq(n, 0).Ny * Coef)
 
-                Grph.DrawString(HItaliq(n, 0).NH, PoliceEtiquette, Brushes.Magenta, New PointF(xa, ya))
+                Grph.DrawString(HItaliq(n, 0).NH, policeArial8, Brushes.Magenta, New PointF(xa, ya))
 
             Next n
 
@@ -725,13 +722,13 @@ Suivant2:
 
                 If DCMéri(n).P < 3.14159265358979 Then
 
-                    Grph.DrawString(DCMéri(n).D, PoliceEtiquette, Brushes.LightGray, New PointF(xb + u, yb))
+                    Grph.DrawString(DCMéri(n).D, policeArial8, Brushes.LightGray, New PointF(xb + u, yb))
 
                 End If
 
                 If DCMéri(n).P >= 3.14159265358979 Then
 
-                    Grph.DrawString(DCMéri(n).D, PoliceEtiquette, Brushes.LightGray, New PointF(xb - u * 7, yb))
+                    Grph.DrawString(DCMéri(n).D, policeArial8, Brushes.LightGray, New PointF(xb - u * 7, yb))
 
                 End If
 
@@ -782,7 +779,7 @@ Suivant2:
 
                     ' Puts the letter 9 px left of the line and 40 px above the frame edge, so it
                     ' sits outside the frame.
-                    Grph.DrawString("M", PoliceHeure, Brushes.DodgerBlue, New PointF(xb - 9, ya - 40))
+                    Grph.DrawString("M", policeArial12, Brushes.DodgerBlue, New PointF(xb - 9, ya - 40))
 
                 End If
 
@@ -1214,7 +1211,6 @@ SautLgHP3:
         '30) Ligne du Style ----------------------------------------------------------
 
         Dim CrayonLgSty As New Pen(Color.Lime, 1)
-        Dim PoliceSuNo As New Drawing.Font("Arial", 11)
 
         ' The style line joins entries 0 and 1. Entries 2 and 3 are used only as text anchors for
         ' the Su and No labels.
@@ -1224,14 +1220,13 @@ SautLgHP3:
         Grph.DrawLine(CrayonLgSty, P5, P6)
         CrayonLgSty.Dispose()
 
-        Grph.DrawString(DssSty(2).Su, PoliceSuNo, Brushes.Lime, New PointF(dx + DssSty(2).x1 * Coef, Ybi - (dy + DssSty(2).y1 * Coef)))
+        Grph.DrawString(DssSty(2).Su, policeArial11, Brushes.Lime, New PointF(dx + DssSty(2).x1 * Coef, Ybi - (dy + DssSty(2).y1 * Coef)))
 
-        Grph.DrawString(DssSty(3).No, PoliceSuNo, Brushes.Lime, New PointF(dx + DssSty(3).x1 * Coef, Ybi - (dy + DssSty(3).y1 * Coef)))
+        Grph.DrawString(DssSty(3).No, policeArial11, Brushes.Lime, New PointF(dx + DssSty(3).x1 * Coef, Ybi - (dy + DssSty(3).y1 * Coef)))
 
         '31) Coeur -------------------------------------------------------------------
 
         Dim CrayonCoeur As New Pen(Color.White)
-        Dim PoliceSD As New Drawing.Font("Arial", 10)
 
         ' The centre cross is a fixed 16 px in each direction, whatever Coef is, so it stays
         ' visible at any scale.
@@ -1244,7 +1239,7 @@ SautLgHP3:
         Grph.DrawLine(CrayonCoeur, CrY, CrYp)
         CrayonCoeur.Dispose()
         ' 201) Informations -------------------------
-        Grph.DrawString("SD", PoliceSD, Brushes.White, New PointF(dx + XSdC * Coef, Ybi - (dy + YSdC * Coef) - 15))
+        Grph.DrawString("SD", policeArial10, Brushes.White, New PointF(dx + XSdC * Coef, Ybi - (dy + YSdC * Coef) - 15))
 
         'Text complémentaire---------------------------------------
         lblCadranType.Text = "Données brutes"
@@ -1266,7 +1261,6 @@ SautLgHP3:
         BrushAzurSud.Dispose() : BrushBleuCielSud.Dispose() : BrushVertEauSud.Dispose() : BrushVertMerSud.Dispose()
         BrushVertPommeSud.Dispose() : BrushOrangeCitSud.Dispose() : BrushRougeSud.Dispose()
         Crayon.Dispose()
-        PoliceHeure.Dispose() : PoliceEtiquette.Dispose() : PoliceSuNo.Dispose() : PoliceSD.Dispose()
 
 
     End Sub
