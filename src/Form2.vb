@@ -30,7 +30,7 @@ Partial Public Class frmHeuresSidérales
 #End Region
 #Region "INAC"
     Private Sub FormulesSavoieSUDSUDinac()
-        Const Pi As Double = 3.14159265358979
+        Const Pi As Double = JP_Pi
         Dim i, j As Integer
         Dim th2, thh2 As Double
         Dim DecliCad, SinDeclicad, CosDeclicad As Double

@@ -46,7 +46,7 @@ Partial Public Class frmHeuresSidérales
         End If
         Dim sinAlphaΓ = Math.Sin(z1)
         Dim cosAlphaΓ = Math.Cos(z1)
-        Dim tanPhiΦ = Math.Tan(JP_DECE * 0.01570796326794895)
+        Dim tanPhiΦ = Math.Tan(JP_DECE * JP_GR)
         '
         'HL = heure locale octave affichée sur la montre chaque jour
         '
@@ -80,7 +80,7 @@ Partial Public Class frmHeuresSidérales
 
         For i = 1 To upDS
             '
-            RD = NumHeure * 15 * 0.017453292519943278
+            RD = NumHeure * 15 * JP_DDR
 
             ' Two points of the same hour line are computed, one for the angle DsS01 and one for
             ' DsS02. The hour angle RD advances 15° per hour, so NumHeure 6 gives 90°, about

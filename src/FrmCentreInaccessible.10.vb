@@ -78,16 +78,16 @@ Partial Public Class FrmCentreInaccessible
 
             ' Near noon tan(LongMer1) approaches 0, so CotAnHo grows very large and Atab tends to
             ' 0.
-            CotAnHo = 1 / Math.Tan(LongMer1 * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(LongMer1 * JP_DDR)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 
-            Atab = Math.Atan(TanAtab) * 57.29577951308238
+            Atab = Math.Atan(TanAtab) * JP_RDD
 
             ' *** Affichage en Degrés et minutes sexagésimales ***
             ' ----------------------------------------------------
 
             Gisement = Origine - Atab
-            MinMer(n).P = CSng(Gisement * 0.017453292519943278)
+            MinMer(n).P = CSng(Gisement * JP_DDR)
 
             ' *** Azimut référentiel atelier ***
 
@@ -149,7 +149,7 @@ Partial Public Class FrmCentreInaccessible
             ' while the degree value above only feeds Gisement and the display strings.
             Atab = Math.Atan(TanAtab)
 
-            Azimuth = 3.14159265358979 - Atab
+            Azimuth = JP_Pi - Atab
 
             ' *** Détermination de la longueur de la projection du style ***
 
@@ -165,9 +165,9 @@ Partial Public Class FrmCentreInaccessible
 
             ' When the style and the hour line lie more than a right angle apart, the supplement
             ' of the angle is used.
-            If Math.Abs(PosStyleRécup - Azimuth) >= 1.570796326794895 Then
+            If Math.Abs(PosStyleRécup - Azimuth) >= JP_90 Then
 
-                AngGnomAtab = 3.14159265358979 - AngGnomAtab
+                AngGnomAtab = JP_Pi - AngGnomAtab
 
             End If
 
@@ -229,7 +229,7 @@ Partial Public Class FrmCentreInaccessible
 
             ' *** Balayage de m pour tous les mois de l'année ***
 
-            AngleP = AngGnomAtab + JP_DECE * 0.01570796326794895
+            AngleP = AngGnomAtab + JP_DECE * JP_GR
 
             ' The factor 0.0157079… is π/200 rad, one grad per unit of JP_DECE. The radius along
             ' the hour line is then DistPointCentreProjStyleinac · tan(AngleP) + Lv.
@@ -301,7 +301,7 @@ Partial Public Class FrmCentreInaccessible
 
             End If
 
-            AngleP = AngGnomAtab + JP_JAN_NOV * 0.01570796326794895
+            AngleP = AngGnomAtab + JP_JAN_NOV * JP_GR
 
             RayonCirconférence = DistPointCentreProjStyleinac * Math.Tan(AngleP) + Lv
 
@@ -362,7 +362,7 @@ Partial Public Class FrmCentreInaccessible
 
             End If
 
-            AngleP = AngGnomAtab + JP_FEV_OCT * 0.01570796326794895
+            AngleP = AngGnomAtab + JP_FEV_OCT * JP_GR
 
 
             RayonCirconférence = DistPointCentreProjStyleinac * Math.Tan(AngleP) + Lv
@@ -422,7 +422,7 @@ Partial Public Class FrmCentreInaccessible
 
             ' Equinoxe Automne
 
-            AngleP = AngGnomAtab + JP_MAR_SEP * 0.01570796326794895
+            AngleP = AngGnomAtab + JP_MAR_SEP * JP_GR
 
 
             RayonCirconférence = DistPointCentreProjStyleinac * Math.Tan(AngleP) + Lv
@@ -482,7 +482,7 @@ Partial Public Class FrmCentreInaccessible
 
             End If
 
-            AngleP = AngGnomAtab + JP_AVR_AOU * 0.01570796326794895
+            AngleP = AngGnomAtab + JP_AVR_AOU * JP_GR
 
             RayonCirconférence = DistPointCentreProjStyleinac * Math.Tan(AngleP) + Lv
 
@@ -543,7 +543,7 @@ Partial Public Class FrmCentreInaccessible
 
             End If
 
-            AngleP = AngGnomAtab + JP_MAI_JUIL * 0.01570796326794895
+            AngleP = AngGnomAtab + JP_MAI_JUIL * JP_GR
 
             RayonCirconférence = DistPointCentreProjStyleinac * Math.Tan(AngleP) + Lv
 
@@ -604,7 +604,7 @@ Partial Public Class FrmCentreInaccessible
 
             ' Solstice d'Eté
 
-            AngleP = AngGnomAtab + JP_JUIN * 0.01570796326794895
+            AngleP = AngGnomAtab + JP_JUIN * JP_GR
 
             RayonCirconférence = DistPointCentreProjStyleinac * Math.Tan(AngleP) + Lv
 

@@ -25,9 +25,9 @@ Partial Public Class FrmCentreInaccessible
         ReDim HLeg(upHleg)                                              ' du tableau des
         ' HeureDemandée is a shared field converted in place, so it must hold radians on entry and
         ' holds degrees afterwards. A second call without resetting it would scale it again.
-        HeureDemandée = HeureDemandée * (180 / 3.14159265358979)        ' heures légales.
+        HeureDemandée = HeureDemandée * (180 / JP_Pi)        ' heures légales.
 
-        Dim LgCorDeg As Double = LgCor * (180 / 3.14159265358979)
+        Dim LgCorDeg As Double = LgCor * (180 / JP_Pi)
 
         For ligne = 1 To upEqTpHL
 
@@ -62,13 +62,13 @@ Partial Public Class FrmCentreInaccessible
             ' est positive.
 
             ' Longitude and LgCor are in radians, so the 10° limit is written in radians.
-            If Math.Abs(Longitude) <= 10 * 3.14159265358979 / 180 Then
+            If Math.Abs(Longitude) <= 10 * JP_Pi / 180 Then
                 Result = (EstOuest) + LgCorDeg              ' Conversion de la valeur de EstOuest
                 HoAnOM = HeureDemandée - Result             ' Calcul de l'Heure Angulaire Omogramme
             End If
             ' Above 10°, Result is not recomputed, so the sign tests below see its value from the
             ' previous row, or 0 on the first row.
-            If Math.Abs(Longitude) > 10 * 3.14159265358979 / 180 Then
+            If Math.Abs(Longitude) > 10 * JP_Pi / 180 Then
                 HoAnOM = HeureDemandée - EstOuest
             End If
 
@@ -126,7 +126,7 @@ Partial Public Class FrmCentreInaccessible
             DeclOM2HL = DeclOM2HL * cMaE
 
             ' Calcul de coTangente Horaire Anglaire :
-            CotAnHo = 1 / Math.Tan(HoAnOM * (3.14159265358979 / 180))
+            CotAnHo = 1 / Math.Tan(HoAnOM * (JP_Pi / 180))
 
             ' Calcul de la Tangente de l'Azimuth :                     
             TanAtab = CosLat / (cosDec * CotAnHo + SinDec * SinLat)
@@ -134,7 +134,7 @@ Partial Public Class FrmCentreInaccessible
             ' Calcul de l'Azimuth :                     
             Atab = Math.Atan(TanAtab)
             ' Azimuth is a form-level field, read by the EpsilonS test below.
-            Azimuth = 3.14159265358979 - Atab
+            Azimuth = JP_Pi - Atab
             HLeg(ligne).P = Atab
 
             ' Calcul de l'azimuth du sous-style
@@ -150,7 +150,7 @@ Partial Public Class FrmCentreInaccessible
             ' Abs of Atan gives 0 to 90°. When the style direction and the azimuth differ by a
             ' quarter turn or more, the supplement is taken so the angle can exceed 90°. If Ys is
             ' 0, Ls / Ys is Infinity and EpsilonS becomes 90°.
-            If Math.Abs(PosStyleRécup - Azimuth) >= 3.14159265358979 / 2 Then EpsilonS = 3.14159265358979 - EpsilonS
+            If Math.Abs(PosStyleRécup - Azimuth) >= JP_Pi / 2 Then EpsilonS = JP_Pi - EpsilonS
 
             ' Selon la Position du centre par rapport au centre de la table :
             If CentrePosition = 2 Then abCENTREposition2()
@@ -186,7 +186,7 @@ Partial Public Class FrmCentreInaccessible
             End If
 
             ' The declination is added here, while the north-east routine subtracts it.
-            H = (EpsilonS) + (DeclOM2HL * (3.14159265358979 / 180))
+            H = (EpsilonS) + (DeclOM2HL * (JP_Pi / 180))
 
             ' Calcul de la Sous-tangente-ombre correspondant à l'heure légale
             XMA = Ls * Math.Tan(H) + Ys
@@ -263,9 +263,9 @@ Partial Public Class FrmCentreInaccessible
         upHleg = upEqTpHL                                               ' Redimensionnement
         ReDim HLeg(upHleg)                                              ' du tableau des
         ' Converted in place as in the south-facing routine: radians on entry, degrees afterwards.
-        HeureDemandée = HeureDemandée * (180 / 3.14159265358979)        ' heures légales.
+        HeureDemandée = HeureDemandée * (180 / JP_Pi)        ' heures légales.
 
-        Dim LgCorDeg As Double = LgCor * (180 / 3.14159265358979)
+        Dim LgCorDeg As Double = LgCor * (180 / JP_Pi)
 
         For ligne = 1 To upEqTpHL
 
@@ -291,11 +291,11 @@ Partial Public Class FrmCentreInaccessible
             ' "-" alors la valeur de la longitude est négative. Sinon la valeur de la longitude
             ' est positive.
 
-            If Math.Abs(Longitude) <= 10 * 3.14159265358979 / 180 Then
+            If Math.Abs(Longitude) <= 10 * JP_Pi / 180 Then
                 Result = (EstOuest) + LgCorDeg              ' Conversion de la valeur de EstOuest
                 HoAnOM = HeureDemandée - Result             ' Calcul de l'Heure Angulaire Omogramme
             End If
-            If Math.Abs(Longitude) > 10 * 3.14159265358979 / 180 Then
+            If Math.Abs(Longitude) > 10 * JP_Pi / 180 Then
                 HoAnOM = HeureDemandée - EstOuest
             End If
 
@@ -345,7 +345,7 @@ Partial Public Class FrmCentreInaccessible
             DeclOM2HL = DeclOM2HL * cMaE
 
             ' Calcul de coTangente Horaire Anglaire :
-            CotAnHo = 1 / Math.Tan(HoAnOM * (3.14159265358979 / 180))
+            CotAnHo = 1 / Math.Tan(HoAnOM * (JP_Pi / 180))
 
             ' Calcul de la Tangente de l'Azimuth :                     
             TanAtab = CosLat / (cosDec * CotAnHo + SinDec * SinLat)
@@ -356,7 +356,7 @@ Partial Public Class FrmCentreInaccessible
             ' Math.Atan returns between −π/2 and π/2, and a negative angle is moved up by half a
             ' turn. When Atab is exactly 0 neither line runs, and Azimuth keeps its previous
             ' value.
-            If Atab < 0 Then Atab = Atab + 3.14159265358979 : Azimuth = 3.14159265358979 + Atab
+            If Atab < 0 Then Atab = Atab + JP_Pi : Azimuth = JP_Pi + Atab
             If Atab > 0 Then Azimuth = Atab
             HLeg(ligne).P = Atab
 
@@ -370,7 +370,7 @@ Partial Public Class FrmCentreInaccessible
             ' Calcul du nouveau style
             Ls = Math.Sqrt(((Math.Abs(Xs)) ^ 2) + (StyleDroitinac ^ 2)) ' Ls est la longueur du nouveau style 
             EpsilonS = Math.Abs(Math.Atan(Ls / Ys))                       ' EpsilonS est l'angle du nouveau style avec l'horizontale
-            If Math.Abs(PosStyleRécup - Azimuth) >= 3.14159265358979 / 2 Then EpsilonS = 3.14159265358979 - EpsilonS
+            If Math.Abs(PosStyleRécup - Azimuth) >= JP_Pi / 2 Then EpsilonS = JP_Pi - EpsilonS
 
             ' Selon la Position du centre par rapport au centre de la table :
             If CentrePosition = 1 Then abCENTREposition1()
@@ -404,7 +404,7 @@ Partial Public Class FrmCentreInaccessible
             End If
 
             ' The declination is subtracted here, while the south-facing routine adds it.
-            H = (EpsilonS) - (DeclOM2HL * (3.14159265358979 / 180))
+            H = (EpsilonS) - (DeclOM2HL * (JP_Pi / 180))
 
             ' Calcul de la Sous-tangente-ombre correspondant à l'heure légale
             XMA = Ls * Math.Tan(H) + Ys

@@ -26,13 +26,13 @@ Partial Public Class FrmCentreInaccessible
 
         ' Converts the requested hour from radians to degrees in place, so the field stays in
         ' degrees after this call.
-        HeureDemandée = HeureDemandée * 57.29577951308238
+        HeureDemandée = HeureDemandée * JP_RDD
 
         Dim Path1 As Double
 
         Dim CorPostiveOu As Boolean
 
-        Path1 = LgCor * 57.29577951308238
+        Path1 = LgCor * JP_RDD
 
         For ii = 1 To upEqTpHL
             ' EqCorrection is read as minutes then seconds. Length 6 puts the minutes in
@@ -161,7 +161,7 @@ Partial Public Class FrmCentreInaccessible
             'A partir de la loxodromique n°5, calcul des composantes du gnomon
 
             ' Calcul du coefficient de directionS ( LmEp/ LmAp =Pab ) de la tangeante au point Tab
-            CotAnHo = 1 / Math.Tan(AngleHoraire * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(AngleHoraire * JP_DDR)
             ' At an hour angle of 0, CotAnHo is infinite and TanAtab becomes 0, so the noon line
             ' gets Atab = 0.
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
@@ -170,13 +170,13 @@ Partial Public Class FrmCentreInaccessible
             ' Atan returns a value in (-π/2, π/2). A positive result is moved half a turn down, so
             ' Atab ends in (-π, 0].
             If Atab > 0 Then
-                Atab = -(3.14159265358979 - Atab)
+                Atab = -(JP_Pi - Atab)
             End If
 
             If Atab >= 0 Then
-                Azimuth = 3.14159265358979 + Atab
+                Azimuth = JP_Pi + Atab
             Else
-                Azimuth = 2 * 3.14159265358979 + Atab
+                Azimuth = 2 * JP_Pi + Atab
             End If
 
             'Azimuth TaBord
@@ -194,8 +194,8 @@ Partial Public Class FrmCentreInaccessible
             'fausse position du point D
 
             '-----------
-            If Math.Abs(PosStyleRécup - Azimuth) >= 1.570796326794895 Then
-                ouDD = 3.14159265358979 - ouDD
+            If Math.Abs(PosStyleRécup - Azimuth) >= JP_90 Then
+                ouDD = JP_Pi - ouDD
             End If
             '-----------
 
@@ -252,7 +252,7 @@ Partial Public Class FrmCentreInaccessible
                 EqTpHL(ii).YPi = 0
             End If
 
-            Tauxalpha = ouDD - (DéclinaisonJour * 0.017453292519943278)
+            Tauxalpha = ouDD - (DéclinaisonJour * JP_DDR)
             st = (sab * (Math.Tan(Tauxalpha))) + (ouOD)   'voir Cahier n°6 page 44
             Ste = st - mnOP   'longueur mnSt
 

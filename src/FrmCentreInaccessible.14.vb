@@ -15,7 +15,7 @@ Partial Class FrmCentreInaccessible
         Dim signehh As Boolean, signebr As Boolean, signehh1 As Boolean, signebr1 As Boolean, DpHPhh As Double, DpHPbr As Double, DpEAhh As Double, DpEAbr As Double
         ' The literal 1500 used for rounding and for HeureDemandée must stay equal to this step.
         Const IncrementCoord As Double = 1500
-        Const Pi As Double = 3.14159265358979
+        Const Pi As Double = JP_Pi
         TableauHeuresLégales()
         MiseAjourDuTableauHeuresLégales()
 

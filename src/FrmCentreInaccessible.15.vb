@@ -153,7 +153,7 @@ Partial Public Class FrmCentreInaccessible
                 Dcl = Dcl * cMaE
 
                 '        Calculs des Coordonnees des extremites des heures legales
-                CotAnHo = 1 / Math.Tan(HeureCorrigée * 0.017453292519943278)
+                CotAnHo = 1 / Math.Tan(HeureCorrigée * JP_DDR)
                 TanAtab = (CosLat) / (CosDec * CotAnHo + SinDec * SinLat)
                 Atab = Math.Atan(TanAtab)
 
@@ -161,7 +161,7 @@ Partial Public Class FrmCentreInaccessible
                 ' π, so Atab never ends positive. For example, 0.5 becomes -2.6416 and Azimuth
                 ' 5.7832.
                 If Atab > 0 Then
-                    Atab = -(3.14159265358979 - Atab)
+                    Atab = -(JP_Pi - Atab)
                     Azimuth = JP_Pi - Atab
                 End If
                 If Atab > 0 Then Azimuth = Atab
@@ -366,12 +366,12 @@ Partial Public Class FrmCentreInaccessible
                 Dcl = Dcl * cMaE
 
                 '        Calculs des Coordonnees des extremites des heures legales
-                CotAnHo = 1 / Math.Tan(HeureCorrigée * 0.017453292519943278)
+                CotAnHo = 1 / Math.Tan(HeureCorrigée * JP_DDR)
                 TanAtab = (CosLat) / (CosDec * CotAnHo + SinDec * SinLat)
                 Atab = Math.Atan(TanAtab)
 
                 If Atab > 0 Then
-                    Atab = -(3.14159265358979 - Atab)
+                    Atab = -(JP_Pi - Atab)
                     Azimuth = JP_Pi - Atab
                 End If
                 If Atab > 0 Then Azimuth = Atab
@@ -511,12 +511,12 @@ Partial Public Class FrmCentreInaccessible
 
             '        Calcul de l'Hauteur d'Heures
             '        Calculs des Coordonnees des extremites des heures legales
-            CotAnHo = 1 / Math.Tan(HeureCorrigée * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(HeureCorrigée * JP_DDR)
             TanAtab = (CosLat) / (CosDec * CotAnHo + SinDec * SinLat)
             Atab = Math.Atan(TanAtab)
 
             If Atab > 0 Then
-                Atab = -(3.14159265358979 - Atab)
+                Atab = -(JP_Pi - Atab)
                 Azimuth = JP_Pi - Atab
             End If
             If Atab > 0 Then Azimuth = Atab

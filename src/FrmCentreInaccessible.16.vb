@@ -16,13 +16,13 @@ Partial Public Class FrmCentreInaccessible
         Dim i, j As Integer
 
         ' Each declination parameter is multiplied by π/200, giving radians for Math.Tan.
-        DecliDec = JP_DECE * 0.01570796326794895
-        DecliJanNov = JP_JAN_NOV * 0.01570796326794895
-        DecliFevOct = JP_FEV_OCT * 0.01570796326794895
-        DecliMarSep = JP_MAR_SEP * 0.01570796326794895
-        DecliAvrAou = JP_AVR_AOU * 0.01570796326794895
-        DecliMaiJuil = JP_MAI_JUIL * 0.01570796326794895
-        DecliJuin = JP_JUIN * 0.01570796326794895
+        DecliDec = JP_DECE * JP_GR
+        DecliJanNov = JP_JAN_NOV * JP_GR
+        DecliFevOct = JP_FEV_OCT * JP_GR
+        DecliMarSep = JP_MAR_SEP * JP_GR
+        DecliAvrAou = JP_AVR_AOU * JP_GR
+        DecliMaiJuil = JP_MAI_JUIL * JP_GR
+        DecliJuin = JP_JUIN * JP_GR
         Dim LongitudeDeg As Double = Longitude * JP_RDD
 
         TanLat = System.Math.Tan(RécupLat)
@@ -354,7 +354,7 @@ Partial Public Class FrmCentreInaccessible
 
         TanLat = System.Math.Tan(RécupLat)
         ' The sweep starts at -Epsilon. 188 steps of π/720 (0.25°) span 47°.
-        DecliInitiale = -Epsilon * 0.01570796326794895
+        DecliInitiale = -Epsilon * JP_GR
 
         ' At or below 58, only the first and last visible point of each line are kept. Above 58,
         ' every sample is kept so the line can be drawn as a curve.
@@ -365,7 +365,7 @@ Partial Public Class FrmCentreInaccessible
                 For i = 0 To 188
                     DecliTempo = DecliInitiale + i * 0.0043633231299858195
                     ' The last sample is pinned to +Epsilon instead of using the accumulated step.
-                    If i = 188 Then DecliTempo = Epsilon * 0.01570796326794895
+                    If i = 188 Then DecliTempo = Epsilon * JP_GR
                     CosAnho = TanLat * Math.Tan(DecliTempo) 'E.E.1.
                     AuxLever = Math.Acos(CosAnho) * JP_RDD 'E.E.2.
                     AuxCoucher = 360 - (Math.Acos(CosAnho) * JP_RDD) 'E.E.3.
@@ -502,7 +502,7 @@ Partial Public Class FrmCentreInaccessible
                 For i = 0 To 188
 
                     DecliTempo = DecliInitiale + i * 0.0043633231299858195
-                    If i = 188 Then DecliTempo = Epsilon * 0.01570796326794895
+                    If i = 188 Then DecliTempo = Epsilon * JP_GR
                     CosAnho = TanLat * Math.Tan(DecliTempo) 'E.E.1.
                     AuxLever = Math.Acos(CosAnho) * JP_RDD 'E.E.2.
                     AuxCoucher = 360 - (Math.Acos(CosAnho) * JP_RDD) 'E.E.3.

@@ -33,7 +33,7 @@ Partial Public Class FrmCentreInaccessible
         Lat = RécupLat
         TanLat = Math.Tan(Lat)
         ' Epsilon is scaled by π/200, so it is read in grads. The sweep starts at -Epsilon.
-        DecliRad = -Epsilon * (3.14159265358979 / 200)
+        DecliRad = -Epsilon * (JP_Pi / 200)
 
         If ValLATITUDE <= 58 Then
 
@@ -49,7 +49,7 @@ Partial Public Class FrmCentreInaccessible
                     ' The last step is pinned to +Epsilon, so the sweep ends there however far 188
                     ' steps of HOEnt would reach.
                     If H = 188 Then
-                        Ht = Epsilon * (3.14159265358979 / 200)
+                        Ht = Epsilon * (JP_Pi / 200)
                     End If
 
                     ' Math.Acos returns NaN when |CosAnho| exceeds 1, and the NaN carries through
@@ -80,12 +80,12 @@ Partial Public Class FrmCentreInaccessible
                     ' For example, Lt > π and Atab = -0.3 give Origine = π, and both values end at
                     ' π - 0.3.
                     If Atab >= 0 Then Origine = 0
-                    If Atab < 0 Then Origine = 3.14159265358979
-                    If Lt > 3.14159265358979 And Atab > 0 Then Origine = 3.14159265358979
+                    If Atab < 0 Then Origine = JP_Pi
+                    If Lt > JP_Pi And Atab > 0 Then Origine = JP_Pi
                     Gisement = Origine + Atab
-                    If Atab < 0 Then Atab += 3.14159265358979
+                    If Atab < 0 Then Atab += JP_Pi
 
-                    If Lt > 3.14159265358979 And Atab > 0 And Atab < 3.14159265358979 / 2 Then Atab += 3.14159265358979
+                    If Lt > JP_Pi And Atab > 0 And Atab < JP_Pi / 2 Then Atab += JP_Pi
 
                     ChainA = AtSst - Atab
                     ChainB = SousStyleinac * Math.Sin(ChainA)
@@ -99,7 +99,7 @@ Partial Public Class FrmCentreInaccessible
 
                     ' Beyond a quarter turn from the style position, ChainE is reflected to π -
                     ' ChainE, which lies in [π/2, π].
-                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
+                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= JP_Pi / 2 Then ChainE = JP_Pi - ChainE
 
                     L6 = ChainE - Ht
 
@@ -196,7 +196,7 @@ Partial Public Class FrmCentreInaccessible
 
                     Ht = DecliRad + (HOEnt / 60) * JP_DDR * H
                     If H = 188 Then
-                        Ht = Epsilon * (3.14159265358979 / 200)
+                        Ht = Epsilon * (JP_Pi / 200)
                     End If
 
                     CosAnho = TanLat * Math.Tan(Ht)
@@ -214,12 +214,12 @@ Partial Public Class FrmCentreInaccessible
                     Atab = Math.Atan(TanAtab)
 
                     If Atab >= 0 Then Origine = 0
-                    If Atab < 0 Then Origine = 3.14159265358979
-                    If Lt > 3.14159265358979 And Atab > 0 Then Origine = 3.14159265358979
+                    If Atab < 0 Then Origine = JP_Pi
+                    If Lt > JP_Pi And Atab > 0 Then Origine = JP_Pi
                     Gisement = Origine + Atab
-                    If Atab < 0 Then Atab += 3.14159265358979
+                    If Atab < 0 Then Atab += JP_Pi
 
-                    If Lt > 3.14159265358979 And Atab > 0 And Atab < 3.14159265358979 / 2 Then Atab += 3.14159265358979
+                    If Lt > JP_Pi And Atab > 0 And Atab < JP_Pi / 2 Then Atab += JP_Pi
 
                     ChainA = AtSst - Atab
                     ChainB = SousStyleinac * Math.Sin(ChainA)
@@ -227,7 +227,7 @@ Partial Public Class FrmCentreInaccessible
                     ChainC = Math.Sqrt(Math.Abs(ChainB) ^ 2 + StyleDroitinac ^ 2)
                     ChainE = Math.Abs(Math.Atan(ChainC / ChainD))
 
-                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
+                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= JP_Pi / 2 Then ChainE = JP_Pi - ChainE
 
                     L6 = ChainE - Ht
 
@@ -300,7 +300,7 @@ Partial Public Class FrmCentreInaccessible
 
         Lat = RécupLat
         TanLat = Math.Tan(Lat)
-        DecliRad = -Epsilon * (3.14159265358979 / 200)
+        DecliRad = -Epsilon * (JP_Pi / 200)
 
         If ValLATITUDE <= 58 Then
 
@@ -314,7 +314,7 @@ Partial Public Class FrmCentreInaccessible
 
                     Ht = DecliRad + (HOEnt / 60) * JP_DDR * H
                     If H = 188 Then
-                        Ht = Epsilon * (3.14159265358979 / 200)
+                        Ht = Epsilon * (JP_Pi / 200)
                     End If
 
                     CosAnho = TanLat * Math.Tan(Ht)
@@ -345,7 +345,7 @@ Partial Public Class FrmCentreInaccessible
                     ChainC = Math.Sqrt(Math.Abs(ChainB) ^ 2 + StyleDroitinac ^ 2)
                     ChainE = Math.Abs(Math.Atan(ChainC / ChainD))
 
-                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
+                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= JP_Pi / 2 Then ChainE = JP_Pi - ChainE
 
                     L6 = ChainE + Ht
 
@@ -450,7 +450,7 @@ Partial Public Class FrmCentreInaccessible
 
                     Ht = DecliRad + (HOEnt / 60) * JP_DDR * H
                     If H = 188 Then
-                        Ht = Epsilon * (3.14159265358979 / 200)
+                        Ht = Epsilon * (JP_Pi / 200)
                     End If
 
                     CosAnho = TanLat * Math.Tan(Ht)
@@ -478,7 +478,7 @@ Partial Public Class FrmCentreInaccessible
                     ChainC = Math.Sqrt(Math.Abs(ChainB) ^ 2 + StyleDroitinac ^ 2)
                     ChainE = Math.Abs(Math.Atan(ChainC / ChainD))
 
-                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
+                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= JP_Pi / 2 Then ChainE = JP_Pi - ChainE
 
                     L6 = ChainE + Ht
 
@@ -564,10 +564,10 @@ Partial Public Class FrmCentreInaccessible
         '****************************************************************
         Lat = RécupLat
         TanLat = Math.Tan(Lat)
-        DecliRad = -Epsilon * (3.14159265358979 / 200)
+        DecliRad = -Epsilon * (JP_Pi / 200)
         ' Each step resets Origine below, except when Lt is exactly π with Atab < 0, or Atab is
         ' NaN; in those cases the previous value stays.
-        Origine = 3.14159265358979
+        Origine = JP_Pi
         '***************************************************************************************************
         If Lat * JP_RDD <= 58 Then
 
@@ -581,7 +581,7 @@ Partial Public Class FrmCentreInaccessible
 
                     Ht = DecliRad + (HOEnt / 60) * JP_DDR * H
                     If H = 188 Then
-                        Ht = Epsilon * (3.14159265358979 / 200)
+                        Ht = Epsilon * (JP_Pi / 200)
                     End If
 
                     CosAnho = TanLat * Math.Tan(Ht)
@@ -602,14 +602,14 @@ Partial Public Class FrmCentreInaccessible
 
                     ' When Lt ≤ π, Atab ends in [0, π); when Lt > π, it ends in (-π, 0]. For
                     ' example, Atab = 0.4 with Lt > π gives Gisement π + 0.4 and Atab 0.4 - π.
-                    If Lt < 3.14159265358979 And Atab < 0 Then Origine = 3.14159265358979
-                    If Lt > 3.14159265358979 And Atab < 0 Then Origine = 2 * 3.14159265358979
-                    If Atab >= 0 Then Origine = 3.14159265358979
+                    If Lt < JP_Pi And Atab < 0 Then Origine = JP_Pi
+                    If Lt > JP_Pi And Atab < 0 Then Origine = 2 * JP_Pi
+                    If Atab >= 0 Then Origine = JP_Pi
 
                     Gisement = Origine + Atab
 
-                    If Atab > 0 Then Atab = -(3.14159265358979 - Atab)
-                    If Lt <= 3.14159265358979 And Atab < 0 Then Atab += 3.14159265358979
+                    If Atab > 0 Then Atab = -(JP_Pi - Atab)
+                    If Lt <= JP_Pi And Atab < 0 Then Atab += JP_Pi
 
                     LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement))
 
@@ -619,7 +619,7 @@ Partial Public Class FrmCentreInaccessible
                     ChainC = Math.Sqrt(Math.Abs(ChainB) ^ 2 + StyleDroitinac ^ 2)
                     ChainE = Math.Abs(Math.Atan(ChainC / ChainD))
 
-                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
+                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= JP_Pi / 2 Then ChainE = JP_Pi - ChainE
 
                     L6 = ChainE - Ht
 
@@ -719,7 +719,7 @@ Partial Public Class FrmCentreInaccessible
 
                     Ht = DecliRad + (HOEnt / 60) * JP_DDR * H
                     If H = 188 Then
-                        Ht = Epsilon * (3.14159265358979 / 200)
+                        Ht = Epsilon * (JP_Pi / 200)
                     End If
 
                     CosAnho = TanLat * Math.Tan(Ht)
@@ -737,14 +737,14 @@ Partial Public Class FrmCentreInaccessible
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                     Atab = Math.Atan(TanAtab)
 
-                    If Lt < 3.14159265358979 And Atab < 0 Then Origine = 3.14159265358979
-                    If Lt > 3.14159265358979 And Atab < 0 Then Origine = 2 * 3.14159265358979
-                    If Atab >= 0 Then Origine = 3.14159265358979
+                    If Lt < JP_Pi And Atab < 0 Then Origine = JP_Pi
+                    If Lt > JP_Pi And Atab < 0 Then Origine = 2 * JP_Pi
+                    If Atab >= 0 Then Origine = JP_Pi
 
                     Gisement = Origine + Atab
 
-                    If Atab > 0 Then Atab = -(3.14159265358979 - Atab)
-                    If Lt <= 3.14159265358979 And Atab < 0 Then Atab += 3.14159265358979
+                    If Atab > 0 Then Atab = -(JP_Pi - Atab)
+                    If Lt <= JP_Pi And Atab < 0 Then Atab += JP_Pi
 
                     LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement))
 
@@ -754,7 +754,7 @@ Partial Public Class FrmCentreInaccessible
                     ChainC = Math.Sqrt(Math.Abs(ChainB) ^ 2 + StyleDroitinac ^ 2)
                     ChainE = Math.Abs(Math.Atan(ChainC / ChainD))
 
-                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= 3.14159265358979 / 2 Then ChainE = 3.14159265358979 - ChainE
+                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= JP_Pi / 2 Then ChainE = JP_Pi - ChainE
 
                     L6 = ChainE - Ht
 

@@ -6,7 +6,7 @@ Partial Public Class FrmCentreInaccessible
     ''' sample starts the line and the last one before a limit ends it.
     ''' </summary>
     Private Sub NORDestHeuresBABYLONIQUES()
-        Const PI As Double = 3.14159265358979
+        Const PI As Double = JP_Pi
         Dim Atabmax As Double
         Dim Atabmin As Double
         Dim Zone As Integer
@@ -167,7 +167,7 @@ Partial Public Class FrmCentreInaccessible
     ''' declination is subtracted instead of added.
     ''' </summary>
     Private Sub NORDestHeuresBABYLONIQUESest()
-        Const PI As Double = 3.14159265358979
+        Const PI As Double = JP_Pi
         Dim Atabmax As Double
         Dim Atabmin As Double
         Dim Zone As Integer
@@ -295,7 +295,7 @@ Partial Public Class FrmCentreInaccessible
     ''' zones and bearings past PI.
     ''' </summary>
     Private Sub NORDouestHeuresBABYLONIQUES()
-        Const PI As Double = 3.14159265358979
+        Const PI As Double = JP_Pi
         Dim Atabmin As Double
         Dim Atabmax As Double
         Dim Zone As Integer
@@ -481,7 +481,7 @@ Partial Public Class FrmCentreInaccessible
     ''' outside the form-level LGminRad..LGmaxRad are dropped.
     ''' </summary>
     Private Sub NORDouestHeuresBABYLONIQUESouest()
-        Const PI As Double = 3.14159265358979
+        Const PI As Double = JP_Pi
         Dim Atabmax As Double
         Dim Atabmin As Double
         Dim Zone As Integer

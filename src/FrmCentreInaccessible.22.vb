@@ -67,7 +67,7 @@ Partial Public Class FrmCentreInaccessible
             Latitude1 = LgReduite / 100
             Heure = Int(((Latitude1 - Int((Latitude1 / 15)) * 15) * 4)) * 0.25 + Int((Latitude1 / 15)) * 15
             ' 0.0174532925 is π/180.
-            AABB(i).HrcRad = Heure * 0.017453292519943278
+            AABB(i).HrcRad = Heure * JP_DDR
             AABB(i).H = CSng(Heure / 15) 'Mémorisation pour diviser la table des azimuths
             If flagGreenwich Then
                 If frmParamCadran.lblEstOuest.Text = "Est" Then
@@ -99,29 +99,29 @@ Partial Public Class FrmCentreInaccessible
             End If
 
             ' Near 0° and 180° the cotangent grows without bound and TanAtab tends to zero.
-            CotAnHo = 1 / Tan(Heure * 0.017453292519943278)
+            CotAnHo = 1 / Tan(Heure * JP_DDR)
             'Cas d'une table définie par rapport au Méridien de Greenwich:
             If flagGreenwich Then
                 ' EpsiGrw shifts the hour angle one way for an eastern longitude and the other way
                 ' for a western one.
-                If frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Tan(Heure * 0.017453292519943278 + EpsiGrw)
-                If frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Tan(Heure * 0.017453292519943278 - EpsiGrw)
+                If frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Tan(Heure * JP_DDR + EpsiGrw)
+                If frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Tan(Heure * JP_DDR - EpsiGrw)
             End If
             TanAtab = (CosLat / ((CosDec * CotAnHo) + (SinDec * SinLat)))
             Atab = (-Atan(TanAtab))
             ' Atan returns only -π/2..π/2, so Origine puts Azimuth back in its quadrant, chosen
             ' from the half turn (below or above 180°) and the sign of Atab.
-            If Latitude1 < 180 And Atab < 0 Then Origine = 6.28318530717958
-            If Latitude1 <= 180 And Atab >= 0 Then Origine = 3.14159265358979
-            If Latitude1 > 180 And Atab < 0 Then Origine = 3.14159265358979
+            If Latitude1 < 180 And Atab < 0 Then Origine = jp_360
+            If Latitude1 <= 180 And Atab >= 0 Then Origine = JP_Pi
+            If Latitude1 > 180 And Atab < 0 Then Origine = JP_Pi
             If Latitude1 > 180 And Atab >= 0 Then Origine = 0
             Azimuth = Origine + Atab
             'Changement de Repère
             Atab = (-Atab)
             ' Depends only on Déclinaison and Latitude, so it is the same on every pass.
             AtSst = Atan(Sin(Déclinaison) / Tan(Latitude))
-            If Atab < 0 Then Atab += 3.14159265358979
-            If Latitude1 > 180 And Atab > 0 Then Atab += 3.14159265358979
+            If Atab < 0 Then Atab += JP_Pi
+            If Latitude1 > 180 And Atab > 0 Then Atab += JP_Pi
             JR = AtSst - Atab
             RQ = SousStyleinac * Sin(JR)
             JPD = SousStyleinac * Cos(JR)
@@ -130,7 +130,7 @@ Partial Public Class FrmCentreInaccessible
             PAD = Abs(Atan(CRM / JPD))
             ' 1.5707963 is π/2. When the azimuth is a quarter turn or more from PosStyleRécup, the
             ' supplement of PAD is used.
-            If Abs(PosStyleRécup - Azimuth) >= 1.570796326794895 Then PAD = 3.14159265358979 - PAD
+            If Abs(PosStyleRécup - Azimuth) >= JP_90 Then PAD = JP_Pi - PAD
             'Identification de la position du centre en fonction de l'orientation:
 
             If CentrePosition = 1 Then abCENTREposition1()
@@ -159,7 +159,7 @@ Partial Public Class FrmCentreInaccessible
             End If
             'Extrémité du Trait Droit représentant la DROITE de Déclinaison
             'le 22 Décembre:
-            PRQ = PAD + JP_DECE * 0.01570796326794895
+            PRQ = PAD + JP_DECE * JP_GR
             LgDroite = CRM * Tan(PRQ) + JPD
             Ecart = LgDroite - DistCentre
             ' The angle is measured from the y axis, hence sine for x and cosine for y.
@@ -178,7 +178,7 @@ Partial Public Class FrmCentreInaccessible
                 If yDroite < 0 Then AABB(i).Dec22 = "  >|x|<  " : AABB(i).xPA = 0 : AABB(i).yPA = 0
             End If
             'le 21 Janvier et le 21 Novembre:
-            PRQ = PAD + JP_JAN_NOV * 0.01570796326794895
+            PRQ = PAD + JP_JAN_NOV * JP_GR
             LgDroite = CRM * Tan(PRQ) + JPD
             Ecart = LgDroite - DistCentre
             xDroite = XcentreINAC + LgDroite * Sin(-Atab)
@@ -190,7 +190,7 @@ Partial Public Class FrmCentreInaccessible
                 If yDroite < 0 Then AABB(i).Jan21Nov = "  >|x|<  " : AABB(i).xPB = 0 : AABB(i).yPB = 0
             End If
             'le 21 Février et le 21 Octobre:
-            PRQ = PAD + JP_FEV_OCT * 0.01570796326794895
+            PRQ = PAD + JP_FEV_OCT * JP_GR
             LgDroite = CRM * Tan(PRQ) + JPD
             Ecart = LgDroite - DistCentre
             xDroite = XcentreINAC + LgDroite * Sin(-Atab)
@@ -202,7 +202,7 @@ Partial Public Class FrmCentreInaccessible
                 If yDroite < 0 Then AABB(i).Fev21Oct = "  >|x|<  " : AABB(i).xPC = 0 : AABB(i).yPC = 0
             End If
             'le 21 Mars et le 21 Septembre:
-            PRQ = PAD + JP_MAR_SEP * 0.01570796326794895
+            PRQ = PAD + JP_MAR_SEP * JP_GR
             LgDroite = CRM * Tan(PRQ) + JPD
             Ecart = LgDroite - DistCentre
             xDroite = XcentreINAC + LgDroite * Sin(-Atab)
@@ -214,7 +214,7 @@ Partial Public Class FrmCentreInaccessible
                 If yDroite < 0 Then AABB(i).Mar21Sep = "  >|x|<  " : AABB(i).xPD = 0 : AABB(i).yPD = 0
             End If
             'le 21 Avril et le 21 Août:
-            PRQ = PAD + JP_AVR_AOU * 0.01570796326794895
+            PRQ = PAD + JP_AVR_AOU * JP_GR
             LgDroite = CRM * Tan(PRQ) + JPD
             Ecart = LgDroite - DistCentre
             xDroite = XcentreINAC + LgDroite * Sin(-Atab)
@@ -226,7 +226,7 @@ Partial Public Class FrmCentreInaccessible
                 If yDroite < 0 Then AABB(i).Avr21Aou = "  >|x|<  " : AABB(i).xPE = 0 : AABB(i).yPE = 0
             End If
             'le 21 Mai et le 21 Juillet:
-            PRQ = PAD + JP_MAI_JUIL * 0.01570796326794895
+            PRQ = PAD + JP_MAI_JUIL * JP_GR
             LgDroite = CRM * Tan(PRQ) + JPD
             Ecart = LgDroite - DistCentre
             xDroite = XcentreINAC + LgDroite * Sin(-Atab)
@@ -238,7 +238,7 @@ Partial Public Class FrmCentreInaccessible
                 If yDroite < 0 Then AABB(i).Mai21Jui = "  >|x|<  " : AABB(i).xPF = 0 : AABB(i).yPF = 0
             End If
             'Le 21 Juin:
-            PRQ = PAD + JP_JUIN * 0.01570796326794895
+            PRQ = PAD + JP_JUIN * JP_GR
             LgDroite = CRM * Tan(PRQ) + JPD
             Ecart = LgDroite - DistCentre
             xDroite = XcentreINAC + LgDroite * Sin(-Atab)

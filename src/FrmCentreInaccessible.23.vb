@@ -71,7 +71,7 @@ Partial Public Class FrmCentreInaccessible
         For LingtAffich = LgMin To LgMax Step 125
             Déplacement = LingtAffich / 100
             ht = Int((Déplacement - (Int(Déplacement / 15)) * 15) * 4) * 1 / 4 + Int(Déplacement / 15) * 15
-            AABB(Hx).HrcRad = (ht) * 0.017453292519943278 : AABB(Hx).H = ht / 15
+            AABB(Hx).HrcRad = (ht) * JP_DDR : AABB(Hx).H = ht / 15
             If flagGreenwich = True Then
                 If frmParamCadran.lblEstOuest.Text = "Est" Then
                 LiAfficheG = (LingtAffich - Int(lgCorrection * 100 / 125) * 125) / 100
@@ -92,34 +92,34 @@ Partial Public Class FrmCentreInaccessible
                 If Int((ht - (Val(Tx1) * 15)) * 4) = 0 Then AABB(Hx).Heure = Tx1 + "h" : AABB(Hx).flagHeure = True Else AABB(Hx).Heure = Tx1 + "h" + Tx2 + "m" : AABB(Hx).flagHeure = False
             End If
 
-            CotAnHo = 1 / Tan(ht * 0.017453292519943278)
+            CotAnHo = 1 / Tan(ht * JP_DDR)
 
             If flagGreenwich = True Then
                 If (frmParamCadran.lblEstOuest.Text = "Est") Then
-                CotAnHo = 1 / Tan(ht * 0.017453292519943278 + EpsiGrw)
+                CotAnHo = 1 / Tan(ht * JP_DDR + EpsiGrw)
                 End If
 
                 If (frmParamCadran.lblEstOuest.Text = "Ouest") Then
-                CotAnHo = 1 / Tan(ht * 0.017453292519943278 - EpsiGrw)
+                CotAnHo = 1 / Tan(ht * JP_DDR - EpsiGrw)
                 End If
             End If
             TanAtab = CosLat / ((CosDec * CotAnHo) + (SinDec * SinLat)) : Atab = -Atan(TanAtab)
 
             If Déplacement = 180 Then
                 Atab = Atab + 0.000005
-                Origine = 3.14159265358979
+                Origine = JP_Pi
             End If
-            If Déplacement <= 180 And Atab > 0 Then Origine = 3.14159265358979
-            If Déplacement < 180 And Atab <= 0 Then Origine = 6.28318530717958
-            If Déplacement > 180 And Atab < 0 Then Origine = 3.14159265358979
+            If Déplacement <= 180 And Atab > 0 Then Origine = JP_Pi
+            If Déplacement < 180 And Atab <= 0 Then Origine = jp_360
+            If Déplacement > 180 And Atab < 0 Then Origine = JP_Pi
             If Déplacement > 180 And Atab >= 0 Then Origine = 0
 
             Azimuth = Origine + Atab
             Atab = -Atab
             AtSst = Atan(Sin(Déclinaison) / Tan(Latitude))
-            If Déplacement = 180 Then Atab = Atab + 3.14159265358979
-            If Déplacement > 180 And Atab > 0 Then Atab = -(3.14159265358979 - Atab)
-            If Déplacement <= 180 And Atab < 0 Then Atab = Atab + 3.14159265358979
+            If Déplacement = 180 Then Atab = Atab + JP_Pi
+            If Déplacement > 180 And Atab > 0 Then Atab = -(JP_Pi - Atab)
+            If Déplacement <= 180 And Atab < 0 Then Atab = Atab + JP_Pi
 
             StyleDéclinaison = AtSst - Atab
             StyleHorizontal = SousStyleinac * Sin(StyleDéclinaison)
@@ -129,8 +129,8 @@ Partial Public Class FrmCentreInaccessible
 
             btaa = Abs(Atan(StyHd / StyHo))
 
-            If Abs(PosStyleRécup - Azimuth) >= 3.14159265358979 / 2 Then
-                btaa = 3.14159265358979 - btaa
+            If Abs(PosStyleRécup - Azimuth) >= JP_Pi / 2 Then
+                btaa = JP_Pi - btaa
             End If
 
 
@@ -157,7 +157,7 @@ Partial Public Class FrmCentreInaccessible
                 AABB(Hx).Juin21 = "  >|x|<  "
             End If
             '***** Calcul des lignes déclinaisons ****
-            BétaH = btaa + (JP_DECE * 0.01570796326794895)
+            BétaH = btaa + (JP_DECE * JP_GR)
             LgDroiteHoraire = StyHd * Tan(BétaH) + StyHo
             xP = XcentreINAC + (LgDroiteHoraire * Sin(-Atab))
             yP = YcentreINAC + (LgDroiteHoraire * Cos(-Atab))
@@ -169,7 +169,7 @@ Partial Public Class FrmCentreInaccessible
                 If yP < 0 Then AABB(Hx).Dec22 = "  >|x|<  " : AABB(Hx).xPA = 0 : AABB(Hx).yPA = 0
             End If
 
-            BétaH = btaa + (JP_JAN_NOV * 0.01570796326794895)
+            BétaH = btaa + (JP_JAN_NOV * JP_GR)
             LgDroiteHoraire = StyHd * Tan(BétaH) + StyHo
             xP = XcentreINAC + (LgDroiteHoraire * Sin(-Atab))
             yP = YcentreINAC + (LgDroiteHoraire * Cos(-Atab))
@@ -181,7 +181,7 @@ Partial Public Class FrmCentreInaccessible
                 If yP < 0 Then AABB(Hx).Jan21Nov = "  >|x|<  " : AABB(Hx).xPB = 0 : AABB(Hx).yPB = 0
             End If
 
-            BétaH = btaa + (JP_FEV_OCT * 0.01570796326794895)
+            BétaH = btaa + (JP_FEV_OCT * JP_GR)
             LgDroiteHoraire = StyHd * Tan(BétaH) + StyHo
             xP = XcentreINAC + (LgDroiteHoraire * Sin(-Atab))
             yP = YcentreINAC + (LgDroiteHoraire * Cos(-Atab))
@@ -193,7 +193,7 @@ Partial Public Class FrmCentreInaccessible
                 If yP < 0 Then AABB(Hx).Fev21Oct = "  >|x|<  " : AABB(Hx).xPC = 0 : AABB(Hx).yPC = 0
             End If
 
-            BétaH = btaa + (JP_MAR_SEP * 0.01570796326794895)
+            BétaH = btaa + (JP_MAR_SEP * JP_GR)
             LgDroiteHoraire = StyHd * Tan(BétaH) + StyHo
             xP = XcentreINAC + (LgDroiteHoraire * Sin(-Atab))
             yP = YcentreINAC + (LgDroiteHoraire * Cos(-Atab))
@@ -205,7 +205,7 @@ Partial Public Class FrmCentreInaccessible
                 If yP < 0 Then AABB(Hx).Mar21Sep = "  >|x|<  " : AABB(Hx).xPD = 0 : AABB(Hx).yPD = 0
             End If
 
-            BétaH = btaa + (JP_AVR_AOU * 0.01570796326794895)
+            BétaH = btaa + (JP_AVR_AOU * JP_GR)
             LgDroiteHoraire = StyHd * Tan(BétaH) + StyHo
             xP = XcentreINAC + (LgDroiteHoraire * Sin(-Atab))
             yP = YcentreINAC + (LgDroiteHoraire * Cos(-Atab))
@@ -217,7 +217,7 @@ Partial Public Class FrmCentreInaccessible
                 If yP < 0 Then AABB(Hx).Avr21Aou = "  >|x|<  " : AABB(Hx).xPE = 0 : AABB(Hx).yPE = 0
             End If
 
-            BétaH = btaa + (JP_MAI_JUIL * 0.01570796326794895)
+            BétaH = btaa + (JP_MAI_JUIL * JP_GR)
             LgDroiteHoraire = StyHd * Tan(BétaH) + StyHo
             xP = XcentreINAC + (LgDroiteHoraire * Sin(-Atab))
             yP = YcentreINAC + (LgDroiteHoraire * Cos(-Atab))
@@ -229,7 +229,7 @@ Partial Public Class FrmCentreInaccessible
                 If yP < 0 Then AABB(Hx).Mai21Jui = "  >|x|<  " : AABB(Hx).xPF = 0 : AABB(Hx).yPF = 0
             End If
 
-            BétaH = btaa + (JP_JUIN * 0.01570796326794895)
+            BétaH = btaa + (JP_JUIN * JP_GR)
             LgDroiteHoraire = StyHd * Tan(BétaH) + StyHo
             xP = XcentreINAC + (LgDroiteHoraire * Sin(-Atab))
             yP = YcentreINAC + (LgDroiteHoraire * Cos(-Atab))
@@ -293,14 +293,14 @@ Partial Public Class FrmCentreInaccessible
 
                 DéclinaisonMTM = DéclinaisonMTM * cMaE
 
-                CotAnHo = 1 / Tan(((HeureMTM) * 0.017453292519943278))
+                CotAnHo = 1 / Tan(((HeureMTM) * JP_DDR))
                 TanAtab = CosLat / ((CosDec * CotAnHo) + (SinDec * SinLat)) : Atab = -Atan(TanAtab)
 
 
                 'Calcul de Azimuth
-                Azimuth = 3.14159265358979 - Atab
-                Gisement = Origine - (Atab * 57.29577951308238)
-                MTMinac(i).P = Gisement * 0.017453292519943278
+                Azimuth = JP_Pi - Atab
+                Gisement = Origine - (Atab * JP_RDD)
+                MTMinac(i).P = Gisement * JP_DDR
                 tmStyleDéclinaison = AtSst - Atab
                 tmStyleHorizontal = SousStyleinac * Sin(tmStyleDéclinaison)
                 tmStyleDéclinaisonx = SousStyleinac * Cos(tmStyleDéclinaison)
@@ -323,7 +323,7 @@ Partial Public Class FrmCentreInaccessible
                     MTMinac(i).Ax = "   |o|   " : MTMinac(i).Ay = "   |o|   " : MTMinac(i).Bx = "   |o|   " : MTMinac(i).By = "   |o|   " : MTMinac(i).XPi = 0 : MTMinac(i).YPi = 0
                 End If
 
-            bmv = bstm + (DéclinaisonMTM * -1 * 0.017453292519943278)
+            bmv = bstm + (DéclinaisonMTM * -1 * JP_DDR)
             Lgmv = stym * Tan(bmv) + tmStyleDéclinaisonx
             xP = XcentreINAC + (Lgmv * Sin(Atab))
             yP = YcentreINAC - (Lgmv * Cos(Atab))

@@ -66,17 +66,17 @@ Private Sub MinutesMTmSUD()
 
             ' The factor is pi/180. At A = 180 the tangent is a tiny non-zero double, so CotAnHo
             ' is huge but finite and TanAtab comes out near zero.
-            CotAnHo = 1 / Tan(A * 0.017453292519943278)
+            CotAnHo = 1 / Tan(A * JP_DDR)
 
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 
             ' Atab is kept in degrees here for Gisement and the text fields. It is recomputed in
             ' radians further down before the geometry uses it.
-            Atab = -Atan(TanAtab) * 57.29577951308238
+            Atab = -Atan(TanAtab) * JP_RDD
 
             Gisement = Origine - Atab
 
-            MinMer(I).P = Gisement * 0.017453292519943278
+            MinMer(I).P = Gisement * JP_DDR
 
             ' Conversion du Gisement en degrés sexagésimaux ou en grades
 
@@ -88,8 +88,8 @@ Private Sub MinutesMTmSUD()
                 MinMer(I).APosition = Tx1 + "°" + Tx2 + "'"
             Else
                 If flagOptDegSex = False Then
-                    ' 1.1111111111111112 is 10/9, which turns degrees into grades (400 per turn).
-                    h = (Gisement) * 1.1111111111111112#
+                    ' JP_DDG is 10/9, which turns degrees into grades (400 per turn).
+                    h = (Gisement) * JP_DDG
                     MinMer(I).APosition = Format(h, "#.00")
                 End If
             End If
@@ -115,9 +115,9 @@ Private Sub MinutesMTmSUD()
             ' From here on Atab is in radians, and this must come after the degree-based text
             ' above.
             Atab = -Atan(TanAtab)
-            ' 3.14159265358979 is pi. Azimuth is compared with GisCentreD and GisCentreA in the
+            ' JP_Pi is pi. Azimuth is compared with GisCentreD and GisCentreA in the
             ' same units, to choose the edge to clip against.
-            Azimuth = 3.14159265358979 - Atab
+            Azimuth = JP_Pi - Atab
             Alpha1 = AtSst - Atab
             BraSinAlpha = SousStyleinac * Sin(Alpha1)
             BraCosAlpha = SousStyleinac * Cos(Alpha1)
@@ -125,7 +125,7 @@ Private Sub MinutesMTmSUD()
             ' Atan of a positive ratio stays within 0 to pi/2. It is replaced by its supplement
             ' once Azimuth is at least a quarter turn (1.5708 rad) from PosStyleRécup.
             h = Abs(Atan(Hypoténuse / BraCosAlpha))
-            If Abs(PosStyleRécup - Azimuth) >= 1.570796326794895 Then h = 3.14159265358979 - h
+            If Abs(PosStyleRécup - Azimuth) >= JP_90 Then h = JP_Pi - h
 
             If CentrePosition = 2 Then abCENTREposition2()
             If CentrePosition = 3 Then abCENTREposition3()
@@ -156,7 +156,7 @@ Private Sub MinutesMTmSUD()
             End If
 
             '   Pour le Solstice d'été
-            A = (h + JP_JUIN * -1 * 0.01570796326794895)
+            A = (h + JP_JUIN * -1 * JP_GR)
             LgOmbre = Hypoténuse * Tan(A) + BraCosAlpha
             ' xPtCalc/yPtCalc keep the raw point for the on-plate tests below. xPti/yPti are the
             ' copy passed to the Trim routines, and the distance below is measured from that copy.
@@ -209,7 +209,7 @@ Private Sub MinutesMTmSUD()
 
 
             '   Pour le Solstice d'hiver
-            A = (h + JP_JAN_NOV * -1 * 0.01570796326794895)
+            A = (h + JP_JAN_NOV * -1 * JP_GR)
             LgOmbre = Hypoténuse * Tan(A) + BraCosAlpha
             xPtCalc = XcentreINAC + LgOmbre * Sin(Atab)
             yPtCalc = YcentreINAC - LgOmbre * Cos(Atab)
@@ -258,7 +258,7 @@ Private Sub MinutesMTmSUD()
 
 
             '   Pour le Solstice de février
-            A = (h + JP_FEV_OCT * -1 * 0.01570796326794895)
+            A = (h + JP_FEV_OCT * -1 * JP_GR)
             LgOmbre = Hypoténuse * Tan(A) + BraCosAlpha
             R = LgOmbre - C
             xPtCalc = XcentreINAC + LgOmbre * Sin(Atab)
@@ -309,7 +309,7 @@ Private Sub MinutesMTmSUD()
 
 
             '----------------------------------------------------------------------------------------------------------   Pour le Solstice de mars
-            A = (h + JP_MAR_SEP * -1 * 0.01570796326794895)
+            A = (h + JP_MAR_SEP * -1 * JP_GR)
             LgOmbre = Hypoténuse * Tan(A) + BraCosAlpha
             xPtCalc = XcentreINAC + LgOmbre * Sin(Atab)
             yPtCalc = YcentreINAC - LgOmbre * Cos(Atab)
@@ -359,7 +359,7 @@ Private Sub MinutesMTmSUD()
 
 
             '   Pour le Solstice d'avril
-            A = (h + JP_AVR_AOU * -1 * 0.01570796326794895)
+            A = (h + JP_AVR_AOU * -1 * JP_GR)
             LgOmbre = Hypoténuse * Tan(A) + BraCosAlpha
             xPtCalc = XcentreINAC + LgOmbre * Sin(Atab)
             yPtCalc = YcentreINAC - LgOmbre * Cos(Atab)
@@ -409,7 +409,7 @@ Private Sub MinutesMTmSUD()
 
 
             '----------------------------------------------------------------------------------------------------------   Pour le Solstice de mai
-            A = (h + JP_MAI_JUIL * -1 * 0.01570796326794895)
+            A = (h + JP_MAI_JUIL * -1 * JP_GR)
             LgOmbre = Hypoténuse * Tan(A) + BraCosAlpha
             xPtCalc = XcentreINAC + LgOmbre * Sin(Atab)
             yPtCalc = YcentreINAC - LgOmbre * Cos(Atab)
@@ -458,7 +458,7 @@ Private Sub MinutesMTmSUD()
             End If
 
             '----------------------------------------------------------------------------------------------------------   Pour le Solstice de décembres
-            A = (h + JP_DECE * -1 * 0.01570796326794895)
+            A = (h + JP_DECE * -1 * JP_GR)
             LgOmbre = Hypoténuse * Tan(A) + BraCosAlpha
             R = LgOmbre - C
             xPtCalc = XcentreINAC + LgOmbre * Sin(Atab)

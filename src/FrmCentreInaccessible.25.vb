@@ -33,9 +33,9 @@ Partial Public Class FrmCentreInaccessible
 		ReDim HLeg(upHleg)
 		' Converts the shared field from radians to degrees in place, so calling this routine a
 		' second time without resetting it would scale it again.
-		HeureDemandée = HeureDemandée * 57.29577951308238
+		HeureDemandée = HeureDemandée * JP_RDD
 
-		LgC = LgCor * 57.29577951308238
+		LgC = LgCor * JP_RDD
 		For i = 1 To upEqTpHL
 			' A six-character text gives a two-character minute field; a seven-character one gives
 			' a three-character signed field. Any other length reuses the previous row's parts.
@@ -133,11 +133,11 @@ Partial Public Class FrmCentreInaccessible
 			Dec = Dec * cMaE
 			' At HeureCorr exactly 0, the cotangent becomes infinite, so TanAtab and Atab come out
 			' 0 without an error.
-			CotAnHo = 1 / Math.Tan(HeureCorr * 0.017453292519943278)
+			CotAnHo = 1 / Math.Tan(HeureCorr * JP_DDR)
 			TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 			'UPGRADE_WARNING: La fonction Atn est maintenant utilisée avec sa contrepartie .Net, qui peut diffère des résultats. Cliquez pour plus d'informations : 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="ECLP-E08"'
 			Atab = -Math.Atan(TanAtab)
-			Azimuth = 3.14159265358979 - Atab
+			Azimuth = JP_Pi - Atab
 			HLeg(i).P = Atab
 			Sai = AtSst - Atab
 			Ndx = SousStyleinac * Math.Sin(Sai)
@@ -146,7 +146,7 @@ Partial Public Class FrmCentreInaccessible
 			' Atan folds the angle into 0 to 90 degrees. The line below restores the obtuse case
 			' when the azimuth is at least 90 degrees from PosStyleRécup.
 			Tmi = Math.Abs(Math.Atan(R2 / Y1))
-			If Math.Abs(PosStyleRécup - Azimuth) >= 1.570796326794895 Then Tmi = 3.14159265358979 - Tmi
+			If Math.Abs(PosStyleRécup - Azimuth) >= JP_90 Then Tmi = JP_Pi - Tmi
 
 			' A CentrePosition outside 1 to 8 runs none of these, so the end points keep the
 			' previous row's values.
@@ -179,7 +179,7 @@ Partial Public Class FrmCentreInaccessible
 			End If
 
 			' On this face the declination is subtracted. The south-east routine adds it.
-			s2 = Tmi + (Dec * -1 * 0.017453292519943278)
+			s2 = Tmi + (Dec * -1 * JP_DDR)
 			s = R2 * Math.Tan(s2) + Y1
 			Ep = s - DPc
 
@@ -249,9 +249,9 @@ Sortie:
 		upHleg = upEqTpHL
 
 		ReDim HLeg(upHleg)
-		HeureDemandée = HeureDemandée * 57.29577951308238
+		HeureDemandée = HeureDemandée * JP_RDD
 
-		LgC = LgCor * 57.29577951308238
+		LgC = LgCor * JP_RDD
 		For i = 1 To upEqTpHL
 			If Len(EqTpHL(i).EqCorrection) = 6 Then
 				TxC = Mid(EqTpHL(i).EqCorrection, 1, 2)
@@ -336,13 +336,13 @@ Sortie:
 			End If
 
 			Dec = Dec * cMaE
-			CotAnHo = 1 / Math.Tan(HeureCorr * 0.017453292519943278)
+			CotAnHo = 1 / Math.Tan(HeureCorr * JP_DDR)
 			TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 			'UPGRADE_WARNING: La fonction Atn est maintenant utilisée avec sa contrepartie .Net, qui peut diffère des résultats. Cliquez pour plus d'informations : 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="ECLP-E08"'
 			Atab = -Math.Atan(TanAtab)
-			If HeureCorr < 180 And Atab < 0 Then Origine = 6.28318530717958
-			If HeureCorr <= 180 And Atab >= 0 Then Origine = 3.14159265358979
-			If HeureCorr > 180 And Atab < 0 Then Origine = 3.14159265358979
+			If HeureCorr < 180 And Atab < 0 Then Origine = jp_360
+			If HeureCorr <= 180 And Atab >= 0 Then Origine = JP_Pi
+			If HeureCorr > 180 And Atab < 0 Then Origine = JP_Pi
 			If HeureCorr > 180 And Atab >= 0 Then Origine = 0
 			Azimuth = Origine + Atab
 
@@ -352,8 +352,8 @@ Sortie:
 
 			' Folds Atab into 0 to pi, then adds pi after 180 degrees of hour angle. For example,
 			' -0.3 becomes 2.84, and 2.84 at an afternoon hour becomes 5.98.
-			If Atab < 0 Then Atab = Atab + 3.14159265358979
-			If HeureCorr > 180 And Atab > 0 Then Atab = Atab + 3.14159265358979
+			If Atab < 0 Then Atab = Atab + JP_Pi
+			If HeureCorr > 180 And Atab > 0 Then Atab = Atab + JP_Pi
 
 			HLeg(i).P = Atab
 			Sai = AtSst - Atab
@@ -363,7 +363,7 @@ Sortie:
 			R2 = Math.Sqrt((Math.Abs(Ndx) ^ 2) + (StyleDroitinac ^ 2))
 			Tmi = Math.Abs(Math.Atan(R2 / Y1))
 
-			If Math.Abs(PosStyleRécup - Azimuth) >= 1.570796326794895 Then Tmi = 3.14159265358979 - Tmi
+			If Math.Abs(PosStyleRécup - Azimuth) >= JP_90 Then Tmi = JP_Pi - Tmi
 
 			If CentrePosition = 1 Then abCENTREposition1()
 			If CentrePosition = 2 Then abCENTREposition2()
@@ -393,7 +393,7 @@ Sortie:
 				EqTpHL(i).XPi = 0
 				EqTpHL(i).YPi = 0
 			End If
-			Smt = Tmi + (Dec * 0.017453292519943278)
+			Smt = Tmi + (Dec * JP_DDR)
 			s = R2 * Math.Tan(Smt) + Y1
 			Ep = s - DPc
 

@@ -30,8 +30,8 @@ Partial Public Class FrmCentreInaccessible
     ' unused.
     ReDim HLeg(upHleg)
     ' Converts HeureDemandée from radians to degrees in place, so it must hold radians on entry.
-    HeureDemandée *= 57.29577951308238 ' pour faire une translation (positive ou négative)
-    Dim Décalage = LgCor * 57.29577951308238, CorrAzimut As Double ' Correction de longitude (en degrés)(- vers l'est ; + vers l'ouest)
+    HeureDemandée *= JP_RDD ' pour faire une translation (positive ou négative)
+    Dim Décalage = LgCor * JP_RDD, CorrAzimut As Double ' Correction de longitude (en degrés)(- vers l'est ; + vers l'ouest)
     Dim Valeurnégative As Boolean
     Dim CorrEqTemps, AngleHoraireCorrigé, TanAtad, Atad As Double
     Dim CorrAngleAzimutal, AngleHoraire, Beta, Sinb, Cosb, AngleSousStylaire, Hauteurdusoleil, DenomParam, Xsst, Ysst, Gamma As Double

@@ -91,7 +91,7 @@ Partial Public Class FrmCentreInaccessible
             'heures situées avant le midi solaire(DECALAGE -LE)
 
             'Modification du 13-09-2011: ajout de la correction 'LgCor'
-            Tet = LgCor * (180 / 3.14159265358979)
+            Tet = LgCor * (180 / JP_Pi)
 
 
             For IndexEq = 1 To 48
@@ -126,11 +126,11 @@ Partial Public Class FrmCentreInaccessible
                 End If
                 ' Longitude is in radians. When its size is 10 degrees or less, LgCor, converted
                 ' to degrees, is added to the correction; beyond that only Correct2 applies.
-                If Math.Abs(Longitude) <= (10 * (3.14159265358979 / 180)) Then
+                If Math.Abs(Longitude) <= (10 * (JP_Pi / 180)) Then
                     Correct1 = Correct2 + Tet  'Modification du 13-09-2011: ajout de la correction'LgCor'
                     HA = (HeureDemandée - Correct1)
                 End If
-                If Math.Abs(Longitude) > (10 * (3.14159265358979 / 180)) Then
+                If Math.Abs(Longitude) > (10 * (JP_Pi / 180)) Then
                     HA = (HeureDemandée - Correct2)
                 End If
 
@@ -160,14 +160,14 @@ Partial Public Class FrmCentreInaccessible
 
                 ' At HA of 0 the tangent is 0 and Double division gives Infinity instead of an
                 ' exception, so TanAtab comes out 0 when CosDec is positive.
-                CotAnHo = 1 / Math.Tan(HA * (3.14159265358979 / 180))
+                CotAnHo = 1 / Math.Tan(HA * (JP_Pi / 180))
                 TanAtab = CosLat / (CosDec * CotAnHo + (SinDec * SinLat))
 
                 'Cotangente du complement de l'azimut voulu
                 Atab = -Math.Atan(TanAtab)
 
                 ' Azimuth is only used for the test against PosStyleRécup that flips R.
-                Azimuth = 3.14159265358979 - Atab 'azimut complementaire
+                Azimuth = JP_Pi - Atab 'azimut complementaire
 
                 'Le mur est orientee NNE
                 'On utilise Atab
@@ -186,8 +186,8 @@ Partial Public Class FrmCentreInaccessible
                 ' shadow angles stay reachable. A D0 of 0 gives Infinity in Double and R = pi/2.
                 R = Math.Abs(Math.Atan(GA / D0))
 
-                If (Math.Abs(PosStyleRécup - Azimuth)) >= (3.14159265358979 / 2) Then
-                    R = 3.14159265358979 - R
+                If (Math.Abs(PosStyleRécup - Azimuth)) >= (JP_Pi / 2) Then
+                    R = JP_Pi - R
                 End If
 
                 'Calcul subroutine "AZIMUT" (Coordonnées du nouveau centre : XcentreINAC ; YcentreINAC)
@@ -209,7 +209,7 @@ Partial Public Class FrmCentreInaccessible
 
                 ' The declination, after cMaE scaling, is subtracted from R in radians, so each
                 ' table row tilts the shadow angle by its own amount.
-                AngleOmbre = R + (Dec * -1 * (3.14159265358979 / 180))
+                AngleOmbre = R + (Dec * -1 * (JP_Pi / 180))
                 Ax = GA * Math.Tan(AngleOmbre) + D0
 
                 'Coordonnées du point dans le repére xPAyPA
@@ -280,7 +280,7 @@ Partial Public Class FrmCentreInaccessible
             'heures situées avant le midi solaire(DECALAGE -LE)
 
             'Modification du 13-09-2011 : ajout de la correction 'LgCor'
-            Tet = LgCor * (180 / 3.14159265358979)
+            Tet = LgCor * (180 / JP_Pi)
 
             ' This range takes row 48 a second time and gives 49 rows. The column Ii therefore
             ' runs 1 to 49, which is why these tables are sized 49 and the first two 48.
@@ -306,11 +306,11 @@ Partial Public Class FrmCentreInaccessible
                     Correct2 = -Correct2
                     EstNeg = False
                 End If
-                If Math.Abs(Longitude) <= (10 * (3.14159265358979 / 180)) Then
+                If Math.Abs(Longitude) <= (10 * (JP_Pi / 180)) Then
                     Correct1 = Correct2 + Tet  'Modification du 13-09-2011: ajout de la correction'LgCor'
                     HA = (HeureDemandée - Correct1)
                 End If
-                If Math.Abs(Longitude) > (10 * (3.14159265358979 / 180)) Then
+                If Math.Abs(Longitude) > (10 * (JP_Pi / 180)) Then
                     HA = (HeureDemandée - Correct2)
                 End If
 
@@ -336,14 +336,14 @@ Partial Public Class FrmCentreInaccessible
                 End If
                 Dec = Dec * cMaE
 
-                CotAnHo = 1 / Math.Tan(HA * (3.14159265358979 / 180))
+                CotAnHo = 1 / Math.Tan(HA * (JP_Pi / 180))
                 TanAtab = CosLat / (CosDec * CotAnHo + (SinDec * SinLat))
 
                 'Cotangente du complement de l'azimut voulu
                 Atab = -Math.Atan(TanAtab)
 
 
-                Azimuth = 3.14159265358979 - Atab 'azimut complementaire
+                Azimuth = JP_Pi - Atab 'azimut complementaire
 
                 'Le mur est orientee NNE
                 'On utilise Atab
@@ -359,8 +359,8 @@ Partial Public Class FrmCentreInaccessible
                 GA = Math.Sqrt(Math.Abs(h) ^ 2 + StyleDroitinac ^ 2)
                 R = Math.Abs(Math.Atan(GA / D0))
 
-                If (Math.Abs(PosStyleRécup - Azimuth)) >= (3.14159265358979 / 2) Then
-                    R = 3.14159265358979 - R
+                If (Math.Abs(PosStyleRécup - Azimuth)) >= (JP_Pi / 2) Then
+                    R = JP_Pi - R
                 End If
 
                 'Calcul subroutine "AZIMUT" (Coordonnées du nouveau centre : XcentreINAC ; YcentreINAC)
@@ -378,7 +378,7 @@ Partial Public Class FrmCentreInaccessible
                 'Calcul subroutine "POINT"
                 D0a = Math.Sqrt((Math.Abs(XcentreINAC - xPA) ^ 2) + (Math.Abs(YcentreINAC - yPA) ^ 2))
 
-                AngleOmbre = R + (Dec * -1 * (3.14159265358979 / 180))
+                AngleOmbre = R + (Dec * -1 * (JP_Pi / 180))
                 Ax = GA * Math.Tan(AngleOmbre) + D0
 
                 'Coordonnées du point dans le repére xPAyPA
@@ -447,26 +447,26 @@ Partial Public Class FrmCentreInaccessible
             'heures situées avant le midi solaire(LE)
 
             'Modification du 13-09-2011 : ajout de la correction 'LgCor'
-            Tet = LgCor * (180 / 3.14159265358979)
-            If Math.Abs(Longitude) <= (10 * (3.14159265358979 / 180)) Then
+            Tet = LgCor * (180 / JP_Pi)
+            If Math.Abs(Longitude) <= (10 * (JP_Pi / 180)) Then
                 ' Correct2 here is whatever the last row of the loop above left, the row 96
                 ' correction. The hour-number positions use it with the single declination set
                 ' above, not a per-row value.
                 Correct1 = Correct2 + Tet
                 HA = (HeureDemandée - Correct1)
             End If
-            If Math.Abs(Longitude) > (10 * (3.14159265358979 / 180)) Then
+            If Math.Abs(Longitude) > (10 * (JP_Pi / 180)) Then
                 HA = (HeureDemandée - Correct2)
             End If
 
 
-            CotAnHo = 1 / Math.Tan(HA * (3.14159265358979 / 180))
+            CotAnHo = 1 / Math.Tan(HA * (JP_Pi / 180))
             TanAtab = CosLat / (CosDec * CotAnHo + (SinDec * SinLat))
 
             'Cotangente du complement de l'azimut voulu
             Atab = -Math.Atan(TanAtab)
 
-            Azimuth = 3.14159265358979 - Atab 'azimut complementaire
+            Azimuth = JP_Pi - Atab 'azimut complementaire
 
             'Le mur est orientee NNE
             'On utilise Atab
@@ -482,8 +482,8 @@ Partial Public Class FrmCentreInaccessible
             GA = Math.Sqrt(Math.Abs(h) ^ 2 + StyleDroitinac ^ 2)
             R = Math.Abs(Math.Atan(GA / D0))
 
-            If (Math.Abs(PosStyleRécup - Azimuth)) >= (3.14159265358979 / 2) Then
-                R = 3.14159265358979 - R
+            If (Math.Abs(PosStyleRécup - Azimuth)) >= (JP_Pi / 2) Then
+                R = JP_Pi - R
             End If
 
             'Calcul subroutine "AZIMUT" (Coordonnées du nouveau centre : XcentreINAC ; YcentreINAC)
@@ -501,7 +501,7 @@ Partial Public Class FrmCentreInaccessible
             'Calcul subroutine "POINT"
             D0a = Math.Sqrt((Math.Abs(XcentreINAC - xPA) ^ 2) + (Math.Abs(YcentreINAC - yPA) ^ 2))
 
-            AngleOmbre = R + (Dec * -1 * (3.14159265358979 / 180))
+            AngleOmbre = R + (Dec * -1 * (JP_Pi / 180))
             Ax = GA * Math.Tan(AngleOmbre) + D0
 
             'Coordonnées du point dans le repére xPAyPA

@@ -74,7 +74,7 @@ Partial Public Class FrmCentreInaccessible
             HeureDemandée = (n + 1500 * (h - 1)) / 1500 * 15
             'Correction en longitude
             'La connaissant, on détermine l'angle de correction en degrés
-            LongitudeRad = LgCor * 57.29577951308238
+            LongitudeRad = LgCor * JP_RDD
             'Boucle pour balayer les périodes de tracé sur les cadrans
             'Début de la boucle  paires : Heures légales horizontales
             For H1 = 1 To 48
@@ -131,7 +131,7 @@ Partial Public Class FrmCentreInaccessible
                 If Tx1 = "-0" Then DéclinaisonJour = -(Val(Tx1) + Val(Tx2) / 60)
                 'Correction du mouvement de la terre
                 DéclinaisonJour *= cMaE
-                CotAnHo = 1 / Math.Tan(HeureSolaire * 0.017453292519943278)
+                CotAnHo = 1 / Math.Tan(HeureSolaire * JP_DDR)
                 'Calcul de azimut horizontal (Atab)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                 Atab = -Math.Atan(TanAtab)
@@ -140,11 +140,11 @@ Partial Public Class FrmCentreInaccessible
                     ' whose sign cannot be relied on. The nudge makes it positive, so the tests
                     ' below choose Origine = π.
                     Atab += 0.000005
-                    Origine = 3.14159265358979
+                    Origine = JP_Pi
                 End If
-                If HeureSolaire <= 180 And Atab > 0 Then Origine = 3.14159265358979
-                If HeureSolaire <= 180 And Atab <= 0 Then Origine = 6.28318530717958
-                If HeureSolaire > 180 And Atab < 0 Then Origine = 3.14159265358979
+                If HeureSolaire <= 180 And Atab > 0 Then Origine = JP_Pi
+                If HeureSolaire <= 180 And Atab <= 0 Then Origine = jp_360
+                If HeureSolaire > 180 And Atab < 0 Then Origine = JP_Pi
                 If HeureSolaire > 180 And Atab >= 0 Then Origine = 0
                 ' Azimuth is taken before Atab is negated and unwrapped. The 6-hour inversion
                 ' below compares this value, not Atab, with PosStyleRécup.
@@ -155,9 +155,9 @@ Partial Public Class FrmCentreInaccessible
                 ' After these three lines, morning hours (HeureSolaire below 180) leave Atab in
                 ' [0, π), afternoon hours leave it in (-π, 0], and solar noon leaves it just under
                 ' π.
-                If HeureSolaire = 180 Then Atab += 3.14159265358979
-                If HeureSolaire > 180 And Atab > 0 Then Atab = -(3.14159265358979 - Atab)
-                If HeureSolaire <= 180 And Atab < 0 Then Atab += 3.14159265358979
+                If HeureSolaire = 180 Then Atab += JP_Pi
+                If HeureSolaire > 180 And Atab > 0 Then Atab = -(JP_Pi - Atab)
+                If HeureSolaire <= 180 And Atab < 0 Then Atab += JP_Pi
                 zt = AtSst - Atab
                 Xlr = SousStyleinac * Math.Sin(zt)
                 Ylr = SousStyleinac * Math.Cos(zt)
@@ -167,7 +167,7 @@ Partial Public Class FrmCentreInaccessible
                 w = Math.Abs(Math.Atan(Hypoth / Ylr))
 
                 'Inversion azimutale de la ligne 6 Heures pour les déclinants
-                If (Math.Abs(PosStyleRécup - Azimuth)) >= (3.14159265358979 / 2) Then w = 3.14159265358979 - w
+                If (Math.Abs(PosStyleRécup - Azimuth)) >= (JP_Pi / 2) Then w = JP_Pi - w
 
                 If CentrePosition = 2 Then abCENTREposition2()
                 If CentrePosition = 3 Then abCENTREposition3()
@@ -185,7 +185,7 @@ Partial Public Class FrmCentreInaccessible
                 'Calcul de la distance entre le point A (Xcentre,Y centre) et P(XPA,yPA)
                 distPA = Math.Sqrt(System.Math.Abs(XcentreINAC - xPA) ^ 2 + System.Math.Abs(YcentreINAC - yPA) ^ 2)
                 'Calcul de la variable y= k de l'angle de latitude
-                AngleLat = w + DéclinaisonJour * 0.017453292519943278  '  AngleLat = idem angle de latitude
+                AngleLat = w + DéclinaisonJour * JP_DDR  '  AngleLat = idem angle de latitude
                 ' Y1 is the distance along the hour line from the centre (XcentreINAC,
                 ' YcentreINAC), and the next two lines step that far in direction -Atab. Tan grows
                 ' without bound as AngleLat nears ±π/2, which throws the point far outside the
@@ -254,7 +254,7 @@ Partial Public Class FrmCentreInaccessible
             HeureDemandée = (n + 1500 * (h - 1)) / 1500 * 15
             'Correction en longitude
             'La connaissant, on détermine l'angle de correction en degrés
-            LongitudeRad = LgCor * 57.29577951308238
+            LongitudeRad = LgCor * JP_RDD
             ' H1 = 48 is processed by both loops, so this series of 49 points starts where the
             ' first one ends, and EqTpHL must reach index 96. Eh maps H1 48 to 96 onto columns 1
             ' to 49.
@@ -299,25 +299,25 @@ Partial Public Class FrmCentreInaccessible
                 If Tx1 = "-0" Then DéclinaisonJour = -(Val(Tx1) + Val(Tx2) / 60)
                 'Correction du mouvement de la terre
                 DéclinaisonJour *= cMaE
-                CotAnHo = 1 / Math.Tan(HeureSolaire * 0.017453292519943278)
+                CotAnHo = 1 / Math.Tan(HeureSolaire * JP_DDR)
                 'Calcul de azimut horizontal (Atab)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                 Atab = -Math.Atan(TanAtab)
                 If HeureSolaire = 180 Then
                     Atab += 0.000005
-                    Origine = 3.14159265358979
+                    Origine = JP_Pi
                 End If
-                If HeureSolaire <= 180 And Atab > 0 Then Origine = 3.14159265358979
-                If HeureSolaire <= 180 And Atab <= 0 Then Origine = 6.28318530717958
-                If HeureSolaire > 180 And Atab < 0 Then Origine = 3.14159265358979
+                If HeureSolaire <= 180 And Atab > 0 Then Origine = JP_Pi
+                If HeureSolaire <= 180 And Atab <= 0 Then Origine = jp_360
+                If HeureSolaire > 180 And Atab < 0 Then Origine = JP_Pi
                 If HeureSolaire > 180 And Atab >= 0 Then Origine = 0
                 Azimuth = (Origine + Atab)
                 Atab = -Atab
                 'Calcul du Azimut solaire de la ligne de style
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))
-                If HeureSolaire = 180 Then Atab += 3.14159265358979
-                If HeureSolaire > 180 And Atab > 0 Then Atab = -(3.14159265358979 - Atab)
-                If HeureSolaire <= 180 And Atab < 0 Then Atab += 3.14159265358979
+                If HeureSolaire = 180 Then Atab += JP_Pi
+                If HeureSolaire > 180 And Atab > 0 Then Atab = -(JP_Pi - Atab)
+                If HeureSolaire <= 180 And Atab < 0 Then Atab += JP_Pi
                 zt = AtSst - Atab
                 Xlr = SousStyleinac * Math.Sin(zt)
                 Ylr = SousStyleinac * Math.Cos(zt)
@@ -325,7 +325,7 @@ Partial Public Class FrmCentreInaccessible
                 w = Math.Abs(Math.Atan(Hypoth / Ylr))
 
                 'Inversion azimutale de la ligne 6 Heures pour les déclinants
-                If (Math.Abs(PosStyleRécup - Azimuth)) >= (3.14159265358979 / 2) Then w = 3.14159265358979 - w
+                If (Math.Abs(PosStyleRécup - Azimuth)) >= (JP_Pi / 2) Then w = JP_Pi - w
 
                 If CentrePosition = 2 Then abCENTREposition2()
                 If CentrePosition = 3 Then abCENTREposition3()
@@ -339,7 +339,7 @@ Partial Public Class FrmCentreInaccessible
                 'Calcul de la distance entre le point A (Xcentre,Y centre) et P(XPA,yPA)
                 distPA = Math.Sqrt(System.Math.Abs(XcentreINAC - xPA) ^ 2 + System.Math.Abs(YcentreINAC - yPA) ^ 2)
                 'Calcul de la variable y= k de l'angle de latitude
-                AngleLat = w + DéclinaisonJour * 0.017453292519943278  '  AngleLat = idem angle de latitude
+                AngleLat = w + DéclinaisonJour * JP_DDR  '  AngleLat = idem angle de latitude
                 Y1 = Hypoth * Math.Tan(AngleLat) + Ylr
                 Abscisseéqh = XcentreINAC + (Y1 * Math.Sin(-Atab))
                 Ordinateéqh = YcentreINAC + (Y1 * Math.Cos(-Atab))
@@ -398,7 +398,7 @@ Partial Public Class FrmCentreInaccessible
             HeureDemandée = (n + 1500 * (h - 1)) / 1500 * 15
             'Correction en longitude
             'La connaissant, on détermine l'angle de correction en degrés
-            LongitudeRad = LgCor * 57.29577951308238
+            LongitudeRad = LgCor * JP_RDD
             'Hc = Hg - longitude(W) - Eq
             'Heure solaire
             If Math.Abs(Longitude) <= 0.17453292519943278 Then
@@ -410,25 +410,25 @@ Partial Public Class FrmCentreInaccessible
             If Math.Abs(Longitude) > 0.17453292519943278 Then
                 HeureSolaire = (HeureDemandée - LegHl)
             End If
-            CotAnHo = 1 / Math.Tan(HeureSolaire * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(HeureSolaire * JP_DDR)
             'Calcul de azimut horizontal (Atab)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             Atab = -Math.Atan(TanAtab)
             If HeureSolaire = 180 Then
                 Atab += 0.000005
-                Origine = 3.14159265358979
+                Origine = JP_Pi
             End If
-            If HeureSolaire <= 180 And Atab > 0 Then Origine = 3.14159265358979
-            If HeureSolaire <= 180 And Atab <= 0 Then Origine = 6.28318530717958
-            If HeureSolaire > 180 And Atab < 0 Then Origine = 3.14159265358979
+            If HeureSolaire <= 180 And Atab > 0 Then Origine = JP_Pi
+            If HeureSolaire <= 180 And Atab <= 0 Then Origine = jp_360
+            If HeureSolaire > 180 And Atab < 0 Then Origine = JP_Pi
             If HeureSolaire > 180 And Atab >= 0 Then Origine = 0
             Azimuth = (Origine + Atab)
             Atab = -Atab
             'Calcul du Azimut solaire de la ligne de style
             AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))
-            If HeureSolaire = 180 Then Atab += 3.14159265358979
-            If HeureSolaire > 180 And Atab > 0 Then Atab = -(3.14159265358979 - Atab)
-            If HeureSolaire <= 180 And Atab < 0 Then Atab += 3.14159265358979
+            If HeureSolaire = 180 Then Atab += JP_Pi
+            If HeureSolaire > 180 And Atab > 0 Then Atab = -(JP_Pi - Atab)
+            If HeureSolaire <= 180 And Atab < 0 Then Atab += JP_Pi
             zt = AtSst - Atab
             Xlr = SousStyleinac * Math.Sin(zt)
             Ylr = SousStyleinac * Math.Cos(zt)
@@ -436,7 +436,7 @@ Partial Public Class FrmCentreInaccessible
             w = Math.Abs(Math.Atan(Hypoth / Ylr))
 
             'Inversion azimutale de la ligne 6 Heures pour les déclinants
-            If (Math.Abs(PosStyleRécup - Azimuth)) >= (3.14159265358979 / 2) Then w = 3.14159265358979 - w
+            If (Math.Abs(PosStyleRécup - Azimuth)) >= (JP_Pi / 2) Then w = JP_Pi - w
 
             If CentrePosition = 2 Then abCENTREposition2()
             If CentrePosition = 3 Then abCENTREposition3()
@@ -450,7 +450,7 @@ Partial Public Class FrmCentreInaccessible
             'Calcul de la distance entre le point A (Xcentre,Y centre) et P(XPA,yPA)
             distPA = Math.Sqrt(System.Math.Abs(XcentreINAC - xPA) ^ 2 + System.Math.Abs(YcentreINAC - yPA) ^ 2)
             'Calcul de la variable y= k de l'angle de latitude
-            AngleLat = w + DéclinaisonJour * 0.017453292519943278  '  AngleLat = idem angle de latitude
+            AngleLat = w + DéclinaisonJour * JP_DDR  '  AngleLat = idem angle de latitude
             Y1 = Hypoth * Math.Tan(AngleLat) + Ylr
             Abscisseéqh = XcentreINAC + (Y1 * Math.Sin(-Atab))
             Ordinateéqh = YcentreINAC + (Y1 * Math.Cos(-Atab))

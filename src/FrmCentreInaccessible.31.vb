@@ -18,7 +18,7 @@ Partial Public Class FrmCentreInaccessible
         Tanlat = Math.Tan(Lat)
         ' Epsilon is scaled by π/200 to radians; the sweep runs from this negative extreme up to
         ' its positive counterpart.
-        DecT = -Epsilon * 0.01570796326794895
+        DecT = -Epsilon * JP_GR
         ' Grsst is in degrees and is converted to radians where it is compared with Gisement.
         Grsst = 360 - RécupPosStyle                         'azimut du nord geologique
         '*Latitudes inferieures à 58°
@@ -36,15 +36,15 @@ Partial Public Class FrmCentreInaccessible
                 For i = 0 To 188                                     'de 0 à 188? les 12 heures duree tous
                     ' talpha rises a quarter degree per sample from DecT, so i = 187 reaches DecT
                     ' + 46.75°.
-                    talpha = DecT + (0.017453292519943278 * 0.25 * i)            'angle horaire (hA temporaire)
+                    talpha = DecT + (JP_DDR * 0.25 * i)            'angle horaire (hA temporaire)
                     ' The last sample is pinned to +Epsilon·π/200, the mirror of DecT, so every
                     ' line ends exactly at that extreme whatever the step grid reaches.
-                    If i = 188 Then talpha = Epsilon * 0.01570796326794895
+                    If i = 188 Then talpha = Epsilon * JP_GR
                     '*calcul des levers et couchers
                     CosAnho = Tanlat * Math.Tan(talpha)                'Math.cos_anho
-                    Atas = Math.Acos(CosAnho) * 57.29577951308238
+                    Atas = Math.Acos(CosAnho) * JP_RDD
 
-                    Jo = 360 - Math.Acos(CosAnho) * 57.29577951308238
+                    Jo = 360 - Math.Acos(CosAnho) * JP_RDD
 
                     ' The day arc from Atas to Jo = 360 − Atas is cut into twelve equal unequal
                     ' hours. With CosAnho = 0 (talpha = 0): Atas = 90, Jo = 270, SigmaDEST = 15,
@@ -52,7 +52,7 @@ Partial Public Class FrmCentreInaccessible
                     SigmaDEST = Math.Abs(Jo - Atas) / 12
                     ' Grav runs 0 to 12, so Latste goes from Atas to Jo; thirteen lines bound the
                     ' twelve hours.
-                    Latste = Atas * 0.017453292519943278 + (SigmaDEST * Grav * 0.017453292519943278)
+                    Latste = Atas * JP_DDR + (SigmaDEST * Grav * JP_DDR)
 
                     ' Exit For leaves only the sample loop; the next Grav line starts afresh with
                     ' Fg reset.
@@ -67,13 +67,13 @@ Partial Public Class FrmCentreInaccessible
                     ' Math.Atan returns −π/2 to π/2; Origine and the π shifts below place the
                     ' result by the sign of Atab and by whether Latste is past π.
                     If Atab >= 0 Then Origine = 0
-                    If Atab < 0 Then Origine = 3.14159265358979
-                    If Latste > 3.14159265358979 And Atab > 0 Then Origine = 3.14159265358979
+                    If Atab < 0 Then Origine = JP_Pi
+                    If Latste > JP_Pi And Atab > 0 Then Origine = JP_Pi
                     Gisement = Origine + Atab
                     ' From here Atab and Gisement part: negative Atab is raised by π, and past π
                     ' small positive Atab too.
-                    If Atab < 0 Then Atab = Atab + 3.14159265358979
-                    If Latste > 3.14159265358979 And Atab > 0 And Atab < 1.570796326794895 Then Atab = Atab + 3.14159265358979
+                    If Atab < 0 Then Atab = Atab + JP_Pi
+                    If Latste > JP_Pi And Atab > 0 And Atab < JP_90 Then Atab = Atab + JP_Pi
                     '*calcul des coordonnees d'un point A du point H (Equinoxes et Solstices)
                     beta = AtSst - Atab
                     sA = SousStyleinac * Math.Sin(beta)
@@ -84,8 +84,8 @@ Partial Public Class FrmCentreInaccessible
                     dif = Math.Abs(Math.Atan(sC / sB))
                     ' When the shadow bearing is 90° or more away from the style bearing, the
                     ' supplement of dif is taken.
-                    If Math.Abs(Grsst * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then
-                        dif = 3.14159265358979 - dif
+                    If Math.Abs(Grsst * JP_DDR - Gisement) >= JP_90 Then
+                        dif = JP_Pi - dif
                     End If
                     DELTA = dif - talpha
                     ' LGs is a signed distance from (XcentreINAC, YcentreINAC) along bearing
@@ -174,35 +174,35 @@ Partial Public Class FrmCentreInaccessible
             '**longitudinale
             For Grav = 0 To 12
                 For i = 0 To 188
-                    talpha = DecT + (0.017453292519943278 * 0.25 * i)            'angle horaire (hA temporaire)
-                    If i = 188 Then talpha = Epsilon * 0.01570796326794895
+                    talpha = DecT + (JP_DDR * 0.25 * i)            'angle horaire (hA temporaire)
+                    If i = 188 Then talpha = Epsilon * JP_GR
                     '*calcul des levers et couchers
                     CosAnho = Tanlat * Math.Tan(talpha)                'Math.cos_anho
-                    Atas = Math.Acos(CosAnho) * 57.29577951308238
+                    Atas = Math.Acos(CosAnho) * JP_RDD
 
-                    Jo = 360 - Math.Acos(CosAnho) * 57.29577951308238
+                    Jo = 360 - Math.Acos(CosAnho) * JP_RDD
 
                     SigmaDEST = Math.Abs(Jo - Atas) / 12
-                    Latste = Atas * 0.017453292519943278 + (SigmaDEST * Grav * 0.017453292519943278)
+                    Latste = Atas * JP_DDR + (SigmaDEST * Grav * JP_DDR)
 
                     '*calcul du gisement de l'ombre portee
                     CotAnHo = 1 / Math.Tan(Latste)
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                     Atab = Math.Atan(TanAtab)
                     If Atab >= 0 Then Origine = 0
-                    If Atab < 0 Then Origine = 3.14159265358979
-                    If Latste > 3.14159265358979 And Atab > 0 Then Origine = 3.14159265358979
+                    If Atab < 0 Then Origine = JP_Pi
+                    If Latste > JP_Pi And Atab > 0 Then Origine = JP_Pi
                     Gisement = Origine + Atab
-                    If Atab < 0 Then Atab = Atab + 3.14159265358979
-                    If Latste > 3.14159265358979 And Atab > 0 And Atab < 1.570796326794895 Then Atab = Atab + 3.14159265358979
+                    If Atab < 0 Then Atab = Atab + JP_Pi
+                    If Latste > JP_Pi And Atab > 0 And Atab < JP_90 Then Atab = Atab + JP_Pi
                     '*calcul des coordonnees d'un point A du point H (Equinoxes et Solstices)
                     beta = AtSst - Atab
                     sA = SousStyleinac * Math.Sin(beta)
                     sB = SousStyleinac * Math.Cos(beta)
                     sC = Math.Sqrt(Math.Pow(Math.Abs(sA), 2) + Math.Pow(StyleDroitinac, 2))
                     dif = Math.Abs(Math.Atan(sC / sB))
-                    If Math.Abs(Grsst * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then
-                        dif = 3.14159265358979 - dif
+                    If Math.Abs(Grsst * JP_DDR - Gisement) >= JP_90 Then
+                        dif = JP_Pi - dif
                     End If
                     DELTA = dif - talpha
                     LGs = sC * Math.Tan(DELTA) + sB
@@ -256,7 +256,7 @@ Partial Public Class FrmCentreInaccessible
         '*lat, dec
         Lat = RécupLat
         Tanlat = Math.Tan(Lat)
-        DecT = -Epsilon * 0.01570796326794895
+        DecT = -Epsilon * JP_GR
         '*Latitudes inferieures à 58°
         If ValLATITUDE <= 58 Then
             '*Decimale
@@ -264,16 +264,16 @@ Partial Public Class FrmCentreInaccessible
             For Grav = 0 To 12
                 Fg = False
                 For i = 0 To 188              'de 0 à 188? les 12 heures duree tous
-                    talpha = DecT + (0.017453292519943278 * 0.25 * i)            'angle horaire (hA temporaire)
-                    If i = 188 Then talpha = Epsilon * 0.01570796326794895
+                    talpha = DecT + (JP_DDR * 0.25 * i)            'angle horaire (hA temporaire)
+                    If i = 188 Then talpha = Epsilon * JP_GR
                     '*calcul des levers et couchers
                     CosAnho = Tanlat * Math.Tan(talpha)                'Math.cos_anho
-                    Atas = Math.Acos(CosAnho) * 57.29577951308238
+                    Atas = Math.Acos(CosAnho) * JP_RDD
 
-                    Jo = 360 - Math.Acos(CosAnho) * 57.29577951308238
+                    Jo = 360 - Math.Acos(CosAnho) * JP_RDD
 
                     SigmaDEST = Math.Abs(Jo - Atas) / 12
-                    Latste = Atas * 0.017453292519943278 + (SigmaDEST * Grav * 0.017453292519943278)
+                    Latste = Atas * JP_DDR + (SigmaDEST * Grav * JP_DDR)
 
                     If Latste < LGminRad Then
                         Exit For
@@ -283,7 +283,7 @@ Partial Public Class FrmCentreInaccessible
                     CotAnHo = 1 / Math.Tan(Latste)
                     TanAtab = CosLat / (-CosDec * CotAnHo + -SinDec * SinLat)
                     Atab = Math.Atan(TanAtab)
-                    Gisement = (Origine - (Atab * 57.29577951308238)) * 0.017453292519943278
+                    Gisement = (Origine - (Atab * JP_RDD)) * JP_DDR
                     ' LimiteHorizon is DeltaHorizon divided by |cos(Atab)|, less 0.01;
                     ' DeltaHorizon = 10 and Atab = 60° give 19.99. Samples with LGs below it are
                     ' dropped.
@@ -294,8 +294,8 @@ Partial Public Class FrmCentreInaccessible
                     sB = SousStyleinac * Math.Cos(beta)
                     sC = Math.Sqrt(Math.Pow(Math.Abs(sA), 2) + Math.Pow(StyleDroitinac, 2))              'LST Longueur Style Theoriquede la cloche heures temporaire
                     dif = Math.Abs(Math.Atan(sC / sB))
-                    If Math.Abs(RécupPosStyle * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then
-                        dif = 3.14159265358979 - dif
+                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= JP_90 Then
+                        dif = JP_Pi - dif
                     End If
                     DELTA = dif + talpha
                     LGs = sC * Math.Tan(DELTA) + sB
@@ -375,16 +375,16 @@ Partial Public Class FrmCentreInaccessible
                 ' Fg is reset here but not read in this branch.
                 Fg = False
                 For i = 0 To 188
-                    talpha = DecT + (0.017453292519943278 * 0.25 * i)            'angle horaire (hA temporaire)
-                    If i = 188 Then talpha = Epsilon * 0.01570796326794895
+                    talpha = DecT + (JP_DDR * 0.25 * i)            'angle horaire (hA temporaire)
+                    If i = 188 Then talpha = Epsilon * JP_GR
                     '*calcul des levers et couchers
                     CosAnho = Tanlat * Math.Tan(talpha)                'Math.cos_anho
-                    Atas = Math.Acos(CosAnho) * 57.29577951308238
+                    Atas = Math.Acos(CosAnho) * JP_RDD
 
-                    Jo = 360 - Math.Acos(CosAnho) * 57.29577951308238
+                    Jo = 360 - Math.Acos(CosAnho) * JP_RDD
 
                     SigmaDEST = Math.Abs(Jo - Atas) / 12
-                    Latste = Atas * 0.017453292519943278 + (SigmaDEST * Grav * 0.017453292519943278)
+                    Latste = Atas * JP_DDR + (SigmaDEST * Grav * JP_DDR)
 
                     If Latste < LGminRad Then
                         Exit For
@@ -395,7 +395,7 @@ Partial Public Class FrmCentreInaccessible
                     TanAtab = CosLat / (-CosDec * CotAnHo + -SinDec * SinLat)
                     Atab = Math.Atan(TanAtab)
 
-                    Gisement = (Origine - (Atab * 57.29577951308238)) * 0.017453292519943278                            'gisement de l'ombre partie
+                    Gisement = (Origine - (Atab * JP_RDD)) * JP_DDR                            'gisement de l'ombre partie
                     LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab)) - 0.01
                     '*calcul des coordonnees d'un point A du point H (Equinoxes et Solstices)
                     beta = AtSst - Atab
@@ -403,8 +403,8 @@ Partial Public Class FrmCentreInaccessible
                     sB = SousStyleinac * Math.Cos(beta)
                     sC = Math.Sqrt(Math.Pow(Math.Abs(sA), 2) + Math.Pow(StyleDroitinac, 2))
                     dif = Math.Abs(Math.Atan(sC / sB))
-                    If Math.Abs(RécupPosStyle * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then
-                        dif = 3.14159265358979 - dif
+                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= JP_90 Then
+                        dif = JP_Pi - dif
                     End If
                     DELTA = dif + talpha
                     LGs = sC * Math.Tan(DELTA) + sB
@@ -467,29 +467,29 @@ Partial Public Class FrmCentreInaccessible
         '*lat, dec
         Lat = RécupLat
         Tanlat = Math.Tan(Lat)
-        DecT = -Epsilon * 0.01570796326794895
+        DecT = -Epsilon * JP_GR
         Grsst = 360 - RécupPosStyle                         'azimut du nord geologique
         ' Preset so that a sample with Latste exactly π and negative Atab, which none of the tests
         ' below assigns, still has an Origine.
-        Origine = 3.14159265358979
+        Origine = JP_Pi
         '*Latitudes inferieures à 58°
-        If Lat * 57.29577951308238 <= 58 Then
+        If Lat * JP_RDD <= 58 Then
             '*Decimale
             ReDim HTempo(13, 2)
             For Grav = 0 To 12
                 Fg = False
                 For i = 0 To 188
-                    talpha = DecT + (0.017453292519943278 * 0.25 * i)            'angle horaire (hA temporaire)
-                    If i = 188 Then talpha = Epsilon * 0.01570796326794895
+                    talpha = DecT + (JP_DDR * 0.25 * i)            'angle horaire (hA temporaire)
+                    If i = 188 Then talpha = Epsilon * JP_GR
 
                     '*calcul des levers et couchers
                     CosAnho = Tanlat * Math.Tan(talpha)                'Math.cos_anho
-                    Atas = Math.Acos(CosAnho) * 57.29577951308238
+                    Atas = Math.Acos(CosAnho) * JP_RDD
 
-                    Jo = 360 - Math.Acos(CosAnho) * 57.29577951308238
+                    Jo = 360 - Math.Acos(CosAnho) * JP_RDD
 
                     SigmaDEST = Math.Abs(Jo - Atas) / 12
-                    Latste = Atas * 0.017453292519943278 + (SigmaDEST * Grav * 0.017453292519943278)
+                    Latste = Atas * JP_DDR + (SigmaDEST * Grav * JP_DDR)
 
                     ' For Grav = 6 the arc midpoint is Atas + (360 − 2·Atas)/2 = 180° for every
                     ' talpha, so Latste lands on π up to rounding. The nudge puts it just above π,
@@ -501,17 +501,17 @@ Partial Public Class FrmCentreInaccessible
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                     Atab = Math.Atan(TanAtab)
 
-                    If Latste < 3.14159265358979 And Atab < 0 Then Origine = 3.14159265358979
-                    If Latste > 3.14159265358979 And Atab < 0 Then Origine = 6.28318530717958
-                    If Atab >= 0 Then Origine = 3.14159265358979
+                    If Latste < JP_Pi And Atab < 0 Then Origine = JP_Pi
+                    If Latste > JP_Pi And Atab < 0 Then Origine = jp_360
+                    If Atab >= 0 Then Origine = JP_Pi
                     ' For Latste past π and Atab = −0.5, Gisement is 2π − 0.5.
                     Gisement = Origine + Atab
 
                     ' Positive Atab drops by π and, while Latste ≤ π, goes back up by π, so before
                     ' π positive values stay and negative ones gain π; past π positive values end
                     ' negative.
-                    If Atab > 0 Then Atab = -(3.14159265358979 - Atab)
-                    If Latste <= 3.14159265358979 And Atab < 0 Then Atab = Atab + 3.14159265358979
+                    If Atab > 0 Then Atab = -(JP_Pi - Atab)
+                    If Latste <= JP_Pi And Atab < 0 Then Atab = Atab + JP_Pi
 
                     LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement))
 
@@ -520,8 +520,8 @@ Partial Public Class FrmCentreInaccessible
                     sB = SousStyleinac * Math.Cos(beta)
                     sC = Math.Sqrt(Math.Pow(Math.Abs(sA), 2) + Math.Pow(StyleDroitinac, 2))
                     dif = Math.Abs(Math.Atan(sC / sB))
-                    If Math.Abs(Grsst * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then
-                        dif = 3.14159265358979 - dif
+                    If Math.Abs(Grsst * JP_DDR - Gisement) >= JP_90 Then
+                        dif = JP_Pi - dif
                     End If
                     DELTA = dif - talpha
                     LGs = sC * Math.Tan(DELTA) + sB
@@ -585,22 +585,22 @@ Partial Public Class FrmCentreInaccessible
             Next
         End If
         '*Latitudes superieures à 58°
-        If Lat * 57.29577951308238 > 58 Then
+        If Lat * JP_RDD > 58 Then
             ReDim HTempo(13, 189)
             '*Longitudinale
             For Grav = 0 To 12
                 Fg = False
                 For i = 0 To 188
-                    talpha = DecT + (0.017453292519943278 * 0.25 * i)            'angle horaire (hA temporaire)
-                    If i = 188 Then talpha = Epsilon * 0.01570796326794895
+                    talpha = DecT + (JP_DDR * 0.25 * i)            'angle horaire (hA temporaire)
+                    If i = 188 Then talpha = Epsilon * JP_GR
                     '*calcul des levers et couchers
                     CosAnho = Tanlat * Math.Tan(talpha)                'Math.cos_anho
-                    Atas = Math.Acos(CosAnho) * 57.29577951308238
+                    Atas = Math.Acos(CosAnho) * JP_RDD
 
-                    Jo = 360 - Math.Acos(CosAnho) * 57.29577951308238
+                    Jo = 360 - Math.Acos(CosAnho) * JP_RDD
 
                     SigmaDEST = Math.Abs(Jo - Atas) / 12
-                    Latste = Atas * 0.017453292519943278 + (SigmaDEST * Grav * 0.017453292519943278)
+                    Latste = Atas * JP_DDR + (SigmaDEST * Grav * JP_DDR)
                     If Grav = 6 Then Latste = Latste + 0.00001
 
                     '*calcul du gisement de l'ombre portee
@@ -608,13 +608,13 @@ Partial Public Class FrmCentreInaccessible
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                     Atab = Math.Atan(TanAtab)
 
-                    If Latste < 3.14159265358979 And Atab < 0 Then Origine = 3.14159265358979
-                    If Latste > 3.14159265358979 And Atab < 0 Then Origine = 6.28318530717958                            '** 35.7 OK
-                    If Atab >= 0 Then Origine = 3.14159265358979
+                    If Latste < JP_Pi And Atab < 0 Then Origine = JP_Pi
+                    If Latste > JP_Pi And Atab < 0 Then Origine = jp_360                            '** 35.7 OK
+                    If Atab >= 0 Then Origine = JP_Pi
                     Gisement = Origine + Atab
 
-                    If Atab > 0 Then Atab = -(3.14159265358979 - Atab)
-                    If Latste <= 3.14159265358979 And Atab < 0 Then Atab = Atab + 3.14159265358979                            '** 35.7
+                    If Atab > 0 Then Atab = -(JP_Pi - Atab)
+                    If Latste <= JP_Pi And Atab < 0 Then Atab = Atab + JP_Pi                            '** 35.7
 
                     LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Gisement))
 
@@ -623,8 +623,8 @@ Partial Public Class FrmCentreInaccessible
                     sB = SousStyleinac * Math.Cos(beta)
                     sC = Math.Sqrt(Math.Pow(Math.Abs(sA), 2) + Math.Pow(StyleDroitinac, 2))
                     dif = Math.Abs(Math.Atan(sC / sB))
-                    If Math.Abs(Grsst * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then
-                        dif = 3.14159265358979 - dif
+                    If Math.Abs(Grsst * JP_DDR - Gisement) >= JP_90 Then
+                        dif = JP_Pi - dif
                     End If
                     DELTA = dif - talpha
                     LGs = sC * Math.Tan(DELTA) + sB

@@ -40,7 +40,7 @@ Partial Public Class FrmCentreInaccessible
         tang39 = Tan(N37Rad)
         ' Epsilon is scaled by π/200. Example: 26.0833 becomes 0.4097 rad. The scan runs from
         ' minus this value upward.
-        EpsiRad = -Epsilon * 0.01570796326794895
+        EpsiRad = -Epsilon * JP_GR
         DeclBoucleRad = EpsiRad
         SstRad = -AtSst
         Az = 360 - RécupPosStyle
@@ -56,28 +56,28 @@ Partial Public Class FrmCentreInaccessible
                 ' The step is π/720, a quarter degree. 188 steps cover 47° starting at the
                 ' negative limit, and step 188 is then clamped to exactly the positive limit.
                 DeclBoucleRad = EpsiRad + 0.0043633231299858195 * BoucleUn
-                If BoucleUn = 188 Then DeclBoucleRad = Epsilon * 0.01570796326794895
+                If BoucleUn = 188 Then DeclBoucleRad = Epsilon * JP_GR
 
                 CosAnho = tang39 * Tan(DeclBoucleRad)
                 ' Math.Acos returns NaN when |tan(lat)·tan(decl)| exceeds 1. Every comparison with
                 ' NaN is False, so no start point can be recorded for that step.
-                Zy1 = Acos(CosAnho) * 57.29577951308238
-                Zy2 = 360 - Acos(CosAnho) * 57.29577951308238
+                Zy1 = Acos(CosAnho) * JP_RDD
+                Zy2 = 360 - Acos(CosAnho) * JP_RDD
                 R3 = 15
                 ' Fix truncates toward zero. Example: Zy1 = 90 and Zy2 = 270 give (270 − 90) / 15
                 ' = 12 hours.
                 NbHeures = CInt(Fix((Zy2 - Zy1) / R3))
-                T = (Zy1 + Zy2) / 2 * 0.017453292519943278
+                T = (Zy1 + Zy2) / 2 * JP_DDR
                 ' Line J is counted back from Zy2 in 15° steps and labelled 24 − J. Example: Zy2 =
                 ' 270°, J = 2 gives Sd = 240° (4.1888 rad) and NH = 22.
-                Sd = Zy2 * 0.017453292519943278 - R3 * J * 0.017453292519943278
+                Sd = Zy2 * JP_DDR - R3 * J * JP_DDR
                 Se1 = 1 / Tan(T)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                 T = Atan(TanAtab)
                 CotAnHo = 1 / Tan(Sd)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                 Atab = Atan(TanAtab)
-                Gisement = (Origine - Atab * 57.29577951308238) * 0.017453292519943278
+                Gisement = (Origine - Atab * JP_RDD) * JP_DDR
                 ' The 0.01 margin keeps a point lying exactly on the limit from being rejected.
                 ' Example: DeltaHorizon 20 at Atab = 60° gives 40 − 0.01 = 39.99.
                 LimiteHorizon = Abs(DeltaHorizon / Cos(Atab)) - 0.01
@@ -91,7 +91,7 @@ Partial Public Class FrmCentreInaccessible
                 L = Abs(Atan(Se / Sh))
                 ' When the style direction and Gisement differ by 90° or more, L is replaced by
                 ' its supplement.
-                If Abs(Az * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then L = 3.14159265358979 - L
+                If Abs(Az * JP_DDR - Gisement) >= JP_90 Then L = JP_Pi - L
                 Dd = L + DeclBoucleRad
                 Ss0 = Se * Tan(Dd) + Sh
                 ZZ1 = Ss0 * Cos(Gisement)
@@ -119,7 +119,7 @@ Partial Public Class FrmCentreInaccessible
                         CoderDépart = False
                     End If
                     ' Lines with J above 12 are kept only where Gisement is at least π.
-                    If J > 12 And Gisement < 3.14159265358979 Then
+                    If J > 12 And Gisement < JP_Pi Then
                         HItaliq(J, 0).NH = Nothing
                         HItaliq(J, 0).x1 = 0.0
                         HItaliq(J, 0).y1 = 0.0
@@ -197,7 +197,7 @@ Partial Public Class FrmCentreInaccessible
 
         N37Rad = RécupLat
         tang39 = Tan(N37Rad)
-        EpsiRad = -Epsilon * 0.01570796326794895
+        EpsiRad = -Epsilon * JP_GR
         Az = 360 - RécupPosStyle
         Horizon = Abs(SousStyleinac * Cos(AtSst))
         Origine = 0
@@ -208,35 +208,35 @@ Partial Public Class FrmCentreInaccessible
             For BoucleUn = 0 To 188
 
                 DeclBoucleRad = EpsiRad + 0.0043633231299858195 * BoucleUn
-                If BoucleUn = 188 Then DeclBoucleRad = Epsilon * 0.01570796326794895
+                If BoucleUn = 188 Then DeclBoucleRad = Epsilon * JP_GR
 
                 CosAnho = tang39 * Tan(DeclBoucleRad)
-                Zy1 = Acos(CosAnho) * 57.29577951308238
-                Zy2 = 360 - Acos(CosAnho) * 57.29577951308238
+                Zy1 = Acos(CosAnho) * JP_RDD
+                Zy2 = 360 - Acos(CosAnho) * JP_RDD
                 R3 = 15
                 ' The hour count here comes from the LGminRad to LGmaxRad span, not from the day
                 ' length. Example: a 90° span gives 6.
-                NbHeures = CInt(Fix((LGmaxRad - LGminRad) * 57.29577951308238 / R3))
-                Sd = Zy2 * 0.017453292519943278 - R3 * J * 0.017453292519943278
+                NbHeures = CInt(Fix((LGmaxRad - LGminRad) * JP_RDD / R3))
+                Sd = Zy2 * JP_DDR - R3 * J * JP_DDR
                 CotAnHo = 1 / Tan(Sd)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                 Atab = Atan(TanAtab)
                 ' Atan gives only −π/2 to π/2. Origine restores the half-turn, and the Sd > π test
                 ' is applied last so it overrides the sign test.
                 If Atab >= 0 Then Origine = 0
-                If Atab < 0 Then Origine = 3.14159265358979
-                If Sd > 3.14159265358979 And Atab > 0 Then Origine = 3.14159265358979
+                If Atab < 0 Then Origine = JP_Pi
+                If Sd > JP_Pi And Atab > 0 Then Origine = JP_Pi
                 Gisement = Origine + Atab
                 ' Atab is moved into the same half-turn as Gisement before the style angle is
                 ' taken from it.
-                If Atab < 0 Then Atab = Atab + 3.14159265358979
-                If Sd > 3.14159265358979 And Atab > 0 Then Atab = Atab + 3.14159265358979
+                If Atab < 0 Then Atab = Atab + JP_Pi
+                If Sd > JP_Pi And Atab > 0 Then Atab = Atab + JP_Pi
                 SdRad = AtSst - Atab
                 Ssd = SousStyleinac * Sin(SdRad)
                 Sh = SousStyleinac * Cos(SdRad)
                 Se = Sqrt(Abs(Ssd) ^ 2 + StyleDroitinac ^ 2)
                 L = Abs(Atan(Se / Sh))
-                If Abs(Az * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then L = 3.14159265358979 - L
+                If Abs(Az * JP_DDR - Gisement) >= JP_90 Then L = JP_Pi - L
                 Dd = L - DeclBoucleRad
                 Ss0 = Se * Tan(Dd) + Sh
                 ZZ1 = Ss0 * Cos(Gisement)
@@ -332,7 +332,7 @@ Partial Public Class FrmCentreInaccessible
 
         N37Rad = RécupLat
         tang39 = Tan(N37Rad)
-        EpsiRad = Epsilon * 0.01570796326794895
+        EpsiRad = Epsilon * JP_GR
         DeclBoucleRad = EpsiRad
         SstRad = -AtSst
         Az = (360 - RécupPosStyle)
@@ -340,7 +340,7 @@ Partial Public Class FrmCentreInaccessible
         ' The remainder within the 15° block is floored to a quarter degree, and one quarter is
         ' added. Example: PremiereHeure 100 gives 90 + (40 + 1) × 0.25 = 100.25°, which is about
         ' 1.7497 rad.
-        LH = ((Int((PremiereHeure - Int(PremiereHeure / 15) * 15) * 4) + 1) * 0.25 + Int(PremiereHeure / 15) * 15) * 0.017453292519943278
+        LH = ((Int((PremiereHeure - Int(PremiereHeure / 15) * 15) * 4) + 1) * 0.25 + Int(PremiereHeure / 15) * 15) * JP_DDR
         ReDim HItaliq(25, 2)
 
         For J = 0 To 24     ' 25 heures
@@ -348,15 +348,15 @@ Partial Public Class FrmCentreInaccessible
             For BoucleUn = 0 To 188
 
                 DeclBoucleRad = EpsiRad - 0.0043633231299858195 * BoucleUn
-                If BoucleUn = 188 Then DeclBoucleRad = -Epsilon * 0.01570796326794895
+                If BoucleUn = 188 Then DeclBoucleRad = -Epsilon * JP_GR
 
                 CosAnho = tang39 * Tan(DeclBoucleRad)
-                Zy1 = Acos(CosAnho) * 57.29577951308238
-                Zy2 = 360 - Acos(CosAnho) * 57.29577951308238
+                Zy1 = Acos(CosAnho) * JP_RDD
+                Zy2 = 360 - Acos(CosAnho) * JP_RDD
                 R3 = 15
                 NbHeures = CInt(Fix((Zy2 - Zy1) / R3))
-                T = (Zy1 + Zy2) / 2 * 0.017453292519943278
-                Sd = Zy2 * 0.017453292519943278 - R3 * J * 0.017453292519943278
+                T = (Zy1 + Zy2) / 2 * JP_DDR
+                Sd = Zy2 * JP_DDR - R3 * J * JP_DDR
                 Se1 = 1 / Tan(T)
                 ' CotAnHo has not been refreshed yet at this point, so T is the angle for the
                 ' previous step's hour angle, or for whatever CotAnHo held on entry at the first
@@ -367,13 +367,13 @@ Partial Public Class FrmCentreInaccessible
                 CotAnHo = 1 / Tan(Sd)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                 Atab = Atan(TanAtab)
-                Gisement = (Origine - Atab * 57.29577951308238) * 0.017453292519943278
+                Gisement = (Origine - Atab * JP_RDD) * JP_DDR
                 SdRad = SstRad - Atab
                 Ssd = SousStyleinac * Sin(SdRad)
                 Sh = SousStyleinac * Cos(SdRad)
                 Se = Sqrt(Abs(Ssd) ^ 2 + StyleDroitinac ^ 2)
                 L = Abs(Atan(Se / Sh))
-                If Abs(Az * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then L = 3.14159265358979 - L
+                If Abs(Az * JP_DDR - Gisement) >= JP_90 Then L = JP_Pi - L
                 Dd = L + DeclBoucleRad
                 Ss0 = Se * Tan(Dd) + Sh
                 ZZ1 = Ss0 * Cos(Gisement)
@@ -399,7 +399,7 @@ Partial Public Class FrmCentreInaccessible
                         CoderDépart = False
                     End If
                     ' Lines with J below 6 are kept only where Gisement is at most π.
-                    If J < 6 And Gisement > 3.14159265358979 Then
+                    If J < 6 And Gisement > JP_Pi Then
                         HItaliq(J, 0).NH = Nothing
                         HItaliq(J, 0).x1 = 0.0
                         HItaliq(J, 0).y1 = 0.0
@@ -407,7 +407,7 @@ Partial Public Class FrmCentreInaccessible
                     End If
                     ' After the first five declination steps, on the Gisement < π side, a start is
                     ' dropped when the angle has grown past the previous step's angle held in T.
-                    If BoucleUn > 4 And Gisement < 3.14159265358979 Then
+                    If BoucleUn > 4 And Gisement < JP_Pi Then
                         If Atab > T Then
 
                             HItaliq(J, 0).NH = Nothing
@@ -496,10 +496,10 @@ Partial Public Class FrmCentreInaccessible
 
         N37Rad = RécupLat
         tang39 = Tan(N37Rad)
-        EpsiRad = -Epsilon * 0.01570796326794895
+        EpsiRad = -Epsilon * JP_GR
         Az = (360 - RécupPosStyle)
 
-        Origine = 3.14159265358979
+        Origine = JP_Pi
         ReDim HItaliq(25, 2)
 
         For J = 0 To 24     ' 25 heures
@@ -507,31 +507,31 @@ Partial Public Class FrmCentreInaccessible
             For BoucleUn = 0 To 188
 
                 DeclBoucleRad = EpsiRad + 0.0043633231299858195 * BoucleUn
-                If BoucleUn = 188 Then DeclBoucleRad = Epsilon * 0.01570796326794895
+                If BoucleUn = 188 Then DeclBoucleRad = Epsilon * JP_GR
                 CosAnho = tang39 * Tan(DeclBoucleRad)
 
-                Zy1 = Acos(CosAnho) * 57.29577951308238
-                Zy2 = 360 - Acos(CosAnho) * 57.29577951308238
+                Zy1 = Acos(CosAnho) * JP_RDD
+                Zy2 = 360 - Acos(CosAnho) * JP_RDD
                 R3 = 15
-                NbHeures = CInt(Fix((LGmaxRad - LGminRad) * 57.29577951308238 / R3))
-                Sd = Zy2 * 0.017453292519943278 - R3 * J * 0.017453292519943278
+                NbHeures = CInt(Fix((LGmaxRad - LGminRad) * JP_RDD / R3))
+                Sd = Zy2 * JP_DDR - R3 * J * JP_DDR
                 CotAnHo = 1 / Tan(Sd)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                 Atab = Atan(TanAtab)
                 ' Exact equality holds only when Zy2 − 15J lands on 180° in floating point. There
                 ' Tan(Sd) is near zero and CotAnHo very large, so Atab is nudged by 0.0003 rad.
-                If Sd = 3.14159265358979 Then
+                If Sd = JP_Pi Then
                     Atab = Atab + 0.0003
-                    Origine = 3.14159265358979
+                    Origine = JP_Pi
                 End If
-                If Sd < 3.14159265358979 And Atab < 0 Then Origine = 3.14159265358979
-                If Sd > 3.14159265358979 And Atab < 0 Then Origine = 6.28318530717958
-                If Atab >= 0 Then Origine = 3.14159265358979
+                If Sd < JP_Pi And Atab < 0 Then Origine = JP_Pi
+                If Sd > JP_Pi And Atab < 0 Then Origine = jp_360
+                If Atab >= 0 Then Origine = JP_Pi
                 Gisement = Origine + Atab
                 ' A positive Atab is rebased to Atab − π, then raised by π again for Sd ≤ π.
-                If Atab > 0 Then Atab = -(3.14159265358979 - Atab)
-                If Sd <= 3.14159265358979 And Atab < 0 Then Atab = Atab + 3.14159265358979
-                If Sd = 3.14159265358979 Then Atab = Atab + 3.14159265358979
+                If Atab > 0 Then Atab = -(JP_Pi - Atab)
+                If Sd <= JP_Pi And Atab < 0 Then Atab = Atab + JP_Pi
+                If Sd = JP_Pi Then Atab = Atab + JP_Pi
 
                 LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
                 SdRad = AtSst - Atab
@@ -539,7 +539,7 @@ Partial Public Class FrmCentreInaccessible
                 Sh = SousStyleinac * Cos(SdRad)
                 Se = Sqrt(Abs(Ssd) ^ 2 + StyleDroitinac ^ 2)
                 L = Abs(Atan(Se / Sh))
-                If Abs(Az * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then L = 3.14159265358979 - L
+                If Abs(Az * JP_DDR - Gisement) >= JP_90 Then L = JP_Pi - L
                 Dd = L - DeclBoucleRad
                 Ss0 = Se * Tan(Dd) + Sh
                 ZZ1 = Ss0 * Cos(Gisement)
@@ -622,7 +622,7 @@ Partial Public Class FrmCentreInaccessible
             If Azimuth > GisCentreB And Azimuth <= GisCentreA Then
                 xPA = 0
                 ' Tan(π/2 − Azimuth) is the cotangent, the y change per unit of x.
-                yPA = YcentreINAC + (xAx - XcentreINAC) * Tan(1.570796326794895 - Azimuth)
+                yPA = YcentreINAC + (xAx - XcentreINAC) * Tan(JP_90 - Azimuth)
                 If Azimuth <= GisCentreC Then
                     ' Tan(Azimuth) is the x change per unit of y, so Azimuth is measured from the
                     ' y axis. Example: centre (100, −50), Azimuth 45°, yBy 200 gives xPB = 100 +
@@ -633,7 +633,7 @@ Partial Public Class FrmCentreInaccessible
                 If Azimuth > GisCentreC Then
 
                     xPB = xDx
-                    yPB = YcentreINAC + (xDx - XcentreINAC) * Tan(1.570796326794895 - Azimuth)
+                    yPB = YcentreINAC + (xDx - XcentreINAC) * Tan(JP_90 - Azimuth)
                 End If
             End If
             If Azimuth > GisCentreA And Azimuth < GisCentreD Then
@@ -646,7 +646,7 @@ Partial Public Class FrmCentreInaccessible
                 End If
                 If Azimuth > GisCentreC Then
                     xPB = xDx
-                    yPB = YcentreINAC + (xDx - XcentreINAC) * Tan(1.570796326794895 - Azimuth)
+                    yPB = YcentreINAC + (xDx - XcentreINAC) * Tan(JP_90 - Azimuth)
                 End If
             End If
 
@@ -666,34 +666,34 @@ Partial Public Class FrmCentreInaccessible
         Else
             If Azimuth > GisCentreB And Azimuth <= GisCentreC Then
                 xPA = 0
-                yPA = YcentreINAC + (xAx - XcentreINAC) * Tan(1.570796326794895 - Azimuth)
+                yPA = YcentreINAC + (xAx - XcentreINAC) * Tan(JP_90 - Azimuth)
                 xPB = XcentreINAC + (yBy - YcentreINAC) * Tan(Azimuth)
                 yPB = yBy
             End If
 
             If Azimuth > GisCentreC And Azimuth <= GisCentreD Then
 
-                If Azimuth <= 1.570796326794895 Then
+                If Azimuth <= JP_90 Then
                     xPA = 0
-                    yPA = YcentreINAC + (0 - XcentreINAC) * Tan(1.570796326794895 - Azimuth)
+                    yPA = YcentreINAC + (0 - XcentreINAC) * Tan(JP_90 - Azimuth)
                     xPB = xDx
-                    yPB = YcentreINAC + (xCx - XcentreINAC) * Tan(1.570796326794895 - Azimuth)
+                    yPB = YcentreINAC + (xCx - XcentreINAC) * Tan(JP_90 - Azimuth)
                 End If
-                If Azimuth > 1.570796326794895 Then
+                If Azimuth > JP_90 Then
                     xPA = 0
                     ' Subtracting d·tan(Azimuth − π/2) equals adding d·tan(π/2 − Azimuth), so both
                     ' branches follow the same line.
-                    yPA = YcentreINAC - (0 - XcentreINAC) * Tan(Azimuth - 1.570796326794895)
+                    yPA = YcentreINAC - (0 - XcentreINAC) * Tan(Azimuth - JP_90)
                     xPB = xDx
-                    yPB = YcentreINAC - (xCx - XcentreINAC) * Tan(Azimuth - 1.570796326794895)
+                    yPB = YcentreINAC - (xCx - XcentreINAC) * Tan(Azimuth - JP_90)
                 End If
             End If
             If Azimuth > GisCentreD And Azimuth < GisCentreA Then
                 xPA = 0
-                yPA = YcentreINAC - (0 - XcentreINAC) * Tan(Azimuth - 1.570796326794895)
+                yPA = YcentreINAC - (0 - XcentreINAC) * Tan(Azimuth - JP_90)
                 ' tan(π − Azimuth) = −tan(Azimuth), so this is the crossing with y = 0, matching
                 ' the form used for yPA = 0 above.
-                xPB = XcentreINAC + YcentreINAC * Tan(3.14159265358979 - Azimuth)
+                xPB = XcentreINAC + YcentreINAC * Tan(JP_Pi - Azimuth)
                 yPB = 0
             End If
 

@@ -80,7 +80,7 @@ Partial Public Class FrmCentreInaccessible
                     ' lines into sectors: above GisCentreB - π/8 up to GisCentreC, from GisCentreA
                     ' up to GisCentreB - π/8, and below GisCentreA. A line exactly at GisCentreB -
                     ' π/8 matches neither of the first two.
-                    If CSng(HeureXY(i).P + 6.28318530717958) > CSng(GisCentreB - 0.39269908169872375) And CSng(HeureXY(i).P + 6.28318530717958) <= CSng(GisCentreC) Then
+                    If CSng(HeureXY(i).P + jp_360) > CSng(GisCentreB - 0.39269908169872375) And CSng(HeureXY(i).P + jp_360) <= CSng(GisCentreC) Then
                         HeureXY(i).x1 = HeureXY(i).x2 + (YSdC - HeureXY(i).y2) * Tan(HeureXY(i).P)
                         HeureXY(i).y1 = YSdC
                         HeureXY(i).x3 = HeureXY(i).x1
@@ -90,7 +90,7 @@ Partial Public Class FrmCentreInaccessible
                             HeureXY(i).x1 = 0
                             ' Moves the start to the edge x = 0 along the line, so y1 = y2 - x2 *
                             ' cot(P).
-                            HeureXY(i).y1 = HeureXY(i).y2 - HeureXY(i).x2 * Tan(1.570796326794895 - HeureXY(i).P)
+                            HeureXY(i).y1 = HeureXY(i).y2 - HeureXY(i).x2 * Tan(JP_90 - HeureXY(i).P)
                             HeureXY(i).x3 = DssTB(0).x1 + 0.015
                             HeureXY(i).y3 = HeureXY(i).y1
                         End If
@@ -98,14 +98,14 @@ Partial Public Class FrmCentreInaccessible
                         ' rerouted line's end extend to xCx.
                         If HeureXY(i).LMax = 3 Then HeureXY(i).LMax = 2
                     End If
-                    If CSng(HeureXY(i).P + 6.28318530717958) < CSng(GisCentreB - 0.39269908169872375) And CSng(HeureXY(i).P + 6.28318530717958) >= CSng(GisCentreA) Then
+                    If CSng(HeureXY(i).P + jp_360) < CSng(GisCentreB - 0.39269908169872375) And CSng(HeureXY(i).P + jp_360) >= CSng(GisCentreA) Then
                         HeureXY(i).x1 = 0
-                        HeureXY(i).y1 = HeureXY(i).y2 - HeureXY(i).x2 * Tan(1.570796326794895 - HeureXY(i).P)
+                        HeureXY(i).y1 = HeureXY(i).y2 - HeureXY(i).x2 * Tan(JP_90 - HeureXY(i).P)
                         HeureXY(i).x3 = DssTB(0).x1 + 0.015
                         HeureXY(i).y3 = HeureXY(i).y1
                         If HeureXY(i).LMax = 3 Then HeureXY(i).LMax = 2
                     End If
-                    If CSng(HeureXY(i).P + 6.28318530717958) < CSng(GisCentreA) Then
+                    If CSng(HeureXY(i).P + jp_360) < CSng(GisCentreA) Then
                         HeureXY(i).x1 = HeureXY(i).x2 - HeureXY(i).y2 * Tan(HeureXY(i).P)
                         HeureXY(i).y1 = 0
                         HeureXY(i).x3 = HeureXY(i).x1
@@ -125,14 +125,14 @@ Partial Public Class FrmCentreInaccessible
                     If HeureXY(i).LMax = 3 Then
                         If HeureXY(i).x1 > 0 Then
                             HeureXY(i).x2 = xCx
-                            HeureXY(i).y2 = HeureXY(i).y1 + (xCx - HeureXY(i).x1) * Tan(1.570796326794895 - HeureXY(i).P)
+                            HeureXY(i).y2 = HeureXY(i).y1 + (xCx - HeureXY(i).x1) * Tan(JP_90 - HeureXY(i).P)
                         End If
                     End If
                 End If
                 ' Extends the end to x = xCx along the line's own slope.
                 If HeureXY(i).LMax = 2 Then
                     HeureXY(i).x2 = xCx
-                    HeureXY(i).y2 = HeureXY(i).y1 + (xCx - HeureXY(i).x1) * Tan(1.570796326794895 - HeureXY(i).P)
+                    HeureXY(i).y2 = HeureXY(i).y1 + (xCx - HeureXY(i).x1) * Tan(JP_90 - HeureXY(i).P)
                 End If
             Next i
         End If
@@ -148,20 +148,20 @@ Partial Public Class FrmCentreInaccessible
                     HeureXY(i).y3 = HeureXY(i).y1 + RayonDeContournement * 1.8
                 End If
                 If HeureXY(i).LMax = 1 Then
-                    If CSng(HeureXY(i).P + 6.28318530717958) > CSng(GisCentreB - 0.39269908169872375) And CSng(HeureXY(i).P + 6.28318530717958) <= CSng(GisCentreC) Then
+                    If CSng(HeureXY(i).P + jp_360) > CSng(GisCentreB - 0.39269908169872375) And CSng(HeureXY(i).P + jp_360) <= CSng(GisCentreC) Then
                         HeureXY(i).x1 = HeureXY(i).x2 + (yBy - HeureXY(i).y2) * Tan(HeureXY(i).P)
                         HeureXY(i).y1 = yBy
                         HeureXY(i).x3 = HeureXY(i).x1
                         HeureXY(i).y3 = DssTB(1).y1 - 0.002
                     End If
                     ' This sector uses a fixed upper bound of 3π/2, not GisCentreB - π/8.
-                    If CSng(HeureXY(i).P + 6.28318530717958) < 4.712388980384685 And CSng(HeureXY(i).P + 6.28318530717958) >= CSng(GisCentreA) Then
+                    If CSng(HeureXY(i).P + jp_360) < jp_270 And CSng(HeureXY(i).P + jp_360) >= CSng(GisCentreA) Then
                         HeureXY(i).x1 = 0
-                        HeureXY(i).y1 = HeureXY(i).y2 - HeureXY(i).x2 * Tan(1.570796326794895 - HeureXY(i).P)
+                        HeureXY(i).y1 = HeureXY(i).y2 - HeureXY(i).x2 * Tan(JP_90 - HeureXY(i).P)
                         HeureXY(i).x3 = DssTB(0).x1 + 0.015
                         HeureXY(i).y3 = HeureXY(i).y1
                     End If
-                    If CSng(HeureXY(i).P + 6.28318530717958) < CSng(GisCentreA) Then
+                    If CSng(HeureXY(i).P + jp_360) < CSng(GisCentreA) Then
                         HeureXY(i).x1 = HeureXY(i).x2 - HeureXY(i).y2 * Tan(HeureXY(i).P)
                         HeureXY(i).y1 = 0
                         HeureXY(i).x3 = HeureXY(i).x1
@@ -184,29 +184,29 @@ Partial Public Class FrmCentreInaccessible
                         HeureXY(i).x3 = HeureXY(i).x1 + RayonDeContournement * 1.8 * Math.Sin(HeureXY(i).P)
                         HeureXY(i).y3 = HeureXY(i).y1 + RayonDeContournement * 1.8
                     End If
-                    If CSng(HeureXY(i).P + 6.28318530717958) < CSng(GisCentreB - 0.39269908169872375) And CSng(HeureXY(i).P + 6.28318530717958) >= CSng(GisCentreA) Then
+                    If CSng(HeureXY(i).P + jp_360) < CSng(GisCentreB - 0.39269908169872375) And CSng(HeureXY(i).P + jp_360) >= CSng(GisCentreA) Then
                         HeureXY(i).x1 = 0
-                        HeureXY(i).y1 = HeureXY(i).y2 - HeureXY(i).x2 * Tan(1.570796326794895 - HeureXY(i).P)
+                        HeureXY(i).y1 = HeureXY(i).y2 - HeureXY(i).x2 * Tan(JP_90 - HeureXY(i).P)
                         HeureXY(i).x3 = DssTB(0).x1 + 0.015
                         HeureXY(i).y3 = HeureXY(i).y1
                     End If
                     If HeureXY(i).x2 < xCx Then
                         HeureXY(i).x2 = xCx
-                        HeureXY(i).y2 = HeureXY(i).y1 + (xCx - HeureXY(i).x1) * Tan(1.570796326794895 - HeureXY(i).P)
+                        HeureXY(i).y2 = HeureXY(i).y1 + (xCx - HeureXY(i).x1) * Tan(JP_90 - HeureXY(i).P)
                     End If
                 End If
                 If HeureXY(i).LMax = 3 Then
-                    If CSng(HeureXY(i).P + 6.28318530717958) > CSng(GisCentreB - 0.39269908169872375) And CSng(HeureXY(i).P + 6.28318530717958) <= CSng(GisCentreC) Then
+                    If CSng(HeureXY(i).P + jp_360) > CSng(GisCentreB - 0.39269908169872375) And CSng(HeureXY(i).P + jp_360) <= CSng(GisCentreC) Then
                         HeureXY(i).x1 = HeureXY(i).x2 + (yBy - HeureXY(i).y2) * Tan(HeureXY(i).P)
                         HeureXY(i).y1 = yBy
                         HeureXY(i).x3 = HeureXY(i).x1
                         HeureXY(i).y3 = DssTB(1).y1 - 0.002
                         If HeureXY(i).x2 < CSng(xCx) Then
                             HeureXY(i).x2 = xCx
-                            HeureXY(i).y2 = HeureXY(i).y1 + (xCx - HeureXY(i).x1) * Tan(1.570796326794895 - HeureXY(i).P)
+                            HeureXY(i).y2 = HeureXY(i).y1 + (xCx - HeureXY(i).x1) * Tan(JP_90 - HeureXY(i).P)
                         End If
                     End If
-                    If CSng(HeureXY(i).P + 6.28318530717958) < CSng(GisCentreA) Then
+                    If CSng(HeureXY(i).P + jp_360) < CSng(GisCentreA) Then
                         HeureXY(i).x1 = HeureXY(i).x2 - HeureXY(i).y2 * Tan(HeureXY(i).P)
                         HeureXY(i).y1 = 0
                         HeureXY(i).x3 = HeureXY(i).x1
@@ -369,13 +369,13 @@ Partial Public Class FrmCentreInaccessible
         ' the pencil radius, and one at X = 0 gets Ye = -20.
         For i = 0 To upDCMéri
             Angle = DCMéri(i).P
-            If Angle <= 3.14159265358979 Then
+            If Angle <= JP_Pi Then
                 DCMéri(i).Xe = DCMéri(i).X
                 DCMéri(i).Ye = DCMéri(i).Y
                 DCMéri(i).R = RayonEpaisseurCrayon
                 If DCMéri(i).X = 0 Then DCMéri(i).Ye = -20
             End If
-            If Angle > 3.14159265358979 Then
+            If Angle > JP_Pi Then
                 DCMéri(i).Xe = DCMéri(i).X
                 DCMéri(i).Ye = DCMéri(i).Y
                 DCMéri(i).R = RayonEpaisseurCrayon

@@ -177,16 +177,16 @@ Partial Public Class FrmCentreInaccessible
             cmdEpure.Enabled = True                                                   '16-10-2021
             cmdImprimer.BackColor = Color.FromArgb(255, 128, 255)                                  '21-09-20
             cmdImprimer.Enabled = True                                                '16-10-2021
-            ' 57.29577951308238 is degrees per radian, so this compares in degrees. Between 84°
+            ' JP_RDD is degrees per radian, so this compares in degrees. Between 84°
             ' and 85° the button is disabled here even though the radian test above let it pass.
-            If Math.Abs(Déclinaison * 57.29577951308238) >= 84.0 Then
+            If Math.Abs(Déclinaison * JP_RDD) >= 84.0 Then
                 cmdMéridienne.BackColor = Color.DarkGray                                                                                                                           '21-09-2020
                 cmdMéridienne.ForeColor = Color.Gray                                                                                                                               '21-09-2020
                 cmdMéridienne.Enabled = False                                                                                                                                      '21-09-2020
             End If                                                        'Si le calcul a moins de 6° de distance à la méridienne, désactiver le bouton.
             ' The two tests are complementary, so on this path the meridian button always ends
             ' either enabled or disabled, whatever an earlier run left.
-            If Math.Abs(Déclinaison * 57.29577951308238) < 84.0 Then
+            If Math.Abs(Déclinaison * JP_RDD) < 84.0 Then
                 cmdMéridienne.BackColor = Color.FromArgb(255, 128, 255)
                 cmdMéridienne.Enabled = True
             End If
@@ -484,8 +484,8 @@ Partial Public Class FrmCentreInaccessible
         Else
             'Heure demandée en minutes, puis en angle horaire.
             LGdem = Val(txtHLégale.Text) * 60 + Val(txtMLégales.Text)
-            TAL = Val(txtHLégale.Text) * 15 * 0.017453292519943278
-            TAG = Val(txtMLégales.Text) * 15 / 60 * 0.017453292519943278
+            TAL = Val(txtHLégale.Text) * 15 * JP_DDR
+            TAG = Val(txtMLégales.Text) * 15 / 60 * JP_DDR
             HeureDemandée = TAL + TAG
             ' Both limits are exclusive: a time equal to PremH or DerH is refused, and both fields
             ' are cleared.

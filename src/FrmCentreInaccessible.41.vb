@@ -83,32 +83,32 @@ Partial Public Class FrmCentreInaccessible
                         ' Hour lines run with dx/dy = tan P, with P measured from the vertical
                         ' axis, so a step d in x changes y by d·cot P. This puts the start point
                         ' on the x = xCx edge.
-                        HeureXY(j).y1 = HeureXY(j).y2 + (xCx - HeureXY(j).x2) * Math.Tan(3.14159265358979 / 2 - HeureXY(j).P)
+                        HeureXY(j).y1 = HeureXY(j).y2 + (xCx - HeureXY(j).x2) * Math.Tan(JP_Pi / 2 - HeureXY(j).P)
                     End If
                 End If
                 '                     LMax 3  : BORNE EXTREME SUD
                 If HeureXY(j).LMax = 3 Then
                     If HeureXY(j).x2 > xCx Then
                         HeureXY(j).x2 = xCx
-                        HeureXY(j).y2 = HeureXY(j).y1 + (xCx - HeureXY(j).x1) * Math.Tan(3.14159265358979 / 2 - HeureXY(j).P)
+                        HeureXY(j).y2 = HeureXY(j).y1 + (xCx - HeureXY(j).x1) * Math.Tan(JP_Pi / 2 - HeureXY(j).P)
                     End If
                 End If
                 '                     LMax 2  : BOUCLAGES a l'EXTREME SUD ET A L'EXTREME EST
                 If HeureXY(j).LMax = 2 Then
                     'BOUCLAGE AU SUD
-                    If HeureXY(j).P + 2 * 3.14159265358979 > GisCentreB - 3.14159265358979 / 8 And HeureXY(j).P + 2 * 3.14159265358979 <= GisCentreC Then
+                    If HeureXY(j).P + 2 * JP_Pi > GisCentreB - JP_Pi / 8 And HeureXY(j).P + 2 * JP_Pi <= GisCentreC Then
                         HeureXY(j).x2 = HeureXY(j).x1 + (YSdC - HeureXY(j).y1) * Math.Tan(HeureXY(j).P)
                         HeureXY(j).y2 = YSdC
                         HeureXY(j).x3 = HeureXY(j).x2
                         HeureXY(j).y3 = YSdC + RayonCercleHMAX * 2.3
                     End If
                     'BOUCLAGE A L'EST
-                    If HeureXY(j).P + 2 * 3.14159265358979 <= CSng(1.5 * 3.14159265358979) Then
+                    If HeureXY(j).P + 2 * JP_Pi <= CSng(1.5 * JP_Pi) Then
                         If HeureXY(j).x2 > 0 Then
                             HeureXY(j).x2 = 0
                             ' tan(π/2 + P) equals −cot P, so this is the same x = 0 crossing that
                             ' the inclined-style branch writes as y1 − x1·cot P.
-                            HeureXY(j).y2 = HeureXY(j).y1 + HeureXY(j).x1 * Math.Tan(3.14159265358979 / 2 + HeureXY(j).P)
+                            HeureXY(j).y2 = HeureXY(j).y1 + HeureXY(j).x1 * Math.Tan(JP_Pi / 2 + HeureXY(j).P)
                             HeureXY(j).x3 = DssTB(0).x1 + 0.015
                             HeureXY(j).y3 = HeureXY(j).y1
                         End If
@@ -159,12 +159,12 @@ Partial Public Class FrmCentreInaccessible
                     HeureXY(j).y3 = HeureXY(j).y2 + RayonCercleHMAX * 1.8
                     If HeureXY(j).x1 < xCx Then
                         HeureXY(j).x1 = xCx
-                        HeureXY(j).y1 = HeureXY(j).y2 + (xCx - HeureXY(j).x2) * Math.Tan(3.14159265358979 / 2 - HeureXY(j).P)
+                        HeureXY(j).y1 = HeureXY(j).y2 + (xCx - HeureXY(j).x2) * Math.Tan(JP_Pi / 2 - HeureXY(j).P)
                     End If
                 End If
                 If HeureXY(j).LMax = 2 Then
                     'BOUCLAGE AU SUD
-                    If HeureXY(j).P + 2 * 3.14159265358979 > GisCentreB - 3.14159265358979 / 8 And HeureXY(j).P + 2 * 3.14159265358979 <= GisCentreC Then
+                    If HeureXY(j).P + 2 * JP_Pi > GisCentreB - JP_Pi / 8 And HeureXY(j).P + 2 * JP_Pi <= GisCentreC Then
                         ' The inclined style clips at yBy rather than YSdC and places its label
                         ' from DssTB(1) rather than from the radius.
                         HeureXY(j).x2 = HeureXY(j).x1 + (yBy - HeureXY(j).y1) * Math.Tan(HeureXY(j).P)
@@ -175,10 +175,10 @@ Partial Public Class FrmCentreInaccessible
                         HeureXY(j).y3 = DssTB(1).y1 - 0.002
                     End If
                     'BOUCLAGE A L'EST
-                    If HeureXY(j).P + 2 * 3.14159265358979 <= 1.5 * 3.14159265358979 Then
+                    If HeureXY(j).P + 2 * JP_Pi <= 1.5 * JP_Pi Then
                         If HeureXY(j).x2 > 0 Then
                             HeureXY(j).x2 = 0
-                            HeureXY(j).y2 = HeureXY(j).y1 - HeureXY(j).x1 * Math.Tan(3.14159265358979 / 2 - HeureXY(j).P)
+                            HeureXY(j).y2 = HeureXY(j).y1 - HeureXY(j).x1 * Math.Tan(JP_Pi / 2 - HeureXY(j).P)
                             HeureXY(j).x3 = DssTB(0).x1 + 0.015
                             HeureXY(j).y3 = HeureXY(j).y1
                         End If
@@ -186,18 +186,18 @@ Partial Public Class FrmCentreInaccessible
                 End If
                 If HeureXY(j).LMax = 3 Then
                     'BOUCLAGE AU SUD
-                    If HeureXY(j).P + 2 * 3.14159265358979 > GisCentreB - 3.14159265358979 / 8 And HeureXY(j).P + 2 * 3.14159265358979 <= GisCentreC Then
+                    If HeureXY(j).P + 2 * JP_Pi > GisCentreB - JP_Pi / 8 And HeureXY(j).P + 2 * JP_Pi <= GisCentreC Then
                         HeureXY(j).x1 = HeureXY(j).x2 + (yBy - HeureXY(j).y2) * Math.Tan(HeureXY(j).P)
                         HeureXY(j).y1 = yBy
                         HeureXY(j).x3 = HeureXY(j).x1
                         HeureXY(j).y3 = DssTB(1).y1 - 0.002
                         If HeureXY(j).x2 < xCx Then
                             HeureXY(j).x2 = xCx
-                            HeureXY(j).y2 = HeureXY(j).y1 + (xCx - HeureXY(j).x1) * Math.Tan(3.14159265358979 / 2 - HeureXY(j).P)
+                            HeureXY(j).y2 = HeureXY(j).y1 + (xCx - HeureXY(j).x1) * Math.Tan(JP_Pi / 2 - HeureXY(j).P)
                         End If
                     End If
                     'BOUCLAGE A L'EST
-                    If HeureXY(j).P + 2 * 3.14159265358979 < GisCentreA Then
+                    If HeureXY(j).P + 2 * JP_Pi < GisCentreA Then
                         ' Clips the start onto y = 0 with x1 = x2 − y2·tan P. Example: x2 0.3, y2
                         ' 0.2 and tan P 0.5 give 0.2.
                         HeureXY(j).x1 = HeureXY(j).x2 - HeureXY(j).y2 * Math.Tan(HeureXY(j).P)
@@ -301,11 +301,11 @@ Partial Public Class FrmCentreInaccessible
                     ' x2·cot P as the crossing there. An x1 already at 0 keeps its y1.
                     If HeureXY(j).x1 > 0 Then
                         HeureXY(j).x1 = 0
-                        HeureXY(j).y1 = HeureXY(j).y2 - HeureXY(j).x2 * Math.Tan(3.14159265358979 / 2 - HeureXY(j).P)
+                        HeureXY(j).y1 = HeureXY(j).y2 - HeureXY(j).x2 * Math.Tan(JP_Pi / 2 - HeureXY(j).P)
                     End If
                     If HeureXY(j).x1 < 0 Then
                         HeureXY(j).x1 = 0
-                        HeureXY(j).y1 = HeureXY(j).y2 - HeureXY(j).x2 * Math.Tan(3.14159265358979 / 2 - HeureXY(j).P)
+                        HeureXY(j).y1 = HeureXY(j).y2 - HeureXY(j).x2 * Math.Tan(JP_Pi / 2 - HeureXY(j).P)
                     End If
                 End If
                 '                   LMax 3  : BORNE EXTREME OUEST
@@ -327,7 +327,7 @@ Partial Public Class FrmCentreInaccessible
                 '                    LMax 2 : BOUCLAGE a l'EXTREME SUD + BOUCLAGE A L'EXTREME OUEST
                 If HeureXY(j).LMax = 2 Then
                     'BOUCLAGE AU SUD
-                    If HeureXY(j).P > GisCentreB And HeureXY(j).P <= GisCentreC + 3.14159265358979 / 8 Then
+                    If HeureXY(j).P > GisCentreB And HeureXY(j).P <= GisCentreC + JP_Pi / 8 Then
                         HeureXY(j).x2 = HeureXY(j).x1 + (YSdC - HeureXY(j).y1) * Math.Tan(HeureXY(j).P)
                         HeureXY(j).y2 = YSdC
                         HeureXY(j).x3 = HeureXY(j).x2
@@ -345,7 +345,7 @@ Partial Public Class FrmCentreInaccessible
                     If HeureXY(j).P <= GisCentreA And HeureXY(j).P > GisCentreD Then
                         ' tan(π − P) equals −tan P, so this is the crossing with y = 0. Example:
                         ' x1 0.2, y1 0.1 and tan P 0.5 give x2 = 0.15.
-                        HeureXY(j).x2 = HeureXY(j).x1 + HeureXY(j).y1 * Math.Tan(3.14159265358979 - HeureXY(j).P)
+                        HeureXY(j).x2 = HeureXY(j).x1 + HeureXY(j).y1 * Math.Tan(JP_Pi - HeureXY(j).P)
                         HeureXY(j).y2 = 0
                         HeureXY(j).x3 = HeureXY(j).x2
                         HeureXY(j).y3 = HeureXY(j).y2
@@ -384,11 +384,11 @@ Partial Public Class FrmCentreInaccessible
                     HeureXY(j).y3 = HeureXY(j).y2 + RayonCercleHMAX * 1.8
                     If HeureXY(j).x1 > 0 Then
                         HeureXY(j).x1 = 0
-                        HeureXY(j).y1 = HeureXY(j).y2 - HeureXY(j).x2 * Math.Tan(3.14159265358979 / 2 - HeureXY(j).P)
+                        HeureXY(j).y1 = HeureXY(j).y2 - HeureXY(j).x2 * Math.Tan(JP_Pi / 2 - HeureXY(j).P)
                     End If
                     If HeureXY(j).x1 < 0 Then
                         HeureXY(j).x1 = 0
-                        HeureXY(j).y1 = HeureXY(j).y2 - HeureXY(j).x2 * Math.Tan(3.14159265358979 / 2 - HeureXY(j).P)
+                        HeureXY(j).y1 = HeureXY(j).y2 - HeureXY(j).x2 * Math.Tan(JP_Pi / 2 - HeureXY(j).P)
                     End If
                 End If
                 If HeureXY(j).LMax = 2 Then
@@ -409,7 +409,7 @@ Partial Public Class FrmCentreInaccessible
                         End If
                     End If
                     If HeureXY(j).P <= GisCentreA And HeureXY(j).P > GisCentreD Then
-                        HeureXY(j).x2 = HeureXY(j).x1 + HeureXY(j).y1 * Math.Tan(3.14159265358979 - HeureXY(j).P)
+                        HeureXY(j).x2 = HeureXY(j).x1 + HeureXY(j).y1 * Math.Tan(JP_Pi - HeureXY(j).P)
                         HeureXY(j).y2 = 0
                         HeureXY(j).x3 = HeureXY(j).x2
                         HeureXY(j).y3 = HeureXY(j).y2
@@ -431,7 +431,7 @@ Partial Public Class FrmCentreInaccessible
                         HeureXY(j).y1 = 0
                     End If
                     If HeureXY(j).P <= GisCentreA And HeureXY(j).P > GisCentreD Then
-                        HeureXY(j).x2 = HeureXY(j).x1 + HeureXY(j).y1 * Math.Tan(3.14159265358979 - HeureXY(j).P)
+                        HeureXY(j).x2 = HeureXY(j).x1 + HeureXY(j).y1 * Math.Tan(JP_Pi - HeureXY(j).P)
                         HeureXY(j).y2 = 0
                         HeureXY(j).x3 = HeureXY(j).x2
                         HeureXY(j).y3 = HeureXY(j).y2

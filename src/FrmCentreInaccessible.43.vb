@@ -258,27 +258,27 @@ Partial Public Class FrmCentreInaccessible
 
                     If HeureXY(iH).x1 > LargeurCadre Then
                         HeureXY(iH).x1 = LargeurCadre
-                        ' 1.570796326794895 is pi/2, so Tan(pi/2-P) gives the change in y per unit
+                        ' JP_90 is pi/2, so Tan(pi/2-P) gives the change in y per unit
                         ' of x along a line at angle P. Tan(P) gives the change in x per unit of
                         ' y. For example, with P=pi/4 both equal 1, so moving x by 0.1 moves y by
                         ' 0.1.
-                        yb = HeureXY(iH).y2 - (LargeurCadre - HeureXY(iH).x2) * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                        yb = HeureXY(iH).y2 - (LargeurCadre - HeureXY(iH).x2) * Math.Tan(JP_90 - HeureXY(iH).P)
                         HeureXY(iH).y1 = yb
                     End If
                     If HeureXY(iH).x2 > LargeurCadre Then
                         HeureXY(iH).x2 = LargeurCadre
-                        yb = HeureXY(iH).y1 - (LargeurCadre - HeureXY(iH).x1) * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                        yb = HeureXY(iH).y1 - (LargeurCadre - HeureXY(iH).x1) * Math.Tan(JP_90 - HeureXY(iH).P)
                         HeureXY(iH).y2 = yb
                         HeureXY(iH).x3 = DssTB(2).x1 - 0.011
                         HeureXY(iH).y3 = HeureXY(iH).y2
                     End If
                     If HeureXY(iH).x1 < 0 Then
                         HeureXY(iH).x1 = 0
-                        HeureXY(iH).y1 = HeureXY(iH).y2 + (HeureXY(iH).x2) * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                        HeureXY(iH).y1 = HeureXY(iH).y2 + (HeureXY(iH).x2) * Math.Tan(JP_90 - HeureXY(iH).P)
                     End If
                     If HeureXY(iH).x2 < 0 Then
                         HeureXY(iH).x2 = 0
-                        HeureXY(iH).y2 = HeureXY(iH).y1 + (HeureXY(iH).x1) * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                        HeureXY(iH).y2 = HeureXY(iH).y1 + (HeureXY(iH).x1) * Math.Tan(JP_90 - HeureXY(iH).P)
                         HeureXY(iH).x3 = DssTB(0).x1 + 0.015
                         HeureXY(iH).y3 = HeureXY(iH).y2
                     End If
@@ -305,7 +305,7 @@ Partial Public Class FrmCentreInaccessible
 
                         If HeureXY(iH).x1 > LargeurCadre Then
                             HeureXY(iH).x1 = LargeurCadre
-                            yb = HeureXY(iH).y2 + (LargeurCadre - HeureXY(iH).x2) * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                            yb = HeureXY(iH).y2 + (LargeurCadre - HeureXY(iH).x2) * Math.Tan(JP_90 - HeureXY(iH).P)
                             HeureXY(iH).y1 = yb
                             HeureXY(iH).x3 = DssTB(2).x1 - 0.011
                             HeureXY(iH).y3 = HeureXY(iH).y1
@@ -313,7 +313,7 @@ Partial Public Class FrmCentreInaccessible
 
                         If HeureXY(iH).x2 < 0 Then 'mois Nord
                             HeureXY(iH).x2 = 0
-                            HeureXY(iH).y2 = HeureXY(iH).y1 - HeureXY(iH).x1 * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                            HeureXY(iH).y2 = HeureXY(iH).y1 - HeureXY(iH).x1 * Math.Tan(JP_90 - HeureXY(iH).P)
                         End If
 
                         If HeureXY(iH).y1 < 0 Then 'mois Nord
@@ -354,7 +354,7 @@ Partial Public Class FrmCentreInaccessible
 
                         If HeureXY(iH).x1 < 0 Then
                             HeureXY(iH).x1 = 0
-                            yb = HeureXY(iH).y2 - (HeureXY(iH).x2) * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                            yb = HeureXY(iH).y2 - (HeureXY(iH).x2) * Math.Tan(JP_90 - HeureXY(iH).P)
                             HeureXY(iH).y1 = yb
                             HeureXY(iH).x3 = DssTB(0).x1 + 0.015
                             HeureXY(iH).y3 = HeureXY(iH).y1
@@ -362,7 +362,7 @@ Partial Public Class FrmCentreInaccessible
 
                         If HeureXY(iH).x2 > LargeurCadre Then 'mois Nord       
                             HeureXY(iH).x2 = LargeurCadre
-                            HeureXY(iH).y2 = HeureXY(iH).y1 + (LargeurCadre - HeureXY(iH).x1) * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                            HeureXY(iH).y2 = HeureXY(iH).y1 + (LargeurCadre - HeureXY(iH).x1) * Math.Tan(JP_90 - HeureXY(iH).P)
                         End If
 
                         If HeureXY(iH).y2 < 0 Then 'mois Nord
@@ -404,23 +404,23 @@ Partial Public Class FrmCentreInaccessible
 
                     If HeureXY(iH).x1 > LargeurCadre Then
                         HeureXY(iH).x1 = LargeurCadre
-                        yb = HeureXY(iH).y2 - (LargeurCadre - HeureXY(iH).x2) * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                        yb = HeureXY(iH).y2 - (LargeurCadre - HeureXY(iH).x2) * Math.Tan(JP_90 - HeureXY(iH).P)
                         HeureXY(iH).y1 = yb
                     End If
                     If HeureXY(iH).x2 > LargeurCadre Then
                         HeureXY(iH).x2 = LargeurCadre
-                        yb = HeureXY(iH).y1 - (LargeurCadre - HeureXY(iH).x1) * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                        yb = HeureXY(iH).y1 - (LargeurCadre - HeureXY(iH).x1) * Math.Tan(JP_90 - HeureXY(iH).P)
                         HeureXY(iH).y2 = yb
                         HeureXY(iH).x3 = DssTB(2).x1 - 0.011
                         HeureXY(iH).y3 = HeureXY(iH).y2
                     End If
                     If HeureXY(iH).x1 < 0 Then
                         HeureXY(iH).x1 = 0
-                        HeureXY(iH).y1 = HeureXY(iH).y2 + (HeureXY(iH).x2) * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                        HeureXY(iH).y1 = HeureXY(iH).y2 + (HeureXY(iH).x2) * Math.Tan(JP_90 - HeureXY(iH).P)
                     End If
                     If HeureXY(iH).x2 < 0 Then
                         HeureXY(iH).x2 = 0
-                        HeureXY(iH).y2 = HeureXY(iH).y1 + (HeureXY(iH).x1) * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                        HeureXY(iH).y2 = HeureXY(iH).y1 + (HeureXY(iH).x1) * Math.Tan(JP_90 - HeureXY(iH).P)
                         HeureXY(iH).x3 = DssTB(0).x1 + 0.015
                         HeureXY(iH).y3 = HeureXY(iH).y2
                     End If
@@ -447,7 +447,7 @@ Partial Public Class FrmCentreInaccessible
                         ' to the left edge.
                         If HeureXY(iH).x2 <= 0 Then 'mois Nord
                             HeureXY(iH).x2 = 0
-                            HeureXY(iH).y2 = HeureXY(iH).y1 - HeureXY(iH).x1 * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                            HeureXY(iH).y2 = HeureXY(iH).y1 - HeureXY(iH).x1 * Math.Tan(JP_90 - HeureXY(iH).P)
                             HeureXY(iH).x3 = DssTB(0).x1 + 0.015
                             HeureXY(iH).y3 = HeureXY(iH).y2
                         End If
@@ -455,7 +455,7 @@ Partial Public Class FrmCentreInaccessible
                         ' Here the right limit is xCx instead of LargeurCadre.
                         If HeureXY(iH).x1 > xCx Then
                             HeureXY(iH).x1 = xCx
-                            yb = HeureXY(iH).y2 + (xCx - HeureXY(iH).x2) * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                            yb = HeureXY(iH).y2 + (xCx - HeureXY(iH).x2) * Math.Tan(JP_90 - HeureXY(iH).P)
                             HeureXY(iH).y1 = yb
                         End If
 
@@ -478,7 +478,7 @@ Partial Public Class FrmCentreInaccessible
 
                         If HeureXY(iH).x1 <= 0 Then 'mois Nord
                             HeureXY(iH).x1 = 0
-                            HeureXY(iH).y1 = HeureXY(iH).y2 - HeureXY(iH).x2 * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                            HeureXY(iH).y1 = HeureXY(iH).y2 - HeureXY(iH).x2 * Math.Tan(JP_90 - HeureXY(iH).P)
                         End If
 
                         If HeureXY(iH).y1 < 0 Then 'mois Nord
@@ -501,14 +501,14 @@ Partial Public Class FrmCentreInaccessible
                         ' the right edge.
                         If HeureXY(iH).x2 >= xCx Then
                             HeureXY(iH).x2 = xCx
-                            HeureXY(iH).y2 = HeureXY(iH).y1 + (xCx - HeureXY(iH).x1) * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                            HeureXY(iH).y2 = HeureXY(iH).y1 + (xCx - HeureXY(iH).x1) * Math.Tan(JP_90 - HeureXY(iH).P)
                             HeureXY(iH).x3 = DssTB(2).x1 - 0.011
                             HeureXY(iH).y3 = HeureXY(iH).y2
                         End If
 
                         If HeureXY(iH).x2 < 0 Then
                             HeureXY(iH).x2 = 0
-                            HeureXY(iH).y2 = HeureXY(iH).y1 - HeureXY(iH).x1 * Math.Tan(1.570796326794895 - HeureXY(iH).P)
+                            HeureXY(iH).y2 = HeureXY(iH).y1 - HeureXY(iH).x1 * Math.Tan(JP_90 - HeureXY(iH).P)
                             HeureXY(iH).x3 = DssTB(0).x1 + 0.015
                             HeureXY(iH).y3 = HeureXY(iH).y2
                         End If

@@ -91,7 +91,7 @@ Partial Public Class FrmCentreInaccessible
 aaaa:   If C = 0 Then txtLati.Text = Tx3 + "°" + Tx4 + "'" + Tx5 + "''" : lblLati.Text = "Equateur"
         ' The value from the three text fields is replaced by the absolute latitude in degrees
         ' (radians × 180/π).
-        ValLATITUDE = Math.Abs(Latitude * 57.29577951308238)
+        ValLATITUDE = Math.Abs(Latitude * JP_RDD)
 
         If flagEst = True Then Tx6 = "Est"
         If flagEst = False Then Tx6 = "Ouest"
@@ -140,7 +140,7 @@ bbbb:   If C = 0 Then txtLongi.Text = Tx3 + "°" + Tx4 + "'" + Tx5 + "''"
         LGmin = (Int((PremiereHeure - Int(PremiereHeure / 15) * 15) * 4) * 0.25) + Int(PremiereHeure / 15) * 15
         LGmax = (Int((DerniereHeure - Int(DerniereHeure / 15) * 15) * 4) * 0.25) + Int(DerniereHeure / 15) * 15
         ' Degrees to radians (π/180).
-        LGminRad = LGmin * 0.017453292519943278 : LGmaxRad = LGmax * 0.017453292519943278
+        LGminRad = LGmin * JP_DDR : LGmaxRad = LGmax * JP_DDR
 
     End Sub
 

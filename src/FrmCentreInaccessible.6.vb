@@ -69,8 +69,8 @@ Partial Public Class FrmCentreInaccessible
             ' Sin(a + π) = -Sin(a) and Cos(a + π) = -Cos(a), so the centre lies one scaled
             ' substyle length from the foot, opposite to the substyle direction. Example: AtSst =
             ' 0 and SousStyleinac = 2 give Distance 0 and Hauteur 2.
-            Distance = SousStyleinac * Math.Sin(AtSst + 3.14159265358979)
-            Hauteur = -(SousStyleinac * Math.Cos(AtSst + 3.14159265358979))
+            Distance = SousStyleinac * Math.Sin(AtSst + JP_Pi)
+            Hauteur = -(SousStyleinac * Math.Cos(AtSst + JP_Pi))
 
             XcentreINAC = XSdC + Distance
             YcentreINAC = YSdC + Hauteur
@@ -95,8 +95,8 @@ Partial Public Class FrmCentreInaccessible
             DssSty(3).y1 = (yNn - CoefmiliengCadre)
 
 
-            ' 0.017453292519943278 is π/180, a degree-to-radian factor.
-            PosStyleRécup = (RécupPosStyle * 0.017453292519943278)
+            ' JP_DDR is π/180, a degree-to-radian factor.
+            PosStyleRécup = (RécupPosStyle * JP_DDR)
 
             ' Déclinaison exactly 0 enters neither this branch nor the one for negative values, so
             ' no position check, no height check and no clipping is done then.
@@ -256,20 +256,20 @@ Partial Public Class FrmCentreInaccessible
                 ' cotangent. The label point is found the same way, one inset in from the edge.
                 If (xSu > LargeurCadre) Then
                     xSu = LargeurCadre
-                    ySu = YSdC - ((LargeurCadre - XSdC) * Math.Tan(1.570796326794895 - AtSst))
+                    ySu = YSdC - ((LargeurCadre - XSdC) * Math.Tan(JP_90 - AtSst))
 
                     DssSty(2).x1 = (xSu - CoefmiliengCadre)
-                    DssSty(2).y1 = (YSdC - ((LargeurCadre - XSdC - CoefmiliengCadre) * Math.Tan(1.570796326794895 - AtSst)))
+                    DssSty(2).y1 = (YSdC - ((LargeurCadre - XSdC - CoefmiliengCadre) * Math.Tan(JP_90 - AtSst)))
 
                 End If
 
                 ' Same clipping on the left edge x = 0, for the N end.
                 If (xNn < 0.0#) Then
                     xNn = 0.0#
-                    yNn = YSdC + (CDbl(XSdC) * Math.Tan(1.570796326794895 - AtSst))
+                    yNn = YSdC + (CDbl(XSdC) * Math.Tan(JP_90 - AtSst))
 
                     DssSty(3).x1 = (xNn + CoefmiliengCadre)
-                    DssSty(3).y1 = (YSdC + ((CDbl(XSdC) - CoefmiliengCadre) * Math.Tan(1.570796326794895 - AtSst)))
+                    DssSty(3).y1 = (YSdC + ((CDbl(XSdC) - CoefmiliengCadre) * Math.Tan(JP_90 - AtSst)))
 
                 End If
 
@@ -414,18 +414,18 @@ Partial Public Class FrmCentreInaccessible
                 ' to the right edge.
                 If (xSu < 0.0#) Then
                     xSu = 0.0#
-                    ySu = YSdC + (CDbl(XSdC) * Math.Tan(1.570796326794895 - AtSst))
+                    ySu = YSdC + (CDbl(XSdC) * Math.Tan(JP_90 - AtSst))
                     DssSty(2).x1 = (xSu + CoefmiliengCadre)
                     DssSty(2).y1 = (ySu + CoefmiliengCadre)
                 End If
 
                 If (xNn > LargeurCadre) Then
                     xNn = LargeurCadre
-                    yNn = YSdC - ((LargeurCadre - XSdC) * Math.Tan(1.570796326794895 - AtSst))
+                    yNn = YSdC - ((LargeurCadre - XSdC) * Math.Tan(JP_90 - AtSst))
 
                     DssSty(3).x1 = (xNn - CoefmiliengCadre)
 
-                    DssSty(3).y1 = (YSdC - ((LargeurCadre - XSdC - CoefmiliengCadre) * Math.Tan(1.570796326794895 - AtSst)))
+                    DssSty(3).y1 = (YSdC - ((LargeurCadre - XSdC - CoefmiliengCadre) * Math.Tan(JP_90 - AtSst)))
 
                 End If
 
@@ -438,8 +438,8 @@ Partial Public Class FrmCentreInaccessible
 
             'Calcul de la distance centre cast -centre table
 
-            Distance = SousStyleinac * Math.Sin(AtSst + 3.14159265358979)
-            Hauteur = -(SousStyleinac * Math.Cos(AtSst + 3.14159265358979))
+            Distance = SousStyleinac * Math.Sin(AtSst + JP_Pi)
+            Hauteur = -(SousStyleinac * Math.Cos(AtSst + JP_Pi))
 
             XcentreINAC = XSdC + Distance
             YcentreINAC = YSdC - Hauteur
@@ -461,7 +461,7 @@ Partial Public Class FrmCentreInaccessible
 
             '---------------------------
 
-            PosStyleRécup = (RécupPosStyle * 0.017453292519943278)
+            PosStyleRécup = (RécupPosStyle * JP_DDR)
 
 
             If (Déclinaison > 0.0#) Then
@@ -597,19 +597,19 @@ Partial Public Class FrmCentreInaccessible
 
                 If (xSu > LargeurCadre) Then
                     xSu = LargeurCadre
-                    ySu = YSdC + ((LargeurCadre - XSdC) * Math.Tan(1.570796326794895 - AtSst))
+                    ySu = YSdC + ((LargeurCadre - XSdC) * Math.Tan(JP_90 - AtSst))
 
                     DssSty(2).x1 = (xSu - CoefmiliengCadre)
-                    DssSty(2).y1 = (YSdC + ((LargeurCadre - XSdC - CoefmiliengCadre) * Math.Tan(1.570796326794895 - AtSst)))
+                    DssSty(2).y1 = (YSdC + ((LargeurCadre - XSdC - CoefmiliengCadre) * Math.Tan(JP_90 - AtSst)))
 
                 End If
 
                 If (xNn < 0.0#) Then
                     xNn = 0.0#
-                    yNn = YSdC - (CDbl(XSdC) * Math.Tan(1.570796326794895 - AtSst))
+                    yNn = YSdC - (CDbl(XSdC) * Math.Tan(JP_90 - AtSst))
 
                     DssSty(3).x1 = (xNn + CoefmiliengCadre)
-                    DssSty(3).y1 = (YSdC - ((CDbl(XSdC) - CoefmiliengCadre) * Math.Tan(1.570796326794895 - AtSst)))
+                    DssSty(3).y1 = (YSdC - ((CDbl(XSdC) - CoefmiliengCadre) * Math.Tan(JP_90 - AtSst)))
 
                 End If
 
@@ -748,18 +748,18 @@ Partial Public Class FrmCentreInaccessible
 
                 If (xSu < 0.0#) Then
                     xSu = 0.0#
-                    ySu = YSdC - (CDbl(XSdC) * Math.Tan(1.570796326794895 - AtSst))
+                    ySu = YSdC - (CDbl(XSdC) * Math.Tan(JP_90 - AtSst))
                     DssSty(2).x1 = (xSu + CoefmiliengCadre)
                     DssSty(2).y1 = (ySu + CoefmiliengCadre)
                 End If
 
                 If (xNn > LargeurCadre) Then
                     xNn = LargeurCadre
-                    yNn = YSdC + ((LargeurCadre - XSdC) * Math.Tan(1.570796326794895 - AtSst))
+                    yNn = YSdC + ((LargeurCadre - XSdC) * Math.Tan(JP_90 - AtSst))
 
                     DssSty(3).x1 = (xNn - CoefmiliengCadre)
 
-                    DssSty(3).y1 = (YSdC + ((LargeurCadre - XSdC - CoefmiliengCadre) * Math.Tan(1.570796326794895 - AtSst)))
+                    DssSty(3).y1 = (YSdC + ((LargeurCadre - XSdC - CoefmiliengCadre) * Math.Tan(JP_90 - AtSst)))
 
                 End If
 

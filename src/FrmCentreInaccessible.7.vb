@@ -41,11 +41,11 @@ Partial Public Class FrmCentreInaccessible
             HdegChgt = Int((Hdeg - Int(Hdeg / 15) * 15) * 4) * 0.25 + Int(Hdeg / 15) * 15
             ' 0.0174532... is pi/180. At an angle of 0, Tan is 0 and the Double division gives
             ' infinity, so TanAtab becomes 0.
-            CotAnHo = 1 / Tan(HdegChgt * 0.017453292519943278)
+            CotAnHo = 1 / Tan(HdegChgt * JP_DDR)
             TanAtab = (CosLat / (CosDec * CotAnHo + SinDec * SinLat))
             ' Degrees here, so the 90° jump test below can be read directly. The second loop keeps
             ' Atab in radians.
-            Atab = Atan(TanAtab) * 57.29577951308238 'ON MULTIPLIE PAR 180/PI*****************
+            Atab = Atan(TanAtab) * JP_RDD 'ON MULTIPLIE PAR 180/PI*****************
 
             ' Atan only returns values inside ±90°, so a jump of more than 90° between steps means
             ' the denominator changed sign. The first step compares against 0 and so can never
@@ -177,25 +177,25 @@ Partial Public Class FrmCentreInaccessible
 
             End If
 
-            CotAnHo = 1 / Tan(HdegChgt * 0.017453292519943278)
+            CotAnHo = 1 / Tan(HdegChgt * JP_DDR)
 
             If flagGreenwich = True Then
 
                 If frmParamCadran.lblEstOuest.Text = "Est" Then
                     ' EpsiGrw is added to an angle in radians. Est adds it and Ouest subtracts it,
                     ' the reverse of the signs used on the longitude label.
-                    CotAnHo = 1 / (Tan(HdegChgt * 0.017453292519943278 + EpsiGrw))
+                    CotAnHo = 1 / (Tan(HdegChgt * JP_DDR + EpsiGrw))
                 End If
 
                 If frmParamCadran.lblEstOuest.Text = "Ouest" Then
-                    CotAnHo = 1 / (Tan(HdegChgt * 0.017453292519943278 - EpsiGrw))
+                    CotAnHo = 1 / (Tan(HdegChgt * JP_DDR - EpsiGrw))
                 End If
             End If
 
             TanAtab = (CosLat / (CosDec * CotAnHo + SinDec * SinLat))
             Atab = Atan(TanAtab)
             ' Radians, compared with PosStyleRécup below.
-            Azimuth = 3.14159265358979 - Atab
+            Azimuth = JP_Pi - Atab
 
 
             Dim DeltaBoussole, BoussoleSourceSud, lgstencours, LgstStyleinac, BetaRad As Double
@@ -207,7 +207,7 @@ Partial Public Class FrmCentreInaccessible
             ' Atan of an absolute value keeps BetaRad in 0..pi/2. The next line mirrors it to pi -
             ' BetaRad when the azimuth is at least pi/2 away from PosStyleRécup.
             BetaRad = Math.Abs(Math.Atan(lgstencours / LgstStyleinac))
-            If Math.Abs(PosStyleRécup - Azimuth) >= 1.570796326794895 Then BetaRad = 3.14159265358979 - BetaRad 'EXPOSITION
+            If Math.Abs(PosStyleRécup - Azimuth) >= JP_90 Then BetaRad = JP_Pi - BetaRad 'EXPOSITION
 
             ' Values outside 1..8 call no routine, so xPA..yPB keep whatever they held before.
             If CentrePosition = 1 Then
@@ -279,7 +279,7 @@ Partial Public Class FrmCentreInaccessible
             Dim DEC22MAR21, DeltaTETA, LongUNITAIRE As Double
 
             'LigneDECLINAISON 23°26'24" du 22 décembre au 21 Mars
-            DeltaTETA = BetaRad + JP_DECE * 0.01570796326794895
+            DeltaTETA = BetaRad + JP_DECE * JP_GR
             ' Distance from the inaccessible centre along the hour line. DEC22MAR21 is this
             ' distance measured from point A.
             LongUNITAIRE = (lgstencours * Math.Tan(DeltaTETA)) + LgstStyleinac 'OK On trouve Lg STYLE
@@ -332,7 +332,7 @@ Partial Public Class FrmCentreInaccessible
             End If
 
             'LIGNE DÉCLINAISON -23°26'24" du 21 Novembre au 21 Janvier
-            DeltaTETA = BetaRad + JP_JAN_NOV * 0.01570796326794895
+            DeltaTETA = BetaRad + JP_JAN_NOV * JP_GR
             LongUNITAIRE = (lgstencours * Math.Tan(DeltaTETA)) + LgstStyleinac 'OK On trouve Lg STYLE
             DEC22MAR21 = LongUNITAIRE - LongStyEncours
 
@@ -370,7 +370,7 @@ Partial Public Class FrmCentreInaccessible
             End If
 
             'LIGNE DÉCLINAISON -10°28'02" du 21 Octobre au 22 Février
-            DeltaTETA = BetaRad + JP_FEV_OCT * 0.01570796326794895
+            DeltaTETA = BetaRad + JP_FEV_OCT * JP_GR
             LongUNITAIRE = (lgstencours * Math.Tan(DeltaTETA)) + LgstStyleinac 'OK On trouve Lg STYLE
             DEC22MAR21 = LongUNITAIRE - LongStyEncours
 
@@ -408,7 +408,7 @@ Partial Public Class FrmCentreInaccessible
             End If
 
             'LIGNE DÉCLINAISON 0° du 21 Mars au 21 Septembre
-            DeltaTETA = BetaRad + JP_MAR_SEP * 0.01570796326794895
+            DeltaTETA = BetaRad + JP_MAR_SEP * JP_GR
             LongUNITAIRE = (lgstencours * Math.Tan(DeltaTETA)) + LgstStyleinac 'OK On trouve Lg STYLE
             DEC22MAR21 = LongUNITAIRE - LongStyEncours
 
@@ -446,7 +446,7 @@ Partial Public Class FrmCentreInaccessible
             End If
 
             'LIGNE DÉCLINAISON 10°28'02" du 22 Avril au 21 Août
-            DeltaTETA = BetaRad + JP_AVR_AOU * 0.01570796326794895
+            DeltaTETA = BetaRad + JP_AVR_AOU * JP_GR
             LongUNITAIRE = (lgstencours * Math.Tan(DeltaTETA)) + LgstStyleinac 'OK On trouve Lg STYLE
             DEC22MAR21 = LongUNITAIRE - LongStyEncours 'ON OBTIENT LA BONNE VALEUR AVEC SIN'
 
@@ -484,7 +484,7 @@ Partial Public Class FrmCentreInaccessible
             End If
 
             'LIGNE DÉCLINAISON 15°49'26" du 21 May au 21 Juillet
-            DeltaTETA = BetaRad + JP_MAI_JUIL * 0.01570796326794895
+            DeltaTETA = BetaRad + JP_MAI_JUIL * JP_GR
             LongUNITAIRE = (lgstencours * Math.Tan(DeltaTETA)) + LgstStyleinac 'OK On trouve Lg STYLE
             DEC22MAR21 = LongUNITAIRE - LongStyEncours
 
@@ -522,7 +522,7 @@ Partial Public Class FrmCentreInaccessible
             End If
 
             'LIGNE DÉCLINAISON 23°26'24" du 22 Juin au 21 Décembre
-            DeltaTETA = BetaRad + JP_JUIN * 0.01570796326794895
+            DeltaTETA = BetaRad + JP_JUIN * JP_GR
             LongUNITAIRE = (lgstencours * Math.Tan(DeltaTETA)) + LgstStyleinac 'OK On trouve Lg STYLE
             DEC22MAR21 = LongUNITAIRE - LongStyEncours
             xPSTYLEinac = Module2.XcentreINAC + LongUNITAIRE * Math.Sin(Atab)

@@ -11,8 +11,8 @@ Partial Public Class FrmCentreInaccessible
         "         |o|_La droite sort du cadre." +
         "         >|+|<_Le point calculé est en dehors de la table."
 
-        Const PI As Double = 3.14159265358979
-        Const DegRad As Double = 0.017453292519943278
+        Const PI As Double = JP_Pi
+        Const DegRad As Double = JP_DDR
 
         Dim Ah As Integer, n As Double, HrcDegré, y As Double
         '

@@ -88,7 +88,7 @@ Partial Public Class FrmCentreInaccessible
             'Recherche des SHk, Lg, TAN AZk, Sin AZk ------------------------------------------------------
             HeureLg = n / 100
             NewHeureLg = Int((HeureLg - (Int(HeureLg / 15) * 15)) * 4) * 0.25 + (Int(HeureLg / 15) * 15)
-            AABB(m).HrcRad = NewHeureLg * (3.14159265358979 / 180)                'heure exprimée en radians
+            AABB(m).HrcRad = NewHeureLg * (JP_Pi / 180)                'heure exprimée en radians
             ' This is the hour as a decimal: 37.5° gives 2.5.
             AABB(m).H = CSng(NewHeureLg / 15)                       'Récupère la hauteur horaire en degré
             ' Only the label and H use the shifted longitude. The angle itself keeps NewHeureLg
@@ -132,14 +132,14 @@ Partial Public Class FrmCentreInaccessible
 
             ' At 0° Math.Tan returns 0 and the Double division gives Infinity rather than an
             ' error. With CosDec non-zero, TanAtab then comes out 0 and Atab is 0.
-            CotAnHo = 1 / Math.Tan(NewHeureLg * (3.14159265358979 / 180))      'Calcul de la cotangeante de AnHo
+            CotAnHo = 1 / Math.Tan(NewHeureLg * (JP_Pi / 180))      'Calcul de la cotangeante de AnHo
 
             If flagGreenwich = True Then
                 If frmParamCadran.lblEstOuest.Text = "Est" Then
-                    CotAnHo = 1 / Math.Tan((NewHeureLg * (3.14159265358979 / 180)) + EpsiGrw)  'Calcul de la cotangeante de (AnHo + EpsiGrw)
+                    CotAnHo = 1 / Math.Tan((NewHeureLg * (JP_Pi / 180)) + EpsiGrw)  'Calcul de la cotangeante de (AnHo + EpsiGrw)
                 End If
                 If frmParamCadran.lblEstOuest.Text = "Ouest" Then
-                    CotAnHo = 1 / Math.Tan((NewHeureLg * (3.14159265358979 / 180)) - EpsiGrw)  'Calcul de la cotangeante de (AnHo - EpsiGrw)
+                    CotAnHo = 1 / Math.Tan((NewHeureLg * (JP_Pi / 180)) - EpsiGrw)  'Calcul de la cotangeante de (AnHo - EpsiGrw)
                 End If
             End If
 
@@ -149,18 +149,18 @@ Partial Public Class FrmCentreInaccessible
 
             Atab = Math.Atan(TanAtab)                       'Calcul de l'angle At du tableau (Atab), voir projection de la Latitude sur la table
             '      (longeur de l'horizon sous le centre du cadran)
-            If Atab > 0 Then Atab = -(3.14159265358979 - Atab)  'passage de l'angle Atab au QUATRIEME qaudrant si Tangeante > 0 
-            If (HeureLg <= (3.14159265358979)) And (Atab < 0) Then Atab = Atab + 3.14159265358979 'passage de l'angle Atab dans le PREMIER QUADRANT si AtSo aux premières et dernières HORAIRES
+            If Atab > 0 Then Atab = -(JP_Pi - Atab)  'passage de l'angle Atab au QUATRIEME qaudrant si Tangeante > 0 
+            If (HeureLg <= (JP_Pi)) And (Atab < 0) Then Atab = Atab + JP_Pi 'passage de l'angle Atab dans le PREMIER QUADRANT si AtSo aux premières et dernières HORAIRES
 
-            If HeureLg = 3.14159265358979 Then    'poursuite du basculement de l'angle Atab au TROISIEME quadrant de la Table si AtSol aux premières et dernières HORAIRES 
-                Atab = Atab + 3.14159265358979       'Atab > 0 et < Math.pi / 2 ou 90°
+            If HeureLg = JP_Pi Then    'poursuite du basculement de l'angle Atab au TROISIEME quadrant de la Table si AtSol aux premières et dernières HORAIRES 
+                Atab = Atab + JP_Pi       'Atab > 0 et < Math.pi / 2 ou 90°
             End If
 
             '================= Definition du vecteur dirigé vers le Sud, Nord----------------------------
 
-            If Atab >= 0 Then Origine = 3.14159265358979         'SUD = 180° ou PI radians
+            If Atab >= 0 Then Origine = JP_Pi         'SUD = 180° ou PI radians
             ' An Atab of exactly 0 counts as south.
-            If Atab < 0 Then Origine = 2 * 3.14159265358979     'NORD = 0° ou 2Pi rad. ou ORIGINE
+            If Atab < 0 Then Origine = 2 * JP_Pi     'NORD = 0° ou 2Pi rad. ou ORIGINE
 
             '=================== Calcul de l'AZIMUTH AZk ------------------------------------------------
 
@@ -190,9 +190,9 @@ Partial Public Class FrmCentreInaccessible
             Pchapeau = Math.Abs(Math.Atan(Ychapeau / Zchapeau)) 'Pchapeau : angle de chapeau RADIAN de la droite horaire
 
             'Dans certains cas (valeurs AtStyle + ou - ) il faut voir passer Pchapeau PI-Pchapeau (en valeur absolue en radian)
-            If Math.Abs(PosStyleRécup - Azimuth) >= (3.14159265358979 / 2) Then  'AZIMUTH et PosStyleRécup diffèrent de 90° ou plus
+            If Math.Abs(PosStyleRécup - Azimuth) >= (JP_Pi / 2) Then  'AZIMUTH et PosStyleRécup diffèrent de 90° ou plus
                 'Le style est à l'OUEST le reste est à l'Est
-                Pchapeau = 3.14159265358979 - Pchapeau
+                Pchapeau = JP_Pi - Pchapeau
             End If
             '====================== DEFINITION DES POINTS A et B (start a finish) pour TRACEUR traceStart / traceFinish=================
             '================================ les symétriques par rapport à l'axe AZ sont traités séparément======================
@@ -236,7 +236,7 @@ Partial Public Class FrmCentreInaccessible
             End If
 
             '========================= 22 décembre ================================
-            AngleEnRadian = Pchapeau - (JP_DECE * (3.14159265358979 / 200))         'Angle en radian entre La DROITE horaire et un jour donné
+            AngleEnRadian = Pchapeau - (JP_DECE * (JP_Pi / 200))         'Angle en radian entre La DROITE horaire et un jour donné
             ' The JP_ day values are turned into radians with π/200, so they are read as grads
             ' (400 to a full turn): a value of 20 gives π/10, which is 18°. The noon curve below
             ' uses π/180 instead.
@@ -279,7 +279,7 @@ Partial Public Class FrmCentreInaccessible
                 End If
             End If
             '========================= 21 janvier 21novembre ================================
-            AngleEnRadian = Pchapeau - (JP_JAN_NOV * (3.14159265358979 / 200))        'Angle en radian entre La DROITE horaire et un jour donné 
+            AngleEnRadian = Pchapeau - (JP_JAN_NOV * (JP_Pi / 200))        'Angle en radian entre La DROITE horaire et un jour donné 
             H = Ychapeau * Math.Tan(AngleEnRadian) + Zchapeau
             DeltaH = H - DeltaCentreIndex
             XAF = XcentreINAC + H * Math.Sin(Atab)
@@ -309,7 +309,7 @@ Partial Public Class FrmCentreInaccessible
                 End If
             End If
             '========================= 21 février  et 21 octobre ================================
-            AngleEnRadian = Pchapeau - (JP_FEV_OCT * (3.14159265358979 / 200))        'Angle en radian entre La DROITE horaire et un jour donné
+            AngleEnRadian = Pchapeau - (JP_FEV_OCT * (JP_Pi / 200))        'Angle en radian entre La DROITE horaire et un jour donné
             H = Ychapeau * Math.Tan(AngleEnRadian) + Zchapeau
             DeltaH = H - DeltaCentreIndex
             XAF = XcentreINAC + H * Math.Sin(Atab)
@@ -339,7 +339,7 @@ Partial Public Class FrmCentreInaccessible
                 End If
             End If
             '========================= 21 mars et 21 septembre ================================
-            AngleEnRadian = Pchapeau - (JP_MAR_SEP * (3.14159265358979 / 200))        'Angle en radian entre La DROITE horaire et un jour donné
+            AngleEnRadian = Pchapeau - (JP_MAR_SEP * (JP_Pi / 200))        'Angle en radian entre La DROITE horaire et un jour donné
             H = Ychapeau * Math.Tan(AngleEnRadian) + Zchapeau
             DeltaH = H - DeltaCentreIndex
             XAF = XcentreINAC + H * Math.Sin(Atab)
@@ -369,7 +369,7 @@ Partial Public Class FrmCentreInaccessible
                 End If
             End If
             '========================= 21 avril et 21 août ================================
-            AngleEnRadian = Pchapeau - (JP_AVR_AOU * (3.14159265358979 / 200))         'Angle en radian entre La DROITE horaire et un jour donné
+            AngleEnRadian = Pchapeau - (JP_AVR_AOU * (JP_Pi / 200))         'Angle en radian entre La DROITE horaire et un jour donné
             H = Ychapeau * Math.Tan(AngleEnRadian) + Zchapeau
             DeltaH = H - DeltaCentreIndex
             XAF = XcentreINAC + H * Math.Sin(Atab)
@@ -399,7 +399,7 @@ Partial Public Class FrmCentreInaccessible
                 End If
             End If
             '========================= 21 mai 21 juillet ================================
-            AngleEnRadian = Pchapeau - (JP_MAI_JUIL * (3.14159265358979 / 200))      'Angle en radian entre La DROITE horaire et un jour donné
+            AngleEnRadian = Pchapeau - (JP_MAI_JUIL * (JP_Pi / 200))      'Angle en radian entre La DROITE horaire et un jour donné
             H = Ychapeau * Math.Tan(AngleEnRadian) + Zchapeau
             DeltaH = H - DeltaCentreIndex
             XAF = XcentreINAC + H * Math.Sin(Atab)
@@ -429,7 +429,7 @@ Partial Public Class FrmCentreInaccessible
                 End If
             End If
             '========================= 21 juin ================================
-            AngleEnRadian = Pchapeau - (JP_JUIN * (3.14159265358979 / 200))      'Angle en radian entre La DROITE horaire et un jour donné
+            AngleEnRadian = Pchapeau - (JP_JUIN * (JP_Pi / 200))      'Angle en radian entre La DROITE horaire et un jour donné
             H = Ychapeau * Math.Tan(AngleEnRadian) + Zchapeau
             DeltaH = H - DeltaCentreIndex
             XAF = XcentreINAC + H * Math.Sin(Atab)
@@ -567,18 +567,18 @@ Partial Public Class FrmCentreInaccessible
             If Tx1 = "-0" Then DéclArrondie = -(Val(Tx1) + (Val(Tx2) / 60))    'déclinaison négative et inférieur à -1 degré
             DéclArrondie = DéclArrondie * cMaE                      'déclinaison et heure de même signe
 
-            CotAnHo = 1 / Math.Tan(AngleEnRadian * (3.14159265358979 / 180))            'Calcul de la cotangeante de AnHo [ici (180-(Equation 12 h.)) 
+            CotAnHo = 1 / Math.Tan(AngleEnRadian * (JP_Pi / 180))            'Calcul de la cotangeante de AnHo [ici (180-(Equation 12 h.)) 
             TanAtab = (CosLat) / ((CosDec * CotAnHo) + (SinDec * SinLat))   'Calcul de la tangeante de At du tableau   
             Atab = Math.Atan(TanAtab)           'Calcul de l'angle At du tableau (Atab), voir appellation PHI dans le calcul
 
-            Azimuth = 3.14159265358979 - Atab  'Azimuth AZ par rapport au NORD est une valeur absolue à la projection de l'angle horaire H ( sur la table)
+            Azimuth = JP_Pi - Atab  'Azimuth AZ par rapport au NORD est une valeur absolue à la projection de l'angle horaire H ( sur la table)
             'qui part du NORD (0 - PI/4 rad angle horaire de la MERIDIENNE de 0 à 6h. matin).
 
             '================= Déclinaison solaire par rapport à la valeur de 180° dirigée vers le SUD ------------------------
 
-            Gisement = Origine - Atab * (180 / 3.14159265358979)  'Gisement (en DEGREES) par rapport au SUD 
+            Gisement = Origine - Atab * (180 / JP_Pi)  'Gisement (en DEGREES) par rapport au SUD 
             ' P is stored in radians and as a Single, so it carries less precision than Gisement.
-            MTMinac(m).P = CSng(Gisement * (3.14159265358979 / 180))    'Passage de Gisement en radians
+            MTMinac(m).P = CSng(Gisement * (JP_Pi / 180))    'Passage de Gisement en radians
 
             '================= Calcul de l' Angle de chapeau du style -----------------------------------------
 
@@ -624,7 +624,7 @@ Partial Public Class FrmCentreInaccessible
                 MTMinac(m).YPi = 0
             End If
             '========================= Méridienne Vraie AngleEnRadian = Pchapeau (Radians) + Déclinaison du Soleil (Radians) ================================
-            DéclMinute = DéclArrondie * (3.14159265358979 / 180)     'On a converti la déclinaison de la journée en Radians
+            DéclMinute = DéclArrondie * (JP_Pi / 180)     'On a converti la déclinaison de la journée en Radians
             ' The declination is added here in degrees converted to radians, whereas the day
             ' curves subtract their value in grads.
             RePchapeauD = Pchapeau + DéclMinute         'Angle en radian entre La DROITE horaire et un jour donné

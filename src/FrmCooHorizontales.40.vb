@@ -64,14 +64,14 @@ Partial Public Class frmCooHorizontales
 
             ' Angle is in degrees and angleDécli in radians, so only Angle is multiplied by
             ' pi/180. Example: Sd 10 and a 45° difference give cooX = 10.
-            cooX = Math.Tan(Angle * 0.017453292519943278 - angleDécli) * Sd
+            cooX = Math.Tan(Angle * JP_DDR - angleDécli) * Sd
             If optXYCentre.Checked Then
                 cooX = cooX + Dltx
             End If
             ' Coté is the horizontal distance from the style foot to the point on this azimuth.
             ' Example: Sd 10 at 45° from the declination gives 14.14. The Y loop below needs it,
             ' so blanked rows set it to 0.
-            TBHt(1, p).Coté = (Sd / Math.Cos(Angle * 0.017453292519943278 - angleDécli))
+            TBHt(1, p).Coté = (Sd / Math.Cos(Angle * JP_DDR - angleDécli))
             TBHt(1, p).CooX = cooX
             TBHt(1, p).HtX = Format(cooX, "#0.0000")
 
@@ -106,7 +106,7 @@ Partial Public Class frmCooHorizontales
                 ' c rises with w from 0, so column w holds altitude c*10 = (w-1)*10 degrees. Y =
                 ' -Coté*tan(altitude). Example: Coté 14.14 at 10° gives d ≈ -2.49. c ends equal to
                 ' NColHaut and is reused below.
-                d = TBHt(1, p).Coté * (-Math.Tan((c * 10) * 0.017453292519943278))
+                d = TBHt(1, p).Coté * (-Math.Tan((c * 10) * JP_DDR))
                 If optXYCentre.Checked = True Then
                     d = d - Dlty
                 End If
@@ -629,7 +629,7 @@ Partial Public Class frmCooHorizontales
         DDx = uTCx * 2
         NcaraCourbeD = uTCx * 4
         DDy = uTCx * 5
-        LatitudeEnDegré = Math.Abs(Latitude) * 57.29577951308238
+        LatitudeEnDegré = Math.Abs(Latitude) * JP_RDD
 
         ' DHaut rows start at 1, so row w of TBHt goes to row w + 1. The last TBHt row is not
         ' drawn.
@@ -793,7 +793,7 @@ Partial Public Class frmCooHorizontales
         Else
             ' DcliRad1 is in degrees. angleDécli keeps radians with the sign reversed, as used by
             ' the tangent above.
-            DcliRad1 = RécupDécli * 57.29577951308238
+            DcliRad1 = RécupDécli * JP_RDD
             angleDécli = -RécupDécli
             DistBD = LargeurTable - DistBG
             ' Pulls both edge limits 0.01 inside the table.
@@ -808,15 +808,15 @@ Partial Public Class frmCooHorizontales
             If Dcd > DstDroite Then Dcd = DstDroite
 
             ' Angle seen from the style foot. Example: Dct -10 and Sd 10 give -45°.
-            aG = Math.Atan(Dct / Sd) * 57.29577951308238
-            aD = Math.Atan(Dcd / Sd) * 57.29577951308238
+            aG = Math.Atan(Dct / Sd) * JP_RDD
+            aD = Math.Atan(Dcd / Sd) * JP_RDD
             Phi = Math.Abs(RécupLat)
-            DécliSol = JP_JUIN * 0.01570796326794895
+            DécliSol = JP_JUIN * JP_GR
 
             ' Math.Asin gives NaN when its argument leaves [-1, 1], and azGbis is then NaN.
             ' Example: 20° gives azGbis = Round(90 + 21) = 111.
             Angle = Math.Asin((Math.Sin(Phi + DécliSol)) - (Math.Cos(Phi + DécliSol) * Math.Tan(Phi)))
-            Angle = Angle * 57.29577951308238 + 1
+            Angle = Angle * JP_RDD + 1
             Angle = 90 + Angle
             azGbis = Math.Round(Angle)
 

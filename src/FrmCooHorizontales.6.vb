@@ -604,13 +604,13 @@ Partial Public Class frmCooHorizontales
             Module1.TBHt(1, N).Aa = Module1.Angle
 
             ' X : CCW
-            YY = -(Math.Tan(Module1.Angle * 0.017453292519943278 + angleDécli) * StyleDroitinac)
+            YY = -(Math.Tan(Module1.Angle * JP_DDR + angleDécli) * StyleDroitinac)
 
-            ' 0.017453292519943278 is π/180, and angleDécli is added already in radians. With
+            ' JP_DDR is π/180, and angleDécli is added already in radians. With
             ' Angle 30, angleDécli 0.2618 (15°) and StyleDroitinac 100, the sum is 45°, giving
             ' CooX = -100 and Coté = 141.42. As the sum nears 90°, both values grow without bound,
             ' and the width test below then blanks such rows.
-            Module1.TBHt(1, N).Coté = StyleDroitinac / Math.Cos(Module1.Angle * 0.017453292519943278 + angleDécli)
+            Module1.TBHt(1, N).Coté = StyleDroitinac / Math.Cos(Module1.Angle * JP_DDR + angleDécli)
 
             Module1.TBHt(1, N).CooX = YY
             Module1.TBHt(1, N).HtX = Format(YY, "#0.0000")
@@ -633,7 +633,7 @@ Partial Public Class frmCooHorizontales
                 ' Ordinate = -Coté × tan(altitude): Coté 141.42 at 20° gives -51.47. Column 1 is
                 ' 0° and always gives 0, the same value as a blanked cell. It also overwrites
                 ' column 1's CooY, which shares its row with the azimuth fields.
-                YY = Module1.TBHt(1, Ligne).Coté * -Math.Tan(CInt((Col - 1) * 10) * 0.017453292519943278)
+                YY = Module1.TBHt(1, Ligne).Coté * -Math.Tan(CInt((Col - 1) * 10) * JP_DDR)
 
                 Module1.TBHt(Col, Ligne).CooY = YY
                 Module1.TBHt(Col, Ligne).HtY = Format(YY, "#0.0000")

@@ -71,8 +71,8 @@ Public Class FrmDéclimur
         txtDécli1.BackColor = Color.FromArgb(224, 224, 224)   'Degrisage
         '--Angle A
         AngleRadian = Math.Acos(CosAa)   'Rempli Angle
-        ' 57.29577951308238 is 180/π. Math.Acos returns 0 to π, so Angle is always 0 to 180.
-        Angle = Math.Abs(AngleRadian * 57.29577951308238)
+        ' JP_RDD is 180/π. Math.Acos returns 0 to π, so Angle is always 0 to 180.
+        Angle = Math.Abs(AngleRadian * JP_RDD)
         ' Positive when A is under 90, negative when it is over, so the result runs from -90 to
         ' 90. Example: A = 36.87 gives 53.13.
         ADecli1 = 90 - Angle          'Change un peu la formule.
@@ -85,7 +85,7 @@ Public Class FrmDéclimur
         txtAa.Text = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
         '--Angle B
         AngleRadian = Math.Acos(CosAb)   'Rempli Angle
-        Angle = Math.Abs(AngleRadian * 57.29577951308238)
+        Angle = Math.Abs(AngleRadian * JP_RDD)
         Tx1 = Int(Math.Abs(Angle))
         Tempo = Int((Math.Abs(Angle) - Val(Tx1)) * 60)
         Tx2 = Format(Tempo, "00")
@@ -94,7 +94,7 @@ Public Class FrmDéclimur
         txtAb.Text = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
         '--Angle C
         AngleRadian = Math.Acos(CosAc)   'Rempli Angle
-        Angle = Math.Abs(AngleRadian * 57.29577951308238)
+        Angle = Math.Abs(AngleRadian * JP_RDD)
         Tx1 = Int(Math.Abs(Angle))
         Tempo = Int((Math.Abs(Angle) - Val(Tx1)) * 60)
         Tx2 = Format(Tempo, "00")
@@ -179,7 +179,7 @@ Public Class FrmDéclimur
         txtDécli2.BackColor = Color.FromArgb(224, 224, 224)   'Degrisage
         '--Angle A
         AngleRadian = Math.Acos(CosAa)   'Rempli Angle
-        Angle = Math.Abs(AngleRadian * 57.29577951308238)
+        Angle = Math.Abs(AngleRadian * JP_RDD)
         ADecli2 = 90 - Angle          'Change un peu la formule.
         Tx1 = Int(Math.Abs(Angle))
         Tempo = Int((Math.Abs(Angle) - Val(Tx1)) * 60)
@@ -189,7 +189,7 @@ Public Class FrmDéclimur
         txtAaa.Text = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
         '--Angle B
         AngleRadian = Math.Acos(CosAb)   'Rempli Angle
-        Angle = Math.Abs(AngleRadian * 57.29577951308238)
+        Angle = Math.Abs(AngleRadian * JP_RDD)
         Tx1 = Int(Math.Abs(Angle))
         Tempo = Int((Math.Abs(Angle) - Val(Tx1)) * 60)
         Tx2 = Format(Tempo, "00")
@@ -198,7 +198,7 @@ Public Class FrmDéclimur
         txtAbb.Text = Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
         '--Angle C
         AngleRadian = Math.Acos(CosAc)   'Rempli Angle
-        Angle = Math.Abs(AngleRadian * 57.29577951308238)
+        Angle = Math.Abs(AngleRadian * JP_RDD)
         Tx1 = Int(Math.Abs(Angle))
         Tempo = Int((Math.Abs(Angle) - Val(Tx1)) * 60)
         Tx2 = Format(Tempo, "00")

@@ -233,7 +233,7 @@ Partial Public Class frmDessiner
         yTop = DssTabH(1).y2 - 0.01
 
         '*** RHO <= 58 degrés***
-        Dim R1 As Double = RécupLat * 57.29577951308238
+        Dim R1 As Double = RécupLat * JP_RDD
         If R1 <= 58 Then
 
             Dim X1, Y1, X2, Y2 As Single

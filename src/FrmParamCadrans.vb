@@ -73,11 +73,11 @@ Partial Public Class frmParamCadran
 
         ' Converts degrees to radians. RécupDécli keeps the radian value before it is folded to
         ' its supplement.
-        Déclinaison = Déclinaison * 0.017453292519943278
+        Déclinaison = Déclinaison * JP_DDR
         RécupDécli = Déclinaison
         ' For declinations of 90° and more the supplement is used. For example, 120° becomes 60°.
-        If flagMatinSoir Then Déclinaison = 3.14159265358979 - Déclinaison
-        If flagAustral Then Déclinaison = 3.14159265358979 - Déclinaison
+        If flagMatinSoir Then Déclinaison = JP_Pi - Déclinaison
+        If flagAustral Then Déclinaison = JP_Pi - Déclinaison
         If lblWE.Text = "Est" Then Déclinaison = -Déclinaison
 
         ' After 0 is replaced by 0.0003°, a meridian wall keeps a positive declination even on the
@@ -96,18 +96,18 @@ Partial Public Class frmParamCadran
             Latitude = Val(txtLatDeg.Text) + Val(txtLatMin.Text) / 60 + Val(txtLatSec.Text) / 3600
         End If
 
-        RécupLat = Latitude * 0.017453292519943278
+        RécupLat = Latitude * JP_DDR
         ' For the morning/evening case the latitude sign is flipped. RécupLat keeps the unflipped
         ' value in radians.
-        If flagMatinSoir Then Latitude = -Latitude * 0.017453292519943278 Else Latitude = Latitude * 0.017453292519943278
+        If flagMatinSoir Then Latitude = -Latitude * JP_DDR Else Latitude = Latitude * JP_DDR
 
         SinLat = Sin(Latitude)
         CosLat = Cos(Latitude)
         TanLat = Tan(Latitude)
 
-        d = 3.14159265358979
+        d = JP_Pi
         Longitude = Val(txtLongDeg.Text) + Val(txtLongMin.Text) / 60 + Val(txtLongSec.Text) / 3600
-        Longitude = Longitude * 0.017453292519943278
+        Longitude = Longitude * JP_DDR
         RécupLong = Longitude
         ' --------------Vérification de la longitude--------------
         If Longitude > d Then
@@ -141,7 +141,7 @@ Partial Public Class frmParamCadran
         txtStyleDroit.Text = Format(SD, "#0.0000")
 
         AtSst = -Atan(Sin(Déclinaison) / Tan(Latitude))
-        Angle = Math.Abs(AtSst * 57.29577951308238)
+        Angle = Math.Abs(AtSst * JP_RDD)
 
         ' --- Calcul de l'angle du style en degrés, minutes, secondes.
         Tx1 = Int(Math.Abs(Angle))
@@ -235,7 +235,7 @@ Partial Public Class frmParamCadran
         DeltaHorizon = Math.Abs(Sst * Cos(AtSst))
 
         'Calcul de l'angle de la ligne équinoxiale
-        Acw = AtSst * 57.29577951308238
+        Acw = AtSst * JP_RDD
 
         ' Angle of the equinoctial line, measured from Origine. For morning and evening walls it
         ' is recomputed with Origine chosen from the sign of Acw.
@@ -269,7 +269,7 @@ Partial Public Class frmParamCadran
             txtStyleRapp.Text = "" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
         ElseIf flagOptDegSex = False Then
             ' Grades are 400 per full turn. For example, 90° gives 100 Gr.
-            Acw2 = Gisement * 1.1111111111111112
+            Acw2 = Gisement * JP_DDG
             txtStyleRapp.Text = Format(Acw2, "#0.0000") & "  Gr."
         End If
 
@@ -296,16 +296,16 @@ Partial Public Class frmParamCadran
 
         If flagMatinSoir Then
             If Gisement >= 0 And Gisement <= 180 Then
-                If AtSst * 57.29577951308238 > 45 Then a = (1 / Tan(AtSst)) * Val(txtReport.Text)
-                If AtSst * 57.29577951308238 < 45 And AtSst * 57.29577951308238 >= 0 Then a = Tan(AtSst) * Val(txtReport.Text)
-                If AtSst * 57.29577951308238 > -45 And AtSst * 57.29577951308238 < 0 Then a = Tan(AtSst) * Val(txtReport.Text)
-                If AtSst * 57.29577951308238 < -45 Then a = (1 / Tan(AtSst)) * Val(txtReport.Text)
+                If AtSst * JP_RDD > 45 Then a = (1 / Tan(AtSst)) * Val(txtReport.Text)
+                If AtSst * JP_RDD < 45 And AtSst * JP_RDD >= 0 Then a = Tan(AtSst) * Val(txtReport.Text)
+                If AtSst * JP_RDD > -45 And AtSst * JP_RDD < 0 Then a = Tan(AtSst) * Val(txtReport.Text)
+                If AtSst * JP_RDD < -45 Then a = (1 / Tan(AtSst)) * Val(txtReport.Text)
             End If
             If Gisement > 180 And Gisement < 360 Then
-                If AtSst * 57.29577951308238 > 45 Then a = -((1 / Tan(AtSst)) * Val(txtReport.Text))
-                If AtSst * 57.29577951308238 < 45 And AtSst * 57.29577951308238 >= 0 Then a = Tan(AtSst) * Val(txtReport.Text)
-                If AtSst * 57.29577951308238 > -45 And AtSst * 57.29577951308238 < 0 Then a = Tan(AtSst) * Val(txtReport.Text)
-                If AtSst * 57.29577951308238 < -45 Then a = -((1 / Tan(AtSst)) * Val(txtReport.Text))
+                If AtSst * JP_RDD > 45 Then a = -((1 / Tan(AtSst)) * Val(txtReport.Text))
+                If AtSst * JP_RDD < 45 And AtSst * JP_RDD >= 0 Then a = Tan(AtSst) * Val(txtReport.Text)
+                If AtSst * JP_RDD > -45 And AtSst * JP_RDD < 0 Then a = Tan(AtSst) * Val(txtReport.Text)
+                If AtSst * JP_RDD < -45 Then a = -((1 / Tan(AtSst)) * Val(txtReport.Text))
             End If
         End If
 
@@ -318,7 +318,7 @@ Partial Public Class frmParamCadran
 
         If Longitude < 0 Then bSigneLong = True
         LgCor = Longitude
-        lgCorrection = Math.Abs(Longitude * 57.29577951308238)
+        lgCorrection = Math.Abs(Longitude * JP_RDD)
 
         ' ---- Affichage de la note d'information sur la correction en longitude
         If flagGreenwich Then
@@ -362,7 +362,7 @@ Partial Public Class frmParamCadran
         a = Int(d)
         d = (d - a) * 300
         EpsiGrw = d * 15
-        EpsiGrw = EpsiGrw / 3600 * 0.017453292519943278
+        EpsiGrw = EpsiGrw / 3600 * JP_DDR
 
         'Affichage de l'obliquité
         lblObliquité.Text = Obliquité

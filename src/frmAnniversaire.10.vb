@@ -177,7 +177,7 @@ Partial Public Class frmAnniversaire
 
             ElseIf flagOptDegSex = False Then
                 ' Degrees are converted to grades at 400/360, so 90° becomes 100 gr.
-                minute = Gisement * 1.1111111111111112
+                minute = Gisement * JP_DDG
                 Ani(z).APosition = Format(minute, "#.00")
 
             End If
@@ -386,7 +386,7 @@ suivLimHorizonV:
                 Ani(z).APosition = Tx1 & "°" & Tx2 & "'"
 
             ElseIf flagOptDegSex = False Then
-                minute = Gisement * 1.1111111111111112
+                minute = Gisement * JP_DDG
                 If AniH = 18000 And flagGreenwich = False Then
                     minute = 200
                 End If
@@ -416,7 +416,7 @@ suivLimHorizonV:
             AngleZ = Abs(Atan(Xt / X2))
             ' When the style is 90° or more away from the point's direction, the supplementary
             ' angle puts the point on the other side.
-            If Abs(RécupPosStyle - Gisement) >= 90 Then AngleZ = 3.14159265358979 - AngleZ
+            If Abs(RécupPosStyle - Gisement) >= 90 Then AngleZ = JP_Pi - AngleZ
             ' The declination rotation is added here, but subtracted in the equator-facing case.
             RotationAxeX = AngleZ + DécliAni * JP_DDR
             ReportAni = Xt * Tan(RotationAxeX) + X2

@@ -42,11 +42,11 @@ Partial Public Class frmAnniversaire
             ' This truncates Deg to a quarter degree. For Heur = 4625, Deg = 46.25, Int(46.25 /
             ' 15) = 3, the remainder 1.25 times 4 is 5, so Dg = 45 + 1.25 = 46.25.
             Dg = (Int((Deg - Int(Deg / 15) * 15) * 4)) * 0.25 + Int(Deg / 15) * 15
-            CotAnHo = 1 / (Tan(Dg * 0.017453292519943278))
+            CotAnHo = 1 / (Tan(Dg * JP_DDR))
             ' calcul de la tangente de Atab
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             ' calcul de l'azimut de la Tab en degrés (Arctangente) sans tenir compte de l'"Origine"
-            Atab = Atan(TanAtab) * 57.29577951308238
+            Atab = Atan(TanAtab) * JP_RDD
             If (Déclinaison > 0) And (Atab > 0) Then Atab = -(90 + (90 - Atab))
             If (Déclinaison < 0) And (Atab < 0) Then Atab = 90 + Atab + 90
             ' A jump of more than 90° from the previous row's Atab counts as a branch flip. Before
@@ -130,11 +130,11 @@ Partial Public Class frmAnniversaire
             End If
             ' When Dg is 0, Tan is 0 and the Double division gives infinity instead of raising an
             ' error.
-            CotAnHo = 1 / (Tan(Dg * 0.017453292519943278))
-            If flagGreenwich And (frmParamCadran.lblEstOuest.Text = "Est") Then CotAnHo = 1 / (Tan((Dg * 0.017453292519943278) + EpsiGrw))
-            If flagGreenwich And (frmParamCadran.lblEstOuest.Text = "Ouest") Then CotAnHo = 1 / (Tan((Dg * 0.017453292519943278) - EpsiGrw))
+            CotAnHo = 1 / (Tan(Dg * JP_DDR))
+            If flagGreenwich And (frmParamCadran.lblEstOuest.Text = "Est") Then CotAnHo = 1 / (Tan((Dg * JP_DDR) + EpsiGrw))
+            If flagGreenwich And (frmParamCadran.lblEstOuest.Text = "Ouest") Then CotAnHo = 1 / (Tan((Dg * JP_DDR) - EpsiGrw))
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = -Atan(TanAtab) * 57.29577951308238
+            Atab = -Atan(TanAtab) * JP_RDD
 
             If (Deg <= 180) And (Atab > 0) Then Origine = 180
             If (Deg <= 180) And (Atab <= 0) Then Origine = 360
@@ -175,7 +175,7 @@ Partial Public Class frmAnniversaire
             ' calcul de la tangente de la Tab
             If Math.Abs(TanAtab) > 1 Then Ani(Rang).TgAhor = Format(-(1 / TanAtab), "#0.00000")
             If Math.Abs(TanAtab) <= 1 Then Ani(Rang).TgAhor = Format(-TanAtab, "#0.00000")
-            Ani(Rang).P = Gisement * 0.017453292519943278
+            Ani(Rang).P = Gisement * JP_DDR
             ' calcul des coordonnées en DMS de la position du style
             Tx1 = Int(Math.Abs(Gisement))
             Tn = Int((Abs(Gisement) - Val(Tx1)) * 60)
@@ -215,10 +215,10 @@ Partial Public Class frmAnniversaire
             AtSst = Atan(Sin(Déclinaison) / Tan(Latitude))
             If Deg > 180 And Atab > 0 Then Atab = -(90 + (90 - Atab))
             If Deg <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
-            LimiteHorizon = Math.Abs(DeltaHorizon / Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Cos(Atab * JP_DDR))
 
 
-            AzSst = AtSst - (Atab * 0.017453292519943278)
+            AzSst = AtSst - (Atab * JP_DDR)
             H1 = Sst * Sin(AzSst)
             V1 = Sst * Cos(AzSst)
             xb = Math.Sqrt(H1 ^ 2 + Sd ^ 2)
@@ -226,8 +226,8 @@ Partial Public Class frmAnniversaire
 
             ' When the line is 90° or more from the style position, the supplementary angle is
             ' used.
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then AlphaRad = 3.14159265358979 - AlphaRad
-            AngStyle = AlphaRad + (DécliAni * 0.017453292519943278)
+            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then AlphaRad = JP_Pi - AlphaRad
+            AngStyle = AlphaRad + (DécliAni * JP_DDR)
             TanVisée = xb * Tan(AngStyle) + V1
             ' The tests are ordered: the declination limit, then negative values, then the
             ' horizon. Every rejected row gets A = 0.

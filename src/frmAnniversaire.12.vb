@@ -16,8 +16,8 @@ Partial Public Class frmAnniversaire
 		Dim D As Double
 		' D is in degrees, from 0 to 180. If |TanLat * Tan(decl)| > 1, Acos returns NaN, every
 		' comparison with D or Tx4 is false, and no row is masked by them.
-		D = Acos(TanLat * Tan(DécliAni * 0.017453292519943278))
-		D = D * 57.29577951308238
+		D = Acos(TanLat * Tan(DécliAni * JP_DDR))
+		D = D * JP_RDD
 		HminA = AniHmin1
 		HmaxA = AniHMax1
 		HminD = AniHmin2
@@ -104,11 +104,11 @@ Partial Public Class frmAnniversaire
 					Ani(H).flagHeure = False
 				End If
 			End If
-			CotAnHo = 1 / Tan(Heuredec * 0.017453292519943278)
-			If flagGreenwich And frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Tan((Heuredec * 0.017453292519943278) + EpsiGrw)
-			If flagGreenwich And frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Tan((Heuredec * 0.017453292519943278) - EpsiGrw)
+			CotAnHo = 1 / Tan(Heuredec * JP_DDR)
+			If flagGreenwich And frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Tan((Heuredec * JP_DDR) + EpsiGrw)
+			If flagGreenwich And frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Tan((Heuredec * JP_DDR) - EpsiGrw)
 			TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-			Atab = -Atan(TanAtab) * 57.29577951308238
+			Atab = -Atan(TanAtab) * JP_RDD
 			'L'origine
 			If Hdec < 180 And Atab < 0 Then Origine = 360
 			If Hdec <= 180 And Atab >= 0 Then Origine = 180
@@ -154,7 +154,7 @@ Partial Public Class frmAnniversaire
 			If Abs(TanAtab) > 1 Then Ani(H).TgAhor = Format(-(1 / TanAtab), "#0.00000")
 			If Abs(TanAtab) <= 1 Then Ani(H).TgAhor = Format(-(TanAtab), "#0.00000")
 
-			Ani(H).P = Gisement * 0.017453292519943278
+			Ani(H).P = Gisement * JP_DDR
 			' Position sur la rose ou sur le cadran
 			' En degréx sexagésimaux
 			tx1 = Int(Abs(Gisement))
@@ -193,15 +193,15 @@ Partial Public Class frmAnniversaire
 			' afternoon positive ones get 180 added.
 			If Atab < 0 Then Atab = (90 + Atab + 90)
 			If Hdec > 180 And Atab > 0 Then Atab = Atab + 180
-			LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * 0.017453292519943278))
-			Hdgr = AtSst - (Atab * 0.017453292519943278)
+			LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
+			Hdgr = AtSst - (Atab * JP_DDR)
 			X2 = Sst * Sin(Hdgr)
 			Y2 = Sst * Cos(Hdgr)
 			Hmsd = Sqrt(X2 ^ 2 + Sd ^ 2)
 			AngStyle = Abs(Atan(Hmsd / Y2))
 			' More than 90° from the style position, the supplementary angle is used.
-			If Abs(RécupPosStyle - Gisement) >= 90 Then AngStyle = 3.14159265358979 - AngStyle
-			AngOmbre = AngStyle + (DécliAni * 0.017453292519943278)
+			If Abs(RécupPosStyle - Gisement) >= 90 Then AngStyle = JP_Pi - AngStyle
+			AngOmbre = AngStyle + (DécliAni * JP_DDR)
 			HDecim = (Hmsd * Tan(AngOmbre)) + Y2
 			' The test order decides the mark: x beyond LimRDec wins over | for a negative length,
 			' which wins over o beyond the horizon limit. A is 0 for every mark.
@@ -313,11 +313,11 @@ Partial Public Class frmAnniversaire
 					Ani(H).flagHeure = False
 				End If
 			End If
-			CotAnHo = 1 / Tan(Heuredec * 0.017453292519943278)
-			If flagGreenwich And frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Tan((Heuredec * 0.017453292519943278) + EpsiGrw)
-			If flagGreenwich And frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Tan((Heuredec * 0.017453292519943278) - EpsiGrw)
+			CotAnHo = 1 / Tan(Heuredec * JP_DDR)
+			If flagGreenwich And frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Tan((Heuredec * JP_DDR) + EpsiGrw)
+			If flagGreenwich And frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Tan((Heuredec * JP_DDR) - EpsiGrw)
 			TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-			Atab = -Atan(TanAtab) * 57.29577951308238
+			Atab = -Atan(TanAtab) * JP_RDD
 			'L'origine
 			If Hdec > 180 And Atab > 0 Then Origine = 0
 			If Hdec > 180 And Atab <= 0 Then Origine = 180
@@ -358,7 +358,7 @@ Partial Public Class frmAnniversaire
 			If Abs(TanAtab) > 1 Then Ani(H).TgAhor = Format(-(1 / TanAtab), "#0.00000")
 			If Abs(TanAtab) <= 1 Then Ani(H).TgAhor = Format(-(TanAtab), "#0.00000")
 
-			Ani(H).P = Gisement * 0.017453292519943278
+			Ani(H).P = Gisement * JP_DDR
 			' Position sur la rose ou sur le cadran
 			' En degréx sexagésimaux
 			tx1 = Int(Abs(Gisement))
@@ -391,8 +391,8 @@ Partial Public Class frmAnniversaire
 			AtSst = Atan((Sin(Déclinaison)) / (Tan(Latitude)))
 			If Atab < 0 Then Atab = (90 + Atab + 90)
 			If Hdec > 180 And Atab > 0 Then Atab = Atab + 180
-			LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * 0.017453292519943278))
-			Hdgr = AtSst - (Atab * 0.017453292519943278)
+			LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
+			Hdgr = AtSst - (Atab * JP_DDR)
 			X2 = Sst * Sin(Hdgr)
 			Y2 = Sst * Cos(Hdgr)
 			Hmsd = Sqrt(X2 ^ 2 + Sd ^ 2)
@@ -400,9 +400,9 @@ Partial Public Class frmAnniversaire
 			' Unlike the first range, a difference of 270° or more counts as wrapped past 360 and
 			' is not flipped. A style at 10 with Gisement 350 gives 340, so no flip.
 			If Abs(Gisement - RécupPosStyle) < 270 Then
-				If Abs(RécupPosStyle - Gisement) >= 90 Then AngStyle = 3.14159265358979 - AngStyle
+				If Abs(RécupPosStyle - Gisement) >= 90 Then AngStyle = JP_Pi - AngStyle
 			End If
-			AngOmbre = AngStyle + (DécliAni * 0.017453292519943278)
+			AngOmbre = AngStyle + (DécliAni * JP_DDR)
 			HDecim = (Hmsd * Tan(AngOmbre)) + Y2
 			If HDecim > LimRDec Then
 				'si la mesure est supérieure à la limite possible => pas d'ombre sur le cadran

@@ -21,11 +21,11 @@ Partial Public Class frmAnniversaire
         Dim Hmin3, HMax3 As Double
 
         'Calcul de la limite de sin0=0 aux solstices 
-        Acosphi = Math.Acos(TanLat * Math.Tan(DécliAni * 0.017453292519943278))
+        Acosphi = Math.Acos(TanLat * Math.Tan(DécliAni * JP_DDR))
         ' Acosphi is Acos(tan φ · tan δ) in degrees, used as an hour-angle mask bound. When |tan φ
         ' · tan δ| > 1 Acos returns NaN, every comparison with it is false, and neither range is
         ' masked by Acosphi or EqH.
-        Acosphi = Acosphi * 57.29577951308238
+        Acosphi = Acosphi * JP_RDD
         Hmin1 = AniHmin1
         HMax1 = AniHMax1
         Hmin2 = AniHmin2
@@ -116,17 +116,17 @@ Partial Public Class frmAnniversaire
 
             ' At d12 = 0 or 180 Tan is zero or nearly so. CotAnHo becomes huge or infinite and
             ' TanAtab goes to 0 rather than raising an error.
-            CotAnHo = 1 / Math.Tan(d12 * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(d12 * JP_DDR)
             If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Est" Then
                 ' EpsiGrw is added to an angle in radians. Its sign follows Est or Ouest, as for
                 ' the hour shift.
-                CotAnHo = 1 / Math.Tan(d12 * 0.017453292519943278 + EpsiGrw)
+                CotAnHo = 1 / Math.Tan(d12 * JP_DDR + EpsiGrw)
             End If
             If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Ouest" Then
-                CotAnHo = 1 / Math.Tan(d12 * 0.017453292519943278 - EpsiGrw)
+                CotAnHo = 1 / Math.Tan(d12 * JP_DDR - EpsiGrw)
             End If
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = -Math.Atan(TanAtab) * 57.29577951308238
+            Atab = -Math.Atan(TanAtab) * JP_RDD
             ' Origine picks the quadrant so that Gisement = Origine + Atab is a bearing from
             ' North. The morning side (o12 ≤ 180) maps to 180 or 360, the afternoon side to 180 or
             ' 0.
@@ -211,7 +211,7 @@ Partial Public Class frmAnniversaire
                 Ani(J).TgAhor = Format(-TanAtab, "#0.00000")
             End If
             '*******************************************************************************
-            Ani(J).P = Gisement * 0.017453292519943278
+            Ani(J).P = Gisement * JP_DDR
             'position degres+minutes ou gon
             Tx1 = Int(Math.Abs(Gisement))
             N = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
@@ -260,8 +260,8 @@ Partial Public Class frmAnniversaire
                 Atab = 90 + Atab + 90
             End If
             ' LimiteHorizon grows without bound as Atab nears ±90°, where the cosine nears 0.
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
-            ARSD = AtSst - Atab * 0.017453292519943278
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+            ARSD = AtSst - Atab * JP_DDR
             X = Sst * Math.Sin(ARSD)
             Y = Sst * Math.Cos(ARSD)
             RDSD = Math.Sqrt((X) ^ 2 + (Sd) ^ 2)
@@ -270,10 +270,10 @@ Partial Public Class frmAnniversaire
             ' supplement. Differences above 270 count as near, which covers the wrap at 0/360.
             If Math.Abs(Gisement - RécupPosStyle) <= 270 Then
                 If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                    ARD0 = 3.14159265358979 - ARD0
+                    ARD0 = JP_Pi - ARD0
                 End If
             End If
-            arrse = ARD0 + DécliAni * 0.017453292519943278
+            arrse = ARD0 + DécliAni * JP_DDR
             DY = (RDSD) * Math.Tan(arrse)
             DY2 = DY + Y
             ' Masked rows keep A = 0 and a text marker: x past LimRDec, | below zero, o past the
@@ -391,15 +391,15 @@ Partial Public Class frmAnniversaire
                     Ani(J).flagHeure = False
                 End If
             End If
-            CotAnHo = 1 / Math.Tan(d12 * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(d12 * JP_DDR)
             If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Est" Then
-                CotAnHo = 1 / Math.Tan(d12 * 0.017453292519943278 + EpsiGrw)
+                CotAnHo = 1 / Math.Tan(d12 * JP_DDR + EpsiGrw)
             End If
             If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Ouest" Then
-                CotAnHo = 1 / Math.Tan(d12 * 0.017453292519943278 - EpsiGrw)
+                CotAnHo = 1 / Math.Tan(d12 * JP_DDR - EpsiGrw)
             End If
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = -Math.Atan(TanAtab) * 57.29577951308238
+            Atab = -Math.Atan(TanAtab) * JP_RDD
             If o12 <= 180 And Atab > 0 Then
                 Origine = 180
             End If
@@ -466,7 +466,7 @@ Partial Public Class frmAnniversaire
                 Ani(J).TgAhor = Format(-TanAtab, "#0.00000")
             End If
             '*******************************************************************************
-            Ani(J).P = Gisement * 0.017453292519943278
+            Ani(J).P = Gisement * JP_DDR
             Tx1 = Int(Math.Abs(Gisement))
             N = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
             Tx2 = Format(N, "00")
@@ -509,16 +509,16 @@ Partial Public Class frmAnniversaire
             If o12 <= 180 And Atab < 0 Then
                 Atab = 90 + Atab + 90
             End If
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
-            ARSD = AtSst - Atab * 0.017453292519943278
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+            ARSD = AtSst - Atab * JP_DDR
             X = Sst * Math.Sin(ARSD)
             Y = Sst * Math.Cos(ARSD)
             RDSD = Math.Sqrt(X ^ 2 + Sd ^ 2)
             ARD0 = Math.Abs(Math.Atan(RDSD / Y))
             If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                ARD0 = 3.14159265358979 - ARD0
+                ARD0 = JP_Pi - ARD0
             End If
-            arrse = ARD0 + DécliAni * 0.017453292519943278
+            arrse = ARD0 + DécliAni * JP_DDR
             DY = (RDSD) * Math.Tan(arrse)
             DY2 = DY + Y
             If DY2 > LimRDec Then

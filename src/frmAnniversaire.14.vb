@@ -25,8 +25,8 @@ Partial Public Class frmAnniversaire
         ' 
         Dim Latitude As Double = Module1.RécupLat
         Dim CoSDecAni As Double = -Math.Tan(Latitude)
-        aa = Math.Acos(CoSDecAni * Math.Tan(DécliAni * 0.017453292519943278))
-        aa *= 57.29577951308238
+        aa = Math.Acos(CoSDecAni * Math.Tan(DécliAni * JP_DDR))
+        aa *= JP_RDD
         '=======================================================================================
         'MODIF POUR OUVRIR UN FICHIER OU PARAMETRER LES DONNEES DE CALCUL
         ih = Module1.AniHmin1 'largeur d'ouverture du cadran
@@ -131,18 +131,18 @@ Partial Public Class frmAnniversaire
                 End If
             End If
             '=========================================================================================
-            CotAnHo = 1 / Math.Tan(b * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(b * JP_DDR)
             If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Est" Then
                 ' b is already in radians here, so EpsiGrw is added as a radian offset.
-                CotAnHo = 1 / Math.Tan(b * 0.017453292519943278 + Module1.EpsiGrw)
+                CotAnHo = 1 / Math.Tan(b * JP_DDR + Module1.EpsiGrw)
             End If
             If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Ouest" Then
-                CotAnHo = 1 / Math.Tan(b * 0.017453292519943278 - Module1.EpsiGrw)
+                CotAnHo = 1 / Math.Tan(b * JP_DDR - Module1.EpsiGrw)
             End If
             ' Near b = 0° or 180°, Math.Tan returns about 1e-16 rather than 0, so CotAnHo is huge
             ' but finite. A zero denominator gives a Double infinity rather than an exception.
             TanAtab = CosLat / (Module1.CosDec * CotAnHo + SinDec * SinLat)
-            Atab = -Math.Atan(TanAtab) * 57.29577951308238
+            Atab = -Math.Atan(TanAtab) * JP_RDD
             ' These tests pick the quadrant offset for Gisement. A combination not listed, such as
             ' a = 180 with Atab < 0, leaves Origine at the previous row's value.
             If a < 180 And Atab < 0 Then Origine = 360
@@ -186,7 +186,7 @@ Partial Public Class frmAnniversaire
             ' gives -0.50000.
             If Math.Abs(TanAtab) > 1 Then Ani(k).TgAhor = Format(-(1 / TanAtab), "#0.00000")
             If Math.Abs(TanAtab) <= 1 Then Ani(k).TgAhor = Format(-TanAtab, "#0.00000")
-            Ani(k).P = Gisement * 0.017453292519943278
+            Ani(k).P = Gisement * JP_DDR
             Tx1 = Int(Math.Abs(Gisement))
             C = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
             Tx2 = Format(C, "00")
@@ -203,7 +203,7 @@ Partial Public Class frmAnniversaire
                 If flagOptDegSex = False Then
                     ' Converts degrees to grades (400/360), so 90° gives 100.00. The "#.00" format
                     ' drops the leading zero, so 0.5 shows as ".50".
-                    C = Gisement * 1.1111111111111112
+                    C = Gisement * JP_DDG
                     If x = 18000 And flagGreenwich = False Then C = 200
                     Ani(k).APosition = Format(C, "#.00")
                 End If
@@ -232,9 +232,9 @@ Partial Public Class frmAnniversaire
 
             ' Near Atab = 90° the cosine is close to 0, so the limit becomes very large and the
             ' horizon tests below do not fire.
-            LimiteHorizon = Math.Abs((DeltaHorizon / Math.Cos(Atab * 0.017453292519943278)))
+            LimiteHorizon = Math.Abs((DeltaHorizon / Math.Cos(Atab * JP_DDR)))
             'MODIF
-            g = AtSst - Atab * 0.017453292519943278
+            g = AtSst - Atab * JP_DDR
             h = Sst * (Math.Sin(g))
             j = Sst * (Math.Cos(g))
             i = Math.Sqrt(Math.Pow(h, 2) + Math.Pow(Sd, 2))
@@ -247,9 +247,9 @@ Partial Public Class frmAnniversaire
             ' without that guard.
             If a > 90 Then
                 'MODIF COMPILATION FINALE
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then k1 = 3.14159265358979 - k1
+                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then k1 = JP_Pi - k1
             End If
-            l = k1 + DécliAni * 0.017453292519943278
+            l = k1 + DécliAni * JP_DDR
             m = (i * Math.Tan(l)) + j
             ' The order decides the marker. Beyond LimRDec gives "x" even if the point is also
             ' past the horizon, a negative m gives "|", and past the horizon with a bearing ≥ 270
@@ -358,15 +358,15 @@ Partial Public Class frmAnniversaire
                     Ani(k).flagHeure = False
                 End If
             End If
-            CotAnHo = 1 / Math.Tan(b * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(b * JP_DDR)
             If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Est" Then
-                CotAnHo = 1 / Math.Tan(b * 0.017453292519943278 + Module1.EpsiGrw)
+                CotAnHo = 1 / Math.Tan(b * JP_DDR + Module1.EpsiGrw)
             End If
             If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Ouest" Then
-                CotAnHo = 1 / Math.Tan(b * 0.017453292519943278 - Module1.EpsiGrw)
+                CotAnHo = 1 / Math.Tan(b * JP_DDR - Module1.EpsiGrw)
             End If
             TanAtab = CosLat / (Module1.CosDec * CotAnHo + SinDec * SinLat)
-            Atab = -(Math.Atan(TanAtab) * 57.29577951308238)
+            Atab = -(Math.Atan(TanAtab) * JP_RDD)
             ' Every half turn and sign of Atab sets Origine.
             If a <= 180 And Atab > 0 Then Origine = 180
             If a <= 180 And Atab <= 0 Then Origine = 360
@@ -399,7 +399,7 @@ Partial Public Class frmAnniversaire
             If Atab > 0 Then Ani(k).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Math.Abs(TanAtab) > 1 Then Ani(k).TgAhor = Format(-(1 / TanAtab), "#0.00000")
             If Math.Abs(TanAtab) <= 1 Then Ani(k).TgAhor = Format(-TanAtab, "#0.00000")
-            Ani(k).P = Gisement * 0.017453292519943278
+            Ani(k).P = Gisement * JP_DDR
             Tx1 = Int(Math.Abs(Gisement))
             C = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
             Tx2 = Format(C, "00")
@@ -412,7 +412,7 @@ Partial Public Class frmAnniversaire
                 Ani(k).APosition = Tx1 & "°" & Tx2 & "'"
             Else
                 If flagOptDegSex = False Then
-                    C = Gisement * 1.1111111111111112
+                    C = Gisement * JP_DDG
                     If x = 18000 And flagGreenwich = False Then C = 200
                     Ani(k).APosition = Format(C, "#.00")
                 End If
@@ -439,9 +439,9 @@ Partial Public Class frmAnniversaire
             'La ligne suivante est a l'origine de l'inversion du style Sud
             If a <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
 
-            LimiteHorizon = Math.Abs((DeltaHorizon / Math.Cos(Atab * 0.017453292519943278)))
+            LimiteHorizon = Math.Abs((DeltaHorizon / Math.Cos(Atab * JP_DDR)))
             'MODIF
-            g = AtSst - Atab * 0.017453292519943278
+            g = AtSst - Atab * JP_DDR
             h = Sst * (Math.Sin(g))
             j = Sst * (Math.Cos(g))
             i = Math.Sqrt(Math.Pow(h, 2) + Math.Pow(Sd, 2))
@@ -449,10 +449,10 @@ Partial Public Class frmAnniversaire
 
             'MODIF
             If Math.Abs(Module1.RécupPosStyle - Gisement) >= 90 Then
-                k1 = 3.14159265358979 - k1
+                k1 = JP_Pi - k1
             End If
 
-            l = k1 + DécliAni * 0.017453292519943278
+            l = k1 + DécliAni * JP_DDR
             m = (i * Math.Tan(l)) + j
             If m > LimRDec Then
                 Ani(k).PAni = "    x    "

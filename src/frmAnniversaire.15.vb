@@ -24,7 +24,7 @@ Partial Public Class frmAnniversaire
         dHmin = AniHmin
         dHmax = AniHMax
 
-        PosStyleRécup = RécupPosStyle * 0.017453292519943278
+        PosStyleRécup = RécupPosStyle * JP_DDR
 
         xCST = XcentreINAC
         yCST = YcentreINAC
@@ -96,10 +96,10 @@ Partial Public Class frmAnniversaire
             ' 6 h plus 5.2 min, cut to 5, so Mnt = 91.25.
             Mnt = Int((HT - Int(HT / 15) * 15) * 4) * 0.25 + Int(HT / 15) * 15
 
-            CotAnHo = 1 / Math.Tan(Mnt * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(Mnt * JP_DDR)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             ' Atab is in degrees in this scan, but in radians and negated in the drawing loop.
-            Atab = Math.Atan(TanAtab) * 57.29577951308238
+            Atab = Math.Atan(TanAtab) * JP_RDD
 
             ' Atan keeps Atab within ±90°, so a jump above 90 between steps means TanAtab passed
             ' through infinity. Since Ho starts at 0, the first step never trips it.
@@ -219,15 +219,15 @@ Partial Public Class frmAnniversaire
 
             'ÉTUDÉS DES HORAIRES 
 
-            CotAnHo = 1 / Math.Tan(Mnt * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(Mnt * JP_DDR)
 
             If flagGreenwich = True Then
                 If frmParamCadran.lblEstOuest.Text = "Est" Then
                     ' The geometry shifts by EpsiGrw, not by the rounded step used for the label.
-                    CotAnHo = 1 / Math.Tan(Mnt * 0.017453292519943278 + EpsiGrw)
+                    CotAnHo = 1 / Math.Tan(Mnt * JP_DDR + EpsiGrw)
                 End If
                 If frmParamCadran.lblEstOuest.Text = "Ouest" Then
-                    CotAnHo = 1 / Math.Tan(Mnt * 0.017453292519943278 - EpsiGrw)
+                    CotAnHo = 1 / Math.Tan(Mnt * JP_DDR - EpsiGrw)
                 End If
             End If
 
@@ -284,7 +284,7 @@ Partial Public Class frmAnniversaire
 
             ' The north face subtracts DécliAni, converted to radians, and the south-east face
             ' adds it.
-            Acent = Apr + (DécliAni * -1) * 0.017453292519943278
+            Acent = Apr + (DécliAni * -1) * JP_DDR
 
 
 
@@ -366,7 +366,7 @@ Partial Public Class frmAnniversaire
         dHmin = AniHmin
         dHmax = AniHMax
 
-        PosStyleRécup = RécupPosStyle * 0.017453292519943278
+        PosStyleRécup = RécupPosStyle * JP_DDR
 
         xCST = XcentreINAC
         yCST = YcentreINAC
@@ -504,13 +504,13 @@ Partial Public Class frmAnniversaire
 
             'ÉTUDÉS DES HORAIRES 
             ' valable pour la facce SUDEST 
-            CotAnHo = 1 / Math.Tan(MT * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(MT * JP_DDR)
             If flagGreenwich = True Then
                 If frmParamCadran.lblEstOuest.Text = "Est" Then
-                    CotAnHo = 1 / Math.Tan(MT * 0.017453292519943278 + EpsiGrw)
+                    CotAnHo = 1 / Math.Tan(MT * JP_DDR + EpsiGrw)
                 End If
                 If frmParamCadran.lblEstOuest.Text = "Ouest" Then
-                    CotAnHo = 1 / Math.Tan(MT * 0.017453292519943278 - EpsiGrw)
+                    CotAnHo = 1 / Math.Tan(MT * JP_DDR - EpsiGrw)
                 End If
             End If
 
@@ -569,7 +569,7 @@ Partial Public Class frmAnniversaire
                 Ani(i).PAni = "  >|x|<  "
             End If
 
-            Acent = Apr + DécliAni * 0.017453292519943278
+            Acent = Apr + DécliAni * JP_DDR
             hSdC = dh * Math.Tan(Acent) + AF2
             AF = hSdC - DistCentre
 

@@ -39,7 +39,7 @@ Partial Public Class frmAnniversaire
         AniHmin = Module1.AniHmin
         AniHmax = Module1.AniHMax
         '
-        PosStyleRécup = RécupPosStyle * (3.14159265358979 / 180)
+        PosStyleRécup = RécupPosStyle * (JP_Pi / 180)
         xCST = XcentreINAC
         yCST = YcentreINAC
 
@@ -161,10 +161,10 @@ Partial Public Class frmAnniversaire
                 End If
             End If
             '
-            CotAnHo = 1 / Math.Tan(tHloc * (3.14159265358979 / 180))
+            CotAnHo = 1 / Math.Tan(tHloc * (JP_Pi / 180))
             If flagGreenwich Then
-                If frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Math.Tan(tHloc * (3.14159265358979 / 180) + EpsiGrw)
-                If frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Math.Tan(tHloc * (3.14159265358979 / 180) - EpsiGrw)
+                If frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Math.Tan(tHloc * (JP_Pi / 180) + EpsiGrw)
+                If frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Math.Tan(tHloc * (JP_Pi / 180) - EpsiGrw)
             End If
             '
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
@@ -173,11 +173,11 @@ Partial Public Class frmAnniversaire
             ' line on a definite side of the comparisons that follow.
             If Hloc = 180 Then
                 Atab = Atab + (0.000005)
-                Origine = 3.14159265358979
+                Origine = JP_Pi
             End If
-            If Hloc <= 180 And Atab > 0 Then Origine = 3.14159265358979
-            If Hloc < 180 And Atab <= 0 Then Origine = 6.28318530717958
-            If Hloc > 180 And Atab < 0 Then Origine = 3.14159265358979
+            If Hloc <= 180 And Atab > 0 Then Origine = JP_Pi
+            If Hloc < 180 And Atab <= 0 Then Origine = jp_360
+            If Hloc > 180 And Atab < 0 Then Origine = JP_Pi
             If Hloc > 180 And Atab >= 0 Then Origine = 0
             '
             Azimuth = Origine + Atab
@@ -186,9 +186,9 @@ Partial Public Class frmAnniversaire
             AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))
             ' Folds Atab so that it is positive before noon and negative after, matching the side
             ' tests on Hloc.
-            If Hloc = 180 Then Atab = Atab + 3.14159265358979
-            If Hloc > 180 And Atab > 0 Then Atab = -(3.14159265358979 - Atab)
-            If Hloc <= 180 And Atab < 0 Then Atab = Atab + 3.14159265358979
+            If Hloc = 180 Then Atab = Atab + JP_Pi
+            If Hloc > 180 And Atab > 0 Then Atab = -(JP_Pi - Atab)
+            If Hloc <= 180 And Atab < 0 Then Atab = Atab + JP_Pi
 
             GisSst = AtSst - Atab
 
@@ -202,7 +202,7 @@ Partial Public Class frmAnniversaire
 
             ' An hour line pointing more than 90° away from the style takes the supplementary
             ' opening angle.
-            If Math.Abs(PosStyleRécup - Azimuth) >= 3.14159265358979 / 2 Then OuvAzimut = 3.14159265358979 - OuvAzimut
+            If Math.Abs(PosStyleRécup - Azimuth) >= JP_Pi / 2 Then OuvAzimut = JP_Pi - OuvAzimut
             '
             If CentrePosition = 1 Then abCENTREposition1()
             If CentrePosition = 2 Then abCENTREposition2()
@@ -228,7 +228,7 @@ Partial Public Class frmAnniversaire
                 Ani(ItAn).PAni = "  >|x|<  "
             End If
             '
-            EnregDeclinaison = OuvAzimut + DécliAni * (3.14159265358979 / 180)
+            EnregDeclinaison = OuvAzimut + DécliAni * (JP_Pi / 180)
             '
             BXsT = DSSsT * Math.Tan(EnregDeclinaison) + BSssT
             '
@@ -310,7 +310,7 @@ Partial Public Class frmAnniversaire
         '-----------------------------
         If Azimuth > GisCentreB And Azimuth <= GisCentreA Then
             xPA = 0
-            yPA = YcentreINAC + (xAx - XcentreINAC) * Math.Tan((3.14159265358979 / 2) - Azimuth)
+            yPA = YcentreINAC + (xAx - XcentreINAC) * Math.Tan((JP_Pi / 2) - Azimuth)
             '
             If Azimuth <= GisCentreC Then
                 xPB = XcentreINAC + (yBy - YcentreINAC) * Math.Tan(Azimuth)
@@ -318,7 +318,7 @@ Partial Public Class frmAnniversaire
             End If
             If Azimuth > GisCentreC Then
                 xPB = xDx
-                yPB = YcentreINAC + (xDx - XcentreINAC) * Math.Tan((3.14159265358979 / 2) - Azimuth)
+                yPB = YcentreINAC + (xDx - XcentreINAC) * Math.Tan((JP_Pi / 2) - Azimuth)
             End If
         End If
         '----------------------------------------
@@ -332,7 +332,7 @@ Partial Public Class frmAnniversaire
             End If
             If Azimuth > GisCentreC Then
                 xPB = xDx
-                yPB = YcentreINAC + (xDx - XcentreINAC) * Math.Tan((3.14159265358979 / 2) - Azimuth)
+                yPB = YcentreINAC + (xDx - XcentreINAC) * Math.Tan((JP_Pi / 2) - Azimuth)
             End If
         End If
         '
@@ -353,7 +353,7 @@ Partial Public Class frmAnniversaire
         '-----------------------------
         If Azimuth > GisCentreB And Azimuth <= GisCentreC Then
             xPA = 0
-            yPA = YcentreINAC + (xAx - XcentreINAC) * Math.Tan((3.14159265358979 / 2) - Azimuth)
+            yPA = YcentreINAC + (xAx - XcentreINAC) * Math.Tan((JP_Pi / 2) - Azimuth)
             xPB = XcentreINAC + (yBy - YcentreINAC) * Math.Tan(Azimuth)
             yPB = yBy
         End If
@@ -361,29 +361,29 @@ Partial Public Class frmAnniversaire
         If Azimuth > GisCentreC And Azimuth <= GisCentreD Then
             ' The two branches measure the angle on either side of due right, keeping each tangent
             ' argument within 0..π/2.
-            If Azimuth <= 3.14159265358979 / 2 Then
+            If Azimuth <= JP_Pi / 2 Then
                 '
                 xPA = 0
-                yPA = YcentreINAC + -XcentreINAC * Math.Tan((3.14159265358979 / 2) - Azimuth)
+                yPA = YcentreINAC + -XcentreINAC * Math.Tan((JP_Pi / 2) - Azimuth)
                 '
                 xPB = xDx
-                yPB = YcentreINAC + (xCx - XcentreINAC) * Math.Tan((3.14159265358979 / 2) - Azimuth)
+                yPB = YcentreINAC + (xCx - XcentreINAC) * Math.Tan((JP_Pi / 2) - Azimuth)
             End If
             '
-            If Azimuth > 3.14159265358979 / 2 Then
+            If Azimuth > JP_Pi / 2 Then
                 xPA = 0
-                yPA = YcentreINAC - -XcentreINAC * Math.Tan(Azimuth - (3.14159265358979 / 2))
+                yPA = YcentreINAC - -XcentreINAC * Math.Tan(Azimuth - (JP_Pi / 2))
                 '
                 xPB = xDx
-                yPB = YcentreINAC - (xCx - XcentreINAC) * Math.Tan(Azimuth - (3.14159265358979 / 2))
+                yPB = YcentreINAC - (xCx - XcentreINAC) * Math.Tan(Azimuth - (JP_Pi / 2))
             End If
         End If
         '----------------------------------------
         If Azimuth > GisCentreD And Azimuth < GisCentreA Then
 
             xPA = 0
-            yPA = YcentreINAC - -XcentreINAC * Math.Tan(Azimuth - (3.14159265358979 / 2))
-            xPB = XcentreINAC + YcentreINAC * Math.Tan(3.14159265358979 - Azimuth)
+            yPA = YcentreINAC - -XcentreINAC * Math.Tan(Azimuth - (JP_Pi / 2))
+            xPB = XcentreINAC + YcentreINAC * Math.Tan(JP_Pi - Azimuth)
             yPB = 0
             '
         End If
@@ -404,16 +404,16 @@ Partial Public Class frmAnniversaire
         '
         '-----------------------------
         If Azimuth <= GisCentreB And Azimuth > GisCentreC Then
-            xPA = XcentreINAC + (YcentreINAC - yBy) * Math.Tan(3.14159265358979 - Azimuth)
+            xPA = XcentreINAC + (YcentreINAC - yBy) * Math.Tan(JP_Pi - Azimuth)
             yPA = yBy
             '
             If Azimuth <= GisCentreD Then
                 xPB = xDx
-                yPB = YcentreINAC - (xDx - XcentreINAC) * Math.Tan(Azimuth - (3.14159265358979 / 2))
+                yPB = YcentreINAC - (xDx - XcentreINAC) * Math.Tan(Azimuth - (JP_Pi / 2))
             End If
 
             If Azimuth > GisCentreD Then
-                xPB = XcentreINAC + YcentreINAC * Math.Tan(3.14159265358979 - Azimuth)
+                xPB = XcentreINAC + YcentreINAC * Math.Tan(JP_Pi - Azimuth)
                 yPB = 0
             End If
             '----------
@@ -423,15 +423,15 @@ Partial Public Class frmAnniversaire
         '----------------------------------------
         If Azimuth > GisCentreB And Azimuth < GisCentreA Then
             xPA = 0
-            yPA = YcentreINAC - -XcentreINAC * Math.Tan(Azimuth - (3.14159265358979 / 2))
+            yPA = YcentreINAC - -XcentreINAC * Math.Tan(Azimuth - (JP_Pi / 2))
             '
             If Azimuth <= GisCentreD Then
                 xPB = xDx
-                yPB = YcentreINAC - (xDx - XcentreINAC) * Math.Tan(Azimuth - (3.14159265358979 / 2))
+                yPB = YcentreINAC - (xDx - XcentreINAC) * Math.Tan(Azimuth - (JP_Pi / 2))
             End If
 
             If Azimuth > GisCentreD Then
-                xPB = XcentreINAC + YcentreINAC * Math.Tan(3.14159265358979 - Azimuth)
+                xPB = XcentreINAC + YcentreINAC * Math.Tan(JP_Pi - Azimuth)
                 yPB = 0
             End If
             '
@@ -453,11 +453,11 @@ Partial Public Class frmAnniversaire
         '
         '-----------------------------
         If Azimuth > GisCentreC And Azimuth <= GisCentreD Then
-            xPA = XcentreINAC + (YcentreINAC - yCy) * Math.Tan(3.14159265358979 - Azimuth)
+            xPA = XcentreINAC + (YcentreINAC - yCy) * Math.Tan(JP_Pi - Azimuth)
             yPA = yCy
             '
             xPB = xCx
-            yPB = YcentreINAC - (xCx - XcentreINAC) * Math.Tan(Azimuth - (3.14159265358979 / 2))
+            yPB = YcentreINAC - (xCx - XcentreINAC) * Math.Tan(Azimuth - (JP_Pi / 2))
             '----------
         End If
         '
@@ -466,19 +466,19 @@ Partial Public Class frmAnniversaire
         If Azimuth > GisCentreD And Azimuth <= GisCentreA Then
             ' The split at π keeps each tangent argument non-negative on either side of straight
             ' down.
-            If Azimuth <= 3.14159265358979 Then
-                xPA = XcentreINAC + (YcentreINAC - yCy) * Math.Tan(3.14159265358979 - Azimuth)
+            If Azimuth <= JP_Pi Then
+                xPA = XcentreINAC + (YcentreINAC - yCy) * Math.Tan(JP_Pi - Azimuth)
                 yPA = yCy
-                xPB = XcentreINAC + YcentreINAC * Math.Tan(3.14159265358979 - Azimuth)
+                xPB = XcentreINAC + YcentreINAC * Math.Tan(JP_Pi - Azimuth)
                 yPB = 0
                 '----------
             End If
             '
-            If Azimuth > 3.14159265358979 Then
-                xPA = XcentreINAC - (YcentreINAC - yBy) * Math.Tan(Azimuth - 3.14159265358979)
+            If Azimuth > JP_Pi Then
+                xPA = XcentreINAC - (YcentreINAC - yBy) * Math.Tan(Azimuth - JP_Pi)
                 yPA = yBy
                 '
-                xPB = XcentreINAC - YcentreINAC * Math.Tan(Azimuth - 3.14159265358979)
+                xPB = XcentreINAC - YcentreINAC * Math.Tan(Azimuth - JP_Pi)
                 yPB = 0
                 '----------
             End If
@@ -486,10 +486,10 @@ Partial Public Class frmAnniversaire
         '
         '
         If Azimuth > GisCentreA And Azimuth < GisCentreB Then
-            xPA = XcentreINAC - (YcentreINAC - yBy) * Math.Tan(Azimuth - 3.14159265358979)
+            xPA = XcentreINAC - (YcentreINAC - yBy) * Math.Tan(Azimuth - JP_Pi)
             yPA = yBy
             xPB = 0
-            yPB = YcentreINAC - XcentreINAC * Math.Tan(((3 * 3.14159265358979) / 2) - Azimuth)
+            yPB = YcentreINAC - XcentreINAC * Math.Tan(((3 * JP_Pi) / 2) - Azimuth)
             '----------
         End If
         '
@@ -509,16 +509,16 @@ Partial Public Class frmAnniversaire
         '
         '-----------------------------
         If Azimuth < GisCentreB And Azimuth >= GisCentreC Then
-            xPA = XcentreINAC - (YcentreINAC - yCy) * Math.Tan(Azimuth - 3.14159265358979)
+            xPA = XcentreINAC - (YcentreINAC - yCy) * Math.Tan(Azimuth - JP_Pi)
             yPA = yCy
             '
             If Azimuth >= GisCentreA Then
                 xPB = 0
-                yPB = YcentreINAC - XcentreINAC * Math.Tan(((3 * 3.14159265358979) / 2) - Azimuth)
+                yPB = YcentreINAC - XcentreINAC * Math.Tan(((3 * JP_Pi) / 2) - Azimuth)
             End If
 
             If Azimuth < GisCentreA Then
-                xPB = XcentreINAC - YcentreINAC * Math.Tan(Azimuth - 3.14159265358979)
+                xPB = XcentreINAC - YcentreINAC * Math.Tan(Azimuth - JP_Pi)
                 yPB = 0
             End If
             '----------
@@ -528,16 +528,16 @@ Partial Public Class frmAnniversaire
         '----------------------------------------
         If Azimuth < GisCentreC And Azimuth > GisCentreD Then
             xPA = xDx
-            yPA = YcentreINAC - (XcentreINAC - xDx) * Math.Tan(((3 * 3.14159265358979) / 2) - Azimuth)
+            yPA = YcentreINAC - (XcentreINAC - xDx) * Math.Tan(((3 * JP_Pi) / 2) - Azimuth)
             '
             If Azimuth <= GisCentreA Then
-                xPB = XcentreINAC - YcentreINAC * Math.Tan(Azimuth - 3.14159265358979)
+                xPB = XcentreINAC - YcentreINAC * Math.Tan(Azimuth - JP_Pi)
                 yPB = 0
             End If
             '
             If Azimuth > GisCentreA Then
                 xPB = 0
-                yPB = YcentreINAC - XcentreINAC * Math.Tan(((3 * 3.14159265358979) / 2) - Azimuth)
+                yPB = YcentreINAC - XcentreINAC * Math.Tan(((3 * JP_Pi) / 2) - Azimuth)
             End If
 
         End If
@@ -559,9 +559,9 @@ Partial Public Class frmAnniversaire
         '-----------------------------
         If Azimuth < GisCentreC And Azimuth >= GisCentreB Then
             xPA = xDx
-            yPA = YcentreINAC + (XcentreINAC - xDx) * Math.Tan(Azimuth - ((3 * 3.14159265358979) / 2))
+            yPA = YcentreINAC + (XcentreINAC - xDx) * Math.Tan(Azimuth - ((3 * JP_Pi) / 2))
             '
-            xPB = XcentreINAC - (yCy - YcentreINAC) * Math.Tan((2 * 3.14159265358979) - Azimuth)
+            xPB = XcentreINAC - (yCy - YcentreINAC) * Math.Tan((2 * JP_Pi) - Azimuth)
             yPB = yCy
             '----------
         End If
@@ -570,18 +570,18 @@ Partial Public Class frmAnniversaire
         '----------------------------------------
         If Azimuth >= GisCentreA And Azimuth < GisCentreB Then
             ' The split at 3π/2 separates rays above and below due left.
-            If Azimuth >= 3 * 3.14159265358979 / 2 Then
+            If Azimuth >= 3 * JP_Pi / 2 Then
                 xPA = xDx
-                yPA = YcentreINAC + (XcentreINAC - xDx) * Math.Tan(Azimuth - ((3 * 3.14159265358979) / 2))
+                yPA = YcentreINAC + (XcentreINAC - xDx) * Math.Tan(Azimuth - ((3 * JP_Pi) / 2))
                 xPB = 0
-                yPB = YcentreINAC + XcentreINAC * Math.Tan(Azimuth - ((3 * 3.14159265358979) / 2))
+                yPB = YcentreINAC + XcentreINAC * Math.Tan(Azimuth - ((3 * JP_Pi) / 2))
             End If
-            If Azimuth < 3 * 3.14159265358979 / 2 Then
+            If Azimuth < 3 * JP_Pi / 2 Then
                 xPA = xDx
-                yPA = YcentreINAC - (XcentreINAC - xDx) * Math.Tan(((3 * 3.14159265358979) / 2) - Azimuth)
+                yPA = YcentreINAC - (XcentreINAC - xDx) * Math.Tan(((3 * JP_Pi) / 2) - Azimuth)
                 '
                 xPB = 0
-                yPB = YcentreINAC - XcentreINAC * Math.Tan(((3 * 3.14159265358979) / 2) - Azimuth)
+                yPB = YcentreINAC - XcentreINAC * Math.Tan(((3 * JP_Pi) / 2) - Azimuth)
             End If
             '----------
         End If
@@ -589,10 +589,10 @@ Partial Public Class frmAnniversaire
         '
         If Azimuth < GisCentreA And Azimuth > GisCentreD Then
             xPA = xDx
-            yPA = YcentreINAC - (XcentreINAC - xDx) * Math.Tan(((3 * 3.14159265358979) / 2) - Azimuth)
+            yPA = YcentreINAC - (XcentreINAC - xDx) * Math.Tan(((3 * JP_Pi) / 2) - Azimuth)
 
             '
-            xPB = XcentreINAC - YcentreINAC * Math.Tan(Azimuth - 3.14159265358979)
+            xPB = XcentreINAC - YcentreINAC * Math.Tan(Azimuth - JP_Pi)
             yPB = 0
             '----------
         End If
@@ -614,16 +614,16 @@ Partial Public Class frmAnniversaire
         '-----------------------------
         If Azimuth < GisCentreC And Azimuth >= GisCentreD Then
             xPA = xDx
-            yPA = YcentreINAC + (XcentreINAC - xDx) * Math.Tan(Azimuth - ((3 * 3.14159265358979) / 2))
+            yPA = YcentreINAC + (XcentreINAC - xDx) * Math.Tan(Azimuth - ((3 * JP_Pi) / 2))
             '
             If Azimuth >= GisCentreB Then
-                xPB = XcentreINAC - (yCy - YcentreINAC) * Math.Tan((2 * 3.14159265358979) - Azimuth)
+                xPB = XcentreINAC - (yCy - YcentreINAC) * Math.Tan((2 * JP_Pi) - Azimuth)
                 yPB = yCy
             End If
 
             If Azimuth < GisCentreB Then
                 xPB = 0
-                yPB = YcentreINAC + XcentreINAC * Math.Tan(Azimuth - ((3 * 3.14159265358979) / 2))
+                yPB = YcentreINAC + XcentreINAC * Math.Tan(Azimuth - ((3 * JP_Pi) / 2))
             End If
             '----------
         End If
@@ -631,16 +631,16 @@ Partial Public Class frmAnniversaire
         '
         '----------------------------------------
         If Azimuth < GisCentreD And Azimuth > GisCentreA Then
-            xPA = XcentreINAC - -YcentreINAC * Math.Tan((2 * 3.14159265358979) - Azimuth)
+            xPA = XcentreINAC - -YcentreINAC * Math.Tan((2 * JP_Pi) - Azimuth)
             yPA = 0
             '
             If Azimuth <= GisCentreB Then
                 xPB = 0
-                yPB = YcentreINAC + XcentreINAC * Math.Tan(Azimuth - ((3 * 3.14159265358979) / 2))
+                yPB = YcentreINAC + XcentreINAC * Math.Tan(Azimuth - ((3 * JP_Pi) / 2))
             End If
 
             If Azimuth > GisCentreB Then
-                xPB = XcentreINAC - (yBy - YcentreINAC) * Math.Tan((2 * 3.14159265358979) - Azimuth)
+                xPB = XcentreINAC - (yBy - YcentreINAC) * Math.Tan((2 * JP_Pi) - Azimuth)
                 yPB = yBy
             End If
             '
@@ -666,7 +666,7 @@ Partial Public Class frmAnniversaire
             yPA = 0
             '
             xPB = xDx
-            yPB = YcentreINAC + (xDx - XcentreINAC) * Math.Tan((3.14159265358979 / 2) - Azimuth)
+            yPB = YcentreINAC + (xDx - XcentreINAC) * Math.Tan((JP_Pi / 2) - Azimuth)
             '----------
         End If
         '
@@ -679,10 +679,10 @@ Partial Public Class frmAnniversaire
                 xPB = XcentreINAC + (xCx - XcentreINAC) * Math.Tan(Azimuth)
                 yPB = yCy
             End If
-            If Azimuth > GisCentreB And Azimuth > 3 * 3.14159265358979 / 2 Then
-                xPA = XcentreINAC - -YcentreINAC * Math.Tan((2 * 3.14159265358979) - Azimuth)
+            If Azimuth > GisCentreB And Azimuth > 3 * JP_Pi / 2 Then
+                xPA = XcentreINAC - -YcentreINAC * Math.Tan((2 * JP_Pi) - Azimuth)
                 yPA = 0
-                xPB = XcentreINAC - (yBy - YcentreINAC) * Math.Tan((2 * 3.14159265358979) - Azimuth)
+                xPB = XcentreINAC - (yBy - YcentreINAC) * Math.Tan((2 * JP_Pi) - Azimuth)
                 yPB = yBy
             End If
             '----------
@@ -690,10 +690,10 @@ Partial Public Class frmAnniversaire
         '
         '
         If Azimuth > GisCentreA And Azimuth < GisCentreB Then
-            xPA = XcentreINAC - -YcentreINAC * Math.Tan((2 * 3.14159265358979) - Azimuth)
+            xPA = XcentreINAC - -YcentreINAC * Math.Tan((2 * JP_Pi) - Azimuth)
             yPA = 0
             xPB = 0
-            yPB = YcentreINAC + XcentreINAC * Math.Tan(Azimuth - ((3 * 3.14159265358979) / 2))
+            yPB = YcentreINAC + XcentreINAC * Math.Tan(Azimuth - ((3 * JP_Pi) / 2))
             '----------
         End If
         '

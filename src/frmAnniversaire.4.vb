@@ -100,18 +100,18 @@ Partial Public Class frmAnniversaire
             End If
 
             ' LgVraie is in degrees, and the factor converts it to radians for Tan.
-            CotAnHo = 1 / Tan(LgVraie * 0.017453292519943278)
+            CotAnHo = 1 / Tan(LgVraie * JP_DDR)
             If Module1.flagGreenwich And frmParamCadran.lblEstOuest.Text = "Est" Then
-                CotAnHo = 1 / Tan(LgVraie * 0.017453292519943278 + Module1.EpsiGrw)
+                CotAnHo = 1 / Tan(LgVraie * JP_DDR + Module1.EpsiGrw)
             End If
 
             If Module1.flagGreenwich And frmParamCadran.lblEstOuest.Text = "Ouest" Then
-                CotAnHo = 1 / Tan(LgVraie * 0.017453292519943278 - Module1.EpsiGrw)
+                CotAnHo = 1 / Tan(LgVraie * JP_DDR - Module1.EpsiGrw)
             End If
 
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             ' Atan only returns -90° to 90°, so Origine restores the quadrant.
-            Atab = Atan(TanAtab) * 57.29577951308238
+            Atab = Atan(TanAtab) * JP_RDD
             If Atab >= 0 Then Module1.Origine = 0
             If Atab < 0 Then Module1.Origine = 180
             ' This must come after the Atab >= 0 test, because after 12h (LgCivile above 180) a
@@ -151,7 +151,7 @@ Partial Public Class frmAnniversaire
             If Abs(TanAtab) > 1 Then Module1.Ani(index).TgAhor = Format(1 / TanAtab, "#0.00000")
             If Abs(TanAtab) <= 1 Then Module1.Ani(index).TgAhor = Format(TanAtab, "#0.00000")
 
-            Module1.Ani(index).P = Module1.Gisement * 0.017453292519943278
+            Module1.Ani(index).P = Module1.Gisement * JP_DDR
             Tx1 = Int(Abs(Module1.Gisement))
             W = Int(((Abs(Module1.Gisement)) - Val(Tx1)) * 60)
             Tx2 = Format(W, "00")
@@ -183,8 +183,8 @@ Partial Public Class frmAnniversaire
             If Atab < 0 Then Atab = 90 + Atab + 90
             ' The limit grows as cos(Atab) nears zero. At exactly 90° the double division gives
             ' Infinity and the horizon test never fires.
-            Module1.LimiteHorizon = Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
-            AngleSst = AtSst - Atab * 0.017453292519943278  ' Ajouter -dy dans le cas de déclinaison positive 
+            Module1.LimiteHorizon = Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+            AngleSst = AtSst - Atab * JP_DDR  ' Ajouter -dy dans le cas de déclinaison positive 
             PorteurX = Sst * Sin(AngleSst)
             PorteurY = Sst * Cos(AngleSst)
             SSP = Math.Sqrt(Abs(PorteurX) ^ 2 + Sd ^ 2)
@@ -192,9 +192,9 @@ Partial Public Class frmAnniversaire
             ' Atan gives only 0 to pi/2. When the bearing is 90° or more from RécupPosStyle, the
             ' angle is taken on the far side.
             If Abs(RécupPosStyle - Module1.Gisement) >= 90 Then
-                ArgumentSSt = 3.14159265358979 - ArgumentSSt
+                ArgumentSSt = JP_Pi - ArgumentSSt
             End If
-            AngleuY = ArgumentSSt - DécliAni * 0.017453292519943278
+            AngleuY = ArgumentSSt - DécliAni * JP_DDR
             AngleuX = SSP * Tan(AngleuY) + PorteurY
             ' The LimRDec test is checked before the sign and horizon tests, so it wins. Every
             ' flagged row keeps A at 0, so only reachable points carry a distance.
@@ -291,11 +291,11 @@ Partial Public Class frmAnniversaire
                 End If
             End If
 
-            CotAnHo = 1 / Tan(LgVraie * 0.017453292519943278)
-            If Module1.flagGreenwich And frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Tan(LgVraie * 0.017453292519943278 + Module1.EpsiGrw)
-            If Module1.flagGreenwich And frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Tan(LgVraie * 0.017453292519943278 - Module1.EpsiGrw)
+            CotAnHo = 1 / Tan(LgVraie * JP_DDR)
+            If Module1.flagGreenwich And frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Tan(LgVraie * JP_DDR + Module1.EpsiGrw)
+            If Module1.flagGreenwich And frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Tan(LgVraie * JP_DDR - Module1.EpsiGrw)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Atan(TanAtab) * 57.29577951308238
+            Atab = Atan(TanAtab) * JP_RDD
             ' Positive angles always start from 180. Negative ones start from 180 before 12h and
             ' from 360 after.
             If LgCivile < 180 And Atab < 0 Then Module1.Origine = 180
@@ -334,7 +334,7 @@ Partial Public Class frmAnniversaire
             If Atab > 0 Then Module1.Ani(index).Ahor = "+" + Tx1 + "°" + Tx2 + "'" + Tx3 + "''"
             If Abs(TanAtab) > 1 Then Module1.Ani(index).TgAhor = Format(1 / TanAtab, "#0.00000")
             If Abs(TanAtab) <= 1 Then Module1.Ani(index).TgAhor = Format(TanAtab, "#0.00000")
-            Module1.Ani(index).P = Module1.Gisement * 0.017453292519943278
+            Module1.Ani(index).P = Module1.Gisement * JP_DDR
             Tx1 = Int(Abs(Module1.Gisement))
             W = Int(((Abs(Module1.Gisement)) - Val(Tx1)) * 60)
             Tx2 = Format(W, "00")
@@ -360,16 +360,16 @@ Partial Public Class frmAnniversaire
             ' move up by 180.
             If Atab > 0 Then Atab = -(90 + (90 - Atab))
             If LgCivile <= 180 And Atab < 0 Then Atab = Atab + 180
-            Module1.LimiteHorizon = Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
-            AngleSst = AtSst - Atab * 0.017453292519943278  ' Ajouter -dy dans le cas de déclinaison positive
+            Module1.LimiteHorizon = Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+            AngleSst = AtSst - Atab * JP_DDR  ' Ajouter -dy dans le cas de déclinaison positive
             PorteurX = Sst * Sin(AngleSst)
             PorteurY = Sst * Cos(AngleSst)
             SSP = Math.Sqrt(PorteurX ^ 2 + Sd ^ 2)
             ArgumentSSt = Math.Abs(Atan(SSP / PorteurY))
             If Abs(RécupPosStyle - Module1.Gisement) >= 90 Then
-                ArgumentSSt = 3.14159265358979 - ArgumentSSt
+                ArgumentSSt = JP_Pi - ArgumentSSt
             End If
-            AngleuY = ArgumentSSt - DécliAni * 0.017453292519943278
+            AngleuY = ArgumentSSt - DécliAni * JP_DDR
             AngleuX = SSP * Tan(AngleuY) + PorteurY
             If AngleuX > Module1.LimRDec Then
                 Module1.Ani(index).PAni = "    x    "

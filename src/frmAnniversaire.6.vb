@@ -21,8 +21,8 @@ Partial Public Class frmAnniversaire
         ' Sunrise hour angle counted from midnight, in degrees. RécupLat goes into Tan as radians,
         ' while DécliAni is converted from degrees. If the product passes ±1, Acos gives NaN,
         ' every comparison with rdelev is false, and no point is dropped for being before sunrise.
-        Dim rdelev As Double = Acos(tglat * Tan(DécliAni * 0.017453292519943278))
-        rdelev = rdelev * 57.29577951308238
+        Dim rdelev As Double = Acos(tglat * Tan(DécliAni * JP_DDR))
+        rdelev = rdelev * JP_RDD
         Dim Heu1min1, Heu1max1, Heu1min2, Heu1max2, Heu11, Heu12 As Double
         Dim HeuMinP1, HeuMaxP1 As Long
 
@@ -137,15 +137,15 @@ Partial Public Class frmAnniversaire
 
             ' At pt = 18000, Tan(π) is a tiny nonzero value, so CotAnHo becomes very large rather
             ' than raising an error.
-            CotAnHo = 1 / Tan(Heu1 * 0.017453292519943278)
+            CotAnHo = 1 / Tan(Heu1 * JP_DDR)
 
-            If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Tan(Heu1 * 0.017453292519943278 + EpsiGrw)
-            If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Tan(Heu1 * 0.017453292519943278 - EpsiGrw)
+            If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Tan(Heu1 * JP_DDR + EpsiGrw)
+            If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Tan(Heu1 * JP_DDR - EpsiGrw)
 
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             ' Atan only returns ±90°, so Origine is chosen from the sign to place the line on a
             ' full circle.
-            Atab = Atan(TanAtab) * 57.29577951308238
+            Atab = Atan(TanAtab) * JP_RDD
 
             If Heu < 180 And Atab > 0 Then Origine = 0
             If Heu < 180 And Atab < 0 Then Origine = 180
@@ -205,7 +205,7 @@ Partial Public Class frmAnniversaire
             If Abs(TanAtab) > 1 Then Ani(indiceAni).TgAhor = Format(1 / TanAtab, "#0.00000")
             If Abs(TanAtab) <= 1 Then Ani(indiceAni).TgAhor = Format(TanAtab, "#0.00000")
 
-            Ani(indiceAni).P = Gisement * 0.017453292519943278
+            Ani(indiceAni).P = Gisement * JP_DDR
 
             Tx1 = Int(Abs(Gisement))
             Gisementsex = Int((Abs(Gisement) - Val(Tx1)) * 60)
@@ -222,7 +222,7 @@ Partial Public Class frmAnniversaire
                 Ani(indiceAni).APosition = Tx1 & "°" & Tx2 & "'"
             ElseIf flagOptDegSex = False Then
                 ' 400/360 converts degrees to grads, so 180° gives 200.
-                DeciValue = Gisement * 1.1111111111111112
+                DeciValue = Gisement * JP_DDG
                 If pt = 18000 And flagGreenwich = False Then DeciValue = 200
 
                 Ani(indiceAni).APosition = Format(DeciValue, "#.00")
@@ -245,9 +245,9 @@ Partial Public Class frmAnniversaire
 
             ' Distance along the hour line to the horizon. At Atab = ±90 the cosine is zero, the
             ' limit becomes infinite, and no "o" mark is set from it.
-            LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
 
-            ParaH = AtSst - Atab * 0.017453292519943278
+            ParaH = AtSst - Atab * JP_DDR
             Ele = Sst * Sin(ParaH)
             Aser = Sst * Cos(ParaH)
             distS = Sqrt(Ele ^ 2 + Sd ^ 2)
@@ -257,11 +257,11 @@ Partial Public Class frmAnniversaire
 
             If Abs(RécupPosStyle - Gisement) <= 270 Then
                 If Abs(RécupPosStyle - Gisement) >= 90 Then
-                    AzimSer = 3.14159265358979 - AzimSer
+                    AzimSer = JP_Pi - AzimSer
                 End If
             End If
 
-            AngParaH = AzimSer - DécliAni * 0.017453292519943278
+            AngParaH = AzimSer - DécliAni * JP_DDR
             Asst = distS * Tan(AngParaH) + Aser
             ' The first match wins. "x" means past LimRDec, "|" means negative, and "o" means past
             ' the horizon, which is checked only when Gisement's whole degrees are ≥ 270 or ≤ 90.
@@ -397,13 +397,13 @@ Partial Public Class frmAnniversaire
 
             End If
 
-            CotAnHo = 1 / Tan(Heu1 * 0.017453292519943278)
+            CotAnHo = 1 / Tan(Heu1 * JP_DDR)
 
-            If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Tan(Heu1 * 0.017453292519943278 + EpsiGrw)
-            If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Tan(Heu1 * 0.017453292519943278 - EpsiGrw)
+            If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Est" Then CotAnHo = 1 / Tan(Heu1 * JP_DDR + EpsiGrw)
+            If flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Tan(Heu1 * JP_DDR - EpsiGrw)
 
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Atan(TanAtab) * 57.29577951308238
+            Atab = Atan(TanAtab) * JP_RDD
 
             ' Second range: a non-negative Atab maps to 180. A negative Atab maps to 180 before
             ' noon and 360 after. For example, -30 in the afternoon gives 330.
@@ -460,7 +460,7 @@ Partial Public Class frmAnniversaire
             If Abs(TanAtab) > 1 Then Ani(indiceAni).TgAhor = Format(1 / TanAtab, "#0.00000")
             If Abs(TanAtab) <= 1 Then Ani(indiceAni).TgAhor = Format(TanAtab, "#0.00000")
 
-            Ani(indiceAni).P = Gisement * 0.017453292519943278
+            Ani(indiceAni).P = Gisement * JP_DDR
 
             Tx1 = Int(Abs(Gisement))
             Gisementsex = Int((Abs(Gisement) - Val(Tx1)) * 60)
@@ -474,7 +474,7 @@ Partial Public Class frmAnniversaire
 
                 Ani(indiceAni).APosition = Tx1 & "°" & Tx2 & "'"
             ElseIf flagOptDegSex = False Then
-                DeciValue = Gisement * 1.1111111111111112
+                DeciValue = Gisement * JP_DDG
                 If pt = 18000 And flagGreenwich = False Then DeciValue = 200
 
                 Ani(indiceAni).APosition = Format(DeciValue, "#.00")
@@ -493,9 +493,9 @@ Partial Public Class frmAnniversaire
                 Atab = Atab + 180
             End If
 
-            LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
 
-            ParaH = AtSst - Atab * 0.017453292519943278
+            ParaH = AtSst - Atab * JP_DDR
             Ele = Sst * Sin(ParaH)
             Aser = Sst * Cos(ParaH)
             distS = Sqrt(Ele ^ 2 + Sd ^ 2)
@@ -503,10 +503,10 @@ Partial Public Class frmAnniversaire
 
             ' Unlike the first range, there is no upper bound of 270 on this test.
             If Abs(RécupPosStyle - Gisement) >= 90 Then
-                AzimSer = 3.14159265358979 - AzimSer
+                AzimSer = JP_Pi - AzimSer
             End If
 
-            AngParaH = AzimSer - DécliAni * 0.017453292519943278
+            AngParaH = AzimSer - DécliAni * JP_DDR
             Asst = distS * Tan(AngParaH) + Aser
             If distS * Tan(AngParaH) + Aser > LimRDec Then
                 Ani(indiceAni).PAni = "    x    "

@@ -28,10 +28,10 @@ Partial Public Class frmAnniversaire
         '   Second  intervalle compris entre [Adx2 ; BDx2]
 
         ' Henry R. Gnomonique pratique P64 § 7
-        AH = Math.Acos(TanLat * Math.Tan(DécliAni * 0.017453292519943278))
+        AH = Math.Acos(TanLat * Math.Tan(DécliAni * JP_DDR))
         ' Acos gives NaN when |TanLat · tan(DécliAni)| exceeds 1. For example, latitude 50° (tan
         ' 1.19) with DécliAni 45° gives 1.19.
-        AH *= 57.29577951308238
+        AH *= JP_RDD
 
         AA1 = AniHmin1
         tt = AniHMax1
@@ -146,15 +146,15 @@ Partial Public Class frmAnniversaire
 
             ' At Tps = 0, Tan is exactly 0. The Double division then gives infinity rather than an
             ' error, so TanAtab becomes 0.
-            CotAnHo = 1 / Math.Tan(Tps * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(Tps * JP_DDR)
 
-            If (flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Est") Then CotAnHo = 1 / Math.Tan(Tps * 0.017453292519943278 + EpsiGrw)
-            If (flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Ouest") Then CotAnHo = 1 / Math.Tan(Tps * 0.017453292519943278 - EpsiGrw)
+            If (flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Est") Then CotAnHo = 1 / Math.Tan(Tps * JP_DDR + EpsiGrw)
+            If (flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Ouest") Then CotAnHo = 1 / Math.Tan(Tps * JP_DDR - EpsiGrw)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 
             ' Atan returns only −90°..+90°. Origine moves the angle into the quadrant matching the
             ' hour angle to give Gisement.
-            Atab = Math.Atan(TanAtab) * 57.29577951308238
+            Atab = Math.Atan(TanAtab) * JP_RDD
             If Atab >= 0 Then Origine = 0
             If Atab < 0 Then Origine = 180
             If pp > 180 And Atab > 0 Then Origine = 180
@@ -211,7 +211,7 @@ Partial Public Class frmAnniversaire
                 Ani(hs).TgAhor = Format$(TanAtab, "#0.00000")
             End If
 
-            Ani(hs).P = Gisement * 0.017453292519943278
+            Ani(hs).P = Gisement * JP_DDR
             ' affichage de la position pour le cadran implanté en lui dressant un style fictif. Pour la ligne de position horizontale
             Tx1 = CStr(Int(Math.Abs(Gisement)))
             Tm = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
@@ -245,11 +245,11 @@ Partial Public Class frmAnniversaire
             End If
 
             ' As Atab nears 90°, Cos nears 0 and the limit grows without bound.
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
             ' Sst is split into a part along the hour line (SS) and a part across it (cS). haS
             ' then combines cS with Sd.
-            Tn = AtSst - Atab * 0.017453292519943278
+            Tn = AtSst - Atab * JP_DDR
             cS = Sst * Math.Sin(Tn)
             SS = Sst * Math.Cos(Tn)
 
@@ -257,8 +257,8 @@ Partial Public Class frmAnniversaire
             ' If SS is 0, Atan of infinity gives π/2 with no exception.
             Asp = Math.Abs(Math.Atan(haS / SS))
             ' A line more than 90° from RécupPosStyle takes the supplementary angle.
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Asp = 3.14159265358979 - Asp
-            Déc = Asp - DécliAni * 0.017453292519943278
+            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Asp = JP_Pi - Asp
+            Déc = Asp - DécliAni * JP_DDR
             P = haS * Math.Tan(Déc) + SS
 
             ' The order matters: beyond LimRDec wins over negative, which wins over past the
@@ -374,13 +374,13 @@ Partial Public Class frmAnniversaire
             End If
 
 
-            CotAnHo = 1 / Math.Tan(Tps * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(Tps * JP_DDR)
 
-            If (flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Est") Then CotAnHo = 1 / Math.Tan(Tps * 0.017453292519943278 + EpsiGrw)
-            If (flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Ouest") Then CotAnHo = 1 / Math.Tan(Tps * 0.017453292519943278 - EpsiGrw)
+            If (flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Est") Then CotAnHo = 1 / Math.Tan(Tps * JP_DDR + EpsiGrw)
+            If (flagGreenwich = True And frmParamCadran.lblEstOuest.Text = "Ouest") Then CotAnHo = 1 / Math.Tan(Tps * JP_DDR - EpsiGrw)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 
-            Atab = Math.Atan(TanAtab) * 57.29577951308238
+            Atab = Math.Atan(TanAtab) * JP_RDD
 
             ' The second range uses its own origins. Positive angles and negative ones before 180°
             ' go to 180, and negative ones after 180° go to 360.
@@ -445,7 +445,7 @@ Partial Public Class frmAnniversaire
                 Ani(hs).TgAhor = Format$(TanAtab, "#0.00000")
             End If
 
-            Ani(hs).P = Gisement * 0.017453292519943278
+            Ani(hs).P = Gisement * JP_DDR
             ' application pour le cadran implanté en lui dressant un style fictif. Pour la ligne de position horizontale
 
             Tx1 = CStr(Int(Math.Abs(Gisement)))
@@ -480,9 +480,9 @@ Partial Public Class frmAnniversaire
 
             ' *********************** Integration ******************************************************
 
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
-            Tn = AtSst - Atab * 0.017453292519943278
+            Tn = AtSst - Atab * JP_DDR
             cS = Sst * Math.Sin(Tn)
             SS = Sst * Math.Cos(Tn)
 
@@ -490,8 +490,8 @@ Partial Public Class frmAnniversaire
             Asp = Math.Abs(Math.Atan(haS / SS))
 
             ' Unlike the first range, the supplementary angle is taken only before 270°.
-            If pp < 270 Then If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Asp = 3.14159265358979 - Asp
-            Déc = Asp - DécliAni * 0.017453292519943278
+            If pp < 270 Then If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Asp = JP_Pi - Asp
+            Déc = Asp - DécliAni * JP_DDR
             P = haS * Math.Tan(Déc) + SS
 
             If P > LimRDec Then

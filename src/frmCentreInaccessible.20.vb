@@ -72,8 +72,8 @@ Partial Public Class FrmCentreInaccessible
             ' Using sin and cos of AtSst + pi gives the offset (-SousStyleinac·sin AtSst,
             ' SousStyleinac·cos AtSst). Example: SousStyleinac 0.5 and AtSst 0.3 give ABtig -0.148
             ' and BCtig 0.478.
-            ABtig = SousStyleinac * Math.Sin(AtSst + 3.14159265358979)
-            BCtig = -(SousStyleinac * Math.Cos(AtSst + 3.14159265358979))
+            ABtig = SousStyleinac * Math.Sin(AtSst + JP_Pi)
+            BCtig = -(SousStyleinac * Math.Cos(AtSst + JP_Pi))
 
             XcentreINAC = XSdC + ABtig
             YcentreINAC = YSdC + BCtig
@@ -96,7 +96,7 @@ Partial Public Class FrmCentreInaccessible
             DssSty(3).y1 = FStig - eps2
 
             ' PosStyleRécup est l'angle de rotation du Style par rapport à la verticale.
-            PosStyleRécup = RécupPosStyle * 0.017453292519943278
+            PosStyleRécup = RécupPosStyle * JP_DDR
 
             ' CONTROLE DE LA POSITION DE SDr PAR RAPPORT AU CADRE
             If Déclinaison > 0 Then
@@ -231,7 +231,7 @@ Partial Public Class FrmCentreInaccessible
                 ' height. Here the marker is offset eps2 in both x and y.
                 If CStig < 0 Then
                     CStig = 0
-                    DStig = YSdC + (XSdC * Math.Tan(1.570796326794895 - AtSst))
+                    DStig = YSdC + (XSdC * Math.Tan(JP_90 - AtSst))
                     DssSty(2).x1 = CStig + eps2
                     DssSty(2).y1 = DStig + eps2
                 End If
@@ -240,9 +240,9 @@ Partial Public Class FrmCentreInaccessible
                 ' along the line.
                 If EStig > LargeurCadre Then
                     EStig = LargeurCadre
-                    FStig = YSdC - ((LargeurCadre - XSdC) * Math.Tan(1.570796326794895 - AtSst))
+                    FStig = YSdC - ((LargeurCadre - XSdC) * Math.Tan(JP_90 - AtSst))
                     DssSty(3).x1 = EStig - eps2
-                    DssSty(3).y1 = YSdC - ((LargeurCadre - XSdC - eps2) * Math.Tan(1.570796326794895 - AtSst))
+                    DssSty(3).y1 = YSdC - ((LargeurCadre - XSdC - eps2) * Math.Tan(JP_90 - AtSst))
                 End If
 
             End If
@@ -360,16 +360,16 @@ Partial Public Class FrmCentreInaccessible
                 ' to x = LargeurCadre and the other crossing to x = 0.
                 If CStig > LargeurCadre Then
                     CStig = LargeurCadre
-                    DStig = YSdC - ((LargeurCadre - XSdC) * Math.Tan(1.570796326794895 - AtSst))
+                    DStig = YSdC - ((LargeurCadre - XSdC) * Math.Tan(JP_90 - AtSst))
                     DssSty(2).x1 = CStig - eps2
-                    DssSty(2).y1 = YSdC - ((LargeurCadre - XSdC - eps2) * Math.Tan(1.570796326794895 - AtSst))
+                    DssSty(2).y1 = YSdC - ((LargeurCadre - XSdC - eps2) * Math.Tan(JP_90 - AtSst))
                 End If
 
                 If EStig < 0 Then
                     EStig = 0
-                    FStig = YSdC + (XSdC * Math.Tan(1.570796326794895 - AtSst))
+                    FStig = YSdC + (XSdC * Math.Tan(JP_90 - AtSst))
                     DssSty(3).x1 = EStig + eps2
-                    DssSty(3).y1 = YSdC + ((XSdC - eps2) * Math.Tan(1.570796326794895 - AtSst))
+                    DssSty(3).y1 = YSdC + ((XSdC - eps2) * Math.Tan(JP_90 - AtSst))
                 End If
 
             End If
@@ -380,8 +380,8 @@ Partial Public Class FrmCentreInaccessible
         ' upright foot minus the offsets.
         If flagMatinSoir = True Then
 
-            ABtig = SousStyleinac * Math.Sin(AtSst + 3.14159265358979)
-            BCtig = -(SousStyleinac * Math.Cos(AtSst + 3.14159265358979))
+            ABtig = SousStyleinac * Math.Sin(AtSst + JP_Pi)
+            BCtig = -(SousStyleinac * Math.Cos(AtSst + JP_Pi))
 
             XcentreINAC = XSdC - ABtig
             YcentreINAC = YSdC - BCtig
@@ -399,7 +399,7 @@ Partial Public Class FrmCentreInaccessible
             DssSty(3).y1 = FStig - eps2
 
             ' PosStyleRécup est l'angle de rotation du Style par rapport à la verticale.
-            PosStyleRécup = RécupPosStyle * 0.017453292519943278
+            PosStyleRécup = RécupPosStyle * JP_DDR
 
             ' CONTROLE DE LA POSITION DE SDr PAR RAPPORT AU CADRE
             If Déclinaison < 0 Then
@@ -511,16 +511,16 @@ Partial Public Class FrmCentreInaccessible
 
                 If CStig > LargeurCadre Then
                     CStig = LargeurCadre
-                    DStig = YSdC - ((LargeurCadre - XSdC) * Math.Tan(1.570796326794895 - AtSst))
+                    DStig = YSdC - ((LargeurCadre - XSdC) * Math.Tan(JP_90 - AtSst))
                     DssSty(2).x1 = CStig - eps2
-                    DssSty(2).y1 = YSdC - ((LargeurCadre - XSdC - eps2) * Math.Tan(1.570796326794895 - AtSst))
+                    DssSty(2).y1 = YSdC - ((LargeurCadre - XSdC - eps2) * Math.Tan(JP_90 - AtSst))
                 End If
 
                 If EStig < 0 Then
                     EStig = 0
-                    FStig = YSdC + (XSdC * Math.Tan(1.570796326794895 - AtSst))
+                    FStig = YSdC + (XSdC * Math.Tan(JP_90 - AtSst))
                     DssSty(3).x1 = EStig + eps2
-                    DssSty(3).y1 = YSdC + ((XSdC - eps2) * Math.Tan(1.570796326794895 - AtSst))
+                    DssSty(3).y1 = YSdC + ((XSdC - eps2) * Math.Tan(JP_90 - AtSst))
                 End If
 
             End If
@@ -639,16 +639,16 @@ Partial Public Class FrmCentreInaccessible
                 ' XSdC - eps2.
                 If CStig < 0 Then
                     CStig = 0
-                    DStig = YSdC + (XSdC * Math.Tan(1.570796326794895 - AtSst))
+                    DStig = YSdC + (XSdC * Math.Tan(JP_90 - AtSst))
                     DssSty(2).x1 = CStig + eps2
-                    DssSty(2).y1 = YSdC + ((XSdC - eps2) * Math.Tan(1.570796326794895 - AtSst))
+                    DssSty(2).y1 = YSdC + ((XSdC - eps2) * Math.Tan(JP_90 - AtSst))
                 End If
 
                 If EStig > LargeurCadre Then
                     EStig = LargeurCadre
-                    FStig = YSdC - ((LargeurCadre - XSdC) * Math.Tan(1.570796326794895 - AtSst))
+                    FStig = YSdC - ((LargeurCadre - XSdC) * Math.Tan(JP_90 - AtSst))
                     DssSty(3).x1 = EStig - eps2
-                    DssSty(3).y1 = YSdC - ((LargeurCadre - XSdC - eps2) * Math.Tan(1.570796326794895 - AtSst))
+                    DssSty(3).y1 = YSdC - ((LargeurCadre - XSdC - eps2) * Math.Tan(JP_90 - AtSst))
                 End If
 
             End If

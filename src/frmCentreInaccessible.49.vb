@@ -259,29 +259,29 @@ Partial Public Class FrmCentreInaccessible
     Private Sub ProlongerDéclinaisons(xA As Double, yA As Double) ' coordonnées du point A
         Dim pxP As Double, pyP As Double
         ' si Gisement plus petit que 180° prolonger jusqu'à la droite verticale du 12h ; sera ensuite prolongée jusqu'aux Heures Légales de Lever et Coucher
-        If Gisem <= 3.14159265358979 Then
+        If Gisem <= JP_Pi Then
             pxP = DssTB(3).x1 - xA
             pyP = yA - DssTB(3).y1
             ' conversion avec coordonnées physiques - double  (pxP et pyP peuvent être négatifs)
-            NewY = yA + pxP * Math.Tan(1.570796326794895 - Gisem)
+            NewY = yA + pxP * Math.Tan(JP_90 - Gisem)
             If NewY >= DssTB(3).y1 Then
                 NewX = DssTB(3).x1
             End If
             If NewY < DssTB(3).y1 Then
-                NewX = xA + pyP * Math.Tan(3.14159265358979 - Gisem)
+                NewX = xA + pyP * Math.Tan(JP_Pi - Gisem)
                 NewY = DssTB(3).y1
             End If
         End If
         '......................................................
-        If Gisem > 3.14159265358979 Then ' donc entre 180 et 360°
+        If Gisem > JP_Pi Then ' donc entre 180 et 360°
             pxP = DssTB(0).x1 - xA
             pyP = DssTB(0).y1 - yA
-            NewY = yA + pxP * Math.Tan(4.712388980384685 - Gisem)
+            NewY = yA + pxP * Math.Tan(jp_270 - Gisem)
             If NewY >= DssTB(0).y1 Then
                 NewX = DssTB(0).x1
             End If
             If NewY < DssTB(0).y1 Then
-                NewX = xA + pyP * Math.Tan(Gisem - 3.14159265358979)
+                NewX = xA + pyP * Math.Tan(Gisem - JP_Pi)
                 NewY = DssTB(0).y1
             End If
         End If
@@ -292,25 +292,25 @@ Partial Public Class FrmCentreInaccessible
         If dx >= 0 And dy >= 0 Then
             ' premier cadrant
             If dy >= dx Then Gisem = Math.Atan(dx / dy)
-            If dy < dx Then Gisem = 1.570796326794895 - Math.Atan(dy / dx)
+            If dy < dx Then Gisem = JP_90 - Math.Atan(dy / dx)
         End If
 
         If dx >= 0 And dy <= 0 Then
             ' deuxième cadrant
-            If Math.Abs(dy) <= dx Then Gisem = 1.570796326794895 - Math.Atan(dy / dx)
-            If Math.Abs(dy) > dx Then Gisem = 3.14159265358979 + Math.Atan(dx / dy)
+            If Math.Abs(dy) <= dx Then Gisem = JP_90 - Math.Atan(dy / dx)
+            If Math.Abs(dy) > dx Then Gisem = JP_Pi + Math.Atan(dx / dy)
         End If
         If dx <= 0 And dy <= 0 Then
             ' troisième cadrant
-            If dy <= dx Then Gisem = 3.14159265358979 + Math.Atan(dx / dy)
-            If dy > dx Then Gisem = 4.712388980384685 - Math.Atan(dy / dx)
+            If dy <= dx Then Gisem = JP_Pi + Math.Atan(dx / dy)
+            If dy > dx Then Gisem = jp_270 - Math.Atan(dy / dx)
         End If
         If dx <= 0 And dy >= 0 Then
             ' Quatrième cadrant
-            If dy <= -dx Then Gisem = 4.712388980384685 - Math.Atan(dy / dx)
+            If dy <= -dx Then Gisem = jp_270 - Math.Atan(dy / dx)
             ' The quadrant tests overlap on the axes, so the last matching block wins. With dx = 0
             ' and dy > 0 the result is 2π, not the 0 set by the first block.
-            If dy > -dx Then Gisem = 6.28318530717958 + Math.Atan(dx / dy)
+            If dy > -dx Then Gisem = jp_360 + Math.Atan(dx / dy)
         End If
     End Sub
     Private Sub TrimAGauche(Px As Double, Py As Double) ' Px<0  ; Py>0   Point de départ sur l'extérieur du cadre  à gauche et en haut
@@ -318,7 +318,7 @@ Partial Public Class FrmCentreInaccessible
         ' yPti = 3 + 2 / 1 = 5. At Azimuth = π the tangent is 0 and yPti becomes infinite.
         xPti = 0
         ' TAngente en bas à gauche ou en haut à droite. Pas besoin de tester Px<>0
-        yPti = Py + (-Px / Math.Tan(Azimuth - 3.14159265358979))
+        yPti = Py + (-Px / Math.Tan(Azimuth - JP_Pi))
     End Sub
     Private Sub TrimEnBas(Px As Double, Py As Double) ' Px<LargeurCadre  ; Py<0   Point de départ sur l'extérieur du cadre  en bas et à gauche
         ' Py peut aussi être égal à 0 sur une TAngente à intérieur du cadre
@@ -326,15 +326,15 @@ Partial Public Class FrmCentreInaccessible
         ' This meets the bottom edge y = 0. Both formulas give Px at Azimuth = π, so the overlap
         ' there is harmless. For example, with Px = 5 and Py = -2, Azimuth = 3π/4 gives 3 and
         ' Azimuth = 5π/4 gives 7.
-        If Azimuth <= 3.14159265358979 Then xPti = Px - -Py * Math.Tan(3.14159265358979 - Azimuth)
-        If Azimuth >= 3.14159265358979 Then xPti = Px + -Py * Math.Tan(Azimuth - 3.14159265358979)
+        If Azimuth <= JP_Pi Then xPti = Px - -Py * Math.Tan(JP_Pi - Azimuth)
+        If Azimuth >= JP_Pi Then xPti = Px + -Py * Math.Tan(Azimuth - JP_Pi)
     End Sub
     Private Sub TrimADROITE(Px As Double, Py As Double) ' Px>LargeurCadre ; Py>0   Point de départ sur l'extérieur du cadre à droite et en bas
         ' Px peut aussi être = à LargeurCadre sur une TAngente à intérieur du cadre
         xPti = LargeurCadre
         ' This meets the right edge x = LargeurCadre. For example, LargeurCadre = 10, Px = 12, Py
         ' = 1 and Azimuth = 3π/4 give yPti = 1 + 2 / 1 = 3.
-        yPti = Py + ((Px - LargeurCadre) / Math.Tan(3.14159265358979 - Azimuth))
+        yPti = Py + ((Px - LargeurCadre) / Math.Tan(JP_Pi - Azimuth))
     End Sub
     ''' <summary>
     ''' This fills dgwGrille with the A and B points and the per-date positions for each hour. The

@@ -264,7 +264,7 @@ Partial Public Class frmCooHorizontales
         Dim lat As Double
         '=================================================================
 
-        lat = Math.Abs(Latitude) * 57.29577951308238
+        lat = Math.Abs(Latitude) * JP_RDD
 
         Ra = uTCx * 2
         Dim RaTiH As Single = uTCx * 4
@@ -357,7 +357,7 @@ Partial Public Class frmCooHorizontales
 
         Dim ndc As Double
         Dim bL_ZH, bC As Double
-        ndc = RécupDécli * 57.29577951308238
+        ndc = RécupDécli * JP_RDD
         angleDécli = -RécupDécli
 
         'GNOMON droit
@@ -382,14 +382,14 @@ Partial Public Class frmCooHorizontales
 
         ' This is the angle in degrees seen from the gnomon at distance Sd. For example, bC = -Sd
         ' gives aG = -45.
-        aG = Math.Atan(bC / Sd) * 57.29577951308238
-        aD = Math.Atan(bL_ZH / Sd) * 57.29577951308238
+        aG = Math.Atan(bC / Sd) * JP_RDD
+        aD = Math.Atan(bL_ZH / Sd) * JP_RDD
 
         Phi = Math.Abs(RécupLat)
-        DécliSol = JP_JUIN * 0.01570796326794895
+        DécliSol = JP_JUIN * JP_GR
         ' An argument outside -1..1 makes Asin return NaN, and azGbis then becomes NaN.
         Angle = Math.Asin(Math.Sin(Phi + DécliSol) - Math.Cos(Phi + DécliSol) * Math.Tan(Phi))
-        Angle = Angle * 57.29577951308238 + 1 : Angle = 90 + Angle
+        Angle = Angle * JP_RDD + 1 : Angle = 90 + Angle
         azGbis = Math.Round(Angle)
 
         azG = ndc - aG : azD = aD - ndc
@@ -441,9 +441,9 @@ Partial Public Class frmCooHorizontales
             End If
 
             'imprimé en mm
-            AziTest = -(Math.Tan(Angle * 0.017453292519943278 + angleDécli) * Sd) 'R*(PI/180) est en radian
+            AziTest = -(Math.Tan(Angle * JP_DDR + angleDécli) * Sd) 'R*(PI/180) est en radian
 
-            TBAzi(I, 3).Coté = Sd / Math.Cos(Angle * 0.017453292519943278 + angleDécli)
+            TBAzi(I, 3).Coté = Sd / Math.Cos(Angle * JP_DDR + angleDécli)
 
             If optXYCentre.Checked Then AziTest = AziTest + Dltx
             TBAzi(I, 4).CooX = AziTest
@@ -476,7 +476,7 @@ Partial Public Class frmCooHorizontales
 
             For B = 1 To NColAzi
                 'imprimé en mm
-                YY = TBAzi(B, 3).Coté * -Math.Tan((C - 3) * 0.017453292519943278)
+                YY = TBAzi(B, 3).Coté * -Math.Tan((C - 3) * JP_DDR)
                 If optXYCentre.Checked Then YY = YY + Dlty
 
                 TBAzi(B, C).CooY = YY

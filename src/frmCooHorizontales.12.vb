@@ -62,11 +62,11 @@ Partial Public Class frmCooHorizontales
 
 
             'Calcul de l'hauteur du soleil
-            X = -(Math.Tan(Angle * 0.017453292519943278 + angleDécli) * Sd)
+            X = -(Math.Tan(Angle * JP_DDR + angleDécli) * Sd)
             ' Coté is the slanted distance Sd / cos(azimuth + declination), used as the base of
             ' the height tangent. The clamp on b and C in the limits routine keeps the azimuth
             ' range away from 90°, where the cosine reaches 0.
-            TBHt(1, i).Coté = Sd / Math.Cos(Angle * 0.017453292519943278 + angleDécli)
+            TBHt(1, i).Coté = Sd / Math.Cos(Angle * JP_DDR + angleDécli)
 
 
             ' Only the centre option adds Dltx to X here; the filter adds Dltx and Dlty back for
@@ -110,7 +110,7 @@ Partial Public Class frmCooHorizontales
             For i = 0 To upTBHt
                 ' Y is the drop below the origin for a height of (j - 1) * 10 degrees, for example
                 ' Coté = 10 at 20° gives Y = -10 * 0.364 = -3.64.
-                Y = TBHt(1, i).Coté * (-Math.Tan((j - 1) * 10 * 0.017453292519943278))
+                Y = TBHt(1, i).Coté * (-Math.Tan((j - 1) * 10 * JP_DDR))
                 If optXYCentre.Checked Then
                     Y += (Dlty)
                 End If
@@ -858,7 +858,7 @@ Sortie:
 
         Dim Decli As Double     ' Récupérer en °
         ' Converts radians to degrees (180 / π).
-        Decli = (RécupDécli * 57.29577951308238)
+        Decli = (RécupDécli * JP_RDD)
 
         angleDécli = RécupDécli 'en rad 'var de module pour le calcul dans ls HT du juin (... + angle décli...)
 
@@ -893,20 +893,20 @@ Sortie:
         If C > DstDroite Then C = DstDroite
 
 
-        aG = Math.Atan((b / Sd)) * 57.29577951308238
-        aD = Math.Atan((C / Sd)) * 57.29577951308238
+        aG = Math.Atan((b / Sd)) * JP_RDD
+        aD = Math.Atan((C / Sd)) * JP_RDD
 
         '----------------------------------------------------------------
         '    calcul de b'azimuth le plus inférieur
 
         Phi = Math.Abs(RécupLat)
 
-        DécliSol = (JP_JUIN * 0.01570796326794895) ' déclinaison signée : angle positif si combiné
+        DécliSol = (JP_JUIN * JP_GR) ' déclinaison signée : angle positif si combiné
         ' à un ombre Est et vice versa.
         ' Juin est négatif quand la date dépasse le solstice du 22 juin, cela revient à majorer Phi avec un signe (-)
         Angle = Math.Asin((Math.Sin(Phi + DécliSol)) - (Math.Cos(Phi + DécliSol) * Math.Tan(Phi)))
 
-        Angle = Angle * 57.29577951308238 + 1  'vrai iw ya l'arcdecli qui joue
+        Angle = Angle * JP_RDD + 1  'vrai iw ya l'arcdecli qui joue
         Angle = 90 + Angle
 
         azGbis = Math.Round(Angle)

@@ -58,11 +58,11 @@ Partial Public Class frmCooHorizontales
             End If
             ' ---- calcule des coordonnee en X
 
-            x = -(Math.Tan(((Angle * 0.017453292519943278) + angleDécli)) * Sd)      ' Angle = nG
+            x = -(Math.Tan(((Angle * JP_DDR) + angleDécli)) * Sd)      ' Angle = nG
 
             ' ---- calcule des coordonnee en Y cote reel
 
-            TBAzi(r, 3).Coté = Sd / Math.Cos(((Angle * 0.017453292519943278) + angleDécli))  ' Angle = nG
+            TBAzi(r, 3).Coté = Sd / Math.Cos(((Angle * JP_DDR) + angleDécli))  ' Angle = nG
 
             If optXYCentre.Checked = True Then
                 x = x + Dltx                                             ' = (centre du tournesol / 2)
@@ -117,7 +117,7 @@ Partial Public Class frmCooHorizontales
             For r = 1 To NColAzi
                 ' Row v holds the height of v - 3 degrees, so v = 3 gives y = 0. Example: Coté =
                 ' 20 at a height of 10° gives y = -20 × tan 10° ≈ -3.527.
-                y = -(TBAzi(r, 3).Coté * Math.Tan((v - 3) * 0.017453292519943278))
+                y = -(TBAzi(r, 3).Coté * Math.Tan((v - 3) * JP_DDR))
 
                 If optXYCentre.Checked = True Then y = y + Dlty
 

@@ -64,8 +64,8 @@ Partial Public Class frmCooHorizontales
             Dim DltxHt As Double
             ' Example with angleDécli = 0 and Sd = 100: Angle 0 gives x = 0 and Coté = 100; Angle
             ' 45 (east) gives x = -100 and Coté ≈ 141.4. East azimuths thus fall at negative x.
-            DltxHt = -(Math.Tan(Angle * 0.017453292519943278 + angleDécli) * Sd)
-            TBHt(1, i).Coté = Sd / Math.Cos(Angle * 0.017453292519943278 + angleDécli)
+            DltxHt = -(Math.Tan(Angle * JP_DDR + angleDécli) * Sd)
+            TBHt(1, i).Coté = Sd / Math.Cos(Angle * JP_DDR + angleDécli)
             ' In centre mode x is measured from the centre, so the right-hand limit checked below
             ' adds Dltx too.
             If optXYCentre.Checked = True Then
@@ -100,7 +100,7 @@ Partial Public Class frmCooHorizontales
                 ' kHa counts the altitude step here, so row j gets (j - 1) * 10 degrees; it is
                 ' reset and reused as a scan position in the label section. With Coté = 100, 10°
                 ' gives y ≈ -17.63 and 20° gives y ≈ -36.40.
-                y = TBHt(1, i).Coté * -Math.Tan(kHa * 10 * 0.017453292519943278)
+                y = TBHt(1, i).Coté * -Math.Tan(kHa * 10 * JP_DDR)
                 If optXYCentre.Checked = True Then
                     y = y + Dlty
                 End If

@@ -48,8 +48,8 @@ Partial Public Class frmCooHorizontales
             ' 0.0174532925... converts degrees to radians. With Sd = 10 and a total angle of 0
             ' this gives DeltaX = 0 and Coté = 10; near 90 degrees both grow without bound and
             ' the bounds test below blanks the point.
-            DeltaX = -(Math.Tan(Angle * 0.017453292519943278 + angleDécli) * Sd)
-            TBHt(1, iT).Coté = Sd / Math.Cos(Angle * 0.017453292519943278 + angleDécli)
+            DeltaX = -(Math.Tan(Angle * JP_DDR + angleDécli) * Sd)
+            TBHt(1, iT).Coté = Sd / Math.Cos(Angle * JP_DDR + angleDécli)
             If optXYCentre.Checked Then DeltaX += Dltx
             TBHt(1, iT).CooX = CSng(DeltaX)
             TBHt(1, iT).HtX = Format(DeltaX, "#0.0000")
@@ -80,7 +80,7 @@ Partial Public Class frmCooHorizontales
             For iT = 0 To upTBHt
                 ' NbrHt_2 runs 0, 1, 2... with col, so column 1 is altitude 0 and DeltaY = 0
                 ' there; with Coté = 10, altitude 10 gives DeltaY = -1.7633.
-                DeltaY = TBHt(1, iT).Coté * -Math.Tan(NbrHt_2 * 10 * 0.017453292519943278)
+                DeltaY = TBHt(1, iT).Coté * -Math.Tan(NbrHt_2 * 10 * JP_DDR)
                 If optXYCentre.Checked Then DeltaY -= Dlty
                 ' CooY = 0 doubles as the "no point" marker: the filters, the title search and
                 ' the leading-point check all read a zero as blanked, so a genuine zero cannot
@@ -611,7 +611,7 @@ Partial Public Class frmCooHorizontales
             'AZIMUTHS maxi et mini pour les Hauteurs 
             'on n'affiche les hauteurs que si le soleil lève ou se couche sur la table
             Dim DécliDeg, xGauche, xDroite As Double
-            DécliDeg = RécupDécli * 57.29577951308238
+            DécliDeg = RécupDécli * JP_RDD
             angleDécli = RécupDécli
             If optXYStyleDroit.Checked Then
                 DistBD = LargeurTable - DistBG
@@ -632,15 +632,15 @@ Partial Public Class frmCooHorizontales
             If xDroite > DstDroite Then xDroite = DstDroite
             ' Horizontal offset turned into an angle seen at distance Sd; xDroite = Sd gives
             ' 45 degrees.
-            aG = Math.Atan(xGauche / Sd) * 57.29577951308238
-            aD = Math.Atan(xDroite / Sd) * 57.29577951308238
+            aG = Math.Atan(xGauche / Sd) * JP_RDD
+            aD = Math.Atan(xDroite / Sd) * JP_RDD
             Phi = Math.Abs(RécupLat)
-            DécliSol = JP_JUIN * 0.01570796326794895
+            DécliSol = JP_JUIN * JP_GR
             ' If the sine argument leaves [-1, 1], Math.Asin returns NaN and AzDbis becomes
             ' NaN.
             Angle = Math.Asin(Math.Sin(Phi + DécliSol) - Math.Cos(Phi + DécliSol) * Math.Tan(Phi))
             'on ajoute 1: parceque l'azimuth est mini au lever et au coucher
-            Angle = Angle * 57.29577951308238 + 1
+            Angle = Angle * JP_RDD + 1
             ' With Angle = 20 degrees this gives 20 + 1 = 21, then AzDbis = 111.
             Angle = 90 + Angle
             AzDbis = Math.Round(Angle)

@@ -52,8 +52,8 @@ Partial Public Class frmCooHorizontales
             ' Here 0.01745... is π/180. X is the offset along the table at distance Sd. Coté is
             ' the slant length from the style foot, and each height's Y is Coté times -tan(h). For
             ' example, Sd=10 and a zero angle give X=0 and Coté=10, and then 10° gives Y=-1.763.
-            X = Math.Tan((Angle * 0.017453292519943278) - angleDécli) * Sd
-            TBHt(1, j).Coté = Sd / Math.Cos((Angle * 0.017453292519943278) - angleDécli)
+            X = Math.Tan((Angle * JP_DDR) - angleDécli) * Sd
+            TBHt(1, j).Coté = Sd / Math.Cos((Angle * JP_DDR) - angleDécli)
             If optXYCentre.Checked Then X = X - Dltx
             TBHt(1, j).CooX = CSng(X)
             TBHt(1, j).HtX = Format(X, "#0.0000")
@@ -87,7 +87,7 @@ Partial Public Class frmCooHorizontales
             For j = 0 To upTBHt
                 ' k runs in step with i - 1, so curve i is the height (i-1)*10°. k is reused
                 ' later, so it must be reset to 0 before this loop.
-                Y = TBHt(1, j).Coté * -Math.Tan((k * 10) * 0.017453292519943278)
+                Y = TBHt(1, j).Coté * -Math.Tan((k * 10) * JP_DDR)
                 If optXYCentre.Checked Then Y = Y - Dlty 'MODIF 03/02/2014
 
                 TBHt(i, j).CooY = CSng(Y)
@@ -517,7 +517,7 @@ Partial Public Class frmCooHorizontales
         '----------------------------------------------------------------------------------
 
         Dim i As Integer, j As Integer, k As Integer, Lg As Integer
-        Dim LatAbs As Double = Math.Abs(Latitude) * 57.29577951308238
+        Dim LatAbs As Double = Math.Abs(Latitude) * JP_RDD
         Dim Delta2 As Single
         Dim Rx As Single, Ry As Single
         Dim NGtfx As Single
@@ -675,15 +675,15 @@ Partial Public Class frmCooHorizontales
 
             Dim density As Double
             ' density is RécupDécli in degrees, while angleDécli holds its negation in radians.
-            density = RécupDécli * 57.29577951308238
+            density = RécupDécli * JP_RDD
 
             Phi = Math.Abs(RécupLat) 'MODIF 31/01/2019
-            DécliSol = JP_JUIN * 0.01570796326794895
+            DécliSol = JP_JUIN * JP_GR
 
             ' If the argument falls outside [-1, 1], Asin returns NaN and azGbis becomes NaN.
             ' Otherwise, a result of 0.2 rad gives 11.46 + 1 + 90 = 102.46, which rounds to 102.
             Angle = Math.Asin(Math.Sin(Phi + DécliSol) - Math.Cos(Phi + DécliSol) * Math.Tan(Phi))
-            Angle = (Angle * 57.29577951308238) + 1
+            Angle = (Angle * JP_RDD) + 1
             Angle = 90 + Angle
             azGbis = Math.Round(Angle) 'Azimuth pour palier lumineux
 
@@ -712,8 +712,8 @@ Partial Public Class frmCooHorizontales
 
             ' With b1=-5 and Sd=10, aG is -26.57°. With density at 150, azG is 176.57, which
             ' rounds to 177.
-            aG = Math.Atan(b1 / Sd) * 57.29577951308238 'Angle variable offset horaire pour calcul de l'Azimuth Minimum offset
-            aD = Math.Atan(b2 / Sd) * 57.29577951308238 'Angle variable offset horaire pour calcul de l'Azimuth Maxi offset
+            aG = Math.Atan(b1 / Sd) * JP_RDD 'Angle variable offset horaire pour calcul de l'Azimuth Minimum offset
+            aD = Math.Atan(b2 / Sd) * JP_RDD 'Angle variable offset horaire pour calcul de l'Azimuth Maxi offset
 
             'matin (-) à Droite et soir (+)) à Gauche
             ' il faut rajouter l'angle du SUD au signe -/+
@@ -738,8 +738,8 @@ Partial Public Class frmCooHorizontales
             If valeur > DstDroite Then valeur = DstDroite
             b2 = valeur 'utilisé pour le calcul de l'Azimuth Maxi offset
 
-            aG2 = Math.Atan(b1 / Sd) * 57.29577951308238
-            aD2 = Math.Atan(b2 / Sd) * 57.29577951308238
+            aG2 = Math.Atan(b1 / Sd) * JP_RDD
+            aD2 = Math.Atan(b2 / Sd) * JP_RDD
 
             'idem OUEST il faut enlever l'angle du SUD au signe -/+
             '****************************************

@@ -48,10 +48,10 @@ Partial Public Class frmCooHorizontales
             TDAzi(i, 1).Titre = Azi & plmAzi
             ' The angle is converted from degrees to radians before the declination, already in
             ' radians, is added.
-            X = -(Math.Tan(Angle * 0.017453292519943278 + angleDécli) * Sd)
+            X = -(Math.Tan(Angle * JP_DDR + angleDécli) * Sd)
             If flagXYStyleDroit Then X = X
             If optXYCentre.Checked Then X = X + Dltx
-            TBAzi(i, 3).Coté = Sd / Math.Cos(Angle * 0.017453292519943278 + angleDécli)
+            TBAzi(i, 3).Coté = Sd / Math.Cos(Angle * JP_DDR + angleDécli)
             TBAzi(i, 4).CooX = X
             TBAzi(i, 2).AziX = "x= " & Format(X, "#0.0000")
             If optXYStyleDroit.Checked Then
@@ -98,12 +98,12 @@ Partial Public Class frmCooHorizontales
             End If
             TBAzi(j, 1).Azi = Angle & plmmAzi
             TDAzi(j, 1).Titre = Angle & plmAzi
-            X = -(Math.Tan((360 - Angle) * 0.017453292519943278 - Déclinaison) * Sd)
+            X = -(Math.Tan((360 - Angle) * JP_DDR - Déclinaison) * Sd)
             If flagXYStyleDroit Then X = X
             If optXYCentre.Checked Then X = X + Dltx
             ' Coté is negated for the second period, which reverses the sign of its Y values
             ' below.
-            TBAzi(j, 3).Coté = -(Sd / Math.Cos((360 - Angle) * 0.017453292519943278 - Déclinaison))
+            TBAzi(j, 3).Coté = -(Sd / Math.Cos((360 - Angle) * JP_DDR - Déclinaison))
             TBAzi(j, 4).CooX = X
             TBAzi(j, 2).AziX = "x= " & Format(X, "#0.0000")
             If optXYStyleDroit.Checked Then
@@ -138,7 +138,7 @@ Partial Public Class frmCooHorizontales
 
                 ' Row n holds altitude n − 3 degrees, so row 3 is the horizon and Y =
                 ' −Coté·tan(h). For Coté = 100 and h = 10° (row 13), Y ≈ −17.63.
-                Y = TBAzi(j, 3).Coté * -Math.Tan((n - 3) * 0.017453292519943278)
+                Y = TBAzi(j, 3).Coté * -Math.Tan((n - 3) * JP_DDR)
                 If optXYCentre.Checked Then Y = Y - Dlty
                 TBAzi(j, n).CooY = Y
                 TBAzi(j, n).AziY = Format(Y, "#0.0000")

@@ -81,11 +81,11 @@ Serie1:  'pts de l'axe
             TBHt(1, A).Azi = Angle1 & Titre
             TBHt(1, A).Aa = Angle
 
-            ' 0.017453292519943278 is π/180, so Angle is in degrees while Déclinaison is
+            ' JP_DDR is π/180, so Angle is in degrees while Déclinaison is
             ' subtracted in radians. Example: Angle 180 with Déclinaison 0 gives X about 0 and
             ' Coté = Sd.
-            Cx = -(Math.Tan(Angle * 0.017453292519943278 - Déclinaison) * Sd) 'x
-            TBHt(1, A).Coté = -(Sd / Math.Cos(Angle * 0.017453292519943278 - Déclinaison)) 'cote
+            Cx = -(Math.Tan(Angle * JP_DDR - Déclinaison) * Sd) 'x
+            TBHt(1, A).Coté = -(Sd / Math.Cos(Angle * JP_DDR - Déclinaison)) 'cote
 
             'OPTION BOUTON Centre TABLE / Style Droit
             If flagXYStyleDroit Then Cx = Cx
@@ -140,8 +140,8 @@ Serie2: 'pts du secteur S-S
             TBHt(1, B).Azi = Angle & Titre
             TBHt(1, B).Aa = Angle
 
-            Cx = -(Math.Tan((360 - Angle) * 0.017453292519943278 - Déclinaison) * Sd) 'x
-            TBHt(1, B).Coté = -(Sd / Math.Cos((360 - Angle) * 0.017453292519943278 - Déclinaison)) ' cote
+            Cx = -(Math.Tan((360 - Angle) * JP_DDR - Déclinaison) * Sd) 'x
+            TBHt(1, B).Coté = -(Sd / Math.Cos((360 - Angle) * JP_DDR - Déclinaison)) ' cote
 
             'OPTION BOUTON Centre TABLE / Style Droit
             If flagXYStyleDroit Then Cx = Cx
@@ -192,7 +192,7 @@ Serie0: 'angle plafond
                 ' Y is Coté times -tan of the height. Example: Coté 100 at 20° gives about
                 ' -36.397. Height 0 gives 0, so the first row sits at Y 0, or at -Dlty in centre
                 ' mode.
-                Cy1 = TBHt(1, BB).Coté * -Math.Tan(C * 10 * 0.017453292519943278)   ' cote
+                Cy1 = TBHt(1, BB).Coté * -Math.Tan(C * 10 * JP_DDR)   ' cote
 
                 If optXYCentre.Checked Then Cy1 = Cy1 - Dlty
                 TBHt(AA, BB).CooY = Cy1
@@ -219,7 +219,7 @@ Serie0: 'angle plafond
 
             'calcul d'optimalisation
             For BB = BB + 1 To upTBHt
-                Cy1 = TBHt(1, BB).Coté * -Math.Tan(C * 10 * 0.017453292519943278)   ' cote
+                Cy1 = TBHt(1, BB).Coté * -Math.Tan(C * 10 * JP_DDR)   ' cote
 
                 If optXYCentre.Checked Then Cy1 = Cy1 - Dlty
                 TBHt(AA, BB).CooY = Cy1

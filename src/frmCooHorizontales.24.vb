@@ -13,7 +13,7 @@ Partial Public Class frmCooHorizontales
 		Dim AngleLimite As Double
 		Dim HLim As Single
 		'Initialiser les variables
-		AngleLimite = Math.Abs(Latitude) * 57.29577951308238
+		AngleLimite = Math.Abs(Latitude) * JP_RDD
 		'définir le rayon des signes
 		HLim = uTCx * 2
 		Dim HLim2 As Single = uTCx * 4
@@ -305,7 +305,7 @@ Partial Public Class frmCooHorizontales
 			'_______________________________________________________
 			'Angle de déclinaison en radian
 			'_______________________________________________________
-			Angle_Lat_Decl = RécupDécli * 57.29577951308238
+			Angle_Lat_Decl = RécupDécli * JP_RDD
 			angleDécli = RécupDécli
 			'_______________________________________________________
 			'Angle de latitude en radian
@@ -314,7 +314,7 @@ Partial Public Class frmCooHorizontales
 			'________________________________________________________________________________
 			'Définition de la déclinaison du Soleil a une date donnée (2° degres de precision)
 			'________________________________________________________________________________
-			DécliSol = JP_JUIN * 0.01570796326794895
+			DécliSol = JP_JUIN * JP_GR
 			'____________________________________________________________
 			'Calcul de la limite de la zone directe
 			'____________________________________________________________
@@ -322,7 +322,7 @@ Partial Public Class frmCooHorizontales
 			'_____________________________________________________________
 			'Correction en 'DEGRES
 			'_______________________________________________________________
-			Angle = Angle * 57.29577951308238 + 1
+			Angle = Angle * JP_RDD + 1
 			' Example: an asin result of -10 degrees gives -10 + 1 + 90 = 81, so azGbis is 81.
 			Angle = 90 + Angle
 			azGbis = Math.Round(Angle)
@@ -348,8 +348,8 @@ Partial Public Class frmCooHorizontales
 			If LimiteAziDroit > DstDroite Then LimiteAziDroit = DstDroite
 			' With Sd = 0 the ratio is infinite and the angle becomes ±90 degrees, or NaN for 0 /
 			' 0.
-			aG = Math.Atan(LimiteAziGauche / Sd) * 57.29577951308238
-			aD = Math.Atan(LimiteAziDroit / Sd) * 57.29577951308238
+			aG = Math.Atan(LimiteAziGauche / Sd) * JP_RDD
+			aD = Math.Atan(LimiteAziDroit / Sd) * JP_RDD
 			' The east range subtracts the offset angle and the west range adds it. Example: a
 			' declination of 20 degrees and aG = -30 give azG = 50.
 			azG = Angle_Lat_Decl - aG
@@ -373,8 +373,8 @@ Partial Public Class frmCooHorizontales
 			LimiteAziDroit = XmaxPlage2 + 0.01 - xSd
 			If LimiteAziGauche < -DstGauche Then LimiteAziGauche = -DstGauche
 			If LimiteAziDroit > DstDroite Then LimiteAziDroit = DstDroite
-			aG2 = Math.Atan(LimiteAziGauche / Sd) * 57.29577951308238
-			aD2 = Math.Atan(LimiteAziDroit / Sd) * 57.29577951308238
+			aG2 = Math.Atan(LimiteAziGauche / Sd) * JP_RDD
+			aD2 = Math.Atan(LimiteAziDroit / Sd) * JP_RDD
 			azG2 = Angle_Lat_Decl + aG2
 			azD2 = Angle_Lat_Decl + aD2
 			azG2 = Math.Round(azG2)
@@ -466,11 +466,11 @@ Partial Public Class frmCooHorizontales
 			'-------------------------------------------------------------------
 			'Calcul de la position en abscisse du style
 			'-------------------------------------------------------------------
-			X_ombre = -(Math.Tan(Angle * 0.017453292519943278 + angleDécli) * Sd)
+			X_ombre = -(Math.Tan(Angle * JP_DDR + angleDécli) * Sd)
 			If optXYCentre.Checked = True Then
 				X_ombre = X_ombre + Dltx
 			End If
-			TBAzi(i, 3).Coté = Sd / Math.Cos(Angle * 0.017453292519943278 + angleDécli)
+			TBAzi(i, 3).Coté = Sd / Math.Cos(Angle * JP_DDR + angleDécli)
 			TBAzi(i, 4).CooX = X_ombre
 			'----------------------------------------------------------------
 			'Affichage de la coordonnee X
@@ -512,7 +512,7 @@ Partial Public Class frmCooHorizontales
 			Angle = nG
 			TBAzi(B, 1).Azi = CStr(Angle) & text1
 			TDAzi(B, 1).Titre = CStr(Angle) & text2
-			TgAn = (360 - Angle) * 0.017453292519943278 - Déclinaison
+			TgAn = (360 - Angle) * JP_DDR - Déclinaison
 			X_ombre = -(Math.Tan(TgAn) * Sd)
 			If optXYCentre.Checked = True Then
 				X_ombre = X_ombre + Dltx
@@ -558,7 +558,7 @@ Partial Public Class frmCooHorizontales
 			For i = 1 To NColAzi
 				' Row P holds the shadow height for a sun altitude of P - 3 degrees, so row 3 is
 				' the horizon. Example: Coté = 100 at row 13 gives -100 * tan 10° = -17.6327.
-				SAngley = TBAzi(i, 3).Coté * -Math.Tan((P - 3) * 0.017453292519943278)
+				SAngley = TBAzi(i, 3).Coté * -Math.Tan((P - 3) * JP_DDR)
 				If optXYCentre.Checked = True Then SAngley = SAngley - Dlty
 				TBAzi(i, P).CooY = SAngley
 				TBAzi(i, P).AziY = Format(SAngley, "#0.0000")

@@ -279,10 +279,10 @@ Partial Public Class frmCooHorizontales
             ' Déclinaison is subtracted from a value in radians, so it must already be in radians.
             ' Example: Sd 100, Déclinaison 0, Angle 225 gives tan(225°) = 1 and CDist = -100. Both
             ' tan and cos blow up when the difference nears ±90°.
-            CDist = -(System.Math.Tan((Angle * (3.14159265358979 / 180)) - Déclinaison) * Sd)
+            CDist = -(System.Math.Tan((Angle * (JP_Pi / 180)) - Déclinaison) * Sd)
             ' Coté is the signed distance along the azimuth line. It is the base that every
             ' altitude's Y is scaled from below.
-            TBHt(1, j).Coté = -(Sd / System.Math.Cos((Angle * (3.14159265358979 / 180)) - Déclinaison))
+            TBHt(1, j).Coté = -(Sd / System.Math.Cos((Angle * (JP_Pi / 180)) - Déclinaison))
 
             If flagXYStyleDroit Then
                 '=============================================================
@@ -341,8 +341,8 @@ Partial Public Class frmCooHorizontales
 
             ' The second block mirrors the angle as 360 - Angle. Its labels keep the raw angle
             ' with "° Ouest". Example: Angle 250 is computed as 110°.
-            CDist = -(System.Math.Tan(((360 - Angle) * (3.14159265358979 / 180)) - Déclinaison) * Sd)
-            TBHt(1, jp).Coté = -(Sd / System.Math.Cos(((360 - Angle) * (3.14159265358979 / 180)) - Déclinaison))
+            CDist = -(System.Math.Tan(((360 - Angle) * (JP_Pi / 180)) - Déclinaison) * Sd)
+            TBHt(1, jp).Coté = -(Sd / System.Math.Cos(((360 - Angle) * (JP_Pi / 180)) - Déclinaison))
 
             If flagXYStyleDroit Then
                 '=============================================================
@@ -397,7 +397,7 @@ Partial Public Class frmCooHorizontales
                 ' i runs with Ctx, so the altitude is (Ctx - 1) * 10 degrees. Example: Coté -120
                 ' at 30° gives -120 * -0.577 = 69.3. At 0° every Y is 0, or -Dlty in centre mode.
                 ' A 0 can't be told apart from the hidden marker CooY = 0.
-                télevision = TBHt(1, j).Coté * -System.Math.Tan((CDbl(i * 10) * (3.14159265358979 / 180)))
+                télevision = TBHt(1, j).Coté * -System.Math.Tan((CDbl(i * 10) * (JP_Pi / 180)))
 
                 If optXYCentre.Checked Then
                     '================================
@@ -426,7 +426,7 @@ Partial Public Class frmCooHorizontales
             TBHt(Ctx, j).HtY = "   ***   "
 
             For jg = j + 1 To upTBHt
-                télevision = TBHt(1, jg).Coté * -System.Math.Tan((CDbl(i * 10) * (3.14159265358979 / 180)))
+                télevision = TBHt(1, jg).Coté * -System.Math.Tan((CDbl(i * 10) * (JP_Pi / 180)))
 
                 If optXYCentre.Checked Then
                     '================================

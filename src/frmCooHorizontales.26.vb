@@ -32,9 +32,9 @@ Partial Public Class frmCooHorizontales
         Dim rayon3 As Single
         Dim rayon4 As Single
         Dim LatituDegré As Double
-        ' Latitude is in radians, and 57.29577951308238 is 180/π, so 0.7854 gives 45°. The 23°
+        ' Latitude is in radians, and JP_RDD is 180/π, so 0.7854 gives 45°. The 23°
         ' test below uses this absolute value.
-        LatituDegré = Abs(Latitude) * 57.29577951308238
+        LatituDegré = Abs(Latitude) * JP_RDD
         ' Marker sizes in uTCx units are 2 for plain rows, 4 when Aa is an odd multiple of 5, and
         ' 5 when Aa is a multiple of 10.
         rayon = uTCx * 2  'uHrs = 2U = 4 mm
@@ -436,7 +436,7 @@ Partial Public Class frmCooHorizontales
         ' LHtMax is snapped to 70, 80 or 85. Example: latitude 45° and JP_JUIN = 26 give 90 - 45 +
         ' 23.4 + 5 = 73.4, which becomes 80.
         LHtMin = 0
-        LHtMax = 90 - System.Math.Abs(Latitude * 57.29577951308238) + System.Math.Abs(JP_JUIN * 0.9) + 5
+        LHtMax = 90 - System.Math.Abs(Latitude * JP_RDD) + System.Math.Abs(JP_JUIN * 0.9) + 5
         If LHtMax <= 70 Then LHtMax = 70
         If LHtMax > 70 And LHtMax <= 80 Then LHtMax = 80
         If LHtMax > 80 Then LHtMax = 85
@@ -616,7 +616,7 @@ Partial Public Class frmCooHorizontales
 
         CourbesENVELOPPESinac()
 
-        Dim AngleDécliDegré As Double = RécupDécli * 57.29577951308238
+        Dim AngleDécliDegré As Double = RécupDécli * JP_RDD
         angleDécli = RécupDécli
 
 
@@ -642,20 +642,20 @@ Partial Public Class frmCooHorizontales
 
         ' Example: xminC = -9.99 with StyleDroitinac = 10 gives aG ≈ -44.97°. StyleDroitinac = 0
         ' makes the ratio infinite (±90°), or NaN when xminC is also 0.
-        aG = Atan(xminC / StyleDroitinac) * 57.29577951308238    'Ici azG est négatif dans l'atan mais positf pour le réel
-        aD = Atan(xmaxC / StyleDroitinac) * 57.29577951308238
+        aG = Atan(xminC / StyleDroitinac) * JP_RDD    'Ici azG est négatif dans l'atan mais positf pour le réel
+        aD = Atan(xmaxC / StyleDroitinac) * JP_RDD
 
         Phi = Abs(RécupLat)
-        ' 0.01570796326794895 is 0.9 × π/180, so DécliSol is JP_JUIN × 0.9 degrees in radians.
+        ' JP_GR is 0.9 × π/180, so DécliSol is JP_JUIN × 0.9 degrees in radians.
         ' This is the same quantity that is added to LHtMax.
-        DécliSol = JP_JUIN * 0.01570796326794895    ' en radians
+        DécliSol = JP_JUIN * JP_GR    ' en radians
 
         ' Asin returns NaN when its argument leaves -1 to 1. Example: Phi = 45° and DécliSol =
         ' 23.4° give 0.9298 - 0.3681 = 0.5617, which is 34.17°. Adding 1 and then 90 gives 125.17,
         ' rounded to 125.
         Angle = Asin(Sin(Phi + DécliSol) - Cos(Phi + DécliSol) * Tan(Phi))
 
-        Angle = Angle * 57.29577951308238 + 1
+        Angle = Angle * JP_RDD + 1
         Angle = 90 + Angle
         azGbis = Round(Angle)
 
@@ -765,10 +765,10 @@ Partial Public Class frmCooHorizontales
                 TDAzi(i2, 1).Titre = Angle & AzTxtBis
             End If
 
-            ' 0.017453292519943278 is π/180. Example: Angle = 20 with angleDécli = 20° and
+            ' JP_DDR is π/180. Example: Angle = 20 with angleDécli = 20° and
             ' StyleDroitinac = 10 gives x = -10·tan 40° = -8.39 and Coté = 10/cos 40° = 13.05.
-            tmpCooX = -(Tan(Angle * 0.017453292519943278 + angleDécli) * StyleDroitinac)
-            TBAzi(i2, 3).Coté = StyleDroitinac / Cos(Angle * 0.017453292519943278 + angleDécli)   'l'hypothénuse du triangle
+            tmpCooX = -(Tan(Angle * JP_DDR + angleDécli) * StyleDroitinac)
+            TBAzi(i2, 3).Coté = StyleDroitinac / Cos(Angle * JP_DDR + angleDécli)   'l'hypothénuse du triangle
             TBAzi(i2, 4).CooX = tmpCooX
             TBAzi(i2, 2).AziX = "x= " & Format(tmpCooX, "#0.0000")
 
@@ -798,7 +798,7 @@ Partial Public Class frmCooHorizontales
             TBAzi(1, hauteur).Aa = hauteur
 
             For i2 = 1 To NColAzi  '     LeCadran  = Number de lignes sur l'axe horizontal des azimuts
-                CooY = TBAzi(i2, 3).Coté * -Tan((CadranI - 3) * 0.017453292519943278)
+                CooY = TBAzi(i2, 3).Coté * -Tan((CadranI - 3) * JP_DDR)
                 TBAzi(i2, CadranI).CooY = CooY
                 TBAzi(i2, CadranI).AziY = Format(CooY, "#0.0000")
 

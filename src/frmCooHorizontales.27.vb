@@ -455,10 +455,10 @@ Partial Class frmCooHorizontales
                 TBHt(1, NColumns).Aa = -Angle
             End If
 
-            ' 0.017453292519943278 is pi/180, so Angle is in degrees and angleDécli is added in
+            ' JP_DDR is pi/180, so Angle is in degrees and angleDécli is added in
             ' radians. For a total of 45°, X = -StyleDroitinac and Coté ≈ 1.414 * StyleDroitinac.
-            X = -(Math.Tan(Angle * 0.017453292519943278 + angleDécli) * StyleDroitinac)
-            TBHt(1, NColumns).Coté = StyleDroitinac / Math.Cos(Angle * 0.017453292519943278 + angleDécli)
+            X = -(Math.Tan(Angle * JP_DDR + angleDécli) * StyleDroitinac)
+            TBHt(1, NColumns).Coté = StyleDroitinac / Math.Cos(Angle * JP_DDR + angleDécli)
             TBHt(1, NColumns).CooX = X
             TBHt(1, NColumns).HtX = Format(X, "#0.0000")
             ' Columns whose X reaches DistBD on the right or -DistBG on the left are blanked.
@@ -477,7 +477,7 @@ Partial Class frmCooHorizontales
                 ' C runs from 0, so row 1 is altitude 0°. Its CooY is 0 in every column, the same
                 ' value used for removed points. For C = 1 and Coté = 100, Y = -100 * tan 10° ≈
                 ' -17.63.
-                CoordonneeY = TBHt(1, NColumns).Coté * (-Math.Tan(C * 10 * 0.017453292519943278))               'modif 3.1.95
+                CoordonneeY = TBHt(1, NColumns).Coté * (-Math.Tan(C * 10 * JP_DDR))               'modif 3.1.95
                 ' This moves the origin down by Dlty when the centre option is chosen.
                 If optXYCentre.Checked Then CoordonneeY = CoordonneeY - Dlty
                 TBHt(NRows, NColumns).CooY = CoordonneeY

@@ -444,7 +444,7 @@ Partial Public Class frmCooHorizontales
         Dim DéclinaisonRemplie As Double
         Dim cX1, cX2 As Double
 
-        DéclinaisonRemplie = RécupDécli * 57.29577951308238
+        DéclinaisonRemplie = RécupDécli * JP_RDD
         angleDécli = RécupDécli
         ' The right-hand distance is whatever remains of the table width after the left-hand
         ' distance.
@@ -460,16 +460,16 @@ Partial Public Class frmCooHorizontales
         If cX2 > DstDroite Then cX2 = DstDroite
 
         '' recup gauche droite 0       
-        aG = Math.Atan(cX1 / StyleDroitinac) * 57.29577951308238
-        aD = Math.Atan(cX2 / StyleDroitinac) * 57.29577951308238
+        aG = Math.Atan(cX1 / StyleDroitinac) * JP_RDD
+        aD = Math.Atan(cX2 / StyleDroitinac) * JP_RDD
 
         Phi = Math.Abs(RécupLat)
-        DécliSol = JP_JUIN * 0.01570796326794895
+        DécliSol = JP_JUIN * JP_GR
 
         ' If the Asin argument falls outside [-1, 1], Math.Asin returns NaN, and AzDbis becomes
         ' NaN.
         Angle = Math.Asin(Math.Sin(Phi + DécliSol) - Math.Cos(Phi + DécliSol) * Math.Tan(Phi))
-        Angle = Angle * 57.29577951308238 + 1
+        Angle = Angle * JP_RDD + 1
 
         'azimuth mer dans table
         Angle = 90 + Angle
@@ -525,8 +525,8 @@ Partial Public Class frmCooHorizontales
             TDAzi(ii, 1).Titre = Angle & Tx2
             ' Example: with an azimuth of 60°, a declination of 20° and StyleDroitinac = 10, Z =
             ' 10·tan 40° ≈ 8.391 and Coté = 10 / cos 40° ≈ 13.054.
-            Z = Math.Tan(Angle * 0.017453292519943278 - angleDécli) * StyleDroitinac
-            TBAzi(ii, 3).Coté = StyleDroitinac / Math.Cos(Angle * 0.017453292519943278 - angleDécli)
+            Z = Math.Tan(Angle * JP_DDR - angleDécli) * StyleDroitinac
+            TBAzi(ii, 3).Coté = StyleDroitinac / Math.Cos(Angle * JP_DDR - angleDécli)
             TBAzi(ii, 4).CooX = Z
             TBAzi(ii, 2).AziX = "x= " & Format(Z, "#0.0000")
 
@@ -550,7 +550,7 @@ Partial Public Class frmCooHorizontales
             For iia = 1 To NColAzi
                 ' Row is0 holds altitude is0 - 3 degrees. Example: Coté 13.054 at 10° gives
                 ' -13.054·tan 10° ≈ -2.302.
-                zz = TBAzi(iia, 3).Coté * (-Math.Tan((is0 - 3) * 0.017453292519943278))
+                zz = TBAzi(iia, 3).Coté * (-Math.Tan((is0 - 3) * JP_DDR))
                 TBAzi(iia, is0).CooY = zz
                 TBAzi(iia, is0).AziY = Format(zz, "#0.0000")
                 If TBAzi(iia, 1).Azi = Nothing Then

@@ -313,8 +313,8 @@ Partial Public Class frmCooHorizontales
             '  Calcul Cote et coordonnées (ou hauteur t) et au sol xD,yD (xG, yG)
             'ici t=0 hauteur sur le sol equivalent Angle z en degre (azD et azG) limites de droite et gauche
 
-            CoY = Math.Tan(Angle * 0.017453292519943278 - angleDécli) * StyleDroitinac
-            TBHt(1, j).Coté = StyleDroitinac / Math.Cos(Angle * 0.017453292519943278 - angleDécli)
+            CoY = Math.Tan(Angle * JP_DDR - angleDécli) * StyleDroitinac
+            TBHt(1, j).Coté = StyleDroitinac / Math.Cos(Angle * JP_DDR - angleDécli)
 
             TBHt(1, j).CooX = CSng(CoY)
             TBHt(1, j).HtX = Format(CoY, "#0.0000")
@@ -331,7 +331,7 @@ Partial Public Class frmCooHorizontales
             For j = 0 To upTBHt
                 ' Height h = (i - 1) * 10° lies Coté * tan h below the base line, so values are
                 ' negative. Coté 14.142 and h = 20° give about -5.147.
-                CoY = TBHt(1, j).Coté * -Math.Tan((i - 1) * 10 * 0.017453292519943278)
+                CoY = TBHt(1, j).Coté * -Math.Tan((i - 1) * 10 * JP_DDR)
                 TBHt(i, j).CooY = CSng(CoY)
                 TBHt(i, j).HtY = Format(CoY, "#0.0000")
                 If TBHt(1, j).Azi = Nothing Then TBHt(i, j).HtY = "     --     "

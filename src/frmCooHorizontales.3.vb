@@ -651,7 +651,7 @@ Partial Public Class frmCooHorizontales
         ' Latitude is in radians, so the factor turns it into degrees. For example, latitude
         ' 0.7854 (45°) and JP_JUIN 20 give 90 - 45 + 18 + 5 = 68, which is raised to 70. The steps
         ' below snap every result to 70, 80 or 85.
-        LHtMax = 90 - Math.Abs(Latitude * 57.29577951308238) + Math.Abs(JP_JUIN * 0.9) + 5
+        LHtMax = 90 - Math.Abs(Latitude * JP_RDD) + Math.Abs(JP_JUIN * 0.9) + 5
         If LHtMax <= 70 Then LHtMax = 70
         If LHtMax > 70 And LHtMax <= 80 Then LHtMax = 80
         If LHtMax > 80 Then LHtMax = 85

@@ -418,7 +418,7 @@ Partial Public Class frmCooHorizontales
 
         '-------------------------------------------------------------------
 
-        Const PI As Double = 3.14159265358979
+        Const PI As Double = JP_Pi
 
         Dim coA As Integer
         Dim coL As Integer, L As Integer
@@ -538,7 +538,7 @@ Partial Public Class frmCooHorizontales
         '   Le calcul d'amplitude est effectué à partir de la position de la table
         '=========================================================================================
 
-        Const PI As Double = 3.14159265358979
+        Const PI As Double = JP_Pi
 
         Dim Az As Double
         Dim RécupDstD As Double, RécupDstG As Double
@@ -648,7 +648,7 @@ Partial Public Class frmCooHorizontales
     Private Sub SUDNordOuest_INACCESSIBLE_AZIMUTH_cas3()
 
         '=========================================================
-        Const PI As Double = 3.14159265358979
+        Const PI As Double = JP_Pi
 
         Dim co As Integer, coA As Integer, coL As Integer
         Dim NbAzi As Integer

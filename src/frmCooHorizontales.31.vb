@@ -407,12 +407,12 @@ Partial Public Class frmCooHorizontales
             If Angle < 0 Then
                 Litre = "° Est" : TBHt(1, i).Azi = CStr(-Angle) & Litre : TBHt(1, i).Aa = CSng(-Angle)
             End If
-            ' 0.017453292519943278 converts degrees to radians, and angleDécli is added as
+            ' JP_DDR converts degrees to radians, and angleDécli is added as
             ' radians. CooX is minus the tangent of the sum times StyleDroitinac, and Coté is
             ' StyleDroitinac over the cosine. With both angles 0 this gives CooX = 0 and Coté =
             ' StyleDroitinac.
-            hy0 = -(Math.Tan(Angle * 0.017453292519943278 + angleDécli) * StyleDroitinac)
-            TBHt(1, i).Coté = StyleDroitinac / Math.Cos(Angle * 0.017453292519943278 + angleDécli)
+            hy0 = -(Math.Tan(Angle * JP_DDR + angleDécli) * StyleDroitinac)
+            TBHt(1, i).Coté = StyleDroitinac / Math.Cos(Angle * JP_DDR + angleDécli)
             TBHt(1, i).CooX = hy0
 
             TBHt(1, i).HtX = Format(hy0, "#0.0000")
@@ -428,7 +428,7 @@ Partial Public Class frmCooHorizontales
             For i = 0 To upTBHt
                 ' Column j holds altitude (j - 1) * 10, since à counts from 0. Only column 1 holds
                 ' CooX and Coté, which all columns share.
-                hy0 = TBHt(1, i).Coté * -Math.Tan((à * 10) * 0.017453292519943278)
+                hy0 = TBHt(1, i).Coté * -Math.Tan((à * 10) * JP_DDR)
                 TBHt(j, i).CooY = hy0
 
                 TBHt(j, i).HtY = Format(hy0, "#0.0000")

@@ -347,7 +347,7 @@ Partial Public Class frmCooHorizontales
     Private Sub SUDSudOuest_INACCESSIBLE_LimitesAziHt_cas4()
         Dim tDa, Dx, XdroitBis As Double
         CourbesENVELOPPESinac() 'tous les calculs des coordonnées de TGtab et TAtab se passent à l'intérieur
-        tDa = RécupDécli * 57.29577951308238 : angleDécli = -RécupDécli ' Il faut un signe - sinon ça remonte vers le nord
+        tDa = RécupDécli * JP_RDD : angleDécli = -RécupDécli ' Il faut un signe - sinon ça remonte vers le nord
         DistBD = LargeurTable - DistBG : DstGauche = DistBG - 0.01 : DstDroite = DistBD - 0.01
         ' The edges of XminPlage..XmaxPlage are widened by 0.01 and measured from XSdC. They are
         ' then clamped to the table edges less 0.01.
@@ -360,12 +360,12 @@ Partial Public Class frmCooHorizontales
         End If
         ' aG and aD are the angles, in degrees, of the two clamped edges seen from the style at
         ' distance StyleDroitinac.
-        aG = Math.Atan(Dx / StyleDroitinac) * 57.29577951308238
-        aD = Math.Atan(XdroitBis / StyleDroitinac) * 57.29577951308238
-        Phi = Math.Abs(RécupLat) : DécliSol = JP_JUIN * 0.01570796326794895
+        aG = Math.Atan(Dx / StyleDroitinac) * JP_RDD
+        aD = Math.Atan(XdroitBis / StyleDroitinac) * JP_RDD
+        Phi = Math.Abs(RécupLat) : DécliSol = JP_JUIN * JP_GR
         Angle = Math.Asin(Math.Sin(Phi + DécliSol) - Math.Cos(Phi + DécliSol) * Math.Tan(Phi))
         'angle °Ouest
-        Angle = Angle * 57.29577951308238 + 1 : Angle = 90.0 + Angle : azGbis = Math.Round(Angle)
+        Angle = Angle * JP_RDD + 1 : Angle = 90.0 + Angle : azGbis = Math.Round(Angle)
         ' Example: tDa = 60, Dx = -10 and StyleDroitinac = 10 give aG = -45 and azG = 105.
         azG = tDa - aG
         azD = tDa - aD ' azimut ouest originel
@@ -391,8 +391,8 @@ Partial Public Class frmCooHorizontales
             TBAzi(j, 1).Azi = CStr(Angle) & txSui1 : TDAzi(j, 1).Titre = CStr(Angle) & txSui2
             ' Dy is the abscissa of the azimuth line at the style's distance, and Coté the slanted
             ' distance StyleDroitinac / cos. Both use the angle in radians plus angleDécli.
-            Dy = -(Math.Tan(Angle * 0.017453292519943278 + angleDécli) * StyleDroitinac)
-            TBAzi(j, 3).Coté = StyleDroitinac / Math.Cos(Angle * 0.017453292519943278 + angleDécli)
+            Dy = -(Math.Tan(Angle * JP_DDR + angleDécli) * StyleDroitinac)
+            TBAzi(j, 3).Coté = StyleDroitinac / Math.Cos(Angle * JP_DDR + angleDécli)
             TBAzi(j, 4).CooX = CSng(Dy)
             TBAzi(j, 2).AziX = "x= " & Format(Dy, "#0.0000")
             ' Columns whose abscissa falls outside -DistBG to DistBD are blanked. Their Azi
@@ -409,7 +409,7 @@ Partial Public Class frmCooHorizontales
             For j = 1 To NColAzi
                 ' Height h = K - 3 degrees gives y = -Coté * tan(h); Coté = 10 at h = 45 gives
                 ' -10. Points below -LimiteHt are blanked and add 0 to Lim.
-                Dy = TBAzi(j, 3).Coté * -Math.Tan((K - 3) * 0.017453292519943278)
+                Dy = TBAzi(j, 3).Coté * -Math.Tan((K - 3) * JP_DDR)
                 TBAzi(j, K).CooY = CSng(Dy) : TBAzi(j, K).AziY = Format(Dy, "#0.0000")
                 If TBAzi(j, 1).Azi = Nothing Then
                     TBAzi(j, K).AziY = "     --     "

@@ -413,8 +413,8 @@ Partial Public Class frmCooHorizontales
       ' The angle is converted to radians. X is the horizontal offset along the table, and Coté =
       ' StyleDroitinac/cos is the slanted distance used for the heights. A sum of 45° gives X =
       ' -StyleDroitinac and Coté = StyleDroitinac·√2.
-      X = -(Math.Tan((Angle * 0.017453292519943278 + angleDécli)) * StyleDroitinac)
-      TBHt(1, b).Coté = StyleDroitinac / Math.Cos(Angle * 0.017453292519943278 + angleDécli)
+      X = -(Math.Tan((Angle * JP_DDR + angleDécli)) * StyleDroitinac)
+      TBHt(1, b).Coté = StyleDroitinac / Math.Cos(Angle * JP_DDR + angleDécli)
       TBHt(1, b).CooX = X
       TBHt(1, b).HtX = Format$(X, "#0.0000")
       ' Azi=Nothing is the cleared flag that the altitude loop tests for each column.
@@ -432,7 +432,7 @@ Partial Public Class frmCooHorizontales
       For b = 0 To upTBHt
         Dim Y As Double
         ' c starts at 0, so row a holds altitude (a-1)·10°. Row 1 (0°) always gives Y=0.
-        Y = TBHt(1, b).Coté * -Math.Tan((c * 10 * 0.017453292519943278))
+        Y = TBHt(1, b).Coté * -Math.Tan((c * 10 * JP_DDR))
         TBHt(a, b).CooY = Y
         TBHt(a, b).HtY = Format$(Y, "#0.0000")
         ' With =, Nothing also equals an empty string, so an empty Azi counts as cleared.

@@ -607,10 +607,10 @@ Partial Public Class frmCooHorizontales
             If Angle > 0 Then azimutPlaque = "° Ouest" : TBHt(1, cH).Azi = CType(Angle, String) & azimutPlaque : TBHt(1, cH).Aa = CType(Angle, Single)
             If Angle = 0 Then azimutPlaque = "° Nord" : TBHt(1, cH).Azi = CType(Angle, String) & azimutPlaque : TBHt(1, cH).Aa = CType(Angle, Single)
             If Angle < 0 Then azimutPlaque = "° Est" : TBHt(1, cH).Azi = CType(-Angle, String) & azimutPlaque : TBHt(1, cH).Aa = CType(-Angle, Single)
-            ' 0.017453292519943278 is π/180, so Angle is in degrees and angleDécli is already in
+            ' JP_DDR is π/180, so Angle is in degrees and angleDécli is already in
             ' radians. With Angle = 45, angleDécli = 0 and Sd = 100, x = -100 and Coté ≈ 141.42.
-            x = -(Tan(Angle * 0.017453292519943278 + angleDécli) * Sd)
-            TBHt(1, cH).Coté = Sd / Cos(Angle * 0.017453292519943278 + angleDécli)
+            x = -(Tan(Angle * JP_DDR + angleDécli) * Sd)
+            TBHt(1, cH).Coté = Sd / Cos(Angle * JP_DDR + angleDécli)
             If optXYCentre.Checked = True Then x = x + Dltx
             TBHt(1, cH).CooX = x : TBHt(1, cH).HtX = Format(x, "#0.0000")
             If optXYStyleDroit.Checked = True Then
@@ -629,7 +629,7 @@ Partial Public Class frmCooHorizontales
             For cH = 0 To upTBHt
                 ' The altitude for column cl is (cl - 1) × 10°, since pC starts at 0. With Coté =
                 ' 141.42 and 30°, y ≈ -81.65. Column 1 is 0°, where y before any Dlty shift is 0.
-                y = TBHt(1, cH).Coté * -Tan(pC * 10 * 0.017453292519943278)
+                y = TBHt(1, cH).Coté * -Tan(pC * 10 * JP_DDR)
                 If optXYCentre.Checked = True Then y = y - Dlty
                 TBHt(cl, cH).CooY = y : TBHt(cl, cH).HtY = Format(y, "#0.0000")
                 ' A row whose azimuth was cleared above is marked "--" in every altitude column.

@@ -35,8 +35,8 @@ Partial Public Class frmCooHorizontales
             ' The angle in degrees is converted to radians and added to angleDécli, which is used
             ' as radians as it stands. With Sd = 100 and a total of 45°, x is -100 and Coté is
             ' about 141.42.
-            sfY = (-(Math.Tan(Angle * 0.017453292519943278 + angleDécli)) * Sd)
-            TBHt(1, courbe).Coté = Sd / Math.Cos(Angle * 0.017453292519943278 + angleDécli)
+            sfY = (-(Math.Tan(Angle * JP_DDR + angleDécli)) * Sd)
+            TBHt(1, courbe).Coté = Sd / Math.Cos(Angle * JP_DDR + angleDécli)
             If optXYCentre.Checked = True Then sfY = sfY + Dltx
             TBHt(1, courbe).CooX = CSng(sfY) : TBHt(1, courbe).HtX = Format(sfY, "#0.0000")
             If optXYStyleDroit.Checked = True Then
@@ -58,7 +58,7 @@ Partial Public Class frmCooHorizontales
             For courbe = 0 To nD
                 ' Row 1 is altitude 0, so its Y is always 0 before the Dlty shift. For the 10°
                 ' curve with Coté 141.42, Y is about -24.94.
-                sfE = TBHt(1, courbe).Coté * -Math.Tan(ihauteur2 * 10 * 0.017453292519943278)
+                sfE = TBHt(1, courbe).Coté * -Math.Tan(ihauteur2 * 10 * JP_DDR)
                 If optXYCentre.Checked = True Then sfE = sfE - Dlty
                 TBHt(CourbeHt, courbe).CooY = CSng(sfE) : TBHt(CourbeHt, courbe).HtY = Format(sfE, "#0.0000")
                 ' An azimuth whose x fell outside the face is marked by Azi = Nothing, and this

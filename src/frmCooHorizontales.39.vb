@@ -54,7 +54,7 @@ Partial Public Class frmCooHorizontales
         End If
 
         '-------------------
-        Dim Decli As Double = RécupDécli * 57.29577951308238
+        Dim Decli As Double = RécupDécli * JP_RDD
         angleDécli = RécupDécli
 
         ' LargeurTable 80 with DistBG 30 gives DistBD 50.
@@ -75,17 +75,17 @@ Partial Public Class frmCooHorizontales
         End If
 
         ' Degrees: x1 = −Sd gives aG = −45°.
-        aG = Math.Atan(x1 / Sd) * 57.29577951308238
-        aD = Math.Atan(X2 / Sd) * 57.29577951308238
+        aG = Math.Atan(x1 / Sd) * JP_RDD
+        aD = Math.Atan(X2 / Sd) * JP_RDD
 
         ' Radians, as Math.Sin expects. A negative latitude gives the same limits as its positive
         ' value.
         Phi = Math.Abs(RécupLat)
-        DécliSol = JP_JUIN * 0.01570796326794895
+        DécliSol = JP_JUIN * JP_GR
 
         ' Math.Asin returns NaN when its argument leaves [−1, 1], and AzDbis is then NaN too.
         Angle = Math.Asin(Math.Sin(Phi + DécliSol) - Math.Cos(Phi + DécliSol) * Math.Tan(Phi))
-        Angle = Angle * 57.29577951308238 + 1
+        Angle = Angle * JP_RDD + 1
         Angle = 90 + Angle
 
         AzDbis = Math.Round(Angle)
@@ -181,9 +181,9 @@ Partial Public Class frmCooHorizontales
             End If
 
             'calcul des coordonnees X des azimut multiples de 10 dans BG3, colonne 4
-            Adif = Math.Tan(Angle * 0.017453292519943278 - angleDécli) * Sd
+            Adif = Math.Tan(Angle * JP_DDR - angleDécli) * Sd
 
-            TBAzi(j, 3).Coté = Sd / Math.Cos(Angle * 0.017453292519943278 - angleDécli)
+            TBAzi(j, 3).Coté = Sd / Math.Cos(Angle * JP_DDR - angleDécli)
 
             If optXYCentre.Checked Then Adif = Adif + Dltx
             TBAzi(j, 4).CooX = Adif
@@ -229,7 +229,7 @@ Partial Public Class frmCooHorizontales
             For j = 1 To NColAzi
 
                 'Altitude
-                Y0 = TBAzi(j, 3).Coté * (-Math.Tan((Dofi - 3) * 0.017453292519943278))
+                Y0 = TBAzi(j, 3).Coté * (-Math.Tan((Dofi - 3) * JP_DDR))
 
                 If optXYCentre.Checked Then Y0 = Y0 - Dlty
                 TBAzi(j, Dofi).CooY = Y0

@@ -43,7 +43,7 @@ Partial Public Class frmCooHorizontales
             End If
             TBHt(1, iHt).Aa = Angle
             'calcul des coordonnées
-            t = Angle * 0.017453292519943278 + angleDécli
+            t = Angle * JP_DDR + angleDécli
             ' Example: Angle 30, angleDécli 0 and Sd 100 give y ≈ -57.735 and Coté ≈ 115.47.
             y = -(Tan(t) * Sd)
             If optXYCentre.Checked = True Then y = y + Dltx
@@ -79,7 +79,7 @@ Partial Public Class frmCooHorizontales
                 ' i runs 0, 1, 2… alongside iCol, so column iCol is altitude (iCol - 1) * 10,
                 ' matching the header. Example: Coté 200 and altitude 30° give y = -200 * tan 30°
                 ' ≈ -115.47. A cleared azimuth has Coté = 0, which gives y = 0.
-                y = TBHt(1, iHt).Coté * -Tan(i * 10 * 0.017453292519943278)
+                y = TBHt(1, iHt).Coté * -Tan(i * 10 * JP_DDR)
                 If optXYCentre.Checked = True Then y = y - Dlty
                 TBHt(iCol, iHt).CooY = y
                 TBHt(iCol, iHt).HtY = Format(y, "#0.0000")
@@ -487,7 +487,7 @@ Partial Public Class frmCooHorizontales
         Dim r3 As Single = uTCx * 5
         Dim ln As Integer
         Dim Lt As Single
-        Dim x As Double = Abs(Latitude) * 57.29577951308238
+        Dim x As Double = Abs(Latitude) * JP_RDD
         '*******************************************************
         'points de la courbe 
         'points pour placer titre heures

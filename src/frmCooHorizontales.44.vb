@@ -254,9 +254,9 @@ Partial Public Class frmCooHorizontales
             ' The constant is the degrees-to-radians factor, and angleDécli is already in radians.
             ' X = Sd·tan(az - declination), and Coté below is the distance along that line used
             ' for the heights.
-            coordonnéesX = Math.Tan((Angle * 0.017453292519943278) - angleDécli) * Sd
+            coordonnéesX = Math.Tan((Angle * JP_DDR) - angleDécli) * Sd
 
-            TBHt(1, k).Coté = Sd / Math.Cos((Angle * 0.017453292519943278) - angleDécli)
+            TBHt(1, k).Coté = Sd / Math.Cos((Angle * JP_DDR) - angleDécli)
             If flagXYStyleDroit = True Then coordonnéesX = coordonnéesX
 
             ' In centre mode the origin moves by Dltx, and the edge tests shift by the same
@@ -305,9 +305,9 @@ Partial Public Class frmCooHorizontales
             TBHt(1, k).Aa = CSng(Angle)
 
             ' North azimuths are mirrored as 360 - Angle before the tangent.
-            coordonnéesX = Math.Tan(((360 - Angle) * 0.017453292519943278) - angleDécli) * Sd
+            coordonnéesX = Math.Tan(((360 - Angle) * JP_DDR) - angleDécli) * Sd
 
-            TBHt(1, k).Coté = Sd / Math.Cos(((360 - Angle) * 0.017453292519943278) - angleDécli)
+            TBHt(1, k).Coté = Sd / Math.Cos(((360 - Angle) * JP_DDR) - angleDécli)
             If flagXYStyleDroit = True Then coordonnéesX = coordonnéesX
 
             If (optXYCentre.Checked = True) Then coordonnéesX = coordonnéesX + Dltx
@@ -351,7 +351,7 @@ Partial Public Class frmCooHorizontales
 
                 ' Ht runs 0,1,2…, so the altitude is Ht·10°. Example: Coté=100 at 30° gives Y =
                 ' -57.7350, which is drawn below the origin.
-                CoorY = (TBHt(1, k).Coté) * (-1) * Math.Tan(Ht * 10 * 0.017453292519943278)
+                CoorY = (TBHt(1, k).Coté) * (-1) * Math.Tan(Ht * 10 * JP_DDR)
                 If (optXYCentre.Checked = True) Then CoorY = CoorY - Dlty
                 TBHt(i, k).CooY = CoorY
                 Lim = Lim + CoorY
@@ -376,7 +376,7 @@ Partial Public Class frmCooHorizontales
             TBHt(i, k).HtY = "   ***   "
 
             For k = (k + 1) To upTBHt
-                CoorY = (TBHt(1, k).Coté) * (-1) * Math.Tan(Ht * 10 * 0.017453292519943278)
+                CoorY = (TBHt(1, k).Coté) * (-1) * Math.Tan(Ht * 10 * JP_DDR)
                 If (optXYCentre.Checked = True) Then CoorY = CoorY - Dlty
                 TBHt(i, k).CooY = CoorY
 

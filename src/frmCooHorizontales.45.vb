@@ -404,7 +404,7 @@ Partial Public Class frmCooHorizontales
         Dim n As Integer
         ' This local Phi is in degrees and hides the field of the same name, which is left
         ' unchanged here. It picks the title offsets further down.
-        Dim Phi As Double = Math.Abs(Latitude) * (180 / 3.14159265358979)
+        Dim Phi As Double = Math.Abs(Latitude) * (180 / JP_Pi)
         Dim S As Single = uTCx * 2
         Dim GS As Single = uTCx * 4
         Dim ProxySolstice As Single = uTCx * 5
@@ -632,18 +632,18 @@ Partial Public Class frmCooHorizontales
             End If
         End If
         '================================================
-        Dim RadiantDecli As Double = RécupDécli * (180 / 3.14159265358979)
+        Dim RadiantDecli As Double = RécupDécli * (180 / JP_Pi)
         ' RadiantDecli is RécupDécli times 180/pi, so it is in degrees, while angleDécli keeps the
         ' unconverted value.
         angleDécli = RécupDécli
         Phi = Math.Abs(RécupLat)
 
         'plages horaires jour Juin
-        DécliSol = (JP_JUIN) * (3.14159265358979 / 200)
+        DécliSol = (JP_JUIN) * (JP_Pi / 200)
         ' DécliSol is JP_JUIN times pi/200, so 100 gives pi/2. If the Asin argument falls outside
         ' -1 to 1, the result is NaN and azGbis is NaN too.
         Angle = Math.Asin(Math.Sin(Phi + DécliSol) - Math.Cos(Phi + DécliSol) * Math.Tan(Phi))
-        Angle = Angle * (180 / 3.14159265358979) + 1
+        Angle = Angle * (180 / JP_Pi) + 1
         Angle = 90 + Angle
         azGbis = Math.Round(Angle)
 
@@ -660,10 +660,10 @@ Partial Public Class frmCooHorizontales
         If xmin < -DstGauche Then xmin = -DstGauche
         If xmax > DstDroite Then xmax = DstDroite
         'xmin<0 car on a repéré ds le sens x de la table négatif
-        aG = Math.Atan(xmin / Sd) * (180 / 3.14159265358979)
+        aG = Math.Atan(xmin / Sd) * (180 / JP_Pi)
         ' Atan(x / Sd) in degrees, so x equal to Sd gives 45. Sd = 0 gives plus or minus 90
         ' without an error.
-        aD = Math.Atan(xmax / Sd) * (180 / 3.14159265358979)
+        aD = Math.Atan(xmax / Sd) * (180 / JP_Pi)
 
         ' RadiantDecli 10 and aG -30 give 320. Math.Round rounds halves to even, so 170.5 becomes
         ' 170.
@@ -684,8 +684,8 @@ Partial Public Class frmCooHorizontales
 
         If xmin2 < -DstGauche Then xmin2 = -DstGauche
         If xmax2 > DstDroite Then xmax2 = DstDroite
-        aG2 = Math.Atan(xmin2 / Sd) * (180 / 3.14159265358979)
-        aD2 = Math.Atan(xmax2 / Sd) * (180 / 3.14159265358979)
+        aG2 = Math.Atan(xmin2 / Sd) * (180 / JP_Pi)
+        aD2 = Math.Atan(xmax2 / Sd) * (180 / JP_Pi)
 
         ' The second range is taken without the 360 offset and shown as Ouest. Above 180 it is
         ' shown as 360 - azG2 Est, so 190 gives 170.

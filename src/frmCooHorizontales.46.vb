@@ -31,11 +31,11 @@ Partial Public Class frmCooHorizontales
             If Angle = 180 Then Az = "° Sud" : azi = "°S." : res = Angle
             TBAzi(k, 1).Azi = res & Az
             TDAzi(k, 1).Titre = res & azi
-            ' 0.017453292519943278 is π/180, so the angle goes from degrees to radians before the
+            ' JP_DDR is π/180, so the angle goes from degrees to radians before the
             ' wall declination is added. With Sd = 100 and a total of 45°, x = 100 and Coté ≈
             ' 141.42.
-            cote = Tan((Angle * 0.017453292519943278) + angleDécli) * Sd
-            TBAzi(k, 3).Coté = Sd / Cos((Angle * 0.017453292519943278) + angleDécli)
+            cote = Tan((Angle * JP_DDR) + angleDécli) * Sd
+            TBAzi(k, 3).Coté = Sd / Cos((Angle * JP_DDR) + angleDécli)
             If optXYCentre.Checked Then cote = cote + Dltx
             TBAzi(k, 4).CooX = CSng(cote)
             TBAzi(k, 2).AziX = "x= " & Format(cote, "#0.0000")
@@ -67,8 +67,8 @@ Partial Public Class frmCooHorizontales
             If Angle > 180 Then Az = "° Est" : azi = "°E." : res = 360 - Angle
             TBAzi(k, 1).Azi = res & Az
             TDAzi(k, 1).Titre = res & azi
-            cote = -Tan((Angle * 0.017453292519943278) - angleDécli) * Sd
-            TBAzi(k, 3).Coté = Sd / Cos((Angle * 0.017453292519943278) - angleDécli)
+            cote = -Tan((Angle * JP_DDR) - angleDécli) * Sd
+            TBAzi(k, 3).Coté = Sd / Cos((Angle * JP_DDR) - angleDécli)
             If flagXYStyleDroit = True Then
                 cote = cote
             End If
@@ -98,7 +98,7 @@ Partial Public Class frmCooHorizontales
             Lim = 0 : TBAzi(1, i).Aa = i
             For k = 1 To NColAzi
 
-                Coord = TBAzi(k, 3).Coté * (-Tan((t - 3) * 0.017453292519943278))
+                Coord = TBAzi(k, 3).Coté * (-Tan((t - 3) * JP_DDR))
                 If optXYCentre.Checked Then Coord = Coord - Dlty
                 TBAzi(k, t).CooY = CSng(Coord) : TBAzi(k, t).AziY = Format(Coord, "#0.0000")
                 ' In style-origin mode the stored y still has to be shifted by Dlty to compare

@@ -608,8 +608,8 @@ Dim TailleTexteHt As Integer
 Dim WW As Single
 
 Dim Lat As Double
-' 57.29577951308238 is 180/π, so Lat is the absolute latitude in degrees.
-Lat = Math.Abs(Latitude) * 57.29577951308238
+' JP_RDD is 180/π, so Lat is the absolute latitude in degrees.
+Lat = Math.Abs(Latitude) * JP_RDD
 
 uTCx2 = uTCx * 2
 uTCx4 = uTCx * 4
@@ -890,14 +890,14 @@ End If
 Dim AngDéclimètre2 As Double
 
 ' RécupDécli is in radians; AngDéclimètre2 is the same angle in degrees.
-AngDéclimètre2 = RécupDécli * 57.29577951308238 'en degrés
+AngDéclimètre2 = RécupDécli * JP_RDD 'en degrés
 
 angleDécli = RécupDécli         'en rad
 
 Phi = Math.Abs(RécupLat)             'rad latitude positive dan l'hémisphère Sud,valeur absolue de la latitude
 
 ' The factor equals π/200, so 100 gives π/2.
-DécliSol = JP_JUIN * 0.01570796326794895                 'radians Déclimètre au sol
+DécliSol = JP_JUIN * JP_GR                 'radians Déclimètre au sol
 
 '---------------------------------------------------------------------
 'azimuth au SOL des soleils couchants DEBUT et FIN de Jour d'ETE
@@ -905,7 +905,7 @@ DécliSol = JP_JUIN * 0.01570796326794895                 'radians Déclimètre 
 '---------------------------------------------------------------------
 Angle = Math.Asin(Math.Sin(Phi + DécliSol) - (Math.Cos(Phi + DécliSol) * Math.Tan(Phi)))   'angle y0=flèche planté SMG de L'ombre (référence x0=hauteur du style)
 ' Math.Asin returns NaN when its argument is outside -1 to 1, and the NaN passes on into Angle.
-Angle = Angle * 57.29577951308238 + 1           '+1degré pour l'angle azimut picot d'ombre       
+Angle = Angle * JP_RDD + 1           '+1degré pour l'angle azimut picot d'ombre       
 Angle = 90 + Angle          'passage à l'azimuth
 
 '---------------------------------------------------------------------
@@ -939,8 +939,8 @@ X10 = (XmaxPlage + 0.01) - xSd
     If X10 > DstDroite Then X10 = DstDroite
 
     ' The bound is the angle seen from distance Sd. For example, X09 = -Sd gives -45°.
-    aG = Math.Atan(X09 / Sd) * 57.29577951308238    'borne gauche
-    aD = Math.Atan(X10 / Sd) * 57.29577951308238    'borne droite
+    aG = Math.Atan(X09 / Sd) * JP_RDD    'borne gauche
+    aD = Math.Atan(X10 / Sd) * JP_RDD    'borne droite
 
 'Angles Azimut
 
@@ -974,8 +974,8 @@ X14 = (XmaxPlage2 + 0.01) - xSd
     If X13 < (-DstGauche) Then X13 = -DstGauche 'limite la distance en dehors de la table
     If X14 > DstDroite Then X14 = DstDroite
 
-    aG2 = Math.Atan(X13 / Sd) * 57.29577951308238    'borne gauche
-    aD2 = Math.Atan(X14 / Sd) * 57.29577951308238    'borne droite
+    aG2 = Math.Atan(X13 / Sd) * JP_RDD    'borne gauche
+    aD2 = Math.Atan(X14 / Sd) * JP_RDD    'borne droite
 
 ' For the west range the azimuth is taken from 360. For example, a declination of 10° and aG2 =
 ' 30° give 320.

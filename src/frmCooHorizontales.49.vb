@@ -50,9 +50,9 @@ Partial Public Class frmCooHorizontales
             TDAzi(j, 1).Titre = lStAzi & sS
             ' 0.0174532925 is π/180. When angleDécli equals the azimut in radians, x = 0 and Coté
             ' = -Sd.
-            PDT = -(Math.Tan(angleDécli - (Angle * 0.017453292519943278)) * Sd)
+            PDT = -(Math.Tan(angleDécli - (Angle * JP_DDR)) * Sd)
 
-            scs = -(Sd / Math.Cos(angleDécli - (Angle * 0.017453292519943278)))
+            scs = -(Sd / Math.Cos(angleDécli - (Angle * JP_DDR)))
             TBAzi(j, 3).Coté = scs
             TBAzi(j, 4).CooX = CSng(PDT)
 
@@ -98,8 +98,8 @@ Partial Public Class frmCooHorizontales
             TBAzi(j, 1).Azi = lStAzi & czN
             TDAzi(j, 1).Titre = lStAzi & sS
             ' No minus sign here, unlike the left range, so x grows the opposite way.
-            PDT = Math.Tan(angleDécli - (Angle * 0.017453292519943278)) * Sd
-            scs = -(Sd / Math.Cos(angleDécli - (Angle * 0.017453292519943278)))
+            PDT = Math.Tan(angleDécli - (Angle * JP_DDR)) * Sd
+            scs = -(Sd / Math.Cos(angleDécli - (Angle * JP_DDR)))
             TBAzi(j, 3).Coté = scs
             TBAzi(j, 4).CooX = CSng(PDT)
             TBAzi(j, 2).AziX = "x= " & Format(PDT, "#0.0000")
@@ -131,7 +131,7 @@ Partial Public Class frmCooHorizontales
 
                 ' CooY = Coté·tan(altitude). For example, Coté = -10 at 45° gives -10. In centre
                 ' mode, Dlty is added on top.
-                PDT = TBAzi(j, 3).Coté * (-Math.Tan((Q2 - 3) * 0.017453292519943278))
+                PDT = TBAzi(j, 3).Coté * (-Math.Tan((Q2 - 3) * JP_DDR))
                 If optXYCentre.Checked = True Then
                     PDT = PDT - Dlty
                 End If

@@ -519,8 +519,8 @@ Partial Public Class frmCooHorizontales
         CourbesENVELOPPESinac()
 
         Dim decG As Double
-        ' 57.29577951308238 is 180/π, so decG is the declination in degrees.
-        decG = Module1.RécupDécli * 57.29577951308238
+        ' JP_RDD is 180/π, so decG is the declination in degrees.
+        decG = Module1.RécupDécli * JP_RDD
         angleDécli = -(Module1.RécupDécli)
 
         DistBD = Module1.LargeurTable - DistBG
@@ -542,22 +542,22 @@ Partial Public Class frmCooHorizontales
         If XmaxPlagerestreint >= DstDroite Then XmaxPlagerestreint = DstDroite
 
         'angle gauche
-        aG = Math.Atan(XminPlagerestreint / StyleDroitinac) * 57.29577951308238
+        aG = Math.Atan(XminPlagerestreint / StyleDroitinac) * JP_RDD
 
         'angle Droite
-        aD = Math.Atan(XmaxPlagerestreint / StyleDroitinac) * 57.29577951308238
+        aD = Math.Atan(XmaxPlagerestreint / StyleDroitinac) * JP_RDD
 
         'PHI : LATITUDE EN RADIANS
         Phi = Math.Abs(Module1.RécupLat)
 
         'DECLI_SOLEIL AU SOLSTICE D'ÉTÉ EN RADIANS
-        DécliSol = Module1.JP_JUIN * 0.01570796326794895
+        DécliSol = Module1.JP_JUIN * JP_GR
 
         'ANGLE AU SOLSTICE D'ÉTÉ AS A FOR LATITUDE ASCENSION RIGHT ASCENSION
         Module1.Angle = Math.Asin(Math.Sin(Phi + DécliSol) - (Math.Cos(Phi + DécliSol) * Math.Tan(Phi)))
 
         ' angle convertion en degrés et arrondi
-        Module1.Angle = (Module1.Angle * 57.29577951308238) + 1
+        Module1.Angle = (Module1.Angle * JP_RDD) + 1
 
         Module1.Angle = 90 + Module1.Angle
 
@@ -631,8 +631,8 @@ Partial Public Class frmCooHorizontales
 
             'STYLE DROIT
             'DISTANCE AUX ÉQUINOXES SUR ABSCISSES x= tan_a(angle)
-            fractÉquinoxe = -(Math.Tan((Angle * 0.017453292519943278) + angleDécli)) * StyleDroitinac
-            TBAzi(I, 3).Coté = StyleDroitinac / (Math.Cos((Angle * 0.017453292519943278) + angleDécli)) 'NOM = HypothénuseStyleDroitinac
+            fractÉquinoxe = -(Math.Tan((Angle * JP_DDR) + angleDécli)) * StyleDroitinac
+            TBAzi(I, 3).Coté = StyleDroitinac / (Math.Cos((Angle * JP_DDR) + angleDécli)) 'NOM = HypothénuseStyleDroitinac
             'TABLEAU DES AZIMUTS EN X
             TBAzi(I, 4).CooX = fractÉquinoxe
 
@@ -674,7 +674,7 @@ Partial Public Class frmCooHorizontales
             For I = 1 To NColAzi
                 ' N = NPAs + 2, so row N holds the point at (N - 3) degrees: row 3 is always 0,
                 ' row 4 is -Coté × tan 1°.
-                xTAG = TBAzi(I, 3).Coté * -Math.Tan((N - 3) * 0.017453292519943278)
+                xTAG = TBAzi(I, 3).Coté * -Math.Tan((N - 3) * JP_DDR)
                 TBAzi(I, N).CooY = xTAG
                 TBAzi(I, N).AziY = Format(xTAG, "#0.0000")
                 If (TBAzi(I, 1).Azi = Nothing) Then TBAzi(I, N).AziY = "     --     "

@@ -57,8 +57,8 @@ Partial Public Class frmCooHorizontales
             TBHt(1, j).Azi = azi & CoAzi
             TBHt(1, j).Aa = Angle
             'Azimuts Est : Calcul des Abscisses. angleDécli < 0
-            LtRep = -(Math.Tan((angleDécli) - Angle * 0.017453292519943278) * Sd)
-            TBHt(1, j).Coté = -(Sd / Math.Cos(angleDécli - Angle * 0.017453292519943278))
+            LtRep = -(Math.Tan((angleDécli) - Angle * JP_DDR) * Sd)
+            TBHt(1, j).Coté = -(Sd / Math.Cos(angleDécli - Angle * JP_DDR))
             TBHt(1, j).CooX = LtRep
             TBHt(1, j).HtX = Format(LtRep, "#0.0000")
             ' A point left of the left table edge is cleared. Because Azi is set to Nothing, every
@@ -82,8 +82,8 @@ Partial Public Class frmCooHorizontales
             TBHt(1, j).Aa = Angle
             ' This uses the opposite sign to the first range, so west azimuths are placed on the
             ' other side of the style foot.
-            LtRep = Math.Tan((angleDécli) - Angle * 0.017453292519943278) * Sd
-            TBHt(1, j).Coté = -(Sd / Math.Cos(angleDécli - Angle * 0.017453292519943278))
+            LtRep = Math.Tan((angleDécli) - Angle * JP_DDR) * Sd
+            TBHt(1, j).Coté = -(Sd / Math.Cos(angleDécli - Angle * JP_DDR))
             TBHt(1, j).CooX = LtRep
             TBHt(1, j).HtX = Format(LtRep, "#0.0000")
             ' A point right of the right edge is cleared in the same way.
@@ -102,7 +102,7 @@ Partial Public Class frmCooHorizontales
                 ' Row i is the height (i - 1) * 10°, counted by k from 0. At 0° the tangent is 0,
                 ' so every point of row 1 lies on the horizontal through the style foot. A column
                 ' cleared with Coté = 0 gives 0 in every row.
-                HtRep = TBHt(1, j).Coté * -Math.Tan((k * 10) * 0.017453292519943278)
+                HtRep = TBHt(1, j).Coté * -Math.Tan((k * 10) * JP_DDR)
                 'Effacer gnomon, si Hauteur < DistBasTab
                 If optXYCentre.Checked = True Then HtRep = HtRep - Dlty
                 TBHt(i, j).CooY = -HtRep
@@ -121,7 +121,7 @@ Partial Public Class frmCooHorizontales
             TBHt(i, j).HtX = Chr(32) & Chr(32) & Chr(32) & Chr(42) & Chr(42) & Chr(42) & Chr(32) & Chr(32) & Chr(32)
             TBHt(i, j).HtY = Chr(32) & Chr(32) & Chr(32) & Chr(42) & Chr(42) & Chr(42) & Chr(32) & Chr(32) & Chr(32)
             For j = j + 1 To upTBHt
-                HtRep = TBHt(1, j).Coté * -Math.Tan((k * 10) * 0.017453292519943278)
+                HtRep = TBHt(1, j).Coté * -Math.Tan((k * 10) * JP_DDR)
                 If optXYCentre.Checked = True Then HtRep = HtRep - Dlty
                 TBHt(i, j).CooY = -HtRep
                 Lim = Lim + HtRep
@@ -476,7 +476,7 @@ Partial Public Class frmCooHorizontales
         Dim l As Single
 
         'Calcul de la Latitude en degrès
-        LatArDg = Math.Abs(Latitude) * 57.29577951308238
+        LatArDg = Math.Abs(Latitude) * JP_RDD
         ' These are the three circle diameters, in units of uTCx.
         rdc1 = uTCx * 2 : rdc2 = uTCx * 4 : rdc3 = uTCx * 5
 

@@ -107,7 +107,7 @@ Partial Public Class frmCooHorizontales
         'Recherche de l'intersection du Soleil et du BD avec l'angle d'inclinaison phi du style
         'Egalite de : y=x(tan Phi)^-1      avec      x=(ytan Phi)^-1 .....à résoudre pour Récup=phi
         Phi = Abs(RécupLat)
-        DécliSol = JP_JUIN * 0.01570796326794895
+        DécliSol = JP_JUIN * JP_GR
         ' Asin returns NaN if its argument leaves [-1, 1].
         Angle = Asin(Sin(Phi + DécliSol) - Cos(Phi + DécliSol) * Tan(Phi))
         Angle = Angle * JP_RDD + 1 '----10/5/25

@@ -51,8 +51,8 @@ Partial Public Class frmCooHorizontales
             End If
 
             ' Example: with angle 0 and angleDécli 0, X1 is 0 and Coté equals StyleDroitinac.
-            X1 = -(Math.Tan([Angle] * 0.017453292519943278 + angleDécli) * StyleDroitinac)
-            TBHt(1, I).Coté = StyleDroitinac / Math.Cos([Angle] * 0.017453292519943278 + angleDécli)
+            X1 = -(Math.Tan([Angle] * JP_DDR + angleDécli) * StyleDroitinac)
+            TBHt(1, I).Coté = StyleDroitinac / Math.Cos([Angle] * JP_DDR + angleDécli)
             TBHt(1, I).CooX = X1
             TBHt(1, I).HtX = Format(X1, "#0.0000")
 
@@ -71,7 +71,7 @@ Partial Public Class frmCooHorizontales
         For I = 1 To NColHaut
             For J = 0 To upTBHt
                 ' Col starts at 0, so row 1 is the 0° altitude line and its Y is always 0.
-                Y1 = TBHt(1, J).Coté * -Math.Tan(Col * 10 * 0.017453292519943278)
+                Y1 = TBHt(1, J).Coté * -Math.Tan(Col * 10 * JP_DDR)
                 TBHt(I, J).CooY = Y1
                 TBHt(I, J).HtY = Format(Y1, "#0.0000")
 
@@ -560,7 +560,7 @@ Sui2:
 
         CourbesENVELOPPESinac()
 
-        Dim Décli As Double = RécupDécli * 57.29577951308238
+        Dim Décli As Double = RécupDécli * JP_RDD
         angleDécli = RécupDécli
 
         ' Xmin and Xmax are clamped 0.01 inside the table edges and measured from XSdC.
@@ -573,13 +573,13 @@ Sui2:
         If Xmax > DstDroite Then Xmax = DstDroite
 
         ' Example: Xmin = -StyleDroitinac gives aG = -45°.
-        aG = Math.Atan(Xmin / StyleDroitinac) * 57.29577951308238
-        aD = Math.Atan(Xmax / StyleDroitinac) * 57.29577951308238
+        aG = Math.Atan(Xmin / StyleDroitinac) * JP_RDD
+        aD = Math.Atan(Xmax / StyleDroitinac) * JP_RDD
 
         Phi = Math.Abs(RécupLat)
-        DécliSol = JP_JUIN * 0.01570796326794895
+        DécliSol = JP_JUIN * JP_GR
         [Angle] = Math.Asin(Math.Sin(Phi + DécliSol) - Math.Cos(Phi + DécliSol) * Math.Tan(Phi))
-        [Angle] = [Angle] * 57.29577951308238 + 1
+        [Angle] = [Angle] * JP_RDD + 1
         [Angle] = 90 + [Angle]
         AzDbis = Math.Round([Angle])
 
@@ -633,8 +633,8 @@ Sui2:
 
             ' Compared with the other case, the declination and the sign are both reversed. Every
             ' column is labelled west.
-            X1 = Math.Tan([Angle] * 0.017453292519943278 - angleDécli) * StyleDroitinac
-            TBAzi(J, 3).Coté = StyleDroitinac / Math.Cos([Angle] * 0.017453292519943278 - angleDécli)
+            X1 = Math.Tan([Angle] * JP_DDR - angleDécli) * StyleDroitinac
+            TBAzi(J, 3).Coté = StyleDroitinac / Math.Cos([Angle] * JP_DDR - angleDécli)
 
             TBAzi(J, 4).CooX = X1
             TBAzi(J, 2).AziX = "x= " & Format(X1, "#0.0000")
@@ -660,7 +660,7 @@ Sui2:
             TBAzi(1, I).Aa = I
             For J = 1 To NColAzi
                 ' For a blanked azimuth, Coté is 0, so Y1 is 0 unless the Dlty shift applies.
-                Y1 = TBAzi(J, 3).Coté * -Math.Tan((COL - 3) * 0.017453292519943278)
+                Y1 = TBAzi(J, 3).Coté * -Math.Tan((COL - 3) * JP_DDR)
                 If optXYCentre.Checked = True Then
                     Y1 -= Dlty
                 End If

@@ -419,7 +419,7 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
         '=============================================================================
         If flagHeuresTemporaires = True Then   'cochée
             ' dessine d'abord les lignes sauf pour les cadrans horaires de Nuremberg, Constantinople et Pise (Lat > 58 degrés)
-            If RécupLat * 57.29577951308238 <= 58 Then
+            If RécupLat * JP_RDD <= 58 Then
                 ' Up to 58 degrees of latitude, each of the 13 temporal lines is a single straight
                 ' segment. It runs from the start of column 0 to the end of column 1.
                 For i = 0 To 12
@@ -440,7 +440,7 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                 Next i
             End If   'fin des cadrans horaires pour Constantinople, Padoue et Pise
             'si RécupLat dessine les heures temporaires Cadran normal
-            If RécupLat * 57.29577951308238 > 58 Then
+            If RécupLat * JP_RDD > 58 Then
                 If flagMatinSoir = False Then   'dessine d'abord le matin
                     For i = 0 To 12
                         For j = 1 To 188 Step 1  'dessine d'abord le matin

@@ -976,7 +976,7 @@ Partial Public Class frmDessiner
 
         ''''''''''''''' TEMPORAIRES
         If flagHeuresTemporaires = True Then
-            If RécupLat * 57.29577951308238 <= 58 Then
+            If RécupLat * JP_RDD <= 58 Then
                 For m = 0 To upTabTempo
 
                     px = TabTempo(m).x1
@@ -1006,7 +1006,7 @@ Partial Public Class frmDessiner
 
             End If
 
-            If RécupLat * 57.29577951308238 > 58 Then
+            If RécupLat * JP_RDD > 58 Then
 
                 If flagSud Then     ' heures sud
                     For i = 0 To 12

@@ -182,8 +182,8 @@ Partial Public Class frmDessiner
                     ' about 0 and sin(−π/2) is −1. For example, with A4 = 10 the model point (2,
                     ' 3) gives cX = 20 and cY1 = −30, so ptX = 30 and ptY = 20 before the offsets.
                     ' The cosine terms leave only a tiny rounding residue.
-                    ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                    ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                    ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                    ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                     'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                     ptX1 = ptX1 + offsetX
                     ptY1 = ptY1 + offsetY
@@ -193,8 +193,8 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX2 = ptX2 * A4
                     cY2 = ptY2 * -A4
-                    ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                    ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                    ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                    ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                     'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                     ptX2 = ptX2 + offsetX
                     ptY2 = ptY2 + offsetY
@@ -211,8 +211,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX1 = ptX1 * A4
                 cY1 = ptY1 * -A4
-                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX1 = ptX1 + offsetX
                 ptY1 = ptY1 + offsetY
@@ -222,8 +222,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX2 = ptX2 * A4
                 cY2 = ptY2 * -A4
-                ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX2 = ptX2 + offsetX
                 ptY2 = ptY2 + offsetY
@@ -236,8 +236,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX2 = ptX2 * A4
                 cY2 = ptY2 * -A4
-                ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX2 = ptX2 + offsetX
                 ptY2 = ptY2 + offsetY
@@ -257,8 +257,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX1 = ptX1 * A4
                             cY1 = ptY1 * -A4
-                            ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                            ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                            ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                            ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX1 = ptX1 + offsetX
                             ptY1 = ptY1 + offsetY
@@ -270,7 +270,7 @@ Partial Public Class frmDessiner
                             nbt = DcliXY(h, 1).R * A4
                             nbheures = DcliXY(h, 1).R * A4
                             'Flip et Rotation - 90°
-                            nbt = nbt * Cos(-1.570796326794895) + nbheures * Sin(-1.570796326794895)
+                            nbt = nbt * Cos(-JP_90) + nbheures * Sin(-JP_90)
                             nbheures = nbheures
                             Dim Rect As New RectangleF(ptX1, ptY1, nbt, nbheures)
                             ' A black outline is drawn whenever any of the temporary, Babylonian
@@ -323,15 +323,15 @@ Partial Public Class frmDessiner
                             ptY1 = DcliXY(h, k).Y + cY
                             cX1 = ptX1 * A4
                             cY1 = ptY1 * -A4
-                            ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                            ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                            ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                            ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX1 = ptX1 + offsetX
                             ptY1 = ptY1 + offsetY
                             nbt = DcliXY(h, 1).R * A4
                             nbheures = DcliXY(h, 1).R * A4
                             'Flip et Rotation - 90°
-                            nbt = nbt * Cos(-1.570796326794895) + nbheures * Sin(-1.570796326794895)
+                            nbt = nbt * Cos(-JP_90) + nbheures * Sin(-JP_90)
                             nbheures = nbheures
                             Dim Rect As New RectangleF(ptX1, ptY1, nbt, nbheures)
                             If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
@@ -383,8 +383,8 @@ Partial Public Class frmDessiner
                         ptY1 = TA(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -392,8 +392,8 @@ Partial Public Class frmDessiner
                         ptY2 = TA(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -415,8 +415,8 @@ Partial Public Class frmDessiner
                         ptY1 = TB(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -424,8 +424,8 @@ Partial Public Class frmDessiner
                         ptY2 = TB(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -447,8 +447,8 @@ Partial Public Class frmDessiner
                         ptY1 = TC(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -456,8 +456,8 @@ Partial Public Class frmDessiner
                         ptY2 = TC(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -479,8 +479,8 @@ Partial Public Class frmDessiner
                         ptY1 = TD(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -488,8 +488,8 @@ Partial Public Class frmDessiner
                         ptY2 = TD(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -511,8 +511,8 @@ Partial Public Class frmDessiner
                         ptY1 = TE(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -520,8 +520,8 @@ Partial Public Class frmDessiner
                         ptY2 = TE(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -543,8 +543,8 @@ Partial Public Class frmDessiner
                         ptY1 = TF(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -552,8 +552,8 @@ Partial Public Class frmDessiner
                         ptY2 = TF(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -575,8 +575,8 @@ Partial Public Class frmDessiner
                         ptY1 = TG(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -584,8 +584,8 @@ Partial Public Class frmDessiner
                         ptY2 = TG(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -615,8 +615,8 @@ Partial Public Class frmDessiner
                         ptY1 = TA(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -624,8 +624,8 @@ Partial Public Class frmDessiner
                         ptY2 = TA(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -647,8 +647,8 @@ Partial Public Class frmDessiner
                         ptY1 = TB(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -656,8 +656,8 @@ Partial Public Class frmDessiner
                         ptY2 = TB(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -679,8 +679,8 @@ Partial Public Class frmDessiner
                         ptY1 = TC(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -688,8 +688,8 @@ Partial Public Class frmDessiner
                         ptY2 = TC(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -711,8 +711,8 @@ Partial Public Class frmDessiner
                         ptY1 = TD(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -720,8 +720,8 @@ Partial Public Class frmDessiner
                         ptY2 = TD(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -743,8 +743,8 @@ Partial Public Class frmDessiner
                         ptY1 = TE(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -752,8 +752,8 @@ Partial Public Class frmDessiner
                         ptY2 = TE(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -775,8 +775,8 @@ Partial Public Class frmDessiner
                         ptY1 = TF(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -784,8 +784,8 @@ Partial Public Class frmDessiner
                         ptY2 = TF(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -807,8 +807,8 @@ Partial Public Class frmDessiner
                         ptY1 = TG(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -816,8 +816,8 @@ Partial Public Class frmDessiner
                         ptY2 = TG(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -842,8 +842,8 @@ Partial Public Class frmDessiner
                         ptY1 = TA2(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -851,8 +851,8 @@ Partial Public Class frmDessiner
                         ptY2 = TA2(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -874,8 +874,8 @@ Partial Public Class frmDessiner
                         ptY1 = TB2(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -883,8 +883,8 @@ Partial Public Class frmDessiner
                         ptY2 = TB2(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -906,8 +906,8 @@ Partial Public Class frmDessiner
                         ptY1 = TC2(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -915,8 +915,8 @@ Partial Public Class frmDessiner
                         ptY2 = TC2(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -938,8 +938,8 @@ Partial Public Class frmDessiner
                         ptY1 = TD2(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -947,8 +947,8 @@ Partial Public Class frmDessiner
                         ptY2 = TD2(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -970,8 +970,8 @@ Partial Public Class frmDessiner
                         ptY1 = TE2(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -979,8 +979,8 @@ Partial Public Class frmDessiner
                         ptY2 = TE2(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -1002,8 +1002,8 @@ Partial Public Class frmDessiner
                         ptY1 = TF2(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -1011,8 +1011,8 @@ Partial Public Class frmDessiner
                         ptY2 = TF2(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -1034,8 +1034,8 @@ Partial Public Class frmDessiner
                         ptY1 = TG2(h - 1).Y + cY
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         Dim pt1 As New PointF(ptX1, ptY1)
@@ -1043,8 +1043,8 @@ Partial Public Class frmDessiner
                         ptY2 = TG2(h).Y + cY
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
                         Dim pt2 As New PointF(ptX2, ptY2)
@@ -1076,8 +1076,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX1 = ptX1 * A4
                 cY1 = ptY1 * -A4
-                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX1 = ptX1 + offsetX
                 ptY1 = ptY1 + offsetY
@@ -1087,8 +1087,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX2 = ptX2 * A4
                 cY2 = ptY2 * -A4
-                ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX2 = ptX2 + offsetX
                 ptY2 = ptY2 + offsetY
@@ -1101,8 +1101,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX2 = ptX2 * A4
                 cY2 = ptY2 * -A4
-                ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX2 = ptX2 + offsetX
                 ptY2 = ptY2 + offsetY
@@ -1115,10 +1115,10 @@ Partial Public Class frmDessiner
         'Heures temporaires
         If flagHeuresTemporaires = True Then
             'Cas par exemple de Genève ou Strasbourg.
-            If RécupLat * 57.29577951308238 <= 58 Then
+            If RécupLat * JP_RDD <= 58 Then
                 'On boucle seulement pour les NH au solstice d'été
                 For h = 0 To 12
-                    ' RécupLat is in radians, and 57.29577951308238 is 180/π. Up to 58° of
+                    ' RécupLat is in radians, and JP_RDD is 180/π. Up to 58° of
                     ' latitude (for example 0.8 rad ≈ 45.8°), each of the 13 temporary hours is
                     ' one straight segment from column 0 (x1, y1) to column 1 (x2, y2). Exactly
                     ' 58° still falls in this branch.
@@ -1127,8 +1127,8 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX1 = ptX1 * A4
                     cY1 = ptY1 * -A4
-                    ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                    ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                    ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                    ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                     'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                     ptX1 = ptX1 + offsetX
                     ptY1 = ptY1 + offsetY
@@ -1138,8 +1138,8 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX2 = ptX2 * A4
                     cY2 = ptY2 * -A4
-                    ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                    ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                    ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                    ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                     'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                     ptX2 = ptX2 + offsetX
                     ptY2 = ptY2 + offsetY
@@ -1154,8 +1154,8 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX1 = ptX1 * A4
                     cY1 = ptY1 * -A4
-                    ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                    ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                    ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                    ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                     'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                     ptX1 = ptX1 + offsetX
                     ptY1 = ptY1 + offsetY
@@ -1164,7 +1164,7 @@ Partial Public Class frmDessiner
             End If
 
             'Tous les autres cas
-            If RécupLat * 57.29577951308238 > 58 Then
+            If RécupLat * JP_RDD > 58 Then
                 'Cas pour le 21 mai, la veille du solstice d'été ou le jour suivant
                 'Pour toutes les boucles on balaie les 13 solstices (-5 à 7)
                 If flagMatinSoir = False Then
@@ -1184,8 +1184,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX1 = ptX1 * A4
                             cY1 = ptY1 * -A4
-                            ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                            ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                            ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                            ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                             ptX1 = ptX1 + offsetX
                             ptY1 = ptY1 + offsetY
                             Dim pt1 As New PointF(ptX1, ptY1)
@@ -1194,8 +1194,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX2 = ptX2 * A4
                             cY2 = ptY2 * -A4
-                            ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                            ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                            ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                            ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX2 = ptX2 + offsetX
                             ptY2 = ptY2 + offsetY
@@ -1221,8 +1221,8 @@ Partial Public Class frmDessiner
                                 'Flip et Rotation -90°:
                                 cX1 = ptX1 * A4
                                 cY1 = ptY1 * -A4
-                                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                                 ptX1 = ptX1 + offsetX
                                 ptY1 = ptY1 + offsetY
                                 Dim pt1 As New PointF(ptX1, ptY1)
@@ -1231,8 +1231,8 @@ Partial Public Class frmDessiner
                                 'Flip et Rotation -90°:
                                 cX2 = ptX2 * A4
                                 cY2 = ptY2 * -A4
-                                ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                                ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                                ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                                ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                                 ptX2 = ptX2 + offsetX
                                 ptY2 = ptY2 + offsetY
@@ -1257,8 +1257,8 @@ Partial Public Class frmDessiner
                                 'Flip et Rotation -90°:
                                 cX1 = ptX1 * A4
                                 cY1 = ptY1 * -A4
-                                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                                 ptX1 = ptX1 + offsetX
                                 ptY1 = ptY1 + offsetY
                                 Dim pt1 As New PointF(ptX1, ptY1)
@@ -1267,8 +1267,8 @@ Partial Public Class frmDessiner
                                 'Flip et Rotation -90°:
                                 cX2 = ptX2 * A4
                                 cY2 = ptY2 * -A4
-                                ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                                ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                                ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                                ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                                 ptX2 = ptX2 + offsetX
                                 ptY2 = ptY2 + offsetY
@@ -1288,8 +1288,8 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX1 = ptX1 * A4
                     cY1 = ptY1 * -A4
-                    ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                    ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                    ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                    ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                     'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                     ptX1 = ptX1 + offsetX
                     ptY1 = ptY1 + offsetY
@@ -1304,8 +1304,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX1 = ptX1 * A4
                             cY1 = ptY1 * -A4
-                            ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                            ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                            ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                            ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX1 = ptX1 + offsetX
                             ptY1 = ptY1 + offsetY
@@ -1326,8 +1326,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX1 = ptX1 * A4
                 cY1 = ptY1 * -A4
-                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX1 = ptX1 + offsetX
                 ptY1 = ptY1 + offsetY
@@ -1337,8 +1337,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX2 = ptX2 * A4
                 cY2 = ptY2 * -A4
-                ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX2 = ptX2 + offsetX
                 ptY2 = ptY2 + offsetY
@@ -1352,8 +1352,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX1 = ptX1 * A4
                 cY1 = ptY1 * -A4
-                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX1 = ptX1 + offsetX
                 ptY1 = ptY1 + offsetY
@@ -1371,8 +1371,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX1 = ptX1 * A4
                 cY1 = ptY1 * -A4
-                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX1 = ptX1 + offsetX
                 ptY1 = ptY1 + offsetY
@@ -1382,8 +1382,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX2 = ptX2 * A4
                 cY2 = ptY2 * -A4
-                ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX2 = ptX2 + offsetX
                 ptY2 = ptY2 + offsetY
@@ -1397,8 +1397,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX1 = ptX1 * A4
                 cY1 = ptY1 * -A4
-                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX1 = ptX1 + offsetX
                 ptY1 = ptY1 + offsetY
@@ -1425,8 +1425,8 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX1 = ptX1 * A4
                     cY1 = ptY1 * -A4
-                    ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                    ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                    ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                    ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                     'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                     ptX1 = ptX1 + offsetX
                     ptY1 = ptY1 + offsetY
@@ -1437,8 +1437,8 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX2 = ptX2 * A4
                     cY2 = ptY2 * -A4
-                    ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                    ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                    ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                    ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                     'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                     ptX2 = ptX2 + offsetX
                     ptY2 = ptY2 + offsetY
@@ -1461,8 +1461,8 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX1 = ptX1 * A4
                     cY1 = ptY1 * -A4
-                    ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                    ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                    ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                    ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                     'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                     ptX1 = ptX1 + offsetX
                     ptY1 = ptY1 + offsetY
@@ -1472,8 +1472,8 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX2 = ptX2 * A4
                     cY2 = ptY2 * -A4
-                    ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                    ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                    ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                    ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                     'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                     ptX2 = ptX2 + offsetX
                     ptY2 = ptY2 + offsetY
@@ -1493,8 +1493,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX1 = ptX1 * A4
                 cY1 = ptY1 * -A4
-                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX1 = ptX1 + offsetX
                 ptY1 = ptY1 + offsetY
@@ -1504,8 +1504,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX2 = ptX2 * A4
                 cY2 = ptY2 * -A4
-                ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX2 = ptX2 + offsetX
                 ptY2 = ptY2 + offsetY
@@ -1518,8 +1518,8 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX1 = ptX1 * A4
                     cY1 = ptY1 * -A4
-                    ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                    ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                    ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                    ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                     'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                     ptX1 = ptX1 + offsetX
                     ptY1 = ptY1 + offsetY
@@ -1529,8 +1529,8 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX2 = ptX2 * A4
                     cY2 = ptY2 * -A4
-                    ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                    ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                    ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                    ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                     'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                     ptX2 = ptX2 + offsetX
                     ptY2 = ptY2 + offsetY
@@ -1548,8 +1548,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX1 = ptX1 * A4
                 cY1 = ptY1 * -A4
-                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX1 = ptX1 + offsetX
                 ptY1 = ptY1 + offsetY
@@ -1559,8 +1559,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX2 = ptX2 * A4
                 cY2 = ptY2 * -A4
-                ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX2 = ptX2 + offsetX
                 ptY2 = ptY2 + offsetY
@@ -1573,8 +1573,8 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX1 = ptX1 * A4
                     cY1 = ptY1 * -A4
-                    ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                    ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                    ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                    ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                     'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                     ptX1 = ptX1 + offsetX
                     ptY1 = ptY1 + offsetY
@@ -1584,8 +1584,8 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX2 = ptX2 * A4
                     cY2 = ptY2 * -A4
-                    ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                    ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                    ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                    ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                     'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                     ptX2 = ptX2 + offsetX
                     ptY2 = ptY2 + offsetY
@@ -1604,8 +1604,8 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX1 = ptX1 * A4
                     cY1 = ptY1 * -A4
-                    ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                    ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                    ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                    ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                     ptX1 = ptX1 + offsetX
                     ptY1 = ptY1 + offsetY
                     g.DrawString(DCMéri(h).D, New Font("Arial", 8), Brushes.Gray, New PointF(ptX1 - interligne, ptY1 - interligne), Ecr)
@@ -1616,8 +1616,8 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX1 = ptX1 * A4
                     cY1 = ptY1 * -A4
-                    ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                    ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                    ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                    ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                     ptX1 = ptX1 + offsetX
                     ptY1 = ptY1 + offsetY
                     g.DrawString(DCMéri(h).D, New Font("Arial", 8), Brushes.Gray, New PointF(ptX1 - interligne, ptY1), Ecr)
@@ -1627,15 +1627,15 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX1 = ptX1 * A4
                 cY1 = ptY1 * -A4
-                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                 ptX1 = ptX1 + offsetX
                 ptY1 = ptY1 + offsetY
                 ' Same rectangle rule as the distance circles: about −R × A4 wide and R × A4 high.
                 nbt = DCMéri(h).R * A4
                 nbheures = DCMéri(h).R * A4
                 'Flip et Rotation - 90°
-                nbt = nbt * Cos(-1.570796326794895) + nbheures * Sin(-1.570796326794895)
+                nbt = nbt * Cos(-JP_90) + nbheures * Sin(-JP_90)
                 nbheures = nbheures
                 Dim Rect As New RectangleF(ptX1, ptY1, nbt, nbheures)
                 g.DrawEllipse(Noir10, Rect)
@@ -1656,8 +1656,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX1 = ptX1 * A4
                 cY1 = ptY1 * -A4
-                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX1 = ptX1 + offsetX
                 ptY1 = ptY1 + offsetY
@@ -1668,8 +1668,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX2 = ptX2 * A4
                 cY2 = ptY2 * -A4
-                ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX2 = ptX2 + offsetX
                 ptY2 = ptY2 + offsetY
@@ -1700,8 +1700,8 @@ Partial Public Class frmDessiner
                         'Flip et Rotation -90°:
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
@@ -1711,8 +1711,8 @@ Partial Public Class frmDessiner
                         'Flip et Rotation -90°:
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
@@ -1731,8 +1731,8 @@ Partial Public Class frmDessiner
                         'Flip et Rotation -90°:
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
@@ -1742,8 +1742,8 @@ Partial Public Class frmDessiner
                         'Flip et Rotation -90°:
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
@@ -1759,14 +1759,14 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX1 = ptX1 * A4
                     cY1 = ptY1 * -A4
-                    ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                    ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                    ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                    ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                     ptX1 = ptX1 + offsetX
                     ptY1 = ptY1 + offsetY
                     nbt = DCHlegHP(h).R * A4
                     nbheures = DCHlegHP(h).R * A4
                     'Flip et Rotation - 90°
-                    nbt = nbt * Cos(-1.570796326794895) + nbheures * Sin(-1.570796326794895)
+                    nbt = nbt * Cos(-JP_90) + nbheures * Sin(-JP_90)
                     nbheures = nbheures
                     Dim Rect As New RectangleF(ptX1, ptY1, nbt, nbheures)
                     g.DrawEllipse(Noir10, Rect)
@@ -1777,14 +1777,14 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX1 = ptX1 * A4
                     cY1 = ptY1 * -A4
-                    ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                    ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                    ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                    ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                     ptX1 = ptX1 + offsetX
                     ptY1 = ptY1 + offsetY
                     nbt = DCHlegEA(h).R * A4
                     nbheures = DCHlegEA(h).R * A4
                     'Flip et Rotation - 90°
-                    nbt = nbt * Cos(-1.570796326794895) + nbheures * Sin(-1.570796326794895)
+                    nbt = nbt * Cos(-JP_90) + nbheures * Sin(-JP_90)
                     nbheures = nbheures
                     Dim Rect As New RectangleF(ptX1, ptY1, nbt, nbheures)
                     g.DrawEllipse(Noir10, Rect)
@@ -1805,8 +1805,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX1 = ptX1 * A4
                             cY1 = ptY1 * -A4
-                            ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                            ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                            ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                            ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX1 = ptX1 + offsetX
                             ptY1 = ptY1 + offsetY
@@ -1816,8 +1816,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX2 = ptX2 * A4
                             cY2 = ptY2 * -A4
-                            ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                            ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                            ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                            ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX2 = ptX2 + offsetX
                             ptY2 = ptY2 + offsetY
@@ -1832,14 +1832,14 @@ Partial Public Class frmDessiner
                         'Flip et Rotation -90°:
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         nbt = DCHlegHP(h).R * A4
                         nbheures = DCHlegHP(h).R * A4
                         'Flip et Rotation - 90°
-                        nbt = nbt * Cos(-1.570796326794895) + nbheures * Sin(-1.570796326794895)
+                        nbt = nbt * Cos(-JP_90) + nbheures * Sin(-JP_90)
                         nbheures = nbheures
                         Dim Rect As New RectangleF(ptX1, ptY1, nbt, nbheures)
                         g.DrawEllipse(Noir10, Rect)
@@ -1857,8 +1857,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX1 = ptX1 * A4
                             cY1 = ptY1 * -A4
-                            ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                            ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                            ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                            ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX1 = ptX1 + offsetX
                             ptY1 = ptY1 + offsetY
@@ -1868,8 +1868,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX2 = ptX2 * A4
                             cY2 = ptY2 * -A4
-                            ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                            ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                            ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                            ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX2 = ptX2 + offsetX
                             ptY2 = ptY2 + offsetY
@@ -1884,14 +1884,14 @@ Partial Public Class frmDessiner
                         'Flip et Rotation -90°:
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
                         nbt = DCHlegEA(h).R * A4
                         nbheures = DCHlegEA(h).R * A4
                         'Flip et Rotation - 90°
-                        nbt = nbt * Cos(-1.570796326794895) + nbheures * Sin(-1.570796326794895)
+                        nbt = nbt * Cos(-JP_90) + nbheures * Sin(-JP_90)
                         nbheures = nbheures
                         Dim Rect As New RectangleF(ptX1, ptY1, nbt, nbheures)
                         g.DrawEllipse(Noir10, Rect)
@@ -1911,15 +1911,15 @@ Partial Public Class frmDessiner
                     'Flip et Rotation -90°:
                     cX1 = ptX1 * A4
                     cY1 = ptY1 * -A4
-                    ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                    ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                    ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                    ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                     'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                     ptX1 = ptX1 + offsetX
                     ptY1 = ptY1 + offsetY
                     nbt = DCAni(h, 0).R * A4
                     nbheures = DCAni(h, 0).R * A4
                     'Flip et Rotation - 90°
-                    nbt = nbt * Cos(-1.570796326794895) + nbheures * Sin(-1.570796326794895)
+                    nbt = nbt * Cos(-JP_90) + nbheures * Sin(-JP_90)
                     nbheures = nbheures
                     Dim Rect As New RectangleF(ptX1, ptY1, nbt, nbheures)
                     g.DrawEllipse(CrBlFB05, Rect)
@@ -1947,8 +1947,8 @@ Partial Public Class frmDessiner
                         'Flip et Rotation -90°:
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
@@ -1958,8 +1958,8 @@ Partial Public Class frmDessiner
                         'Flip et Rotation -90°:
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
@@ -1981,8 +1981,8 @@ Partial Public Class frmDessiner
                         'Flip et Rotation -90°:
                         cX1 = ptX1 * A4
                         cY1 = ptY1 * -A4
-                        ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                        ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                        ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                        ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                         'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                         ptX1 = ptX1 + offsetX
                         ptY1 = ptY1 + offsetY
@@ -1992,8 +1992,8 @@ Partial Public Class frmDessiner
                         'Flip et Rotation -90°:
                         cX2 = ptX2 * A4
                         cY2 = ptY2 * -A4
-                        ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                        ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                        ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                        ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                         'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                         ptX2 = ptX2 + offsetX
                         ptY2 = ptY2 + offsetY
@@ -2022,8 +2022,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX1 = ptX1 * A4
                             cY1 = ptY1 * -A4
-                            ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                            ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                            ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                            ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX1 = ptX1 + offsetX
                             ptY1 = ptY1 + offsetY
@@ -2033,8 +2033,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX2 = ptX2 * A4
                             cY2 = ptY2 * -A4
-                            ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                            ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                            ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                            ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX2 = ptX2 + offsetX
                             ptY2 = ptY2 + offsetY
@@ -2055,8 +2055,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX1 = ptX1 * A4
                             cY1 = ptY1 * -A4
-                            ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                            ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                            ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                            ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX1 = ptX1 + offsetX
                             ptY1 = ptY1 + offsetY
@@ -2066,8 +2066,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX2 = ptX2 * A4
                             cY2 = ptY2 * -A4
-                            ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                            ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                            ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                            ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX2 = ptX2 + offsetX
                             ptY2 = ptY2 + offsetY
@@ -2097,8 +2097,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX1 = ptX1 * A4
                             cY1 = ptY1 * -A4
-                            ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                            ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                            ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                            ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX1 = ptX1 + offsetX
                             ptY1 = ptY1 + offsetY
@@ -2108,8 +2108,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX2 = ptX2 * A4
                             cY2 = ptY2 * -A4
-                            ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                            ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                            ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                            ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX2 = ptX2 + offsetX
                             ptY2 = ptY2 + offsetY
@@ -2130,8 +2130,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX1 = ptX1 * A4
                             cY1 = ptY1 * -A4
-                            ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                            ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                            ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                            ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX1 = ptX1 + offsetX
                             ptY1 = ptY1 + offsetY
@@ -2141,8 +2141,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX2 = ptX2 * A4
                             cY2 = ptY2 * -A4
-                            ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                            ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                            ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                            ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX2 = ptX2 + offsetX
                             ptY2 = ptY2 + offsetY
@@ -2173,8 +2173,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX1 = ptX1 * A4
                             cY1 = ptY1 * -A4
-                            ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                            ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                            ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                            ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX1 = ptX1 + offsetX
                             ptY1 = ptY1 + offsetY
@@ -2184,8 +2184,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX2 = ptX2 * A4
                             cY2 = ptY2 * -A4
-                            ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                            ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                            ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                            ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX2 = ptX2 + offsetX
                             ptY2 = ptY2 + offsetY
@@ -2207,8 +2207,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX1 = ptX1 * A4
                             cY1 = ptY1 * -A4
-                            ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                            ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                            ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                            ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX1 = ptX1 + offsetX
                             ptY1 = ptY1 + offsetY
@@ -2218,8 +2218,8 @@ Partial Public Class frmDessiner
                             'Flip et Rotation -90°:
                             cX2 = ptX2 * A4
                             cY2 = ptY2 * -A4
-                            ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                            ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                            ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                            ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                             ptX2 = ptX2 + offsetX
                             ptY2 = ptY2 + offsetY
@@ -2248,8 +2248,8 @@ Partial Public Class frmDessiner
                                 'Flip et Rotation -90°:
                                 cX1 = ptX1 * A4
                                 cY1 = ptY1 * -A4
-                                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                                 ptX1 = ptX1 + offsetX
                                 ptY1 = ptY1 + offsetY
@@ -2259,8 +2259,8 @@ Partial Public Class frmDessiner
                                 'Flip et Rotation -90°:
                                 cX2 = ptX2 * A4
                                 cY2 = ptY2 * -A4
-                                ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                                ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                                ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                                ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                                 ptX2 = ptX2 + offsetX
                                 ptY2 = ptY2 + offsetY
@@ -2281,8 +2281,8 @@ Partial Public Class frmDessiner
                                 'Flip et Rotation -90°:
                                 cX1 = ptX1 * A4
                                 cY1 = ptY1 * -A4
-                                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                                 ptX1 = ptX1 + offsetX
                                 ptY1 = ptY1 + offsetY
@@ -2292,8 +2292,8 @@ Partial Public Class frmDessiner
                                 'Flip et Rotation -90°:
                                 cX2 = ptX2 * A4
                                 cY2 = ptY2 * -A4
-                                ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                                ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                                ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                                ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                                 ptX2 = ptX2 + offsetX
                                 ptY2 = ptY2 + offsetY
@@ -2323,8 +2323,8 @@ Partial Public Class frmDessiner
                                 'Flip et Rotation -90°:
                                 cX1 = ptX1 * A4
                                 cY1 = ptY1 * -A4
-                                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                                 ptX1 = ptX1 + offsetX
                                 ptY1 = ptY1 + offsetY
@@ -2334,8 +2334,8 @@ Partial Public Class frmDessiner
                                 'Flip et Rotation -90°:
                                 cX2 = ptX2 * A4
                                 cY2 = ptY2 * -A4
-                                ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                                ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                                ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                                ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                                 ptX2 = ptX2 + offsetX
                                 ptY2 = ptY2 + offsetY
@@ -2356,8 +2356,8 @@ Partial Public Class frmDessiner
                                 'Flip et Rotation -90°:
                                 cX1 = ptX1 * A4
                                 cY1 = ptY1 * -A4
-                                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                                 ptX1 = ptX1 + offsetX
                                 ptY1 = ptY1 + offsetY
@@ -2367,8 +2367,8 @@ Partial Public Class frmDessiner
                                 'Flip et Rotation -90°:
                                 cX2 = ptX2 * A4
                                 cY2 = ptY2 * -A4
-                                ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                                ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                                ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                                ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                                 ptX2 = ptX2 + offsetX
                                 ptY2 = ptY2 + offsetY
@@ -2392,8 +2392,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX1 = ptX1 * A4
                 cY1 = ptY1 * -A4
-                ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-                ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+                ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+                ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX1 = ptX1 + offsetX
                 ptY1 = ptY1 + offsetY
@@ -2403,8 +2403,8 @@ Partial Public Class frmDessiner
                 'Flip et Rotation -90°:
                 cX2 = ptX2 * A4
                 cY2 = ptY2 * -A4
-                ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-                ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+                ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+                ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
                 'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
                 ptX2 = ptX2 + offsetX
                 ptY2 = ptY2 + offsetY
@@ -2420,8 +2420,8 @@ Partial Public Class frmDessiner
             'Flip et Rotation -90°:
             cX1 = ptX1 * A4
             cY1 = ptY1 * -A4
-            ptX1 = cX1 * Cos(-1.570796326794895) + cY1 * Sin(-1.570796326794895)
-            ptY1 = -cX1 * Sin(-1.570796326794895) + cY1 * Cos(-1.570796326794895)
+            ptX1 = cX1 * Cos(-JP_90) + cY1 * Sin(-JP_90)
+            ptY1 = -cX1 * Sin(-JP_90) + cY1 * Cos(-JP_90)
             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
             ptX1 = ptX1 + offsetX
             ptY1 = ptY1 + offsetY
@@ -2436,8 +2436,8 @@ Partial Public Class frmDessiner
             'Flip et Rotation -90°:
             cX2 = ptX2 * A4
             cY2 = ptY2 * -A4
-            ptX2 = cX2 * Cos(-1.570796326794895) + cY2 * Sin(-1.570796326794895)
-            ptY2 = -cX2 * Sin(-1.570796326794895) + cY2 * Cos(-1.570796326794895)
+            ptX2 = cX2 * Cos(-JP_90) + cY2 * Sin(-JP_90)
+            ptY2 = -cX2 * Sin(-JP_90) + cY2 * Cos(-JP_90)
             'Translation pour centrer sur la dimension du papier et pour ne pas rester collé contre le bord:
             ptX2 = ptX2 + offsetX
             ptY2 = ptY2 + offsetY

@@ -195,15 +195,15 @@ Partial Public Class frmDessiner
                     ' against the turn, so layout Y grows to the right on paper and layout X grows
                     ' downward. Every block below repeats this transform word for word, and all of
                     ' them must change together or the parts stop lining up.
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Dim P1 As System.Drawing.PointF = New PointF(Xp, Yp)
                     X2 = 0 + OffX
                     Y2 = YcadMin + OffY
                     Xr = X2 * A4
                     Yr = Y2 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Dim P2 As System.Drawing.PointF = New PointF(Xp, Yp)
                     Gr.DrawLine(PenMéri, P1, P2)
                 End If
@@ -225,8 +225,8 @@ Partial Public Class frmDessiner
                                 Y1 = DcliXY(d, c).Y + OffY
                                 Xr = X1 * A4
                                 Yr = Y1 * -A4
-                                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
 
                                 ' All seven hour columns of row d share the radius stored in
                                 ' column 1. After the turn, Rx comes out as about -R*A4 while Ry
@@ -234,7 +234,7 @@ Partial Public Class frmDessiner
                                 ' has its corner, not its centre, at the rotated point.
                                 Rx = DcliXY(d, 1).R * A4
                                 Ry = DcliXY(d, 1).R * A4
-                                Rx = CSng(Rx * Math.Cos(-1.570796326794895) + Ry * Math.Sin(-1.570796326794895))
+                                Rx = CSng(Rx * Math.Cos(-JP_90) + Ry * Math.Sin(-JP_90))
                                 Ry = Ry
 
                                 Dim RECT1 As RectangleF = New RectangleF(Xp, Yp, Rx, Ry)
@@ -292,12 +292,12 @@ Partial Public Class frmDessiner
                                 Y1 = DcliXY(d, c).Y + OffY
                                 Xr = X1 * A4
                                 Yr = Y1 * -A4
-                                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
 
                                 Rx = DcliXY(d, 1).R * A4
                                 Ry = DcliXY(d, 1).R * A4
-                                Rx = CSng(Rx * Math.Cos(-1.570796326794895) + Ry * Math.Sin(-1.570796326794895))
+                                Rx = CSng(Rx * Math.Cos(-JP_90) + Ry * Math.Sin(-JP_90))
                                 Ry = Ry
 
                                 If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
@@ -350,16 +350,16 @@ Partial Public Class frmDessiner
                         Y1 = TA(d - 1).Y + OffY
                         Xr = X1 * A4
                         Yr = Y1 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                         Dim P1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                         X2 = TA(d).X + OffX
                         Y2 = TA(d).Y + OffY
                         Xr = X2 * A4
                         Yr = Y2 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                         Dim P2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
@@ -384,16 +384,16 @@ Partial Public Class frmDessiner
                         Y1 = TB(d - 1).Y + OffY
                         Xr = X1 * A4
                         Yr = Y1 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                         Dim P2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                         X2 = TB(d).X + OffX
                         Y2 = TB(d).Y + OffY
                         Xr = X2 * A4
                         Yr = Y2 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                         Dim p3 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
@@ -417,16 +417,16 @@ Partial Public Class frmDessiner
                         Y1 = TC(d - 1).Y + OffY
                         Xr = X1 * A4
                         Yr = Y1 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                         Dim P4 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                         X2 = TC(d).X + OffX
                         Y2 = TC(d).Y + OffY
                         Xr = X2 * A4
                         Yr = Y2 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                         Dim p5 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
@@ -450,16 +450,16 @@ Partial Public Class frmDessiner
                         Y1 = TD(d - 1).Y + OffY
                         Xr = X1 * A4
                         Yr = Y1 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                         Dim p6 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                         X2 = TD(d).X + OffX
                         Y2 = TD(d).Y + OffY
                         Xr = X2 * A4
                         Yr = Y2 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                         Dim p7 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
@@ -483,16 +483,16 @@ Partial Public Class frmDessiner
                         Y1 = TE(d - 1).Y + OffY
                         Xr = X1 * A4
                         Yr = Y1 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                         Dim p8 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                         X2 = TE(d).X + OffX
                         Y2 = TE(d).Y + OffY
                         Xr = X2 * A4
                         Yr = Y2 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                         Dim p9 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
@@ -516,16 +516,16 @@ Partial Public Class frmDessiner
                         Y1 = TF(d - 1).Y + OffY
                         Xr = X1 * A4
                         Yr = Y1 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                         Dim p10 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                         X2 = TF(d).X + OffX
                         Y2 = TF(d).Y + OffY
                         Xr = X2 * A4
                         Yr = Y2 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                         Dim p11 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
@@ -549,16 +549,16 @@ Partial Public Class frmDessiner
                         Y1 = TG(d - 1).Y + OffY
                         Xr = X1 * A4
                         Yr = Y1 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                         Dim p12 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                         X2 = TG(d).X + OffX
                         Y2 = TG(d).Y + OffY
                         Xr = X2 * A4
                         Yr = Y2 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                         Dim p13 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                         If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then
@@ -591,16 +591,16 @@ Partial Public Class frmDessiner
                     Y1 = HeureXY(d).y1 + OffY
                     Xr = X1 * A4
                     Yr = Y1 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                     X2 = HeureXY(d).x2 + OffX
                     Y2 = HeureXY(d).y2 + OffY
                     Xr = X2 * A4
                     Yr = Y2 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                     Gr.DrawLine(PenNoir1, p1, p2)
@@ -609,8 +609,8 @@ Partial Public Class frmDessiner
                     Y1 = HeureXY(d).y3 + OffY
                     Xr = X1 * A4
                     Yr = Y1 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
 
                     Xt = Xp
                     Yt = Yp
@@ -632,16 +632,16 @@ Partial Public Class frmDessiner
                 Y1 = LgMinMer(d).y1 + OffY
                 Xr = X1 * A4
                 Yr = Y1 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 X2 = LgMinMer(d).x2 + OffX
                 Y2 = LgMinMer(d).y2 + OffY
                 Xr = X2 * A4
                 Yr = Y2 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 ' Both coordinates are tested, so an entry with x1 or y1 at zero is skipped. An ep
@@ -668,8 +668,8 @@ Partial Public Class frmDessiner
                 Y1 = nMM(d).y + OffY
                 Xr = X1 * A4
                 Yr = Y1 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
 
                 ' Character count, used to raise the label by 9 units per character at 12 pt or by
                 ' 4 units at 8 pt.
@@ -700,8 +700,8 @@ Partial Public Class frmDessiner
                 On Error Resume Next
                 Xr = X1 * A4
                 Yr = Y1 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 X2 = DMinA(d + 1).X + OffX
@@ -709,8 +709,8 @@ Partial Public Class frmDessiner
                 On Error Resume Next
                 Xr = X2 * A4
                 Yr = Y2 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 ' Series A to G take the 12 to 6 colours of the hemisphere.
@@ -728,16 +728,16 @@ Partial Public Class frmDessiner
                 Y1 = DMinB(d).Y + OffY
                 Xr = X1 * A4
                 Yr = Y1 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 X2 = DMinB(d + 1).X + OffX
                 Y2 = DMinB(d + 1).Y + OffY
                 Xr = X2 * A4
                 Yr = Y2 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 If FlagHemiNord Then
@@ -753,16 +753,16 @@ Partial Public Class frmDessiner
                 Y1 = DMinC(d).Y + OffY
                 Xr = X1 * A4
                 Yr = Y1 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 X2 = DMinC(d + 1).X + OffX
                 Y2 = DMinC(d + 1).Y + OffY
                 Xr = X2 * A4
                 Yr = Y2 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 If FlagHemiNord Then
@@ -778,16 +778,16 @@ Partial Public Class frmDessiner
                 Y1 = DMinD(d).Y + OffY
                 Xr = X1 * A4
                 Yr = Y1 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 X2 = DMinD(d + 1).X + OffX
                 Y2 = DMinD(d + 1).Y + OffY
                 Xr = X2 * A4
                 Yr = Y2 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 If FlagHemiNord Then
@@ -803,16 +803,16 @@ Partial Public Class frmDessiner
                 Y1 = DMinE(d).Y + OffY
                 Xr = X1 * A4
                 Yr = Y1 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 X2 = DMinE(d + 1).X + OffX
                 Y2 = DMinE(d + 1).Y + OffY
                 Xr = X2 * A4
                 Yr = Y2 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 If FlagHemiNord Then
@@ -828,16 +828,16 @@ Partial Public Class frmDessiner
                 Y1 = DMinF(d).Y + OffY
                 Xr = X1 * A4
                 Yr = Y1 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 X2 = DMinF(d + 1).X + OffX
                 Y2 = DMinF(d + 1).Y + OffY
                 Xr = X2 * A4
                 Yr = Y2 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 If FlagHemiNord Then
@@ -853,16 +853,16 @@ Partial Public Class frmDessiner
                 Y1 = DMinG(d).Y + OffY
                 Xr = X1 * A4
                 Yr = Y1 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 X2 = DMinG(d + 1).X + OffX
                 Y2 = DMinG(d + 1).Y + OffY
                 Xr = X2 * A4
                 Yr = Y2 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 If FlagHemiNord Then
@@ -879,7 +879,7 @@ Partial Public Class frmDessiner
             If flagHeuresTemporaires Then
 
                 'AJOUT DES HEURES
-                If RécupLat * 57.29577951308238 <= 58 Then
+                If RécupLat * JP_RDD <= 58 Then
                     ' Thirteen straight lines. Each starts at the first point of slot 0 and ends
                     ' at the second point of slot 1.
                     For d = 0 To 12
@@ -887,16 +887,16 @@ Partial Public Class frmDessiner
                         Y1 = HTempo(d, 0).y1 + OffY
                         Xr = X1 * A4
                         Yr = Y1 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                         Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                         X2 = HTempo(d, 1).x2 + OffX
                         Y2 = HTempo(d, 1).y2 + OffY
                         Xr = X2 * A4
                         Yr = Y2 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                         Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                         Gr.DrawLine(PenOrange05, p1, p2)
@@ -907,8 +907,8 @@ Partial Public Class frmDessiner
                         Y1 = HTempo(d, 1).Ny + OffY
                         Xr = X1 * A4
                         Yr = Y1 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
 
                         ' Each label takes its position from slot 1 and its name from slot 0,
                         ' moved 15 units left.
@@ -918,7 +918,7 @@ Partial Public Class frmDessiner
 
                 ' Above 58° each seasonal hour becomes a polyline through slots 0 to 188 of its
                 ' row, so the second index must reach 188.
-                If RécupLat * 57.29577951308238 > 58 Then
+                If RécupLat * JP_RDD > 58 Then
                     For d = 0 To 12
                         For c = 1 To 188
                             ' A String compared "= Nothing" in Visual Basic is also true for an
@@ -929,16 +929,16 @@ Partial Public Class frmDessiner
                             Y1 = HTempo(d, c - 1).y1 + OffY
                             Xr = X1 * A4
                             Yr = Y1 * -A4
-                            Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                            Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                            Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                            Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                             Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                             X2 = HTempo(d, c).x1 + OffX
                             Y2 = HTempo(d, c).y1 + OffY
                             Xr = X2 * A4
                             Yr = Y2 * -A4
-                            Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                            Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                            Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                            Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                             Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                             Gr.DrawLine(PenOrange05, p1, p2)
@@ -952,8 +952,8 @@ Partial Public Class frmDessiner
                         Y1 = HTempo(d, 188).Ny + OffY
                         Xr = X1 * A4
                         Yr = Y1 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
 
                         Gr.DrawString(HTempo(d, 188).NH, New Font("Arial", 8), Brushes.Orange, New PointF(Xp - 15, Yp), StY3)
 
@@ -966,8 +966,8 @@ Partial Public Class frmDessiner
                                 Y1 = HTempo(d, c).Ny + OffY
                                 Xr = X1 * A4
                                 Yr = Y1 * -A4
-                                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
 
                                 Gr.DrawString(HTempo(d, 0).NH, New Font("Arial", 8), Brushes.Orange, New PointF(Xp - 15, Yp), StY3)
                             End If
@@ -982,16 +982,16 @@ Partial Public Class frmDessiner
                     Y1 = HBabylo(d, 0).y1 + OffY
                     Xr = X1 * A4
                     Yr = Y1 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                     X2 = HBabylo(d, 1).x2 + OffX
                     Y2 = HBabylo(d, 1).y2 + OffY
                     Xr = X2 * A4
                     Yr = Y2 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                     Gr.DrawLine(PenTurquoise05, p1, p2)
@@ -1003,8 +1003,8 @@ Partial Public Class frmDessiner
                     Y1 = HBabylo(d, 0).Ny + OffY
                     Xr = X1 * A4
                     Yr = Y1 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Gr.DrawString(HBabylo(d, 0).NH, New Font("Arial", 8), Brushes.Turquoise, New PointF(Xp - 15, Yp), StY3)
                 Next 'D
             End If
@@ -1015,16 +1015,16 @@ Partial Public Class frmDessiner
                     Y1 = HItaliq(d, 0).y1 + OffY
                     Xr = X1 * A4
                     Yr = Y1 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                     X2 = HItaliq(d, 1).x2 + OffX
                     Y2 = HItaliq(d, 1).y2 + OffY
                     Xr = X2 * A4
                     Yr = Y2 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                     Gr.DrawLine(PenMagenta05, p1, p2)
@@ -1036,8 +1036,8 @@ Partial Public Class frmDessiner
                     Y1 = HItaliq(d, 0).Ny + OffY
                     Xr = X1 * A4
                     Yr = Y1 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Gr.DrawString(HItaliq(d, 0).NH, New Font("Arial", 8), Brushes.Magenta, New PointF(Xp - 15, Yp), StY3)
                 Next 'D
             End If
@@ -1064,16 +1064,16 @@ Partial Public Class frmDessiner
                     Y1 = MHP(d).Y + OffY
                     Xr = X1 * A4
                     Yr = Y1 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                     X2 = MHP(d + 1).X + OffX
                     Y2 = MHP(d + 1).Y + OffY
                     Xr = X2 * A4
                     Yr = Y2 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                     Gr.DrawLine(PenTrait, p1, p2)
@@ -1095,16 +1095,16 @@ Partial Public Class frmDessiner
                     Y1 = MEA(d).Y + OffY
                     Xr = X1 * A4
                     Yr = Y1 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                     X2 = MEA(d + 1).X + OffX
                     Y2 = MEA(d + 1).Y + OffY
                     Xr = X2 * A4
                     Yr = Y2 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                     Gr.DrawLine(PenTrait, p1, p2)
@@ -1121,16 +1121,16 @@ Partial Public Class frmDessiner
                 Y1 = MEA(upMEA).Y + OffY
                 Xr = X1 * A4
                 Yr = Y1 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 X2 = MHP(1).X + OffX
                 Y2 = MHP(1).Y + OffY
                 Xr = X2 * A4
                 Yr = Y2 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 Gr.DrawLine(PenTrait, p1, p2)
@@ -1144,16 +1144,16 @@ Partial Public Class frmDessiner
                     Y1 = MEA(1).Y + OffY
                     Xr = X1 * A4
                     Yr = Y1 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Dim p3 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                     X2 = MHP(182).X + OffX
                     Y2 = MHP(182).Y + OffY
                     Xr = X2 * A4
                     Yr = Y2 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Dim p4 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                     Gr.DrawLine(PenTrait, p3, p4)
@@ -1170,16 +1170,16 @@ Partial Public Class frmDessiner
                 Y1 = MEA(1).Y + OffY
                 Xr = X1 * A4
                 Yr = Y1 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 X2 = MHP(upMHP - 1).X + OffX
                 Y2 = MHP(upMHP - 1).Y + OffY
                 Xr = X2 * A4
                 Yr = Y2 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 Gr.DrawLine(PenTrait, p1, p2)
@@ -1191,16 +1191,16 @@ Partial Public Class frmDessiner
                     Y1 = MEA(upMEA - 1).Y + OffY
                     Xr = X1 * A4
                     Yr = Y1 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Dim p3 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                     X2 = MHP(1).X + OffX
                     Y2 = MHP(1).Y + OffY
                     Xr = X2 * A4
                     Yr = Y2 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Dim p4 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                     Gr.DrawLine(PenTrait, p3, p4)
@@ -1215,8 +1215,8 @@ Partial Public Class frmDessiner
                     Y2 = DCMéri(d).Ye + OffY
                     Xr = X2 * A4
                     Yr = Y2 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Gr.DrawString(DCMéri(d).D, New Font("Arial", 8), Brushes.Black, New PointF(Xp - breakChar * 0.5F, Yp - breakChar * 2), StY3)
                 End If
 
@@ -1225,8 +1225,8 @@ Partial Public Class frmDessiner
                     Y2 = DCMéri(d).Ye + OffY
                     Xr = X2 * A4
                     Yr = Y2 * -A4
-                    Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                    Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                    Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                    Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                     Gr.DrawString(DCMéri(d).D, New Font("Arial", 8), Brushes.Black, New PointF(Xp - breakChar * 0.5F, Yp), StY3)
                 End If
 
@@ -1234,8 +1234,8 @@ Partial Public Class frmDessiner
                 Y1 = DCMéri(d).Y + OffY
                 Xr = X1 * A4
                 Yr = Y1 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
 
                 'ON TRACE LES RONDS
                 Taille = 4
@@ -1245,7 +1245,7 @@ Partial Public Class frmDessiner
                 Rx = Taille
                 Ry = Taille
 
-                Rx = CSng(Rx * Math.Cos(-1.570796326794895) + Ry * Math.Sin(-1.570796326794895))
+                Rx = CSng(Rx * Math.Cos(-JP_90) + Ry * Math.Sin(-JP_90))
                 Ry = Ry
 
                 Dim RECT1 As RectangleF = New RectangleF(Xp, Yp, Rx, Ry)
@@ -1268,16 +1268,16 @@ Partial Public Class frmDessiner
                 Y1 = YcadMax + OffY
                 Xr = X1 * A4
                 Yr = Y1 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p1 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 X2 = 0 + OffX
                 Y2 = YcadMin + OffY
                 Xr = X2 * A4
                 Yr = Y2 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
                 Dim p2 As System.Drawing.PointF = New PointF(Xp, Yp)
 
                 Gr.DrawLine(PenTrait, p1, p2)
@@ -1286,8 +1286,8 @@ Partial Public Class frmDessiner
                 Y2 = YMMin + OffY
                 Xr = X2 * A4
                 Yr = Y2 * -A4
-                Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
 
                 ' A single character raises the label by 9 units.
                 LongTexte = Len("M")
@@ -1312,13 +1312,13 @@ Partial Public Class frmDessiner
                         Y1 = DCAni(d, 1).Y + OffY
                         Xr = X1 * A4
                         Yr = Y1 * -A4
-                        Xp = CSng(Xr * Math.Cos(-1.570796326794895) + Yr * Math.Sin(-1.570796326794895)) + bzX
-                        Yp = CSng(-Xr * Math.Sin(-1.570796326794895) + Yr * Math.Cos(-1.570796326794895)) + bzY
+                        Xp = CSng(Xr * Math.Cos(-JP_90) + Yr * Math.Sin(-JP_90)) + bzX
+                        Yp = CSng(-Xr * Math.Sin(-JP_90) + Yr * Math.Cos(-JP_90)) + bzY
 
                         Rx = DCAni(d, 0).R * A4
                         Ry = DCAni(d, 0).R * A4
 
-                        Rx = CSng(Rx * Math.Cos(-1.570796326794895) + Ry * Math.Sin(-1.570796326794895))
+                        Rx = CSng(Rx * Math.Cos(-JP_90) + Ry * Math.Sin(-JP_90))
                         Ry = Ry
 
                         ' CInt rounds to the nearest integer and sends halves to the even value,

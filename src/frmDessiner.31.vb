@@ -111,13 +111,13 @@ Partial Public Class frmDessiner
             ' A4 = 2, B = 100 and A = 50 give m1 = 20, m2 = −40, xPtr = 140 and yPtr = 70. Every
             ' loop below repeats this same transform inline, so any change to it must be made in
             ' each copy.
-            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
             pt1 = New PointF(xPtr, yPtr)
             x2 = DssTabH(i).x2 + cx0 : y2 = DssTabH(i).y2 + cy0
             m1 = x2 * A4 : m2 = y2 * -A4
-            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
             pt2 = New PointF(xPtr, yPtr)
             g.DrawLine(PNoir2, pt1, pt2)
         Next i
@@ -129,13 +129,13 @@ Partial Public Class frmDessiner
                 Dim pt3, pt4 As PointF
                 x1 = DRap(i).x1 + cx0 : y1 = DRap(i).y1 + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
-                xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 pt3 = New PointF(xPtr, yPtr)
                 x2 = DRap(i).x2 + cx0 : y2 = DRap(i).y2 + cy0
                 m1 = x2 * A4 : m2 = y2 * -A4
-                xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 pt4 = New PointF(xPtr, yPtr)
                 g.DrawLine(Pgris, pt3, pt4)
             Next i
@@ -146,13 +146,13 @@ Partial Public Class frmDessiner
             ' y1.
             x1 = xCe + cx0 : y1 = DssTabH(1).y2 + cy0
             m1 = x1 * A4 : m2 = y1 * -A4
-            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
             pt5 = New PointF(xPtr, yPtr)
             x2 = xCe + cx0 : y2 = DssTabH(1).y1 + cy0
             m1 = x2 * A4 : m2 = y2 * -A4
-            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
             pt6 = New PointF(xPtr, yPtr)
             g.DrawLine(PBleu5, pt5, pt6)
             ' xPtr and yPtr still hold the end point pt6, so the "M" sits beside that end, 15
@@ -171,20 +171,20 @@ Partial Public Class frmDessiner
                 xH1 = -7 * L
                 x1 = TabHeure(i).x1 + cx0 : y1 = TabHeure(i).y1 + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
-                xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 pt7 = New PointF(xPtr, yPtr)
                 x2 = TabHeure(i).x2 + cx0 : y2 = TabHeure(i).y2 + cy0
                 m1 = x2 * A4 : m2 = y2 * -A4
-                xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 pt8 = New PointF(xPtr, yPtr)
                 x1 = TabHeure(i).x3 + cx0 : y1 = TabHeure(i).y3 + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
                 ' The third point (x3, y3) is only the label anchor; it is not part of the drawn
                 ' tick.
-                HrX = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                HrY = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                HrX = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                HrY = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 ' Once this statement runs it stays in force until the procedure returns. Every
                 ' later failing statement on this page is then skipped silently, including an
                 ' out-of-range colour or array index in the loops below. If flagDhT is False, or
@@ -206,26 +206,26 @@ Partial Public Class frmDessiner
             For i = 1 To upTAtab - 1
                 x1 = TAtab(i - 1).X + cx0 : y1 = TAtab(i - 1).Y + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
-                xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 pt9 = New PointF(xPtr, yPtr)
                 x2 = TAtab(i).X + cx0 : y2 = TAtab(i).Y + cy0
                 m1 = x2 * A4 : m2 = y2 * -A4
-                xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 pt10 = New PointF(xPtr, yPtr)
                 g.DrawLine(Pgris, pt9, pt10)
             Next i
             For i = 1 To upTGtab - 1
                 x1 = TGtab(i - 1).X + cx0 : y1 = TGtab(i - 1).Y + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
-                xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 pt9 = New PointF(xPtr, yPtr)
                 x2 = TGtab(i).X + cx0 : y2 = TGtab(i).Y + cy0
                 m1 = x2 * A4 : m2 = y2 * -A4
-                xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 pt10 = New PointF(xPtr, yPtr)
                 g.DrawLine(Pgris, pt9, pt10)
             Next i
@@ -235,26 +235,26 @@ Partial Public Class frmDessiner
                 For i = 1 To upTA2tab - 1
                     x1 = TA2tab(i - 1).X + cx0 : y1 = TA2tab(i - 1).Y + cy0
                     m1 = x1 * A4 : m2 = y1 * -A4
-                    xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                    yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                    xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                    yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                     pt9 = New PointF(xPtr, yPtr)
                     x2 = TA2tab(i).X + cx0 : y2 = TA2tab(i).Y + cy0
                     m1 = x2 * A4 : m2 = y2 * -A4
-                    xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                    yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                    xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                    yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                     pt10 = New PointF(xPtr, yPtr)
                     g.DrawLine(Pgris, pt9, pt10)
                 Next i
                 For i = 1 To upTG2tab - 1
                     x1 = TG2tab(i - 1).X + cx0 : y1 = TG2tab(i - 1).Y + cy0
                     m1 = x1 * A4 : m2 = y1 * -A4
-                    xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                    yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                    xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                    yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                     pt9 = New PointF(xPtr, yPtr)
                     x2 = TG2tab(i).X + cx0 : y2 = TG2tab(i).Y + cy0
                     m1 = x2 * A4 : m2 = y2 * -A4
-                    xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                    yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                    xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                    yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                     pt10 = New PointF(xPtr, yPtr)
                     g.DrawLine(Pgris, pt9, pt10)
                 Next i
@@ -284,13 +284,13 @@ Partial Public Class frmDessiner
                         couleur12 = New Pen(Color.FromArgb(RR, VV, BB), 1.5)
                         x1 = LgHPhh(L, i).X + cx0 : y1 = LgHPhh(L, i).Y + cy0
                         m1 = x1 * A4 : m2 = y1 * -A4
-                        xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                        yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                        xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                        yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                         pt11 = New PointF(xPtr, yPtr)
                         x2 = LgHPhh(L, i + 1).X + cx0 : y2 = LgHPhh(L, i + 1).Y + cy0
                         m1 = x2 * A4 : m2 = y2 * -A4
-                        xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                        yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                        xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                        yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                         pt12 = New PointF(xPtr, yPtr)
                         g.DrawLine(couleur12, pt11, pt12)
                     End If
@@ -305,13 +305,13 @@ Partial Public Class frmDessiner
                         Dim couleur22 = New Pen(Color.FromArgb(RR, VV, BB), 1.5)
                         x1 = lgEAhh(L, i).X + cx0 : y1 = lgEAhh(L, i).Y + cy0
                         m1 = x1 * A4 : m2 = y1 * -A4
-                        xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                        yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                        xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                        yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                         Dim Pt21 = New PointF(xPtr, yPtr)
                         x2 = lgEAhh(L, i + 1).X + cx0 : y2 = lgEAhh(L, i + 1).Y + cy0
                         m1 = x2 * A4 : m2 = y2 * -A4
-                        xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                        yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                        xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                        yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                         Dim Pt22 = New PointF(xPtr, yPtr)
                         g.DrawLine(couleur22, Pt21, Pt22)
                     End If
@@ -322,8 +322,8 @@ Partial Public Class frmDessiner
             For L = 1 To NbHeures
                 x1 = NHH(L).x + cx0 : y1 = NHH(L).y + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
-                HrX = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                HrY = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                HrX = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                HrY = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 g.DrawString(NHH(L).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), Fmt)
             Next L
             If Math.Abs(Module1.Longitude) <= 0.17453292519943278 And Longitude <> 0 Then
@@ -337,24 +337,24 @@ Partial Public Class frmDessiner
                 ' further 1.5 line heights toward smaller x.
                 x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
-                m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 g.DrawString("Heures en temps universel", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
             End If
             If Math.Abs(Module1.Longitude) <= 0.17453292519943278 And Longitude = 0 Then
                 m4 = Len("Heures moyennes locales") / 2
                 x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
-                m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 g.DrawString("Heures moyennes locales", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
             End If
             If Math.Abs(Module1.Longitude) > 0.17453292519943278 Then
                 m4 = Len("Heures moyennes locales") / 2
                 x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
-                m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 g.DrawString("Heures moyennes locales", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
             End If
 
@@ -378,13 +378,13 @@ Partial Public Class frmDessiner
                             couleur14 = New Pen(Color.FromArgb(RR, VV, BB), 1)
                             x1 = LgHPhh(L, i).X + cx0 : y1 = LgHPhh(L, i).Y + cy0
                             m1 = x1 * A4 : m2 = y1 * -A4
-                            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                             pt13 = New PointF(xPtr, yPtr)
                             x2 = LgHPhh(L, i + 1).X + cx0 : y2 = LgHPhh(L, i + 1).Y + cy0
                             m1 = x2 * A4 : m2 = y2 * -A4
-                            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                             pt14 = New PointF(xPtr, yPtr)
                             g.DrawLine(couleur14, pt13, pt14)
                         End If
@@ -399,13 +399,13 @@ Partial Public Class frmDessiner
                             Dim couleur24 = New Pen(Color.FromArgb(RR, VV, BB), 1)
                             x1 = lgEAhh(L, i).X + cx0 : y1 = lgEAhh(L, i).Y + cy0
                             m1 = x1 * A4 : m2 = y1 * -A4
-                            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                             Dim Pt23 = New PointF(xPtr, yPtr)
                             x2 = lgEAhh(L, i + 1).X + cx0 : y2 = lgEAhh(L, i + 1).Y + cy0
                             m1 = x2 * A4 : m2 = y2 * -A4
-                            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                             Dim Pt24 = New PointF(xPtr, yPtr)
                             g.DrawLine(couleur24, Pt23, Pt24)
                         End If
@@ -416,32 +416,32 @@ Partial Public Class frmDessiner
             For L = 1 To NbHeures
                 x1 = NHH(L).x + cx0 : y1 = NHH(L).y + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
-                HrX = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                HrY = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                HrX = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                HrY = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 g.DrawString(NHH(L).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), Fmt)
             Next L
             If Math.Abs(Module1.Longitude) <= 0.17453292519943278 And Longitude <> 0 Then
                 m4 = Len("Hiver et printemps _ Heures en temps universel") / 2
                 x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
-                m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 g.DrawString("Hiver et printemps _ Heures en temps universel", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
             End If
             If Math.Abs(Module1.Longitude) <= 0.17453292519943278 And Longitude = 0 Then
                 m4 = Len("Hiver et printemps _ Heures moyennes locales") / 2
                 x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
-                m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 g.DrawString("Hiver et printemps _ Heures moyennes locales", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
             End If
             If Math.Abs(Module1.Longitude) > 0.17453292519943278 Then
                 m4 = Len("Hiver et printemps _ Heures moyennes locales") / 2
                 x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
-                m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 g.DrawString("Hiver et printemps _ Heures moyennes locales", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
             End If
         End If
@@ -461,13 +461,13 @@ Partial Public Class frmDessiner
                             couleur16 = New Pen(Color.FromArgb(RR, VV, BB), 1)
                             x1 = lgEAhh(L, i).X + cx0 : y1 = lgEAhh(L, i).Y + cy0
                             m1 = x1 * A4 : m2 = y1 * -A4
-                            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                             pt15 = New PointF(xPtr, yPtr)
                             x2 = lgEAhh(L, i + 1).X + cx0 : y2 = lgEAhh(L, i + 1).Y + cy0
                             m1 = x2 * A4 : m2 = y2 * -A4
-                            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                             pt16 = New PointF(xPtr, yPtr)
                             g.DrawLine(couleur16, pt15, pt16)
                         End If
@@ -482,13 +482,13 @@ Partial Public Class frmDessiner
                             Dim couleur26 = New Pen(Color.FromArgb(RR, VV, BB), 1)
                             x1 = LgHPhh(L, i).X + cx0 : y1 = LgHPhh(L, i).Y + cy0
                             m1 = x1 * A4 : m2 = y1 * -A4
-                            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                             Dim Pt25 = New PointF(xPtr, yPtr)
                             x2 = LgHPhh(L, i + 1).X + cx0 : y2 = LgHPhh(L, i + 1).Y + cy0
                             m1 = x2 * A4 : m2 = y2 * -A4
-                            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                             Dim Pt26 = New PointF(xPtr, yPtr)
                             g.DrawLine(couleur26, Pt25, Pt26)
                         End If
@@ -499,32 +499,32 @@ Partial Public Class frmDessiner
             For L = 1 To NbHeures
                 x1 = NHH(L).x + cx0 : y1 = NHH(L).y + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
-                HrX = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                HrY = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                HrX = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                HrY = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 g.DrawString(NHH(L).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), Fmt)
             Next L
             If Math.Abs(Module1.Longitude) <= 0.17453292519943278 And Longitude <> 0 Then
                 m4 = Len("Eté et automne _ Heures en temps universel") / 2
                 x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
-                m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 g.DrawString("Eté et automne _ Heures en temps universel", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
             End If
             If Math.Abs(Module1.Longitude) <= 0.17453292519943278 And Longitude = 0 Then
                 m4 = Len("Eté et automne _ Heures moyennes locales") / 2
                 x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
-                m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 g.DrawString("Eté et automne _ Heures moyennes locales", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
             End If
             If Math.Abs(Module1.Longitude) > 0.17453292519943278 Then
                 m4 = Len("Eté et automne _ Heures moyennes locales") / 2
                 x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                 m1 = x1 * A4 : m2 = y1 * -A4
-                m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                 g.DrawString("Eté et automne _ Heures moyennes locales", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
             End If
         End If
@@ -546,13 +546,13 @@ Partial Public Class frmDessiner
                             couleur18 = New Pen(Color.FromArgb(RR, VV, BB), 1.5)
                             x1 = LgHPhh2(L, i).X + cx0 : y1 = LgHPhh2(L, i).Y + cy0
                             m1 = x1 * A4 : m2 = y1 * -A4
-                            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                             pt17 = New PointF(xPtr, yPtr)
                             x2 = LgHPhh2(L, i + 1).X + cx0 : y2 = LgHPhh2(L, i + 1).Y + cy0
                             m1 = x2 * A4 : m2 = y2 * -A4
-                            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                             pt18 = New PointF(xPtr, yPtr)
                             g.DrawLine(couleur18, pt17, pt18)
                         End If
@@ -567,13 +567,13 @@ Partial Public Class frmDessiner
                             Dim couleur28 = New Pen(Color.FromArgb(RR, VV, BB), 1.5)
                             x1 = lgEAhh2(L, i).X + cx0 : y1 = lgEAhh2(L, i).Y + cy0
                             m1 = x1 * A4 : m2 = y1 * -A4
-                            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                             Dim Pt27 = New PointF(xPtr, yPtr)
                             x2 = lgEAhh2(L, i + 1).X + cx0 : y2 = lgEAhh2(L, i + 1).Y + cy0
                             m1 = x2 * A4 : m2 = y2 * -A4
-                            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                             Dim Pt28 = New PointF(xPtr, yPtr)
                             g.DrawLine(couleur28, Pt27, Pt28)
                         End If
@@ -582,32 +582,32 @@ Partial Public Class frmDessiner
                 For L = 1 To NbHeures2
                     x1 = NHH2(L).x + cx0 : y1 = NHH2(L).y + cy0
                     m1 = x1 * A4 : m2 = y1 * -A4
-                    HrX = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                    HrY = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                    HrX = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                    HrY = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                     g.DrawString(NHH2(L).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), Fmt)
                 Next L
                 If Math.Abs(Module1.Longitude) <= 0.17453292519943278 And Longitude <> 0 Then
                     m4 = Len("Heures en temps universel") / 2
                     x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                     m1 = x1 * A4 : m2 = y1 * -A4
-                    m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                    m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                    m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                    m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                     g.DrawString("Heures en temps universel", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
                 End If
                 If Math.Abs(Module1.Longitude) <= 0.17453292519943278 And Longitude = 0 Then
                     m4 = Len("Heures moyennes locales") / 2
                     x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                     m1 = x1 * A4 : m2 = y1 * -A4
-                    m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                    m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                    m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                    m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                     g.DrawString("Heures moyennes locales", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
                 End If
                 If Math.Abs(Module1.Longitude) > 0.17453292519943278 Then
                     m4 = Len("Heures moyennes locales") / 2
                     x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                     m1 = x1 * A4 : m2 = y1 * -A4
-                    m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                    m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                    m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                    m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                     g.DrawString("Heures moyennes locales", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
                 End If
             End If
@@ -625,13 +625,13 @@ Partial Public Class frmDessiner
                                 couleur20 = New Pen(Color.FromArgb(RR, VV, BB), 1)
                                 x1 = LgHPhh2(L, i).X + cx0 : y1 = LgHPhh2(L, i).Y + cy0
                                 m1 = x1 * A4 : m2 = y1 * -A4
-                                xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                                yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                                xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                                yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                                 pt19 = New PointF(xPtr, yPtr)
                                 x2 = LgHPhh2(L, i + 1).X + cx0 : y2 = LgHPhh2(L, i + 1).Y + cy0
                                 m1 = x2 * A4 : m2 = y2 * -A4
-                                xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                                yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                                xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                                yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                                 pt20 = New PointF(xPtr, yPtr)
                                 g.DrawLine(couleur20, pt19, pt20)
                             End If
@@ -646,13 +646,13 @@ Partial Public Class frmDessiner
                                 Dim couleur29 = New Pen(Color.FromArgb(RR, VV, BB), 1)
                                 x1 = lgEAhh2(L, i).X + cx0 : y1 = lgEAhh2(L, i).Y + cy0
                                 m1 = x1 * A4 : m2 = y1 * -A4
-                                xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                                yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                                xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                                yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                                 Dim Pt29 = New PointF(xPtr, yPtr)
                                 x2 = lgEAhh2(L, i + 1).X + cx0 : y2 = lgEAhh2(L, i + 1).Y + cy0
                                 m1 = x2 * A4 : m2 = y2 * -A4
-                                xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                                yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                                xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                                yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                                 Dim Pt30 = New PointF(xPtr, yPtr)
                                 g.DrawLine(couleur29, Pt29, Pt30)
                             End If
@@ -663,32 +663,32 @@ Partial Public Class frmDessiner
                 For L = 1 To NbHeures2
                     x1 = NHH2(L).x + cx0 : y1 = NHH2(L).y + cy0
                     m1 = x1 * A4 : m2 = y1 * -A4
-                    HrX = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                    HrY = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                    HrX = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                    HrY = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                     g.DrawString(NHH2(L).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX, HrY))
                 Next L
                 If Math.Abs(Module1.Longitude) <= 0.17453292519943278 And Longitude <> 0 Then
                     m4 = Len("Hiver et printemps _ Heures en temps universel") / 2
                     x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                     m1 = x1 * A4 : m2 = y1 * -A4
-                    m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                    m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                    m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                    m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                     g.DrawString("Hiver et printemps _ Heures en temps universel", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
                 End If
                 If Math.Abs(Module1.Longitude) <= 0.17453292519943278 And Longitude = 0 Then
                     m4 = Len("Hiver et printemps _ Heures moyennes locales") / 2
                     x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                     m1 = x1 * A4 : m2 = y1 * -A4
-                    m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                    m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                    m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                    m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                     g.DrawString("Hiver et printemps _ Heures moyennes locales", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
                 End If
                 If Math.Abs(Module1.Longitude) > 0.17453292519943278 Then
                     m4 = Len("Hiver et printemps _ Heures moyennes locales") / 2
                     x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                     m1 = x1 * A4 : m2 = y1 * -A4
-                    m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                    m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                    m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                    m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                     g.DrawString("Hiver et printemps _ Heures moyennes locales", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
                 End If
             End If
@@ -706,13 +706,13 @@ Partial Public Class frmDessiner
                                 couleur22 = New Pen(Color.FromArgb(RR, VV, BB), 1)
                                 x1 = lgEAhh2(L, i).X + cx0 : y1 = lgEAhh2(L, i).Y + cy0
                                 m1 = x1 * A4 : m2 = y1 * -A4
-                                xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                                yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                                xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                                yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                                 pt21 = New PointF(xPtr, yPtr)
                                 x2 = lgEAhh2(L, i + 1).X + cx0 : y2 = lgEAhh2(L, i + 1).Y + cy0
                                 m1 = x2 * A4 : m2 = y2 * -A4
-                                xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                                yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                                xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                                yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                                 pt22 = New PointF(xPtr, yPtr)
                                 g.DrawLine(couleur22, pt21, pt22)
                             End If
@@ -727,13 +727,13 @@ Partial Public Class frmDessiner
                                 Dim couleur27 = New Pen(Color.FromArgb(RR, VV, BB), 1)
                                 x1 = LgHPhh2(L, i).X + cx0 : y1 = LgHPhh2(L, i).Y + cy0
                                 m1 = x1 * A4 : m2 = y1 * -A4
-                                xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                                yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                                xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                                yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                                 Dim Pt27 = New PointF(xPtr, yPtr)
                                 x2 = LgHPhh2(L, i + 1).X + cx0 : y2 = LgHPhh2(L, i + 1).Y + cy0
                                 m1 = x2 * A4 : m2 = y2 * -A4
-                                xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                                yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                                xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                                yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                                 Dim Pt28 = New PointF(xPtr, yPtr)
                                 g.DrawLine(couleur27, Pt27, Pt28)
                             End If
@@ -743,32 +743,32 @@ Partial Public Class frmDessiner
                 For L = 1 To NbHeures2
                     x1 = NHH2(L).x + cx0 : y1 = NHH2(L).y + cy0
                     m1 = x1 * A4 : m2 = y1 * -A4
-                    HrX = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                    HrY = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                    HrX = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                    HrY = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                     g.DrawString(NHH2(L).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), Fmt)
                 Next L
                 If Math.Abs(Module1.Longitude) <= 0.17453292519943278 And Longitude <> 0 Then
                     m4 = Len("Eté et automne _ Heures en temps universel") / 2
                     x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                     m1 = x1 * A4 : m2 = y1 * -A4
-                    m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                    m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                    m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                    m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                     g.DrawString("Eté et automne _ Heures en temps universel", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
                 End If
                 If Math.Abs(Module1.Longitude) <= 0.17453292519943278 And Longitude = 0 Then
                     m4 = Len("Eté et automne _ Heures moyennes locales") / 2
                     x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                     m1 = x1 * A4 : m2 = y1 * -A4
-                    m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                    m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                    m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                    m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                     g.DrawString("Eté et automne _ Heures moyennes locales", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
                 End If
                 If Math.Abs(Module1.Longitude) > 0.17453292519943278 Then
                     m4 = Len("Eté et automne _ Heures moyennes locales") / 2
                     x1 = (maxX + minX) / 2 + cx0 : y1 = minY + cy0
                     m1 = x1 * A4 : m2 = y1 * -A4
-                    m7 = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-                    m8 = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+                    m7 = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+                    m8 = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
                     g.DrawString("Eté et automne _ Heures moyennes locales", New Font("Arial", 8), Brushes.Lime, m7 - Hpolice * 1.5, m8 - m4 * 5.8, Fmt)
                 End If
             End If
@@ -779,15 +779,15 @@ Partial Public Class frmDessiner
             ' label after xPtr and yPtr are reused.
             x1 = DssSty(i).x1 + cx0 : y1 = DssSty(i).y1 + cy0
             m1 = x1 * A4 : m2 = y1 * -A4
-            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
             'En pixels les coordonnées du point coïncudent avec le point génératrice du style noté Ce pour la dénomination des lignes verticales sur le tableau analemmatique
             m5 = xPtr : m6 = yPtr
             Dim pt50 = New PointF(xPtr, yPtr)
             x2 = DssSty(i).x2 + cx0 : y2 = DssSty(i).y2 + cy0
             m1 = x2 * A4 : m2 = y2 * -A4
-            xPtr = (m1 * Math.Cos(-1.570796326794895) + m2 * Math.Sin(-1.570796326794895)) + B
-            yPtr = (-m1 * Math.Sin(-1.570796326794895) + m2 * Math.Cos(-1.570796326794895)) + A
+            xPtr = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
+            yPtr = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
             ' m3 and m4 keep the second end for the Sd cross and label. From here on, m4 no longer
             ' holds the caption half-length.
             m3 = xPtr : m4 = yPtr

@@ -687,8 +687,8 @@ Epilogue:
                 y1f = Ybi - (dy + (DCMéri(j).Ye * Coef))
                 ' P below pi puts the date 4 px to the right of its anchor. Otherwise it goes
                 ' 28 px (4*7) to the left, since LgDate is Len("0/00") = 4.
-                If DCMéri(j).P < 3.14159265358979 Then g.DrawString(DCMéri(j).D, fArial8, Brushes.LightGray, New PointF(x1f + LgDate, y1f))
-                If DCMéri(j).P >= 3.14159265358979 Then g.DrawString(DCMéri(j).D, fArial8, Brushes.LightGray, New PointF(x1f - LgDate * 7, y1f))
+                If DCMéri(j).P < JP_Pi Then g.DrawString(DCMéri(j).D, fArial8, Brushes.LightGray, New PointF(x1f + LgDate, y1f))
+                If DCMéri(j).P >= JP_Pi Then g.DrawString(DCMéri(j).D, fArial8, Brushes.LightGray, New PointF(x1f - LgDate * 7, y1f))
 
 
                 'Dessiner les Cercles 

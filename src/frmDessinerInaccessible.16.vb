@@ -722,10 +722,10 @@ Partial Public Class frmDessinerInaccessible
                 by = by * -A4 + Yc
                 ' Labels whose angle P is below π go 4 units to the right of their point. All
                 ' others go 28 units to the left.
-                If DCMéri(i).P < 3.14159265358979 Then
+                If DCMéri(i).P < JP_Pi Then
                     g.DrawString(DCMéri(i).D, Font, Brushes.Gray, New PointF(bx + a, by))
                 End If
-                If DCMéri(i).P >= 3.14159265358979 Then
+                If DCMéri(i).P >= JP_Pi Then
                     g.DrawString(DCMéri(i).D, Font, Brushes.Gray, New PointF(bx - a * 7, by))
                 End If
                 ' Subtracting R/2 from x and adding R/2 to y, before the flip, centres the circle

@@ -1215,14 +1215,14 @@ Partial Public Class frmDessinerInaccessible
                 ' Points with P at or above pi get their date label 2.3 line heights to the left,
                 ' and the rest 0.5 line heights to the right. If P is NaN, neither branch runs and
                 ' j and k keep their previous values.
-                If DCMéri(p0).P >= 3.14159265358979 Then
+                If DCMéri(p0).P >= JP_Pi Then
                     j = DCMéri(p0).X
                     k = DCMéri(p0).Y
                     'convert to Pt unit
                     j = j * A4 + xCentre - (hauteurLigne * 2.3)
                     k = k * -A4 + yCentre
                 End If
-                If DCMéri(p0).P < 3.14159265358979 Then
+                If DCMéri(p0).P < JP_Pi Then
                     j = DCMéri(p0).X
                     k = DCMéri(p0).Y
                     'convert to Pt unit

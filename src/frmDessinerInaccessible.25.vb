@@ -102,15 +102,15 @@ Partial Public Class frmDessinerInaccessible
             ' rzpy. Drawing x runs down the sheet and drawing y runs across it. Example: x = 10, y
             ' = 20, A4 = 5 gives xt = 100 + rzpx and yt = 50 + rzpy. Every point below goes
             ' through these same two lines, so a change here must be made in all of them.
-            xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-            yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+            xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+            yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
             Dim ptg As New PointF(xt, yt)
             x2 = DssTB(ndj).x2 + xCe
             y2 = DssTB(ndj).y2 + yCe
             lg = x2 * A4
             vg = y2 * -A4
-            xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-            yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+            xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+            yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
             Dim ppg As New PointF(xt, yt)
             eg.DrawLine(penNoir25, ptg, ppg)
         Next ndj
@@ -124,15 +124,15 @@ Partial Public Class frmDessinerInaccessible
                 y1 = DssCad(ndj).y1 + yCe
                 lg = x1 * A4
                 vg = y1 * -A4
-                xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                 Dim ptg As New PointF(xt, yt)
                 x2 = DssCad(ndj).x2 + xCe
                 y2 = DssCad(ndj).y2 + yCe
                 lg = x2 * A4
                 vg = y2 * -A4
-                xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                 Dim ppg As New PointF(xt, yt)
                 eg.DrawLine(penGris05, ptg, ppg)
             Next ndj
@@ -150,22 +150,22 @@ Partial Public Class frmDessinerInaccessible
                 y1 = HeureXY(ndj).y1 + yCe
                 lg = x1 * A4
                 vg = y1 * -A4
-                xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                 Dim ptg As New PointF(xt, yt)
                 x2 = HeureXY(ndj).x2 + xCe
                 y2 = HeureXY(ndj).y2 + yCe
                 lg = x2 * A4
                 vg = y2 * -A4
-                xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                 Dim ppg As New PointF(xt, yt)
                 HrX = HeureXY(ndj).x3 + xCe
                 HrY = HeureXY(ndj).y3 + yCe
                 lg = HrX * A4
                 vg = HrY * -A4
-                HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                HrX = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                HrY = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                 ' Once this runs, it stays in force for the rest of the procedure. A run-time
                 ' error in any later statement, including the solstice, season and style sections,
                 ' is then skipped, and execution goes on with the next statement. It only takes
@@ -186,15 +186,15 @@ Partial Public Class frmDessinerInaccessible
                 y1 = TA(ndj - 1).Y + yCe
                 lg = x1 * A4
                 vg = y1 * -A4
-                xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                 Dim ptg As New PointF(xt, yt)
                 x2 = TA(ndj).X + xCe
                 y2 = TA(ndj).Y + yCe
                 lg = x2 * A4
                 vg = y2 * -A4
-                xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                 Dim ppg As New PointF(xt, yt)
                 eg.DrawLine(penGris1, ptg, ppg)
             Next ndj
@@ -203,15 +203,15 @@ Partial Public Class frmDessinerInaccessible
                 y1 = TG(ndj - 1).Y + yCe
                 lg = x1 * A4
                 vg = y1 * -A4
-                xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                 Dim ptg As New PointF(xt, yt)
                 x2 = TG(ndj).X + xCe
                 y2 = TG(ndj).Y + yCe
                 lg = x2 * A4
                 vg = y2 * -A4
-                xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                 Dim ppg As New PointF(xt, yt)
                 eg.DrawLine(penGris1, ptg, ppg)
             Next ndj
@@ -234,15 +234,15 @@ Partial Public Class frmDessinerInaccessible
                         y1 = LgHPhh(ndj, i).Y + yCe
                         lg = x1 * A4
                         vg = y1 * -A4
-                        xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                        yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                        xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                        yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                         Dim ptg As New PointF(xt, yt)
                         x2 = LgHPhh(ndj, i + 1).X + xCe
                         y2 = LgHPhh(ndj, i + 1).Y + yCe
                         lg = x2 * A4
                         vg = y2 * -A4
-                        xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                        yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                        xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                        yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                         Dim ppg As New PointF(xt, yt)
                         eg.DrawLine(Pen1, ptg, ppg)
                     End If
@@ -259,15 +259,15 @@ Partial Public Class frmDessinerInaccessible
                         y1 = lgEAhh(ndj, i).Y + yCe
                         lg = x1 * A4
                         vg = y1 * -A4
-                        xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                        yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                        xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                        yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                         Dim ptg As New PointF(xt, yt)
                         x2 = lgEAhh(ndj, i + 1).X + xCe
                         y2 = lgEAhh(ndj, i + 1).Y + yCe
                         lg = x2 * A4
                         vg = y2 * -A4
-                        xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                        yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                        xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                        yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                         Dim ppg As New PointF(xt, yt)
                         eg.DrawLine(Pen1, ptg, ppg)
                     End If
@@ -285,8 +285,8 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(ndj).y + yCe
                     lg = HrX * A4
                     vg = HrY * -A4
-                    HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                    HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                    HrX = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                    HrY = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                     eg.DrawString(NHH(ndj).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), imprHVT)
                 End If
                 If FlagHemiNord = True And flagMatin = True Then
@@ -296,8 +296,8 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(ndj).y + yCe
                     lg = HrX * A4
                     vg = HrY * -A4
-                    HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                    HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                    HrX = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                    HrY = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                     eg.DrawString(NHH(ndj).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), imprHVT)
                 End If
                 If FlagHemiSud = True And flagSoir = True Then
@@ -307,8 +307,8 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(ndj).y + yCe
                     lg = HrX * A4
                     vg = HrY * -A4
-                    HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                    HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                    HrX = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                    HrY = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                     eg.DrawString(NHH(ndj).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), imprHVT)
                 End If
                 If FlagHemiNord = True And flagSoir = True Then
@@ -318,8 +318,8 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(ndj).y + yCe
                     lg = HrX * A4
                     vg = HrY * -A4
-                    HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                    HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                    HrX = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                    HrY = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                     eg.DrawString(NHH(ndj).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), imprHVT)
                 End If
                 If FlagHemiSud = True And flagMatin = True Then
@@ -329,8 +329,8 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(ndj).y + yCe
                     lg = HrX * A4
                     vg = HrY * -A4
-                    HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                    HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                    HrX = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                    HrY = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                     eg.DrawString(NHH(ndj).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), imprHVT)
                 End If
             Next ndj
@@ -341,7 +341,7 @@ Partial Public Class frmDessinerInaccessible
             y1 = minY
             lg = x1 * A4
             vg = y1 * -A4
-            x1 = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
+            x1 = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
             y1 = hauteurDeLaFeuille / 2
             If Abs(Longitude) <= 0.17453292519943278 And Abs(Longitude) <> 0 Then
                 ' The caption is raised by 3 units per character so that the vertical text sits
@@ -374,15 +374,15 @@ Partial Public Class frmDessinerInaccessible
                             y1 = LgHPhh(ndj, i).Y + yCe
                             lg = x1 * A4
                             vg = y1 * -A4
-                            xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                            yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                            xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                            yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                             Dim ptg As New PointF(xt, yt)
                             x2 = LgHPhh(ndj, i + 1).X + xCe
                             y2 = LgHPhh(ndj, i + 1).Y + yCe
                             lg = x2 * A4
                             vg = y2 * -A4
-                            xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                            yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                            xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                            yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                             Dim ppg As New PointF(xt, yt)
                             eg.DrawLine(Pen1, ptg, ppg)
                         End If
@@ -397,15 +397,15 @@ Partial Public Class frmDessinerInaccessible
                             y1 = lgEAhh(ndj, i).Y + yCe
                             lg = x1 * A4
                             vg = y1 * -A4
-                            xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                            yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                            xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                            yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                             Dim ptg As New PointF(xt, yt)
                             x2 = lgEAhh(ndj, i + 1).X + xCe
                             y2 = lgEAhh(ndj, i + 1).Y + yCe
                             lg = x2 * A4
                             vg = y2 * -A4
-                            xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                            yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                            xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                            yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                             Dim ppg As New PointF(xt, yt)
                             eg.DrawLine(Pen1, ptg, ppg)
                         End If
@@ -421,8 +421,8 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(ndj).y + yCe
                     lg = HrX * A4
                     vg = HrY * -A4
-                    HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                    HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                    HrX = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                    HrY = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                     eg.DrawString(NHH(ndj).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), imprHVT)
                 End If
                 If FlagHemiNord = True And flagMatin = True Then
@@ -432,8 +432,8 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(ndj).y + yCe
                     lg = HrX * A4
                     vg = HrY * -A4
-                    HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                    HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                    HrX = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                    HrY = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                     eg.DrawString(NHH(ndj).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), imprHVT)
                 End If
                 If FlagHemiSud = True And flagSoir = True Then
@@ -443,8 +443,8 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(ndj).y + yCe
                     lg = HrX * A4
                     vg = HrY * -A4
-                    HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                    HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                    HrX = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                    HrY = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                     eg.DrawString(NHH(ndj).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), imprHVT)
                 End If
                 If FlagHemiNord = True And flagSoir = True Then
@@ -454,8 +454,8 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(ndj).y + yCe
                     lg = HrX * A4
                     vg = HrY * -A4
-                    HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                    HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                    HrX = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                    HrY = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                     eg.DrawString(NHH(ndj).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), imprHVT)
                 End If
                 If FlagHemiSud = True And flagMatin = True Then
@@ -465,8 +465,8 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(ndj).y + yCe
                     lg = HrX * A4
                     vg = HrY * -A4
-                    HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                    HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                    HrX = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                    HrY = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                     eg.DrawString(NHH(ndj).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), imprHVT)
                 End If
             Next ndj
@@ -475,7 +475,7 @@ Partial Public Class frmDessinerInaccessible
             y1 = minY
             lg = x1 * A4
             vg = y1 * -A4
-            x1 = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
+            x1 = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
             y1 = hauteurDeLaFeuille / 2
             If Abs(Longitude) <= 0.17453292519943278 And Abs(Longitude) <> 0 Then
                 dmyps = Len("Hiver et printemps _ Heures en temps universel")
@@ -503,15 +503,15 @@ Partial Public Class frmDessinerInaccessible
                             y1 = lgEAhh(ndj, i).Y + yCe
                             lg = x1 * A4
                             vg = y1 * -A4
-                            xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                            yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                            xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                            yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                             Dim ptg As New PointF(xt, yt)
                             x2 = lgEAhh(ndj, i + 1).X + xCe
                             y2 = lgEAhh(ndj, i + 1).Y + yCe
                             lg = x2 * A4
                             vg = y2 * -A4
-                            xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                            yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                            xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                            yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                             Dim ppg As New PointF(xt, yt)
                             eg.DrawLine(Pen1, ptg, ppg)
                         End If
@@ -526,15 +526,15 @@ Partial Public Class frmDessinerInaccessible
                             y1 = LgHPhh(ndj, i).Y + yCe
                             lg = x1 * A4
                             vg = y1 * -A4
-                            xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                            yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                            xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                            yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                             Dim ptg As New PointF(xt, yt)
                             x2 = LgHPhh(ndj, i + 1).X + xCe
                             y2 = LgHPhh(ndj, i + 1).Y + yCe
                             lg = x2 * A4
                             vg = y2 * -A4
-                            xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                            yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                            xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                            yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                             Dim ppg As New PointF(xt, yt)
                             eg.DrawLine(Pen1, ptg, ppg)
                         End If
@@ -550,8 +550,8 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(ndj).y + yCe
                     lg = HrX * A4
                     vg = HrY * -A4
-                    HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                    HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                    HrX = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                    HrY = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                     eg.DrawString(NHH(ndj).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), imprHVT)
                 End If
                 If FlagHemiNord = True And flagMatin = True Then
@@ -561,8 +561,8 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(ndj).y + yCe
                     lg = HrX * A4
                     vg = HrY * -A4
-                    HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                    HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                    HrX = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                    HrY = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                     eg.DrawString(NHH(ndj).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), imprHVT)
                 End If
                 If FlagHemiSud = True And flagSoir = True Then
@@ -572,8 +572,8 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(ndj).y + yCe
                     lg = HrX * A4
                     vg = HrY * -A4
-                    HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                    HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                    HrX = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                    HrY = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                     eg.DrawString(NHH(ndj).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), imprHVT)
                 End If
                 If FlagHemiNord = True And flagSoir = True Then
@@ -583,8 +583,8 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(ndj).y + yCe
                     lg = HrX * A4
                     vg = HrY * -A4
-                    HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                    HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                    HrX = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                    HrY = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                     eg.DrawString(NHH(ndj).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), imprHVT)
                 End If
                 If FlagHemiSud = True And flagMatin = True Then
@@ -594,8 +594,8 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(ndj).y + yCe
                     lg = HrX * A4
                     vg = HrY * -A4
-                    HrX = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-                    HrY = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+                    HrX = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+                    HrY = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
                     eg.DrawString(NHH(ndj).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), imprHVT)
                 End If
             Next ndj
@@ -604,7 +604,7 @@ Partial Public Class frmDessinerInaccessible
             y1 = minY
             lg = x1 * A4
             vg = y1 * -A4
-            x1 = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
+            x1 = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
             y1 = hauteurDeLaFeuille / 2
             If Abs(Longitude) <= 0.17453292519943278 And Abs(Longitude) <> 0 Then
                 dmyps = Len("Eté et automne _ Heures en temps universel")
@@ -628,36 +628,36 @@ Partial Public Class frmDessinerInaccessible
         y1 = DssSty(0).y1
         lg = x1 * A4
         vg = y1 * -A4
-        xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-        yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+        xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+        yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
         Dim pt0 As New PointF(xt, yt)
         x2 = DssSty(1).x1
         y2 = DssSty(1).y1
         lg = x2 * A4
         vg = y2 * -A4
-        xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-        yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+        xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+        yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
         Dim pt1 As New PointF(xt, yt)
         eg.DrawLine(penVert, pt0, pt1)
         x1 = DssSty(2).x1
         y1 = DssSty(2).y1
         lg = x1 * A4
         vg = y1 * -A4
-        xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-        yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+        xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+        yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
         eg.DrawString(DssSty(2).Su, New Font("Arial", 8), Brushes.Lime, xt - 12, yt, imprHVT)
         x2 = DssSty(3).x1
         y2 = DssSty(3).y1
         lg = x2 * A4
         vg = y2 * -A4
-        xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-        yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+        xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+        yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
         eg.DrawString(DssSty(3).No, New Font("Arial", 8), Brushes.Lime, xt - 12, yt, imprHVT)
         x1 = XSdC : y1 = YSdC
         lg = x1 * A4
         vg = y1 * -A4
-        xt = lg * Cos(-1.570796326794895) + vg * Sin(-1.570796326794895) + rzpx
-        yt = -lg * Sin(-1.570796326794895) + vg * Cos(-1.570796326794895) + rzpy
+        xt = lg * Cos(-JP_90) + vg * Sin(-JP_90) + rzpx
+        yt = -lg * Sin(-JP_90) + vg * Cos(-JP_90) + rzpy
         ' The SD point is marked by a cross 16 units wide and 16 units high, centred on it.
         Dim pSd1 As New PointF(xt - 8, yt)
         Dim pSd2 As New PointF(xt + 8, yt)

@@ -720,13 +720,13 @@ Suivant2:
                 xb = dx + DCMéri(n).Xe * Coef
                 yb = Ybi - (dy + DCMéri(n).Ye * Coef)
 
-                If DCMéri(n).P < 3.14159265358979 Then
+                If DCMéri(n).P < JP_Pi Then
 
                     Grph.DrawString(DCMéri(n).D, policeArial8, Brushes.LightGray, New PointF(xb + u, yb))
 
                 End If
 
-                If DCMéri(n).P >= 3.14159265358979 Then
+                If DCMéri(n).P >= JP_Pi Then
 
                     Grph.DrawString(DCMéri(n).D, policeArial8, Brushes.LightGray, New PointF(xb - u * 7, yb))
 

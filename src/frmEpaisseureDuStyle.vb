@@ -5,7 +5,7 @@ Imports System.Drawing.Printing
 ''' px sketch and in metres. It prints both along with drawing advice.
 ''' </summary>
 Public Class frmEpaisseureDuStyle
-    Const Pi As Double = 3.14159265358979
+    Const Pi As Double = JP_Pi
     Dim g As Graphics
     ''' <summary>
     ''' Scale from the 484 px sketch to the printed sketch: 484 × 5/6 ≈ 403.3.

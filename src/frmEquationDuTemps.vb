@@ -172,7 +172,7 @@ Public Class frmEquationDuTemps
         TestEQTP = 0
 
         'Affichage de la longitude
-        Angle = RécupLong * 57.29577951308238
+        Angle = RécupLong * JP_RDD
         ' East or West comes from flagEst, not from the sign of Angle. A zero angle is printed
         ' without a side.
         If flagEst Then Tx5 = " Est"

@@ -22,19 +22,19 @@ Partial Public Class frmHeuresSidérales
         ' is at least 90 degrees, otherwise the formulas run with SinOmegaTOTAL = 0 and
         ' CosOmegaTOTAL = 1.
         If flagMatin = True Then
-            If RécupDécli >= 90 * 0.017453292519943278 Then
-                OmegaTOTAL = 3.14159265358979 - RécupDécli
+            If RécupDécli >= 90 * JP_DDR Then
+                OmegaTOTAL = JP_Pi - RécupDécli
             End If
         End If
         If flagSoir = True Then
-            If RécupDécli >= 90 * 0.017453292519943278 Then
-                OmegaTOTAL = -(3.14159265358979 - RécupDécli)
+            If RécupDécli >= 90 * JP_DDR Then
+                OmegaTOTAL = -(JP_Pi - RécupDécli)
             End If
         End If
         ' This branch runs after the morning and evening ones and overrides whatever they set,
         ' with no 90 degree test.
         If flagSeptentrional = True Then
-            OmegaTOTAL = 3.14159265358979 - (RécupDécli - 0.0000048)
+            OmegaTOTAL = JP_Pi - (RécupDécli - 0.0000048)
             ' SinLat is negated in place rather than in a local copy, so each call with
             ' flagSeptentrional set flips its sign again. A second such call restores the
             ' original sign for everything that reads SinLat.
@@ -44,11 +44,11 @@ Partial Public Class frmHeuresSidérales
         CosOmegaTOTAL = Math.Cos(OmegaTOTAL)
         ' J_ is a tangent, so it grows without bound as JP_JUIN times pi/200 nears pi/2, that
         ' is as JP_JUIN nears 100.
-        J_ = Math.Tan(JP_JUIN * 0.01570796326794895)  ' dans edr : è = JP_JUIN
+        J_ = Math.Tan(JP_JUIN * JP_GR)  ' dans edr : è = JP_JUIN
         ' The two fixed parameter values, 210 and 110 degrees, give two points (A0, B0) and
         ' (C0, D0) on the same hour line, which is then extended to the frame edges. A U or X
         ' equal to 0 makes those points infinite or NaN.
-        AngleA = 210 * 0.017453292519943278 : AngleC = 110 * 0.017453292519943278
+        AngleA = 210 * JP_DDR : AngleC = 110 * JP_DDR
         upDS = 24
         J = 0
         ' ReDim without Preserve discards the previous tables, so each call rebuilds all 25
@@ -58,7 +58,7 @@ Partial Public Class frmHeuresSidérales
         For i = 1 To upDS
             ' There is one line every 15 degrees of hour angle, so J = 0..23 covers 0 to 345
             ' degrees.
-            D = J * 15 * 0.017453292519943278
+            D = J * 15 * JP_DDR
             U = (SinOmegaTOTAL * Math.Sin(D - AngleA) + SinLat * CosOmegaTOTAL * Math.Cos(D - AngleA) - CosLat * CosOmegaTOTAL * J_ * Math.Sin(AngleA))
             V = (CosOmegaTOTAL * Math.Sin(D - AngleA) - SinLat * SinOmegaTOTAL * Math.Cos(D - AngleA) + CosLat * SinOmegaTOTAL * J_ * Math.Sin(AngleA))
             W = (-CosLat * Math.Cos(D - AngleA) - SinLat * J_ * Math.Sin(AngleA))
@@ -339,14 +339,14 @@ Partial Public Class frmHeuresSidérales
         Dim U, V, W, X, Y, Z As Double
         Dim A0, B0, C0, D0, E0, F0, G0, H0, I0, J0, M0, N As Double
         Dim M1, N1 As Double
-        J_ = Math.Tan(JP_JUIN * 0.01570796326794895)  ' dans edr : è = JP_JUIN
-        AngleA = 210 * 0.017453292519943278 : AngleC = 110 * 0.017453292519943278
+        J_ = Math.Tan(JP_JUIN * JP_GR)  ' dans edr : è = JP_JUIN
+        AngleA = 210 * JP_DDR : AngleC = 110 * JP_DDR
         upDS = 24
         J = 0
         ReDim DS(upDS)
         ReDim DssS(upDS)
         For i = 1 To upDS
-            D = J * 15 * 0.017453292519943278
+            D = J * 15 * JP_DDR
             U = (SinDec * Math.Sin(D - AngleA) + SinLat * CosDec * Math.Cos(D - AngleA) - CosLat * CosDec * J_ * Math.Sin(AngleA))
             V = (CosDec * Math.Sin(D - AngleA) - SinLat * SinDec * Math.Cos(D - AngleA) + CosLat * SinDec * J_ * Math.Sin(AngleA))
             W = (-CosLat * Math.Cos(D - AngleA) - SinLat * J_ * Math.Sin(AngleA))
@@ -459,26 +459,26 @@ Partial Public Class frmHeuresSidérales
         ' There is no flagSeptentrional branch here and SinLat is left untouched. OmegaTOTAL
         ' stays 0 unless a morning or evening declination of at least 90 degrees is set.
         If flagMatin = True Then
-            If RécupDécli >= 90 * 0.017453292519943278 Then
-                OmegaTOTAL = 3.14159265358979 - RécupDécli
+            If RécupDécli >= 90 * JP_DDR Then
+                OmegaTOTAL = JP_Pi - RécupDécli
             End If
         End If
         If flagSoir = True Then
-            If RécupDécli >= 90 * 0.017453292519943278 Then
-                OmegaTOTAL = -(3.14159265358979 - RécupDécli)
+            If RécupDécli >= 90 * JP_DDR Then
+                OmegaTOTAL = -(JP_Pi - RécupDécli)
             End If
         End If
 
         SinOmegaTOTAL = Math.Sin(OmegaTOTAL)
         CosOmegaTOTAL = Math.Cos(OmegaTOTAL)
-        J_ = Math.Tan(JP_JUIN * 0.01570796326794895)  ' dans edr : è = JP_JUIN
-        AngleA = 210 * 0.017453292519943278 : AngleC = 110 * 0.017453292519943278
+        J_ = Math.Tan(JP_JUIN * JP_GR)  ' dans edr : è = JP_JUIN
+        AngleA = 210 * JP_DDR : AngleC = 110 * JP_DDR
         upDS = 24
         J = 0
         ReDim DS(upDS)
         ReDim DssS(upDS)
         For i = 1 To upDS
-            D = J * 15 * 0.017453292519943278
+            D = J * 15 * JP_DDR
             ' Here the cosine factor is CosOmegaTOTAL, as in
             ' FormulesSavoieNORDNORD.
             U = (SinOmegaTOTAL * Math.Sin(D - AngleA) + SinLat * CosOmegaTOTAL * Math.Cos(D - AngleA) - CosLat * CosOmegaTOTAL * J_ * Math.Sin(AngleA))

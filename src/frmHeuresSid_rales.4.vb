@@ -61,19 +61,19 @@ Partial Public Class frmHeuresSidérales
         ' When neither flagMatin nor flagSoir applies with RécupDécli at least pi/2, and
         ' flagAustral is not set, AngAstre keeps its default 0.
         If flagMatin = True Then
-            If RécupDécli >= 3.14159265358979 / 2.0# Then
-                AngAstre = -(3.14159265358979 - RécupDécli)
+            If RécupDécli >= JP_Pi / 2.0# Then
+                AngAstre = -(JP_Pi - RécupDécli)
             End If
         End If
         If (flagSoir = True) Then
-            If (RécupDécli >= 3.14159265358979 / 2.0#) Then
-                AngAstre = 3.14159265358979 - RécupDécli
+            If (RécupDécli >= JP_Pi / 2.0#) Then
+                AngAstre = JP_Pi - RécupDécli
             End If
         End If
 
         ' This test runs last, so with flagAustral set it overrides any angle chosen above.
         If flagAustral = True Then
-            AngAstre = 3.14159265358979 - (RécupDécli - 0.0000048#)
+            AngAstre = JP_Pi - (RécupDécli - 0.0000048#)
             ' SinLat is not a local: it is negated in place, so each call with flagAustral set
             ' flips its sign again, and anything reading it afterwards sees the flipped value.
             SinLat = -SinLat
@@ -82,7 +82,7 @@ Partial Public Class frmHeuresSidérales
         Dim Sin_Ang_Astre As Double = Math.Sin(AngAstre)
         Dim Cos_Ang_Astre As Double = Math.Cos(AngAstre)
 
-        TanDecUn = Math.Tan(JP_DECE * 0.01570796326794895)
+        TanDecUn = Math.Tan(JP_DECE * JP_GR)
         a0Sol = 3.6651914291880883
         b0Sol = 1.9198621771937605
         upDS = 24
@@ -94,7 +94,7 @@ Partial Public Class frmHeuresSidérales
         ReDim DssS(0 To upDS)
         For i = 1 To upDS
             ' 15 degrees per hour, turned into radians, so Angle 6 gives 90 degrees, about 1.5708.
-            Ang = Angle * 15 * 0.017453292519943278
+            Ang = Angle * 15 * JP_DDR
             SinLatCos01 = Sin_Ang_Astre * Math.Sin(Ang - a0Sol) + SinLat * Cos_Ang_Astre * Math.Cos(Ang - a0Sol) - CosLat * Cos_Ang_Astre * TanDecUn * Math.Sin(a0Sol)
             CosLatCos01 = Cos_Ang_Astre * Math.Sin(Ang - a0Sol) - SinLat * Sin_Ang_Astre * Math.Cos(Ang - a0Sol) + CosLat * Sin_Ang_Astre * TanDecUn * Math.Sin(a0Sol)
             CosLatSin01 = -CosLat * Math.Cos(Ang - a0Sol) - SinLat * TanDecUn * Math.Sin(a0Sol)
@@ -551,7 +551,7 @@ Partial Public Class frmHeuresSidérales
         Dim Sin_Ang_Astre As Double = Math.Sin(AngAstre)
         Dim Cos_Ang_Astre As Double = Math.Cos(AngAstre)
 
-        TanDecUn = Math.Tan(JP_DECE * 0.01570796326794895)
+        TanDecUn = Math.Tan(JP_DECE * JP_GR)
         a0Sol = 3.6651914291880883
         b0Sol = 1.9198621771937605
         upDS = 24
@@ -560,7 +560,7 @@ Partial Public Class frmHeuresSidérales
         ReDim DS(0 To upDS)
         ReDim DssS(0 To upDS)
         For i = 1 To upDS
-            Ang = Angle * 15 * 0.017453292519943278
+            Ang = Angle * 15 * JP_DDR
             SinLatCos01 = Sin_Ang_Astre * Math.Sin(Ang - a0Sol) + SinLat * Cos_Ang_Astre * Math.Cos(Ang - a0Sol) - CosLat * Cos_Ang_Astre * TanDecUn * Math.Sin(a0Sol)
             CosLatCos01 = Cos_Ang_Astre * Math.Sin(Ang - a0Sol) - SinLat * Sin_Ang_Astre * Math.Cos(Ang - a0Sol) + CosLat * Sin_Ang_Astre * TanDecUn * Math.Sin(a0Sol)
             CosLatSin01 = -CosLat * Math.Cos(Ang - a0Sol) - SinLat * TanDecUn * Math.Sin(a0Sol)

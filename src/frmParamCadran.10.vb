@@ -63,7 +63,7 @@ Partial Public Class frmParamCadran
         For Lg = LGmin To LGmax Step 125
             CH = Lg / 100
             DH = Int((CH - Int(CH / 15) * 15) * 4) * 0.25 + Int(CH / 15) * 15
-            lgHr(i).HrcRad = DH * (3.14159265358979 / 180)
+            lgHr(i).HrcRad = DH * (JP_Pi / 180)
             ' H is in hours; in Greenwich mode the shifted EH/15 replaces it.
             lgHr(i).H = DH / 15
             If flagGreenwich = True Then
@@ -102,13 +102,13 @@ Partial Public Class frmParamCadran
 
             ' At DH = 0 the division gives Infinity rather than an error, so TanAtab becomes 0 and
             ' so does Atab.
-            CotAnHo = 1 / Math.Tan(DH * (3.14159265358979 / 180))
+            CotAnHo = 1 / Math.Tan(DH * (JP_Pi / 180))
             If flagGreenwich = True Then
-                If lblEstOuest.Text = "Est" Then CotAnHo = 1 / Math.Tan(DH * (3.14159265358979 / 180) + EpsiGrw)
-                If lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Math.Tan(DH * (3.14159265358979 / 180) - EpsiGrw)
+                If lblEstOuest.Text = "Est" Then CotAnHo = 1 / Math.Tan(DH * (JP_Pi / 180) + EpsiGrw)
+                If lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Math.Tan(DH * (JP_Pi / 180) - EpsiGrw)
             End If
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(TanAtab) * (180 / 3.14159265358979)
+            Atab = Math.Atan(TanAtab) * (180 / JP_Pi)
             'qualdrant 1 and 2 (Atab=positif.p)
             If Atab >= 0 Then Origine = 0
             'quaderant 3 e 4 (Atab=negativo.p)
@@ -158,7 +158,7 @@ Partial Public Class frmParamCadran
             If System.Math.Abs(TanAtab) > 1 Then lgHr(i).TgAhor = Format(1 / TanAtab, "#0.00000")
             If System.Math.Abs(TanAtab) <= 1 Then lgHr(i).TgAhor = Format(TanAtab, "#0.00000")
 
-            lgHr(i).P = Gisement * (3.14159265358979 / 180)
+            lgHr(i).P = Gisement * (JP_Pi / 180)
             ' Tx1 now holds the whole degrees of Gisement and must keep them to the end of the
             ' row. Every declination block tests CInt(Tx1), so only lines at up to 90° or from
             ' 270° can be cut by the horizon. The forced "180" below meets neither test.
@@ -177,7 +177,7 @@ Partial Public Class frmParamCadran
                 lgHr(i).APosition = Tx1 & "°" & Tx2 & "'"
             ElseIf flagOptDegSex = False Then
                 ' The factor is 400/360, degrees to grads, so 90° gives 100.
-                JH = Gisement * 1.1111111111111112
+                JH = Gisement * JP_DDG
                 If Lg = 18000 And flagGreenwich = False Then JH = 200
                 lgHr(i).APosition = Format(JH, "#.00")
             End If
@@ -195,17 +195,17 @@ Partial Public Class frmParamCadran
 
             ' Distance along the hour line to the horizon line. As Atab nears 90° the cosine nears
             ' 0 and the limit grows without bound.
-            LimiteHorizon = System.Math.Abs(DeltaHorizon / Math.Cos(Atab * (3.14159265358979 / 180)))
+            LimiteHorizon = System.Math.Abs(DeltaHorizon / Math.Cos(Atab * (JP_Pi / 180)))
 
             'declinaison 21 dec.p
-            FH = AtSst - Atab * (3.14159265358979 / 180)
+            FH = AtSst - Atab * (JP_Pi / 180)
             GH = Sst * Math.Sin(FH)
             IH = Sst * Math.Cos(FH)
             HH = Math.Sqrt((System.Math.Abs(GH) ^ 2) + (Sd ^ 2))
             JH = System.Math.Abs(Math.Atan(HH / IH))
-            If System.Math.Abs(RécupPosStyle - Gisement) >= 90 Then JH = 3.14159265358979 - JH
-            ' 0.01570796326794895 is π/200, converting the JP_* values from grads to radians.
-            KH = JH - JP_DECE * 0.01570796326794895
+            If System.Math.Abs(RécupPosStyle - Gisement) >= 90 Then JH = JP_Pi - JH
+            ' JP_GR is π/200, converting the JP_* values from grads to radians.
+            KH = JH - JP_DECE * JP_GR
             LgRepLoc = HH * System.Math.Tan(KH) + IH
             ' Marker rule used in every block: "x" beyond LimRDec, "|" for a negative distance,
             ' "o" past the horizon. The numeric field is then 0, so 0 means no point on that
@@ -228,7 +228,7 @@ Partial Public Class frmParamCadran
             End If
 
             'declinaison 21 jan-nov.p
-            KH = JH - JP_JAN_NOV * 0.01570796326794895
+            KH = JH - JP_JAN_NOV * JP_GR
             LgRepLoc = HH * System.Math.Tan(KH) + IH
             If LgRepLoc > LimRDec Then
                 lgHr(i).Jan21Nov = "    x    "
@@ -252,7 +252,7 @@ Partial Public Class frmParamCadran
             End If
 
             'declinaison 21 fev-oct.p
-            KH = JH - JP_FEV_OCT * 0.01570796326794895
+            KH = JH - JP_FEV_OCT * JP_GR
             LgRepLoc = HH * System.Math.Tan(KH) + IH
             If LgRepLoc > LimRDec Then
                 lgHr(i).Fev21Oct = "    x    "
@@ -274,7 +274,7 @@ Partial Public Class frmParamCadran
             End If
 
             'declinaison 21 mar-sep.p
-            KH = JH - JP_MAR_SEP * 0.01570796326794895
+            KH = JH - JP_MAR_SEP * JP_GR
             LgRepLoc = HH * System.Math.Tan(KH) + IH
             If LgRepLoc > LimRDec Then
                 lgHr(i).Mar21Sep = "    x    "
@@ -296,7 +296,7 @@ Partial Public Class frmParamCadran
             End If
 
             'declinaison 21 avr-aou.p
-            KH = JH - JP_AVR_AOU * 0.01570796326794895
+            KH = JH - JP_AVR_AOU * JP_GR
             LgRepLoc = HH * System.Math.Tan(KH) + IH
             If LgRepLoc > LimRDec Then
                 lgHr(i).Avr21Aou = "    x    "
@@ -318,7 +318,7 @@ Partial Public Class frmParamCadran
             End If
 
             'declinaison 21 mai-jui.p
-            KH = JH - JP_MAI_JUIL * 0.01570796326794895
+            KH = JH - JP_MAI_JUIL * JP_GR
             LgRepLoc = HH * System.Math.Tan(KH) + IH
             If LgRepLoc > LimRDec Then
                 lgHr(i).Mai21Jui = "    x    "
@@ -340,7 +340,7 @@ Partial Public Class frmParamCadran
             End If
 
             'declinaison juin 21.p
-            KH = JH - JP_JUIN * 0.01570796326794895
+            KH = JH - JP_JUIN * JP_GR
             LgRepLoc = HH * System.Math.Tan(KH) + IH
             If LgRepLoc > LimRDec Then
                 lgHr(i).Juin21 = "    x    "

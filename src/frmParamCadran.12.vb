@@ -133,24 +133,24 @@ Partial Public Class frmParamCadran
 
             ' PondHeure is in degrees and is converted by π/180. At a PondHeure of exactly 0, Tan
             ' returns 0 and the Double division gives Infinity rather than an error.
-            CotAnHo = 1 / Math.Tan(PondHeure * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(PondHeure * JP_DDR)
 
             If flagGreenwich = True Then
                 If lblEstOuest.Text = "Est" Then
                     ' In Greenwich mode the label hour is shifted, but the geometry keeps the
                     ' local PondHeure and adds EpsiGrw in radians: plus for "Est", minus for
                     ' "Ouest". Any other text in lblEstOuest keeps the unshifted cotangent.
-                    CotAnHo = 1 / Math.Tan(PondHeure * 0.017453292519943278 + EpsiGrw)
+                    CotAnHo = 1 / Math.Tan(PondHeure * JP_DDR + EpsiGrw)
                 End If
                 If lblEstOuest.Text = "Ouest" Then
-                    CotAnHo = 1 / Math.Tan(PondHeure * 0.017453292519943278 - EpsiGrw)
+                    CotAnHo = 1 / Math.Tan(PondHeure * JP_DDR - EpsiGrw)
                 End If
             End If
 
             ' This is the tangent of the hour-line angle from the precomputed sines and cosines.
             ' Atan keeps Atab in -90..90, and Origine restores the quadrant.
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(TanAtab) * 57.29577951308238
+            Atab = Math.Atan(TanAtab) * JP_RDD
             ' Range 1 gives Gisement in 0..270. Atab >= 0 gives 0..90, Atab < 0 gives 90..180, and
             ' a positive Atab past 180° (12h) gives 180..270. For example, Atab = -30 gives 150.
             If Atab >= 0 Then
@@ -225,7 +225,7 @@ Partial Public Class frmParamCadran
             End If
 
             ' P is Gisement in radians, stored as a Single.
-            lgHr(indice).P = CSng(Gisement * 0.017453292519943278)
+            lgHr(indice).P = CSng(Gisement * JP_DDR)
 
             ' Tx1 now holds the whole degrees of Gisement, or "180" when pinned just below. The
             ' CInt(Tx1) >= 270 and <= 90 horizon tests further down read it, so Tx1 must not be
@@ -280,11 +280,11 @@ Partial Public Class frmParamCadran
             ' The horizon limit is DeltaHorizon divided by |cos Atab|. It grows without bound as
             ' Atab nears 90 or 270, so the horizon cut hardly applies to lines near those
             ' directions.
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
             ' W1 is the angle between AtSst and the line, in radians. X29 and X30 are the
             ' components of Sst across and along the line.
-            W1 = AtSst - Atab * 0.017453292519943278
+            W1 = AtSst - Atab * JP_DDR
 
             X29 = Sst * Math.Sin(W1)
             X30 = Sst * Math.Cos(W1)
@@ -295,12 +295,12 @@ Partial Public Class frmParamCadran
             T2 = Math.Abs(Math.Atan(R2 / X30))
 
             If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                T2 = 3.14159265358979 - T2
+                T2 = JP_Pi - T2
             End If
 
             'JP_DECE line1  
-            V2 = T2 - JP_DECE * 0.01570796326794895
-            ' The factor 0.01570796326794895 is π/200, one grad in radians. X32 is the position of
+            V2 = T2 - JP_DECE * JP_GR
+            ' The factor JP_GR is π/200, one grad in radians. X32 is the position of
             ' that date's curve along the hour line.
             X32 = R2 * Math.Tan(V2) + X30
 
@@ -327,7 +327,7 @@ Partial Public Class frmParamCadran
             End If
 
             'JP_JAN_NOV line4 
-            V2 = T2 - JP_JAN_NOV * 0.01570796326794895
+            V2 = T2 - JP_JAN_NOV * JP_GR
             X32 = R2 * Math.Tan(V2) + X30
             If X32 > LimRDec Then '06/06/2016
                 lgHr(indice).Jan21Nov = "    x    "
@@ -349,7 +349,7 @@ Partial Public Class frmParamCadran
             End If
 
             'JP_FEV_OCT line3 
-            V2 = T2 - JP_FEV_OCT * 0.01570796326794895
+            V2 = T2 - JP_FEV_OCT * JP_GR
             X32 = R2 * Math.Tan(V2) + X30
             If X32 > LimRDec Then '06/06/2016
                 lgHr(indice).Fev21Oct = "    x    "
@@ -371,7 +371,7 @@ Partial Public Class frmParamCadran
             End If
 
             'JP_MAR_SEP line2 
-            V2 = T2 - JP_MAR_SEP * 0.01570796326794895
+            V2 = T2 - JP_MAR_SEP * JP_GR
             X32 = R2 * Math.Tan(V2) + X30
             If X32 > LimRDec Then '06/06/2016
                 lgHr(indice).Mar21Sep = "    x    "
@@ -393,7 +393,7 @@ Partial Public Class frmParamCadran
             End If
 
             'JP_AVR_AOU line5 
-            V2 = T2 - JP_AVR_AOU * 0.01570796326794895
+            V2 = T2 - JP_AVR_AOU * JP_GR
             X32 = R2 * Math.Tan(V2) + X30
             If X32 > LimRDec Then '06/06/2016
                 lgHr(indice).Avr21Aou = "    x    "
@@ -415,7 +415,7 @@ Partial Public Class frmParamCadran
             End If
 
             'JP_MAI_JUIL line6 
-            V2 = T2 - JP_MAI_JUIL * 0.01570796326794895
+            V2 = T2 - JP_MAI_JUIL * JP_GR
             X32 = R2 * Math.Tan(V2) + X30
             If X32 > LimRDec Then '06/06/2016
                 lgHr(indice).Mai21Jui = "    x    "
@@ -437,7 +437,7 @@ Partial Public Class frmParamCadran
             End If
 
             'JP_JUIN line7  6/5/2014
-            V2 = T2 - JP_JUIN * 0.01570796326794895
+            V2 = T2 - JP_JUIN * JP_GR
             X32 = R2 * Math.Tan(V2) + X30
             If X32 > LimRDec Then '06/06/2016
                 lgHr(indice).Juin21 = "    x    "
@@ -569,19 +569,19 @@ Partial Public Class frmParamCadran
                     lgHr(indice).flagHeure = False
                 End If
             End If
-            CotAnHo = 1 / Math.Tan(PondHeure * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(PondHeure * JP_DDR)
 
             If flagGreenwich = True Then
                 If lblEstOuest.Text = "Est" Then
-                    CotAnHo = 1 / Math.Tan(PondHeure * 0.017453292519943278 + EpsiGrw)
+                    CotAnHo = 1 / Math.Tan(PondHeure * JP_DDR + EpsiGrw)
                 End If
                 If lblEstOuest.Text = "Ouest" Then
-                    CotAnHo = 1 / Math.Tan(PondHeure * 0.017453292519943278 - EpsiGrw)
+                    CotAnHo = 1 / Math.Tan(PondHeure * JP_DDR - EpsiGrw)
                 End If
             End If
 
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(TanAtab) * 57.29577951308238
+            Atab = Math.Atan(TanAtab) * JP_RDD
 
 
             ' Range 2 places every line in 180..360. For example, Atab 20 gives 200 and Atab -30
@@ -656,7 +656,7 @@ Partial Public Class frmParamCadran
                 lgHr(indice).TgAhor = Format(TanAtab, "#0.00000")
             End If
 
-            lgHr(indice).P = CSng(Gisement * 0.017453292519943278) 'déplacé  06/04/2011
+            lgHr(indice).P = CSng(Gisement * JP_DDR) 'déplacé  06/04/2011
 
             Tx1 = Int(System.Math.Abs(Gisement)) : Me34 = Int((Math.Abs(Gisement) - Val(Tx1)) * 60) : Tx2 = Format(Me34, "00")
 
@@ -698,9 +698,9 @@ Partial Public Class frmParamCadran
             If Atab > 0 Then
                 Atab = Atab + 180
             End If
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
-            W1 = AtSst - Atab * 0.017453292519943278
+            W1 = AtSst - Atab * JP_DDR
             X29 = Sst * Math.Sin(W1)
             X30 = Sst * Math.Cos(W1)
 
@@ -710,12 +710,12 @@ Partial Public Class frmParamCadran
             'SI ON EST AU MATIN
             If Math.Abs(Gisement - RécupPosStyle) < 270 Then
                 If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                    T2 = 3.14159265358979 - T2
+                    T2 = JP_Pi - T2
                 End If
             End If
 
             'JP_DECE line1  
-            V2 = T2 - JP_DECE * 0.01570796326794895
+            V2 = T2 - JP_DECE * JP_GR
             X32 = R2 * Math.Tan(V2) + X30
 
             If X32 > LimRDec Then '06/06/2016
@@ -737,7 +737,7 @@ Partial Public Class frmParamCadran
             End If
 
             'JP_JAN_NOV line4 
-            V2 = T2 - JP_JAN_NOV * 0.01570796326794895
+            V2 = T2 - JP_JAN_NOV * JP_GR
             X32 = R2 * Math.Tan(V2) + X30
             If X32 > LimRDec Then '06/06/2016
                 lgHr(indice).Jan21Nov = "    x    "
@@ -759,7 +759,7 @@ Partial Public Class frmParamCadran
             End If
 
             'JP_FEV_OCT line3 
-            V2 = T2 - JP_FEV_OCT * 0.01570796326794895
+            V2 = T2 - JP_FEV_OCT * JP_GR
             X32 = R2 * Math.Tan(V2) + X30
             If X32 > LimRDec Then '06/06/2016
                 lgHr(indice).Fev21Oct = "    x    "
@@ -781,7 +781,7 @@ Partial Public Class frmParamCadran
             End If
 
             'JP_MAR_SEP line2 
-            V2 = T2 - JP_MAR_SEP * 0.01570796326794895
+            V2 = T2 - JP_MAR_SEP * JP_GR
             X32 = R2 * Math.Tan(V2) + X30
             If X32 > LimRDec Then '06/06/2016
                 lgHr(indice).Mar21Sep = "    x    "
@@ -803,7 +803,7 @@ Partial Public Class frmParamCadran
             End If
 
             'JP_AVR_AOU line5 
-            V2 = T2 - JP_AVR_AOU * 0.01570796326794895
+            V2 = T2 - JP_AVR_AOU * JP_GR
             X32 = R2 * Math.Tan(V2) + X30
             If X32 > LimRDec Then '06/06/2016
                 lgHr(indice).Avr21Aou = "    x    "
@@ -825,7 +825,7 @@ Partial Public Class frmParamCadran
             End If
 
             'JP_MAI_JUIL line6 
-            V2 = T2 - JP_MAI_JUIL * 0.01570796326794895
+            V2 = T2 - JP_MAI_JUIL * JP_GR
             X32 = R2 * Math.Tan(V2) + X30
             If X32 > LimRDec Then '06/06/2016
                 lgHr(indice).Mai21Jui = "    x    "
@@ -847,7 +847,7 @@ Partial Public Class frmParamCadran
             End If
 
             'JP_JUIN line7 
-            V2 = T2 - JP_JUIN * 0.01570796326794895
+            V2 = T2 - JP_JUIN * JP_GR
             X32 = R2 * Math.Tan(V2) + X30
             If X32 > LimRDec Then '06/06/2016
                 lgHr(indice).Juin21 = "    x    "

@@ -169,15 +169,15 @@ Partial Public Class frmParamCadran
             ' At exactly 0° Math.Tan returns 0 and the Double division gives Infinity, not an
             ' exception, so TanAtab and Atab become 0. At 180° the truncated π makes the tangent
             ' tiny but not zero, so the cotangent is very large and finite.
-            CotAnHo = 1 / Math.Tan(DegréTableHor * (3.14159265358979 / 180))
+            CotAnHo = 1 / Math.Tan(DegréTableHor * (JP_Pi / 180))
 
             'addition de l'epsilon greenwich aux cotes horaires
             If flagGreenwich = True Then
                 If lblEstOuest.Text = "Est" Then
-                    CotAnHo = 1 / Math.Tan(DegréTableHor * (3.14159265358979 / 180) + EpsiGrw) 'cote ajoutée epsilon greenwich
+                    CotAnHo = 1 / Math.Tan(DegréTableHor * (JP_Pi / 180) + EpsiGrw) 'cote ajoutée epsilon greenwich
                 End If
                 If lblEstOuest.Text = "Ouest" Then
-                    CotAnHo = 1 / Math.Tan(DegréTableHor * (3.14159265358979 / 180) - EpsiGrw) 'cote soustraite epsilon greenwich
+                    CotAnHo = 1 / Math.Tan(DegréTableHor * (JP_Pi / 180) - EpsiGrw) 'cote soustraite epsilon greenwich
                 End If
             End If
             '
@@ -186,7 +186,7 @@ Partial Public Class frmParamCadran
             'calcul et affichage de l'Angle horaire à partir du sud(toujours négatif)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 
-            Atab = Atan(TanAtab) * (180 / 3.14159265358979)
+            Atab = Atan(TanAtab) * (180 / JP_Pi)
 
             ' For DegréCalcul of 180 or more, or for Atab exactly 0, neither test matches, and
             ' Origine keeps its value from the previous hour line.
@@ -270,7 +270,7 @@ Partial Public Class frmParamCadran
             End If
 
             'enregistre le nombre ré's de la position angu et les composantes degrés et minutes dans LPHGR array
-            lgHr(IndTabLgHr).P = Gisement * (3.14159265358979 / 180)   'subject to rounding
+            lgHr(IndTabLgHr).P = Gisement * (JP_Pi / 180)   'subject to rounding
             Tx1 = Int(Abs(Gisement))
             rslt = Int((Abs(Gisement) - Val(Tx1)) * 60)
             Tx2 = Format((rslt), "00")
@@ -325,9 +325,9 @@ Partial Public Class frmParamCadran
             '
             'calcul et instruction ddtq traces lignes déclinaisons pour cadran masquée par l'horizon
             '
-            LimiteHorizon = Abs(DeltaHorizon / Math.Cos(Atab * (3.14159265358979 / 180)))
+            LimiteHorizon = Abs(DeltaHorizon / Math.Cos(Atab * (JP_Pi / 180)))
 
-            Temp = AtSst - Atab * (3.14159265358979 / 180)
+            Temp = AtSst - Atab * (JP_Pi / 180)
             I = Sst * Math.Sin(Temp)
             J = Sst * Math.Cos(Temp)
             H = Math.Sqrt((I ^ 2) + (Sd) ^ 2)
@@ -335,11 +335,11 @@ Partial Public Class frmParamCadran
             '
             If Math.Abs(RécupPosStyle - Gisement) <= 270 Then
                 If Math.Abs(RécupPosStyle - Gisement) >= 90 Then 'cal et instr LP sup 90° et inf 270°
-                    pointsclcl = 3.14159265358979 - pointsclcl
+                    pointsclcl = JP_Pi - pointsclcl
                 End If
             End If
             'calcul et insert r ddtq dlgHr(IndTabLgHr).Decleignes 22 décembre
-            lph = pointsclcl - (JP_DECE * (3.14159265358979 / 200))
+            lph = pointsclcl - (JP_DECE * (JP_Pi / 200))
             RDEC = (H * Math.Tan(lph)) + J
             ' The order of the tests sets the priority of the marks. "x" means past LimRDec, "|"
             ' means a negative distance, "o" means past the horizon limit, and otherwise the
@@ -363,7 +363,7 @@ Partial Public Class frmParamCadran
             End If
 
             'calcul et insr ddtq dlgHr(IndTabLgHr).Decleignes 21 janvier
-            lph = pointsclcl - (JP_JAN_NOV * (3.14159265358979 / 200))
+            lph = pointsclcl - (JP_JAN_NOV * (JP_Pi / 200))
             RDEC = (H * Math.Tan(lph)) + J
             If RDEC > LimRDec Then
                 lgHr(IndTabLgHr).Jan21Nov = "    x    "
@@ -389,7 +389,7 @@ Partial Public Class frmParamCadran
             End If
 
 
-            lph = pointsclcl - (JP_FEV_OCT * (3.14159265358979 / 200))
+            lph = pointsclcl - (JP_FEV_OCT * (JP_Pi / 200))
             RDEC = (H * Math.Tan(lph)) + J
             'calcul et insr ddtq dlgHr(IndTabLgHr).Decleignes 21 Février / 21 Octobre
             If RDEC > LimRDec Then
@@ -413,7 +413,7 @@ Partial Public Class frmParamCadran
             End If
 
             'calcul et insr ddtq dlgHr(IndTabLgHr).Decleignes 21 Mars / 21 Septembre
-            lph = pointsclcl - (JP_MAR_SEP * (3.14159265358979 / 200))
+            lph = pointsclcl - (JP_MAR_SEP * (JP_Pi / 200))
             RDEC = (H * Math.Tan(lph)) + J
             If RDEC > LimRDec Then
                 lgHr(IndTabLgHr).Mar21Sep = "    x    "
@@ -436,7 +436,7 @@ Partial Public Class frmParamCadran
             End If
 
             'calcul et insr ddtq dlgHr(IndTabLgHr).Decleignes 21 Avril / 21 Août
-            lph = pointsclcl - (JP_AVR_AOU * (3.14159265358979 / 200))
+            lph = pointsclcl - (JP_AVR_AOU * (JP_Pi / 200))
             RDEC = (H * Math.Tan(lph)) + J
             If RDEC > LimRDec Then
                 lgHr(IndTabLgHr).Avr21Aou = "    x    "
@@ -459,7 +459,7 @@ Partial Public Class frmParamCadran
             End If
 
             'calcul et insr ddtq dlgHr(IndTabLgHr).Decleignes 21 Mai / 21 Juillet
-            lph = pointsclcl - (JP_MAI_JUIL * (3.14159265358979 / 200))
+            lph = pointsclcl - (JP_MAI_JUIL * (JP_Pi / 200))
             RDEC = (H * Math.Tan(lph)) + J
             If RDEC > LimRDec Then
                 lgHr(IndTabLgHr).Mai21Jui = "    x    "
@@ -484,7 +484,7 @@ Partial Public Class frmParamCadran
             'calcul et instruction ddtq traces lignes déclinaisons pour cadran masquée par l'horizon
             'ponr declinaisons emplacement constante H = horizontal Schématique
             'calcul et insr dlgHr(IndTabLgHr).DeclHoriz 21 Juin
-            lph = pointsclcl - (JP_JUIN * (3.14159265358979 / 200))
+            lph = pointsclcl - (JP_JUIN * (JP_Pi / 200))
             RDEC = (H * Math.Tan(lph)) + J
             If RDEC > LimRDec Then
                 lgHr(IndTabLgHr).Juin21 = "    x    "
@@ -638,15 +638,15 @@ Partial Public Class frmParamCadran
                 End If
             End If
 
-            CotAnHo = 1 / Math.Tan(DegréTableHor * (3.14159265358979 / 180))
+            CotAnHo = 1 / Math.Tan(DegréTableHor * (JP_Pi / 180))
 
             'addition de l'epsilon greenwich aux cotes horaires
             If flagGreenwich = True Then
                 If lblEstOuest.Text = "Est" Then
-                    CotAnHo = 1 / Math.Tan(DegréTableHor * (3.14159265358979 / 180) + EpsiGrw) 'cote ajoutée epsilon greenwich
+                    CotAnHo = 1 / Math.Tan(DegréTableHor * (JP_Pi / 180) + EpsiGrw) 'cote ajoutée epsilon greenwich
                 End If
                 If lblEstOuest.Text = "Ouest" Then
-                    CotAnHo = 1 / Math.Tan(DegréTableHor * (3.14159265358979 / 180) - EpsiGrw) 'cote soustraite epsilon greenwich
+                    CotAnHo = 1 / Math.Tan(DegréTableHor * (JP_Pi / 180) - EpsiGrw) 'cote soustraite epsilon greenwich
                 End If
             End If
 
@@ -654,7 +654,7 @@ Partial Public Class frmParamCadran
             '                   correction cosLat / (cosDec * CotAnHo + sinDec * SinLat)
             'calcul et affichage de l'Angle horaire à partir du sud(toujours négatif)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Atan(TanAtab) * (180 / 3.14159265358979)
+            Atab = Atan(TanAtab) * (180 / JP_Pi)
             'Detection de la deuxieme plage horaire
             If DegréCalcul < 180 And Atab < 0 Then Origine = 180
             If DegréCalcul > 180 And Atab < 0 Then Origine = 360
@@ -732,7 +732,7 @@ Partial Public Class frmParamCadran
             End If
 
             'enregistre le nombre ré's de la position angu et les composantes degrés et minutes dans LPHGR array
-            lgHr(IndTabLgHr).P = Gisement * (3.14159265358979 / 180)   'subject to rounding
+            lgHr(IndTabLgHr).P = Gisement * (JP_Pi / 180)   'subject to rounding
             Tx1 = Int(Abs(Gisement))
             rslt = Int((Abs(Gisement) - Val(Tx1)) * 60)
             Tx2 = Format((rslt), "00")
@@ -782,9 +782,9 @@ Partial Public Class frmParamCadran
             If DegréCalcul <= 180 And Atab < 0 Then Atab = Atab + 180
             'calcul et instruction ddtq traces lignes déclinaisons pour cadran masquée par l'horizon
             '
-            LimiteHorizon = Abs(DeltaHorizon / Math.Cos(Atab * (3.14159265358979 / 180)))
+            LimiteHorizon = Abs(DeltaHorizon / Math.Cos(Atab * (JP_Pi / 180)))
 
-            Temp = AtSst - Atab * (3.14159265358979 / 180)
+            Temp = AtSst - Atab * (JP_Pi / 180)
             I = Sst * Math.Sin(Temp)
             J = Sst * Math.Cos(Temp)
             H = Math.Sqrt((I ^ 2) + (Sd) ^ 2)
@@ -792,11 +792,11 @@ Partial Public Class frmParamCadran
             '
             If Math.Abs(RécupPosStyle - Gisement) <= 270 Then
                 If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                    pointsclcl = 3.14159265358979 - pointsclcl
+                    pointsclcl = JP_Pi - pointsclcl
                 End If
             End If
             'calcul et insert r ddtq dlgHr(IndTabLgHr).Decleignes 22 décembre
-            lph = pointsclcl - (JP_DECE * (3.14159265358979 / 200))
+            lph = pointsclcl - (JP_DECE * (JP_Pi / 200))
             RDEC = (H * Math.Tan(lph)) + J
             If RDEC > LimRDec Then
                 lgHr(IndTabLgHr).Dec22 = "    x    "
@@ -818,7 +818,7 @@ Partial Public Class frmParamCadran
 
 
             'calcul et insr ddtq dlgHr(IndTabLgHr).Decleignes 21 janvier
-            lph = pointsclcl - (JP_JAN_NOV * (3.14159265358979 / 200))
+            lph = pointsclcl - (JP_JAN_NOV * (JP_Pi / 200))
             RDEC = (H * Math.Tan(lph)) + J
             If RDEC > LimRDec Then
                 lgHr(IndTabLgHr).Jan21Nov = "    x    "
@@ -841,7 +841,7 @@ Partial Public Class frmParamCadran
             End If
 
             'calcul et insr ddtq dlgHr(IndTabLgHr).Decleignes 21 Février / 21 Octobre
-            lph = pointsclcl - (JP_FEV_OCT * (3.14159265358979 / 200))
+            lph = pointsclcl - (JP_FEV_OCT * (JP_Pi / 200))
             RDEC = (H * Math.Tan(lph)) + J
             If RDEC > LimRDec Then
                 lgHr(IndTabLgHr).Fev21Oct = "    x    "
@@ -864,7 +864,7 @@ Partial Public Class frmParamCadran
             End If
 
             'calcul et insr ddtq dlgHr(IndTabLgHr).Decleignes 21 Mars / 21 Septembre
-            lph = pointsclcl - (JP_MAR_SEP * (3.14159265358979 / 200))
+            lph = pointsclcl - (JP_MAR_SEP * (JP_Pi / 200))
             RDEC = (H * Math.Tan(lph)) + J
             If RDEC > LimRDec Then
                 lgHr(IndTabLgHr).Mar21Sep = "    x    "
@@ -887,7 +887,7 @@ Partial Public Class frmParamCadran
             End If
 
             'calcul et insr ddtq dlgHr(IndTabLgHr).Decleignes 21 Avril / 21 Août
-            lph = pointsclcl - (JP_AVR_AOU * (3.14159265358979 / 200))
+            lph = pointsclcl - (JP_AVR_AOU * (JP_Pi / 200))
             RDEC = (H * Math.Tan(lph)) + J
             If RDEC > LimRDec Then
                 lgHr(IndTabLgHr).Avr21Aou = "    x    "
@@ -910,7 +910,7 @@ Partial Public Class frmParamCadran
             End If
 
             'calcul et insr ddtq dlgHr(IndTabLgHr).Decleignes 21 Mai / 21 Juillet
-            lph = pointsclcl - (JP_MAI_JUIL * (3.14159265358979 / 200))
+            lph = pointsclcl - (JP_MAI_JUIL * (JP_Pi / 200))
             RDEC = (H * Math.Tan(lph)) + J
             If RDEC > LimRDec Then
                 lgHr(IndTabLgHr).Mai21Jui = "    x    "
@@ -935,7 +935,7 @@ Partial Public Class frmParamCadran
             'calcul et instruction ddtq traces lignes déclinaisons pour cadran masquée par l'horizon
             'ponr declinaisons emplacement constante H = horizontal Schématique
             'calcul et insr dlgHr(IndTabLgHr).DeclHoriz 21 Juin
-            lph = pointsclcl - (JP_JUIN * (3.14159265358979 / 200))
+            lph = pointsclcl - (JP_JUIN * (JP_Pi / 200))
             RDEC = (H * Math.Tan(lph)) + J
             If RDEC > LimRDec Then
                 lgHr(IndTabLgHr).Juin21 = "    x    "

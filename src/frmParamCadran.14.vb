@@ -15,7 +15,7 @@ Partial Public Class frmParamCadran
 		'EN HEMISPHERE NORD
 		'**************************
 		'
-		Const PI As Double = 3.14159265358979
+		Const PI As Double = JP_Pi
 
 		Dim RapidePlage1 As Double
 		Dim RapidePlage2 As Double

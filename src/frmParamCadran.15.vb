@@ -94,14 +94,14 @@ Partial Public Class frmParamCadran
 
             'Calcul de l'Azimut d'après la relation cot(AH)=V/cos(Lat)/cos(dob)=1/tan(AH)
 
-            CotAnHo = (1 / (Math.Tan(heure * 0.017453292519943278)))
+            CotAnHo = (1 / (Math.Tan(heure * JP_DDR)))
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 
-            Atab = (Math.Atan(TanAtab) * 57.29577951308238)
+            Atab = (Math.Atan(TanAtab) * JP_RDD)
 
             Gisement = Origine - Atab
 
-            EqTp(n).P = Gisement * 0.017453292519943278 ' Transformation des degrés en radians 
+            EqTp(n).P = Gisement * JP_DDR ' Transformation des degrés en radians 
             Tx1 = CStr(Int(Math.Abs(Gisement)))
             cgra = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
             Tx2 = Format$(cgra, "00")
@@ -110,7 +110,7 @@ Partial Public Class frmParamCadran
                 EqTp(n).EqAPosition = Tx1 & "°" & Tx2 & "'"
             ElseIf flagOptDegSex = False Then
                 ' 1.1111… is 400/360, which converts degrees to grads. Example: 90° gives 100.00.
-                cgra = Gisement * 1.1111111111111112
+                cgra = Gisement * JP_DDG
                 EqTp(n).EqAPosition = Format$(cgra, "#.00")
             End If
 
@@ -160,16 +160,16 @@ Partial Public Class frmParamCadran
             If System.Math.Abs(TanAtab) <= 1 Then EqTp(n).EqTgAHor = Format$(TanAtab, "#0.00000")
 
 
-            LimiteHorizon = Math.Abs(DeltaHorizon / (Math.Cos(Atab * 0.017453292519943278)))
+            LimiteHorizon = Math.Abs(DeltaHorizon / (Math.Cos(Atab * JP_DDR)))
 
-            Alpha = (AtSst) - (Atab * 0.017453292519943278)
+            Alpha = (AtSst) - (Atab * JP_DDR)
 
             CoordX = (Sst * (Math.Sin(Alpha)))
             Xd = (Sst * (Math.Cos(Alpha)))
 
             Lgop2 = (System.Math.Sqrt((System.Math.Abs(CoordX) ^ 2) + (Sd ^ 2)))
             Beta = (Math.Atan(Lgop2 / Xd))
-            Beta1 = Beta + (dob * 0.017453292519943278)
+            Beta1 = Beta + (dob * JP_DDR)
 
             XopDecl20des = (Lgop2 * (Math.Tan(Beta1)) + Xd)
 
@@ -245,20 +245,20 @@ Partial Public Class frmParamCadran
             If EcartMin > 0 Then Tx1a = ("+" & CStr(EcartMin) & "min.")
             MinMer(i).MTMHeure = Tx1a
 
-            CotAnHo = (1 / (Math.Tan(HPetSP * 0.017453292519943278)))
+            CotAnHo = (1 / (Math.Tan(HPetSP * JP_DDR)))
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 
-            Atab = (Math.Atan(TanAtab) * 57.29577951308238)
+            Atab = (Math.Atan(TanAtab) * JP_RDD)
 
             Gisement = Origine - Atab
-            MinMer(i).P = Gisement * 0.017453292519943278 'Transformation des degrés en radians
+            MinMer(i).P = Gisement * JP_DDR 'Transformation des degrés en radians
             Tx1 = CStr(Int(Math.Abs(Gisement)))
             cgra = Int((Math.Abs(Gisement) - Val(Tx1)) * 60) : Tx2 = Format$(cgra, "00")
 
             If flagOptDegSex Then
                 MinMer(i).APosition = (Tx1 & "°" & Tx2 & "'")
             ElseIf flagOptDegSex = False Then
-                cgra = Gisement * 1.1111111111111112
+                cgra = Gisement * JP_DDG
                 MinMer(i).APosition = Format$(cgra, "#.00")
             End If
 
@@ -300,7 +300,7 @@ Partial Public Class frmParamCadran
             If Math.Abs(TanAtab) <= 1 Then MinMer(i).TgAhor = Format$((TanAtab), "#0.00000")
 
 
-            z1 = AtSst - (Atab * 0.017453292519943278)
+            z1 = AtSst - (Atab * JP_DDR)
             CoordX = (Sst * (Math.Sin(z1)))
             Xd = (Sst * (Math.Cos(z1)))
 
@@ -311,12 +311,12 @@ Partial Public Class frmParamCadran
                 ' Math.Atan only returns angles within ±90°, so when the style and the line are
                 ' 90° or more apart, Beta is folded to the other side (π − Beta). Without this,
                 ' the date lines on that side would be placed wrongly.
-                Beta = (3.14159265358979 - Beta)
+                Beta = (JP_Pi - Beta)
             End If
 
-            ' 0.01570796326794895 is π/200, so the JP_ values are taken in grads, not degrees.
+            ' JP_GR is π/200, so the JP_ values are taken in grads, not degrees.
             ' Example: 100 grads × π/200 = π/2.
-            Beta1 = Beta + (JP_DECE * 0.01570796326794895)
+            Beta1 = Beta + (JP_DECE * JP_GR)
             XopDecl20des = (Lgop2 * (Math.Tan(Beta1)) + Xd)
             ' Only intersections with 0 < X ≤ LimRDec are kept. Others are shown as "/" with
             ' coordinates 0.
@@ -337,7 +337,7 @@ Partial Public Class frmParamCadran
             End If
 
 
-            Beta1 = Beta + (JP_JAN_NOV * 0.01570796326794895)
+            Beta1 = Beta + (JP_JAN_NOV * JP_GR)
             XopDecl20des = (Lgop2 * (Math.Tan(Beta1)) + Xd)
             If XopDecl20des <= LimRDec And XopDecl20des > 0 Then
                 MinMer(i).Jan21Nov = Format$(XopDecl20des, "#0.0000")
@@ -350,7 +350,7 @@ Partial Public Class frmParamCadran
             End If
 
 
-            Beta1 = Beta + (JP_FEV_OCT * 0.01570796326794895)
+            Beta1 = Beta + (JP_FEV_OCT * JP_GR)
             XopDecl20des = (Lgop2 * (Math.Tan(Beta1)) + Xd)
             If XopDecl20des <= LimRDec And XopDecl20des > 0 Then
                 MinMer(i).Fev21Oct = Format$(XopDecl20des, "#0.0000")
@@ -362,7 +362,7 @@ Partial Public Class frmParamCadran
                 MinMer(i).Cy = 0
             End If
 
-            Beta1 = Beta + (JP_MAR_SEP * 0.01570796326794895)
+            Beta1 = Beta + (JP_MAR_SEP * JP_GR)
             XopDecl20des = (Lgop2 * (Math.Tan(Beta1)) + Xd)
             If XopDecl20des <= LimRDec And XopDecl20des > 0 Then
                 MinMer(i).Mar21Sep = Format$(XopDecl20des, "#0.0000")
@@ -375,7 +375,7 @@ Partial Public Class frmParamCadran
             End If
 
 
-            Beta1 = Beta + (JP_AVR_AOU * 0.01570796326794895)
+            Beta1 = Beta + (JP_AVR_AOU * JP_GR)
             XopDecl20des = (Lgop2 * (Math.Tan(Beta1)) + Xd)
             If XopDecl20des <= LimRDec And XopDecl20des > 0 Then
                 MinMer(i).Avr21Aou = Format$(XopDecl20des, "#0.0000")
@@ -387,7 +387,7 @@ Partial Public Class frmParamCadran
                 MinMer(i).Ey = 0
             End If
 
-            Beta1 = Beta + (JP_MAI_JUIL * 0.01570796326794895)
+            Beta1 = Beta + (JP_MAI_JUIL * JP_GR)
             XopDecl20des = (Lgop2 * (Math.Tan(Beta1)) + Xd)
             If XopDecl20des <= LimRDec And XopDecl20des > 0 Then
                 MinMer(i).Mai21Jui = Format$(XopDecl20des, "#0.0000")
@@ -400,7 +400,7 @@ Partial Public Class frmParamCadran
             End If
 
 
-            Beta1 = Beta + (JP_JUIN * 0.01570796326794895)
+            Beta1 = Beta + (JP_JUIN * JP_GR)
             XopDecl20des = (Lgop2 * (Math.Tan(Beta1)) + Xd)
             If XopDecl20des <= LimRDec And XopDecl20des > 0 Then
                 MinMer(i).Juin21 = Format$(XopDecl20des, "#0.0000")

@@ -26,14 +26,14 @@ Partial Class frmParamCadran
         ReDim HLeg(upHleg) 'Pour des masques réduits
         ' This converts the field itself from radians to degrees, so the field must hold radians
         ' each time this method is entered.
-        HeureDemandée = HeureDemandée * 57.29577951308238
+        HeureDemandée = HeureDemandée * JP_RDD
 
         Dim CorrectionEqTemps As Double 'correction de l'équation du temps en degrés
         Dim angleDeclinaison As Double 'angle de déclinaison en degrés (sud = -, nord = +)
         Dim flagNeg As Boolean 'false si Val(Tx2) >= 0, true si Val(Tx2) < 0
         Dim LgCorDeg As Double 'Longitude apparente en degrés
 
-        LgCorDeg = LgCor * 57.29577951308238
+        LgCorDeg = LgCor * JP_RDD
 
         Dim HRdec As Double 'heure corrigée avec l'heure tabulaire est converti en degrés (sur la droite)
         Dim dblTemp As Double
@@ -139,14 +139,14 @@ Partial Class frmParamCadran
 
             ' An HTabet of 0 makes Tan return 0, and the Double division then gives Infinity
             ' rather than an error, so TanAtab becomes 0.
-            CotAnHo = 1 / (Math.Tan(HTabet * 0.017453292519943278)) ' calcule de la contangente de l'angle horaire tabulaire
+            CotAnHo = 1 / (Math.Tan(HTabet * JP_DDR)) ' calcule de la contangente de l'angle horaire tabulaire
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat) ' calcule du tangente de l'angle horaire tabulaire
 
-            Atab = (Math.Atan(TanAtab)) * 57.29577951308238
+            Atab = (Math.Atan(TanAtab)) * JP_RDD
 
             Gisement = Origine - Atab 'calcule le gisement en degrés
 
-            HLeg(i).P = Gisement * 0.017453292519943278 'convertit en radians
+            HLeg(i).P = Gisement * JP_DDR 'convertit en radians
 
             ' gisement en degrés et minutes
             Tx1 = Int(Math.Abs(Gisement))
@@ -188,7 +188,7 @@ Partial Class frmParamCadran
             End If
 
             'Calculer tga horaire
-            Atab = (Math.Atan(TanAtab)) * 57.29577951308238
+            Atab = (Math.Atan(TanAtab)) * JP_RDD
 
             Tx1 = Int(Math.Abs(Atab))
             dblTemp = Int(((Math.Abs(Atab)) - Val(Tx1)) * 60)
@@ -209,11 +209,11 @@ Partial Class frmParamCadran
             If Math.Abs(TanAtab) <= 1 Then EqTpHL(i).EqTgAHor = Format(TanAtab, "#0.00000")
 
             'Rechercher si les droites horaires (Atab) dépassent le plancher de la S.st. Test mise en route de Grille
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
             'Déterminer le point d'intersection
 
-            AngleDExterne = AtSst - (Atab * 0.017453292519943278) 'conv en rad-
+            AngleDExterne = AtSst - (Atab * JP_DDR) 'conv en rad-
 
             Rx = Sst * Math.Sin(AngleDExterne) 'dist Sst/Surface du cadran
             Yx = Sst * Math.Cos(AngleDExterne) 'dist mur/Sst
@@ -225,9 +225,9 @@ Partial Class frmParamCadran
             Ve6shv = Math.Abs(Math.Atan(Zx / Yx))
 
             ' Beyond 90° from the style position, the supplement of the angle is used.
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Ve6shv = 3.14159265358979 - Ve6shv
+            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Ve6shv = JP_Pi - Ve6shv
 
-            Vg = Ve6shv + angleDeclinaison * 0.017453292519943278 'conv en rad. Calcule l'angle entre l'horizontale du noeud et le cadran
+            Vg = Ve6shv + angleDeclinaison * JP_DDR 'conv en rad. Calcule l'angle entre l'horizontale du noeud et le cadran
 
             'Rajoute la partie au dessus de l'horizontale
             R2 = Zx * Math.Tan(Vg) + Yx

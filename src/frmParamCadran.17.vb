@@ -14,11 +14,11 @@ Partial Public Class frmParamCadran
         ' Same bound as EqTpHL. The rows are filled from 1, and element 0 is left untouched.
         ReDim HLeg(upHleg)
         ' Overwrites the field itself, so from here on HeureDemandée holds degrees, not radians.
-        HeureDemandée = HeureDemandée * 57.29577951308238
+        HeureDemandée = HeureDemandée * JP_RDD
         Dim Atab180 As Double
         Dim Hor As Boolean
 
-        Dim LgCorDeg As Double = LgCor * 57.29577951308238
+        Dim LgCorDeg As Double = LgCor * JP_RDD
 
         For j = 1 To upEqTpHL
             If Len(EqTpHL(j).EqCorrection) = 6 Then
@@ -109,12 +109,12 @@ Partial Public Class frmParamCadran
             Psi4 = Psi4 * cMaE
             ' Tan(0) is 0, and dividing a Double by zero gives Infinity rather than raising an
             ' error.
-            CotAnHo = 1 / Math.Tan(HeureL * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(HeureL * JP_DDR)
 
-            If flagGreenwich Then CotAnHo = 1 / Math.Tan(HeureL * 0.017453292519943278 + EpsiGrw)
+            If flagGreenwich Then CotAnHo = 1 / Math.Tan(HeureL * JP_DDR + EpsiGrw)
 
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(TanAtab) * 57.29577951308238
+            Atab = Math.Atan(TanAtab) * JP_RDD
             ' Atan only returns -90..90, so 180 is added for negative angles and for hour angles
             ' past 180°. This places the bearing in the full circle.
             If Atab >= 0 Then Origine = 0
@@ -124,7 +124,7 @@ Partial Public Class frmParamCadran
                 FlagRapporteurExtraM = True
             End If
             Gisement = Origine + Atab
-            HLeg(j).P = CSng(Gisement * 0.017453292519943278)
+            HLeg(j).P = CSng(Gisement * JP_DDR)
             Tx1 = Int(Math.Abs(Gisement))
             Psi5 = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
             Tx2 = Format(Psi5, "00")
@@ -186,8 +186,8 @@ Partial Public Class frmParamCadran
             If Atab < 0 Then Atab = 90 + Atab + 90
 
             ' The horizon margin measured along the hour line grows as the line turns toward 90°.
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
-            Atab180 = AtSst - Atab * 0.017453292519943278
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+            Atab180 = AtSst - Atab * JP_DDR
             Dim Psp, Psr, Psh, Pst, Scd, Psi As Double
             Psp = Sst * Math.Sin(Atab180)
             Psh = Sst * Math.Cos(Atab180)
@@ -195,8 +195,8 @@ Partial Public Class frmParamCadran
             Scd = Math.Abs(Math.Atan(Psr / Psh))
             ' When the line is 90° or more from the style position, the supplementary angle is
             ' used.
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Scd = 3.14159265358979 - Scd
-            Pst = Scd - Psi4 * 0.017453292519943278
+            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Scd = JP_Pi - Scd
+            Pst = Scd - Psi4 * JP_DDR
             Psi = Psr * Math.Tan(Pst) + Psh
             ' Rows that fall outside the dial get a marker instead of a value: x beyond LimRDec, |
             ' below zero, o past the horizon. S is set to 0 so no point is plotted.
@@ -215,7 +215,7 @@ Partial Public Class frmParamCadran
                 EqTpHL(j).S = 0
                 GoTo passage
             End If
-            If (Psi > LimiteHorizon) And (HLeg(j).P <= 1.570796326794895) Then
+            If (Psi > LimiteHorizon) And (HLeg(j).P <= JP_90) Then
                 EqTpHL(j).EqIntersection = "    o    "
                 EqTpHL(j).S = 0
                 GoTo passage

@@ -310,7 +310,7 @@ Partial Public Class frmParamCadran
             TanHauteur = Math.Sqrt(CosA ^ 2 + Sd ^ 2)
             Hauteur = Math.Abs(Math.Atan(TanHauteur / SINA))
             ' A line more than 90° from the style position takes the supplementary height.
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Hauteur = 3.14159265358979 - Hauteur
+            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Hauteur = JP_Pi - Hauteur
             COSdeltaA = Hauteur - Déclinaison * JP_DDR
             SINdeltaA = TanHauteur * Math.Tan(COSdeltaA) + SINA
 

@@ -23,9 +23,9 @@ Partial Public Class frmParamCadran
         ReDim HLeg(upHleg)
         ' HeureDemandée is converted from radians to degrees in place, so it must hold radians
         ' when this method is entered.
-        HeureDemandée *= 57.29577951308238
+        HeureDemandée *= JP_RDD
         Dim flagMoins As Boolean
-        Dim LgCorDeg As Double = LgCor * 57.29577951308238
+        Dim LgCorDeg As Double = LgCor * JP_RDD
         For a = 1 To upEqTpHL
             '--------------------------------------------------------------------------------------
             If Len(EqTpHL(a).EqCorrection) = 6 Then
@@ -107,10 +107,10 @@ Partial Public Class frmParamCadran
             If Tx1 = "-0" Then DecFinal = -(Val(Tx1) + Val(Tx2) / 60)
             DecFinal = DecFinal * cMaE  'ajust au système hémisphérique de cmaE
             If LGdem > PremH1 And LGdem < DerH1 Then 'face est2
-                CotAnHo = 1 / Math.Tan(AngHoraireFinal * 0.017453292519943278)
-                If flagGreenwich Then CotAnHo = 1 / Math.Tan(AngHoraireFinal * 0.017453292519943278 + EpsiGrw)
+                CotAnHo = 1 / Math.Tan(AngHoraireFinal * JP_DDR)
+                If flagGreenwich Then CotAnHo = 1 / Math.Tan(AngHoraireFinal * JP_DDR + EpsiGrw)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = Math.Atan(TanAtab) * 57.29577951308238
+                Atab = Math.Atan(TanAtab) * JP_RDD
                 ' Math.Atan returns only -90..90°, so Origine shifts the result by 180° to give a
                 ' bearing on the full circle.
                 If Atab >= 0 Then Origine = 0
@@ -120,7 +120,7 @@ Partial Public Class frmParamCadran
                     FlagRapporteurExtraM = True
                 End If
                 GISEMENT = Origine + Atab
-                HLeg(a).P = Gisement * 0.017453292519943278
+                HLeg(a).P = Gisement * JP_DDR
                 Tx1 = Int(Math.Abs(Gisement)) : Distorigine = Int((Math.Abs(Gisement) - Val(Tx1)) * 60) : Tx2 = Format$(Distorigine, "00")
                 If flagOptDegSex Then
                     ' Row 18000 is forced to exactly 180°00' (200 grades below) unless the
@@ -172,16 +172,16 @@ Partial Public Class frmParamCadran
                 If Atab < 0 Then Atab = 90 + Atab + 90
                 ' Infinite when Atab is 90° or 270° (division by zero gives Infinity), so the
                 ' horizon test cannot mark that line.
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
-                DistZenith = AtSst - Atab * 0.017453292519943278
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+                DistZenith = AtSst - Atab * JP_DDR
                 CosAdist = Sst * Math.Sin(DistZenith)
                 SistPuis2 = Sst * Math.Cos(DistZenith)
                 DistNadirPuis2 = Math.Sqrt((CosAdist ^ 2 + Sd ^ 2))
                 TgDistZ = Math.Abs(Math.Atan(DistNadirPuis2 / SistPuis2))
                 ' When the line lies 90° or more from the style position, the supplement of the
                 ' angle is used.
-                If Math.Abs(RécupPosStyle - GISEMENT) >= 90 Then TgDistZ = 3.14159265358979 - TgDistZ
-                Cote = TgDistZ - DecFinal * 0.017453292519943278
+                If Math.Abs(RécupPosStyle - GISEMENT) >= 90 Then TgDistZ = JP_Pi - TgDistZ
+                Cote = TgDistZ - DecFinal * JP_DDR
                 SDECfinal = DistNadirPuis2 * Math.Tan(Cote) + SistPuis2
                 ' Order matters: a point beyond LimRDec is marked "x" even if it is also past the
                 ' horizon. Every marked row gets S = 0.
@@ -198,7 +198,7 @@ Partial Public Class frmParamCadran
                             EqTpHL(a).S = 0
                         Else
                             ' P ≤ π/2, that is a bearing of at most 90°.
-                            If SDECfinal > LimiteHorizon And HLeg(a).P <= 1.570796326794895 Then  'habillage Nord de l'est
+                            If SDECfinal > LimiteHorizon And HLeg(a).P <= JP_90 Then  'habillage Nord de l'est
                                 EqTpHL(a).EqIntersection = "    o    "
                                 EqTpHL(a).S = 0
                             Else
@@ -211,10 +211,10 @@ Partial Public Class frmParamCadran
             End If
             '--------------------------------------------------------------------------------------------
             If LGdem > PremH2 And LGdem < DerH2 Then 'face ouest
-                CotAnHo = 1 / Math.Tan(AngHoraireFinal * 0.017453292519943278)
-                If flagGreenwich Then CotAnHo = 1 / Math.Tan(AngHoraireFinal * 0.017453292519943278 + EpsiGrw)
+                CotAnHo = 1 / Math.Tan(AngHoraireFinal * JP_DDR)
+                If flagGreenwich Then CotAnHo = 1 / Math.Tan(AngHoraireFinal * JP_DDR + EpsiGrw)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = Math.Atan(TanAtab) * 57.29577951308238
+                Atab = Math.Atan(TanAtab) * JP_RDD
                 ' At exactly 180° the angle is nudged by 0.0003° and the south origin is used.
                 If AngHoraireFinal = 180 Then
                     Atab = Atab + 0.0003
@@ -231,7 +231,7 @@ Partial Public Class frmParamCadran
                 If Atab >= 0 Then Origine = 180
                 If Atab < 0 Then Origine = 360
                 GISEMENT = Origine + Atab
-                HLeg(a).P = Gisement * 0.017453292519943278
+                HLeg(a).P = Gisement * JP_DDR
                 Tx1 = Int(Math.Abs(Gisement)) : Distorigine = Int((Math.Abs(Gisement) - Val(Tx1)) * 60) : Tx2 = Format$(Distorigine, "00")
                 If flagOptDegSex Then
                     If a = 18000 And flagGreenwich = False Then Tx1 = "180" : Tx2 = "00"
@@ -276,8 +276,8 @@ Partial Public Class frmParamCadran
                 If Math.Abs(TanAtab) <= 1 Then EqTpHL(a).EqTgAHor = Format$(TanAtab, "#0.00000")
                 If Atab < 0 Then Atab = 90 + Atab + 90
                 If Atab > 0 Then Atab = Atab + 180
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
-                DistZenith = AtSst - Atab * 0.017453292519943278
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
+                DistZenith = AtSst - Atab * JP_DDR
                 CosAdist = Sst * Math.Sin(DistZenith)
                 SistPuis2 = Sst * Math.Cos(DistZenith)
                 DistNadirPuis2 = Math.Sqrt((CosAdist ^ 2 + Sd ^ 2))
@@ -285,9 +285,9 @@ Partial Public Class frmParamCadran
                 ' The supplement is taken only for differences under 270°, so bearings that wrap
                 ' past 0/360 are not flipped.
                 If Math.Abs(Gisement - RécupPosStyle) < 270 Then
-                    If Math.Abs(RécupPosStyle - GISEMENT) >= 90 Then TgDistZ = 3.14159265358979 - TgDistZ
+                    If Math.Abs(RécupPosStyle - GISEMENT) >= 90 Then TgDistZ = JP_Pi - TgDistZ
                 End If
-                Cote = TgDistZ - DecFinal * 0.017453292519943278
+                Cote = TgDistZ - DecFinal * JP_DDR
                 SDECfinal = DistNadirPuis2 * Math.Tan(Cote) + SistPuis2
                 If SDECfinal > LimRDec Then
                     EqTpHL(a).EqIntersection = "    x    "
@@ -302,7 +302,7 @@ Partial Public Class frmParamCadran
                             EqTpHL(a).S = 0
                         Else
                             ' P > 3π/2, that is a bearing above 270°.
-                            If SDECfinal > LimiteHorizon And HLeg(a).P > 4.712388980384685 Then 'habillage Nord de l'est
+                            If SDECfinal > LimiteHorizon And HLeg(a).P > jp_270 Then 'habillage Nord de l'est
                                 EqTpHL(a).EqIntersection = "    o    "
                                 EqTpHL(a).S = 0
                             Else

@@ -28,13 +28,13 @@ Partial Public Class frmParamCadran
 
         ' Converts the form field from radians to degrees in place, so each call scales it again
         ' by 180/π.
-        HeureDemandée = HeureDemandée * 57.29577951308238
+        HeureDemandée = HeureDemandée * JP_RDD
         Dim Hdem As Double
         Dim Hori As Double
         Dim SensHori As Boolean
         Dim CoorHori As Double
         Dim FLH As Double
-        FLH = LgCor * 57.29577951308238
+        FLH = LgCor * JP_RDD
         For i = 1 To upEqTpHL
             ' Six-character entries hold minutes in 1–2 and seconds in 4–5. Seven-character ones
             ' add a sign, shifting these to 1–3 and 5–6. Any other length keeps the previous row's
@@ -134,12 +134,12 @@ Partial Public Class frmParamCadran
             ' Bounds are exclusive, and the two ranges are tested separately. A value inside both
             ' fills the row twice, and the second block's results stand.
             If LGdem > PremH1 And LGdem < DerH1 Then
-                CotAnHo = 1 / Tan(Hdem * 0.017453292519943278)
+                CotAnHo = 1 / Tan(Hdem * JP_DDR)
                 If flagGreenwich = True Then
-                    CotAnHo = 1 / Tan(Hdem * 0.017453292519943278 + EpsiGrw)
+                    CotAnHo = 1 / Tan(Hdem * JP_DDR + EpsiGrw)
                 End If
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = Atan(TanAtab) * 57.29577951308238
+                Atab = Atan(TanAtab) * JP_RDD
                 ' Atan returns -90 to 90 degrees, and Origine moves the angle onto a bearing
                 ' measured from 0 to 360.
                 If Hdem < 180 And Atab > 0 Then
@@ -151,7 +151,7 @@ Partial Public Class frmParamCadran
                 Gisement = Origine + Atab
                 ' The bearing is kept in radians, and the horizon tests below compare it to π/2
                 ' and 3π/2.
-                HLeg(i).P = Gisement * 0.017453292519943278
+                HLeg(i).P = Gisement * JP_DDR
                 Tx1 = Int(Abs(Gisement))
                 Q2 = Int((Abs(Gisement) - Val(Tx1)) * 60)
                 Tx2 = Format(Q2, "00")
@@ -251,9 +251,9 @@ Partial Public Class frmParamCadran
                     Atab = Atab + 180
                 End If
                 ' The horizon limit grows as the line turns away: DeltaHorizon 2 at 60° gives 4.
-                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * 0.017453292519943278))
+                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
                 'calcul de X,Y et S en fonction des coordonnées Locales et de la loi de visée théorique 
-                X = AtSst - Atab * 0.017453292519943278
+                X = AtSst - Atab * JP_DDR
                 Dim YLoc As Double = Sst * Sin(X)
                 Dim XLoc As Double = Sst * Cos(X)
 
@@ -263,10 +263,10 @@ Partial Public Class frmParamCadran
                 ' supplement, so beta is measured from the other side.
                 If Abs(RécupPosStyle - Gisement) <= 270 Then
                     If Abs(RécupPosStyle - Gisement) >= 90 Then
-                        Alpha = 3.14159265358979 - Alpha
+                        Alpha = JP_Pi - Alpha
                     End If
                 End If
-                Dim beta As Double = Alpha - Y * 0.017453292519943278
+                Dim beta As Double = Alpha - Y * JP_DDR
                 Dim S1 As Double = Smod * Tan(beta) + XLoc
 
                 ' The first match wins: x past LimRDec, | for a negative intersection, o beyond
@@ -286,7 +286,7 @@ Partial Public Class frmParamCadran
                     EqTpHL(i).S = 0
                     GoTo sasssasa
                 End If
-                If S1 > LimiteHorizon And HLeg(i).P <= 1.570796326794895 Then
+                If S1 > LimiteHorizon And HLeg(i).P <= JP_90 Then
                     EqTpHL(i).EqIntersection = "    o    "
                     EqTpHL(i).S = 0
                     GoTo sasssasa
@@ -296,19 +296,19 @@ Partial Public Class frmParamCadran
 sasssasa:
             End If
             If LGdem > PremH2 And LGdem < DerH2 Then
-                CotAnHo = 1 / Tan(Hdem * 0.017453292519943278)
+                CotAnHo = 1 / Tan(Hdem * JP_DDR)
                 If flagGreenwich = True Then
-                    CotAnHo = 1 / Tan(Hdem * 0.017453292519943278 + EpsiGrw)
+                    CotAnHo = 1 / Tan(Hdem * JP_DDR + EpsiGrw)
                 End If
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = Atan(TanAtab) * 57.29577951308238
+                Atab = Atan(TanAtab) * JP_RDD
                 ' The second range maps negative angles to 90–180° before Hdem 180 and to 270–360°
                 ' after it, and non-negative ones to 180–270°.
                 If Hdem < 180 And Atab < 0 Then Origine = 180
                 If Hdem > 180 And Atab < 0 Then Origine = 360
                 If Atab >= 0 Then Origine = 180
                 Gisement = Origine + Atab
-                HLeg(i).P = Gisement * 0.017453292519943278
+                HLeg(i).P = Gisement * JP_DDR
                 Tx1 = Int(Abs(Gisement))
                 Q2 = Int((Abs(Gisement) - Val(Tx1)) * 60)
                 Tx2 = Format(Q2, "00")
@@ -405,9 +405,9 @@ sasssasa:
                 If Hdem <= 180 And Atab < 0 Then
                     Atab = Atab + 180
                 End If
-                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * 0.017453292519943278))
+                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
                 'calcul de X,Y et S en fonction des coordonnées Locales et de la loi de visée théorique 
-                X = AtSst - Atab * 0.017453292519943278
+                X = AtSst - Atab * JP_DDR
                 Dim YLoc As Double = Sst * Sin(X)
                 Dim XLoc As Double = Sst * Cos(X)
 
@@ -415,10 +415,10 @@ sasssasa:
                 Dim Alpha As Double = Abs(Atan(Smod / XLoc))
                 If Abs(RécupPosStyle - Gisement) <= 270 Then
                     If Abs(RécupPosStyle - Gisement) >= 90 Then
-                        Alpha = 3.14159265358979 - Alpha
+                        Alpha = JP_Pi - Alpha
                     End If
                 End If
-                Dim beta As Double = Alpha - Y * 0.017453292519943278
+                Dim beta As Double = Alpha - Y * JP_DDR
                 Dim S1 As Double = Smod * Tan(beta) + XLoc
 
                 If S1 > LimRDec Then
@@ -438,7 +438,7 @@ sasssasa:
                 End If
                 ' Here the horizon test covers bearings past 270°, where the first range tested
                 ' bearings up to 90°.
-                If S1 > LimiteHorizon And HLeg(i).P > 4.712388980384685 Then
+                If S1 > LimiteHorizon And HLeg(i).P > jp_270 Then
                     EqTpHL(i).EqIntersection = "    o    "
                     EqTpHL(i).S = 0
                     GoTo sasssasa2

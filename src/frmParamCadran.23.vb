@@ -63,7 +63,7 @@ Partial Public Class frmParamCadran
             ' 105°.
             HeureDemandée = (CLng(iii + (1500 * (i - 1))) / 1500) * 15
 
-            LgCorDeg = LgCor * 57.29577951308238
+            LgCorDeg = LgCor * JP_RDD
             For j = 1 To 48
                 ' Only strings of length 6 or 7 are parsed. Any other length reuses the previous
                 ' row's pieces.
@@ -125,10 +125,10 @@ Partial Public Class frmParamCadran
                 DecV = DecV * cMaE
                 ' The line direction depends only on the hour, not on the row's declination, which
                 ' enters later through Beta.
-                CotAnHo = 1 / Math.Tan(Hdem * 0.017453292519943278)
-                If flagGreenwich Then CotAnHo = 1 / Math.Tan(Hdem * 0.017453292519943278 + EpsiGrw)
+                CotAnHo = 1 / Math.Tan(Hdem * JP_DDR)
+                If flagGreenwich Then CotAnHo = 1 / Math.Tan(Hdem * JP_DDR + EpsiGrw)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = Math.Atan(TanAtab) * 57.29577951308238
+                Atab = Math.Atan(TanAtab) * JP_RDD
                 ' At exactly 180 the cotangent is huge and Atab is near zero. The 0.0003 nudge
                 ' sends it down the Atab >= 0 branches below.
                 If Hdem = 180 Then
@@ -153,10 +153,10 @@ Partial Public Class frmParamCadran
                 ' This is the distance along the hour line to the horizon line. With DeltaHorizon
                 ' 100 and Atab 60° it is 200. Near ±90° the cosine approaches zero and the limit
                 ' becomes very large.
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos((Atab * 0.017453292519943278)))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos((Atab * JP_DDR)))
 
                 'Longitudinale de l'Axe de l'ombre
-                AngleSst = AtSst - Atab * 0.017453292519943278
+                AngleSst = AtSst - Atab * JP_DDR
                 'Sst est Longueur: seconde ombre verticale verticale par son (Lat/Dec)
                 Xst = Sst * Math.Sin(AngleSst)
                 Yst = Sst * Math.Cos(AngleSst)
@@ -170,17 +170,17 @@ Partial Public Class frmParamCadran
                 If (Math.Abs(RécupPosStyle - Gisement)) >= 90 Then
                     ' When the line is more than 90° from the style, the supplement of the angle
                     ' is used.
-                    AngHSd_AtabSd = 3.14159265358979 - AngHSd_AtabSd
+                    AngHSd_AtabSd = JP_Pi - AngHSd_AtabSd
                 End If
-                Beta = AngHSd_AtabSd - (DecV * 0.017453292519943278)
+                Beta = AngHSd_AtabSd - (DecV * JP_DDR)
                 ' Ls is the distance from the centre along the hour line. As Beta nears π/2 it
                 ' grows without bound and is caught by LimRDec.
                 Ls = (SdAxe * Math.Tan(Beta)) + Yst
                 ' With Gisement 180, x is 0 and y is −Ls, directly below the centre.
-                xaiguille = Ls * Math.Sin(Gisement * 0.017453292519943278)
+                xaiguille = Ls * Math.Sin(Gisement * JP_DDR)
                 '_______________________________________
                 '        Coordonnées y de Ls
-                yaiguille = Ls * Math.Cos(Gisement * 0.017453292519943278)
+                yaiguille = Ls * Math.Cos(Gisement * JP_DDR)
                 ' A rejected point is stored as (0,0). Colours are copied only for kept points,
                 ' and ReDim cleared the rest.
                 If Ls > LimRDec Then
@@ -197,7 +197,7 @@ Partial Public Class frmParamCadran
                     LgHPbr(i, j).Y = 0
                     '_____________________________
                 ElseIf Ls > LimiteHorizon _
-                    And CSng(Gisement * 0.017453292519943278) > 4.712388980384685 Then
+                    And CSng(Gisement * JP_DDR) > jp_270 Then
                     LgHPbr(i, j).X = 0
                     LgHPbr(i, j).Y = 0
                 Else
@@ -257,7 +257,7 @@ Partial Public Class frmParamCadran
         For i = 1 To NbHeures
             HeureDemandée = (CLng(iii + (1500 * (i - 1))) / 1500) * 15
 
-            LgCorDeg = LgCor * 57.29577951308238
+            LgCorDeg = LgCor * JP_RDD
             ' Row 48 is read by both loops: it is index 48 of LgHP* and index 1 of lgEA*. EqTpHL
             ' must reach index 96.
             For j = 48 To 96
@@ -308,10 +308,10 @@ Partial Public Class frmParamCadran
                     DecV = -(Val(Tx1) + (Val(Tx2) / 60))
                 End If
                 DecV = DecV * cMaE
-                CotAnHo = 1 / Math.Tan(Hdem * 0.017453292519943278)
-                If flagGreenwich Then CotAnHo = 1 / Math.Tan(Hdem * 0.017453292519943278 + EpsiGrw)
+                CotAnHo = 1 / Math.Tan(Hdem * JP_DDR)
+                If flagGreenwich Then CotAnHo = 1 / Math.Tan(Hdem * JP_DDR + EpsiGrw)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = Math.Atan(TanAtab) * 57.29577951308238
+                Atab = Math.Atan(TanAtab) * JP_RDD
                 If Hdem = 180 Then
                     Atab = Atab + 0.0003
                     Origine = 180
@@ -326,10 +326,10 @@ Partial Public Class frmParamCadran
                 If Hdem <= 180 And Atab < 0 Then Atab = Atab + 180
                 If Hdem = 180 Then Atab = Atab + 180
 
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos((Atab * 0.017453292519943278)))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos((Atab * JP_DDR)))
 
                 'Longitudinale de l'Axe de l'ombre
-                AngleSst = AtSst - Atab * 0.017453292519943278
+                AngleSst = AtSst - Atab * JP_DDR
                 'Sst est Longueur: seconde ombre verticale verticale par son (Lat/Dec)
                 Xst = Sst * Math.Sin(AngleSst)
                 Yst = Sst * Math.Cos(AngleSst)
@@ -341,14 +341,14 @@ Partial Public Class frmParamCadran
                 AngHSd_AtabSd = Math.Abs(Math.Atan(SdAxe / Yst))
                 'Angle Ab_AtabSd: angle entre Atab et AtabSd (Axe base.sommet)
                 If (Math.Abs(RécupPosStyle - Gisement)) >= 90 Then
-                    AngHSd_AtabSd = 3.14159265358979 - AngHSd_AtabSd
+                    AngHSd_AtabSd = JP_Pi - AngHSd_AtabSd
                 End If
-                Beta = AngHSd_AtabSd - (DecV * 0.017453292519943278)
+                Beta = AngHSd_AtabSd - (DecV * JP_DDR)
                 Ls = (SdAxe * Math.Tan(Beta)) + Yst
-                xaiguille = Ls * Math.Sin(Gisement * 0.017453292519943278)
+                xaiguille = Ls * Math.Sin(Gisement * JP_DDR)
                 '_______________________________________
                 '        Coordonnées y de Ls
-                yaiguille = Ls * Math.Cos(Gisement * 0.017453292519943278)
+                yaiguille = Ls * Math.Cos(Gisement * JP_DDR)
                 If Ls > LimRDec Then
                     lgEAbr(i, jj).X = 0
                     lgEAbr(i, jj).Y = 0
@@ -363,7 +363,7 @@ Partial Public Class frmParamCadran
                     lgEAbr(i, jj).Y = 0
                     '_____________________________
                 ElseIf Ls > LimiteHorizon _
-                    And CSng(Gisement * 0.017453292519943278) > 4.712388980384685 Then
+                    And CSng(Gisement * JP_DDR) > jp_270 Then
                     lgEAbr(i, jj).X = 0
                     lgEAbr(i, jj).Y = 0
                 Else
@@ -421,7 +421,7 @@ Partial Public Class frmParamCadran
         For i = 1 To NbHeures
             HeureDemandée = (CLng(iii + (1500 * (i - 1))) / 1500) * 15
 
-            LgCorDeg = LgCor * 57.29577951308238
+            LgCorDeg = LgCor * JP_RDD
 
             If Math.Abs(Longitude) <= 0.17453292519943278 Then
                 ' CorrectionH here still holds the value left by row 96 of the loop above, so
@@ -433,10 +433,10 @@ Partial Public Class frmParamCadran
             If Math.Abs(Longitude) > 0.17453292519943278 Then
                 Hdem = HeureDemandée - CorrectionH
             End If
-            CotAnHo = 1 / Math.Tan(Hdem * 0.017453292519943278)
-            If flagGreenwich Then CotAnHo = 1 / (Math.Tan(Hdem * 0.017453292519943278 + EpsiGrw))
+            CotAnHo = 1 / Math.Tan(Hdem * JP_DDR)
+            If flagGreenwich Then CotAnHo = 1 / (Math.Tan(Hdem * JP_DDR + EpsiGrw))
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(TanAtab) * 57.29577951308238
+            Atab = Math.Atan(TanAtab) * JP_RDD
             If Hdem = 180 Then
                 Atab = Atab + 0.0003
                 Origine = 180
@@ -449,9 +449,9 @@ Partial Public Class frmParamCadran
             If Atab > 0 Then Atab = -(90 + (90 - Atab))
             If Hdem <= 180 And Atab < 0 Then Atab = Atab + 180
             If Hdem = 180 Then Atab = Atab + 180
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos((Atab * 0.017453292519943278)))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos((Atab * JP_DDR)))
             'Longitudinale de l'Axe de l'ombre
-            AngleSst = AtSst - Atab * 0.017453292519943278
+            AngleSst = AtSst - Atab * JP_DDR
             'Sst est Longueur: seconde ombre verticale verticale par son (Lat/Dec)
             Xst = Sst * Math.Sin(AngleSst)
             Yst = Sst * Math.Cos(AngleSst)
@@ -463,12 +463,12 @@ Partial Public Class frmParamCadran
             AngHSd_AtabSd = Math.Abs(Math.Atan(SdAxe / Yst))
             'Angle Ab_AtabSd: angle entre Atab et AtabSd (Axe base.sommet)
             If (Math.Abs(RécupPosStyle - Gisement)) >= 90 Then
-                AngHSd_AtabSd = 3.14159265358979 - AngHSd_AtabSd
+                AngHSd_AtabSd = JP_Pi - AngHSd_AtabSd
             End If
-            Beta = AngHSd_AtabSd - (DecV * 0.017453292519943278)
+            Beta = AngHSd_AtabSd - (DecV * JP_DDR)
             Ls = (SdAxe * Math.Tan(Beta)) + Yst
-            xaiguille = Ls * Math.Sin(Gisement * 0.017453292519943278)
-            yaiguille = Ls * Math.Cos(Gisement * 0.017453292519943278)
+            xaiguille = Ls * Math.Sin(Gisement * JP_DDR)
+            yaiguille = Ls * Math.Cos(Gisement * JP_DDR)
             If xaiguille <= xLimRD _
                 Or xaiguille >= xLimRG Then
                 NHH(i).x = 0

@@ -13,7 +13,7 @@ Partial Public Class frmParamCadran
     Private Sub HeuresLégalesHémiNORDfaceNORD2Plageshh(faceEst As Boolean)
 
         ' Every degree/radian conversion in this method uses this constant, not Math.PI.
-        Const Pi As Double = 3.14159265358979
+        Const Pi As Double = JP_Pi
 
         Dim LgTravH As Double
         Dim LgTravMin As Long

@@ -91,7 +91,7 @@ Partial Public Class frmParamCadran
             ' lower limit of 10500 gives 10500 / 1500 * 15 = 105.
             HeureDemandée = (LimiteInférieureHT + 1500 * (t - 1)) / 1500 * 15
 
-            T24 = LgCor * 57.29577951308238
+            T24 = LgCor * JP_RDD
             'Boucle de génération  d'une ligne d'heure (présentée par declinaison)
             'Parcours des déclinaisons
             For j = 1 To 48
@@ -163,11 +163,11 @@ Partial Public Class frmParamCadran
                 ' -----------------------------
 
 
-                CotAnHo = 1 / (Math.Tan(HeureVraie * 0.017453292519943278))
+                CotAnHo = 1 / (Math.Tan(HeureVraie * JP_DDR))
 
 
                 If flagGreenwich = True Then
-                    CotAnHo = 1 / (Math.Tan(HeureVraie * 0.017453292519943278 + EpsiGrw))
+                    CotAnHo = 1 / (Math.Tan(HeureVraie * JP_DDR + EpsiGrw))
                 End If
                 ' CosDec and SinDec are not changed in this method, so the declination of each row
                 ' enters only through FiHt. When HeureVraie is 0 or 180 the tangent is zero or
@@ -176,7 +176,7 @@ Partial Public Class frmParamCadran
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                 ' Math.Atan keeps Atab strictly between -90 and 90 degrees; the quadrant is
                 ' restored only through Origine and HeureVraie.
-                Atab = Math.Atan(TanAtab) * 57.29577951308238
+                Atab = Math.Atan(TanAtab) * JP_RDD
 
                 ' Origine picks the half-turn: Atab = -30 gives Gisement 150, and Atab = 30 with
                 ' HeureVraie above 180 gives 210.
@@ -209,7 +209,7 @@ Partial Public Class frmParamCadran
 
 
                 'Limite extrême des rayons boréaux du planisphère
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
                 'Recherche du rayon d'un cercle tangent en Sd à la ligne d'
                 'équinoxe. Centre Φ distant de Sd de So= Sst = Sd / Math.Sin(latitude).
@@ -220,7 +220,7 @@ Partial Public Class frmParamCadran
                 'En conséquence et pour les équinoxiales
                 ' -----------------------------
                 'angle au centre
-                AngleCentre = AtSst - (Atab * 0.017453292519943278)
+                AngleCentre = AtSst - (Atab * JP_DDR)
                 'composantes Sa de SΦ= R x ctgφ= So+Sd x ctgΦd et de ΦS= R
                 ComposanteSD = (Sst) * (Math.Sin(AngleCentre))
                 ' ComposanteSD is next replaced by Sqrt(ComposanteSD² + Sd²) using the value just
@@ -234,19 +234,19 @@ Partial Public Class frmParamCadran
                 TgTger = Math.Abs(Math.Atan(ComposanteSD / ComposanteSO))
                 'Privilégier les valeurs acceptables graphiquement
                 'à partir de l'orientation du style
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then TgTger = 3.14159265358979 - TgTger
+                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then TgTger = JP_Pi - TgTger
 
                 'angle au centre du nouveau cercle
                 'tangent
-                FiHt = TgTger - (DeclinaisonRadian * 0.017453292519943278)
+                FiHt = TgTger - (DeclinaisonRadian * JP_DDR)
                 'rayon de ce nouveau cercle
                 'tangent
                 RayonHT = ComposanteSD * Math.Tan(FiHt) + ComposanteSO
                 ' Gisement is measured from the +Y axis toward +X: 0 puts the point on +Y, 90 on
                 ' +X. When FiHt nears pi/2, Tan makes RayonHT very large and the LimRDec test
                 ' below drops the point.
-                Xval = (RayonHT * Math.Sin(Gisement * 0.017453292519943278))
-                Yval = (RayonHT * Math.Cos(Gisement * 0.017453292519943278))
+                Xval = (RayonHT * Math.Sin(Gisement * JP_DDR))
+                Yval = (RayonHT * Math.Cos(Gisement * JP_DDR))
 
                 ' LgHPbr keeps a point only when 0 <= RayonHT <= LimRDec and it passes both
                 ' horizon tests. Otherwise it is stored as (0,0), and its R, V, B stay as ReDim
@@ -265,7 +265,7 @@ Partial Public Class frmParamCadran
                     LgHPbr(t, j).X = 0
                     LgHPbr(t, j).Y = 0
 
-                ElseIf (RayonHT > LimiteHorizon) And (CSng(Gisement * 0.017453292519943278) <= 1.570796326794895) Then
+                ElseIf (RayonHT > LimiteHorizon) And (CSng(Gisement * JP_DDR) <= JP_90) Then
                     ' 1.5708 is 90 degrees, so beyond LimiteHorizon this side drops points whose
                     ' Gisement is 90 or less. CSng rounds the angle to Single before the
                     ' comparison.
@@ -337,7 +337,7 @@ Partial Public Class frmParamCadran
         'Parcours des heures
         For t = 1 To NbHeures
             HeureDemandée = (LimiteInférieureHT + 1500 * (t - 1)) / 1500 * 15
-            T24 = LgCor * 57.29577951308238
+            T24 = LgCor * JP_RDD
             'Boucle de génération  d'une ligne d'heure (présentée par declinaison)
             'Parcours des déclinaisons
             For j = 48 To 96
@@ -392,14 +392,14 @@ Partial Public Class frmParamCadran
                 ' -----------------------------
 
 
-                CotAnHo = 1 / (Math.Tan(HeureVraie * 0.017453292519943278))
+                CotAnHo = 1 / (Math.Tan(HeureVraie * JP_DDR))
 
 
                 If flagGreenwich = True Then
-                    CotAnHo = 1 / (Math.Tan(HeureVraie * 0.017453292519943278 + EpsiGrw))
+                    CotAnHo = 1 / (Math.Tan(HeureVraie * JP_DDR + EpsiGrw))
                 End If
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = Math.Atan(TanAtab) * 57.29577951308238
+                Atab = Math.Atan(TanAtab) * JP_RDD
 
 
                 If Atab >= 0 Then
@@ -425,7 +425,7 @@ Partial Public Class frmParamCadran
                 End If
 
                 'Limite extrême des rayons boréaux du planisphère
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
                 'Recherche du rayon d'un cercle tangent en Sd à la ligne d'
                 'équinoxe. Centre Φ distant de Sd de So= Sst = Sd / Math.Sin(latitude).
@@ -436,7 +436,7 @@ Partial Public Class frmParamCadran
                 'En conséquence et pour les équinoxiales
                 ' -----------------------------
                 'angle au centre
-                AngleCentre = AtSst - (Atab * 0.017453292519943278)
+                AngleCentre = AtSst - (Atab * JP_DDR)
                 'composantes Sa de SΦ= R x ctgφ= So+Sd x ctgΦd et de ΦS= R
                 ComposanteSD = (Sst) * (Math.Sin(AngleCentre))
                 ComposanteSO = (Sst) * (Math.Cos(AngleCentre))
@@ -446,16 +446,16 @@ Partial Public Class frmParamCadran
                 TgTger = Math.Abs(Math.Atan(ComposanteSD / ComposanteSO))
                 'Privilégier les valeurs acceptables graphiquement
                 'à partir de l'orientation du style
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then TgTger = 3.14159265358979 - TgTger
+                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then TgTger = JP_Pi - TgTger
 
                 'angle au centre du nouveau cercle
                 'tangent
-                FiHt = TgTger - (DeclinaisonRadian * 0.017453292519943278)
+                FiHt = TgTger - (DeclinaisonRadian * JP_DDR)
                 'rayon de ce nouveau cercle
                 'tangent
                 RayonHT = ComposanteSD * Math.Tan(FiHt) + ComposanteSO
-                Xval = (RayonHT * Math.Sin(Gisement * 0.017453292519943278))
-                Yval = (RayonHT * Math.Cos(Gisement * 0.017453292519943278))
+                Xval = (RayonHT * Math.Sin(Gisement * JP_DDR))
+                Yval = (RayonHT * Math.Cos(Gisement * JP_DDR))
 
                 If RayonHT > LimRDec Then
                     lgEAbr(t, k).X = 0
@@ -470,7 +470,7 @@ Partial Public Class frmParamCadran
                     lgEAbr(t, k).X = 0
                     lgEAbr(t, k).Y = 0
 
-                ElseIf (RayonHT > LimiteHorizon) And (CSng(Gisement * 0.017453292519943278) <= 1.570796326794895) Then
+                ElseIf (RayonHT > LimiteHorizon) And (CSng(Gisement * JP_DDR) <= JP_90) Then
                     lgEAbr(t, k).X = 0
                     lgEAbr(t, k).Y = 0
                 Else
@@ -534,7 +534,7 @@ Partial Public Class frmParamCadran
         ' lie on one curve.
         For t = 1 To NbHeures
             HeureDemandée = (LimiteInférieureHT + 1500 * (t - 1)) / 1500 * 15
-            T24 = LgCor * 57.29577951308238
+            T24 = LgCor * JP_RDD
 
             ' Déterminer la correction du temps
             'Correction du temps vrai suivant longitude sur méridienne
@@ -552,12 +552,12 @@ Partial Public Class frmParamCadran
             ' -----------------------------
 
 
-            CotAnHo = 1 / (Math.Tan(HeureVraie * 0.017453292519943278))
+            CotAnHo = 1 / (Math.Tan(HeureVraie * JP_DDR))
 
             ' No EpsiGrw term is added here, unlike the line loops above, even when flagGreenwich
             ' is True.
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(TanAtab) * 57.29577951308238
+            Atab = Math.Atan(TanAtab) * JP_RDD
 
 
             If Atab >= 0 Then
@@ -582,7 +582,7 @@ Partial Public Class frmParamCadran
 
 
             'Limite extrême des rayons boréaux du planisphère
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
             'Recherche du rayon d'un cercle tangent en Sd à la ligne d'
             'équinoxe. Centre Φ distant de Sd de So= Sst = Sd / Math.Sin(latitude).
@@ -593,7 +593,7 @@ Partial Public Class frmParamCadran
             'En conséquence et pour les équinoxiales
             ' -----------------------------
             'angle au centre
-            AngleCentre = AtSst - (Atab * 0.017453292519943278)
+            AngleCentre = AtSst - (Atab * JP_DDR)
             'composantes Sa de SΦ= R x ctgφ= So+Sd x ctgΦd et de ΦS= R
             ComposanteSD = (Sst) * (Math.Sin(AngleCentre))
             ComposanteSO = (Sst) * (Math.Cos(AngleCentre))
@@ -603,16 +603,16 @@ Partial Public Class frmParamCadran
             TgTger = Math.Abs(Math.Atan(ComposanteSD / ComposanteSO))
             'Privilégier les valeurs acceptables graphiquement
             'à partir de l'orientation du style
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then TgTger = 3.14159265358979 - TgTger
+            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then TgTger = JP_Pi - TgTger
 
             'angle au centre du nouveau cercle
             'tangent
-            FiHt = TgTger - (DeclinaisonRadian * 0.017453292519943278)
+            FiHt = TgTger - (DeclinaisonRadian * JP_DDR)
             'rayon de ce nouveau cercle
             'tangent
             RayonHT = ComposanteSD * Math.Tan(FiHt) + ComposanteSO
-            Xval = (RayonHT * Math.Sin(Gisement * 0.017453292519943278))
-            Yval = (RayonHT * Math.Cos(Gisement * 0.017453292519943278))
+            Xval = (RayonHT * Math.Sin(Gisement * JP_DDR))
+            Yval = (RayonHT * Math.Cos(Gisement * JP_DDR))
             If (Xval <= DD) Or (Xval >= EE) Then
                 NHH(t).x = 0
                 NHH(t).y = 0
@@ -695,7 +695,7 @@ Partial Public Class frmParamCadran
         'Parcours des heures
         For t = 1 To NbHeures2
             HeureDemandée = (LimiteInférieureHT + 1500 * (t - 1)) / 1500 * 15
-            T24 = LgCor * 57.29577951308238
+            T24 = LgCor * JP_RDD
             'Boucle de génération  d'une ligne d'heure (présentée par declinaison)
             'Parcours des déclinaisons
             For j = 1 To 48
@@ -751,14 +751,14 @@ Partial Public Class frmParamCadran
                 ' -----------------------------
 
 
-                CotAnHo = 1 / (Math.Tan(HeureVraie * 0.017453292519943278))
+                CotAnHo = 1 / (Math.Tan(HeureVraie * JP_DDR))
 
 
                 If flagGreenwich = True Then
-                    CotAnHo = 1 / (Math.Tan(HeureVraie * 0.017453292519943278 + EpsiGrw))
+                    CotAnHo = 1 / (Math.Tan(HeureVraie * JP_DDR + EpsiGrw))
                 End If
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = Math.Atan(TanAtab) * 57.29577951308238
+                Atab = Math.Atan(TanAtab) * JP_RDD
 
                 'Longitude sud à l'est du méridien horaire et à l'ouest
                 If HeureVraie < 180 And Atab < 0 Then
@@ -795,7 +795,7 @@ Partial Public Class frmParamCadran
 
 
                 'Limite extrême des rayons boréaux du planisphère
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
                 'Recherche du rayon d'un cercle tangent en Sd à la ligne d'
                 'équinoxe. Centre Φ distant de Sd de So= Sst = Sd / Math.Sin(latitude).
@@ -806,7 +806,7 @@ Partial Public Class frmParamCadran
                 'En conséquence et pour les équinoxiales
                 ' -----------------------------
                 'angle au centre
-                AngleCentre = AtSst - (Atab * 0.017453292519943278)
+                AngleCentre = AtSst - (Atab * JP_DDR)
                 'composantes Sa de SΦ= R x ctgφ= So+Sd x ctgΦd et de ΦS= R
                 ComposanteSD = (Sst) * (Math.Sin(AngleCentre))
                 ComposanteSO = (Sst) * (Math.Cos(AngleCentre))
@@ -820,17 +820,17 @@ Partial Public Class frmParamCadran
                     ' On this side the flip toward RécupPosStyle is skipped from HeureVraie 270
                     ' on.
                     If Math.Abs(RécupPosStyle - Gisement) >= 90 Then _
-                       TgTger = 3.14159265358979 - TgTger
+                       TgTger = JP_Pi - TgTger
                 End If
 
                 'angle au centre du nouveau cercle
                 'tangent
-                FiHt = TgTger - (DeclinaisonRadian * 0.017453292519943278)
+                FiHt = TgTger - (DeclinaisonRadian * JP_DDR)
                 'rayon de ce nouveau cercle
                 'tangent
                 RayonHT = ComposanteSD * Math.Tan(FiHt) + ComposanteSO
-                Xval = (RayonHT * Math.Sin(Gisement * 0.017453292519943278))
-                Yval = (RayonHT * Math.Cos(Gisement * 0.017453292519943278))
+                Xval = (RayonHT * Math.Sin(Gisement * JP_DDR))
+                Yval = (RayonHT * Math.Cos(Gisement * JP_DDR))
                 If RayonHT > LimRDec Then
                     LgHPbr2(t, j).X = 0
                     LgHPbr2(t, j).Y = 0
@@ -844,7 +844,7 @@ Partial Public Class frmParamCadran
                     LgHPbr2(t, j).X = 0
                     LgHPbr2(t, j).Y = 0
 
-                ElseIf (RayonHT > LimiteHorizon) And (CSng(Gisement * 0.017453292519943278) > 4.712388980384685) Then
+                ElseIf (RayonHT > LimiteHorizon) And (CSng(Gisement * JP_DDR) > jp_270) Then
                     ' 4.7124 is 270 degrees, so here the horizon test drops points whose Gisement
                     ' is above 270.
                     LgHPbr2(t, j).X = 0
@@ -915,7 +915,7 @@ Partial Public Class frmParamCadran
         'Parcours des heures
         For t = 1 To NbHeures2
             HeureDemandée = (LimiteInférieureHT + 1500 * (t - 1)) / 1500 * 15
-            T24 = LgCor * 57.29577951308238
+            T24 = LgCor * JP_RDD
             'Boucle de génération  d'une ligne d'heure (présentée par declinaison)
             'Parcours des déclinaisons
             For j = 48 To 96
@@ -970,14 +970,14 @@ Partial Public Class frmParamCadran
                 ' -----------------------------
 
 
-                CotAnHo = 1 / (Math.Tan(HeureVraie * 0.017453292519943278))
+                CotAnHo = 1 / (Math.Tan(HeureVraie * JP_DDR))
 
 
                 If flagGreenwich = True Then
-                    CotAnHo = 1 / (Math.Tan(HeureVraie * 0.017453292519943278 + EpsiGrw))
+                    CotAnHo = 1 / (Math.Tan(HeureVraie * JP_DDR + EpsiGrw))
                 End If
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = Math.Atan(TanAtab) * 57.29577951308238
+                Atab = Math.Atan(TanAtab) * JP_RDD
 
                 'Longitude sud à l'est du méridien horaire et à l'ouest
                 If HeureVraie < 180 And Atab < 0 Then
@@ -1004,7 +1004,7 @@ Partial Public Class frmParamCadran
                 End If
 
                 'Limite extrême des rayons boréaux du planisphère
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
                 'Recherche du rayon d'un cercle tangent en Sd à la ligne d'
                 'équinoxe. Centre Φ distant de Sd de So= Sst = Sd / Math.Sin(latitude).
@@ -1015,7 +1015,7 @@ Partial Public Class frmParamCadran
                 'En conséquence et pour les équinoxiales
                 ' -----------------------------
                 'angle au centre
-                AngleCentre = AtSst - (Atab * 0.017453292519943278)
+                AngleCentre = AtSst - (Atab * JP_DDR)
                 'composantes Sa de SΦ= R x ctgφ= So+Sd x ctgΦd et de ΦS= R
                 ComposanteSD = (Sst) * (Math.Sin(AngleCentre))
                 ComposanteSO = (Sst) * (Math.Cos(AngleCentre))
@@ -1027,18 +1027,18 @@ Partial Public Class frmParamCadran
                 'à partir de l'orientation du style
                 If HeureVraie < 270 Then
                     If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                        TgTger = 3.14159265358979 - TgTger
+                        TgTger = JP_Pi - TgTger
                     End If
                 End If
 
                 'angle au centre du nouveau cercle
                 'tangent
-                FiHt = TgTger - (DeclinaisonRadian * 0.017453292519943278)
+                FiHt = TgTger - (DeclinaisonRadian * JP_DDR)
                 'rayon de ce nouveau cercle
                 'tangent
                 RayonHT = ComposanteSD * Math.Tan(FiHt) + ComposanteSO
-                Xval = (RayonHT * Math.Sin(Gisement * 0.017453292519943278))
-                Yval = (RayonHT * Math.Cos(Gisement * 0.017453292519943278))
+                Xval = (RayonHT * Math.Sin(Gisement * JP_DDR))
+                Yval = (RayonHT * Math.Cos(Gisement * JP_DDR))
 
                 If RayonHT > LimRDec Then
                     lgEAbr2(t, k).X = 0
@@ -1053,7 +1053,7 @@ Partial Public Class frmParamCadran
                     lgEAbr2(t, k).X = 0
                     lgEAbr2(t, k).Y = 0
 
-                ElseIf (RayonHT > LimiteHorizon) And (CSng(Gisement * 0.017453292519943278) > 4.712388980384685) Then
+                ElseIf (RayonHT > LimiteHorizon) And (CSng(Gisement * JP_DDR) > jp_270) Then
                     lgEAbr2(t, k).X = 0
                     lgEAbr2(t, k).Y = 0
                 Else
@@ -1121,7 +1121,7 @@ Partial Public Class frmParamCadran
         For t = 1 To NbHeures2
 
             HeureDemandée = (LimiteInférieureHT + 1500 * (t - 1)) / 1500 * 15
-            T24 = LgCor * 57.29577951308238
+            T24 = LgCor * JP_RDD
 
             ' Déterminer la correction du temps
             'Correction du temps vrai suivant longitude sur méridienne
@@ -1136,10 +1136,10 @@ Partial Public Class frmParamCadran
             ' -----------------------------
 
 
-            CotAnHo = 1 / (Math.Tan(HeureVraie * 0.017453292519943278))
+            CotAnHo = 1 / (Math.Tan(HeureVraie * JP_DDR))
 
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(TanAtab) * 57.29577951308238
+            Atab = Math.Atan(TanAtab) * JP_RDD
 
 
             If HeureVraie < 180 And Atab < 0 Then
@@ -1164,7 +1164,7 @@ Partial Public Class frmParamCadran
             End If
 
             'Limite extrême des rayons boréaux du planisphère
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
             'Recherche du rayon d'un cercle tangent en Sd à la ligne d'
             'équinoxe. Centre Φ distant de Sd de So= Sst = Sd / Math.Sin(latitude).
@@ -1175,7 +1175,7 @@ Partial Public Class frmParamCadran
             'En conséquence et pour les équinoxiales
             ' -----------------------------
             'angle au centre
-            AngleCentre = AtSst - (Atab * 0.017453292519943278)
+            AngleCentre = AtSst - (Atab * JP_DDR)
             'composantes Sa de SΦ= R x ctgφ= So+Sd x ctgΦd et de ΦS= R
             ComposanteSD = (Sst) * (Math.Sin(AngleCentre))
             ComposanteSO = (Sst) * (Math.Cos(AngleCentre))
@@ -1187,18 +1187,18 @@ Partial Public Class frmParamCadran
             'à partir de l'orientation du style
             If HeureVraie < 270 Then
                 If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                    TgTger = 3.14159265358979 - TgTger
+                    TgTger = JP_Pi - TgTger
                 End If
             End If
 
             'angle au centre du nouveau cercle
             'tangent
-            FiHt = TgTger - (DeclinaisonRadian * 0.017453292519943278)
+            FiHt = TgTger - (DeclinaisonRadian * JP_DDR)
             'rayon de ce nouveau cercle
             'tangent
             RayonHT = ComposanteSD * Math.Tan(FiHt) + ComposanteSO
-            Xval = (RayonHT * Math.Sin(Gisement * 0.017453292519943278))
-            Yval = (RayonHT * Math.Cos(Gisement * 0.017453292519943278))
+            Xval = (RayonHT * Math.Sin(Gisement * JP_DDR))
+            Yval = (RayonHT * Math.Cos(Gisement * JP_DDR))
             If (Xval <= DD) Or (Xval >= EE) Then
                 NHH2(t).x = 0
                 NHH2(t).y = 0

@@ -5,19 +5,19 @@ Partial Public Class frmParamCadran
     Private Sub HeuresAnciennesHémiNORD()
 
         ' The factor π/200 converts grads to radians: 100 grads gives π/2.
-        DecliDec = JP_DECE * 0.01570796326794895
-        DecliJanNov = JP_JAN_NOV * 0.01570796326794895
-        DecliFevOct = JP_FEV_OCT * 0.01570796326794895
-        DecliMarSep = JP_MAR_SEP * 0.01570796326794895
-        DecliAvrAou = JP_AVR_AOU * 0.01570796326794895
-        DecliMaiJuil = JP_MAI_JUIL * 0.01570796326794895
-        DecliJuin = JP_JUIN * 0.01570796326794895
+        DecliDec = JP_DECE * JP_GR
+        DecliJanNov = JP_JAN_NOV * JP_GR
+        DecliFevOct = JP_FEV_OCT * JP_GR
+        DecliMarSep = JP_MAR_SEP * JP_GR
+        DecliAvrAou = JP_AVR_AOU * JP_GR
+        DecliMaiJuil = JP_MAI_JUIL * JP_GR
+        DecliJuin = JP_JUIN * JP_GR
 
         Dim Index1, index2 As Integer
         Dim GrLongitude As Double
         ' Longitude goes to degrees so it can be added to the times, which are degrees of time at
         ' 15° per hour.
-        GrLongitude = Longitude * 57.29577951308238
+        GrLongitude = Longitude * JP_RDD
         Dim RLatitude As Double : RLatitude = RécupLat
         Dim TanRLat As Double = Math.Tan(RLatitude)
 
@@ -41,11 +41,11 @@ Partial Public Class frmParamCadran
         CosAnho = (TanRLat * Math.Tan(DecliDec))
         ' When |tan(latitude)·tan(declination)| exceeds 1 the sun never rises or never sets,
         ' Math.Acos returns NaN, and NaN then fills every time of this date.
-        HeureLever = Math.Acos(CosAnho) * 57.29577951308238 : HeureCoucher = 360 - Math.Acos(CosAnho) * 57.29577951308238
+        HeureLever = Math.Acos(CosAnho) * JP_RDD : HeureCoucher = 360 - Math.Acos(CosAnho) * JP_RDD
         CooTbi(0).LeverDEG = HeureLever : CooTbi(0).CoucherDEG = HeureCoucher
         ' Lever and Coucher are taken before the longitude shift, so they stay solar hour angles
         ' in radians counted from noon; at the equinox they are -π/2 and +π/2.
-        CooTbi(0).Décli = DecliDec : CooTbi(0).Lever = -(3.14159265358979 - HeureLever * 0.017453292519943278) : CooTbi(0).Coucher = HeureCoucher * 0.017453292519943278 - 3.14159265358979
+        CooTbi(0).Décli = DecliDec : CooTbi(0).Lever = -(JP_Pi - HeureLever * JP_DDR) : CooTbi(0).Coucher = HeureCoucher * JP_DDR - JP_Pi
         ' In a single-line If every statement after Then, across all the colons, is conditional,
         ' so LeverDEG and CoucherDEG are overwritten with shifted values only when flagGreenwich
         ' is set.
@@ -76,9 +76,9 @@ Partial Public Class frmParamCadran
         TBi(14).TeDate = "21Jan./22Nov." : TBi(14).TeDeclinaison = "-20°04'44''"
         ' Same steps as the December block, with CooTbi(1) and rows 14 to 27.
         CosAnho = (TanRLat * Math.Tan(DecliJanNov))
-        HeureLever = Math.Acos(CosAnho) * 57.29577951308238 : HeureCoucher = 360 - Math.Acos(CosAnho) * 57.29577951308238
+        HeureLever = Math.Acos(CosAnho) * JP_RDD : HeureCoucher = 360 - Math.Acos(CosAnho) * JP_RDD
         CooTbi(1).LeverDEG = HeureLever : CooTbi(1).CoucherDEG = HeureCoucher
-        CooTbi(1).Décli = DecliJanNov : CooTbi(1).Lever = -(3.14159265358979 - HeureLever * 0.017453292519943278) : CooTbi(1).Coucher = HeureCoucher * 0.017453292519943278 - 3.14159265358979
+        CooTbi(1).Décli = DecliJanNov : CooTbi(1).Lever = -(JP_Pi - HeureLever * JP_DDR) : CooTbi(1).Coucher = HeureCoucher * JP_DDR - JP_Pi
         If flagGreenwich = True Then HeureLever = HeureLever + GrLongitude : HeureCoucher = HeureCoucher + GrLongitude : CooTbi(1).LeverDEG = HeureLever : CooTbi(1).CoucherDEG = HeureCoucher
         DeltaCoucherLever = HeureCoucher - HeureLever : incHeure = DeltaCoucherLever / 12.0
         '-----------------------------------------------------------------
@@ -98,9 +98,9 @@ Partial Public Class frmParamCadran
         'Février et octobre.
         TBi(28).TeDate = "21Fev./21Oct." : TBi(28).TeDeclinaison = "-10°48'16''"
         CosAnho = (TanRLat * Math.Tan(DecliFevOct))
-        HeureLever = Math.Acos(CosAnho) * 57.29577951308238 : HeureCoucher = 360 - Math.Acos(CosAnho) * 57.29577951308238
+        HeureLever = Math.Acos(CosAnho) * JP_RDD : HeureCoucher = 360 - Math.Acos(CosAnho) * JP_RDD
         CooTbi(2).LeverDEG = HeureLever : CooTbi(2).CoucherDEG = HeureCoucher
-        CooTbi(2).Décli = DecliFevOct : CooTbi(2).Lever = -(3.14159265358979 - HeureLever * 0.017453292519943278) : CooTbi(2).Coucher = HeureCoucher * 0.017453292519943278 - 3.14159265358979
+        CooTbi(2).Décli = DecliFevOct : CooTbi(2).Lever = -(JP_Pi - HeureLever * JP_DDR) : CooTbi(2).Coucher = HeureCoucher * JP_DDR - JP_Pi
         If flagGreenwich = True Then HeureLever = HeureLever + GrLongitude : HeureCoucher = HeureCoucher + GrLongitude : CooTbi(2).LeverDEG = HeureLever : CooTbi(2).CoucherDEG = HeureCoucher
         DeltaCoucherLever = HeureCoucher - HeureLever : incHeure = DeltaCoucherLever / 12.0
         '-----------------------------------------------------------------
@@ -120,9 +120,9 @@ Partial Public Class frmParamCadran
         'Equinoxes mars et septembre.
         TBi(42).TeDate = "20Mars/22Sept." : TBi(42).TeDeclinaison = "0°00'00''"
         CosAnho = (TanRLat * Math.Tan(DecliMarSep))
-        HeureLever = Math.Acos(CosAnho) * 57.29577951308238 : HeureCoucher = 360 - Math.Acos(CosAnho) * 57.29577951308238
+        HeureLever = Math.Acos(CosAnho) * JP_RDD : HeureCoucher = 360 - Math.Acos(CosAnho) * JP_RDD
         CooTbi(3).LeverDEG = HeureLever : CooTbi(3).CoucherDEG = HeureCoucher
-        CooTbi(3).Décli = DecliMarSep : CooTbi(3).Lever = -(3.14159265358979 - HeureLever * 0.017453292519943278) : CooTbi(3).Coucher = HeureCoucher * 0.017453292519943278 - 3.14159265358979
+        CooTbi(3).Décli = DecliMarSep : CooTbi(3).Lever = -(JP_Pi - HeureLever * JP_DDR) : CooTbi(3).Coucher = HeureCoucher * JP_DDR - JP_Pi
         If flagGreenwich = True Then HeureLever = HeureLever + GrLongitude : HeureCoucher = HeureCoucher + GrLongitude : CooTbi(3).LeverDEG = HeureLever : CooTbi(3).CoucherDEG = HeureCoucher
         DeltaCoucherLever = HeureCoucher - HeureLever : incHeure = DeltaCoucherLever / 12.0
         '-----------------------------------------------------------------
@@ -142,9 +142,9 @@ Partial Public Class frmParamCadran
         'Avril et août.
         TBi(56).TeDate = "21Avr./22Août" : TBi(56).TeDeclinaison = "+11°59'04''"
         CosAnho = (TanRLat * Math.Tan(DecliAvrAou))
-        HeureLever = Math.Acos(CosAnho) * 57.29577951308238 : HeureCoucher = 360 - Math.Acos(CosAnho) * 57.29577951308238
+        HeureLever = Math.Acos(CosAnho) * JP_RDD : HeureCoucher = 360 - Math.Acos(CosAnho) * JP_RDD
         CooTbi(4).LeverDEG = HeureLever : CooTbi(4).CoucherDEG = HeureCoucher
-        CooTbi(4).Décli = DecliAvrAou : CooTbi(4).Lever = -(3.14159265358979 - HeureLever * 0.017453292519943278) : CooTbi(4).Coucher = HeureCoucher * 0.017453292519943278 - 3.14159265358979
+        CooTbi(4).Décli = DecliAvrAou : CooTbi(4).Lever = -(JP_Pi - HeureLever * JP_DDR) : CooTbi(4).Coucher = HeureCoucher * JP_DDR - JP_Pi
         If flagGreenwich = True Then HeureLever = HeureLever + GrLongitude : HeureCoucher = HeureCoucher + GrLongitude : CooTbi(4).LeverDEG = HeureLever : CooTbi(4).CoucherDEG = HeureCoucher
         DeltaCoucherLever = HeureCoucher - HeureLever : incHeure = DeltaCoucherLever / 12.0
         '-----------------------------------------------------------------
@@ -164,9 +164,9 @@ Partial Public Class frmParamCadran
         'Mai et juillet.
         TBi(70).TeDate = "22Mai/22Juil." : TBi(70).TeDeclinaison = "+20°19'29''"
         CosAnho = (TanRLat * Math.Tan(DecliMaiJuil))
-        HeureLever = Math.Acos(CosAnho) * 57.29577951308238 : HeureCoucher = 360 - Math.Acos(CosAnho) * 57.29577951308238
+        HeureLever = Math.Acos(CosAnho) * JP_RDD : HeureCoucher = 360 - Math.Acos(CosAnho) * JP_RDD
         CooTbi(5).LeverDEG = HeureLever : CooTbi(5).CoucherDEG = HeureCoucher
-        CooTbi(5).Décli = DecliMaiJuil : CooTbi(5).Lever = -(3.14159265358979 - HeureLever * 0.017453292519943278) : CooTbi(5).Coucher = HeureCoucher * 0.017453292519943278 - 3.14159265358979
+        CooTbi(5).Décli = DecliMaiJuil : CooTbi(5).Lever = -(JP_Pi - HeureLever * JP_DDR) : CooTbi(5).Coucher = HeureCoucher * JP_DDR - JP_Pi
         If flagGreenwich = True Then HeureLever = HeureLever + GrLongitude : HeureCoucher = HeureCoucher + GrLongitude : CooTbi(5).LeverDEG = HeureLever : CooTbi(5).CoucherDEG = HeureCoucher
         DeltaCoucherLever = HeureCoucher - HeureLever : incHeure = DeltaCoucherLever / 12.0
         '-----------------------------------------------------------------
@@ -186,9 +186,9 @@ Partial Public Class frmParamCadran
         'Solstices JUIN
         TBi(84).TeDate = "21Juin" : TBi(84).TeDeclinaison = "+23°26'03''"
         CosAnho = (TanRLat * Math.Tan(DecliJuin))
-        HeureLever = Math.Acos(CosAnho) * 57.29577951308238 : HeureCoucher = 360 - Math.Acos(CosAnho) * 57.29577951308238
+        HeureLever = Math.Acos(CosAnho) * JP_RDD : HeureCoucher = 360 - Math.Acos(CosAnho) * JP_RDD
         CooTbi(6).LeverDEG = HeureLever : CooTbi(6).CoucherDEG = HeureCoucher
-        CooTbi(6).Décli = DecliJuin : CooTbi(6).Lever = -(3.14159265358979 - HeureLever * 0.017453292519943278) : CooTbi(6).Coucher = HeureCoucher * 0.017453292519943278 - 3.14159265358979
+        CooTbi(6).Décli = DecliJuin : CooTbi(6).Lever = -(JP_Pi - HeureLever * JP_DDR) : CooTbi(6).Coucher = HeureCoucher * JP_DDR - JP_Pi
         If flagGreenwich = True Then HeureLever = HeureLever + GrLongitude : HeureCoucher = HeureCoucher + GrLongitude : CooTbi(6).LeverDEG = HeureLever : CooTbi(6).CoucherDEG = HeureCoucher
         DeltaCoucherLever = HeureCoucher - HeureLever : incHeure = DeltaCoucherLever / 12.0
         '-----------------------------------------------------------------
@@ -229,7 +229,7 @@ Partial Public Class frmParamCadran
         Dim RLatitude As Double : RLatitude = RécupLat
         Dim TanRLat As Double = Math.Tan(RLatitude)
         ' Epsilon is in grads, like the date declinations.
-        Dim Alpi1 As Double = -Epsilon * 0.01570796326794895
+        Dim Alpi1 As Double = -Epsilon * JP_GR
         Dim DeuxTe, Te, Oblique, SousStylaire As Double
         Dim IndexY, IndexX As Integer
 
@@ -237,7 +237,7 @@ Partial Public Class frmParamCadran
         Dim alp2, Cos1hX, Distance As Double
         Dim flagok As Boolean
 
-        If RLatitude * 57.29577951308238 <= 58 Then
+        If RLatitude * JP_RDD <= 58 Then
             ReDim HTempo(13, 2)
             For IndexY = 0 To 12 Step 1
                 flagok = False
@@ -247,14 +247,14 @@ Partial Public Class frmParamCadran
                     ' Steps of π/720 rad, that is 0.25°; the last sample is pinned to +Epsilon so
                     ' the sweep ends exactly on it whatever the sum of steps gives.
                     Alpt = Alpi1 + IndexX * 0.0043633231299858195
-                    If IndexX = 188 Then Alpt = Epsilon * 0.01570796326794895
+                    If IndexX = 188 Then Alpt = Epsilon * JP_GR
                     CosAnho = TanRLat * Math.Tan(Alpt)
-                    AlpiSup = Math.Acos(CosAnho) * 57.29577951308238
-                    AlpiInf = 360 - Math.Acos(CosAnho) * 57.29577951308238
+                    AlpiSup = Math.Acos(CosAnho) * JP_RDD
+                    AlpiInf = 360 - Math.Acos(CosAnho) * JP_RDD
                     Pasdeg = Math.Abs(AlpiInf - AlpiSup) / 12.0
                     ' Time of the hour boundary in radians from midnight. Example at declination
                     ' 0: AlpiSup = 90°, Pasdeg = 15°, IndexY = 3 gives 135°, that is 9 h.
-                    Pasrad = AlpiSup * 0.017453292519943278 + Pasdeg * IndexY * 0.017453292519943278
+                    Pasrad = AlpiSup * JP_DDR + Pasdeg * IndexY * JP_DDR
 
                     ' When Déclinaison is 0 neither bound is checked. Exit For ends this hour
                     ' line's sweep; later samples keep what ReDim gave them.
@@ -268,7 +268,7 @@ Partial Public Class frmParamCadran
                     Atab = Math.Atan(TanAtab)
                     ' Gisement is in radians and measured so that x = Distance·sin and y =
                     ' Distance·cos below.
-                    Gisement = (Origine - Atab * 57.29577951308238) * 0.017453292519943278
+                    Gisement = (Origine - Atab * JP_RDD) * JP_DDR
                     ' Dividing by cos(Atab) turns the horizon offset into a length along the hour
                     ' line: Atab = 60° and DeltaHorizon = 2 give 4. The 0.01 lets points just
                     ' short of that limit pass, in this branch only.
@@ -283,7 +283,7 @@ Partial Public Class frmParamCadran
                     ' Math.Atan with Abs yields 0 to π/2; when the style direction and the hour
                     ' line are at least 90° apart the supplement is used instead.
                     Cos1hX = Math.Abs(Math.Atan(Oblique / DeuxTe))
-                    If Math.Abs(RécupPosStyle * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then Cos1hX = 3.14159265358979 - Cos1hX
+                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= JP_90 Then Cos1hX = JP_Pi - Cos1hX
 
                     alp2 = Cos1hX + Alpt
                     Distance = Oblique * Math.Tan(alp2) + DeuxTe
@@ -350,7 +350,7 @@ continuer:
             Next
         End If
         '******************************************************************************************************
-        If RLatitude * 57.29577951308238 > 58 Then
+        If RLatitude * JP_RDD > 58 Then
             ' One column per declination sample, 0 to 188, so the line can be drawn through every
             ' point instead of as one segment.
             ReDim HTempo(13, 189)
@@ -359,12 +359,12 @@ continuer:
                 For IndexX = 0 To 188
 
                     Alpt = Alpi1 + IndexX * 0.0043633231299858195
-                    If IndexX = 188 Then Alpt = Epsilon * 0.01570796326794895
+                    If IndexX = 188 Then Alpt = Epsilon * JP_GR
                     CosAnho = TanRLat * Math.Tan(Alpt)
-                    AlpiSup = Math.Acos(CosAnho) * 57.29577951308238
-                    AlpiInf = 360 - Math.Acos(CosAnho) * 57.29577951308238
+                    AlpiSup = Math.Acos(CosAnho) * JP_RDD
+                    AlpiInf = 360 - Math.Acos(CosAnho) * JP_RDD
                     Pasdeg = Math.Abs(AlpiInf - AlpiSup) / 12.0
-                    Pasrad = AlpiSup * 0.017453292519943278 + Pasdeg * IndexY * 0.017453292519943278
+                    Pasrad = AlpiSup * JP_DDR + Pasdeg * IndexY * JP_DDR
 
                     If Déclinaison < 0 Then If Pasrad > LGmaxRad Then Exit For
                     If Déclinaison > 0 Then If Pasrad < LGminRad Then Exit For
@@ -372,7 +372,7 @@ continuer:
                     CotAnHo = 1.0 / Math.Tan(Pasrad)
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
                     Atab = Math.Atan(TanAtab)
-                    Gisement = (Origine - Atab * 57.29577951308238) * 0.017453292519943278
+                    Gisement = (Origine - Atab * JP_RDD) * JP_DDR
                     LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab))
 
                     'Calcul de la distance entre le gnomon et le cadran.
@@ -382,7 +382,7 @@ continuer:
                     DeuxTe = Sst * Math.Cos(SousStylaire)
                     Oblique = Math.Sqrt((Math.Abs(Te) ^ 2) + (Sd ^ 2))
                     Cos1hX = Math.Abs(Math.Atan(Oblique / DeuxTe))
-                    If Math.Abs(RécupPosStyle * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then Cos1hX = 3.14159265358979 - Cos1hX
+                    If Math.Abs(RécupPosStyle * JP_DDR - Gisement) >= JP_90 Then Cos1hX = JP_Pi - Cos1hX
 
                     alp2 = Cos1hX + Alpt
                     Distance = Oblique * Math.Tan(alp2) + DeuxTe

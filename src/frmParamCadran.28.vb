@@ -7,7 +7,7 @@ Partial Public Class frmParamCadran
     ''' latitude branch.
     ''' </summary>
     Private Sub HeuresTemporairesHEMINORDEST2plages() 'Dans les cadrans murale on ajoute les heures paires 1 seuls plan rectiligne avec deux plages valides
-        Const Pi As Double = 3.14159265358979
+        Const Pi As Double = JP_Pi
         Dim LatRadians, Tangente, Milieu, REp, AHS1, AHS2, Decalage As Double 'variables double precision
         Dim AngleGisement As Double
         Dim Hs, HtCoupe, HtAzim, Alpha2, Distance As Double
@@ -17,7 +17,7 @@ Partial Public Class frmParamCadran
         Dim Lim As Integer
         LatRadians = RécupLat
         Tangente = Math.Tan(LatRadians)
-        REp = -Epsilon * 0.01570796326794895
+        REp = -Epsilon * JP_GR
         Origine = 0
         If LatRadians * JP_RDD <= 58 Then
             ' At 58° or below, each line keeps only two points: slot 0 holds its first valid point
@@ -29,9 +29,9 @@ Partial Public Class frmParamCadran
                 For I = 0 To 188
                     ' Samples step 0.25° apart, so I = 0 to 187 spans 46.75° from REp.
                     Milieu = REp + I * 0.25 * JP_DDR '(1.25%180.0)*d2R
-                    ' The last sample is pinned to +Epsilon*0.01570796326794895, mirroring REp, so
+                    ' The last sample is pinned to +Epsilon*JP_GR, mirroring REp, so
                     ' the sweep ends exactly there rather than at REp + 188*0.25°.
-                    If I = 188 Then Milieu = Epsilon * 0.01570796326794895
+                    If I = 188 Then Milieu = Epsilon * JP_GR
                     CosAnho = Tangente * Math.Tan(Milieu)
                     AHS1 = Math.Acos(CosAnho) * JP_RDD
                     AHS2 = (360 - Math.Acos(CosAnho) * JP_RDD)
@@ -169,7 +169,7 @@ Partial Public Class frmParamCadran
                 PresenceTempo = False
                 For I = 0 To 188
                     Milieu = REp + I * 0.25 * JP_DDR '(1.25%180.0)*d2R
-                    If I = 188 Then Milieu = Epsilon * 0.01570796326794895
+                    If I = 188 Then Milieu = Epsilon * JP_GR
                     CosAnho = Tangente * Math.Tan(Milieu)
                     AHS1 = Math.Acos(CosAnho) * JP_RDD
                     AHS2 = (360 - Math.Acos(CosAnho) * JP_RDD)
@@ -272,7 +272,7 @@ Partial Public Class frmParamCadran
     ''' dropped.
     ''' </summary>
     Private Sub HeuresTemporairesHEMINORDOUEST2plages() 'Dans les cadrans murale on ajoute les heures paires 1 seuls plan rectiligne avec deux plages valides
-        Const Pi As Double = 3.14159265358979
+        Const Pi As Double = JP_Pi
         Dim LatRadians, Tangente, Milieu, REp, AHS1, AHS2, Decalage As Double 'variables double precision
         Dim AngleGisement As Double
         Dim Hs, HtCoupe, HtAzim, Alpha2, Distance As Double
@@ -282,7 +282,7 @@ Partial Public Class frmParamCadran
         Dim Lim As Integer
         LatRadians = RécupLat
         Tangente = Math.Tan(LatRadians)
-        REp = -Epsilon * 0.01570796326794895
+        REp = -Epsilon * JP_GR
         Origine = 0
         If LatRadians * JP_RDD <= 58 Then
             ReDim HTempo(13, 2)
@@ -290,7 +290,7 @@ Partial Public Class frmParamCadran
                 PresenceTempo = False
                 For I = 0 To 188
                     Milieu = REp + I * 0.25 * JP_DDR '(1.25%180.0)*d2R
-                    If I = 188 Then Milieu = Epsilon * 0.01570796326794895
+                    If I = 188 Then Milieu = Epsilon * JP_GR
                     CosAnho = Tangente * Math.Tan(Milieu)
                     AHS1 = Math.Acos(CosAnho) * JP_RDD
                     AHS2 = (360 - Math.Acos(CosAnho) * JP_RDD)
@@ -418,7 +418,7 @@ Partial Public Class frmParamCadran
                 PresenceTempo = False
                 For I = 0 To 188
                     Milieu = REp + I * 0.25 * JP_DDR '(1.25%180.0)*d2R
-                    If I = 188 Then Milieu = Epsilon * 0.01570796326794895
+                    If I = 188 Then Milieu = Epsilon * JP_GR
                     CosAnho = Tangente * Math.Tan(Milieu)
                     AHS1 = Math.Acos(CosAnho) * JP_RDD
                     AHS2 = (360 - Math.Acos(CosAnho) * JP_RDD)

@@ -15,7 +15,7 @@ Partial Public Class frmParamCadran
         Dim Az1, Az2 As Double
         Dim Lat As Double = RécupLat
         Dim TanPH As Double = Tan(Lat)
-        Dim H = -Epsilon * 0.01570796326794895
+        Dim H = -Epsilon * JP_GR
         Dim MaxHTempo As Integer
 
         Origine = 0
@@ -31,7 +31,7 @@ Partial Public Class frmParamCadran
                     ' The last sample is forced to exactly the positive counterpart of H, so the
                     ' sampled range is symmetric about zero. 188 steps of 0.25° span 47°.
                     If HP = 188 Then  'Solution ajustement hauteur au solstice d'été sur fin de journée
-                        HauteurSoleil = Epsilon * 0.01570796326794895
+                        HauteurSoleil = Epsilon * JP_GR
                     End If
                     CosAnho = TanPH * Tan(HauteurSoleil)
                     Az1 = Acos(CosAnho) * JP_RDD
@@ -191,7 +191,7 @@ Avant:
                 For HP = 0 To 188
                     Dim HauteurSoleil As Double = H + (0.25 * JP_DDR) * HP
                     If HP = 188 Then  'Solution ajustement hauteur au solstice d'été sur fin de journée
-                        HauteurSoleil = Epsilon * 0.01570796326794895
+                        HauteurSoleil = Epsilon * JP_GR
                     End If
                     CosAnho = TanPH * Tan(HauteurSoleil)
                     Az1 = Acos(CosAnho) * JP_RDD
@@ -325,7 +325,7 @@ Recalc:             Dim Diff As Double = AtSst - Atab
         Dim Lat As Double = RécupLat
         Dim TanPH As Double = Tan(Lat)
         Dim HauteurSoleil As Double
-        Dim H = -Epsilon * 0.01570796326794895
+        Dim H = -Epsilon * JP_GR
         ' Column 0 holds the start and the label anchor, and column 1 holds the end. HB runs 0 to
         ' 24, one hour per 15° step.
         ReDim HBabylo(25, 2)
@@ -343,7 +343,7 @@ Recalc:             Dim Diff As Double = AtSst - Atab
 
                 HauteurSoleil = (H + (0.25 * JP_DDR) * HP)    'Calcul évolution hauteur du Soleil sur 24 h par pas de 15 minutes
                 If HP = 188 Then
-                    HauteurSoleil = Epsilon * 0.01570796326794895
+                    HauteurSoleil = Epsilon * JP_GR
                 End If
                 CosAnho = TanPH * Tan(HauteurSoleil)        'Calcul angle zénithal du Soleil
 
@@ -595,7 +595,7 @@ Recalc13:       Dim Diff As Double = AtSst - Atab
         Dim Az1, Az2 As Double
         Dim Lat As Double = RécupLat
         Dim TanPH As Double = Tan(Lat)
-        Dim H = -Epsilon * 0.01570796326794895
+        Dim H = -Epsilon * JP_GR
 
         Origine = 0
         ReDim HBabylo(25, 2)
@@ -609,7 +609,7 @@ Recalc13:       Dim Diff As Double = AtSst - Atab
 
                 Dim HauteurSoleil As Double = H + (0.25 * JP_DDR) * HP    'Calcul évolution hauteur du Soleil sur 24 h par pas de 15 minutes
                 If HP = 188 Then
-                    HauteurSoleil = Epsilon * 0.01570796326794895
+                    HauteurSoleil = Epsilon * JP_GR
                 End If
                 CosAnho = TanPH * Tan(HauteurSoleil)        'Calcul angle zénithal du Soleil
 

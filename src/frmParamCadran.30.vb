@@ -12,7 +12,7 @@ Partial Public Class frmParamCadran
         Dim DecliRad As Double = RécupLat
         Dim TanDec As Double = Math.Tan(DecliRad)
 
-        Dim DecSOL As Double = -Epsilon * 0.01570796326794895
+        Dim DecSOL As Double = -Epsilon * JP_GR
 
         Origine = 180 * JP_DDR
         ' ReDim without Preserve clears earlier results. Rows 0–24 hold one hour each: slot 0 has
@@ -29,16 +29,16 @@ Partial Public Class frmParamCadran
                 ' 47° above the start, is overwritten with the positive bound, so the sweep always
                 ' ends exactly on it whatever the span.
                 Dim DeclinaisonSOLrad As Double = DecSOL + (IndexDéclinaison * 0.25 * JP_DDR)
-                If IndexDéclinaison = 188 Then DeclinaisonSOLrad = Epsilon * 0.01570796326794895
+                If IndexDéclinaison = 188 Then DeclinaisonSOLrad = Epsilon * JP_GR
                 CosAnho = TanDec * Math.Tan(DeclinaisonSOLrad)
 
                 ' Math.Acos gives 0–180°, or NaN when CosAnho is outside −1..1. A NaN angle fails
                 ' every comparison below, so that declination step records nothing.
-                COSHAauLEVER = Math.Acos(CosAnho) * 57.29577951308238
-                COSHAauCOUCHER = 360 - (Math.Acos(CosAnho) * 57.29577951308238)
+                COSHAauLEVER = Math.Acos(CosAnho) * JP_RDD
+                COSHAauCOUCHER = 360 - (Math.Acos(CosAnho) * JP_RDD)
 
                 Dim IntervalleHeures As Double = 15
-                Dim NbrHeures As Integer = CInt(Fix((LGmaxRad - LGminRad) * 57.29577951308238 / IntervalleHeures))
+                Dim NbrHeures As Integer = CInt(Fix((LGmaxRad - LGminRad) * JP_RDD / IntervalleHeures))
                 ' Babylonian hours advance 15° of hour angle from the sunrise angle. For example,
                 ' a sunrise angle of 110° gives 155° for IndexHeure 3. Angles past 360° are not
                 ' wrapped.
@@ -199,7 +199,7 @@ Partial Public Class frmParamCadran
         Dim DecliRad As Double = RécupLat
         Dim TanDec As Double = Math.Tan(DecliRad)
 
-        Dim DecSOL As Double = -Epsilon * 0.01570796326794895
+        Dim DecSOL As Double = -Epsilon * JP_GR
 
         Origine = 0 * JP_DDR
 
@@ -233,11 +233,11 @@ Partial Public Class frmParamCadran
             For IndexDéclinaison As Integer = 0 To 188
 
                 DeclinaisonSOLrad = DecSOL + (IndexDéclinaison * 0.25 * JP_DDR)
-                If IndexDéclinaison = 188 Then DeclinaisonSOLrad = Epsilon * 0.01570796326794895
+                If IndexDéclinaison = 188 Then DeclinaisonSOLrad = Epsilon * JP_GR
                 CosAnho = TanDec * Math.Tan(DeclinaisonSOLrad)
 
-                COSHAauLEVER = Math.Acos(CosAnho) * 57.29577951308238
-                COSHAauCOUCHER = 360 - (Math.Acos(CosAnho) * 57.29577951308238)
+                COSHAauLEVER = Math.Acos(CosAnho) * JP_RDD
+                COSHAauCOUCHER = 360 - (Math.Acos(CosAnho) * JP_RDD)
 
 
                 AHaPrendre = (COSHAauLEVER * JP_DDR) + (IntervalleHeures * IndexHeure * JP_DDR)
@@ -378,7 +378,7 @@ Partial Public Class frmParamCadran
         Dim DecliRad As Double = RécupLat
         Dim TanDec As Double = Math.Tan(DecliRad)
 
-        Dim DecSOL As Double = -Epsilon * 0.01570796326794895
+        Dim DecSOL As Double = -Epsilon * JP_GR
 
         Origine = 0 * JP_DDR
 
@@ -409,11 +409,11 @@ Partial Public Class frmParamCadran
             For IndexDéclinaison As Integer = 0 To 188
 
                 DeclinaisonSOLrad = DecSOL + (IndexDéclinaison * 0.25 * JP_DDR)
-                If IndexDéclinaison = 188 Then DeclinaisonSOLrad = Epsilon * 0.01570796326794895
+                If IndexDéclinaison = 188 Then DeclinaisonSOLrad = Epsilon * JP_GR
                 CosAnho = TanDec * Math.Tan(DeclinaisonSOLrad)
 
-                COSHAauLEVER = Math.Acos(CosAnho) * 57.29577951308238
-                COSHAauCOUCHER = 360 - (Math.Acos(CosAnho) * 57.29577951308238)
+                COSHAauLEVER = Math.Acos(CosAnho) * JP_RDD
+                COSHAauCOUCHER = 360 - (Math.Acos(CosAnho) * JP_RDD)
 
 
                 AHaPrendre = (COSHAauLEVER * JP_DDR) + (IntervalleHeures * IndexHeure * JP_DDR)
@@ -583,7 +583,7 @@ Partial Public Class frmParamCadran
         Dim DecliRad As Double = RécupLat
         Dim TanDec As Double = Math.Tan(DecliRad)
 
-        Dim DecSOL As Double = -Epsilon * 0.01570796326794895
+        Dim DecSOL As Double = -Epsilon * JP_GR
 
         Origine = 0 * JP_DDR
 
@@ -605,11 +605,11 @@ Partial Public Class frmParamCadran
             For IndexDéclinaison As Integer = 0 To 188
 
                 DeclinaisonSOLrad = DecSOL + (IndexDéclinaison * 0.25 * JP_DDR)
-                If IndexDéclinaison = 188 Then DeclinaisonSOLrad = Epsilon * 0.01570796326794895
+                If IndexDéclinaison = 188 Then DeclinaisonSOLrad = Epsilon * JP_GR
                 CosAnho = TanDec * Math.Tan(DeclinaisonSOLrad)
 
-                COSHAauLEVER = Math.Acos(CosAnho) * 57.29577951308238
-                COSHAauCOUCHER = 360 - (Math.Acos(CosAnho) * 57.29577951308238)
+                COSHAauLEVER = Math.Acos(CosAnho) * JP_RDD
+                COSHAauCOUCHER = 360 - (Math.Acos(CosAnho) * JP_RDD)
 
                 ' NbrHeures keeps the value from the last inner iteration that ran, and the
                 ' duplicate pass below uses it. For example, sunrise 110° and sunset 250° give 140

@@ -28,7 +28,7 @@ Partial Public Class frmParamCadran
         Dim TanLat As Double = Math.Tan(Latitude)
         ' The declination sweep starts here and ends at the same magnitude with a positive
         ' sign at Dec = 188.
-        Dim DeclinaiI As Double = -Epsilon * 0.01570796326794895
+        Dim DeclinaiI As Double = -Epsilon * JP_GR
 
         Origine = 0 'Origine des angles
 
@@ -102,7 +102,7 @@ Partial Public Class frmParamCadran
                 ' exactly +Epsilon times the same factor, so the sweep always ends on the end
                 ' opposite DeclinaiI, whatever Epsilon is.
                 If Dec = 188 Then
-                    Alpha = Epsilon * 0.01570796326794895
+                    Alpha = Epsilon * JP_GR
                 End If
                 'ENDPAS2
 
@@ -197,7 +197,7 @@ Partial Public Class frmParamCadran
 
                 'Si l'azimut de l'aiguille 181_323 <> 0 
                 'Et l'écart entre l'azimut de l'aiguille et l'azimut de OC > 90 deg
-                If Abs(Gisement - RécupPosStyle * JP_DDR) < 4.712388980384685 Then
+                If Abs(Gisement - RécupPosStyle * JP_DDR) < jp_270 Then
                     ' Flips FoiGam to π − FoiGam when the unwrapped gap between Gisement and
                     ' the style position is at least π/2 and under 3π/2 (4.712…). Example:
                     ' Gisement 200° against RécupPosStyle 10° is a 190° gap and flips. 350°
@@ -373,7 +373,7 @@ Partial Public Class frmParamCadran
         'Mais radians pour les 7 dernières variables
         Dim Latitude As Double = RécupLat
         Dim TanLat As Double = Math.Tan(Latitude)
-        Dim DeclinaiI As Double = -Epsilon * 0.01570796326794895
+        Dim DeclinaiI As Double = -Epsilon * JP_GR
 
         Origine = 0 'Origine des angles
 
@@ -449,7 +449,7 @@ Partial Public Class frmParamCadran
 
                 Alpha = DeclinaiI + JP_DDR * pDec * Dec
                 If Dec = 188 Then
-                    Alpha = Epsilon * 0.01570796326794895
+                    Alpha = Epsilon * JP_GR
                 End If
                 'ENDPAS2
 
@@ -568,7 +568,7 @@ Partial Public Class frmParamCadran
                 If HA < Pi Then
                     'Si l'azimut de l'aiguille 181_323 <> 0 
                     'Et l'écart entre l'azimut de l'aiguille et l'azimut de OC > 90 deg
-                    If Abs(Gisement - RécupPosStyle * JP_DDR) < 4.712388980384685 Then
+                    If Abs(Gisement - RécupPosStyle * JP_DDR) < jp_270 Then
                         If Abs(RécupPosStyle * JP_DDR - Gisement) >= Pi * 0.5 Then
                             FoiGam = Pi - FoiGam
                         End If
@@ -722,7 +722,7 @@ Partial Public Class frmParamCadran
         'Mais radians pour les 7 dernières variables
         Dim Latitude As Double = RécupLat
         Dim TanLat As Double = Math.Tan(Latitude)
-        Dim DeclinaiI As Double = -Epsilon * 0.01570796326794895
+        Dim DeclinaiI As Double = -Epsilon * JP_GR
 
         Origine = 0 'Origine des angles
 
@@ -783,7 +783,7 @@ Partial Public Class frmParamCadran
 
                 Alpha = DeclinaiI + JP_DDR * pDec * Dec
                 If Dec = 188 Then
-                    Alpha = Epsilon * 0.01570796326794895
+                    Alpha = Epsilon * JP_GR
                 End If
                 'ENDPAS2
 
@@ -871,7 +871,7 @@ Partial Public Class frmParamCadran
 
                 'Si l'azimut de l'aiguille 181_323 <> 0 
                 'Et l'écart entre l'azimut de l'aiguille et l'azimut de OC > 90 deg
-                If Abs(Gisement - RécupPosStyle * JP_DDR) < 4.712388980384685 Then
+                If Abs(Gisement - RécupPosStyle * JP_DDR) < jp_270 Then
                     If Abs(RécupPosStyle * JP_DDR - Gisement) >= Pi * 0.5 Then
                         FoiGam = Pi - FoiGam
                     End If

@@ -184,7 +184,7 @@ Partial Public Class frmParamCadran
         Next
         ' Both sides are compared in absolute value, so the clipping applies equally in both
         ' hemispheres.
-        If Math.Abs(Latitude) > Math.Abs((JP_JUIN * 0.01570796326794895)) Then
+        If Math.Abs(Latitude) > Math.Abs((JP_JUIN * JP_GR)) Then
             'pas à l'Equateur et pas au Pôle (sin(0)=0)mais nécessaire hors tropiques
             'limitation des Heures limites SE-NW et NE-WS à 40,5 °N et 40-5°S (prob.pole)
             For j = 0 To upHeureXY

@@ -58,7 +58,7 @@ Partial Public Class frmParamCadran
 
             ' Above this latitude, an hour with no maximum shadow length gets a default length set
             ' by OmbreCoef.
-            If Abs(Latitude) > JP_JUIN * 0.01570796326794895 Then
+            If Abs(Latitude) > JP_JUIN * JP_GR Then
                 If HeureXY(n).LMax = 0 Then
                     ' For OmbreCoef 3, 4 or 5 the length is 2.5, 3 or 4 times St, e.g. St = 60
                     ' with OmbreCoef 4 gives 180; any other value leaves LMax at 0, so the line
@@ -76,7 +76,7 @@ Partial Public Class frmParamCadran
             HeureXY(n).y3 = (HeureXY(n).LMax + lgSemiDiagonale) * Cos(Angle)
         Next
 
-        If Abs(Latitude) > Abs(JP_JUIN * 0.01570796326794895) Then
+        If Abs(Latitude) > Abs(JP_JUIN * JP_GR) Then
             For n = 0 To upHeureXY
                 Angle = HeureXY(n).P
                 ' Scaling x2 by ySd / y2 keeps the clipped end on the same ray, e.g. x2 = 80 and

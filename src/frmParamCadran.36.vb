@@ -5,11 +5,11 @@ Partial Public Class frmParamCadran
 
     Private Sub HeuresLimitesSud()
         ' The factor is π/200, so JP_JUIN is read as grads and turned into radians.
-        DecliJuin = JP_JUIN * 0.01570796326794895
+        DecliJuin = JP_JUIN * JP_GR
         Dim Lat As Double, Déc As Double, TanLatRad As Double, LatRad As Double
         Déc = Val(txtDécliDeg.Text) + Val(txtDécliMin.Text) / 60 + Val(txtDécliSec.Text) / 3600
         Lat = Math.Acos(Math.Sin(Math.Abs(DecliJuin)) / Math.Tan(Math.Abs(Latitude)))
-        Lat = Lat * 57.29577951308238
+        Lat = Lat * JP_RDD
         ' When the three latitude fields sum to zero, 1/360000 degree is used, so LatRad is never
         ' exactly zero.
         If Val(txtLatDeg.Text) + Val(txtLatMin.Text) + Val(txtLatSec.Text) = 0 Then
@@ -17,14 +17,14 @@ Partial Public Class frmParamCadran
         Else
             LatRad = Val(txtLatDeg.Text) + Val(txtLatMin.Text) / 60 + Val(txtLatSec.Text) / 3600
         End If
-        LatRad = LatRad * 0.017453292519943278
+        LatRad = LatRad * JP_DDR
         TanLatRad = Math.Tan(LatRad)
         Angle = Math.Atan(Math.Tan(Déclinaison) / SinLat)
         CosAnho = TanLatRad * Math.Tan(DecliJuin)
         ' Hour angles run from 0 to 360 degrees, and sunset mirrors sunrise about 180.
-        HeureLever = Math.Acos(CosAnho) * 57.29577951308238
-        HeureCoucher = (360) - (Math.Acos(CosAnho)) * 57.29577951308238
-        AlphaLevCouch = Math.Asin(Math.Sin(LatRad + DecliJuin) - (Math.Cos(LatRad + DecliJuin)) * TanLatRad) * 57.29577951308238
+        HeureLever = Math.Acos(CosAnho) * JP_RDD
+        HeureCoucher = (360) - (Math.Acos(CosAnho)) * JP_RDD
+        AlphaLevCouch = Math.Asin(Math.Sin(LatRad + DecliJuin) - (Math.Cos(LatRad + DecliJuin)) * TanLatRad) * JP_RDD
         ' The half-degree margin means the two-period prompt appears only when the declination
         ' clearly exceeds the limit.
         Limite2Plages = 180 - AlphaLevCouch + 0.5
@@ -89,10 +89,10 @@ Partial Public Class frmParamCadran
                 If CosLatrad2Plages < -1 Then CosLatrad2Plages = -1
                 pph2 = Angle - Math.Acos(CosLatrad2Plages)
                 pdh2 = Angle + Math.Acos(CosLatrad2Plages)
-                Plage1PremHeure = HeureLever : Plage1DerHeure = pdh2 * 57.29577951308238
+                Plage1PremHeure = HeureLever : Plage1DerHeure = pdh2 * JP_RDD
                 ' 180+(180+x) equals 360+x, which brings a negative pph2 into range. For example,
                 ' -30 degrees becomes 330.
-                Plage2PremHeure = (180 + (180 + pph2 * 57.29577951308238)) : Plage2DerHeure = HeureCoucher
+                Plage2PremHeure = (180 + (180 + pph2 * JP_RDD)) : Plage2DerHeure = HeureCoucher
                 LGminPlage1 = (Int((Plage1PremHeure - Int(Plage1PremHeure / 15) * 15) * 4) + 1) * 0.25 + (Int(Plage1PremHeure / 15) * 15)
                 LGmaxPlage1 = (Int((Plage1DerHeure - Int(Plage1DerHeure / 15) * 15) * 4) + 1) * 0.25 + (Int(Plage1DerHeure / 15) * 15)
                 LGminPlage2 = (Int((Plage2PremHeure - Int(Plage2PremHeure / 15) * 15) * 4) + 1) * 0.25 + (Int(Plage2PremHeure / 15) * 15)
@@ -116,9 +116,9 @@ Partial Public Class frmParamCadran
                     If Déclinaison >= 0 Then DerniereHeure = HeureCoucher
                     ' In a single-line If, everything after Then depends on the condition, so this
                     ' line acts only when both Déclinaison is at least zero and flagSoir is set.
-                    If Déclinaison >= 0 Then If flagSoir Then PremiereHeure = (180 + (180 + pph2 * 57.29577951308238))
+                    If Déclinaison >= 0 Then If flagSoir Then PremiereHeure = (180 + (180 + pph2 * JP_RDD))
                     If Déclinaison < 0 Then PremiereHeure = HeureLever
-                    If Déclinaison < 0 Then If flagMatin Then DerniereHeure = pdh2 * 57.29577951308238
+                    If Déclinaison < 0 Then If flagMatin Then DerniereHeure = pdh2 * JP_RDD
                 End If
                 If flagSud And Not flagMatinSoir Then
                     TanLatrad2Plages = Math.Tan(Déclinaison) / SinLat
@@ -129,8 +129,8 @@ Partial Public Class frmParamCadran
                     pph2 = Angle - Math.Acos(CosLatrad2Plages)
                     pdh2 = Angle + Math.Acos(CosLatrad2Plages)
                     ' Both statements after the colon depend on the condition.
-                    If Déclinaison >= 0 Then DerniereHeure = HeureCoucher : PremiereHeure = (Angle + Math.Acos(CosLatrad2Plages)) * 57.29577951308238
-                    If Déclinaison < 0 Then PremiereHeure = HeureLever : DerniereHeure = (360 + ((Angle - Math.Acos(CosLatrad2Plages)) * 57.29577951308238))
+                    If Déclinaison >= 0 Then DerniereHeure = HeureCoucher : PremiereHeure = (Angle + Math.Acos(CosLatrad2Plages)) * JP_RDD
+                    If Déclinaison < 0 Then PremiereHeure = HeureLever : DerniereHeure = (360 + ((Angle - Math.Acos(CosLatrad2Plages)) * JP_RDD))
                 End If
                 If flagMéridional Then
                     TanLatrad2Plages = Math.Tan(Déclinaison) / SinLat
@@ -148,7 +148,7 @@ Partial Public Class frmParamCadran
                 LGmax = (Int((DerniereHeure - Int(DerniereHeure / 15) * 15) * 4)) * 0.25 + (Int(DerniereHeure / 15) * 15)
                 ' The radian copies are taken before the rounding below, which changes LGmin and
                 ' LGmax into hundredths of a degree.
-                LGminRad = LGmin * 0.017453292519943278 : LGmaxRad = LGmax * 0.017453292519943278
+                LGminRad = LGmin * JP_DDR : LGmaxRad = LGmax * JP_DDR
 
                 LGmin = Int(LGmin * 100 / 125) * 125 : LGmax = Int(LGmax * 100 / 125) * 125
                 LgMinTrans = LGmin : LgMaxTrans = LGmax

@@ -232,7 +232,7 @@ Partial Public Class frmParamCadran
             If System.Math.Abs(RécupPosStyle - Gisement) >= 90 Then CiAuxCadLim = JP_Pi - CiAuxCadLim
             ' 0.0157079… equals π/200, so each unit of JP_ lowers CadLim by 0.9°. Each block
             ' serves the two months that share a date line.
-            CadLim = CiAuxCadLim + JP_DECE * -1 * 0.01570796326794895
+            CadLim = CiAuxCadLim + JP_DECE * -1 * JP_GR
             TanH = Rac * Math.Tan(CadLim) + HsSd
             ' Each marked cell stores 0 in its numeric field, so 0 means "no point" downstream.
             ' Only the non-December blocks set PtocMax, and the last one to hit wins.
@@ -253,7 +253,7 @@ Partial Public Class frmParamCadran
                 lgHr(j).A = TanH
             End If
             'Janvier & Novembre
-            CadLim = CiAuxCadLim + JP_JAN_NOV * -1 * 0.01570796326794895
+            CadLim = CiAuxCadLim + JP_JAN_NOV * -1 * JP_GR
             TanH = Rac * Math.Tan(CadLim) + HsSd
             If (TanH < LimiteHorizon And TanH > LimRDec) = True Then 'vrai pour les solstices
                 lgHr(j).Jan21Nov = "    o    "
@@ -274,7 +274,7 @@ Partial Public Class frmParamCadran
                 lgHr(j).B = TanH
             End If
             'Février & Octobre
-            CadLim = CiAuxCadLim + JP_FEV_OCT * -1 * 0.01570796326794895
+            CadLim = CiAuxCadLim + JP_FEV_OCT * -1 * JP_GR
             TanH = Rac * Math.Tan(CadLim) + HsSd
             If (TanH < LimiteHorizon And TanH > LimRDec) = True Then 'vrai pour les solstices
                 lgHr(j).Fev21Oct = "    o    "
@@ -295,7 +295,7 @@ Partial Public Class frmParamCadran
                 lgHr(j).C = TanH
             End If
             'Mars & Septembre
-            CadLim = CiAuxCadLim + JP_MAR_SEP * -1 * 0.01570796326794895
+            CadLim = CiAuxCadLim + JP_MAR_SEP * -1 * JP_GR
             TanH = Rac * Math.Tan(CadLim) + HsSd
             If (TanH < LimiteHorizon And TanH > LimRDec) = True Then 'vrai pour les solstices
                 lgHr(j).Mar21Sep = "    o    "
@@ -316,7 +316,7 @@ Partial Public Class frmParamCadran
                 lgHr(j).D = TanH
             End If
             'Avril & Aout
-            CadLim = CiAuxCadLim + JP_AVR_AOU * -1 * 0.01570796326794895
+            CadLim = CiAuxCadLim + JP_AVR_AOU * -1 * JP_GR
             TanH = Rac * Math.Tan(CadLim) + HsSd
             If (TanH < LimiteHorizon And TanH > LimRDec) = True Then 'vrai pour les solstices
                 lgHr(j).Avr21Aou = "    o    "
@@ -337,7 +337,7 @@ Partial Public Class frmParamCadran
                 lgHr(j).E = TanH
             End If
             'Mai & Juillet
-            CadLim = CiAuxCadLim + JP_MAI_JUIL * -1 * 0.01570796326794895
+            CadLim = CiAuxCadLim + JP_MAI_JUIL * -1 * JP_GR
             TanH = Rac * Math.Tan(CadLim) + HsSd
             If (TanH < LimiteHorizon And TanH > LimRDec) = True Then 'vrai pour les solstices
                 lgHr(j).Mai21Jui = "    o    "
@@ -358,7 +358,7 @@ Partial Public Class frmParamCadran
                 lgHr(j).F = TanH
             End If
             'Juin
-            CadLim = CiAuxCadLim + JP_JUIN * -1 * 0.01570796326794895
+            CadLim = CiAuxCadLim + JP_JUIN * -1 * JP_GR
             TanH = Rac * Math.Tan(CadLim) + HsSd
             If (TanH < LimiteHorizon And TanH > LimRDec) = True Then 'vrai pour les solstices
                 lgHr(j).Juin21 = "    o    "

@@ -34,11 +34,11 @@ Partial Public Class frmParamCadran
             Ah = h1 / 100
             ' Truncates to a multiple of 0.25°, one minute of time, so 91.30 becomes 91.25.
             Bas = Int((Ah - Int(Ah / 15) * 15) * 4) * 0.25 + Int(Ah / 15) * 15
-            CotAnHo = 1 / Math.Tan(Bas * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(Bas * JP_DDR)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             ' Atan stays within ±90°, so two successive angles differing by more than 90° mean the
             ' line flipped sign. D starts at 0, so the first line never triggers this.
-            Atab = Math.Atan(TanAtab) * 57.29577951308238
+            Atab = Math.Atan(TanAtab) * JP_RDD
             If Math.Abs(D - Atab) > 90 Then
                 If h1 < le Then
                     ' When the jump appears at 9125, the start goes one step back to 9000 (6h)
@@ -133,25 +133,25 @@ Partial Public Class frmParamCadran
                     lgHr(cr).flagHeure = False
                 End If
             End If
-            CotAnHo = 1 / Math.Tan(Bas * 0.017453292519943278)    ' voir att
+            CotAnHo = 1 / Math.Tan(Bas * JP_DDR)    ' voir att
             If flagGreenwich Then
                 If lblEstOuest.Text = "Est" Then
-                    CotAnHo = 1 / Math.Tan(Bas * 0.017453292519943278 + epsiGrw)
+                    CotAnHo = 1 / Math.Tan(Bas * JP_DDR + epsiGrw)
                 End If
                 If lblEstOuest.Text = "Ouest" Then
-                    CotAnHo = 1 / Math.Tan(Bas * 0.017453292519943278 - epsiGrw)
+                    CotAnHo = 1 / Math.Tan(Bas * JP_DDR - epsiGrw)
                 End If
             End If
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             ' The angle is negated here, unlike in the trimming loop, where only the size of the
             ' jump mattered.
-            Atab = -Math.Atan(TanAtab) * 57.29577951308238
+            Atab = -Math.Atan(TanAtab) * JP_RDD
             Gisement = Origine - Atab
             ' At 6h the computed position is replaced by a fixed quarter turn from Origine.
             If flagPremHeured And h1 = 9000 Then
                 Gisement = Origine + 90
             End If
-            TanAtab = Math.Tan(Atab * 0.017453292519943278)
+            TanAtab = Math.Tan(Atab * JP_DDR)
             ' The offset uses tan when its magnitude is below 1 and cot otherwise, so it never
             ' exceeds the txtReport value. At exactly ±1 no branch runs and Rpt keeps its previous
             ' content.
@@ -204,7 +204,7 @@ Partial Public Class frmParamCadran
                 lgHr(cr).TgAhor = Format(TanAtab, "#0.00000")
             End If
 
-            lgHr(cr).P = Gisement * 0.017453292519943278
+            lgHr(cr).P = Gisement * JP_DDR
             Tx1 = Int(Math.Abs(Gisement))
             te = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
             Tx2 = Format$(te, "00")
@@ -215,7 +215,7 @@ Partial Public Class frmParamCadran
                 If Not flagOptDegSex Then
                     ' Degrees to grads (400/360), so 90° gives 100.00, matching the fixed 6h value
                     ' below.
-                    te = Gisement * 1.1111111111111112
+                    te = Gisement * JP_DDG
                     lgHr(cr).APosition = Format(te, "#.00")
                 End If
             End If
@@ -231,7 +231,7 @@ Partial Public Class frmParamCadran
                     End If
                 Else
                     If Not flagOptDegSex Then
-                        te = Gisement * 1.1111111111111112
+                        te = Gisement * JP_DDG
                         lgHr(cr).APosition = Format(te, "#.00")
                         If flagPremHeured And (h1 = CLng(LGmin)) Then
                             lgHr(cr).APosition = "100.00"
@@ -262,16 +262,16 @@ Partial Public Class frmParamCadran
             End If
 
             ' The distance along the hour line to the horizon grows as 1/cos of the line angle.
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
             ' solstice d'été
-            Tes = AtSst - Atab * 0.017453292519943278
+            Tes = AtSst - Atab * JP_DDR
             HSCx = Sst * Math.Sin(Tes)
             HSCy = Sst * Math.Cos(Tes)
             HTC = Math.Sqrt(HSCx ^ 2 + Sd ^ 2)
             PtocSstE = Math.Abs(Math.Atan(HTC / HSCy))
             ' JP_ values are in grads, and π/200 converts them to radians, so 10 gives about
             ' 0.157.
-            te = PtocSstE + JP_DECE * -1 * 0.01570796326794895
+            te = PtocSstE + JP_DECE * -1 * JP_GR
             P_prime = HTC * Math.Tan(te) + HSCy
             ' Branch order matters: a negative P_prime not caught by the first two tests gets "|"
             ' even when it is also below LimiteHorizon. Only an accepted distance is stored in A
@@ -292,7 +292,7 @@ Partial Public Class frmParamCadran
                 lgHr(cr).Dec22 = Format(P_prime, "#0.0000")
                 lgHr(cr).A = P_prime
             End If
-            te = PtocSstE + JP_JAN_NOV * -1 * 0.01570796326794895
+            te = PtocSstE + JP_JAN_NOV * -1 * JP_GR
             P_prime = HTC * Math.Tan(te) + HSCy
             If (P_prime < LimiteHorizon And P_prime > LimRDec) Then
                 lgHr(cr).Jan21Nov = "    o    "
@@ -314,7 +314,7 @@ Partial Public Class frmParamCadran
                 lgHr(cr).Jan21Nov = Format(P_prime, "#0.0000")
                 lgHr(cr).B = P_prime
             End If
-            te = PtocSstE + JP_FEV_OCT * -1 * 0.01570796326794895
+            te = PtocSstE + JP_FEV_OCT * -1 * JP_GR
             P_prime = HTC * Math.Tan(te) + HSCy
             If (P_prime < LimiteHorizon And P_prime > LimRDec) Then
                 lgHr(cr).Fev21Oct = "    o    "
@@ -334,7 +334,7 @@ Partial Public Class frmParamCadran
                 lgHr(cr).Fev21Oct = Format(P_prime, "#0.0000")
                 lgHr(cr).C = P_prime
             End If
-            te = PtocSstE + JP_MAR_SEP * -1 * 0.01570796326794895
+            te = PtocSstE + JP_MAR_SEP * -1 * JP_GR
             P_prime = HTC * Math.Tan(te) + HSCy
             If (P_prime < LimiteHorizon And P_prime > LimRDec) Then
                 lgHr(cr).Mar21Sep = "    o    "
@@ -354,7 +354,7 @@ Partial Public Class frmParamCadran
                 lgHr(cr).Mar21Sep = Format(P_prime, "#0.0000")
                 lgHr(cr).D = P_prime
             End If
-            te = PtocSstE + JP_AVR_AOU * -1 * 0.01570796326794895
+            te = PtocSstE + JP_AVR_AOU * -1 * JP_GR
             P_prime = HTC * Math.Tan(te) + HSCy
             If (P_prime < LimiteHorizon And P_prime > LimRDec) Then
                 lgHr(cr).Avr21Aou = "    o    "
@@ -374,7 +374,7 @@ Partial Public Class frmParamCadran
                 lgHr(cr).Avr21Aou = Format(P_prime, "#0.0000")
                 lgHr(cr).E = P_prime
             End If
-            te = PtocSstE + JP_MAI_JUIL * -1 * 0.01570796326794895
+            te = PtocSstE + JP_MAI_JUIL * -1 * JP_GR
             P_prime = HTC * Math.Tan(te) + HSCy
             If (P_prime < LimiteHorizon And P_prime > LimRDec) Then
                 lgHr(cr).Mai21Jui = "    o    "
@@ -394,7 +394,7 @@ Partial Public Class frmParamCadran
                 lgHr(cr).Mai21Jui = Format(P_prime, "#0.0000")
                 lgHr(cr).F = P_prime
             End If
-            te = PtocSstE + JP_JUIN * -1 * 0.01570796326794895
+            te = PtocSstE + JP_JUIN * -1 * JP_GR
             P_prime = HTC * Math.Tan(te) + HSCy
             If (P_prime < LimiteHorizon And P_prime > LimRDec) Then
                 lgHr(cr).Juin21 = "    o    "

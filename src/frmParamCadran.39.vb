@@ -255,7 +255,7 @@ Partial Public Class frmParamCadran
 
             ElseIf flagOptDegSex = False Then
                 ' Degrees to grads (400/360), so 90° gives 100.00.
-                AD = Gisement * 1.1111111111111112
+                AD = Gisement * JP_DDG
                 If lg = 18000 And flagGreenwich = False Then
                     AD = 200.0
                 End If
@@ -317,11 +317,11 @@ Partial Public Class frmParamCadran
 
             ' Takes the supplement when the hour line lies 90° or more from the style position.
             If Abs(RécupPosStyle - Gisement) >= 90.0 Then
-                angleOrigine = 3.14159265358979 - angleOrigine
+                angleOrigine = JP_Pi - angleOrigine
             End If
 
             ' 0.0157079632679 is π/200, so JP_DECE is read in grads: 10 grads gives 0.1571 rad.
-            Inclinaison = angleOrigine + (JP_DECE * 0.01570796326794895)
+            Inclinaison = angleOrigine + (JP_DECE * JP_GR)
             L = Rayon * Tan(Inclinaison) + YSst
 
 
@@ -348,7 +348,7 @@ Partial Public Class frmParamCadran
                 lgHr(ii).A = L
             End If
 
-            Inclinaison = angleOrigine + (JP_JAN_NOV * 0.01570796326794895)
+            Inclinaison = angleOrigine + (JP_JAN_NOV * JP_GR)
             L = Rayon * Tan(Inclinaison) + YSst
             If L > LimRDec Then
                 lgHr(ii).Jan21Nov = "    x    "
@@ -369,7 +369,7 @@ Partial Public Class frmParamCadran
                 lgHr(ii).B = L
             End If
 
-            Inclinaison = angleOrigine + (JP_FEV_OCT * 0.01570796326794895)
+            Inclinaison = angleOrigine + (JP_FEV_OCT * JP_GR)
             L = Rayon * Tan(Inclinaison) + YSst
             If L > LimRDec Then
                 lgHr(ii).Fev21Oct = "    x    "
@@ -391,7 +391,7 @@ Partial Public Class frmParamCadran
             End If
 
 
-            Inclinaison = angleOrigine + (JP_MAR_SEP * 0.01570796326794895)
+            Inclinaison = angleOrigine + (JP_MAR_SEP * JP_GR)
             L = Rayon * Tan(Inclinaison) + YSst
             If L > LimRDec Then
                 lgHr(ii).Mar21Sep = "    x    "
@@ -413,7 +413,7 @@ Partial Public Class frmParamCadran
             End If
 
 
-            Inclinaison = angleOrigine + (JP_AVR_AOU * 0.01570796326794895)
+            Inclinaison = angleOrigine + (JP_AVR_AOU * JP_GR)
             L = Rayon * Tan(Inclinaison) + YSst
             If L > LimRDec Then
                 lgHr(ii).Avr21Aou = "    x    "
@@ -434,7 +434,7 @@ Partial Public Class frmParamCadran
                 lgHr(ii).E = L
             End If
 
-            Inclinaison = angleOrigine + (JP_MAI_JUIL * 0.01570796326794895)
+            Inclinaison = angleOrigine + (JP_MAI_JUIL * JP_GR)
             L = Rayon * Tan(Inclinaison) + YSst
             If L > LimRDec Then
                 lgHr(ii).Mai21Jui = "    x    "
@@ -456,7 +456,7 @@ Partial Public Class frmParamCadran
             End If
 
             ' Unlike the other curves, PtocMax is left unchanged here.
-            Inclinaison = angleOrigine + (JP_JUIN * 0.01570796326794895)
+            Inclinaison = angleOrigine + (JP_JUIN * JP_GR)
             L = Rayon * Tan(Inclinaison) + YSst
             If L > LimRDec Then
                 lgHr(ii).Juin21 = "    x    "

@@ -11,10 +11,10 @@ Partial Public Class frmParamCadran
         ' Vérification de la saisie de la Latitude.
 
         Dim LatiMax As Double  ' Calcul du Cercle Polaire.
-        ' 0.01570796326794895 is π/200, so (100 - Epsilon) is read in grads and the result is in
+        ' JP_GR is π/200, so (100 - Epsilon) is read in grads and the result is in
         ' radians. Because Latitude is compared with it in radians, both sides must stay in the
         ' same unit.
-        LatiMax = (100 - Epsilon) * 0.01570796326794895
+        LatiMax = (100 - Epsilon) * JP_GR
 
         ' On remet certaines variables à zéro.
         flagCentreOut = False
@@ -291,7 +291,7 @@ Partial Public Class frmParamCadran
         Latitude = Val(txtLatDeg.Text) + Val(txtLatMin.Text) / 60 + Val(txtLatSec.Text) / 3600
         ' Degrees are converted to radians with π/180. For example, 45°30'00" gives 45.5° and then
         ' 0.7941 rad.
-        Latitude *= 0.017453292519943278
+        Latitude *= JP_DDR
 
         If Latitude >= LatiMax Then
             Tx1 = "L'application ne calcule pas au-delà du Cercle Polaire."

@@ -15,7 +15,7 @@ Partial Public Class frmParamCadran
 	''' </summary>
 	Private Sub LignesHorairesHémiSUDfaceSUDOUEST()
 		
-		Const PI As Double = 3.14159265358979
+		Const PI As Double = JP_Pi
 		Dim Rd, PtocMax As Double
 		Dim SstY, SstX, RayonDec As Double
 		Dim Ptoc As Double

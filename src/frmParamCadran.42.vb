@@ -180,18 +180,18 @@ Partial Public Class frmParamCadran
 				'
 			End If
 			'COTANGENTE DE L'ANGLE HORAIRE.
-			CotAnHo = 1 / Math.Tan(t * 0.017453292519943278)
+			CotAnHo = 1 / Math.Tan(t * JP_DDR)
 			'
 			If flagGreenwich Then '=======================================================
 				'EST
 				If Me.lblEstOuest.Text = "Est" Then
 					' EpsiGrw is added in radians for East and subtracted for West, and only in
 					' this cotangent; t is left unshifted.
-					CotAnHo = 1 / Math.Tan(t * 0.017453292519943278 + EpsiGrw)
+					CotAnHo = 1 / Math.Tan(t * JP_DDR + EpsiGrw)
 				End If
 				'OUEST
 				If Me.lblEstOuest.Text = "Ouest" Then
-					CotAnHo = 1 / Math.Tan(t * 0.017453292519943278 - EpsiGrw)
+					CotAnHo = 1 / Math.Tan(t * JP_DDR - EpsiGrw)
 				End If
 			End If
 			'TANGENTE DE L'ANGLE HORIZONTAL ALPHAtab
@@ -201,7 +201,7 @@ Partial Public Class frmParamCadran
 			TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 			'
 			'ARCTANGENTE DE L'ANGLE HORIZONTAL ALPHAtab
-			Atab = -Math.Atan(TanAtab) * 57.29577951308238
+			Atab = -Math.Atan(TanAtab) * JP_RDD
 			'RECUP>Y
 			'ORIGINES HORIZONTALES DES ANGLES Alphatab.
 			'Dessin de la moitié de cadran
@@ -270,7 +270,7 @@ Partial Public Class frmParamCadran
 			' −atan(TanAtab).
 			If Math.Abs(TanAtab) <= 1 Then lgHr(hh).TgAhor = Format(-TanAtab, "#0.00000")
 			' P holds the bearing in radians.
-			lgHr(hh).P = Gisement * 0.017453292519943278
+			lgHr(hh).P = Gisement * JP_DDR
 			'
 			Tx1 = Int(Math.Abs(Gisement))
 			' The bearing is shown as truncated whole degrees and minutes.
@@ -309,13 +309,13 @@ Partial Public Class frmParamCadran
 			If RécupSec <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
 			'Delta ombre horizon et azimuth.
 			'(1629)
-			LimiteHorizon = Math.Abs(DeltaHorizon / (Math.Cos(Atab * 0.017453292519943278)))
+			LimiteHorizon = Math.Abs(DeltaHorizon / (Math.Cos(Atab * JP_DDR)))
 			'CALCUL DES ELONGATIONS (dc)
 			'On utilise la méthode analytique.
 			'-----------------------------------------
 			' On calcule une fois pour toute:------------------------------
 			'A).Un angle (en rad) entre la sous stylaire et la verticale de l'heure.
-			AngSst = AtSst - Atab * 0.017453292519943278
+			AngSst = AtSst - Atab * JP_DDR
 			'B).les deux composants des deux ellipses suivant deux axes
 			' a).à la verticale.
 			CompVert = Sst * Math.Sin(AngSst)
@@ -337,7 +337,7 @@ Partial Public Class frmParamCadran
 				' Here it is mirrored to π − Se only when the bearing and RécupPosStyle differ by
 				' 90° to 270°.
 				If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-					Se = 3.14159265358979 - (Se)
+					Se = JP_Pi - (Se)
 				End If
 			End If
 			'F).Il y a pour chaque cadran autant de colonnes d'heures solaires que de
@@ -351,7 +351,7 @@ Partial Public Class frmParamCadran
 			'B1 Alphatab - Déclinaison > 90 (angle DEC22)
 			'COLONNE DES ANGLES SUR LE CADRAN (Angle A)
 			'RECUP>JP_dece
-			SeMois = Se + JP_DECE * 0.01570796326794895
+			SeMois = Se + JP_DECE * JP_GR
 			'
 			v = DemiDiam * Math.Tan(SeMois) + CompHor
 			'-----------------------------------------------------------------------------------------------------------------------
@@ -385,7 +385,7 @@ Partial Public Class frmParamCadran
 			'B2 Alphatab - Conjonction Solstice Hiver Solstice Eté
 			'COLONNE DES ANGLES SUR LE CADRAN (Angle B)
 			'RECUP>JP_jan_nov
-			SeMois = Se + JP_JAN_NOV * 0.01570796326794895
+			SeMois = Se + JP_JAN_NOV * JP_GR
 			'
 			v = DemiDiam * Math.Tan(SeMois) + CompHor
 			' Same four-way classification and markers as the Dec22 column.
@@ -410,7 +410,7 @@ Partial Public Class frmParamCadran
 			End If
 			'B3 Alphatab - 21 Février 21 Octobre
 			'COLONNE DES ANGLES SUR LE CADRAN (Angle C)
-			SeMois = Se + JP_FEV_OCT * 0.01570796326794895
+			SeMois = Se + JP_FEV_OCT * JP_GR
 			' The JP value is scaled by π/200, so it is taken in grades: 50 adds 0.785 rad, or
 			' 45°, to Se before the shadow offset v is taken.
 			v = DemiDiam * Math.Tan(SeMois) + CompHor
@@ -434,7 +434,7 @@ Partial Public Class frmParamCadran
 				lgHr(hh).C = v
 			End If
 			'B4 Alphatab - 21 Mars 21 Septembre
-			SeMois = Se + JP_MAR_SEP * 0.01570796326794895
+			SeMois = Se + JP_MAR_SEP * JP_GR
 			v = DemiDiam * Math.Tan(SeMois) + CompHor
 			If v > LimRDec Then
 				lgHr(hh).Mar21Sep = "    x    "
@@ -457,7 +457,7 @@ Partial Public Class frmParamCadran
 			End If
 			'B5 Alphatab - 21 Avril-21 Aout
 			'RECUP>JP_avr_aou
-			SeMois = Se + JP_AVR_AOU * 0.01570796326794895
+			SeMois = Se + JP_AVR_AOU * JP_GR
 			v = DemiDiam * Math.Tan(SeMois) + CompHor
 			If v > LimRDec Then
 				lgHr(hh).Avr21Aou = "    x    "
@@ -480,7 +480,7 @@ Partial Public Class frmParamCadran
 			End If
 			'B6 Alphatab - 21 Mai-21 Juillet
 			'RECUP>JP_mai_juil
-			SeMois = Se + JP_MAI_JUIL * 0.01570796326794895
+			SeMois = Se + JP_MAI_JUIL * JP_GR
 
 			v = DemiDiam * Math.Tan(SeMois) + CompHor
 			If v > LimRDec Then
@@ -504,7 +504,7 @@ Partial Public Class frmParamCadran
 			End If
 			'B7 Alphatab - Solstice d'été.
 			'RECUP>JP_juin
-			SeMois = Se + JP_JUIN * 0.01570796326794895
+			SeMois = Se + JP_JUIN * JP_GR
 			v = DemiDiam * Math.Tan(SeMois) + CompHor
 			If v > LimRDec Then
 				lgHr(hh).Juin21 = "    x    "
@@ -663,16 +663,16 @@ Partial Public Class frmParamCadran
 			End If
 			'
 			'COTANGENTE DE L'ANGLE HORAIRE.
-			CotAnHo = 1 / Math.Tan((t * 0.017453292519943278))
+			CotAnHo = 1 / Math.Tan((t * JP_DDR))
 			'
 			If flagGreenwich Then
 				'EST
 				If Me.lblEstOuest.Text = "Est" Then
-					CotAnHo = 1 / Math.Tan((t * 0.017453292519943278) + EpsiGrw)
+					CotAnHo = 1 / Math.Tan((t * JP_DDR) + EpsiGrw)
 				End If
 				'OUEST
 				If Me.lblEstOuest.Text = "Ouest" Then
-					CotAnHo = 1 / Math.Tan((t * 0.017453292519943278) - EpsiGrw)
+					CotAnHo = 1 / Math.Tan((t * JP_DDR) - EpsiGrw)
 				End If
 			End If
 			'TANGENTE DE L'ANGLE HORIZONTAL ALPHAtab
@@ -682,7 +682,7 @@ Partial Public Class frmParamCadran
 			TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 			'
 			'ARCTANGENTE DE L'ANGLE HORIZONTAL ALPHAtab
-			Atab = -Math.Atan(TanAtab) * 57.29577951308238
+			Atab = -Math.Atan(TanAtab) * JP_RDD
 			'RECUP>Y
 			'ORIGINES HORIZONTALES DES ANGLES Alphatab.
 			'Dessin de la moitié de cadran
@@ -731,7 +731,7 @@ Partial Public Class frmParamCadran
 			'Tangente de l'angle horaire
 			If Math.Abs(TanAtab) > 1 Then lgHr(hh).TgAhor = Format(-(1 / TanAtab), "#0.00000")
 			If Math.Abs(TanAtab) <= 1 Then lgHr(hh).TgAhor = Format(-TanAtab, "#0.00000")
-			lgHr(hh).P = Gisement * 0.017453292519943278
+			lgHr(hh).P = Gisement * JP_DDR
 			'
 			Tx1 = Int(Math.Abs(Gisement))
 			MinSec = Int(((Math.Abs(Gisement) - Val(Tx1)) * 60))
@@ -762,13 +762,13 @@ Partial Public Class frmParamCadran
 			If RécupSec <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
 			'Delta ombre horizon et azimuth.
 			'(1629)
-			LimiteHorizon = Math.Abs(DeltaHorizon / (Math.Cos(Atab * 0.017453292519943278)))
+			LimiteHorizon = Math.Abs(DeltaHorizon / (Math.Cos(Atab * JP_DDR)))
 			'CALCUL DES ELONGATIONS (dc)
 			'On utilise la méthode analytique.
 			'-----------------------------------------
 			' On calcule une fois pour toute:------------------------------
 			'A).Un angle (en rad) entre la sous stylaire et la verticale de l'heure.
-			AngSst = AtSst - Atab * 0.017453292519943278
+			AngSst = AtSst - Atab * JP_DDR
 			'B).les deux composants des deux ellipses suivant deux axes
 			' a).à la verticale.
 			CompVert = Sst * Math.Sin(AngSst)
@@ -785,7 +785,7 @@ Partial Public Class frmParamCadran
 			If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
 				' Unlike the morning range, no upper bound of 270° applies here: any difference of
 				' 90° or more mirrors Se.
-				Se = 3.14159265358979 - (Se)
+				Se = JP_Pi - (Se)
 			End If
 			'F).Il y a pour chaque cadran autant de colonnes d'heures solaires que de
 			'souscriptions (annuelles ou l'été seulement).
@@ -798,7 +798,7 @@ Partial Public Class frmParamCadran
 			'B1 Alphatab - Déclinaison > 90 (angle DEC22)
 			'COLONNE DES ANGLES SUR LE CADRAN (Angle A)
 			'RECUP>JP_dece
-			SeMois = Se + JP_DECE * 0.01570796326794895
+			SeMois = Se + JP_DECE * JP_GR
 			'
 			v = DemiDiam * Math.Tan(SeMois) + CompHor
 			'-----------------------------------------------------------------------------------------------------------------------
@@ -828,7 +828,7 @@ Partial Public Class frmParamCadran
 			'B2 Alphatab - Conjonction Solstice Hiver Solstice Eté
 			'COLONNE DES ANGLES SUR LE CADRAN (Angle B)
 			'RECUP>JP_jan_nov
-			SeMois = Se + JP_JAN_NOV * 0.01570796326794895
+			SeMois = Se + JP_JAN_NOV * JP_GR
 			v = DemiDiam * Math.Tan(SeMois) + CompHor
 			If v > LimRDec Then
 				lgHr(hh).Jan21Nov = "    x    "
@@ -851,7 +851,7 @@ Partial Public Class frmParamCadran
 			End If
 			'B3 Alphatab - 21 Février 21 Octobre
 			'COLONNE DES ANGLES SUR LE CADRAN (Angle C)
-			SeMois = Se + JP_FEV_OCT * 0.01570796326794895
+			SeMois = Se + JP_FEV_OCT * JP_GR
 			v = DemiDiam * Math.Tan(SeMois) + CompHor
 			If v > LimRDec Then
 				lgHr(hh).Fev21Oct = "    x    "
@@ -873,7 +873,7 @@ Partial Public Class frmParamCadran
 				lgHr(hh).C = v
 			End If
 			'B4 Alphatab - 21 Mars 21 Septembre
-			SeMois = Se + JP_MAR_SEP * 0.01570796326794895
+			SeMois = Se + JP_MAR_SEP * JP_GR
 			v = DemiDiam * Math.Tan(SeMois) + CompHor
 			'
 			If v > LimRDec Then
@@ -897,7 +897,7 @@ Partial Public Class frmParamCadran
 			End If
 			'B5 Alphatab - 21 Avril-21 Aout
 			'RECUP>JP_avr_aou
-			SeMois = Se + JP_AVR_AOU * 0.01570796326794895
+			SeMois = Se + JP_AVR_AOU * JP_GR
 			v = DemiDiam * Math.Tan(SeMois) + CompHor
 			If v > LimRDec Then
 				lgHr(hh).Avr21Aou = "    x    "
@@ -920,7 +920,7 @@ Partial Public Class frmParamCadran
 			End If
 			'B6 Alphatab - 21 Mai-21 Juillet
 			'RECUP>JP_mai_juil
-			SeMois = Se + JP_MAI_JUIL * 0.01570796326794895
+			SeMois = Se + JP_MAI_JUIL * JP_GR
 			v = DemiDiam * Math.Tan(SeMois) + CompHor
 			If v > LimRDec Then
 				lgHr(hh).Mai21Jui = "    x    "
@@ -943,7 +943,7 @@ Partial Public Class frmParamCadran
 			End If
 			'B7 Alphatab - Solstice d'été.
 			'RECUP>JP_juin
-			SeMois = Se + JP_JUIN * 0.01570796326794895
+			SeMois = Se + JP_JUIN * JP_GR
 			v = DemiDiam * Math.Tan(SeMois) + CompHor
 			If v > LimRDec Then
 				lgHr(hh).Juin21 = "    x    "

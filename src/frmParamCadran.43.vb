@@ -143,15 +143,15 @@ Partial Public Class frmParamCadran
                 End If
             End If
             '+++++++++++++++++++ Calcul cotangente de l'angle horaire ++++++++++++++++
-            CotAnHo = 1 / Math.Tan(tGrw * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(tGrw * JP_DDR)
             If flagGreenwich = True Then
-                If lblEstOuest.Text = "Est" Then CotAnHo = 1 / Math.Tan(tGrw * 0.017453292519943278 + EpsiGrw)
-                If lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Math.Tan(tGrw * 0.017453292519943278 - EpsiGrw)
+                If lblEstOuest.Text = "Est" Then CotAnHo = 1 / Math.Tan(tGrw * JP_DDR + EpsiGrw)
+                If lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Math.Tan(tGrw * JP_DDR - EpsiGrw)
             End If
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
             ' Atan keeps Atab within -90 to 90 degrees. The half-turn it cannot tell apart is
             ' restored below by Origine, from the sign of Atab and whether tC is past 180.
-            Atab = -Math.Atan(TanAtab) * 57.29577951308238
+            Atab = -Math.Atan(TanAtab) * JP_RDD
             'se:remplace remarque 2
             If tC < 180 And Atab < 0 Then Origine = 360
             If tC <= 180 And Atab >= 0 Then Origine = 180
@@ -199,7 +199,7 @@ Partial Public Class frmParamCadran
             If Math.Abs(TanAtab) > 1 Then lgHr(I).TgAhor = Format(-(1 / TanAtab), "#0.00000") 'Composante Horizontale
             If Math.Abs(TanAtab) <= 1 Then lgHr(I).TgAhor = Format(-TanAtab, "#0.00000") 'Composante verticale
             ' P is the bearing in radians (π/180 per degree).
-            lgHr(I).P = CSng(gisement * 0.017453292519943278)
+            lgHr(I).P = CSng(gisement * JP_DDR)
             '***********
             '======================= POSITION AZIMUTALE ==============================
             '*****************
@@ -238,12 +238,12 @@ Partial Public Class frmParamCadran
             ' Distance to the horizon line measured along the hour line. It grows without bound as
             ' Atab approaches 90°, where the cosine goes to 0. Example: DeltaHorizon 10 and Atab
             ' 60 give 20.
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
             ' Ptoc and K2 split Sst along and across the hour line, and PtocMax adds Sd at right
             ' angles. Example: Sst 3, K1 0 and Sd 4 give Ptoc 3, K2 0, PtocMax 4 and ScalarH =
             ' atan(4/3) ≈ 0.9273 rad.
-            K1 = AtSst - (Atab * 0.017453292519943278)
+            K1 = AtSst - (Atab * JP_DDR)
             K2 = Sst * Math.Sin(K1)
             Ptoc = Sst * Math.Cos(K1)
             PtocMax = Math.Sqrt(K2 ^ 2 + Sd ^ 2)
@@ -251,11 +251,11 @@ Partial Public Class frmParamCadran
             ' When the hour line is 90° or more from RécupPosStyle, ScalarH is replaced by its
             ' supplement. In this range that is only checked once tC passes 90.
             If tC > 90 Then
-                If System.Math.Abs(RécupPosStyle - gisement) >= 90 Then ScalarH = 3.14159265358979 - ScalarH
+                If System.Math.Abs(RécupPosStyle - gisement) >= 90 Then ScalarH = JP_Pi - ScalarH
 
             End If
             '²²²²²²²²²²²²²²²²²²²²2 DECEMBRE 22 ETE ²²²²²²²²²²²²²²²²²²²²2
-            HE = ScalarH + (JP_DECE * 0.01570796326794895)
+            HE = ScalarH + (JP_DECE * JP_GR)
             ' Distance of the date point along the hour line. The order of the tests decides the
             ' marker: beyond LimRDec gives "x", then a negative distance gives "|", and only then
             ' the horizon test. That test applies only to bearings from 270 up or up to 90, since
@@ -285,7 +285,7 @@ Partial Public Class frmParamCadran
             End If
 
             '²²²²²²²²²²²²²²²²²²²²2 JANVIER NOVEMBRE ÉTROIT ²²²²²²²²²²²²²²²²²²²²2
-            HP = ScalarH + JP_JAN_NOV * 0.01570796326794895
+            HP = ScalarH + JP_JAN_NOV * JP_GR
             CotAnGréHout = PtocMax * Math.Tan(HP) + Ptoc
 
             If CotAnGréHout > LimRDec Then  'LimRDec  LimiteHaute  LimiteqHorizon
@@ -308,7 +308,7 @@ Partial Public Class frmParamCadran
             End If
 
             '²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²  FEVRIER OCTOBRE PREMIÈRE GNOMONIQUE ÉTROITE ²²²²²²²²²²²²²²²²²²²²2
-            HD = ScalarH + JP_FEV_OCT * 0.01570796326794895
+            HD = ScalarH + JP_FEV_OCT * JP_GR
             CotAnGréHout = PtocMax * Math.Tan(HD) + Ptoc
 
             If CotAnGréHout > LimRDec Then  'LimRDec  LimiteHaute  LimiteqHorizon
@@ -331,7 +331,7 @@ Partial Public Class frmParamCadran
             End If
 
             '²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²  MARS SEPTEMBRE GNOMONIQUE ÉTROITE ²²²²²²²²²²²²²²²²²²²²2
-            HD = ScalarH + JP_MAR_SEP * 0.01570796326794895
+            HD = ScalarH + JP_MAR_SEP * JP_GR
             CotAnGréHout = PtocMax * Math.Tan(HD) + Ptoc
 
             If CotAnGréHout > LimRDec Then  'LimRDec  LimiteHaute  LimiteqHorizon
@@ -354,7 +354,7 @@ Partial Public Class frmParamCadran
             End If
 
             '²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²² AVRIL AOUT GNOMONIQUE²²²²²²²²²²²²²²²²²²²²2
-            HD = ScalarH + JP_AVR_AOU * 0.01570796326794895
+            HD = ScalarH + JP_AVR_AOU * JP_GR
             CotAnGréHout = PtocMax * Math.Tan(HD) + Ptoc
 
             If CotAnGréHout > LimRDec Then  'LimRDec  LimiteHaute  LimiteqHorizon
@@ -377,7 +377,7 @@ Partial Public Class frmParamCadran
             End If
 
             '²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²² MAI JUILLET GNOMONIQUE ÉTROITE²²²²²²²²²²²²²²²²²²²²2
-            HD = ScalarH + JP_MAI_JUIL * 0.01570796326794895
+            HD = ScalarH + JP_MAI_JUIL * JP_GR
             CotAnGréHout = PtocMax * Math.Tan(HD) + Ptoc
 
             If CotAnGréHout > LimRDec Then  'LimRDec  LimiteHaute  LimiteqHorizon
@@ -400,7 +400,7 @@ Partial Public Class frmParamCadran
             End If
 
             '²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²² JUIN GNOMONIQUE ÉTROITE²²²²²²²²²²²²²²²²²²²²2
-            HD = ScalarH + JP_JUIN * 0.01570796326794895
+            HD = ScalarH + JP_JUIN * JP_GR
             CotAnGréHout = PtocMax * Math.Tan(HD) + Ptoc
 
             ' Unlike the curves above, the June block leaves lgHr(I).PtocMax as it is; only the
@@ -531,13 +531,13 @@ Partial Public Class frmParamCadran
                 End If
             End If
             '+++++++++++++++++++ Calcul cotangente de l'angle horaire ++++++++++++++++
-            CotAnHo = 1 / Math.Tan(tGrw * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(tGrw * JP_DDR)
             If flagGreenwich = True Then
-                If lblEstOuest.Text = "Est" Then CotAnHo = 1 / Math.Tan(tGrw * 0.017453292519943278 + EpsiGrw)
-                If lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Math.Tan(tGrw * 0.017453292519943278 - EpsiGrw)
+                If lblEstOuest.Text = "Est" Then CotAnHo = 1 / Math.Tan(tGrw * JP_DDR + EpsiGrw)
+                If lblEstOuest.Text = "Ouest" Then CotAnHo = 1 / Math.Tan(tGrw * JP_DDR - EpsiGrw)
             End If
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = -Math.Atan(TanAtab) * 57.29577951308238
+            Atab = -Math.Atan(TanAtab) * JP_RDD
             ' Bearings here fall in 180–270 for positive Atab up to 180, in 90–180 for negative
             ' Atab after 180, and in 0–90 for positive Atab after 180. FlagRapporteurExtraS, like
             ' the morning flag, is never cleared here.
@@ -581,7 +581,7 @@ Partial Public Class frmParamCadran
             If Atab > 0 Then lgHr(I).Ahor = "+" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
             If Math.Abs(TanAtab) > 1 Then lgHr(I).TgAhor = Format(-(1 / TanAtab), "#0.00000") 'Composante Horizontale
             If Math.Abs(TanAtab) <= 1 Then lgHr(I).TgAhor = Format(-TanAtab, "#0.00000") 'Composante verticale
-            lgHr(I).P = CSng(gisement * 0.017453292519943278)
+            lgHr(I).P = CSng(gisement * JP_DDR)
             '***********
             '======================= POSITION AZIMUTALE ==============================
             '*****************
@@ -612,19 +612,19 @@ Partial Public Class frmParamCadran
             If tC > 180 And Atab > 0 Then Atab = -(90 + (90 - Atab))
             If tC <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
 
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
-            K1 = AtSst - (Atab * 0.017453292519943278)
+            K1 = AtSst - (Atab * JP_DDR)
             K2 = Sst * Math.Sin(K1)
             Ptoc = Sst * Math.Cos(K1)
             PtocMax = Math.Sqrt(K2 ^ 2 + Sd ^ 2)
             ScalarH = Math.Abs(Math.Atan(PtocMax / Ptoc))
             ' Here the supplement test runs for every row, without the tC > 90 condition of the
             ' first range.
-            If System.Math.Abs(RécupPosStyle - gisement) >= 90 Then ScalarH = 3.14159265358979 - ScalarH
+            If System.Math.Abs(RécupPosStyle - gisement) >= 90 Then ScalarH = JP_Pi - ScalarH
 
             '²²²²²²²²²²²²²²²²²²²²2 DECEMBRE 22 ETE ²²²²²²²²²²²²²²²²²²²²2
-            HE = ScalarH + (JP_DECE * 0.01570796326794895)
+            HE = ScalarH + (JP_DECE * JP_GR)
             CotAnGréHout = PtocMax * Math.Tan(HE) + Ptoc
 
             If CotAnGréHout > LimRDec Then  'LimRDec  LimiteHaute  LimiteqHorizon
@@ -647,7 +647,7 @@ Partial Public Class frmParamCadran
             End If
 
             '²²²²²²²²²²²²²²²²²²²²2 JANVIER NOVEMBRE ÉTROIT ²²²²²²²²²²²²²²²²²²²²2
-            HP = ScalarH + (JP_JAN_NOV * 0.01570796326794895)
+            HP = ScalarH + (JP_JAN_NOV * JP_GR)
             CotAnGréHout = PtocMax * Math.Tan(HP) + Ptoc
 
             If CotAnGréHout > LimRDec Then  'LimRDec  LimiteHaute  LimiteqHorizon
@@ -671,7 +671,7 @@ Partial Public Class frmParamCadran
             End If
 
             '²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²  FEVRIER OCTOBRE PREMIÈRE GNOMONIQUE ÉTROITE ²²²²²²²²²²²²²²²²²²²²2
-            HD = ScalarH + JP_FEV_OCT * 0.01570796326794895
+            HD = ScalarH + JP_FEV_OCT * JP_GR
             CotAnGréHout = PtocMax * Math.Tan(HD) + Ptoc
 
             If CotAnGréHout > LimRDec Then  'LimRDec  LimiteHaute  LimiteqHorizon
@@ -694,7 +694,7 @@ Partial Public Class frmParamCadran
             End If
 
             '²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²  MARS SEPTEMBRE GNOMONIQUE ÉTROITE ²²²²²²²²²²²²²²²²²²²²2
-            HD = ScalarH + JP_MAR_SEP * 0.01570796326794895
+            HD = ScalarH + JP_MAR_SEP * JP_GR
             CotAnGréHout = PtocMax * Math.Tan(HD) + Ptoc
 
             If CotAnGréHout > LimRDec Then  'LimRDec  LimiteHaute  LimiteqHorizon
@@ -717,7 +717,7 @@ Partial Public Class frmParamCadran
             End If
 
             '²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²² AVRIL AOUT GNOMONIQUE²²²²²²²²²²²²²²²²²²²²2
-            HD = ScalarH + JP_AVR_AOU * 0.01570796326794895
+            HD = ScalarH + JP_AVR_AOU * JP_GR
             CotAnGréHout = PtocMax * Math.Tan(HD) + Ptoc
 
             If CotAnGréHout > LimRDec Then  'LimRDec  LimiteHaute  LimiteqHorizon
@@ -740,7 +740,7 @@ Partial Public Class frmParamCadran
             End If
 
             '²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²² MAI JUILLET GNOMONIQUE ÉTROITE²²²²²²²²²²²²²²²²²²²²2
-            HD = ScalarH + JP_MAI_JUIL * 0.01570796326794895
+            HD = ScalarH + JP_MAI_JUIL * JP_GR
             CotAnGréHout = PtocMax * Math.Tan(HD) + Ptoc
 
             If CotAnGréHout > LimRDec Then  'LimRDec  LimiteHaute  LimiteqHorizon
@@ -763,7 +763,7 @@ Partial Public Class frmParamCadran
             End If
 
             '²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²²² JUIN GNOMONIQUE ÉTROITE²²²²²²²²²²²²²²²²²²²²2
-            HD = ScalarH + JP_JUIN * 0.01570796326794895
+            HD = ScalarH + JP_JUIN * JP_GR
             CotAnGréHout = PtocMax * Math.Tan(HD) + Ptoc
 
             If CotAnGréHout > LimRDec Then  'LimRDec  LimiteHaute  LimiteqHorizon

@@ -29,13 +29,13 @@ Partial Public Class frmParamCadran
         ' upEqTpHL, so upEqTpHL must not exceed 96.
         ReDim HLeg(upHleg)
         ' Converts radians to degrees in place, so HeureDemandée holds degrees from here on.
-        HeureDemandée = HeureDemandée * 57.29577951308238
+        HeureDemandée = HeureDemandée * JP_RDD
         Dim FlagNeg As Boolean
 
 
         Dim Cor, Ddec As Double
         Dim toc As Double
-        Cor = LgCor * 57.29577951308238
+        Cor = LgCor * JP_RDD
         For i = 1 To upEqTpHL
             ' Correction text is read as minutes and seconds. The 7-character form has a
             ' three-character signed minutes field, so the seconds shift one place right.
@@ -124,11 +124,11 @@ Partial Public Class frmParamCadran
             Ddec = Ddec * cMaE
 
             'calcul de l'angle horaire et de l'azimut du point positulé
-            CotAnHo = 1.0# / Math.Tan(X0 * 0.017453292519943278)
+            CotAnHo = 1.0# / Math.Tan(X0 * JP_DDR)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = -(Math.Atan(TanAtab)) * 57.29577951308238
+            Atab = -(Math.Atan(TanAtab)) * JP_RDD
             Gisement = Origine - Atab
-            HLeg(i).P = CSng(Gisement * 0.017453292519943278)
+            HLeg(i).P = CSng(Gisement * JP_DDR)
 
             Tx1 = Int(Math.Abs(Gisement))
             T = Int(((Math.Abs(Gisement)) - Val(Tx1)) * 60.0#)
@@ -148,7 +148,7 @@ Partial Public Class frmParamCadran
             If (Gisement > 225 And Gisement <= 315) Then EqTpHL(i).EqTouC = "V"
             If (Gisement > 315 And Gisement <= 380) Then EqTpHL(i).EqTouC = "H"
 
-            TanAtab = Math.Tan(Atab * 0.017453292519943278)
+            TanAtab = Math.Tan(Atab * JP_DDR)
             ' The offset uses tan A when |tan A| < 1 and cot A otherwise, so it never exceeds the
             ' txtReport length. A value of exactly ±1 leaves EqRpt unchanged.
             If Atab >= 0 Then
@@ -174,7 +174,7 @@ Partial Public Class frmParamCadran
 
 
             'Azimut
-            Atab = Math.Atan(TanAtab) * 57.29577951308238
+            Atab = Math.Atan(TanAtab) * JP_RDD
             Tx1 = Int(Math.Abs(Atab))
             T = Int(((Math.Abs(Atab)) - Val(Tx1)) * 60.0#)
             Tx2 = Format(T, "00")
@@ -189,11 +189,11 @@ Partial Public Class frmParamCadran
 
 
             'calcul de la limite du tracé
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
             'function projetante hémisphère sud face Nord
             '1ère étape calcul de l'angle origine ANOSD S9
-            Asd = AtSst - Atab * 0.017453292519943278
+            Asd = AtSst - Atab * JP_DDR
             Asm = Sst * Math.Sin(Asd)
             AsLg = Sst * Math.Cos(Asd)
 
@@ -202,8 +202,8 @@ Partial Public Class frmParamCadran
             ASg = Math.Abs(Math.Atan(ASdist / AsLg))
 
             '3ème détermination de l'angle AI
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then ASg = 3.14159265358979 - ASg
-            asi = ASg + Ddec * -1 * 0.017453292519943278
+            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then ASg = JP_Pi - ASg
+            asi = ASg + Ddec * -1 * JP_DDR
 
             S = ASdist * Math.Tan(asi) + AsLg
 

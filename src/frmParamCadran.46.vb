@@ -12,12 +12,12 @@ Partial Public Class frmParamCadran
         upHleg = upEqTpHL   ' UPPER de l'Equation temps des Heures Légales
         ReDim HLeg(upHleg)      ' HLeg est un tableau de enregistrements qui contient les heures légales du jour
 
-        HeureDemandée = HeureDemandée * 57.29577951308238
+        HeureDemandée = HeureDemandée * JP_RDD
         Dim LiEqT As Double
         Dim Dec As Double
         Dim Posi As Boolean
         Dim LgCorDeg As Double
-        LgCorDeg = LgCor * 57.29577951308238
+        LgCorDeg = LgCor * JP_RDD
         Dim Lh, Tmp As Double
 
         For a = 1 To upEqTpHL
@@ -106,10 +106,10 @@ Partial Public Class frmParamCadran
             Dec = Dec * cMaE
             ' calcul par défaut
 
-            CotAnHo = 1 / Math.Tan(AriH * 0.017453292519943278)               'cotangente de AnHo en radian
-            If flagGreenwich = True Then CotAnHo = 1 / Math.Tan(AriH * 0.017453292519943278 + EpsiGrw)
+            CotAnHo = 1 / Math.Tan(AriH * JP_DDR)               'cotangente de AnHo en radian
+            If flagGreenwich = True Then CotAnHo = 1 / Math.Tan(AriH * JP_DDR + EpsiGrw)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)         ' tangente de Atab
-            Atab = -Math.Atan(TanAtab) * 57.29577951308238                  ' calcul GH
+            Atab = -Math.Atan(TanAtab) * JP_RDD                  ' calcul GH
 
             ' Combinations not listed, such as AriH above 180 with Atab >= 0, keep the Origine of
             ' the previous row.
@@ -122,14 +122,14 @@ Partial Public Class frmParamCadran
             Gisement = Origine + Atab                       ' calcul du GISEMENT
 
             '            P = Gis°-centre. RAPPORTEUR
-            HLeg(a).P = Gisement * 0.017453292519943278
+            HLeg(a).P = Gisement * JP_DDR
 
             Tx1 = Int(Math.Abs(Gisement))                   ' sauvegarde des degrés
             Tmp = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)   ' sauvegarde des minutes
             Tx2 = Format$(Tmp, "00")
             '     calcul des directions axiale et excentrée du cadran
             '            P = Gis°-centre. RAPPORTEUR
-            HLeg(a).P = Gisement * 0.017453292519943278
+            HLeg(a).P = Gisement * JP_DDR
             '     conversion du rapporteur en degrés et minutes
             Tx1 = Int(Math.Abs(Gisement))
             Tmp = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
@@ -143,7 +143,7 @@ Partial Public Class frmParamCadran
             Else
                 If flagOptDegSex = False Then
                     ' This converts degrees to grads (400/360), so 180° gives 200.
-                    Tmp = Gisement * 1.1111111111111112
+                    Tmp = Gisement * JP_DDG
                     If (a = 18000 And flagGreenwich = False) Then Tmp = 200
                     EqTpHL(a).EqAPosition = Format$(Tmp, "#.00")
                 End If
@@ -193,17 +193,17 @@ Partial Public Class frmParamCadran
             If Atab < 0 Then Atab = 90 + Atab + 90
             If AriH > 180 And Atab > 0 Then Atab = Atab + 180
             ' cas des cadrans hémi sud-est et sud-ouest    -----------------------------------------------------------------------------
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
             ' ajoutée :Considérons Ah-sst le déphasage gnomonique
-            Ah1 = AtSst - Atab * 0.017453292519943278
+            Ah1 = AtSst - Atab * JP_DDR
             ' ajoutée :Calcul de l'arête (a1) du style
             Hter = Sst * Math.Sin(Ah1)
             Hterr = Sst * Math.Cos(Ah1)
             Hsup = Math.Sqrt((Hter ^ 2) + (Sd ^ 2))
             Hinf = Math.Abs(Math.Atan(Hsup / Hterr))
             ' ajoutée :L'arête gauche du style
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Hinf = 3.14159265358979 - Hinf
-            SousLat = Hinf + Dec * 0.017453292519943278
+            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Hinf = JP_Pi - Hinf
+            SousLat = Hinf + Dec * JP_DDR
             ' ajoutée 'Evaluation de la limite de la déclinaison
             LisThéDec = Hsup * Math.Tan(SousLat) + Hterr
             ' The markers are "x" past the declination limit, "|" for a negative length and "o"
@@ -217,7 +217,7 @@ Partial Public Class frmParamCadran
             ElseIf LisThéDec > LimiteHorizon And Int(Math.Abs(Gisement)) >= 270 Then
                 EqTpHL(a).EqIntersection = "    o    "
                 EqTpHL(a).S = 0
-            ElseIf LisThéDec > LimiteHorizon And HLeg(a).P > 4.712388980384685 Then
+            ElseIf LisThéDec > LimiteHorizon And HLeg(a).P > jp_270 Then
                 EqTpHL(a).EqIntersection = "    o    "
                 EqTpHL(a).S = 0
             Else

@@ -18,13 +18,13 @@ Partial Public Class frmParamCadran
 
         ' Converts the requested hour angle from radians to degrees, 15° per hour; the field
         ' itself is rescaled, so this belongs before the loop and once per call.
-        HeureDemandée = HeureDemandée * 57.29577951308238
+        HeureDemandée = HeureDemandée * JP_RDD
 
         Dim Ct As Double
         Dim Déc As Double
         Dim flagNéga As Boolean
 
-        Dim LgCorDeg As Double = LgCor * 57.29577951308238
+        Dim LgCorDeg As Double = LgCor * JP_RDD
 
         Dim Réc As Double
         Dim Réci As Double
@@ -136,16 +136,16 @@ Partial Public Class frmParamCadran
 
             ' Double division does not throw: a zero tangent yields infinity, which drives TanAtab
             ' toward 0.
-            CotAnHo = 1 / Math.Tan(HeureLégale * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(HeureLégale * JP_DDR)
             If flagGreenwich = True Then
-                Dim AngGrw As Double = HeureLégale * 0.017453292519943278
+                Dim AngGrw As Double = HeureLégale * JP_DDR
                 CotAnHo = 1 / Math.Tan(AngGrw + EpsiGrw)
             End If
 
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 
             ' Atan returns -90° to 90°; adding Origine below turns it into a bearing.
-            Atab = -Math.Atan(TanAtab) * 57.29577951308238
+            Atab = -Math.Atan(TanAtab) * JP_RDD
 
             If HeureLégale = 180 Then
                 Atab = Atab + 0.0003
@@ -171,14 +171,14 @@ Partial Public Class frmParamCadran
             End If
 
             Gisement = Origine + Atab
-            HLeg(Éq).P = Gisement * 0.017453292519943278
+            HLeg(Éq).P = Gisement * JP_DDR
 
 
             Tx1 = Int(Math.Abs(Gisement))
             Dim AngMin As Double = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
             Tx2 = Format(AngMin, "00")
 
-            HLeg(Éq).P = Gisement * 0.017453292519943278
+            HLeg(Éq).P = Gisement * JP_DDR
 
             Tx1 = Int(Math.Abs(Gisement))
             AngMin = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
@@ -295,10 +295,10 @@ Partial Public Class frmParamCadran
 
 
             ' Near Atab ±90° the cosine is almost zero and the limit grows very large.
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
 
-            Dim AzSst As Double = AtSst - Atab * 0.017453292519943278
+            Dim AzSst As Double = AtSst - Atab * JP_DDR
 
             Dim Sx As Double = Sst * Math.Sin(AzSst)
             Dim Sy As Double = Sst * Math.Cos(AzSst)
@@ -311,11 +311,11 @@ Partial Public Class frmParamCadran
 
             ' A line more than 90° from the style takes the supplement of Beta.
             If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                Beta = 3.14159265358979 - Beta
+                Beta = JP_Pi - Beta
             End If
 
 
-            Dim Pour2 As Double = Beta + Déc * 0.017453292519943278
+            Dim Pour2 As Double = Beta + Déc * JP_DDR
 
 
             Dim Sfinale2 As Double
@@ -336,7 +336,7 @@ Partial Public Class frmParamCadran
                 EqTpHL(Éq).EqIntersection = "    o    "
                 EqTpHL(Éq).S = 0
 
-            ElseIf Sfinale2 > LimiteHorizon And HLeg(Éq).P < 1.570796326794895 Then
+            ElseIf Sfinale2 > LimiteHorizon And HLeg(Éq).P < JP_90 Then
                 EqTpHL(Éq).EqIntersection = "    o    "
                 EqTpHL(Éq).S = 0
             Else

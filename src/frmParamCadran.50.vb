@@ -342,7 +342,7 @@ Partial Public Class frmParamCadran
                 t1 = Abs(Atan(DelDHsd / x))
                 If HContinue > 90 Then
                     If (Abs(RécupPosStyle - Gisement) >= 90) Then
-                        t1 = 3.14159265358979 - t1
+                        t1 = JP_Pi - t1
                     End If
                 End If
 
@@ -548,7 +548,7 @@ Partial Public Class frmParamCadran
                 t1 = Abs(Atan(DelDHsd / x))
 
                 If (Abs(RécupPosStyle - Gisement) >= 90) Then
-                    t1 = 3.14159265358979 - t1
+                    t1 = JP_Pi - t1
                 End If
 
                 w = t1 + Y * (pi / 180)

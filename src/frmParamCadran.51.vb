@@ -227,7 +227,7 @@ Partial Public Class frmParamCadran
         For cptH = 1 To NbHeures
             HeureDemandée = (((LgMin + (1500 * (cptH - 1))) / 1500) * 15)
 
-            LgHor = LgCor * 57.29577951308238
+            LgHor = LgCor * JP_RDD
 
             For cpt = 1 To 48
 
@@ -319,18 +319,18 @@ Partial Public Class frmParamCadran
 
                 ' At HDG 0 the tangent is 0 and CotAnHo becomes infinite in Double, so TanAtab is
                 ' 0 and no exception is raised.
-                CotAnHo = 1 / Math.Tan(HDG * 0.017453292519943278)
+                CotAnHo = 1 / Math.Tan(HDG * JP_DDR)
 
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = -Math.Atan(TanAtab) * 57.29577951308238
+                Atab = -Math.Atan(TanAtab) * JP_RDD
 
                 Gisement = Origine - Atab
 
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
                 'DEFINITION POINT INITIAL
 
-                Angl1 = AtSst - Atab * 0.017453292519943278
+                Angl1 = AtSst - Atab * JP_DDR
                 S1x = Sst * Math.Sin(Angl1)
                 S1y = Sst * Math.Cos(Angl1)
                 S1 = Math.Sqrt(S1x ^ 2 + Sd ^ 2)
@@ -338,13 +338,13 @@ Partial Public Class frmParamCadran
                 ' differ by 90 degrees or more, the supplementary angle is used instead.
                 ThAt = Math.Abs(Math.Atan(S1 / S1y))
                 If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                    ThAt = 3.14159265358979 - ThAt
+                    ThAt = JP_Pi - ThAt
                 End If
 
-                Angl1 = ThAt + (AngDec * -1) * 0.017453292519943278
+                Angl1 = ThAt + (AngDec * -1) * JP_DDR
                 S2 = S1 * Math.Tan(Angl1) + S1y
-                X = S2 * Math.Sin(Gisement * 0.017453292519943278)
-                Y = S2 * Math.Cos(Gisement * 0.017453292519943278)
+                X = S2 * Math.Sin(Gisement * JP_DDR)
+                Y = S2 * Math.Cos(Gisement * JP_DDR)
 
                 'POINT FINAL
 
@@ -417,7 +417,7 @@ Partial Public Class frmParamCadran
 
             HeureDemandée = (((LgMin + (1500 * (cptH - 1))) / 1500) * 15)
 
-            LgHor = LgCor * 57.29577951308238
+            LgHor = LgCor * JP_RDD
 
             For cpt = 48 To 96
 
@@ -498,31 +498,31 @@ Partial Public Class frmParamCadran
 
                 AngDec = AngDec * cMaE
 
-                CotAnHo = 1 / Math.Tan(HDG * 0.017453292519943278)
+                CotAnHo = 1 / Math.Tan(HDG * JP_DDR)
 
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = -Math.Atan(TanAtab) * 57.29577951308238
+                Atab = -Math.Atan(TanAtab) * JP_RDD
 
                 Gisement = Origine - Atab
 
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
                 'DEFINITION POINT INITIAL
 
-                Angl1 = AtSst - Atab * 0.017453292519943278
+                Angl1 = AtSst - Atab * JP_DDR
                 S1x = Sst * Math.Sin(Angl1)
                 S1y = Sst * Math.Cos(Angl1)
                 S1 = Math.Sqrt(S1x ^ 2 + Sd ^ 2)
                 ThAt = Math.Abs(Math.Atan(S1 / S1y))
 
                 If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                    ThAt = 3.14159265358979 - ThAt
+                    ThAt = JP_Pi - ThAt
                 End If
 
-                Angl1 = ThAt + (AngDec * -1) * 0.017453292519943278
+                Angl1 = ThAt + (AngDec * -1) * JP_DDR
                 S2 = S1 * Math.Tan(Angl1) + S1y
-                X = S2 * Math.Sin(Gisement * 0.017453292519943278)
-                Y = S2 * Math.Cos(Gisement * 0.017453292519943278)
+                X = S2 * Math.Sin(Gisement * JP_DDR)
+                Y = S2 * Math.Cos(Gisement * JP_DDR)
 
                 'POINT FINAL
 
@@ -603,7 +603,7 @@ Partial Public Class frmParamCadran
             ' keeps its default.
             HeureDemandée = (((LgMin + (1500 * (cptH - 1))) / 1500) * 15)
 
-            LgHor = LgCor * 57.29577951308238
+            LgHor = LgCor * JP_RDD
 
             'FRANCE PARALLELE A L EQUATEUR
 
@@ -625,30 +625,30 @@ Partial Public Class frmParamCadran
 
             End If
 
-            CotAnHo = 1 / Math.Tan(HDG * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(HDG * JP_DDR)
 
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = -Math.Atan(TanAtab) * 57.29577951308238
+            Atab = -Math.Atan(TanAtab) * JP_RDD
 
             Gisement = Origine - Atab
 
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
             'DEFINITION POINT INITIAL
 
-            Angl1 = AtSst - Atab * 0.017453292519943278
+            Angl1 = AtSst - Atab * JP_DDR
             S1x = Sst * Math.Sin(Angl1)
             S1y = Sst * Math.Cos(Angl1)
             S1 = Math.Sqrt(S1x ^ 2 + Sd ^ 2)
             ThAt = Math.Abs(Math.Atan(S1 / S1y))
             If Math.Abs(RécupPosStyle - Gisement) >= 90 Then
-                ThAt = 3.14159265358979 - ThAt
+                ThAt = JP_Pi - ThAt
             End If
 
-            Angl1 = ThAt + (AngDec * -1) * 0.017453292519943278
+            Angl1 = ThAt + (AngDec * -1) * JP_DDR
             S2 = S1 * Math.Tan(Angl1) + S1y
-            X = S2 * Math.Sin(Gisement * 0.017453292519943278)
-            Y = S2 * Math.Cos(Gisement * 0.017453292519943278)
+            X = S2 * Math.Sin(Gisement * JP_DDR)
+            Y = S2 * Math.Cos(Gisement * JP_DDR)
 
             If (X <= xDssTabHXmin1 Or X >= xDssTabHXmax4) Then
                 NHH(cptH).x = 0

@@ -62,7 +62,7 @@ Partial Public Class frmParamCadran
             ' Each step of 1500 adds 15 to HeureDemandée, one hour of hour angle. LgMinT = 4500
             ' gives 45 for It = 1.
             HeureDemandée = ((LgMinT + 1500 * (It - 1)) / 1500) * 15 ' heure décimale exacte
-            LgCorDeg = LgCor * 57.29577951308238
+            LgCorDeg = LgCor * JP_RDD
             For i = 1 To 48
                 ' Six characters hold a two-character minutes field and seconds after one
                 ' separator. Seven characters allow a signed three-character minutes field. Any
@@ -101,10 +101,10 @@ Partial Public Class frmParamCadran
                 If Tx1 = "-0" Then DeclSolaire = -(Val(Tx1) + Val(Tx2) / 60)
                 DeclSolaire = DeclSolaire * cMaE
                 'Gisement en dd pour longitude bidon de 0°
-                CotAnHo = 1 / Math.Tan(H * 0.017453292519943278)
-                If flagGreenwich Then CotAnHo = 1 / Math.Tan(H * 0.017453292519943278 + EpsiGrw)
+                CotAnHo = 1 / Math.Tan(H * JP_DDR)
+                If flagGreenwich Then CotAnHo = 1 / Math.Tan(H * JP_DDR + EpsiGrw)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = -Math.Atan(TanAtab) * 57.29577951308238
+                Atab = -Math.Atan(TanAtab) * JP_RDD
                 ' Atan only returns -90..90, so the origin places the bearing on the full circle.
                 ' Any combination not listed here keeps the Origine left from the previous point.
                 If H < 180 And Atab < 0 Then Origine = 360
@@ -121,20 +121,20 @@ Partial Public Class frmParamCadran
                 If H > 180 And Atab > 0 Then Atab = Atab + 180
                 ' As Atab approaches 90° the cosine tends to 0 and the horizon limit grows without
                 ' bound.
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
-                Diametre5 = AtSst - Atab * 0.017453292519943278
+                Diametre5 = AtSst - Atab * JP_DDR
                 TgDd = Sst * Math.Sin(Diametre5)
                 TgSs = Sst * Math.Cos(Diametre5)
                 SsW = Math.Sqrt(TgDd ^ 2 + Sd ^ 2)
                 So = Math.Abs(Math.Atan(SsW / TgSs))
                 ' When the bearing lies 90° or more from the style position, the supplement of the
                 ' style angle is used.
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then So = 3.14159265358979# - So 'azimut_signé()
-                Signdeg = So + DeclSolaire * 0.017453292519943278 'azimut_style
+                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then So = JP_Pi - So 'azimut_signé()
+                Signdeg = So + DeclSolaire * JP_DDR 'azimut_style
                 Rayon = SsW * Math.Tan(Signdeg) + TgSs
-                Xxx = Rayon * Math.Sin(Gisement * 0.017453292519943278)
-                Yyy = Rayon * Math.Cos(Gisement * 0.017453292519943278)
+                Xxx = Rayon * Math.Sin(Gisement * JP_DDR)
+                Yyy = Rayon * Math.Cos(Gisement * JP_DDR)
                 ' A point left at (0,0) marks it as dropped. The first matching test wins: beyond
                 ' the dial radius, behind the centre, or past the horizon limit for bearings from
                 ' 270°.
@@ -144,7 +144,7 @@ Partial Public Class frmParamCadran
                     LgHPbr(It, i).x = 0 : LgHPbr(It, i).y = 0
                 ElseIf Rayon > LimiteHorizon And CInt(Tx1) >= 270 Then
                     LgHPbr(It, i).x = 0 : LgHPbr(It, i).y = 0
-                ElseIf Rayon > LimiteHorizon And CSng(Gisement * 0.017453292519943278) > 4.712388980384685 Then
+                ElseIf Rayon > LimiteHorizon And CSng(Gisement * JP_DDR) > jp_270 Then
                     LgHPbr(It, i).x = 0 : LgHPbr(It, i).y = 0
                 Else
                     LgHPbr(It, i).x = Xxx
@@ -187,7 +187,7 @@ Partial Public Class frmParamCadran
         ReDim lgEAhh(NbHeures, 49)     ' réseaux des points d'heures calendaires demi-heures
         For It = 1 To NbHeures
             HeureDemandée = ((LgMinT + 1500 * (It - 1)) / 1500) * 15 ' heure décimale exacte
-            LgCorDeg = LgCor * 57.29577951308238
+            LgCorDeg = LgCor * JP_RDD
             ' Entry 48 is computed in both passes, so this second pass fills 49 columns through q.
             For i = 48 To 96
                 If Len(EqTpHL(i).EqCorrection) = 6 Then Txt2 = Mid(EqTpHL(i).EqCorrection, 1, 2) : Txt3 = Mid(EqTpHL(i).EqCorrection, 4, 2)
@@ -215,10 +215,10 @@ Partial Public Class frmParamCadran
                 If Tx1 = "-0" Then DeclSolaire = -(Val(Tx1) + Val(Tx2) / 60)
                 DeclSolaire = DeclSolaire * cMaE
                 'Gisement en dd pour longitude bidon de 0°
-                CotAnHo = 1 / Math.Tan(H * 0.017453292519943278)
-                If flagGreenwich Then CotAnHo = 1 / Math.Tan(H * 0.017453292519943278 + EpsiGrw)
+                CotAnHo = 1 / Math.Tan(H * JP_DDR)
+                If flagGreenwich Then CotAnHo = 1 / Math.Tan(H * JP_DDR + EpsiGrw)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = -Math.Atan(TanAtab) * 57.29577951308238
+                Atab = -Math.Atan(TanAtab) * JP_RDD
                 If H < 180 And Atab < 0 Then Origine = 360
                 If H <= 180 And Atab >= 0 Then Origine = 180
                 If H > 180 And Atab < 0 Then Origine = 180
@@ -230,25 +230,25 @@ Partial Public Class frmParamCadran
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))
                 If Atab < 0 Then Atab = 90 + Atab + 90
                 If H > 180 And Atab > 0 Then Atab = Atab + 180
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
-                Diametre5 = AtSst - Atab * 0.017453292519943278
+                Diametre5 = AtSst - Atab * JP_DDR
                 TgDd = Sst * Math.Sin(Diametre5)
                 TgSs = Sst * Math.Cos(Diametre5)
                 SsW = Math.Sqrt(TgDd ^ 2 + Sd ^ 2)
                 So = Math.Abs(Math.Atan(SsW / TgSs))
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then So = 3.14159265358979# - So 'azimut_signé()
-                Signdeg = So + DeclSolaire * 0.017453292519943278 'azimut_style
+                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then So = JP_Pi - So 'azimut_signé()
+                Signdeg = So + DeclSolaire * JP_DDR 'azimut_style
                 Rayon = SsW * Math.Tan(Signdeg) + TgSs
-                Xxx = Rayon * Math.Sin(Gisement * 0.017453292519943278)
-                Yyy = Rayon * Math.Cos(Gisement * 0.017453292519943278)
+                Xxx = Rayon * Math.Sin(Gisement * JP_DDR)
+                Yyy = Rayon * Math.Cos(Gisement * JP_DDR)
                 If Rayon > LimRDec Then
                     lgEAbr(It, q).x = 0 : lgEAbr(It, q).y = 0
                 ElseIf Rayon < 0 Then
                     lgEAbr(It, q).x = 0 : lgEAbr(It, q).y = 0
                 ElseIf Rayon > LimiteHorizon And CInt(Tx1) >= 270 Then
                     lgEAbr(It, q).x = 0 : lgEAbr(It, q).y = 0
-                ElseIf Rayon > LimiteHorizon And CSng(Gisement * 0.017453292519943278) > 4.712388980384685 Then
+                ElseIf Rayon > LimiteHorizon And CSng(Gisement * JP_DDR) > jp_270 Then
                     lgEAbr(It, q).x = 0 : lgEAbr(It, q).y = 0
                 Else
                     lgEAbr(It, q).x = Xxx
@@ -294,7 +294,7 @@ Partial Public Class frmParamCadran
         DeclSolaire = JP_JAN_NOV * cMaE
         For It = 1 To NbHeures
             HeureDemandée = ((LgMinT + 1500 * (It - 1)) / 1500) * 15 ' heure décimale exacte
-            LgCorDeg = LgCor * 57.29577951308238
+            LgCorDeg = LgCor * JP_RDD
             If Math.Abs(Longitude) <= 0.17453292519943278 Then '10°
                 HeureT = SommeComposant + LgCorDeg
                 ' SommeComposant is not reset before this loop, so every hour here uses the
@@ -305,10 +305,10 @@ Partial Public Class frmParamCadran
                 H = HeureDemandée - SommeComposant 'heure demandée en heure décimale d'angle (unité=heure et non degré) en fonction de la longitude
             End If
             'Gisement en dd pour longitude bidon de 0°
-            CotAnHo = 1 / Math.Tan(H * 0.017453292519943278)
-            If flagGreenwich Then CotAnHo = 1 / Math.Tan(H * 0.017453292519943278 + EpsiGrw)
+            CotAnHo = 1 / Math.Tan(H * JP_DDR)
+            If flagGreenwich Then CotAnHo = 1 / Math.Tan(H * JP_DDR + EpsiGrw)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = -Math.Atan(TanAtab) * 57.29577951308238
+            Atab = -Math.Atan(TanAtab) * JP_RDD
             If H < 180 And Atab < 0 Then Origine = 360
             If H <= 180 And Atab >= 0 Then Origine = 180
             If H > 180 And Atab < 0 Then Origine = 180
@@ -319,18 +319,18 @@ Partial Public Class frmParamCadran
             AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))
             If Atab < 0 Then Atab = 90 + Atab + 90
             If H > 180 And Atab > 0 Then Atab = Atab + 180
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
-            Diametre5 = AtSst - Atab * 0.017453292519943278
+            Diametre5 = AtSst - Atab * JP_DDR
             TgDd = Sst * Math.Sin(Diametre5)
             TgSs = Sst * Math.Cos(Diametre5)
             SsW = Math.Sqrt(TgDd ^ 2 + Sd ^ 2)
             So = Math.Abs(Math.Atan(SsW / TgSs))
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then So = 3.14159265358979# - So 'azimut_signé()
-            Signdeg = So + DeclSolaire * 0.017453292519943278 'azimut_style
+            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then So = JP_Pi - So 'azimut_signé()
+            Signdeg = So + DeclSolaire * JP_DDR 'azimut_style
             Rayon = SsW * Math.Tan(Signdeg) + TgSs
-            Xxx = Rayon * Math.Sin(Gisement * 0.017453292519943278)
-            Yyy = Rayon * Math.Cos(Gisement * 0.017453292519943278)
+            Xxx = Rayon * Math.Sin(Gisement * JP_DDR)
+            Yyy = Rayon * Math.Cos(Gisement * JP_DDR)
 
             If Xxx <= fdecX1 Or Xxx >= fdecX2 Then
                 NHH(It).x = 0 : NHH(It).y = 0

@@ -13,7 +13,7 @@ Partial Public Class frmParamCadran
     Private Sub HeuresLégalesHémiSUDfaceSUDOUESThh()
         ' table des heures et longitudes des fuseaux horaires (limites et centraux)
 
-        Const Pi As Double = 3.14159265358979
+        Const Pi As Double = JP_Pi
         Const Degad As Double = Pi / 180
         Const Raddeg As Double = 180 / Pi
         Const RaEat As Double = Pi / 2

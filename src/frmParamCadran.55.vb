@@ -87,7 +87,7 @@ Partial Public Class frmParamCadran
             ' for i = 1 and 60° for i = 2.
             HeureDemandée = ((((HC + (1500 * (i - 1))) / 1500) * 15))
 
-            temps = LgCor * 57.29577951308238
+            temps = LgCor * JP_RDD
             For j = 1 To 48
                 'CODE H.L.
                 If Len(EqTpHL(j).EqCorrection) = 6 Then
@@ -153,11 +153,11 @@ Partial Public Class frmParamCadran
 
                 'BOUCLE DU CADRAN DES POSITIONS DU SOLEIL LIES AUX HEURES
 
-                CotAnHo = 1 / (Math.Tan(HeureTu * 0.017453292519943278))
+                CotAnHo = 1 / (Math.Tan(HeureTu * JP_DDR))
 
                 If flagGreenwich Then
                     ' EpsiGrw is added after the degree-to-radian conversion, so it is in radians.
-                    CotAnHo = 1 / (Math.Tan(HeureTu * 0.017453292519943278 + EpsiGrw))
+                    CotAnHo = 1 / (Math.Tan(HeureTu * JP_DDR + EpsiGrw))
                 End If
 
                 TanAtab = CosLat / ((CosDec * CotAnHo) + (SinDec * SinLat))
@@ -165,7 +165,7 @@ Partial Public Class frmParamCadran
                 ' Math.Atan returns -90°..90°, so Atab alone cannot tell morning from afternoon.
                 ' Origine below puts Gisement in the right half: HeureTu 30 with Atab -20 gives
                 ' Origine 360 and Gisement 340.
-                Atab = (-Math.Atan(TanAtab)) * 57.29577951308238
+                Atab = (-Math.Atan(TanAtab)) * JP_RDD
 
                 If HeureTu <= 180 And Atab > 0 Then Origine = 180
                 If HeureTu <= 180 And Atab <= 0 Then Origine = 360
@@ -192,11 +192,11 @@ Partial Public Class frmParamCadran
 
                 ' Cos approaches 0 near ±90°, so the horizon limit grows without bound there. Abs
                 ' keeps it positive for the folded angles beyond 90°.
-                LimiteHorizon = Math.Abs((DeltaHorizon) / (Math.Cos(Atab * 0.017453292519943278)))
+                LimiteHorizon = Math.Abs((DeltaHorizon) / (Math.Cos(Atab * JP_DDR)))
 
                 'NOUVEAU CALCUL
 
-                SOM = AtSst - (Atab * 0.017453292519943278)
+                SOM = AtSst - (Atab * JP_DDR)
 
                 Pcos = Sst * (Math.Sin(SOM))
                 Psin = Sst * (Math.Cos(SOM))
@@ -212,17 +212,17 @@ Partial Public Class frmParamCadran
                 ' two tests mean 90 <= gap <= 270. Inside that band the elevation is mirrored to π
                 ' - Tetaél.
                 If Math.Abs(Gisement - RécupPosStyle) <= 270 Then
-                    If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Tetaél = 3.14159265358979 - Tetaél
+                    If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Tetaél = JP_Pi - Tetaél
                 End If
 
-                h = Tetaél + (((Declinaison)) * 0.017453292519943278)
+                h = Tetaél + (((Declinaison)) * JP_DDR)
 
                 'FIN NOUVEAU CALCUL
 
                 Z1 = (Sp * Math.Tan(h)) + Psin
 
-                Xpt = Z1 * (Math.Sin(Gisement * 0.017453292519943278))
-                Ypt = Z1 * (Math.Cos(Gisement * 0.017453292519943278))
+                Xpt = Z1 * (Math.Sin(Gisement * JP_DDR))
+                Ypt = Z1 * (Math.Cos(Gisement * JP_DDR))
                 ' The first matching test wins. A dropped point is stored as X = Y = 0, with R, V
                 ' and B left as they were after the ReDim. Only a kept point takes its colour from
                 ' EqTpHL(j).
@@ -238,7 +238,7 @@ Partial Public Class frmParamCadran
                     LgHPbr(i, j).X = 0
                     LgHPbr(i, j).Y = 0
 
-                ElseIf Z1 > LimiteHorizon And CSng(Gisement * 0.017453292519943278) > 4.712388980384685 Then
+                ElseIf Z1 > LimiteHorizon And CSng(Gisement * JP_DDR) > jp_270 Then
                     LgHPbr(i, j).X = 0
                     LgHPbr(i, j).Y = 0
 
@@ -293,7 +293,7 @@ Partial Public Class frmParamCadran
         For i = 1 To NbHeures
             HeureDemandée = ((((HC + (1500 * (i - 1))) / 1500) * 15))
 
-            temps = LgCor * 57.29577951308238
+            temps = LgCor * JP_RDD
             For j = 48 To 96
 
                 If Len(EqTpHL(j).EqCorrection) = 6 Then
@@ -347,13 +347,13 @@ Partial Public Class frmParamCadran
 
                 'BOUCLE DU CADRAN DES ANGLES HORAIRES
 
-                CotAnHo = 1 / (Math.Tan(HeureTu * 0.017453292519943278))
+                CotAnHo = 1 / (Math.Tan(HeureTu * JP_DDR))
 
-                If flagGreenwich Then CotAnHo = 1 / (Math.Tan((HeureTu * 0.017453292519943278) + EpsiGrw))
+                If flagGreenwich Then CotAnHo = 1 / (Math.Tan((HeureTu * JP_DDR) + EpsiGrw))
 
                 TanAtab = (CosLat) / ((CosDec * CotAnHo) + (SinDec * SinLat))
 
-                Atab = (-Math.Atan(TanAtab)) * 57.29577951308238
+                Atab = (-Math.Atan(TanAtab)) * JP_RDD
 
 
                 If HeureTu <= 180 And Atab > 0 Then Origine = 180
@@ -373,11 +373,11 @@ Partial Public Class frmParamCadran
                 If HeureTu > 180 And Atab > 0 Then Atab = -(90 + (90 - Atab))
                 If HeureTu <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
 
-                LimiteHorizon = Math.Abs((DeltaHorizon) / (Math.Cos(Atab * 0.017453292519943278)))
+                LimiteHorizon = Math.Abs((DeltaHorizon) / (Math.Cos(Atab * JP_DDR)))
 
                 'NOUVEAU CALCUL
 
-                SOM = AtSst - (Atab * 0.017453292519943278)
+                SOM = AtSst - (Atab * JP_DDR)
 
                 Pcos = Sst * (Math.Sin(SOM))
                 Psin = Sst * (Math.Cos(SOM))
@@ -387,17 +387,17 @@ Partial Public Class frmParamCadran
                 Tetaél = Math.Abs(Math.Atan(Sp / Psin))
 
                 If Math.Abs(Gisement - RécupPosStyle) <= 270 Then
-                    If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Tetaél = 3.14159265358979 - Tetaél
+                    If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Tetaél = JP_Pi - Tetaél
                 End If
 
-                h = Tetaél + (((Declinaison)) * 0.017453292519943278)
+                h = Tetaél + (((Declinaison)) * JP_DDR)
 
                 'FIN NOUVEAU CALCUL
 
                 Z1 = (Sp * Math.Tan(h)) + Psin
 
-                Xpt = Z1 * (Math.Sin(Gisement * 0.017453292519943278))
-                Ypt = Z1 * (Math.Cos(Gisement * 0.017453292519943278))
+                Xpt = Z1 * (Math.Sin(Gisement * JP_DDR))
+                Ypt = Z1 * (Math.Cos(Gisement * JP_DDR))
                 If Z1 > LimRDec Then
                     lgEAbr(i, ki).X = 0
                     lgEAbr(i, ki).Y = 0
@@ -411,7 +411,7 @@ Partial Public Class frmParamCadran
                     lgEAbr(i, ki).Y = 0
 
                     'voir premier fichier dessin principal
-                ElseIf Z1 > LimiteHorizon And CSng(Gisement * 0.017453292519943278) > 4.712388980384685 Then
+                ElseIf Z1 > LimiteHorizon And CSng(Gisement * JP_DDR) > jp_270 Then
 
                     lgEAbr(i, ki).X = 0
                     lgEAbr(i, ki).Y = 0
@@ -471,7 +471,7 @@ Partial Public Class frmParamCadran
         For i = 1 To NbHeures
             HeureDemandée = ((((HC + (1500 * (i - 1))) / 1500) * 15))
 
-            temps = LgCor * 57.29577951308238
+            temps = LgCor * JP_RDD
 
 
             If Math.Abs(Longitude) <= 0.17453292519943278 Then
@@ -484,10 +484,10 @@ Partial Public Class frmParamCadran
 
             'BOUCLE DU CADRAN DES ANGLES HORAIRES
 
-            CotAnHo = 1 / (Math.Tan(HeureTu * 0.017453292519943278))
+            CotAnHo = 1 / (Math.Tan(HeureTu * JP_DDR))
             TanAtab = (CosLat) / ((CosDec * CotAnHo) + (SinDec * SinLat))
 
-            Atab = (-Math.Atan(TanAtab)) * 57.29577951308238
+            Atab = (-Math.Atan(TanAtab)) * JP_RDD
             If HeureTu <= 180 And Atab > 0 Then Origine = 180
             If HeureTu <= 180 And Atab <= 0 Then Origine = 360
             If HeureTu > 180 And Atab < 0 Then Origine = 180
@@ -502,9 +502,9 @@ Partial Public Class frmParamCadran
             If HeureTu > 180 And Atab > 0 Then Atab = -(90 + (90 - Atab))
             If HeureTu <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
 
-            LimiteHorizon = Math.Abs((DeltaHorizon) / (Math.Cos(Atab * 0.017453292519943278)))
+            LimiteHorizon = Math.Abs((DeltaHorizon) / (Math.Cos(Atab * JP_DDR)))
 
-            SOM = AtSst - (Atab * 0.017453292519943278)
+            SOM = AtSst - (Atab * JP_DDR)
 
             Pcos = Sst * (Math.Sin(SOM))
             Psin = Sst * (Math.Cos(SOM))
@@ -514,17 +514,17 @@ Partial Public Class frmParamCadran
             Tetaél = Math.Abs(Math.Atan(Sp / Psin))
 
             If Math.Abs(Gisement - RécupPosStyle) <= 270 Then
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Tetaél = 3.14159265358979 - Tetaél
+                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Tetaél = JP_Pi - Tetaél
             End If
 
-            h = Tetaél + (((Declinaison)) * 0.017453292519943278)
+            h = Tetaél + (((Declinaison)) * JP_DDR)
 
             'FIN NOUVEAU CALCUL
 
             Z1 = (Sp * Math.Tan(h)) + Psin
 
-            Xpt = Z1 * (Math.Sin(Gisement * 0.017453292519943278))
-            Ypt = Z1 * (Math.Cos(Gisement * 0.017453292519943278))
+            Xpt = Z1 * (Math.Sin(Gisement * JP_DDR))
+            Ypt = Z1 * (Math.Cos(Gisement * JP_DDR))
             ' An hour whose point lies outside the X bounds keeps Heure as Nothing from the ReDim.
             ' Inside, Heure is the hour number as text (HeureDemandée 60 gives "4"), and it is
             ' cleared again if any later test drops the point.
@@ -600,7 +600,7 @@ Partial Public Class frmParamCadran
         For i = 1 To NbHeures2
             HeureDemandée = ((((HC + (1500 * (i - 1))) / 1500) * 15))
 
-            temps = LgCor * 57.29577951308238
+            temps = LgCor * JP_RDD
             For j = 1 To 48
                 If Len(EqTpHL(j).EqCorrection) = 6 Then
                     Min = Mid(EqTpHL(j).EqCorrection, 1, 2)
@@ -648,15 +648,15 @@ Partial Public Class frmParamCadran
 
                 'BOUCLE DU CADRAN DES POSITIONS DU SOLEIL LIES AUX HEURES
 
-                CotAnHo = 1 / (Math.Tan(HeureTu * 0.017453292519943278))
+                CotAnHo = 1 / (Math.Tan(HeureTu * JP_DDR))
 
                 If flagGreenwich Then
-                    CotAnHo = 1 / (Math.Tan(HeureTu * 0.017453292519943278 + EpsiGrw))
+                    CotAnHo = 1 / (Math.Tan(HeureTu * JP_DDR + EpsiGrw))
                 End If
 
                 TanAtab = CosLat / ((CosDec * CotAnHo) + (SinDec * SinLat))
 
-                Atab = (-Math.Atan(TanAtab)) * 57.29577951308238
+                Atab = (-Math.Atan(TanAtab)) * JP_RDD
 
                 ' As in the first range, HeureTu <= 180 with Atab <= 0 gives Origine 360.
                 ' Origine is therefore set for every case.
@@ -676,11 +676,11 @@ Partial Public Class frmParamCadran
                 If HeureTu > 180 And Atab > 0 Then Atab = -(90 + (90 - Atab))
                 If HeureTu <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
 
-                LimiteHorizon = Math.Abs((DeltaHorizon) / (Math.Cos(Atab * 0.017453292519943278)))
+                LimiteHorizon = Math.Abs((DeltaHorizon) / (Math.Cos(Atab * JP_DDR)))
 
                 'NOUVEAU CALCUL
 
-                SOM = AtSst - (Atab * 0.017453292519943278)
+                SOM = AtSst - (Atab * JP_DDR)
 
                 Pcos = Sst * (Math.Sin(SOM))
                 Psin = Sst * (Math.Cos(SOM))
@@ -690,16 +690,16 @@ Partial Public Class frmParamCadran
                 Tetaél = Math.Abs(Math.Atan(Sp / Psin))
 
                 ' Here only the lower bound applies: any gap of 90° or more mirrors Tetaél.
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Tetaél = 3.14159265358979 - Tetaél
+                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Tetaél = JP_Pi - Tetaél
 
-                h = Tetaél + (((Declinaison)) * 0.017453292519943278)
+                h = Tetaél + (((Declinaison)) * JP_DDR)
 
                 'FIN NOUVEAU CALCUL
 
                 Z1 = (Sp * Math.Tan(h)) + Psin
 
-                Xpt = Z1 * (Math.Sin(Gisement * 0.017453292519943278))
-                Ypt = Z1 * (Math.Cos(Gisement * 0.017453292519943278))
+                Xpt = Z1 * (Math.Sin(Gisement * JP_DDR))
+                Ypt = Z1 * (Math.Cos(Gisement * JP_DDR))
                 If Z1 > LimRDec Then
                     LgHPbr2(i, j).X = 0
                     LgHPbr2(i, j).Y = 0
@@ -713,7 +713,7 @@ Partial Public Class frmParamCadran
                     LgHPbr2(i, j).Y = 0
 
                     'voir explication dans première procédure
-                ElseIf Z1 > LimiteHorizon And CSng(Gisement * 0.017453292519943278) < 1.570796326794895 Then
+                ElseIf Z1 > LimiteHorizon And CSng(Gisement * JP_DDR) < JP_90 Then
 
                     LgHPbr2(i, j).X = 0
                     LgHPbr2(i, j).Y = 0
@@ -770,7 +770,7 @@ Partial Public Class frmParamCadran
         For i = 1 To NbHeures2
             HeureDemandée = ((((HC + (1500 * (i - 1))) / 1500) * 15))
 
-            temps = LgCor * 57.29577951308238
+            temps = LgCor * JP_RDD
             For j = 48 To 96
 
                 If Len(EqTpHL(j).EqCorrection) = 6 Then
@@ -823,12 +823,12 @@ Partial Public Class frmParamCadran
                 If Tx1 = "-0" Then Declinaison = -(Val(Tx1) + (Val(Tx2) / 60))
                 Declinaison = Declinaison * cMaE
 
-                CotAnHo = 1 / (Math.Tan(HeureTu * 0.017453292519943278))
-                If flagGreenwich Then CotAnHo = 1 / (Math.Tan((HeureTu * 0.017453292519943278) + EpsiGrw))
+                CotAnHo = 1 / (Math.Tan(HeureTu * JP_DDR))
+                If flagGreenwich Then CotAnHo = 1 / (Math.Tan((HeureTu * JP_DDR) + EpsiGrw))
 
                 TanAtab = (CosLat) / ((CosDec * CotAnHo) + (SinDec * SinLat))
 
-                Atab = (-Math.Atan(TanAtab)) * 57.29577951308238
+                Atab = (-Math.Atan(TanAtab)) * JP_RDD
 
 
                 If HeureTu <= 180 And Atab > 0 Then Origine = 180
@@ -848,9 +848,9 @@ Partial Public Class frmParamCadran
                 If HeureTu > 180 And Atab > 0 Then Atab = -(90 + (90 - Atab))
                 If HeureTu <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
 
-                LimiteHorizon = Math.Abs((DeltaHorizon) / (Math.Cos(Atab * 0.017453292519943278)))
+                LimiteHorizon = Math.Abs((DeltaHorizon) / (Math.Cos(Atab * JP_DDR)))
 
-                SOM = AtSst - (Atab * 0.017453292519943278)
+                SOM = AtSst - (Atab * JP_DDR)
 
                 Pcos = Sst * (Math.Sin(SOM))
                 Psin = Sst * (Math.Cos(SOM))
@@ -859,15 +859,15 @@ Partial Public Class frmParamCadran
 
                 Tetaél = Math.Abs(Math.Atan(Sp / Psin))
 
-                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Tetaél = 3.14159265358979 - Tetaél
+                If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Tetaél = JP_Pi - Tetaél
 
 
-                h = Tetaél + (((Declinaison)) * 0.017453292519943278)
+                h = Tetaél + (((Declinaison)) * JP_DDR)
 
                 Z1 = (Sp * Math.Tan(h)) + Psin
 
-                Xpt = Z1 * (Math.Sin(Gisement * 0.017453292519943278))
-                Ypt = Z1 * (Math.Cos(Gisement * 0.017453292519943278))
+                Xpt = Z1 * (Math.Sin(Gisement * JP_DDR))
+                Ypt = Z1 * (Math.Cos(Gisement * JP_DDR))
                 If Z1 > LimRDec Then
                     lgEAbr2(i, ki).X = 0
                     lgEAbr2(i, ki).Y = 0
@@ -880,7 +880,7 @@ Partial Public Class frmParamCadran
                     lgEAbr2(i, ki).X = 0
                     lgEAbr2(i, ki).Y = 0
 
-                ElseIf Z1 > LimiteHorizon And CSng(Gisement * 0.017453292519943278) < 1.570796326794895 Then
+                ElseIf Z1 > LimiteHorizon And CSng(Gisement * JP_DDR) < JP_90 Then
                     lgEAbr2(i, ki).X = 0
                     lgEAbr2(i, ki).Y = 0
 
@@ -935,7 +935,7 @@ Partial Public Class frmParamCadran
         For i = 1 To NbHeures2
             HeureDemandée = ((((HC + (1500 * (i - 1))) / 1500) * 15))
 
-            temps = LgCor * 57.29577951308238
+            temps = LgCor * JP_RDD
 
 
             If Math.Abs(Longitude) <= 0.17453292519943278 Then
@@ -949,10 +949,10 @@ Partial Public Class frmParamCadran
 
             'BOUCLE DU CADRAN DES ANGLES HORAIRES
 
-            CotAnHo = 1 / (Math.Tan(HeureTu * 0.017453292519943278))
+            CotAnHo = 1 / (Math.Tan(HeureTu * JP_DDR))
             TanAtab = (CosLat) / ((CosDec * CotAnHo) + (SinDec * SinLat))
 
-            Atab = (-Math.Atan(TanAtab)) * 57.29577951308238
+            Atab = (-Math.Atan(TanAtab)) * JP_RDD
             If HeureTu <= 180 And Atab > 0 Then Origine = 180
             If HeureTu <= 180 And Atab <= 0 Then Origine = 360
             If HeureTu > 180 And Atab < 0 Then Origine = 180
@@ -969,9 +969,9 @@ Partial Public Class frmParamCadran
             If HeureTu > 180 And Atab > 0 Then Atab = -(90 + (90 - Atab))
             If HeureTu <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
 
-            LimiteHorizon = Math.Abs((DeltaHorizon) / (Math.Cos(Atab * 0.017453292519943278)))
+            LimiteHorizon = Math.Abs((DeltaHorizon) / (Math.Cos(Atab * JP_DDR)))
 
-            SOM = AtSst - (Atab * 0.017453292519943278)
+            SOM = AtSst - (Atab * JP_DDR)
 
             Pcos = Sst * (Math.Sin(SOM))
             Psin = Sst * (Math.Cos(SOM))
@@ -980,16 +980,16 @@ Partial Public Class frmParamCadran
 
             Tetaél = Math.Abs(Math.Atan(Sp / Psin))
 
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Tetaél = 3.14159265358979 - Tetaél
+            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Tetaél = JP_Pi - Tetaél
 
-            h = Tetaél + (((Declinaison)) * 0.017453292519943278)
+            h = Tetaél + (((Declinaison)) * JP_DDR)
 
             'FIN NOUVEAU CALCUL
 
             Z1 = (Sp * Math.Tan(h)) + Psin
 
-            Xpt = Z1 * (Math.Sin(Gisement * 0.017453292519943278))
-            Ypt = Z1 * (Math.Cos(Gisement * 0.017453292519943278))
+            Xpt = Z1 * (Math.Sin(Gisement * JP_DDR))
+            Ypt = Z1 * (Math.Cos(Gisement * JP_DDR))
             If Xpt <= DssX1 Or Xpt >= DssX2 Then
                 NHH2(i).x = 0
                 NHH2(i).y = 0

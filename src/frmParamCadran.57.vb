@@ -13,13 +13,13 @@ Partial Public Class frmParamCadran
     ''' </summary>
     Private Sub HeuresAnciennesHémiSUD()
         ' The JP_ values are taken in grads and turned into radians by π/200.
-        DecliDec = JP_DECE * 0.01570796326794895
-        DecliJanNov = JP_JAN_NOV * 0.01570796326794895
-        DecliFevOct = JP_FEV_OCT * 0.01570796326794895
-        DecliMarSep = JP_MAR_SEP * 0.01570796326794895
-        DecliAvrAou = JP_AVR_AOU * 0.01570796326794895
-        DecliMaiJuil = JP_MAI_JUIL * 0.01570796326794895
-        DecliJuin = JP_JUIN * 0.01570796326794895
+        DecliDec = JP_DECE * JP_GR
+        DecliJanNov = JP_JAN_NOV * JP_GR
+        DecliFevOct = JP_FEV_OCT * JP_GR
+        DecliMarSep = JP_MAR_SEP * JP_GR
+        DecliAvrAou = JP_AVR_AOU * JP_GR
+        DecliMaiJuil = JP_MAI_JUIL * JP_GR
+        DecliJuin = JP_JUIN * JP_GR
 
         Dim II As Integer
         Dim LogaTd As Integer
@@ -27,7 +27,7 @@ Partial Public Class frmParamCadran
         Dim TE As Double
         ' Longitude is in radians here. Its degree value is added to the hour angles only when
         ' flagGreenwich is set.
-        TE = Longitude * 57.29577951308238
+        TE = Longitude * JP_RDD
         ' la Tangente de la Latitude RADIANS
         Dim LaTy As Double
         Dim TanLat As Double
@@ -58,8 +58,8 @@ Partial Public Class frmParamCadran
         ' > 1, Math.Acos returns NaN, and every time for that date follows.
         CosAnho = -(TanLat * System.Math.Tan(DecliDec))
 
-        HeureLever = System.Math.Acos(CosAnho) * 57.29577951308238
-        HeureCoucher = 360 - System.Math.Acos(CosAnho) * 57.29577951308238
+        HeureLever = System.Math.Acos(CosAnho) * JP_RDD
+        HeureCoucher = 360 - System.Math.Acos(CosAnho) * JP_RDD
         CooTbi(6).LeverDEG = HeureLever
         CooTbi(6).CoucherDEG = HeureCoucher
         ' Each Décli is written in the block of the mirrored date. Slot k still gets the negated
@@ -68,8 +68,8 @@ Partial Public Class frmParamCadran
         ' The radian fields are measured from π: Lever = π - H0 and Coucher = π - (360 - H0). With
         ' H0 = 90 degrees they give π/2 and -π/2. They are set before the Greenwich shift, so only
         ' the DEG fields and the table text carry TE.
-        CooTbi(6).Lever = 3.14159265358979 - (HeureLever * 0.017453292519943278)
-        CooTbi(6).Coucher = -(HeureCoucher * 0.017453292519943278 - 3.14159265358979)
+        CooTbi(6).Lever = JP_Pi - (HeureLever * JP_DDR)
+        CooTbi(6).Coucher = -(HeureCoucher * JP_DDR - JP_Pi)
         If flagGreenwich Then
             HeureLever = HeureLever + TE
             HeureCoucher = HeureCoucher + TE
@@ -113,13 +113,13 @@ Partial Public Class frmParamCadran
 
         CosAnho = -(TanLat * System.Math.Tan(DecliJanNov))
 
-        HeureLever = System.Math.Acos(CosAnho) * 57.29577951308238
-        HeureCoucher = 360 - System.Math.Acos(CosAnho) * 57.29577951308238
+        HeureLever = System.Math.Acos(CosAnho) * JP_RDD
+        HeureCoucher = 360 - System.Math.Acos(CosAnho) * JP_RDD
         CooTbi(5).LeverDEG = HeureLever
         CooTbi(5).CoucherDEG = HeureCoucher
         CooTbi(1).Décli = -DecliMaiJuil
-        CooTbi(5).Lever = 3.14159265358979 - (HeureLever * 0.017453292519943278)
-        CooTbi(5).Coucher = -(HeureCoucher * 0.017453292519943278 - 3.14159265358979)
+        CooTbi(5).Lever = JP_Pi - (HeureLever * JP_DDR)
+        CooTbi(5).Coucher = -(HeureCoucher * JP_DDR - JP_Pi)
         If flagGreenwich Then
             HeureLever = HeureLever + TE
             HeureCoucher = HeureCoucher + TE
@@ -156,13 +156,13 @@ Partial Public Class frmParamCadran
 
         CosAnho = -(TanLat * System.Math.Tan(DecliFevOct))
 
-        HeureLever = System.Math.Acos(CosAnho) * 57.29577951308238
-        HeureCoucher = 360 - System.Math.Acos(CosAnho) * 57.29577951308238
+        HeureLever = System.Math.Acos(CosAnho) * JP_RDD
+        HeureCoucher = 360 - System.Math.Acos(CosAnho) * JP_RDD
         CooTbi(4).LeverDEG = HeureLever
         CooTbi(4).CoucherDEG = HeureCoucher
         CooTbi(2).Décli = -DecliAvrAou
-        CooTbi(4).Lever = 3.14159265358979 - (HeureLever * 0.017453292519943278)
-        CooTbi(4).Coucher = -(HeureCoucher * 0.017453292519943278 - 3.14159265358979)
+        CooTbi(4).Lever = JP_Pi - (HeureLever * JP_DDR)
+        CooTbi(4).Coucher = -(HeureCoucher * JP_DDR - JP_Pi)
         If flagGreenwich Then
             HeureLever = HeureLever + TE
             HeureCoucher = HeureCoucher + TE
@@ -198,13 +198,13 @@ Partial Public Class frmParamCadran
         TBi(42).TeDeclinaison = "0°00'00''"
         CosAnho = -(TanLat * System.Math.Tan(DecliMarSep))
 
-        HeureLever = System.Math.Acos(CosAnho) * 57.29577951308238
-        HeureCoucher = 360 - System.Math.Acos(CosAnho) * 57.29577951308238
+        HeureLever = System.Math.Acos(CosAnho) * JP_RDD
+        HeureCoucher = 360 - System.Math.Acos(CosAnho) * JP_RDD
         CooTbi(3).LeverDEG = HeureLever
         CooTbi(3).CoucherDEG = HeureCoucher
         CooTbi(3).Décli = -DecliMarSep
-        CooTbi(3).Lever = 3.14159265358979 - (HeureLever * 0.017453292519943278)
-        CooTbi(3).Coucher = -(HeureCoucher * 0.017453292519943278 - 3.14159265358979)
+        CooTbi(3).Lever = JP_Pi - (HeureLever * JP_DDR)
+        CooTbi(3).Coucher = -(HeureCoucher * JP_DDR - JP_Pi)
         If flagGreenwich Then
             HeureLever = HeureLever + TE
             HeureCoucher = HeureCoucher + TE
@@ -242,13 +242,13 @@ Partial Public Class frmParamCadran
 
         CosAnho = -(TanLat * System.Math.Tan(DecliAvrAou))
 
-        HeureLever = System.Math.Acos(CosAnho) * 57.29577951308238
-        HeureCoucher = 360 - System.Math.Acos(CosAnho) * 57.29577951308238
+        HeureLever = System.Math.Acos(CosAnho) * JP_RDD
+        HeureCoucher = 360 - System.Math.Acos(CosAnho) * JP_RDD
         CooTbi(2).LeverDEG = HeureLever
         CooTbi(2).CoucherDEG = HeureCoucher
         CooTbi(4).Décli = -DecliFevOct
-        CooTbi(2).Lever = 3.14159265358979 - (HeureLever * 0.017453292519943278)
-        CooTbi(2).Coucher = -(HeureCoucher * 0.017453292519943278 - 3.14159265358979)
+        CooTbi(2).Lever = JP_Pi - (HeureLever * JP_DDR)
+        CooTbi(2).Coucher = -(HeureCoucher * JP_DDR - JP_Pi)
         If flagGreenwich Then
             HeureLever = HeureLever + TE
             HeureCoucher = HeureCoucher + TE
@@ -284,13 +284,13 @@ Partial Public Class frmParamCadran
         TBi(70).TeDeclinaison = "+20°19'29''"
         CosAnho = -(TanLat * System.Math.Tan(DecliMaiJuil))
 
-        HeureLever = System.Math.Acos(CosAnho) * 57.29577951308238
-        HeureCoucher = 360 - System.Math.Acos(CosAnho) * 57.29577951308238
+        HeureLever = System.Math.Acos(CosAnho) * JP_RDD
+        HeureCoucher = 360 - System.Math.Acos(CosAnho) * JP_RDD
         CooTbi(1).LeverDEG = HeureLever
         CooTbi(1).CoucherDEG = HeureCoucher
         CooTbi(5).Décli = -DecliJanNov
-        CooTbi(1).Lever = 3.14159265358979 - (HeureLever * 0.017453292519943278)
-        CooTbi(1).Coucher = -(HeureCoucher * 0.017453292519943278 - 3.14159265358979)
+        CooTbi(1).Lever = JP_Pi - (HeureLever * JP_DDR)
+        CooTbi(1).Coucher = -(HeureCoucher * JP_DDR - JP_Pi)
         If flagGreenwich Then
             HeureLever = HeureLever + TE
             HeureCoucher = HeureCoucher + TE
@@ -327,13 +327,13 @@ Partial Public Class frmParamCadran
 
         CosAnho = -(TanLat * System.Math.Tan(DecliJuin))
 
-        HeureLever = System.Math.Acos(CosAnho) * 57.29577951308238
-        HeureCoucher = 360 - System.Math.Acos(CosAnho) * 57.29577951308238
+        HeureLever = System.Math.Acos(CosAnho) * JP_RDD
+        HeureCoucher = 360 - System.Math.Acos(CosAnho) * JP_RDD
         CooTbi(0).LeverDEG = HeureLever
         CooTbi(0).CoucherDEG = HeureCoucher
         CooTbi(6).Décli = -DecliDec
-        CooTbi(0).Lever = 3.14159265358979 - (HeureLever * 0.017453292519943278)
-        CooTbi(0).Coucher = -(HeureCoucher * 0.017453292519943278 - 3.14159265358979)
+        CooTbi(0).Lever = JP_Pi - (HeureLever * JP_DDR)
+        CooTbi(0).Coucher = -(HeureCoucher * JP_DDR - JP_Pi)
         If flagGreenwich Then
             HeureLever = HeureLever + TE
             HeureCoucher = HeureCoucher + TE
@@ -449,7 +449,7 @@ Partial Public Class frmParamCadran
         TanLat = System.Math.Tan(LaTy)
 
         ' écliptic à l'instant de base en radians
-        E0 = -Epsilon * 0.01570796326794895
+        E0 = -Epsilon * JP_GR
 
         ' la Latitude/Horizon est inférieure ou <= 58. Cas du Croissant
 
@@ -457,7 +457,7 @@ Partial Public Class frmParamCadran
         ' LaTy < 58 > LaTx      1ère partie
         '--------------------------------------------
 
-        If LaTy * 57.29577951308238 <= 58 Then
+        If LaTy * JP_RDD <= 58 Then
             ' At 58 degrees of latitude or less, each hour is a straight segment. Slot 0 holds its
             ' first point (x1, y1) and slot 1 its last (x2, y2). Rows 0 to 12 are the thirteen
             ' marks from sunrise to sunset.
@@ -476,20 +476,20 @@ Partial Public Class frmParamCadran
                     ' sweep always ends on it.
                     arTemp = E0 + 0.0043633231299858195 * Nh
                     If Nh = 188 Then
-                        arTemp = Epsilon * 0.01570796326794895
+                        arTemp = Epsilon * JP_GR
                     End If
 
                     ' chercher TaSoDC l'équation
                     CosAnho = TanLat * System.Math.Tan(arTemp)
 
-                    Solstice1 = System.Math.Acos(CosAnho) * 57.29577951308238
-                    Solstice2 = 360 - System.Math.Acos(CosAnho) * 57.29577951308238
+                    Solstice1 = System.Math.Acos(CosAnho) * JP_RDD
+                    Solstice2 = 360 - System.Math.Acos(CosAnho) * JP_RDD
 
                     ' One unequal hour is a twelfth of the arc between the two hour angles.
                     ' Example: Solstice1 = 80 and Solstice2 = 280 give TiSud = 16.67 degrees, and
                     ' HT = 3 puts DeSud at 130 degrees, about 2.269 rad.
                     TiSud = System.Math.Abs(Solstice2 - Solstice1) / 12
-                    DeSud = Solstice1 * 0.017453292519943278 + (TiSud * HT * 0.017453292519943278)
+                    DeSud = Solstice1 * JP_DDR + (TiSud * HT * JP_DDR)
 
                     ' A negative Déclinaison is bounded by LGmaxRad and a positive one by
                     ' LGminRad. Exit Do abandons the rest of this hour's sweep, not just this
@@ -509,7 +509,7 @@ Partial Public Class frmParamCadran
                     CotAnHo = 1 / System.Math.Tan(DeSud)
                     TanAtab = CosLat / (-CosDec * CotAnHo + -SinDec * SinLat)
                     Atab = System.Math.Atan(TanAtab)
-                    Gisement = (Origine - (Atab * 57.29577951308238)) * 0.017453292519943278
+                    Gisement = (Origine - (Atab * JP_RDD)) * JP_DDR
 
                     ' Ajout Le 10/05/2007
                     LimiteHorizon = System.Math.Abs(DeltaHorizon / System.Math.Cos(Atab) - 0.01)
@@ -531,10 +531,10 @@ Partial Public Class frmParamCadran
                     ' calcul de A7 en fonction de Atab
                     A7 = System.Math.Abs(System.Math.Atan(Hsous / dSousTg))
 
-                    AA = System.Math.Abs((RécupPosStyle * 0.017453292519943278) - Gisement)
+                    AA = System.Math.Abs((RécupPosStyle * JP_DDR) - Gisement)
 
-                    If AA >= 1.570796326794895 Then
-                        A7 = 3.14159265358979 - A7
+                    If AA >= JP_90 Then
+                        A7 = JP_Pi - A7
                     End If
                     dSol7 = A7 + arTemp
                     ' fin CAS 1
@@ -671,7 +671,7 @@ Partial Public Class frmParamCadran
         ' LaTy > 58 < LaTx      2éme partie
         '--------------------------------------------
 
-        If LaTy * 57.29577951308238 > 58 Then
+        If LaTy * JP_RDD > 58 Then
 
             ' Above 58 degrees, each hour is a curve, and column Nh keeps the point for
             ' declination sample Nh. The second bound must stay at least 188 to match the Nh loop.
@@ -686,17 +686,17 @@ Partial Public Class frmParamCadran
                 Do While Nh <= 188
                     arTemp = E0 + 0.0043633231299858195 * Nh
                     If Nh = 188 Then
-                        arTemp = Epsilon * 0.01570796326794895
+                        arTemp = Epsilon * JP_GR
                     End If
 
                     ' chercher TaSoDC l'équation
                     CosAnho = TanLat * System.Math.Tan(arTemp)
 
-                    Solstice1 = System.Math.Acos(CosAnho) * 57.29577951308238
-                    Solstice2 = 360 - System.Math.Acos(CosAnho) * 57.29577951308238
+                    Solstice1 = System.Math.Acos(CosAnho) * JP_RDD
+                    Solstice2 = 360 - System.Math.Acos(CosAnho) * JP_RDD
 
                     TiSud = System.Math.Abs(Solstice2 - Solstice1) / 12
-                    DeSud = Solstice1 * 0.017453292519943278 + (TiSud * HT * 0.017453292519943278)
+                    DeSud = Solstice1 * JP_DDR + (TiSud * HT * JP_DDR)
 
                     '  long heures = DeltaCoucherLever / 12, 
                     '               á ajouter á chaque volée de douzaine HT
@@ -718,7 +718,7 @@ Partial Public Class frmParamCadran
                     CotAnHo = 1 / System.Math.Tan(DeSud)
                     TanAtab = CosLat / (-CosDec * CotAnHo + -SinDec * SinLat)
                     Atab = System.Math.Atan(TanAtab)
-                    Gisement = (Origine - (Atab * 57.29577951308238)) * 0.017453292519943278
+                    Gisement = (Origine - (Atab * JP_RDD)) * JP_DDR
 
                     ' Ajout Le 10/05/2007
                     LimiteHorizon = System.Math.Abs(DeltaHorizon / System.Math.Cos(Atab) - 0.01)
@@ -740,10 +740,10 @@ Partial Public Class frmParamCadran
                     ' calcul de A7 en fonction de Atab
                     A7 = System.Math.Abs(System.Math.Atan(Hsous / dSousTg))
 
-                    AA = System.Math.Abs((RécupPosStyle * 0.017453292519943278) - Gisement)
+                    AA = System.Math.Abs((RécupPosStyle * JP_DDR) - Gisement)
 
-                    If AA >= 1.570796326794895 Then
-                        A7 = 3.14159265358979 - A7
+                    If AA >= JP_90 Then
+                        A7 = JP_Pi - A7
                     End If
                     dSol7 = A7 + arTemp
                     ' fin CAS 1

@@ -46,7 +46,7 @@ Partial Public Class frmParamCadran
         ' On fait l'hypothèse que la latitude est trop faible pour obtenir la durée d'onde du
         ' jour le plus long pour l'hémisphère Sud, soit en équateriel par exemple.
         Origine = 0
-        LDebEpsilon = -Epsilon * 0.01570796326794895
+        LDebEpsilon = -Epsilon * JP_GR
         ' The style azimuth is mirrored as 360 − RécupPosStyle, so 100 becomes 260. It stays in
         ' degrees and is converted with degtrad only where it is compared with Gisement in
         ' radians.
@@ -67,7 +67,7 @@ Partial Public Class frmParamCadran
                     ' the sweep ends exactly there.
                     LHtabulé = LDebEpsilon + J * 0.0043633231299858195
                     If J = 188 Then
-                        LHtabulé = Epsilon * 0.01570796326794895
+                        LHtabulé = Epsilon * JP_GR
                     End If
                     ' With LMinEst = acos(tan lat · tan LHtabulé) and LMaxEst = 360 − LMinEst, the
                     ' arc is split into 12 equal steps. For example, a product of 0 gives 90° and
@@ -225,7 +225,7 @@ Partial Public Class frmParamCadran
                 For J = 0 To 188
                     LHtabulé = LDebEpsilon + J * 0.0043633231299858195
                     If J = 188 Then
-                        LHtabulé = Epsilon * 0.01570796326794895
+                        LHtabulé = Epsilon * JP_GR
                     End If
                     CosAnHo = LTanLat * Tan(LHtabulé)
                     ' Calcul de la période pour chaque mois
@@ -380,7 +380,7 @@ Partial Public Class frmParamCadran
 
         LRecupLat = RécupLat
         LTanLat = Tan(LRecupLat)
-        LDebEpsilon = -Epsilon * 0.01570796326794895
+        LDebEpsilon = -Epsilon * JP_GR
 
         ' En Hémisphère Sud, l'origine des gisements se fait à 180° puisque les heures temporaires
         ' se lisent d'Est en Ouest, un 12h Temporaire se placera donc en adoptant un gisement de 
@@ -401,7 +401,7 @@ Partial Public Class frmParamCadran
                 For J = 0 To 188
                     LHtabulé = LDebEpsilon + J * 0.0043633231299858195
                     If J = 188 Then
-                        LHtabulé = Epsilon * 0.01570796326794895
+                        LHtabulé = Epsilon * JP_GR
                     End If
                     CosAnHo = LTanLat * Tan(LHtabulé)
                     ' Calcul de la période pour chaque mois
@@ -536,7 +536,7 @@ Partial Public Class frmParamCadran
                 For J = 0 To 188
                     LHtabulé = LDebEpsilon + J * 0.0043633231299858195
                     If J = 188 Then
-                        LHtabulé = Epsilon * 0.01570796326794895
+                        LHtabulé = Epsilon * JP_GR
                     End If
                     CosAnHo = LTanLat * Tan(LHtabulé)
                     ' Calcul de la période pour chaque mois

@@ -81,14 +81,14 @@ Partial Public Class frmParamCadran
             End If
 
             'Conversion de la Déclinaison.
-            Déclinaison = (Déclinaison) * (3.14159265358979 / 180)
+            Déclinaison = (Déclinaison) * (JP_Pi / 180)
             RécupDécli = Déclinaison
 
             If flagMatinSoir Then
-                Déclinaison = 3.14159265358979 - Déclinaison
+                Déclinaison = JP_Pi - Déclinaison
             End If
             If flagSeptentrional Then
-                Déclinaison = 3.14159265358979 - Déclinaison
+                Déclinaison = JP_Pi - Déclinaison
             End If
 
             If lblWE.Text = "Est" Then
@@ -111,21 +111,21 @@ Partial Public Class frmParamCadran
             End If
             ' RécupLat and RécupDécli keep the positive radians taken before the case-dependent
             ' sign flips.
-            RécupLat = (Latitude) * (3.14159265358979 / 180)
+            RécupLat = (Latitude) * (JP_Pi / 180)
             If flagMatinSoir Then
-                Latitude = (-Latitude) * (3.14159265358979 / 180)
+                Latitude = (-Latitude) * (JP_Pi / 180)
             Else
-                Latitude = (Latitude) * (3.14159265358979 / 180)
+                Latitude = (Latitude) * (JP_Pi / 180)
             End If
 
             SinLat = Math.Sin(Latitude)
             CosLat = Math.Cos(Latitude)
             TanLat = Math.Tan(Latitude)
 
-            LgCE = 3.14159265358979
+            LgCE = JP_Pi
             'Conversion de la Longitude.
             Longitude = CDbl(Val(txtLongDeg.Text)) + (CDbl(Val(txtLongMin.Text)) / 60.0) + (CDbl(Val(txtLongSec.Text)) / 3600.0)
-            Longitude = (Longitude) * (3.14159265358979 / 180)
+            Longitude = (Longitude) * (JP_Pi / 180)
             RécupLong = Longitude
 
             If Longitude > LgCE Then
@@ -169,7 +169,7 @@ Partial Public Class frmParamCadran
                 'Calcul du style Alpha.
                 AtSst = Math.Atan(Math.Sin(Déclinaison) / Math.Tan(Latitude))
                 ' Int truncates each part with no rounding: 30.5125° shows as 30°30'45".
-                Angle = Math.Abs(AtSst * (180.0 / 3.14159265358979))
+                Angle = Math.Abs(AtSst * (180.0 / JP_Pi))
                 Tx1 = CType(Int(Math.Abs(Angle)), String)
                 Az = Int((Math.Abs(Angle) - CDbl(Val(Tx1))) * 60.0)
                 Tx2 = Format(Az, "00")
@@ -270,7 +270,7 @@ Partial Public Class frmParamCadran
 
                 ' Gisement ends in [0°, 360°). A morning wall with AtSst -20° gives 180 - 20 =
                 ' 160°, and an evening wall gives 360 - 20 = 340°.
-                AtSstDegrés = AtSst * (180.0 / 3.14159265358979)
+                AtSstDegrés = AtSst * (180.0 / JP_Pi)
                 Gisement = Origine - AtSstDegrés
                 If flagMatin Then
                     If AtSstDegrés >= 0 Then Origine = 0
@@ -301,7 +301,7 @@ Partial Public Class frmParamCadran
                 Else
                     If flagOptDegSex = False Then
                         'Affichage décimal en degrés décimaux.
-                        TmpAZIMUTDROIT = Gisement * 1.1111111111111112
+                        TmpAZIMUTDROIT = Gisement * JP_DDG
                         txtStyleRapp.Text = Format(TmpAZIMUTDROIT, "#0.0000") & "  Gr."
                     End If
                 End If
@@ -353,30 +353,30 @@ Partial Public Class frmParamCadran
                 ' negated: Report 10 with AtSst 60° gives 5.7735 up to 180° and -5.7735 beyond.
                 If flagMatinSoir Then
                     If Gisement >= 0 And Gisement <= 180 Then ' Modifié le 11/03/2020
-                        If (AtSst * (180 / 3.14159265358979)) > 45 Then
+                        If (AtSst * (180 / JP_Pi)) > 45 Then
                             StyleReport = (1.0 / Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
                         End If
-                        If (AtSst * (180 / 3.14159265358979)) < 45 And (AtSst * (180 / 3.14159265358979)) >= 0 Then
+                        If (AtSst * (180 / JP_Pi)) < 45 And (AtSst * (180 / JP_Pi)) >= 0 Then
                             StyleReport = (Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
                         End If
-                        If (AtSst * (180 / 3.14159265358979)) > -45 And (AtSst * (180 / 3.14159265358979)) < 0 Then
+                        If (AtSst * (180 / JP_Pi)) > -45 And (AtSst * (180 / JP_Pi)) < 0 Then
                             StyleReport = (Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
                         End If
-                        If (AtSst * (180 / 3.14159265358979)) < -45 Then
+                        If (AtSst * (180 / JP_Pi)) < -45 Then
                             StyleReport = (1.0 / Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
                         End If
                     End If
                     If Gisement > 180 And Gisement < 360 Then ' Modifié le 11/03/2020
-                        If (AtSst * (180 / 3.14159265358979)) > 45 Then
+                        If (AtSst * (180 / JP_Pi)) > 45 Then
                             StyleReport = -(1.0 / Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
                         End If
-                        If (AtSst * (180 / 3.14159265358979)) < 45 And (AtSst * (180 / 3.14159265358979)) >= 0 Then
+                        If (AtSst * (180 / JP_Pi)) < 45 And (AtSst * (180 / JP_Pi)) >= 0 Then
                             StyleReport = (Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
                         End If
-                        If (AtSst * (180 / 3.14159265358979)) > -45 And (AtSst * (180 / 3.14159265358979)) < 0 Then
+                        If (AtSst * (180 / JP_Pi)) > -45 And (AtSst * (180 / JP_Pi)) < 0 Then
                             StyleReport = (Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
                         End If
-                        If (AtSst * (180 / 3.14159265358979)) < -45 Then
+                        If (AtSst * (180 / JP_Pi)) < -45 Then
                             StyleReport = -(1.0 / Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
                         End If
                     End If
@@ -397,7 +397,7 @@ Partial Public Class frmParamCadran
                 LgCor = Longitude
                 ' LgCor keeps the signed radians. lgCorrection is the size in degrees that the
                 ' hour, minute and second split uses.
-                lgCorrection = Math.Abs(Longitude * (180.0 / 3.14159265358979))
+                lgCorrection = Math.Abs(Longitude * (180.0 / JP_Pi))
                 If flagGreenwich Then
                     txtCorlong.BackColor = System.Drawing.Color.Blue
                     txtCorlong.ForeColor = System.Drawing.Color.Yellow
@@ -454,7 +454,7 @@ Partial Public Class frmParamCadran
                 TestTempsVraitpsEntier = Int(TestTempsVraitps)
                 TempsRésultatHeure = ((TestTempsVraitps - TestTempsVraitpsEntier) * 300.0)
                 EpsiGrw = TempsRésultatHeure * 15
-                EpsiGrw = EpsiGrw / 3600.0 * (3.14159265358979 / 180)
+                EpsiGrw = EpsiGrw / 3600.0 * (JP_Pi / 180)
 
                 lblObliquité.Text = Obliquité
 
@@ -473,7 +473,7 @@ Partial Public Class frmParamCadran
                     cmdHlégale.Text = "Calculer l'heure en Temps Universel"
                     ' Both conditions hold only at zero longitude, so with the Greenwich option
                     ' the local mean time wording appears only there.
-                    If Abs(Longitude) <= 10.0 * 3.14159265358979 / 180.0 And Abs(Longitude) = 0 Then
+                    If Abs(Longitude) <= 10.0 * JP_Pi / 180.0 And Abs(Longitude) = 0 Then
                         gbHeuresMoyenne.Text = "Calcul des heures moyennes locales."
                         cmdHlégale.Text = "Calculer l'heure moyenne locale"
                     End If
@@ -493,15 +493,15 @@ Partial Public Class frmParamCadran
                     ' Without the Greenwich option, a nonzero longitude up to 10° gives Universal
                     ' Time wording, and zero or more than 10° gives local mean time. The controls
                     ' are enabled in both branches.
-                    If Abs(Longitude) <= 10.0 * 3.14159265358979 / 180.0 And Not Abs(Longitude) = 0 Then
+                    If Abs(Longitude) <= 10.0 * JP_Pi / 180.0 And Not Abs(Longitude) = 0 Then
                         gbHeuresMoyenne.Text = "Calcul des heures en Temps Universel."
                         cmdHlégale.Text = "Calculer l'heure en Temps Universel"
                     End If
-                    If Abs(Longitude) <= 10.0 * 3.14159265358979 / 180.0 And Abs(Longitude) = 0 Then
+                    If Abs(Longitude) <= 10.0 * JP_Pi / 180.0 And Abs(Longitude) = 0 Then
                         gbHeuresMoyenne.Text = "Calcul des heures moyennes locales."
                         cmdHlégale.Text = "Calculer l'heure moyenne locale"
                     End If
-                    If Abs(Longitude) > 10.0 * 3.14159265358979 / 180.0 Then
+                    If Abs(Longitude) > 10.0 * JP_Pi / 180.0 Then
                         gbHeuresMoyenne.Text = "Calcul des heures moyennes locales."
                         cmdHlégale.Text = "Calculer l'heure moyenne locale"
                     End If

@@ -21,7 +21,7 @@ Partial Public Class frmParamCadran
         RLatitude = RécupLat
         RTangLatitude = Math.Tan(RLatitude)
         ' The sweep starts here and ends at the negation of this value.
-        RDeclinaison = -Epsilon * 0.01570796326794895
+        RDeclinaison = -Epsilon * JP_GR
         RBasesNS = -AtSst
         RAzimuthIE = 360 - RécupPosStyle
         Origine = 0
@@ -43,7 +43,7 @@ Partial Public Class frmParamCadran
                     ' Step 188 is pinned to the mirror of the start value, whatever RDeclinaison +
                     ' 47 × DegRad gives.
                     If H = 188 Then
-                        RHeureTemporaire = Epsilon * 0.01570796326794895
+                        RHeureTemporaire = Epsilon * JP_GR
                     End If
 
                     ' Math.Acos below needs this within −1..1; outside that range it returns NaN.
@@ -210,7 +210,7 @@ Partial Public Class frmParamCadran
                     RHeureTemporaire = RDeclinaison + JP_DDR / 4 * H
 
                     If H = 188 Then
-                        RHeureTemporaire = Epsilon * 0.01570796326794895
+                        RHeureTemporaire = Epsilon * JP_GR
                     End If
 
                     CosAnho = RTangLatitude * Math.Tan(RHeureTemporaire)
@@ -346,7 +346,7 @@ Partial Public Class frmParamCadran
 
         RLatitude = RécupLat
         RTangLatitude = Math.Tan(RLatitude)
-        RDeclinaison = -Epsilon * 0.01570796326794895
+        RDeclinaison = -Epsilon * JP_GR
         RBasesNS = -AtSst
         RAzimuthIE = 360 - RécupPosStyle
 
@@ -363,7 +363,7 @@ Partial Public Class frmParamCadran
                 RHeureBabylonique = RDeclinaison + JP_DDR / 4 * H
 
                 If H = 188 Then
-                    RHeureBabylonique = Epsilon * 0.01570796326794895
+                    RHeureBabylonique = Epsilon * JP_GR
                 End If
 
                 CosAnho = RTangLatitude * Math.Tan(RHeureBabylonique)
@@ -616,7 +616,7 @@ Partial Public Class frmParamCadran
 
         RLatitude = RécupLat
         RTangLatitude = Math.Tan(RLatitude)
-        RDeclinaison = -Epsilon * 0.01570796326794895
+        RDeclinaison = -Epsilon * JP_GR
         RAzimuthIE = 360 - RécupPosStyle
         Origine = 0
 
@@ -631,7 +631,7 @@ Partial Public Class frmParamCadran
                 RHeureBabylonique = RDeclinaison + JP_DDR / 4 * H
 
                 If H = 188 Then
-                    RHeureBabylonique = Epsilon * 0.01570796326794895
+                    RHeureBabylonique = Epsilon * JP_GR
                 End If
 
                 CosAnho = RTangLatitude * Math.Tan(RHeureBabylonique)

@@ -23,7 +23,7 @@ Partial Public Class frmParamCadran
 
         ' The sweep starts at −Epsilon × π/200 rad, and the last layer is forced to +Epsilon ×
         ' π/200.
-        EpsiloND = -Epsilon * 0.01570796326794895 'épsilon en radians
+        EpsiloND = -Epsilon * JP_GR 'épsilon en radians
 
         ' POSNH mirrors the style position, so 30 gives 330. It is converted with π/180 before
         ' being compared with Gisement.
@@ -31,7 +31,7 @@ Partial Public Class frmParamCadran
 
         '-------------------------------------------
         'POINT DE DEPART DE NumHeure EST LE MIDI !!!
-        Origine = 3.14159265358979 'le midi est pris comme référence
+        Origine = JP_Pi 'le midi est pris comme référence
         '-------------------------------------------
         HBabylo = New NEWBabyloniques(25, 2) {}
 
@@ -46,21 +46,21 @@ Partial Public Class frmParamCadran
                 ' Layer n lies n × 0.25° (π/720 rad) above EpsiloND, so layer 100 is EpsiloND +
                 ' 25°.
                 EpsiloN = EpsiloND + 0.0043633231299858195 * ncouche
-                If ncouche = 188 Then EpsiloN = Epsilon * 0.01570796326794895  'POUR FORCER A 23,44 LE 189 ème PARALLELE CAR LE PAS ENTRAINE PARFOIS LE 23,26 !!!!
+                If ncouche = 188 Then EpsiloN = Epsilon * JP_GR  'POUR FORCER A 23,44 LE 189 ème PARALLELE CAR LE PAS ENTRAINE PARFOIS LE 23,26 !!!!
                 ' If the absolute value of TanLat times tan(EpsiloN) exceeds 1, Acos returns NaN.
                 ' Every comparison against NaN is false, so that layer neither starts, ends nor
                 ' rejects a line, and Trace keeps its value.
                 CosAnho = TanLat * Tan(EpsiloN)
 
                 'Calcul de l'azimut des heures équaux NORMAL HEMISPHERE SUD HH
-                Azh = ACos(CosAnho) * 57.29577951308238
-                Azb = 360 - ACos(CosAnho) * 57.29577951308238
+                Azh = ACos(CosAnho) * JP_RDD
+                Azb = 360 - ACos(CosAnho) * JP_RDD
                 ' Each hour line lies INCRÉMHH × NumHeure degrees past Azh. For example, Azh = 80°
                 ' and NumHeure = 3 give 125°, or 2.18 rad.
                 INCRÉMHH = 15
-                NhoAABImax = CInt(Fix((LGmaxRad - LGminRad) * 57.29577951308238 / INCRÉMHH))
+                NhoAABImax = CInt(Fix((LGmaxRad - LGminRad) * JP_RDD / INCRÉMHH))
                 'Calcul des heures équaux en latitude
-                NHoARAD = Azh * 0.017453292519943278 + INCRÉMHH * NumHeure * 0.017453292519943278
+                NHoARAD = Azh * JP_DDR + INCRÉMHH * NumHeure * JP_DDR
 
                 '***cotangente de l'angle horaire pour NHo
                 CotAnho = 1 / Tan(NHoARAD)
@@ -74,24 +74,24 @@ Partial Public Class frmParamCadran
                 ' a sign that depends on rounding. The 0.0003 rad nudge makes Atab positive, so
                 ' the Atab >= 0 test below sets Origine to 180°. The test is exact equality, so
                 ' only a value equal to the literal takes this path.
-                If NHoARAD = 3.14159265358979 Then
+                If NHoARAD = JP_Pi Then
                     Atab = Atab + 0.0003
-                    Origine = 3.14159265358979 ' 180°
+                    Origine = JP_Pi ' 180°
                 End If
 
 
                 ' Atan returns only −π/2 to π/2, so Origine (π or 2π here) puts Gisement in the
                 ' right half-turn. For example, Atab = −0.3 past 180° gives Gisement = 2π − 0.3 ≈
                 ' 5.98.
-                If NHoARAD < 3.14159265358979 And Atab < 0 Then
-                    Origine = 3.14159265358979 ' 180°
+                If NHoARAD < JP_Pi And Atab < 0 Then
+                    Origine = JP_Pi ' 180°
                 End If
 
-                If NHoARAD > 3.14159265358979 And Atab < 0 Then
-                    Origine = 6.28318530717958 '360°
+                If NHoARAD > JP_Pi And Atab < 0 Then
+                    Origine = jp_360 '360°
                 End If
                 If Atab >= 0 Then
-                    Origine = 3.14159265358979 ' 180°
+                    Origine = JP_Pi ' 180°
                 End If
 
 
@@ -101,12 +101,12 @@ Partial Public Class frmParamCadran
                 ' positive Atab becomes Atab − π, then π is added back up to 180°, and again at
                 ' exactly 180°. For example, Atab = 0.5 ends as 0.5 before 180° and as 0.5 − π
                 ' after it.
-                If Atab > 0 Then Atab = -(3.14159265358979 - Atab)
-                If NHoARAD <= 3.14159265358979 And Atab < 0 Then
-                    Atab = Atab + 3.14159265358979
+                If Atab > 0 Then Atab = -(JP_Pi - Atab)
+                If NHoARAD <= JP_Pi And Atab < 0 Then
+                    Atab = Atab + JP_Pi
                 End If
-                If NHoARAD = 3.14159265358979 Then
-                    Atab = Atab + 3.14159265358979
+                If NHoARAD = JP_Pi Then
+                    Atab = Atab + JP_Pi
                 End If
 
                 'L ARETE
@@ -122,7 +122,7 @@ Partial Public Class frmParamCadran
                 B6 = Abs(System.Math.Atan(R1 / Sps))
                 ' Atan after Abs gives only 0 to π/2. When POSNH and Gisement are 90° or more
                 ' apart, the obtuse angle π − B6 is used instead.
-                If Abs(POSNH * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then B6 = 3.14159265358979 - B6
+                If Abs(POSNH * JP_DDR - Gisement) >= JP_90 Then B6 = JP_Pi - B6
                 B5 = B6 - EpsiloN 'angle à i
                 ' R2 is the radius along Gisement, and a start with R2 below zero is rejected
                 ' further down.
@@ -256,7 +256,7 @@ Partial Public Class frmParamCadran
 
         TanLat = Tan(RécupLatARAD)
 
-        EpsiloND = -Epsilon * 0.01570796326794895 'épsilon en radians
+        EpsiloND = -Epsilon * JP_GR 'épsilon en radians
 
         POSNH = 360.0# - RécupPosStyle 'Position du style
 
@@ -268,13 +268,13 @@ Partial Public Class frmParamCadran
         Dim INCRÉMHH As Double = 15
 
         '***CONVERSION EN RADIAN DES PLAGES HORAIRES POUR UN STYLE EQUATORIAL***
-        debP1 = ((Int((Plage1PremHeure - Int(Plage1PremHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage1PremHeure / 15) * 15) * 0.017453292519943278
+        debP1 = ((Int((Plage1PremHeure - Int(Plage1PremHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage1PremHeure / 15) * 15) * JP_DDR
         ' These conversions split the value into whole 15° blocks and a remainder, floor the
         ' remainder to 0.25°, and then add one more 0.25° step before converting with π/180. For
         ' example, 97.3 gives 90 + 7.5 = 97.5°, and an exact 90 gives 90.25°.
-        finP1 = ((Int((Plage1DerHeure - Int(Plage1DerHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage1DerHeure / 15) * 15) * 0.017453292519943278
-        debP2 = ((Int((Plage2PremHeure - Int(Plage2PremHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage2PremHeure / 15) * 15) * 0.017453292519943278
-        finP2 = ((Int((Plage2DerHeure - Int(Plage2DerHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage2DerHeure / 15) * 15) * 0.017453292519943278
+        finP1 = ((Int((Plage1DerHeure - Int(Plage1DerHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage1DerHeure / 15) * 15) * JP_DDR
+        debP2 = ((Int((Plage2PremHeure - Int(Plage2PremHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage2PremHeure / 15) * 15) * JP_DDR
+        finP2 = ((Int((Plage2DerHeure - Int(Plage2DerHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage2DerHeure / 15) * 15) * JP_DDR
 
 
         HBabylo = New NEWBabyloniques(25, 2) {}
@@ -287,14 +287,14 @@ Partial Public Class frmParamCadran
             For ncouche = 0 To 188 'parcourt des cercles de déclinaison de l'écliptique
 
                 EpsiloN = EpsiloND + 0.0043633231299858195 * ncouche
-                If ncouche = 188 Then EpsiloN = Epsilon * 0.01570796326794895  'POUR FORCER A 23,44 LE 189 ème PARALLELE CAR LE PAS ENTRAINE PARFOIS LE 23,26 !!!!
+                If ncouche = 188 Then EpsiloN = Epsilon * JP_GR  'POUR FORCER A 23,44 LE 189 ème PARALLELE CAR LE PAS ENTRAINE PARFOIS LE 23,26 !!!!
                 CosAnho = TanLat * Tan(EpsiloN)
 
                 'Calcul de l'azimut des heures équaux NORMAL HEMISPHERE SUD HH
-                Azh = ACos(CosAnho) * 57.29577951308238
-                Azb = 360 - ACos(CosAnho) * 57.29577951308238
+                Azh = ACos(CosAnho) * JP_RDD
+                Azb = 360 - ACos(CosAnho) * JP_RDD
                 'Calcul des heures équaux en latitude
-                Nho = Azh * 0.017453292519943278 + INCRÉMHH * NumHeure * 0.017453292519943278
+                Nho = Azh * JP_DDR + INCRÉMHH * NumHeure * JP_DDR
 
                 '***cotangente de l'angle horaire pour NHo
                 CotAnho = 1 / Tan(Nho)
@@ -313,24 +313,24 @@ Partial Public Class frmParamCadran
                     Origine = 0
                 End If
                 If Atab < 0 Then
-                    Origine = 3.14159265358979 ' 180
+                    Origine = JP_Pi ' 180
                 End If
-                If Nho > 3.14159265358979 And Atab > 0 Then
-                    Origine = 3.14159265358979 ' 180
+                If Nho > JP_Pi And Atab > 0 Then
+                    Origine = JP_Pi ' 180
                 End If
-                If Nho > 3.14159265358979 And Atab < 0 Then
-                    Origine = 6.28318530717958 '360
+                If Nho > JP_Pi And Atab < 0 Then
+                    Origine = jp_360 '360
                 End If
                 Gisement = Origine + Atab 'AZIMUT EQUATORIAL
 
                 ' A negative Atab before 180° and a positive Atab after it are shifted by π, and
                 ' an Atab of exactly zero is left unchanged. For example, −0.3 before 180° becomes
                 ' 2.84.
-                If Nho < 3.14159265358979 And Atab < 0 Then
-                    Atab = Atab + 3.14159265358979
+                If Nho < JP_Pi And Atab < 0 Then
+                    Atab = Atab + JP_Pi
                 End If
-                If Nho > 3.14159265358979 And Atab > 0 Then
-                    Atab = Atab + 3.14159265358979
+                If Nho > JP_Pi And Atab > 0 Then
+                    Atab = Atab + JP_Pi
                 End If
 
                 LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
@@ -343,8 +343,8 @@ Partial Public Class frmParamCadran
                 R1 = Abs(System.Math.Atan(RJ / Sps))
                 ' Unlike the single-range west variant, a separation of 270° or more counts as
                 ' acute here, so directions lying across the 0/360° wrap keep the Atan value.
-                If Abs(Gisement - POSNH * 0.017453292519943278) < 4.712388980384685 Then
-                    If Abs(POSNH * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then R1 = 3.14159265358979 - R1
+                If Abs(Gisement - POSNH * JP_DDR) < jp_270 Then
+                    If Abs(POSNH * JP_DDR - Gisement) >= JP_90 Then R1 = JP_Pi - R1
                 End If
                 B5 = R1 - EpsiloN 'angle à i
                 R2 = RJ * Tan(B5) + Sps 'distance
@@ -470,7 +470,7 @@ Partial Public Class frmParamCadran
 
         TanLat = Tan(RécupLatARAD)
 
-        EpsiloND = -Epsilon * 0.01570796326794895 'épsilon en radians
+        EpsiloND = -Epsilon * JP_GR 'épsilon en radians
 
         POSNH = 360.0# - RécupPosStyle 'Position du style
 
@@ -483,12 +483,12 @@ Partial Public Class frmParamCadran
 
 
         '***CONVERSION EN RADIAN DES PLAGES HORAIRES POUR UN STYLE EQUATORIAL***
-        Dim POSDÉBP1 As Double = ((Int((Plage1PremHeure - Int(Plage1PremHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage1PremHeure / 15) * 15) * 0.017453292519943278
+        Dim POSDÉBP1 As Double = ((Int((Plage1PremHeure - Int(Plage1PremHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage1PremHeure / 15) * 15) * JP_DDR
         ' This is the same conversion as in the east variant, so 97.3 becomes 97.5° and 90 becomes
         ' 90.25° before converting to radians.
-        Dim POSfinP1 As Double = ((Int((Plage1DerHeure - Int(Plage1DerHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage1DerHeure / 15) * 15) * 0.017453292519943278
-        Dim POSDÉBP2 As Double = ((Int((Plage2PremHeure - Int(Plage2PremHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage2PremHeure / 15) * 15) * 0.017453292519943278
-        Dim POSfinP2 As Double = ((Int((Plage2DerHeure - Int(Plage2DerHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage2DerHeure / 15) * 15) * 0.017453292519943278
+        Dim POSfinP1 As Double = ((Int((Plage1DerHeure - Int(Plage1DerHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage1DerHeure / 15) * 15) * JP_DDR
+        Dim POSDÉBP2 As Double = ((Int((Plage2PremHeure - Int(Plage2PremHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage2PremHeure / 15) * 15) * JP_DDR
+        Dim POSfinP2 As Double = ((Int((Plage2DerHeure - Int(Plage2DerHeure / 15) * 15) * 4) + 1) * 0.25 + Int(Plage2DerHeure / 15) * 15) * JP_DDR
 
 
         HBabylo = New NEWBabyloniques(25, 2) {}
@@ -501,14 +501,14 @@ Partial Public Class frmParamCadran
             For ncouche = 0 To 188 'parcourt des cercles de déclinaison de l'écliptique
 
                 EpsiloN = EpsiloND + 0.0043633231299858195 * ncouche
-                If ncouche = 188 Then EpsiloN = Epsilon * 0.01570796326794895  'POUR FORCER A 23,44 LE 189 ème PARALLELE CAR LE PAS ENTRAINE PARFOIS LE 23,26 !!!!
+                If ncouche = 188 Then EpsiloN = Epsilon * JP_GR  'POUR FORCER A 23,44 LE 189 ème PARALLELE CAR LE PAS ENTRAINE PARFOIS LE 23,26 !!!!
                 CosAnho = TanLat * Tan(EpsiloN)
 
                 'Calcul de l'azimut des heures équaux NORMAL HEMISPHERE SUD HH
-                Azh = ACos(CosAnho) * 57.29577951308238
-                Azb = 360 - ACos(CosAnho) * 57.29577951308238
+                Azh = ACos(CosAnho) * JP_RDD
+                Azb = 360 - ACos(CosAnho) * JP_RDD
                 'Calcul des heures équaux en latitude
-                Nho = Azh * 0.017453292519943278 + INCRÉMHH * NumHeure * 0.017453292519943278
+                Nho = Azh * JP_DDR + INCRÉMHH * NumHeure * JP_DDR
 
                 '***cotangente de l'angle horaire pour NHo
                 CotAnho = 1 / Tan(Nho)
@@ -522,55 +522,55 @@ Partial Public Class frmParamCadran
                 ' Nho below 180° and Nho from 180° on are handled in separate blocks. In this
                 ' block an Atab of exactly zero sets no Origine, so the value left over from the
                 ' previous layer is used.
-                If Nho < 3.14159265358979 Then
+                If Nho < JP_Pi Then
                     If Atab > 0 Then
                         Origine = 0
                     End If
 
                     If Atab < 0 Then
-                        Origine = 3.14159265358979 'on prend le haut
+                        Origine = JP_Pi 'on prend le haut
                     End If
 
-                    If Nho > 3.14159265358979 And Atab > 0 Then
-                        Origine = 3.14159265358979
+                    If Nho > JP_Pi And Atab > 0 Then
+                        Origine = JP_Pi
                     End If
 
                     Gisement = Origine + Atab 'AZIMUT EQUATORIAL DE L'HEURE COMPTEE CLASSIQUEMENT DE 0 à 182°
 
                     If Atab < 0 Then
-                        Atab = Atab + 3.14159265358979
+                        Atab = Atab + JP_Pi
                     End If
 
-                    If Nho > 3.14159265358979 And Atab > 0 And Atab < 1.570796326794895 Then
-                        Atab = Atab + 3.14159265358979
+                    If Nho > JP_Pi And Atab > 0 And Atab < JP_90 Then
+                        Atab = Atab + JP_Pi
                     End If
 
                     LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
                 End If
 
-                If Nho >= 3.14159265358979 Then 'DÉCLENCHEMENT __/ d'un 180 HHP ou S'
-                    If Nho = 3.14159265358979 Then
+                If Nho >= JP_Pi Then 'DÉCLENCHEMENT __/ d'un 180 HHP ou S'
+                    If Nho = JP_Pi Then
                         Atab = Atab + 0.0003
-                        Origine = 3.14159265358979
+                        Origine = JP_Pi
                     End If
-                    If Nho < 3.14159265358979 And Atab < 0 Then
-                        Origine = 3.14159265358979 ' ajout 180° à la valeur HHS
+                    If Nho < JP_Pi And Atab < 0 Then
+                        Origine = JP_Pi ' ajout 180° à la valeur HHS
                     End If
-                    If Nho > 3.14159265358979 And Atab < 0 Then
-                        Origine = 6.28318530717958 'ajout 360° à la valeur HHS
+                    If Nho > JP_Pi And Atab < 0 Then
+                        Origine = jp_360 'ajout 360° à la valeur HHS
                     End If
                     If Atab >= 0 Then
-                        Origine = 3.14159265358979 ' 180
+                        Origine = JP_Pi ' 180
                     End If
                     Gisement = Origine + Atab 'AZIMUT EQUATORIAL DE L'HEURE COMPTEE CLASSIQUEMENT DE 0 à 180°
 
-                    If Atab > 0 Then Atab = -(3.14159265358979 - Atab)
-                    If Nho <= 3.14159265358979 And Atab < 0 Then
-                        Atab = Atab + 3.14159265358979
+                    If Atab > 0 Then Atab = -(JP_Pi - Atab)
+                    If Nho <= JP_Pi And Atab < 0 Then
+                        Atab = Atab + JP_Pi
                     End If
 
-                    If Nho = 3.14159265358979 Then
-                        Atab = Atab + 3.14159265358979
+                    If Nho = JP_Pi Then
+                        Atab = Atab + JP_Pi
                     End If
 
                     LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
@@ -586,13 +586,13 @@ Partial Public Class frmParamCadran
                 ' Below 180° the flip uses the same 90° to 270° window as the east variant. Above
                 ' 180° any separation of 90° or more flips. When Nho equals the 180° literal
                 ' exactly, no flip is applied.
-                If Nho < 3.14159265358979 Then
-                    If Abs(Gisement - POSNH * 0.017453292519943278) < 4.712388980384685 Then
-                        If Abs(POSNH * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then R1 = 3.14159265358979 - R1
+                If Nho < JP_Pi Then
+                    If Abs(Gisement - POSNH * JP_DDR) < jp_270 Then
+                        If Abs(POSNH * JP_DDR - Gisement) >= JP_90 Then R1 = JP_Pi - R1
                     End If
                 End If
-                If Nho > 3.14159265358979 Then
-                    If Abs(POSNH * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then R1 = 3.14159265358979 - R1
+                If Nho > JP_Pi Then
+                    If Abs(POSNH * JP_DDR - Gisement) >= JP_90 Then R1 = JP_Pi - R1
                 End If
                 B5 = R1 - EpsiloN 'angle à i
                 R2 = RJ * Tan(B5) + Sps 'distance
@@ -712,7 +712,7 @@ Partial Public Class frmParamCadran
 
         TanLat = Tan(RécupLatARAD)
 
-        EpsiloND = -Epsilon * 0.01570796326794895 'épsilon en radians
+        EpsiloND = -Epsilon * JP_GR 'épsilon en radians
 
         ' The sign of AtSst is reversed here, so Deltaataab is measured from −AtSst, unlike in the
         ' other variants.
@@ -736,19 +736,19 @@ Partial Public Class frmParamCadran
             For ncouche = 0 To 188 'parcourt des cercles de déclinaison de l'écliptique
 
                 EpsiloN = EpsiloND + 0.0043633231299858195 * ncouche
-                If ncouche = 188 Then EpsiloN = Epsilon * 0.01570796326794895  'POUR FORCER A 23,44 LE 189 ème PARALLELE CAR LE PAS ENTRAINE PARFOIS LE 23,26 !!!!
+                If ncouche = 188 Then EpsiloN = Epsilon * JP_GR  'POUR FORCER A 23,44 LE 189 ème PARALLELE CAR LE PAS ENTRAINE PARFOIS LE 23,26 !!!!
                 CosAnho = TanLat * Tan(EpsiloN)
 
                 'Calcul de l'azimut des heures équaux NORMAL HEMISPHERE SUD HH
-                Azh = ACos(CosAnho) * 57.29577951308238
-                Azb = 360 - ACos(CosAnho) * 57.29577951308238
+                Azh = ACos(CosAnho) * JP_RDD
+                Azb = 360 - ACos(CosAnho) * JP_RDD
                 ' This counts whole 15° steps between Azh and Azb = 360 − Azh, truncated. For
                 ' example, Azh = 100° gives Fix(160 / 15) = 10. Only the value from the last layer
                 ' evaluated, for NumHeure 24, survives for the final pass. If Azh exceeds 180° the
                 ' count is negative and that pass does nothing.
                 Nhoo = CInt(Fix((Azb - Azh) / INCRÉMHH))
                 'Calcul des heures équaux en latitude
-                Nho = Azh * 0.017453292519943278 + INCRÉMHH * NumHeure * 0.017453292519943278
+                Nho = Azh * JP_DDR + INCRÉMHH * NumHeure * JP_DDR
 
                 '***cotangente de l'angle horaire pour NHo
                 CotAnho = 1 / Tan(Nho)
@@ -764,23 +764,23 @@ Partial Public Class frmParamCadran
                     Origine = 0
                 End If
                 If Atab < 0 Then
-                    Origine = 3.14159265358979 ' 180
+                    Origine = JP_Pi ' 180
                 End If
-                If Nho > 3.14159265358979 And Atab > 0 Then
-                    Origine = 3.14159265358979
+                If Nho > JP_Pi And Atab > 0 Then
+                    Origine = JP_Pi
                 End If
-                If Nho > 3.14159265358979 And Atab < 0 Then
-                    Origine = 6.28318530717958
+                If Nho > JP_Pi And Atab < 0 Then
+                    Origine = jp_360
                 End If
 
                 Gisement = Origine + Atab 'AZIMUT EQUATORIAL DE L'HEURE COMPTEE CLASSIQUEMENT DE 0 à 180°
 
-                If Nho < 3.14159265358979 And Atab < 0 Then
-                    Atab = Atab + 3.14159265358979
+                If Nho < JP_Pi And Atab < 0 Then
+                    Atab = Atab + JP_Pi
                 End If
 
-                If Nho > 3.14159265358979 And Atab > 0 Then
-                    Atab = Atab + 3.14159265358979
+                If Nho > JP_Pi And Atab > 0 Then
+                    Atab = Atab + JP_Pi
                 End If
 
                 LimiteHorizon = Abs(DeltaHorizon / Cos(Atab))
@@ -791,8 +791,8 @@ Partial Public Class frmParamCadran
                 Sps = Sst * Cos(Deltaataab)
                 RJ = System.Math.Sqrt(System.Math.Pow(Abs(Sp), 2) + System.Math.Pow(Sd, 2))
                 R1 = Abs(System.Math.Atan(RJ / Sps))
-                If Abs(Gisement - POSNH * 0.017453292519943278) < 4.712388980384685 Then
-                    If Abs(POSNH * 0.017453292519943278 - Gisement) >= 1.570796326794895 Then R1 = 3.14159265358979 - R1
+                If Abs(Gisement - POSNH * JP_DDR) < jp_270 Then
+                    If Abs(POSNH * JP_DDR - Gisement) >= JP_90 Then R1 = JP_Pi - R1
                 End If
                 B5 = R1 - EpsiloN 'angle à i
                 R2 = RJ * Tan(B5) + Sps 'distance

@@ -8,7 +8,7 @@ Partial Public Class frmParamCadran
     ''' </summary>
     Private Sub HeuresItaliquesHEMISUD()
 
-        Const PI As Double = 3.14159265358979
+        Const PI As Double = JP_Pi
         Dim TanDec As Double = Math.Tan(RécupLat)
         Dim DeltaInf As Double = -Epsilon * (PI / 200)
         Dim AtDeclinaison As Double
@@ -375,7 +375,7 @@ Partial Public Class frmParamCadran
     ''' </summary>
     Private Sub HeuresItaliquesHEMISUDEST()
 
-        Const PI As Double = 3.14159265358979
+        Const PI As Double = JP_Pi
         Dim TanDec As Double = Math.Tan(RécupLat)
         Dim DeltaInf As Double = -Epsilon * (PI / 200)
         Dim AtDeclinaison As Double
@@ -551,7 +551,7 @@ Partial Public Class frmParamCadran
     ''' </summary>
     Private Sub HeuresItaliquesHEMISUDOUEST()
 
-        Const PI As Double = 3.14159265358979
+        Const PI As Double = JP_Pi
         Dim TanDec As Double = Math.Tan(RécupLat)
         Dim DeltaInf As Double = -Epsilon * (PI / 200)
         Dim AtDeclinaison As Double

@@ -69,7 +69,7 @@ Partial Public Class frmParamCadran
             Angle = HeureXY(i).P
             HeureXY(i).x1 = St6 * Math.Sin(Angle)
             HeureXY(i).y1 = St6 * Math.Cos(Angle)
-            If Math.Abs(Latitude) > JP_JUIN * 0.01570796326794895 Then
+            If Math.Abs(Latitude) > JP_JUIN * JP_GR Then
                 ' A zero LMax is replaced by a default length set by OmbreCoef: 2.5, 3 or 4 times
                 ' St for values 3, 4 or 5. Any other value leaves it at 0.
                 If HeureXY(i).LMax = 0 Then
@@ -88,7 +88,7 @@ Partial Public Class frmParamCadran
 
         'Limitation de la longueur de l'indicateur horaire en fonction
         '  du rayon du cadran
-        If Math.Abs(Latitude) > Math.Abs(JP_JUIN * 0.01570796326794895) Then
+        If Math.Abs(Latitude) > Math.Abs(JP_JUIN * JP_GR) Then
             For i = 0 To upHeureXY
                 Angle = HeureXY(i).P
                 ' The end of an hour line that passes ySd is pulled back to ySd. x2 is scaled by

@@ -114,14 +114,14 @@ Partial Public Class frmParamCadran
             DCMéri(t).R = thep
             ' Angles up to π (sin ≥ 0) put the label 3 uBaCx to the right at the point's height.
             ' Larger angles put it 22 uBaCx to the left and 6 higher.
-            If Angle <= 3.14159265358979 Then
+            If Angle <= JP_Pi Then
                 DCMéri(t).Xe = DCMéri(t).X + uBaCx * 3
                 DCMéri(t).Ye = CType(ra * Math.Cos(Angle), Single)
                 ' A zero radius would leave the label at the origin, so its height is taken from
                 ' St instead.
                 If ra = 0 Then DCMéri(t).Ye = CType(St * 10, Single)
             End If
-            If Angle > 3.14159265358979 Then
+            If Angle > JP_Pi Then
                 DCMéri(t).Xe = DCMéri(t).X - uBaCx * 22
                 DCMéri(t).Ye = DCMéri(t).Y + uBaCx * 6
                 If ra = 0 Then DCMéri(t).Ye = CType(St * 10, Single)

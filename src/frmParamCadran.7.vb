@@ -44,7 +44,7 @@ Partial Public Class frmParamCadran
         'rad ... c'est juste pour trouver les limites de coucher et de lever du soleil
         'pour l'été (limite 2 plages).
 
-        DecliJuin = JP_JUIN * (3.14159265358979 / 200)
+        DecliJuin = JP_JUIN * (JP_Pi / 200)
         Dim txtDécliRad As Double
         'Les valeurs d'écran changent pour chaque mois
         txtDécliRad = Val(txtDécliDeg.Text) + Val(txtDécliMin.Text) / 60 + Val(txtDécliSec.Text) / 3600
@@ -54,7 +54,7 @@ Partial Public Class frmParamCadran
         'Ces valeurs sont importantes pour la construction de courbes loc. essentiellement.
 
         CosA = Math.Acos(Math.Sin(DecliJuin) / Math.Tan(Math.Abs(Latitude)))
-        CosA = CosA * (180 / 3.14159265358979)
+        CosA = CosA * (180 / JP_Pi)
 
         ' When the three fields add up to zero, the seconds are replaced by a tiny offset. An
         ' all-zero entry then never gives Lat = 0 or TanLat = 0.
@@ -63,15 +63,15 @@ Partial Public Class frmParamCadran
         Else
             Lat = Val(txtLatDeg.Text) + Val(txtLatMin.Text) / 60 + Val(txtLatSec.Text) / 3600
         End If
-        Lat = Lat * (3.14159265358979 / 180)
+        Lat = Lat * (JP_Pi / 180)
         TanLat = Math.Tan(Lat)
 
         Angle = Math.Atan(Math.Tan(Déclinaison) / SinLat)
         CosAnho = TanLat * Math.Tan(DecliJuin)
-        HeureLever = Math.Acos(CosAnho) * (180 / 3.14159265358979)
+        HeureLever = Math.Acos(CosAnho) * (180 / JP_Pi)
         ' Sunset mirrors sunrise about 180. Example: HeureLever = 110 gives HeureCoucher = 250.
-        HeureCoucher = 360 - (Math.Acos(CosAnho) * (180 / 3.14159265358979))
-        AlphaLevCouch = Math.Asin(Math.Sin(Lat + DecliJuin) - Math.Cos(Lat + DecliJuin) * TanLat) * (180 / 3.14159265358979)
+        HeureCoucher = 360 - (Math.Acos(CosAnho) * (180 / JP_Pi))
+        AlphaLevCouch = Math.Asin(Math.Sin(Lat + DecliJuin) - Math.Cos(Lat + DecliJuin) * TanLat) * (180 / JP_Pi)
 
         Limite2Plages = 180 - AlphaLevCouch + 0.5
 
@@ -172,10 +172,10 @@ Partial Public Class frmParamCadran
                     Dem = Angle + Math.Acos(Dem2)
                     Plage1PremHeure = HeureLever
 
-                    Plage1DerHeure = Dem * (180 / 3.14159265358979)
+                    Plage1DerHeure = Dem * (180 / JP_Pi)
                     ' The same as 360 + Dem1 in degrees. Dem1 is usually negative, so this lands
                     ' below 360. Example: Dem1 = -0.5 rad gives 360 - 28.65 = 331.35.
-                    Plage2PremHeure = 180 + (180 + (Dem1 * (180 / 3.14159265358979)))
+                    Plage2PremHeure = 180 + (180 + (Dem1 * (180 / JP_Pi)))
 
                     Plage2DerHeure = HeureCoucher
 
@@ -217,10 +217,10 @@ Partial Public Class frmParamCadran
                     ' morning dial ends at the wall's limit.
                     If Déclinaison >= 0 Then
                         DerniereHeure = HeureCoucher
-                        If flagSoir Then PremiereHeure = 180 + (180 + (Dem1 * (180 / 3.14159265358979)))
+                        If flagSoir Then PremiereHeure = 180 + (180 + (Dem1 * (180 / JP_Pi)))
                     ElseIf Déclinaison < 0 Then
                         PremiereHeure = HeureLever
-                        If flagMatin Then DerniereHeure = Dem * (180 / 3.14159265358979)
+                        If flagMatin Then DerniereHeure = Dem * (180 / JP_Pi)
                     End If
                 End If
 
@@ -240,12 +240,12 @@ Partial Public Class frmParamCadran
                 'Les heures limites et leurs codes ... 
                 If Déclinaison >= 0 Then
                     DerniereHeure = HeureCoucher
-                    PremiereHeure = (Angle + Math.Acos(Dem2)) * (180 / 3.14159265358979)
+                    PremiereHeure = (Angle + Math.Acos(Dem2)) * (180 / JP_Pi)
                 ElseIf Déclinaison < 0 Then
                     PremiereHeure = HeureLever
                     ' The end of the range is the wall's own limit, 360 + Dem1 in degrees, not
                     ' sunset.
-                    DerniereHeure = 360 + ((Angle - Math.Acos(Dem2)) * (180 / 3.14159265358979))
+                    DerniereHeure = 360 + ((Angle - Math.Acos(Dem2)) * (180 / JP_Pi))
                 End If
                 'voir Table De construction pour le sud mat ou soir ou toute la journee
 
@@ -271,8 +271,8 @@ Partial Public Class frmParamCadran
 
             ' The radian limits are taken here, from quarter-degree values still in degrees,
             ' before the scaling below multiplies them by 100.
-            LGminRad = LGmin * (3.14159265358979 / 180)
-            LGmaxRad = LGmax * (3.14159265358979 / 180)
+            LGminRad = LGmin * (JP_Pi / 180)
+            LGmaxRad = LGmax * (JP_Pi / 180)
 
             ' Example: 97.25 gives 9725/125 = 77.8, floored to 77, so 9625.
             LGmin = Int((LGmin * 100) / 125) * 125

@@ -437,17 +437,17 @@ Partial Public Class frmParamCadran
 
         ' Epsilon est en radian
         Dim qDeg As Double
-        qDeg = Epsilon * 57.29577951308238
+        qDeg = Epsilon * JP_RDD
 
         Dim qGrd As Double
         ' qGrd holds 90° minus the obliquity, in degrees, which is the polar circle latitude. For
         ' 2024 this is about 66.5638°, printed as 66° 33' 50''.
-        qGrd = (1.570796326794895 - Epsilon) * 57.29577951308238
+        qGrd = (JP_90 - Epsilon) * JP_RDD
 
-        ' 63.6619772367582 is 200/π, so from here on Epsilon is in grades, not radians as the note
+        ' JP_RG is 200/π, so from here on Epsilon is in grades, not radians as the note
         ' above says. For 0.409038 rad this gives about 26.040 gr. Everything below that reads
         ' Epsilon depends on this step coming first.
-        Epsilon = Epsilon * 63.6619772367582
+        Epsilon = Epsilon * JP_RG
 
         Tx1 = Int(qDeg)
         Tx2 = Int((qDeg - Val(Tx1)) * 60)

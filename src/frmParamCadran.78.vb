@@ -43,7 +43,7 @@ Partial Public Class frmParamCadran
             ' RL is converted from radians with 180/π. Latitudes up to 58° use fixed endpoints,
             ' higher ones scan each row. The two tests are complementary, so exactly one block
             ' runs unless RL is NaN.
-            If (RL * 57.29577951308238 <= 58) Then
+            If (RL * JP_RDD <= 58) Then
                 ' Rows 0 to 12 are the hour lines. Column 0 receives the results for the first
                 ' endpoint (x1, y1) and column 1 those for the second (x2, y2).
                 For p = 0 To 12
@@ -71,54 +71,54 @@ Partial Public Class frmParamCadran
                         HTempo(p, 0).HouV1 = "H"
                     End If
 
-                    If Gisem > QuadTurn And Gisem <= 1.570796326794895 Then
+                    If Gisem > QuadTurn And Gisem <= JP_90 Then
 
-                        Report = distCadran * Math.Tan(1.570796326794895 - Gisem)
+                        Report = distCadran * Math.Tan(JP_90 - Gisem)
                         HTempo(p, 0).HouV1 = "V"
                     End If
 
-                    If Gisem > 1.570796326794895 And Gisem <= QuadTurn1 Then
+                    If Gisem > JP_90 And Gisem <= QuadTurn1 Then
 
-                        Report = -(distCadran * Math.Tan(Gisem - 1.570796326794895))
+                        Report = -(distCadran * Math.Tan(Gisem - JP_90))
                         HTempo(p, 0).HouV1 = "V"
                     End If
 
 
-                    If Gisem > QuadTurn1 And Gisem <= 3.14159265358979 Then
+                    If Gisem > QuadTurn1 And Gisem <= JP_Pi Then
 
-                        Report = (distCadran * Math.Tan(3.14159265358979 - Gisem))
+                        Report = (distCadran * Math.Tan(JP_Pi - Gisem))
                         HTempo(p, 0).HouV1 = "H"
                     End If
 
 
-                    If Gisem > 3.14159265358979 And Gisem <= QuadTurn2 Then
+                    If Gisem > JP_Pi And Gisem <= QuadTurn2 Then
 
-                        Report = -(distCadran * Math.Tan(Gisem - 3.14159265358979))
+                        Report = -(distCadran * Math.Tan(Gisem - JP_Pi))
                         HTempo(p, 0).HouV1 = "H"
                     End If
 
 
-                    If Gisem > QuadTurn2 And Gisem <= 4.712388980384685 Then
+                    If Gisem > QuadTurn2 And Gisem <= jp_270 Then
 
-                        Report = -(distCadran * Math.Tan(4.712388980384685 - Gisem))
+                        Report = -(distCadran * Math.Tan(jp_270 - Gisem))
                         HTempo(p, 0).HouV1 = "V"
                     End If
 
-                    If Gisem > 4.712388980384685 And Gisem <= QuadTurn3 Then
+                    If Gisem > jp_270 And Gisem <= QuadTurn3 Then
 
-                        Report = (distCadran * Math.Tan(Gisem - 4.712388980384685))
+                        Report = (distCadran * Math.Tan(Gisem - jp_270))
                         HTempo(p, 0).HouV1 = "V"
                     End If
 
 
-                    If Gisem > QuadTurn3 And Gisem <= 6.28318530717958 Then
+                    If Gisem > QuadTurn3 And Gisem <= jp_360 Then
 
-                        Report = -(distCadran * Math.Tan(6.28318530717958 - Gisem))
+                        Report = -(distCadran * Math.Tan(jp_360 - Gisem))
                         HTempo(p, 0).HouV1 = "H"
                     End If
 
                     ' Report is not declared in this method. If Gisem lies below 0 or above
-                    ' 6.28318530717958, no branch assigns it, so the value from the previous point
+                    ' jp_360, no branch assigns it, so the value from the previous point
                     ' is written again and HouV1 keeps its earlier letter.
                     HTempo(p, 0).Report1 = Format(Report, "#0.0000")
 
@@ -126,8 +126,8 @@ Partial Public Class frmParamCadran
                         ' Degrees and minutes are both truncated, not rounded. Gisem = 1.0 gives
                         ' 57.2958°, so Tx1 = 57 and sc = Int(0.2958 * 60) = 17, shown as "57°17'".
                         ' Abs drops any sign.
-                        Tx1 = Int(Math.Abs(Gisem * 57.29577951308238))
-                        sc = Int(((Math.Abs(Gisem * 57.29577951308238)) - Val(Tx1)) * 60)
+                        Tx1 = Int(Math.Abs(Gisem * JP_RDD))
+                        sc = Int(((Math.Abs(Gisem * JP_RDD)) - Val(Tx1)) * 60)
                         ' The "00" format pads single-digit minutes, so 5 becomes "05".
                         Tx2 = Format(sc, "00")
 
@@ -137,7 +137,7 @@ Partial Public Class frmParamCadran
                     If flagOptDegSex = False Then
                         ' Multiplying by 200/π converts radians to grads (400 per turn), so Gisem
                         ' = 1.0 gives "63.66".
-                        HTempo(p, 0).Apos1 = Format(Gisem * 63.6619772367582, "#0.00")
+                        HTempo(p, 0).Apos1 = Format(Gisem * JP_RG, "#0.00")
                     End If
 
 
@@ -156,49 +156,49 @@ Partial Public Class frmParamCadran
                         HTempo(p, 1).HouV2 = "H"
                     End If
 
-                    If Gisem > QuadTurn And Gisem <= 1.570796326794895 Then
+                    If Gisem > QuadTurn And Gisem <= JP_90 Then
 
-                        Report = distCadran * Math.Tan(1.570796326794895 - Gisem)
+                        Report = distCadran * Math.Tan(JP_90 - Gisem)
                         HTempo(p, 1).HouV2 = "V"
                     End If
 
-                    If Gisem > 1.570796326794895 And Gisem <= QuadTurn1 Then
+                    If Gisem > JP_90 And Gisem <= QuadTurn1 Then
 
-                        Report = -(distCadran * Math.Tan(Gisem - 1.570796326794895))
+                        Report = -(distCadran * Math.Tan(Gisem - JP_90))
                         HTempo(p, 1).HouV2 = "V"
                     End If
 
 
-                    If Gisem > QuadTurn1 And Gisem <= 3.14159265358979 Then
+                    If Gisem > QuadTurn1 And Gisem <= JP_Pi Then
 
-                        Report = distCadran * Math.Tan(3.14159265358979 - Gisem)
+                        Report = distCadran * Math.Tan(JP_Pi - Gisem)
                         HTempo(p, 1).HouV2 = "H"
                     End If
 
 
-                    If Gisem > 3.14159265358979 And Gisem <= QuadTurn2 Then
+                    If Gisem > JP_Pi And Gisem <= QuadTurn2 Then
 
-                        Report = -(distCadran * Math.Tan(Gisem - 3.14159265358979))
+                        Report = -(distCadran * Math.Tan(Gisem - JP_Pi))
                         HTempo(p, 1).HouV2 = "H"
                     End If
 
 
-                    If Gisem > QuadTurn2 And Gisem <= 4.712388980384685 Then
+                    If Gisem > QuadTurn2 And Gisem <= jp_270 Then
 
-                        Report = -(distCadran * Math.Tan(4.712388980384685 - Gisem))
+                        Report = -(distCadran * Math.Tan(jp_270 - Gisem))
                         HTempo(p, 1).HouV2 = "V"
                     End If
 
-                    If Gisem > 4.712388980384685 And Gisem <= QuadTurn3 Then
+                    If Gisem > jp_270 And Gisem <= QuadTurn3 Then
 
-                        Report = (distCadran * Math.Tan(Gisem - 4.712388980384685))
+                        Report = (distCadran * Math.Tan(Gisem - jp_270))
                         HTempo(p, 1).HouV2 = "V"
                     End If
 
 
-                    If Gisem > QuadTurn3 And Gisem <= 6.28318530717958 Then
+                    If Gisem > QuadTurn3 And Gisem <= jp_360 Then
 
-                        Report = -(distCadran * Math.Tan(6.28318530717958 - Gisem))
+                        Report = -(distCadran * Math.Tan(jp_360 - Gisem))
                         HTempo(p, 1).HouV2 = "H"
                     End If
 
@@ -207,22 +207,22 @@ Partial Public Class frmParamCadran
                     If flagOptDegSex = True Then
 
 
-                        Tx1 = Int(Math.Abs(Gisem * 57.29577951308238))
-                        sc = Int(((Math.Abs(Gisem * 57.29577951308238)) - Val(Tx1)) * 60)
+                        Tx1 = Int(Math.Abs(Gisem * JP_RDD))
+                        sc = Int(((Math.Abs(Gisem * JP_RDD)) - Val(Tx1)) * 60)
                         Tx2 = Format(sc, "00")
 
                         HTempo(p, 1).Apos2 = Tx1 & "°" & Tx2 & "'"
                     End If
 
                     If flagOptDegSex = False Then
-                        HTempo(p, 1).Apos2 = Format(Gisem * 63.6619772367582, "#0.00")
+                        HTempo(p, 1).Apos2 = Format(Gisem * JP_RG, "#0.00")
                     End If
                 Next
             End If
 
             '-------------------------------------------------------------------------------
 
-            If (RL * 57.29577951308238 > 58) Then
+            If (RL * JP_RDD > 58) Then
                 For p = 0 To 12
                     For q = 0 To 187
                         ' The 188 slots of a row are scanned from the front, and the first filled
@@ -244,64 +244,64 @@ Partial Public Class frmParamCadran
                                 HTempo(p, 0).HouV1 = "H"
                             End If
 
-                            If Gisem > QuadTurn And Gisem <= 1.570796326794895 Then
+                            If Gisem > QuadTurn And Gisem <= JP_90 Then
 
-                                Report = distCadran * Math.Tan(1.570796326794895 - Gisem)
+                                Report = distCadran * Math.Tan(JP_90 - Gisem)
                                 HTempo(p, 0).HouV1 = "V"
                             End If
 
-                            If Gisem > 1.570796326794895 And Gisem <= QuadTurn1 Then
+                            If Gisem > JP_90 And Gisem <= QuadTurn1 Then
 
-                                Report = -(distCadran * Math.Tan(Gisem - 1.570796326794895))
+                                Report = -(distCadran * Math.Tan(Gisem - JP_90))
                                 HTempo(p, 0).HouV1 = "V"
                             End If
 
 
-                            If Gisem > QuadTurn1 And Gisem <= 3.14159265358979 Then
+                            If Gisem > QuadTurn1 And Gisem <= JP_Pi Then
 
-                                Report = (distCadran * Math.Tan(3.14159265358979 - Gisem))
+                                Report = (distCadran * Math.Tan(JP_Pi - Gisem))
                                 HTempo(p, 0).HouV1 = "H"
                             End If
 
 
-                            If Gisem > 3.14159265358979 And Gisem <= QuadTurn2 Then
+                            If Gisem > JP_Pi And Gisem <= QuadTurn2 Then
 
-                                Report = -(distCadran * Math.Tan(Gisem - 3.14159265358979))
+                                Report = -(distCadran * Math.Tan(Gisem - JP_Pi))
                                 HTempo(p, 0).HouV1 = "H"
                             End If
 
 
-                            If Gisem > QuadTurn2 And Gisem <= 4.712388980384685 Then
+                            If Gisem > QuadTurn2 And Gisem <= jp_270 Then
 
-                                Report = -(distCadran * Math.Tan(4.712388980384685 - Gisem))
+                                Report = -(distCadran * Math.Tan(jp_270 - Gisem))
                                 HTempo(p, 0).HouV1 = "V"
                             End If
 
-                            If Gisem > 4.712388980384685 And Gisem <= QuadTurn3 Then
+                            If Gisem > jp_270 And Gisem <= QuadTurn3 Then
 
-                                Report = (distCadran * Math.Tan(Gisem - 4.712388980384685))
+                                Report = (distCadran * Math.Tan(Gisem - jp_270))
                                 HTempo(p, 0).HouV1 = "V"
                             End If
 
 
-                            If Gisem > QuadTurn3 And Gisem <= 6.28318530717958 Then
+                            If Gisem > QuadTurn3 And Gisem <= jp_360 Then
 
-                                Report = -(distCadran * Math.Tan(6.28318530717958 - Gisem))
+                                Report = -(distCadran * Math.Tan(jp_360 - Gisem))
                                 HTempo(p, 0).HouV1 = "H"
                             End If
 
                             HTempo(p, 0).Report1 = Format(Report, "#0.0000")
 
                             If flagOptDegSex = True Then
-                                Tx1 = Int(Math.Abs(Gisem * 57.29577951308238))
-                                sc = Int(((Math.Abs(Gisem * 57.29577951308238)) - Val(Tx1)) * 60)
+                                Tx1 = Int(Math.Abs(Gisem * JP_RDD))
+                                sc = Int(((Math.Abs(Gisem * JP_RDD)) - Val(Tx1)) * 60)
                                 Tx2 = Format(sc, "00")
 
                                 HTempo(p, 0).Apos1 = Tx1 & "°" & Tx2 & "'"
                             End If
 
                             If flagOptDegSex = False Then
-                                HTempo(p, 0).Apos1 = Format(Gisem * 63.6619772367582, "#0.00")
+                                HTempo(p, 0).Apos1 = Format(Gisem * JP_RG, "#0.00")
                             End If
                             ' This keeps the first match only; without it, later filled slots
                             ' would overwrite column 0.
@@ -329,64 +329,64 @@ Partial Public Class frmParamCadran
                                 HTempo(p, 1).HouV2 = "H"
                             End If
 
-                            If Gisem > QuadTurn And Gisem <= 1.570796326794895 Then
+                            If Gisem > QuadTurn And Gisem <= JP_90 Then
 
-                                Report = distCadran * Math.Tan(1.570796326794895 - Gisem)
+                                Report = distCadran * Math.Tan(JP_90 - Gisem)
                                 HTempo(p, 1).HouV2 = "V"
                             End If
 
-                            If Gisem > 1.570796326794895 And Gisem <= QuadTurn1 Then
+                            If Gisem > JP_90 And Gisem <= QuadTurn1 Then
 
-                                Report = -(distCadran * Math.Tan(Gisem - 1.570796326794895))
+                                Report = -(distCadran * Math.Tan(Gisem - JP_90))
                                 HTempo(p, 1).HouV2 = "V"
                             End If
 
 
-                            If Gisem > QuadTurn1 And Gisem <= 3.14159265358979 Then
+                            If Gisem > QuadTurn1 And Gisem <= JP_Pi Then
 
-                                Report = distCadran * Math.Tan(3.14159265358979 - Gisem)
+                                Report = distCadran * Math.Tan(JP_Pi - Gisem)
                                 HTempo(p, 1).HouV2 = "H"
                             End If
 
 
-                            If Gisem > 3.14159265358979 And Gisem <= QuadTurn2 Then
+                            If Gisem > JP_Pi And Gisem <= QuadTurn2 Then
 
-                                Report = -(distCadran * Math.Tan(Gisem - 3.14159265358979))
+                                Report = -(distCadran * Math.Tan(Gisem - JP_Pi))
                                 HTempo(p, 1).HouV2 = "H"
                             End If
 
 
-                            If Gisem > QuadTurn2 And Gisem <= 4.712388980384685 Then
+                            If Gisem > QuadTurn2 And Gisem <= jp_270 Then
 
-                                Report = -(distCadran * Math.Tan(4.712388980384685 - Gisem))
+                                Report = -(distCadran * Math.Tan(jp_270 - Gisem))
                                 HTempo(p, 1).HouV2 = "V"
                             End If
 
-                            If Gisem > 4.712388980384685 And Gisem <= QuadTurn3 Then
+                            If Gisem > jp_270 And Gisem <= QuadTurn3 Then
 
-                                Report = (distCadran * Math.Tan(Gisem - 4.712388980384685))
+                                Report = (distCadran * Math.Tan(Gisem - jp_270))
                                 HTempo(p, 1).HouV2 = "V"
                             End If
 
 
-                            If Gisem > QuadTurn3 And Gisem <= 6.28318530717958 Then
+                            If Gisem > QuadTurn3 And Gisem <= jp_360 Then
 
-                                Report = -(distCadran * Math.Tan(6.28318530717958 - Gisem))
+                                Report = -(distCadran * Math.Tan(jp_360 - Gisem))
                                 HTempo(p, 1).HouV2 = "H"
                             End If
 
                             HTempo(p, 1).Report2 = Format(Report, "#0.0000")
 
                             If flagOptDegSex = True Then
-                                Tx1 = Int(Math.Abs(Gisem * 57.29577951308238))
-                                sc = Int(((Math.Abs(Gisem * 57.29577951308238)) - Val(Tx1)) * 60)
+                                Tx1 = Int(Math.Abs(Gisem * JP_RDD))
+                                sc = Int(((Math.Abs(Gisem * JP_RDD)) - Val(Tx1)) * 60)
                                 Tx2 = Format(sc, "00")
 
                                 HTempo(p, 1).Apos2 = Tx1 & "°" & Tx2 & "'"
                             End If
 
                             If flagOptDegSex = False Then
-                                HTempo(p, 1).Apos2 = Format(Gisem * 63.6619772367582, "#0.00")
+                                HTempo(p, 1).Apos2 = Format(Gisem * JP_RG, "#0.00")
                             End If
                             Exit For
                         End If
@@ -403,7 +403,7 @@ Partial Public Class frmParamCadran
 
             ' These are the same per-point steps as the HTempo path, run over TabTempo(0 To
             ' upTabTempo), with both endpoints' results kept in the entry itself.
-            If (RL * 57.29577951308238 <= 58) Then
+            If (RL * JP_RDD <= 58) Then
                 For p = 0 To upTabTempo
                     pta1x = TabTempo(p).x1
                     pta1y = TabTempo(p).y1
@@ -418,64 +418,64 @@ Partial Public Class frmParamCadran
                         TabTempo(p).HouV1 = "H"
                     End If
 
-                    If Gisem > QuadTurn And Gisem <= 1.570796326794895 Then
+                    If Gisem > QuadTurn And Gisem <= JP_90 Then
 
-                        Report = distCadran * Math.Tan(1.570796326794895 - Gisem)
+                        Report = distCadran * Math.Tan(JP_90 - Gisem)
                         TabTempo(p).HouV1 = "V"
                     End If
 
-                    If Gisem > 1.570796326794895 And Gisem <= QuadTurn1 Then
+                    If Gisem > JP_90 And Gisem <= QuadTurn1 Then
 
-                        Report = -(distCadran * Math.Tan(Gisem - 1.570796326794895))
+                        Report = -(distCadran * Math.Tan(Gisem - JP_90))
                         TabTempo(p).HouV1 = "V"
                     End If
 
 
-                    If Gisem > QuadTurn1 And Gisem <= 3.14159265358979 Then
+                    If Gisem > QuadTurn1 And Gisem <= JP_Pi Then
 
-                        Report = (distCadran * Math.Tan(3.14159265358979 - Gisem))
+                        Report = (distCadran * Math.Tan(JP_Pi - Gisem))
                         TabTempo(p).HouV1 = "H"
                     End If
 
 
-                    If Gisem > 3.14159265358979 And Gisem <= QuadTurn2 Then
+                    If Gisem > JP_Pi And Gisem <= QuadTurn2 Then
 
-                        Report = -(distCadran * Math.Tan(Gisem - 3.14159265358979))
+                        Report = -(distCadran * Math.Tan(Gisem - JP_Pi))
                         TabTempo(p).HouV1 = "H"
                     End If
 
 
-                    If Gisem > QuadTurn2 And Gisem <= 4.712388980384685 Then
+                    If Gisem > QuadTurn2 And Gisem <= jp_270 Then
 
-                        Report = -(distCadran * Math.Tan(4.712388980384685 - Gisem))
+                        Report = -(distCadran * Math.Tan(jp_270 - Gisem))
                         TabTempo(p).HouV1 = "V"
                     End If
 
-                    If Gisem > 4.712388980384685 And Gisem <= QuadTurn3 Then
+                    If Gisem > jp_270 And Gisem <= QuadTurn3 Then
 
-                        Report = (distCadran * Math.Tan(Gisem - 4.712388980384685))
+                        Report = (distCadran * Math.Tan(Gisem - jp_270))
                         TabTempo(p).HouV1 = "V"
                     End If
 
 
-                    If Gisem > QuadTurn3 And Gisem <= 6.28318530717958 Then
+                    If Gisem > QuadTurn3 And Gisem <= jp_360 Then
 
-                        Report = -(distCadran * Math.Tan(6.28318530717958 - Gisem))
+                        Report = -(distCadran * Math.Tan(jp_360 - Gisem))
                         TabTempo(p).HouV1 = "H"
                     End If
 
                     TabTempo(p).Report1 = Format(Report, "#0.0000")
 
                     If flagOptDegSex = True Then
-                        Tx1 = Int(Math.Abs(Gisem * 57.29577951308238))
-                        sc = Int(((Math.Abs(Gisem * 57.29577951308238)) - Val(Tx1)) * 60)
+                        Tx1 = Int(Math.Abs(Gisem * JP_RDD))
+                        sc = Int(((Math.Abs(Gisem * JP_RDD)) - Val(Tx1)) * 60)
                         Tx2 = Format(sc, "00")
 
                         TabTempo(p).Apos1 = Tx1 & "°" & Tx2 & "'"
                     End If
 
                     If flagOptDegSex = False Then
-                        TabTempo(p).Apos1 = Format(Gisem * 63.6619772367582, "#0.00")
+                        TabTempo(p).Apos1 = Format(Gisem * JP_RG, "#0.00")
                     End If
 
                     ' An endpoint exactly at the centre (distance 0, compared for exact equality)
@@ -497,49 +497,49 @@ Partial Public Class frmParamCadran
                         TabTempo(p).HouV2 = "H"
                     End If
 
-                    If Gisem > QuadTurn And Gisem <= 1.570796326794895 Then
+                    If Gisem > QuadTurn And Gisem <= JP_90 Then
 
-                        Report = distCadran * Math.Tan(1.570796326794895 - Gisem)
+                        Report = distCadran * Math.Tan(JP_90 - Gisem)
                         TabTempo(p).HouV2 = "V"
                     End If
 
-                    If Gisem > 1.570796326794895 And Gisem <= QuadTurn1 Then
+                    If Gisem > JP_90 And Gisem <= QuadTurn1 Then
 
-                        Report = -(distCadran * Math.Tan(Gisem - 1.570796326794895))
+                        Report = -(distCadran * Math.Tan(Gisem - JP_90))
                         TabTempo(p).HouV2 = "V"
                     End If
 
 
-                    If Gisem > QuadTurn1 And Gisem <= 3.14159265358979 Then
+                    If Gisem > QuadTurn1 And Gisem <= JP_Pi Then
 
-                        Report = distCadran * Math.Tan(3.14159265358979 - Gisem)
+                        Report = distCadran * Math.Tan(JP_Pi - Gisem)
                         TabTempo(p).HouV2 = "H"
                     End If
 
 
-                    If Gisem > 3.14159265358979 And Gisem <= QuadTurn2 Then
+                    If Gisem > JP_Pi And Gisem <= QuadTurn2 Then
 
-                        Report = -(distCadran * Math.Tan(Gisem - 3.14159265358979))
+                        Report = -(distCadran * Math.Tan(Gisem - JP_Pi))
                         TabTempo(p).HouV2 = "H"
                     End If
 
 
-                    If Gisem > QuadTurn2 And Gisem <= 4.712388980384685 Then
+                    If Gisem > QuadTurn2 And Gisem <= jp_270 Then
 
-                        Report = -(distCadran * Math.Tan(4.712388980384685 - Gisem))
+                        Report = -(distCadran * Math.Tan(jp_270 - Gisem))
                         TabTempo(p).HouV2 = "V"
                     End If
 
-                    If Gisem > 4.712388980384685 And Gisem <= QuadTurn3 Then
+                    If Gisem > jp_270 And Gisem <= QuadTurn3 Then
 
-                        Report = (distCadran * Math.Tan(Gisem - 4.712388980384685))
+                        Report = (distCadran * Math.Tan(Gisem - jp_270))
                         TabTempo(p).HouV2 = "V"
                     End If
 
 
-                    If Gisem > QuadTurn3 And Gisem <= 6.28318530717958 Then
+                    If Gisem > QuadTurn3 And Gisem <= jp_360 Then
 
-                        Report = -(distCadran * Math.Tan(6.28318530717958 - Gisem))
+                        Report = -(distCadran * Math.Tan(jp_360 - Gisem))
                         TabTempo(p).HouV2 = "H"
                     End If
 
@@ -548,15 +548,15 @@ Partial Public Class frmParamCadran
                     If flagOptDegSex = True Then
 
 
-                        Tx1 = Int(Math.Abs(Gisem * 57.29577951308238))
-                        sc = Int(((Math.Abs(Gisem * 57.29577951308238)) - Val(Tx1)) * 60)
+                        Tx1 = Int(Math.Abs(Gisem * JP_RDD))
+                        sc = Int(((Math.Abs(Gisem * JP_RDD)) - Val(Tx1)) * 60)
                         Tx2 = Format(sc, "00")
 
                         TabTempo(p).Apos2 = Tx1 & "°" & Tx2 & "'"
                     End If
 
                     If flagOptDegSex = False Then
-                        TabTempo(p).Apos2 = Format(Gisem * 63.6619772367582, "#0.00")
+                        TabTempo(p).Apos2 = Format(Gisem * JP_RG, "#0.00")
                     End If
 
                     If cotHor1 = 0 Then
@@ -570,7 +570,7 @@ Partial Public Class frmParamCadran
             '-------------------------------------------
 
 
-            If (RL * 57.29577951308238 > 58) Then
+            If (RL * JP_RDD > 58) Then
                 For p = 0 To upTabTempo
                     For q = 0 To 187
                         ' The test reads TabTempo(p) and not q, so the body either runs on the
@@ -590,64 +590,64 @@ Partial Public Class frmParamCadran
                                 TabTempo(p).HouV1 = "H"
                             End If
 
-                            If Gisem > QuadTurn And Gisem <= 1.570796326794895 Then
+                            If Gisem > QuadTurn And Gisem <= JP_90 Then
 
-                                Report = distCadran * Math.Tan(1.570796326794895 - Gisem)
+                                Report = distCadran * Math.Tan(JP_90 - Gisem)
                                 TabTempo(p).HouV1 = "V"
                             End If
 
-                            If Gisem > 1.570796326794895 And Gisem <= QuadTurn1 Then
+                            If Gisem > JP_90 And Gisem <= QuadTurn1 Then
 
-                                Report = -(distCadran * Math.Tan(Gisem - 1.570796326794895))
+                                Report = -(distCadran * Math.Tan(Gisem - JP_90))
                                 TabTempo(p).HouV1 = "V"
                             End If
 
 
-                            If Gisem > QuadTurn1 And Gisem <= 3.14159265358979 Then
+                            If Gisem > QuadTurn1 And Gisem <= JP_Pi Then
 
-                                Report = (distCadran * Math.Tan(3.14159265358979 - Gisem))
+                                Report = (distCadran * Math.Tan(JP_Pi - Gisem))
                                 TabTempo(p).HouV1 = "H"
                             End If
 
 
-                            If Gisem > 3.14159265358979 And Gisem <= QuadTurn2 Then
+                            If Gisem > JP_Pi And Gisem <= QuadTurn2 Then
 
-                                Report = -(distCadran * Math.Tan(Gisem - 3.14159265358979))
+                                Report = -(distCadran * Math.Tan(Gisem - JP_Pi))
                                 TabTempo(p).HouV1 = "H"
                             End If
 
 
-                            If Gisem > QuadTurn2 And Gisem <= 4.712388980384685 Then
+                            If Gisem > QuadTurn2 And Gisem <= jp_270 Then
 
-                                Report = -(distCadran * Math.Tan(4.712388980384685 - Gisem))
+                                Report = -(distCadran * Math.Tan(jp_270 - Gisem))
                                 TabTempo(p).HouV1 = "V"
                             End If
 
-                            If Gisem > 4.712388980384685 And Gisem <= QuadTurn3 Then
+                            If Gisem > jp_270 And Gisem <= QuadTurn3 Then
 
-                                Report = (distCadran * Math.Tan(Gisem - 4.712388980384685))
+                                Report = (distCadran * Math.Tan(Gisem - jp_270))
                                 TabTempo(p).HouV1 = "V"
                             End If
 
 
-                            If Gisem > QuadTurn3 And Gisem <= 6.28318530717958 Then
+                            If Gisem > QuadTurn3 And Gisem <= jp_360 Then
 
-                                Report = -(distCadran * Math.Tan(6.28318530717958 - Gisem))
+                                Report = -(distCadran * Math.Tan(jp_360 - Gisem))
                                 TabTempo(p).HouV1 = "H"
                             End If
 
                             TabTempo(p).Report1 = Format(Report, "#0.0000")
 
                             If flagOptDegSex = True Then
-                                Tx1 = Int(Math.Abs(Gisem * 57.29577951308238))
-                                sc = Int(((Math.Abs(Gisem * 57.29577951308238)) - Val(Tx1)) * 60)
+                                Tx1 = Int(Math.Abs(Gisem * JP_RDD))
+                                sc = Int(((Math.Abs(Gisem * JP_RDD)) - Val(Tx1)) * 60)
                                 Tx2 = Format(sc, "00")
 
                                 TabTempo(p).Apos1 = Tx1 & "°" & Tx2 & "'"
                             End If
 
                             If flagOptDegSex = False Then
-                                TabTempo(p).Apos1 = Format(Gisem * 63.6619772367582, "#0.00")
+                                TabTempo(p).Apos1 = Format(Gisem * JP_RG, "#0.00")
                             End If
 
                             If cotVert1 = 0 Then
@@ -679,64 +679,64 @@ Partial Public Class frmParamCadran
                                 TabTempo(p).HouV2 = "H"
                             End If
 
-                            If Gisem > QuadTurn And Gisem <= 1.570796326794895 Then
+                            If Gisem > QuadTurn And Gisem <= JP_90 Then
 
-                                Report = distCadran * Math.Tan(1.570796326794895 - Gisem)
+                                Report = distCadran * Math.Tan(JP_90 - Gisem)
                                 TabTempo(p).HouV2 = "V"
                             End If
 
-                            If Gisem > 1.570796326794895 And Gisem <= QuadTurn1 Then
+                            If Gisem > JP_90 And Gisem <= QuadTurn1 Then
 
-                                Report = -(distCadran * Math.Tan(Gisem - 1.570796326794895))
+                                Report = -(distCadran * Math.Tan(Gisem - JP_90))
                                 TabTempo(p).HouV2 = "V"
                             End If
 
 
-                            If Gisem > QuadTurn1 And Gisem <= 3.14159265358979 Then
+                            If Gisem > QuadTurn1 And Gisem <= JP_Pi Then
 
-                                Report = distCadran * Math.Tan(3.14159265358979 - Gisem)
+                                Report = distCadran * Math.Tan(JP_Pi - Gisem)
                                 TabTempo(p).HouV2 = "H"
                             End If
 
 
-                            If Gisem > 3.14159265358979 And Gisem <= QuadTurn2 Then
+                            If Gisem > JP_Pi And Gisem <= QuadTurn2 Then
 
-                                Report = -(distCadran * Math.Tan(Gisem - 3.14159265358979))
+                                Report = -(distCadran * Math.Tan(Gisem - JP_Pi))
                                 TabTempo(p).HouV2 = "H"
                             End If
 
 
-                            If Gisem > QuadTurn2 And Gisem <= 4.712388980384685 Then
+                            If Gisem > QuadTurn2 And Gisem <= jp_270 Then
 
-                                Report = -(distCadran * Math.Tan(4.712388980384685 - Gisem))
+                                Report = -(distCadran * Math.Tan(jp_270 - Gisem))
                                 TabTempo(p).HouV2 = "V"
                             End If
 
-                            If Gisem > 4.712388980384685 And Gisem <= QuadTurn3 Then
+                            If Gisem > jp_270 And Gisem <= QuadTurn3 Then
 
-                                Report = (distCadran * Math.Tan(Gisem - 4.712388980384685))
+                                Report = (distCadran * Math.Tan(Gisem - jp_270))
                                 TabTempo(p).HouV2 = "V"
                             End If
 
 
-                            If Gisem > QuadTurn3 And Gisem <= 6.28318530717958 Then
+                            If Gisem > QuadTurn3 And Gisem <= jp_360 Then
 
-                                Report = -(distCadran * Math.Tan(6.28318530717958 - Gisem))
+                                Report = -(distCadran * Math.Tan(jp_360 - Gisem))
                                 TabTempo(p).HouV2 = "H"
                             End If
 
                             TabTempo(p).Report2 = Format(Report, "#0.0000")
 
                             If flagOptDegSex = True Then
-                                Tx1 = Int(Math.Abs(Gisem * 57.29577951308238))
-                                sc = Int(((Math.Abs(Gisem * 57.29577951308238)) - Val(Tx1)) * 60)
+                                Tx1 = Int(Math.Abs(Gisem * JP_RDD))
+                                sc = Int(((Math.Abs(Gisem * JP_RDD)) - Val(Tx1)) * 60)
                                 Tx2 = Format(sc, "00")
 
                                 TabTempo(p).Apos2 = Tx1 & "°" & Tx2 & "'"
                             End If
 
                             If flagOptDegSex = False Then
-                                TabTempo(p).Apos2 = Format(Gisem * 63.6619772367582, "#0.00")
+                                TabTempo(p).Apos2 = Format(Gisem * JP_RG, "#0.00")
                             End If
 
                             If cotHor1 = 0 Then

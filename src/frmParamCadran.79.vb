@@ -13,13 +13,13 @@ Partial Public Class frmParamCadran
         'Rem Quatre Quadrants - Premier Quadrant
         Dim Ixx As Integer
         Dim XT, Aa1, Bb1, PtoCx, PtoCy, Appoint1 As Double
-        Dim Pi As Double = 3.14159265358979 / 4
+        Dim Pi As Double = JP_Pi / 4
         ' Octant bounds in radians for 135°, 225° and 315°; Pi above holds 45° and Rec90 holds
         ' 90°.
         Dim Rec135 As Double = 2.3561944901923426
         Dim Rec225 As Double = 3.9269908169872374
         Dim Rec315 As Double = 5.497787143782133
-        Const Rec90 As Double = 3.14159265358979 / 2
+        Const Rec90 As Double = JP_Pi / 2
 
         ' Val reads only the leading number, with "." as the decimal separator whatever the
         ' culture, and gives 0 for empty or non-numeric text. So "12,5" yields 12, and an empty
@@ -49,24 +49,24 @@ Partial Public Class frmParamCadran
                 If Gisem >= 0 And Gisem <= Pi Then Report = XT * Math.Tan(Gisem) : HBabylo(Ixx, 0).HouV1 = "H"
                 If Gisem > Pi And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : HBabylo(Ixx, 0).HouV1 = "V"
                 If Gisem > Rec90 And Gisem <= Rec135 Then Report = -(XT * Math.Tan(Gisem - Rec90)) : HBabylo(Ixx, 0).HouV1 = "V"
-                If Gisem > Rec135 And Gisem <= 3.14159265358979 Then Report = XT * Math.Tan(3.14159265358979 - Gisem) : HBabylo(Ixx, 0).HouV1 = "H"
-                If Gisem > 3.14159265358979 And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - 3.14159265358979)) : HBabylo(Ixx, 0).HouV1 = "H"
-                If Gisem > Rec225 And Gisem <= 4.712388980384685 Then Report = -(XT * Math.Tan(4.712388980384685 - Gisem)) : HBabylo(Ixx, 0).HouV1 = "V"
-                If Gisem > 4.712388980384685 And Gisem <= Rec315 Then Report = XT * Math.Tan(Gisem - 4.712388980384685) : HBabylo(Ixx, 0).HouV1 = "V"
-                If Gisem > Rec315 And Gisem <= 6.28318530717958 Then Report = -(XT * Math.Tan(6.28318530717958 - Gisem)) : HBabylo(Ixx, 0).HouV1 = "H"
+                If Gisem > Rec135 And Gisem <= JP_Pi Then Report = XT * Math.Tan(JP_Pi - Gisem) : HBabylo(Ixx, 0).HouV1 = "H"
+                If Gisem > JP_Pi And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - JP_Pi)) : HBabylo(Ixx, 0).HouV1 = "H"
+                If Gisem > Rec225 And Gisem <= jp_270 Then Report = -(XT * Math.Tan(jp_270 - Gisem)) : HBabylo(Ixx, 0).HouV1 = "V"
+                If Gisem > jp_270 And Gisem <= Rec315 Then Report = XT * Math.Tan(Gisem - jp_270) : HBabylo(Ixx, 0).HouV1 = "V"
+                If Gisem > Rec315 And Gisem <= jp_360 Then Report = -(XT * Math.Tan(jp_360 - Gisem)) : HBabylo(Ixx, 0).HouV1 = "H"
                 ' "#0.0000" keeps four decimals and at least one integer digit, with the current
                 ' culture's decimal separator.
                 HBabylo(Ixx, 0).Report1 = Format(Report, "#0.0000")
                 If flagOptDegSex = True Then
                     ' Degrees and minutes are both truncated, not rounded: 12.345° becomes 12°20',
                     ' since 0.345 × 60 = 20.7. The "00" format pads minutes to two digits.
-                    Tx1 = Int(Math.Abs(Gisem * (180 / 3.14159265358979)))
-                    Appoint1 = Int(((Math.Abs(Gisem * (180 / 3.14159265358979))) - Val(Tx1)) * 60)
+                    Tx1 = Int(Math.Abs(Gisem * (180 / JP_Pi)))
+                    Appoint1 = Int(((Math.Abs(Gisem * (180 / JP_Pi))) - Val(Tx1)) * 60)
                     Tx2 = Format(Appoint1, "00")
                     HBabylo(Ixx, 0).Apos1 = Tx1 + "°" + Tx2 + "'"
                 End If
                 ' Grads: a full turn is 400, so a bearing of π/2 shows as 100.00.
-                If flagOptDegSex = False Then HBabylo(Ixx, 0).Apos1 = Format(Gisem * (200 / 3.14159265358979), "#0.00")
+                If flagOptDegSex = False Then HBabylo(Ixx, 0).Apos1 = Format(Gisem * (200 / JP_Pi), "#0.00")
                 'Rem Quatre Quadrants - Deuxieme point
                 Aa1 = HBabylo(Ixx, 1).x2
                 Bb1 = HBabylo(Ixx, 1).y2
@@ -76,19 +76,19 @@ Partial Public Class frmParamCadran
                 If Gisem >= 0 And Gisem <= Pi Then Report = XT * Math.Tan(Gisem) : HBabylo(Ixx, 1).HouV2 = "H"
                 If Gisem > Pi And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : HBabylo(Ixx, 1).HouV2 = "V"
                 If Gisem > Rec90 And Gisem <= Rec135 Then Report = -(XT * Math.Tan(Gisem - Rec90)) : HBabylo(Ixx, 1).HouV2 = "V"
-                If Gisem > Rec135 And Gisem <= 3.14159265358979 Then Report = XT * Math.Tan(3.14159265358979 - Gisem) : HBabylo(Ixx, 1).HouV2 = "H"
-                If Gisem > 3.14159265358979 And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - 3.14159265358979)) : HBabylo(Ixx, 1).HouV2 = "H"
-                If Gisem > Rec225 And Gisem <= 4.712388980384685 Then Report = -(XT * Math.Tan(4.712388980384685 - Gisem)) : HBabylo(Ixx, 1).HouV2 = "V"
-                If Gisem > 4.712388980384685 And Gisem <= Rec315 Then Report = XT * Math.Tan(Gisem - 4.712388980384685) : HBabylo(Ixx, 1).HouV2 = "V"
-                If Gisem > Rec315 And Gisem <= 6.28318530717958 Then Report = -(XT * Math.Tan(6.28318530717958 - Gisem)) : HBabylo(Ixx, 1).HouV2 = "H"
+                If Gisem > Rec135 And Gisem <= JP_Pi Then Report = XT * Math.Tan(JP_Pi - Gisem) : HBabylo(Ixx, 1).HouV2 = "H"
+                If Gisem > JP_Pi And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - JP_Pi)) : HBabylo(Ixx, 1).HouV2 = "H"
+                If Gisem > Rec225 And Gisem <= jp_270 Then Report = -(XT * Math.Tan(jp_270 - Gisem)) : HBabylo(Ixx, 1).HouV2 = "V"
+                If Gisem > jp_270 And Gisem <= Rec315 Then Report = XT * Math.Tan(Gisem - jp_270) : HBabylo(Ixx, 1).HouV2 = "V"
+                If Gisem > Rec315 And Gisem <= jp_360 Then Report = -(XT * Math.Tan(jp_360 - Gisem)) : HBabylo(Ixx, 1).HouV2 = "H"
                 HBabylo(Ixx, 1).Report2 = Format(Report, "#0.0000")
                 If flagOptDegSex = True Then
-                    Tx1 = Int(Math.Abs(Gisem * (180 / 3.14159265358979)))
-                    Appoint1 = Int(((Math.Abs(Gisem * (180 / 3.14159265358979))) - Val(Tx1)) * 60)
+                    Tx1 = Int(Math.Abs(Gisem * (180 / JP_Pi)))
+                    Appoint1 = Int(((Math.Abs(Gisem * (180 / JP_Pi))) - Val(Tx1)) * 60)
                     Tx2 = Format(Appoint1, "00")
                     HBabylo(Ixx, 1).Apos2 = Tx1 + "°" + Tx2 + "'"
                 End If
-                If flagOptDegSex = False Then HBabylo(Ixx, 1).Apos2 = Format(Gisem * (200 / 3.14159265358979), "#0.00")
+                If flagOptDegSex = False Then HBabylo(Ixx, 1).Apos2 = Format(Gisem * (200 / JP_Pi), "#0.00")
 
             Next Ixx
 
@@ -106,19 +106,19 @@ Partial Public Class frmParamCadran
                 If Gisem >= 0 And Gisem <= Pi Then Report = XT * Math.Tan(Gisem) : TabBabylo(Ixx).HouV1 = "H"
                 If Gisem > Pi And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : TabBabylo(Ixx).HouV1 = "V"
                 If Gisem > Rec90 And Gisem <= Rec135 Then Report = -(XT * Math.Tan(Gisem - Rec90)) : TabBabylo(Ixx).HouV1 = "V"
-                If Gisem > Rec135 And Gisem <= 3.14159265358979 Then Report = XT * Math.Tan(3.14159265358979 - Gisem) : TabBabylo(Ixx).HouV1 = "H"
-                If Gisem > 3.14159265358979 And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - 3.14159265358979)) : TabBabylo(Ixx).HouV1 = "H"
-                If Gisem > Rec225 And Gisem <= 4.712388980384685 Then Report = -(XT * Math.Tan(4.712388980384685 - Gisem)) : TabBabylo(Ixx).HouV1 = "V"
-                If Gisem > 4.712388980384685 And Gisem <= Rec315 Then Report = XT * Math.Tan(Gisem - 4.712388980384685) : TabBabylo(Ixx).HouV1 = "V"
-                If Gisem > Rec315 And Gisem <= 6.28318530717958 Then Report = -(XT * Math.Tan(6.28318530717958 - Gisem)) : TabBabylo(Ixx).HouV1 = "H"
+                If Gisem > Rec135 And Gisem <= JP_Pi Then Report = XT * Math.Tan(JP_Pi - Gisem) : TabBabylo(Ixx).HouV1 = "H"
+                If Gisem > JP_Pi And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - JP_Pi)) : TabBabylo(Ixx).HouV1 = "H"
+                If Gisem > Rec225 And Gisem <= jp_270 Then Report = -(XT * Math.Tan(jp_270 - Gisem)) : TabBabylo(Ixx).HouV1 = "V"
+                If Gisem > jp_270 And Gisem <= Rec315 Then Report = XT * Math.Tan(Gisem - jp_270) : TabBabylo(Ixx).HouV1 = "V"
+                If Gisem > Rec315 And Gisem <= jp_360 Then Report = -(XT * Math.Tan(jp_360 - Gisem)) : TabBabylo(Ixx).HouV1 = "H"
                 TabBabylo(Ixx).Report1 = Format(Report, "#0.0000")
                 If flagOptDegSex = True Then
-                    Tx1 = Int(Math.Abs(Gisem * (180 / 3.14159265358979)))
-                    Appoint1 = Int(((Math.Abs(Gisem * (180 / 3.14159265358979))) - Val(Tx1)) * 60)
+                    Tx1 = Int(Math.Abs(Gisem * (180 / JP_Pi)))
+                    Appoint1 = Int(((Math.Abs(Gisem * (180 / JP_Pi))) - Val(Tx1)) * 60)
                     Tx2 = Format(Appoint1, "00")
                     TabBabylo(Ixx).Apos1 = Tx1 + "°" + Tx2 + "'"
                 End If
-                If flagOptDegSex = False Then TabBabylo(Ixx).Apos1 = Format(Gisem * (200 / 3.14159265358979), "#0.00")
+                If flagOptDegSex = False Then TabBabylo(Ixx).Apos1 = Format(Gisem * (200 / JP_Pi), "#0.00")
                 ' A zero distance puts the point on the centre, where MadamZo yields no bearing;
                 ' the entry's hour is then set to Nothing.
                 If PtoCx = 0 Then TabBabylo(Ixx).heure = Nothing
@@ -131,19 +131,19 @@ Partial Public Class frmParamCadran
                 If Gisem >= 0 And Gisem <= Pi Then Report = XT * Math.Tan(Gisem) : TabBabylo(Ixx).HouV2 = "H"
                 If Gisem > Pi And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : TabBabylo(Ixx).HouV2 = "V"
                 If Gisem > Rec90 And Gisem <= Rec135 Then Report = -(XT * Math.Tan(Gisem - Rec90)) : TabBabylo(Ixx).HouV2 = "V"
-                If Gisem > Rec135 And Gisem <= 3.14159265358979 Then Report = XT * Math.Tan(3.14159265358979 - Gisem) : TabBabylo(Ixx).HouV2 = "H"
-                If Gisem > 3.14159265358979 And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - 3.14159265358979)) : TabBabylo(Ixx).HouV2 = "H"
-                If Gisem > Rec225 And Gisem <= 4.712388980384685 Then Report = -(XT * Math.Tan(4.712388980384685 - Gisem)) : TabBabylo(Ixx).HouV2 = "V"
-                If Gisem > 4.712388980384685 And Gisem <= Rec315 Then Report = XT * Math.Tan(Gisem - 4.712388980384685) : TabBabylo(Ixx).HouV2 = "V"
-                If Gisem > Rec315 And Gisem <= 6.28318530717958 Then Report = -(XT * Math.Tan(6.28318530717958 - Gisem)) : TabBabylo(Ixx).HouV2 = "H"
+                If Gisem > Rec135 And Gisem <= JP_Pi Then Report = XT * Math.Tan(JP_Pi - Gisem) : TabBabylo(Ixx).HouV2 = "H"
+                If Gisem > JP_Pi And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - JP_Pi)) : TabBabylo(Ixx).HouV2 = "H"
+                If Gisem > Rec225 And Gisem <= jp_270 Then Report = -(XT * Math.Tan(jp_270 - Gisem)) : TabBabylo(Ixx).HouV2 = "V"
+                If Gisem > jp_270 And Gisem <= Rec315 Then Report = XT * Math.Tan(Gisem - jp_270) : TabBabylo(Ixx).HouV2 = "V"
+                If Gisem > Rec315 And Gisem <= jp_360 Then Report = -(XT * Math.Tan(jp_360 - Gisem)) : TabBabylo(Ixx).HouV2 = "H"
                 TabBabylo(Ixx).Report2 = Format(Report, "#0.0000")
                 If flagOptDegSex = True Then
-                    Tx1 = Int(Math.Abs(Gisem * (180 / 3.14159265358979)))
-                    Appoint1 = Int(((Math.Abs(Gisem * (180 / 3.14159265358979))) - Val(Tx1)) * 60)
+                    Tx1 = Int(Math.Abs(Gisem * (180 / JP_Pi)))
+                    Appoint1 = Int(((Math.Abs(Gisem * (180 / JP_Pi))) - Val(Tx1)) * 60)
                     Tx2 = Format(Appoint1, "00")
                     TabBabylo(Ixx).Apos2 = Tx1 + "°" + Tx2 + "'"
                 End If
-                If flagOptDegSex = False Then TabBabylo(Ixx).Apos2 = Format(Gisem * (200 / 3.14159265358979), "#0.00")
+                If flagOptDegSex = False Then TabBabylo(Ixx).Apos2 = Format(Gisem * (200 / JP_Pi), "#0.00")
                 If PtoCy = 0 Then TabBabylo(Ixx).heure = Nothing
 
             Next Ixx
@@ -160,11 +160,11 @@ Partial Public Class frmParamCadran
         'Rem Quatre Quadrants - Premier Quadrant
         Dim Ixx As Integer
         Dim XT, Aa1, Bb1, PtoCx, PtoCy, Appoint1 As Double
-        Dim Pi As Double = 3.14159265358979 / 4
+        Dim Pi As Double = JP_Pi / 4
         Dim Rec135 As Double = 2.3561944901923426
         Dim Rec225 As Double = 3.9269908169872374
         Dim Rec315 As Double = 5.497787143782133
-        Const Rec90 As Double = 3.14159265358979 / 2
+        Const Rec90 As Double = JP_Pi / 2
 
         XT = Val(txtReport.Text) 'Rayon du cadran
 
@@ -180,19 +180,19 @@ Partial Public Class frmParamCadran
                 If Gisem >= 0 And Gisem <= Pi Then Report = XT * Math.Tan(Gisem) : HItaliq(Ixx, 0).HouV1 = "H"
                 If Gisem > Pi And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : HItaliq(Ixx, 0).HouV1 = "V"
                 If Gisem > Rec90 And Gisem <= Rec135 Then Report = -(XT * Math.Tan(Gisem - Rec90)) : HItaliq(Ixx, 0).HouV1 = "V"
-                If Gisem > Rec135 And Gisem <= 3.14159265358979 Then Report = XT * Math.Tan(3.14159265358979 - Gisem) : HItaliq(Ixx, 0).HouV1 = "H"
-                If Gisem > 3.14159265358979 And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - 3.14159265358979)) : HItaliq(Ixx, 0).HouV1 = "H"
-                If Gisem > Rec225 And Gisem <= 4.712388980384685 Then Report = -(XT * Math.Tan(4.712388980384685 - Gisem)) : HItaliq(Ixx, 0).HouV1 = "V"
-                If Gisem > 4.712388980384685 And Gisem <= Rec315 Then Report = XT * Math.Tan(Gisem - 4.712388980384685) : HItaliq(Ixx, 0).HouV1 = "V"
-                If Gisem > Rec315 And Gisem <= 6.28318530717958 Then Report = -(XT * Math.Tan(6.28318530717958 - Gisem)) : HItaliq(Ixx, 0).HouV1 = "H"
+                If Gisem > Rec135 And Gisem <= JP_Pi Then Report = XT * Math.Tan(JP_Pi - Gisem) : HItaliq(Ixx, 0).HouV1 = "H"
+                If Gisem > JP_Pi And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - JP_Pi)) : HItaliq(Ixx, 0).HouV1 = "H"
+                If Gisem > Rec225 And Gisem <= jp_270 Then Report = -(XT * Math.Tan(jp_270 - Gisem)) : HItaliq(Ixx, 0).HouV1 = "V"
+                If Gisem > jp_270 And Gisem <= Rec315 Then Report = XT * Math.Tan(Gisem - jp_270) : HItaliq(Ixx, 0).HouV1 = "V"
+                If Gisem > Rec315 And Gisem <= jp_360 Then Report = -(XT * Math.Tan(jp_360 - Gisem)) : HItaliq(Ixx, 0).HouV1 = "H"
                 HItaliq(Ixx, 0).Report1 = Format(Report, "#0.0000")
                 If flagOptDegSex = True Then
-                    Tx1 = Int(Math.Abs(Gisem * (180 / 3.14159265358979)))
-                    Appoint1 = Int(((Math.Abs(Gisem * (180 / 3.14159265358979))) - Val(Tx1)) * 60)
+                    Tx1 = Int(Math.Abs(Gisem * (180 / JP_Pi)))
+                    Appoint1 = Int(((Math.Abs(Gisem * (180 / JP_Pi))) - Val(Tx1)) * 60)
                     Tx2 = Format(Appoint1, "00")
                     HItaliq(Ixx, 0).Apos1 = Tx1 + "°" + Tx2 + "'"
                 End If
-                If flagOptDegSex = False Then HItaliq(Ixx, 0).Apos1 = Format(Gisem * (200 / 3.14159265358979), "#0.00")
+                If flagOptDegSex = False Then HItaliq(Ixx, 0).Apos1 = Format(Gisem * (200 / JP_Pi), "#0.00")
                 'Rem Quatre Quadrants - Deuxieme point
                 Aa1 = HItaliq(Ixx, 1).x2
                 Bb1 = HItaliq(Ixx, 1).y2
@@ -202,19 +202,19 @@ Partial Public Class frmParamCadran
                 If Gisem >= 0 And Gisem <= Pi Then Report = XT * Math.Tan(Gisem) : HItaliq(Ixx, 1).HouV2 = "H"
                 If Gisem > Pi And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : HItaliq(Ixx, 1).HouV2 = "V"
                 If Gisem > Rec90 And Gisem <= Rec135 Then Report = -(XT * Math.Tan(Gisem - Rec90)) : HItaliq(Ixx, 1).HouV2 = "V"
-                If Gisem > Rec135 And Gisem <= 3.14159265358979 Then Report = XT * Math.Tan(3.14159265358979 - Gisem) : HItaliq(Ixx, 1).HouV2 = "H"
-                If Gisem > 3.14159265358979 And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - 3.14159265358979)) : HItaliq(Ixx, 1).HouV2 = "H"
-                If Gisem > Rec225 And Gisem <= 4.712388980384685 Then Report = -(XT * Math.Tan(4.712388980384685 - Gisem)) : HItaliq(Ixx, 1).HouV2 = "V"
-                If Gisem > 4.712388980384685 And Gisem <= Rec315 Then Report = XT * Math.Tan(Gisem - 4.712388980384685) : HItaliq(Ixx, 1).HouV2 = "V"
-                If Gisem > Rec315 And Gisem <= 6.28318530717958 Then Report = -(XT * Math.Tan(6.28318530717958 - Gisem)) : HItaliq(Ixx, 1).HouV2 = "H"
+                If Gisem > Rec135 And Gisem <= JP_Pi Then Report = XT * Math.Tan(JP_Pi - Gisem) : HItaliq(Ixx, 1).HouV2 = "H"
+                If Gisem > JP_Pi And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - JP_Pi)) : HItaliq(Ixx, 1).HouV2 = "H"
+                If Gisem > Rec225 And Gisem <= jp_270 Then Report = -(XT * Math.Tan(jp_270 - Gisem)) : HItaliq(Ixx, 1).HouV2 = "V"
+                If Gisem > jp_270 And Gisem <= Rec315 Then Report = XT * Math.Tan(Gisem - jp_270) : HItaliq(Ixx, 1).HouV2 = "V"
+                If Gisem > Rec315 And Gisem <= jp_360 Then Report = -(XT * Math.Tan(jp_360 - Gisem)) : HItaliq(Ixx, 1).HouV2 = "H"
                 HItaliq(Ixx, 1).Report2 = Format(Report, "#0.0000")
                 If flagOptDegSex = True Then
-                    Tx1 = Int(Math.Abs(Gisem * (180 / 3.14159265358979)))
-                    Appoint1 = Int(((Math.Abs(Gisem * (180 / 3.14159265358979))) - Val(Tx1)) * 60)
+                    Tx1 = Int(Math.Abs(Gisem * (180 / JP_Pi)))
+                    Appoint1 = Int(((Math.Abs(Gisem * (180 / JP_Pi))) - Val(Tx1)) * 60)
                     Tx2 = Format(Appoint1, "00")
                     HItaliq(Ixx, 1).Apos2 = Tx1 + "°" + Tx2 + "'"
                 End If
-                If flagOptDegSex = False Then HItaliq(Ixx, 1).Apos2 = Format(Gisem * (200 / 3.14159265358979), "#0.00")
+                If flagOptDegSex = False Then HItaliq(Ixx, 1).Apos2 = Format(Gisem * (200 / JP_Pi), "#0.00")
             Next Ixx
         End If
         'Rem TT Calcul Avec Verif Point d'Intersection Deja Place sur tous les heures
@@ -228,19 +228,19 @@ Partial Public Class frmParamCadran
                 If Gisem >= 0 And Gisem <= Pi Then Report = XT * Math.Tan(Gisem) : TabItali(Ixx).HouV1 = "H"
                 If Gisem > Pi And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : TabItali(Ixx).HouV1 = "V"
                 If Gisem > Rec90 And Gisem <= Rec135 Then Report = -(XT * Math.Tan(Gisem - Rec90)) : TabItali(Ixx).HouV1 = "V"
-                If Gisem > Rec135 And Gisem <= 3.14159265358979 Then Report = XT * Math.Tan(3.14159265358979 - Gisem) : TabItali(Ixx).HouV1 = "H"
-                If Gisem > 3.14159265358979 And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - 3.14159265358979)) : TabItali(Ixx).HouV1 = "H"
-                If Gisem > Rec225 And Gisem <= 4.712388980384685 Then Report = -(XT * Math.Tan(4.712388980384685 - Gisem)) : TabItali(Ixx).HouV1 = "V"
-                If Gisem > 4.712388980384685 And Gisem <= Rec315 Then Report = XT * Math.Tan(Gisem - 4.712388980384685) : TabItali(Ixx).HouV1 = "V"
-                If Gisem > Rec315 And Gisem <= 6.28318530717958 Then Report = -(XT * Math.Tan(6.28318530717958 - Gisem)) : TabItali(Ixx).HouV1 = "H"
+                If Gisem > Rec135 And Gisem <= JP_Pi Then Report = XT * Math.Tan(JP_Pi - Gisem) : TabItali(Ixx).HouV1 = "H"
+                If Gisem > JP_Pi And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - JP_Pi)) : TabItali(Ixx).HouV1 = "H"
+                If Gisem > Rec225 And Gisem <= jp_270 Then Report = -(XT * Math.Tan(jp_270 - Gisem)) : TabItali(Ixx).HouV1 = "V"
+                If Gisem > jp_270 And Gisem <= Rec315 Then Report = XT * Math.Tan(Gisem - jp_270) : TabItali(Ixx).HouV1 = "V"
+                If Gisem > Rec315 And Gisem <= jp_360 Then Report = -(XT * Math.Tan(jp_360 - Gisem)) : TabItali(Ixx).HouV1 = "H"
                 TabItali(Ixx).Report1 = Format(Report, "#0.0000")
                 If flagOptDegSex = True Then
-                    Tx1 = Int(Math.Abs(Gisem * (180 / 3.14159265358979)))
-                    Appoint1 = Int(((Math.Abs(Gisem * (180 / 3.14159265358979))) - Val(Tx1)) * 60)
+                    Tx1 = Int(Math.Abs(Gisem * (180 / JP_Pi)))
+                    Appoint1 = Int(((Math.Abs(Gisem * (180 / JP_Pi))) - Val(Tx1)) * 60)
                     Tx2 = Format(Appoint1, "00")
                     TabItali(Ixx).Apos1 = Tx1 + "°" + Tx2 + "'"
                 End If
-                If flagOptDegSex = False Then TabItali(Ixx).Apos1 = Format(Gisem * (200 / 3.14159265358979), "#0.00")
+                If flagOptDegSex = False Then TabItali(Ixx).Apos1 = Format(Gisem * (200 / JP_Pi), "#0.00")
                 If PtoCx = 0 Then TabItali(Ixx).heure = Nothing
                 'Rem Quatre Quadrants - Deuxieme point
                 Aa1 = TabItali(Ixx).x2
@@ -251,19 +251,19 @@ Partial Public Class frmParamCadran
                 If Gisem >= 0 And Gisem <= Pi Then Report = XT * Math.Tan(Gisem) : TabItali(Ixx).HouV2 = "H"
                 If Gisem > Pi And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : TabItali(Ixx).HouV2 = "V"
                 If Gisem > Rec90 And Gisem <= Rec135 Then Report = -(XT * Math.Tan(Gisem - Rec90)) : TabItali(Ixx).HouV2 = "V"
-                If Gisem > Rec135 And Gisem <= 3.14159265358979 Then Report = XT * Math.Tan(3.14159265358979 - Gisem) : TabItali(Ixx).HouV2 = "H"
-                If Gisem > 3.14159265358979 And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - 3.14159265358979)) : TabItali(Ixx).HouV2 = "H"
-                If Gisem > Rec225 And Gisem <= 4.712388980384685 Then Report = -(XT * Math.Tan(4.712388980384685 - Gisem)) : TabItali(Ixx).HouV2 = "V"
-                If Gisem > 4.712388980384685 And Gisem <= Rec315 Then Report = XT * Math.Tan(Gisem - 4.712388980384685) : TabItali(Ixx).HouV2 = "V"
-                If Gisem > Rec315 And Gisem <= 6.28318530717958 Then Report = -(XT * Math.Tan(6.28318530717958 - Gisem)) : TabItali(Ixx).HouV2 = "H"
+                If Gisem > Rec135 And Gisem <= JP_Pi Then Report = XT * Math.Tan(JP_Pi - Gisem) : TabItali(Ixx).HouV2 = "H"
+                If Gisem > JP_Pi And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - JP_Pi)) : TabItali(Ixx).HouV2 = "H"
+                If Gisem > Rec225 And Gisem <= jp_270 Then Report = -(XT * Math.Tan(jp_270 - Gisem)) : TabItali(Ixx).HouV2 = "V"
+                If Gisem > jp_270 And Gisem <= Rec315 Then Report = XT * Math.Tan(Gisem - jp_270) : TabItali(Ixx).HouV2 = "V"
+                If Gisem > Rec315 And Gisem <= jp_360 Then Report = -(XT * Math.Tan(jp_360 - Gisem)) : TabItali(Ixx).HouV2 = "H"
                 TabItali(Ixx).Report2 = Format(Report, "#0.0000")
                 If flagOptDegSex = True Then
-                    Tx1 = Int(Math.Abs(Gisem * (180 / 3.14159265358979)))
-                    Appoint1 = Int(((Math.Abs(Gisem * (180 / 3.14159265358979))) - Val(Tx1)) * 60)
+                    Tx1 = Int(Math.Abs(Gisem * (180 / JP_Pi)))
+                    Appoint1 = Int(((Math.Abs(Gisem * (180 / JP_Pi))) - Val(Tx1)) * 60)
                     Tx2 = Format(Appoint1, "00")
                     TabItali(Ixx).Apos2 = Tx1 + "°" + Tx2 + "'"
                 End If
-                If flagOptDegSex = False Then TabItali(Ixx).Apos2 = Format(Gisem * (200 / 3.14159265358979), "#0.00")
+                If flagOptDegSex = False Then TabItali(Ixx).Apos2 = Format(Gisem * (200 / JP_Pi), "#0.00")
                 If PtoCy = 0 Then TabItali(Ixx).heure = Nothing
             Next Ixx
         End If
@@ -282,19 +282,19 @@ Partial Public Class frmParamCadran
             ' between -1 and 1. For example, (1, 2) gives Atan(0.5) = 0.4636, and (2, 1) gives π/2
             ' - 0.4636 = 1.1071.
             If dy >= dx Then Gisem = Math.Atan(dx / dy)
-            If dy < dx Then Gisem = 3.14159265358979 / 2 - Math.Atan(dy / dx)
+            If dy < dx Then Gisem = JP_Pi / 2 - Math.Atan(dy / dx)
         End If
         If dx >= 0 And dy <= 0 Then
-            If Math.Abs(dy) <= dx Then Gisem = 3.14159265358979 / 2 - Math.Atan(dy / dx)
-            If Math.Abs(dy) > dx Then Gisem = 3.14159265358979 + Math.Atan(dx / dy)
+            If Math.Abs(dy) <= dx Then Gisem = JP_Pi / 2 - Math.Atan(dy / dx)
+            If Math.Abs(dy) > dx Then Gisem = JP_Pi + Math.Atan(dx / dy)
         End If
         If dx <= 0 And dy <= 0 Then
-            If dy <= dx Then Gisem = 3.14159265358979 + Math.Atan(dx / dy)
-            If dy > dx Then Gisem = 3 * 3.14159265358979 / 2 - Math.Atan(dy / dx)
+            If dy <= dx Then Gisem = JP_Pi + Math.Atan(dx / dy)
+            If dy > dx Then Gisem = 3 * JP_Pi / 2 - Math.Atan(dy / dx)
         End If
         If dx <= 0 And dy >= 0 Then
-            If dy <= -dx Then Gisem = 3 * 3.14159265358979 / 2 - Math.Atan(dy / dx)
-            If dy > -dx Then Gisem = 2 * 3.14159265358979 + Math.Atan(dx / dy)
+            If dy <= -dx Then Gisem = 3 * JP_Pi / 2 - Math.Atan(dy / dx)
+            If dy > -dx Then Gisem = 2 * JP_Pi + Math.Atan(dx / dy)
         End If
     End Sub
 #End Region

@@ -45,9 +45,9 @@ Partial Public Class frmParamCadran
             Tx = Int((Y - Int(Y / 15) * 15) * 4) * 0.25 + Int(Y / 15) * 15
             ' At Tx = 0 the tangent is 0, so this gives Infinity. TanAtab then becomes 0 while
             ' CosDec is non-zero, so the noon line gets angle 0.
-            CotAnHo = 1 / Math.Tan(Tx * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(Tx * JP_DDR)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(TanAtab) * 57.29577951308238
+            Atab = Math.Atan(TanAtab) * JP_RDD
             ' Atan only returns -90° to +90°. When the denominator changes sign, consecutive
             ' angles jump by about 180°, which marks where the hour line stops being drawable.
             If Math.Abs(AtabPrec - Atab) > 90 Then
@@ -154,19 +154,19 @@ Partial Public Class frmParamCadran
             End If
 
 
-            CotAnHo = 1 / Math.Tan(Tx * 0.017453292519943278)
+            CotAnHo = 1 / Math.Tan(Tx * JP_DDR)
             If flagGreenwich = True Then
                 If lblEstOuest.Text = "Est" Then
                     ' EpsiGrw is in radians and is added to the converted angle, not to Tx.
-                    CotAnHo = 1 / Math.Tan((Tx * 0.017453292519943278) + EpsiGrw)
+                    CotAnHo = 1 / Math.Tan((Tx * JP_DDR) + EpsiGrw)
                 End If
                 If lblEstOuest.Text = "Ouest" Then
-                    CotAnHo = 1 / Math.Tan((Tx * 0.017453292519943278) - EpsiGrw)
+                    CotAnHo = 1 / Math.Tan((Tx * JP_DDR) - EpsiGrw)
                 End If
             End If
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 
-            Atab = Math.Atan(TanAtab) * 57.29577951308238
+            Atab = Math.Atan(TanAtab) * JP_RDD
             ' Gisement is the bearing of the line measured from Origine.
             Gisement = Origine - Atab
             ' For the flagged 90° row this equals Origine - (-90), which matches the Atab forced
@@ -246,7 +246,7 @@ Partial Public Class frmParamCadran
             If Math.Abs(TanAtab) <= 1 Then
                 lgHr(j).TgAhor = Format(TanAtab, "#0.00000")
             End If
-            lgHr(j).P = Gisement * 0.017453292519943278
+            lgHr(j).P = Gisement * JP_DDR
 
             Tx1 = Int(Math.Abs(Gisement))
             Uy3 = Int((Math.Abs(Gisement) - Val(Tx1)) * 60)
@@ -264,22 +264,22 @@ Partial Public Class frmParamCadran
 
             ' Dividing by the cosine stretches DeltaHorizon along a line tilted by Atab. Example:
             ' 60° doubles it, and the value grows without bound near ±90°.
-            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab * JP_DDR))
 
             '*************************************************************************************************************************************
             ' Début du calcul de la projection du style sur le cadran
 
-            AngleTrigo = AtSst - (Atab * 0.017453292519943278)
+            AngleTrigo = AtSst - (Atab * JP_DDR)
             ProjectionSupVertical = (Sst * Math.Sin(AngleTrigo))
             ProjectionSupHorizontal = (Sst * Math.Cos(AngleTrigo))
             diviseurProj = Math.Sqrt(ProjectionSupVertical ^ 2 + Sd ^ 2)
             Beta = Math.Abs(Math.Atan(diviseurProj / ProjectionSupHorizontal))
             ' Atan with Abs only yields 0 to 90°, so a line more than 90° from the style takes the
             ' supplement.
-            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Beta = 3.14159265358979 - Beta
+            If Math.Abs(RécupPosStyle - Gisement) >= 90 Then Beta = JP_Pi - Beta
             '************************************************************************************************************************************
 
-            GammaAngle = Beta + (JP_DECE * 0.01570796326794895)
+            GammaAngle = Beta + (JP_DECE * JP_GR)
             A = diviseurProj * (Math.Tan(GammaAngle)) + ProjectionSupHorizontal
             ' Branch order matters. A value is tabulated only when it is at least 0, at least
             ' LimiteHorizon and at most LimRDec. Every other case stores 0 in A so it is not
@@ -303,7 +303,7 @@ Partial Public Class frmParamCadran
                 lgHr(j).A = A
             End If
 
-            GammaAngle = Beta + (JP_JAN_NOV * 0.01570796326794895)
+            GammaAngle = Beta + (JP_JAN_NOV * JP_GR)
             B = (diviseurProj * Math.Tan(GammaAngle)) + ProjectionSupHorizontal
 
             If B < LimiteHorizon And B > LimRDec Then
@@ -325,7 +325,7 @@ Partial Public Class frmParamCadran
                 lgHr(j).B = B
             End If
 
-            GammaAngle = Beta + (JP_FEV_OCT * 0.01570796326794895)
+            GammaAngle = Beta + (JP_FEV_OCT * JP_GR)
             C = (diviseurProj * Math.Tan(GammaAngle)) + ProjectionSupHorizontal
 
             If C < LimiteHorizon And C > LimRDec Then
@@ -347,7 +347,7 @@ Partial Public Class frmParamCadran
                 lgHr(j).C = C
             End If
 
-            GammaAngle = Beta + (JP_MAR_SEP * 0.01570796326794895)
+            GammaAngle = Beta + (JP_MAR_SEP * JP_GR)
             D = (diviseurProj * Math.Tan(GammaAngle)) + ProjectionSupHorizontal
 
             If D < LimiteHorizon And D > LimRDec Then
@@ -369,7 +369,7 @@ Partial Public Class frmParamCadran
                 lgHr(j).D = D
             End If
 
-            GammaAngle = Beta + (JP_AVR_AOU * 0.01570796326794895)
+            GammaAngle = Beta + (JP_AVR_AOU * JP_GR)
             E = (diviseurProj * Math.Tan(GammaAngle)) + ProjectionSupHorizontal
 
             If E < LimiteHorizon And E > LimRDec Then
@@ -391,7 +391,7 @@ Partial Public Class frmParamCadran
                 lgHr(j).E = E
             End If
 
-            GammaAngle = Beta + (JP_MAI_JUIL * 0.01570796326794895)
+            GammaAngle = Beta + (JP_MAI_JUIL * JP_GR)
             F = (diviseurProj * Math.Tan(GammaAngle)) + ProjectionSupHorizontal
 
             If F < LimiteHorizon And F > LimRDec Then
@@ -413,7 +413,7 @@ Partial Public Class frmParamCadran
                 lgHr(j).F = F
             End If
 
-            GammaAngle = Beta + (JP_JUIN * 0.01570796326794895)
+            GammaAngle = Beta + (JP_JUIN * JP_GR)
             G = (diviseurProj * Math.Tan(GammaAngle)) + ProjectionSupHorizontal
 
             If G < LimiteHorizon And G > LimRDec Then

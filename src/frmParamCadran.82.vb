@@ -146,8 +146,8 @@ Partial Public Class frmParamCadran
         End If
         'Heure demandée en minutes, puis en angle horaire (radians).
         LGdem = Val(txtHLégale.Text) * 60 + Val(txtMLégales.Text)
-        TAL = Val(txtHLégale.Text) * 15 * 0.017453292519943278
-        TAG = Val(txtMLégales.Text) * 15 / 60 * 0.017453292519943278
+        TAL = Val(txtHLégale.Text) * 15 * JP_DDR
+        TAG = Val(txtMLégales.Text) * 15 / 60 * JP_DDR
         HeureDemandée = TAL + TAG
         ' Avec deux plages, PremH et DerH sont ceux de la deuxième: les limites vont alors du début
         ' de la première plage à la fin de la deuxième.

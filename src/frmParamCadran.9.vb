@@ -38,13 +38,13 @@ Partial Public Class frmParamCadran
             FracHr = Int((Ang - Int(Ang / 15) * 15) * 4) * 0.25 + Int(Ang / 15) * 15
 
             'Cot (AngH) en radians
-            CotAnHo = 1 / Tan(FracHr * 0.017453292519943278)
+            CotAnHo = 1 / Tan(FracHr * JP_DDR)
 
             'Tan(Atab)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 
             'Atab en degrés
-            Atab = Math.Atan(TanAtab) * 57.29577951308238
+            Atab = Math.Atan(TanAtab) * JP_RDD
 
             'Identifier les longitudes extrêmes
             If Abs(AtabP - Atab) > 90 Then
@@ -161,14 +161,14 @@ Partial Public Class frmParamCadran
             End If
 
             'CotAn(AngH) en radians
-            CotAnHo = 1 / Tan(FracHr * 0.017453292519943278)
+            CotAnHo = 1 / Tan(FracHr * JP_DDR)
 
             If flagGreenwich Then
                 If lblEstOuest.Text = "Est" Then
-                    CotAnHo = 1 / Tan(FracHr * 0.017453292519943278 + EpsiGrw)
+                    CotAnHo = 1 / Tan(FracHr * JP_DDR + EpsiGrw)
                 End If
                 If lblEstOuest.Text = "Ouest" Then
-                    CotAnHo = 1 / Tan(FracHr * 0.017453292519943278 - EpsiGrw)
+                    CotAnHo = 1 / Tan(FracHr * JP_DDR - EpsiGrw)
                 End If
             End If
 
@@ -176,7 +176,7 @@ Partial Public Class frmParamCadran
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
 
             'Atab en degrés
-            Atab = Math.Atan(TanAtab) * 57.29577951308238
+            Atab = Math.Atan(TanAtab) * JP_RDD
 
             'Gisement du Styloïde de Coin sur le Calepin
             Gisement = Origine - Atab
@@ -235,7 +235,7 @@ Partial Public Class frmParamCadran
             End If
 
             'Incrémenter le Gisement (en radians) de la Méridienne et du style (point d'accrochage):
-            lgHr(j).P = Gisement * 0.017453292519943278
+            lgHr(j).P = Gisement * JP_DDR
 
             '---
             Tx1 = Int(Abs(Gisement))
@@ -279,13 +279,13 @@ Partial Public Class frmParamCadran
             'Détermination des limites:
 
             'Limite pour les déclinaisons lorsque Atab > 90:
-            LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * 0.017453292519943278))
+            LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
 
             'Les angles utiles:
             Dim EpsiA, EpsiB, DeltaP, RA, RB, RC, Q As Double
 
             'Angle AtSst (centre école de Dessin) - Atab en radians: (EpsiA)
-            EpsiA = (AtSst - Atab * 0.017453292519943278)
+            EpsiA = (AtSst - Atab * JP_DDR)
 
             'EpsiB, Segment SstB en mètres (=SstA x Sin EpsiA)
             EpsiB = Sst * Sin(EpsiA)
@@ -302,7 +302,7 @@ Partial Public Class frmParamCadran
 
             ' The JP_ values are in grads: π/200 converts them to radians, so 100 adds a right
             ' angle to RB.
-            RC = RB + JP_DECE * 0.01570796326794895
+            RC = RB + JP_DECE * JP_GR
 
             'Grand RC Jour-Ptoc max = RA x Tan RC + Re:
             Q = (RA * Tan(RC)) + DeltaP
@@ -334,7 +334,7 @@ Partial Public Class frmParamCadran
             '=============================================
 
             '=========PETIT RC=============
-            RC = RB + JP_JAN_NOV * 0.01570796326794895
+            RC = RB + JP_JAN_NOV * JP_GR
 
             'Grand RC  Jour-Ptoc max = RA x Tan RC + Re:
             Q = (RA * Tan(RC)) + DeltaP
@@ -362,7 +362,7 @@ Partial Public Class frmParamCadran
             '=============================================
 
             '============Déclinaison 21 Fev à Oct=============
-            RC = RB + JP_FEV_OCT * 0.01570796326794895
+            RC = RB + JP_FEV_OCT * JP_GR
 
             'Grand RC  Jour-Ptoc max = RA x Tan RC + Re:
             Q = (RA * Tan(RC)) + DeltaP
@@ -389,7 +389,7 @@ Partial Public Class frmParamCadran
             '=============================================
 
             '============Déclinaison Mar 21 à Sep=============
-            RC = RB + JP_MAR_SEP * 0.01570796326794895
+            RC = RB + JP_MAR_SEP * JP_GR
 
             'Grand RC  Jour-Ptoc max = RA x Tan RC + Re:
             Q = (RA * Tan(RC)) + DeltaP
@@ -416,7 +416,7 @@ Partial Public Class frmParamCadran
             '=============================================
 
             '============Déclinaison Avr 21 à Aou=============
-            RC = RB + JP_AVR_AOU * 0.01570796326794895
+            RC = RB + JP_AVR_AOU * JP_GR
 
             'Grand RC  Jour-Ptoc max = RA x Tan RC + Re:
             Q = (RA * Tan(RC)) + DeltaP
@@ -443,7 +443,7 @@ Partial Public Class frmParamCadran
             '=============================================
 
             '============Déclinaison Mai 21 à Jui=============
-            RC = RB + JP_MAI_JUIL * 0.01570796326794895
+            RC = RB + JP_MAI_JUIL * JP_GR
 
             'Grand RC  Jour-Ptoc max = RA x Tan RC + Re:
             Q = (RA * Tan(RC)) + DeltaP
@@ -470,7 +470,7 @@ Partial Public Class frmParamCadran
             '=============================================
 
             '============Solstice d'été=============
-            RC = RB + JP_JUIN * 0.01570796326794895
+            RC = RB + JP_JUIN * JP_GR
 
             'Grand RC  Jour-Ptoc max = RA x Tan RC + Re:
             Q = (RA * Tan(RC)) + DeltaP
