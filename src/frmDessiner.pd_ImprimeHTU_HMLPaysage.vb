@@ -27,7 +27,7 @@ Partial Public Class frmDessiner
         Dim Hpolice = policepourcalculvariable.GetHeight(g)
         'Pour dessiner la table
         Dim rapgeomt As Single = HauteurTable / LargeurTable
-        Dim ratiotemp As Single = (largeurpapier / longueurpapier)
+        Dim rappapier As Single = (largeurpapier / longueurpapier)
         Dim rapinv As Single = longueurpapier / largeurpapier
         Dim rapl As Single = longueurpapier / largeurpapier / HauteurTable
         Dim A, B As Single
@@ -40,7 +40,7 @@ Partial Public Class frmDessiner
         End If
 
         ' Si la table imprimée avec une échelle de 1.33 (page entière) a une largeur inférieure à la largeur de la page et une hauteur inférieure à la hauteur de la page.
-        If rapgeomt <= 1 And rapgeomt >= ratiotemp Then
+        If rapgeomt <= 1 And rapgeomt >= rappapier Then
             ' Case where the table is no flatter than the sheet and not taller than it is wide. A4
             ' = longueurpapier / (HauteurTable × (1 + 1/1.3)), which is about 0.565 ×
             ' longueurpapier / HauteurTable. Example: an 850 × 1100 paper size with a table 300
@@ -58,12 +58,12 @@ Partial Public Class frmDessiner
         ' sheet ratio, and the branch above takes those between the sheet ratio and 1. When
         ' rapgeomt > 1 neither branch runs: A and B stay 0, and A4 keeps whatever value it already
         ' held, so the table is drawn at that earlier scale with no centring offset.
-        If rapgeomt < ratiotemp Then
-            rd1 = CSng(1 / (ratiotemp - 0.25))
+        If rapgeomt < rappapier Then
+            rd1 = CSng(1 / (rappapier - 0.25))
             Dim coeff = CSng(0.3 + ((rapgeomt - 0.25) * rd1))
             ' coeff grows linearly with rapgeomt and reaches exactly 1.3 when rapgeomt equals
-            ' ratiotemp. That matches the divisor of the branch above, so the scale does not jump
-            ' at the boundary. Example with an 850 × 1100 paper size: ratiotemp = 0.773 and rd1 =
+            ' rappapier. That matches the divisor of the branch above, so the scale does not jump
+            ' at the boundary. Example with an 850 × 1100 paper size: rappapier = 0.773 and rd1 =
             ' 1.913. A table 200 high with rapgeomt = 0.5 gives coeff = 0.778 and A4 = 1100 / (200
             ' + 257.1) ≈ 2.41.
             A4 = CSng(longueurpapier / (HauteurTable + HauteurTable / coeff))

@@ -469,10 +469,10 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                                 Dx = HTempo(i, j).x1 : Dy = HTempo(i, j).y1 : FX = HTempo(i, j + 1).x1 : FY = HTempo(i, j + 1).y1  ' dessine d'abord le soir
                                 Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
                                 FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
-                                Dim ObluePY1S As New PointF()
-                                Dim bluePY1S As New PointF()
-                                ObluePY1S.X = Dx : ObluePY1S.Y = Dy : bluePY1S.X = FX : bluePY1S.Y = FY
-                                g.DrawLine(pbOrange, ObluePY1S, bluePY1S)
+                                Dim PtDébut As New PointF()
+                                Dim PtFin As New PointF()
+                                PtDébut.X = Dx : PtDébut.Y = Dy : PtFin.X = FX : PtFin.Y = FY
+                                g.DrawLine(pbOrange, PtDébut, PtFin)
                             End If
                         Next j
                     Next i
@@ -486,10 +486,10 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                                 Dx = HTempo(i, j).x1 : Dy = HTempo(i, j).y1 : FX = HTempo(i, j + 1).x1 : FY = HTempo(i, j + 1).y1  ' dessine d'abord le soir
                                 Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
                                 FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
-                                Dim ObluePY1S As New PointF()
-                                Dim bluePY1S As New PointF()
-                                ObluePY1S.X = Dx : ObluePY1S.Y = Dy : bluePY1S.X = FX : bluePY1S.Y = FY
-                                g.DrawLine(pbOrange, ObluePY1S, bluePY1S)
+                                Dim PtDébut As New PointF()
+                                Dim PtFin As New PointF()
+                                PtDébut.X = Dx : PtDébut.Y = Dy : PtFin.X = FX : PtFin.Y = FY
+                                g.DrawLine(pbOrange, PtDébut, PtFin)
                             End If
                         Next j
                     Next i

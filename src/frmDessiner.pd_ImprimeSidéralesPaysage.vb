@@ -40,7 +40,7 @@ Partial Public Class frmDessiner
         Dim Trois_Quart_PageVerticale As Single 'trouver la taille verticale égale au 3/4 de la page A4 quand imprimée en mode portrait
         Dim Facteur_A4LargeurEtHauteur As Single 'Trouver la valeur d'en coeur à attribuer à FacteurAxesEnAxes
         Dim xCe, yCe As Single 'coordonnées de la valeur centrale
-        Dim z22 As Double
+        Dim HauteurImprimée As Double
 
         RapHauteurLargeur = HauteurTable / LargeurTable
         RapLargeurHauteur = XPageWidth / YPageWidth
@@ -57,11 +57,11 @@ Partial Public Class frmDessiner
         If RapHauteurLargeur <= 1 And RapHauteurLargeur >= RapLargeurHauteur Then
 
             ' Case 1 uses A4 = page height / (HauteurTable * 2.3 / 1.3). For example, HauteurTable
-            ' = 20 gives z22 ≈ 35.38, so a page 1169 high gives A4 ≈ 33.0 page units per drawing
+            ' = 20 gives HauteurImprimée ≈ 35.38, so a page 1169 high gives A4 ≈ 33.0 page units per drawing
             ' unit.
             FacteurEchelle = 4 / 3
-            z22 = (HauteurTable + (HauteurTable / 1.3))
-            A4 = YPageWidth / z22
+            HauteurImprimée = (HauteurTable + (HauteurTable / 1.3))
+            A4 = YPageWidth / HauteurImprimée
             ' Because of the quarter turn, the middle of the Y range goes to mid page width and
             ' the middle of the X range goes to mid page height. yHS is then raised by one text
             ' height.
@@ -73,13 +73,13 @@ Partial Public Class frmDessiner
         If RapHauteurLargeur < RapLargeurHauteur Then
             ' In case 2 the divisor follows the table's own proportion. For example,
             ' RapLargeurHauteur = 0.707 and RapHauteurLargeur = 0.5 give Facteur ≈ 2.188,
-            ' FacteurEchelleEnCoeur ≈ 0.847 and z22 ≈ 2.18 × HauteurTable. A RapLargeurHauteur of
+            ' FacteurEchelleEnCoeur ≈ 0.847 and HauteurImprimée ≈ 2.18 × HauteurTable. A RapLargeurHauteur of
             ' exactly 0.25 makes the factor infinite.
             Facteur_A4LargeurEtHauteur = 1 / (RapLargeurHauteur - (1 / 4))
             Dim FacteurEchelleEnCoeur As Single
             FacteurEchelleEnCoeur = 0.3 + ((RapHauteurLargeur - (1 / 4)) * Facteur_A4LargeurEtHauteur)
-            z22 = (HauteurTable + (HauteurTable / FacteurEchelleEnCoeur))
-            A4 = YPageWidth / z22
+            HauteurImprimée = (HauteurTable + (HauteurTable / FacteurEchelleEnCoeur))
+            A4 = YPageWidth / HauteurImprimée
             xHS = (XPageWidth / 2) - ((maxY + minY) / 2 * A4)
             yHS = (YPageWidth / 2) - ((maxX + minX) / 2 * A4) - HauteurCaractères
         End If
@@ -630,24 +630,24 @@ Partial Public Class frmDessiner
 
         u2 = nX2
         r2 = nY2
-        Dim z33 As Single
+        Dim DemiLongueurTitre As Single
         u1 = (u1 + u2) / 2
         r1 = (r1 + r2) / 2
         If flagHSEpure1 = True Then
             ' Len / 2 is half the character count, and about 5.8 units per character pulls the
             ' vertical text up so it is roughly centred. For example, "Heures sidérales." has 17
-            ' characters, giving z33 = 8.5 and a rise of 49.3. If more than one Epure flag is set,
+            ' characters, giving DemiLongueurTitre = 8.5 and a rise of 49.3. If more than one Epure flag is set,
             ' their captions print at the same place.
-            z33 = Len("Heures sidérales: hiver et printemps.") / 2
-            _graphic.DrawString("Heures sidérales: hiver et printemps.", New Font("Arial", 8), Brushes.DodgerBlue, New PointF(u1 - (HauteurCaractères * 2), r1 - (z33 * 5.8)), strForm)
+            DemiLongueurTitre = Len("Heures sidérales: hiver et printemps.") / 2
+            _graphic.DrawString("Heures sidérales: hiver et printemps.", New Font("Arial", 8), Brushes.DodgerBlue, New PointF(u1 - (HauteurCaractères * 2), r1 - (DemiLongueurTitre * 5.8)), strForm)
         End If
         If flagHSEpure2 = True Then
-            z33 = Len("Heures sidérales: été et automne.") / 2
-            _graphic.DrawString("Heures sidérales: été et automne.", New Font("Arial", 8), Brushes.DodgerBlue, New PointF(u1 - (HauteurCaractères * 2), r1 - (z33 * 5.8)), strForm)
+            DemiLongueurTitre = Len("Heures sidérales: été et automne.") / 2
+            _graphic.DrawString("Heures sidérales: été et automne.", New Font("Arial", 8), Brushes.DodgerBlue, New PointF(u1 - (HauteurCaractères * 2), r1 - (DemiLongueurTitre * 5.8)), strForm)
         End If
         If flagHSEpure3 = True Then
-            z33 = Len("Heures sidérales.") / 2
-            _graphic.DrawString("Heures sidérales.", New Font("Arial", 8), Brushes.DodgerBlue, New PointF(u1 - (HauteurCaractères * 2), r1 - (z33 * 5.8)), strForm)
+            DemiLongueurTitre = Len("Heures sidérales.") / 2
+            _graphic.DrawString("Heures sidérales.", New Font("Arial", 8), Brushes.DodgerBlue, New PointF(u1 - (HauteurCaractères * 2), r1 - (DemiLongueurTitre * 5.8)), strForm)
         End If
         Me.picHS.Focus()
         Me.BringToFront()

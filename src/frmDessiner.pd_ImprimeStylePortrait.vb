@@ -22,10 +22,10 @@ Partial Public Class frmDessiner
         Dim TailleCarac As Font = New Font("Arial", 8)
         Dim CasH As Single = TailleCarac.GetHeight(g)
         ' Eleven text lines are kept free of the drawing for the header and footer.
-        Dim Zub As Single = CasH * 11
+        Dim HauteurTextes As Single = CasH * 11
         ' le zoom pour que tout ce qui est dessiné tienne sur une feuille A4
 
-        A4 = (HauteurPage - Zub) / ((maxY - minY) * (HauteurPage / LargeurPage))
+        A4 = (HauteurPage - HauteurTextes) / ((maxY - minY) * (HauteurPage / LargeurPage))
         ' Puts the horizontal middle of the drawing, (minX + maxX) / 2, at the middle of the page.
         Dim TOx As Single = LargeurPage / 2 - (maxX + minX) / 2 * A4  ' axe Oy à droite du centre du papier
         ' The origin sits a quarter of the scaled height above the bottom edge. Model y is negated
@@ -187,10 +187,10 @@ Partial Public Class frmDessiner
 
         Dim TailleCarac As Font = New Font("Arial", 8)
         Dim CasH As Single = TailleCarac.GetHeight(g)
-        Dim Zub As Single = CasH * 11
+        Dim HauteurTextes As Single = CasH * 11
         ' le zoom pour que tout ce qui est dessiné tienne sur une feuille A4
 
-        A4 = (HauteurPage - Zub) / ((maxY - minY) * (HauteurPage / LargeurPage))
+        A4 = (HauteurPage - HauteurTextes) / ((maxY - minY) * (HauteurPage / LargeurPage))
         Dim TOx As Single = LargeurPage / 2 - (maxX + minX) / 2 * A4  ' axe Oy à droite du centre du papier
         Dim TOy As Single = HauteurPage - (maxY - minY) / 4 * A4      ' axe Ox au tiers  supérieur du papier
 

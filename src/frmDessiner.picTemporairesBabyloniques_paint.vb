@@ -50,7 +50,7 @@ Partial Public Class frmDessiner
                 ' Each hour label is shifted left 7 px per character. A two-character label such
                 ' as "12" moves 14 px left of its anchor.
                 Dim L As Integer = Len(TabHeure(i).Heure)
-                Dim cc As Single = -7 * L
+                Dim DécalHeure As Single = -7 * L
                 x1 = dx + TabHeure(i).x1 * Coef
                 y1 = Ybi - (dy + TabHeure(i).y1 * Coef)
                 x2 = dx + TabHeure(i).x2 * Coef
@@ -62,7 +62,7 @@ Partial Public Class frmDessiner
                 Dim P2 As PointF = New PointF(x2, y2)
                 g.DrawLine(GrisClair2, P1, P2)
                 Using fnt As New Font("Arial", 14)
-                    g.DrawString(TabHeure(i).Heure, fnt, Brushes.Gray, New PointF(HrX + cc, HrY))
+                    g.DrawString(TabHeure(i).Heure, fnt, Brushes.Gray, New PointF(HrX + DécalHeure, HrY))
                 End Using
             Next
         End If
@@ -309,7 +309,7 @@ Partial Public Class frmDessiner
                 Dim x1, y1, x2, y2 As Single
                 ' Labels are shifted left 7 px per character, as on the temporary dial.
                 Dim L As Integer = Len(TabHeure(i).Heure)
-                Dim cc As Single = -7 * L
+                Dim DécalHeure As Single = -7 * L
                 x1 = dx + TabHeure(i).x1 * Coef
                 y1 = Ybi - (dy + TabHeure(i).y1 * Coef)
                 x2 = dx + TabHeure(i).x2 * Coef
@@ -320,7 +320,7 @@ Partial Public Class frmDessiner
                 Dim P2 As PointF = New PointF(x2, y2)
                 g.DrawLine(GrisClair2, P1, P2)
                 Using fnt As New Font("Arial", 14)
-                    g.DrawString(TabHeure(i).Heure, fnt, Brushes.Gray, New PointF(HrX + cc, HrY))
+                    g.DrawString(TabHeure(i).Heure, fnt, Brushes.Gray, New PointF(HrX + DécalHeure, HrY))
                 End Using
             Next
         End If

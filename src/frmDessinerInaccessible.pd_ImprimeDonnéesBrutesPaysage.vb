@@ -221,37 +221,37 @@ Partial Public Class frmDessinerInaccessible
                         y2 = DcliXY(j, 1).R * A4
                         xx2 = ((x2 * Math.Cos(-JP_Pi / 2) + y2 * Math.Sin(-JP_Pi / 2)))
                         yy2 = y2
-                        Dim testrect As New RectangleF(xCor1, yCor1, xx2, yy2)
+                        Dim RectCercle As New RectangleF(xCor1, yCor1, xx2, yy2)
                         ' The two tests do not exclude each other. Black alone comes out only when
                         ' all three hour flags are True, and colour alone only when all three are
                         ' False. With a mix of flags, black is drawn first and the colour ellipse
                         ' over it.
-                        If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawEllipse(CrNoir05, testrect)
+                        If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawEllipse(CrNoir05, RectCercle)
                         If flagHeurestemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
                             If flagColorVar = False Then
-                                g.DrawEllipse(CrRouge05, testrect)
+                                g.DrawEllipse(CrRouge05, RectCercle)
                             End If
                             ' In the northern hemisphere, colour mode runs from blue at i = 2 to
                             ' red at i = 8. The southern pens C1 … C7 run from red to blue, so the
                             ' order flips with the hemisphere. With flagColorVar True and neither
                             ' hemisphere flag set, no coloured ring is drawn.
                             If (flagColorVar = True) And FlagHemiNord Then
-                                If i = 2 Then g.DrawEllipse(Bleu07, testrect)
-                                If i = 3 Then g.DrawEllipse(ind7Jaune07, testrect)
-                                If i = 4 Then g.DrawEllipse(ind7Vert07, testrect)
-                                If i = 5 Then g.DrawEllipse(ind7Rouge07, testrect)
-                                If i = 6 Then g.DrawEllipse(ind7Rose07, testrect)
-                                If i = 7 Then g.DrawEllipse(ind7MauveUn07, testrect)
-                                If i = 8 Then g.DrawEllipse(MauveDeux7, testrect)
+                                If i = 2 Then g.DrawEllipse(Bleu07, RectCercle)
+                                If i = 3 Then g.DrawEllipse(ind7Jaune07, RectCercle)
+                                If i = 4 Then g.DrawEllipse(ind7Vert07, RectCercle)
+                                If i = 5 Then g.DrawEllipse(ind7Rouge07, RectCercle)
+                                If i = 6 Then g.DrawEllipse(ind7Rose07, RectCercle)
+                                If i = 7 Then g.DrawEllipse(ind7MauveUn07, RectCercle)
+                                If i = 8 Then g.DrawEllipse(MauveDeux7, RectCercle)
                             End If
                             If (flagColorVar = True) And FlagHemiSud Then
-                                If i = 2 Then g.DrawEllipse(C1, testrect)
-                                If i = 3 Then g.DrawEllipse(C2, testrect)
-                                If i = 4 Then g.DrawEllipse(C3, testrect)
-                                If i = 5 Then g.DrawEllipse(C4, testrect)
-                                If i = 6 Then g.DrawEllipse(C5, testrect)
-                                If i = 7 Then g.DrawEllipse(C6, testrect)
-                                If i = 8 Then g.DrawEllipse(C7, testrect)
+                                If i = 2 Then g.DrawEllipse(C1, RectCercle)
+                                If i = 3 Then g.DrawEllipse(C2, RectCercle)
+                                If i = 4 Then g.DrawEllipse(C3, RectCercle)
+                                If i = 5 Then g.DrawEllipse(C4, RectCercle)
+                                If i = 6 Then g.DrawEllipse(C5, RectCercle)
+                                If i = 7 Then g.DrawEllipse(C6, RectCercle)
+                                If i = 8 Then g.DrawEllipse(C7, RectCercle)
                             End If
 
                         End If
@@ -961,13 +961,13 @@ Partial Public Class frmDessinerInaccessible
                         xx1 = x1 * A4 : yy1 = y1 * -A4
                         xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
                         yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
-                        Dim pt1test As New PointF(xCor1, yCor1)
+                        Dim pt1Seg As New PointF(xCor1, yCor1)
                         x2 = LgHPbr(Jour, j + 1).X : y2 = LgHPbr(Jour, j + 1).Y
                         xx2 = x2 * A4 : yy2 = y2 * -A4
                         xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
                         yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
-                        Dim pt2test As New PointF(xCor2, yCor2)
-                        g.DrawLine(CrayonBA, pt1test, pt2test)
+                        Dim pt2Seg As New PointF(xCor2, yCor2)
+                        g.DrawLine(CrayonBA, pt1Seg, pt2Seg)
                     End If
                 Next
             Next
@@ -1016,13 +1016,13 @@ Partial Public Class frmDessinerInaccessible
                             xx1 = x1 * A4 : yy1 = y1 * -A4
                             xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
                             yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
-                            Dim pt1test As New PointF(xCor1, yCor1)
+                            Dim pt1Seg As New PointF(xCor1, yCor1)
                             x2 = LgHPbr(Jour, j + 1).X : y2 = LgHPbr(Jour, j + 1).Y
                             xx2 = x2 * A4 : yy2 = y2 * -A4
                             xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
                             yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
-                            Dim pt2test As New PointF(xCor2, yCor2)
-                            g.DrawLine(CrayonBA, pt1test, pt2test)
+                            Dim pt2Seg As New PointF(xCor2, yCor2)
+                            g.DrawLine(CrayonBA, pt1Seg, pt2Seg)
                         End If
                     Next
                 End If
@@ -1067,13 +1067,13 @@ Partial Public Class frmDessinerInaccessible
                             xx1 = x1 * A4 : yy1 = y1 * -A4
                             xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
                             yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
-                            Dim pt1test As New PointF(xCor1, yCor1)
+                            Dim pt1Seg As New PointF(xCor1, yCor1)
                             x2 = lgEAbr(Jour, j + 1).X : y2 = lgEAbr(Jour, j + 1).Y
                             xx2 = x2 * A4 : yy2 = y2 * -A4
                             xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
                             yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
-                            Dim pt2test As New PointF(xCor2, yCor2)
-                            g.DrawLine(CrayonBA, pt1test, pt2test)
+                            Dim pt2Seg As New PointF(xCor2, yCor2)
+                            g.DrawLine(CrayonBA, pt1Seg, pt2Seg)
                         End If
                     Next
                 End If
@@ -1089,13 +1089,13 @@ Partial Public Class frmDessinerInaccessible
                             xx1 = x1 * A4 : yy1 = y1 * -A4
                             xCor1 = ((xx1 * Math.Cos(-JP_Pi / 2) + yy1 * Math.Sin(-JP_Pi / 2))) + DecalX
                             yCor1 = (-xx1 * Math.Sin(-JP_Pi / 2) + yy1 * Math.Cos(-JP_Pi / 2)) + DecalY
-                            Dim pt1test As New PointF(xCor1, yCor1)
+                            Dim pt1Seg As New PointF(xCor1, yCor1)
                             x2 = LgHPbr(Jour, j + 1).X : y2 = LgHPbr(Jour, j + 1).Y
                             xx2 = x2 * A4 : yy2 = y2 * -A4
                             xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
                             yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
-                            Dim pt2test As New PointF(xCor2, yCor2)
-                            g.DrawLine(CrayonBA, pt1test, pt2test)
+                            Dim pt2Seg As New PointF(xCor2, yCor2)
+                            g.DrawLine(CrayonBA, pt1Seg, pt2Seg)
                         End If
                     Next
                 End If

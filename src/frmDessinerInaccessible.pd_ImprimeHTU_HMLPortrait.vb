@@ -8,7 +8,7 @@ Partial Public Class frmDessinerInaccessible
     ''' print job is this one page.
     ''' </summary>
     Private Sub pd_ImprimeHTU_HMLPortrait(sender As Object, ev As System.Drawing.Printing.PrintPageEventArgs)
-        Dim e As Graphics = ev.Graphics
+        Dim gr As Graphics = ev.Graphics
         Dim ligneV As Integer
         Dim ligneSJ As Integer
         Dim ligneH As Integer
@@ -24,7 +24,7 @@ Partial Public Class frmDessinerInaccessible
         Dim FBase As New Font("Arial", 8)
         ' The line height of the 8-point font is the unit for the header and footer margins and
         ' the label gap.
-        Dim interligne As Single = FBase.GetHeight(e)
+        Dim interligne As Single = FBase.GetHeight(gr)
         Dim imgRatio As Single
         Dim pageRatio As Single
         Dim Marge As Single
@@ -73,22 +73,22 @@ Partial Public Class frmDessinerInaccessible
         Dim PRouge05 As New Pen(Color.Red, 0.5)
         Dim PVert1 As New Pen(Color.Lime, 1)
         Dim PBleu05 As New Pen(Color.DodgerBlue, 0.5)
-        e.DrawString(frmParamCadran.txtLieuDit.Text, New Font("Arial", 9), Brushes.Black, interligne * 2, interligne)
-        e.DrawString(lblLatitude.Text & "     " & lblLongitude.Text & "     " & lblDéclinaison.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, interligne * 2)
+        gr.DrawString(frmParamCadran.txtLieuDit.Text, New Font("Arial", 9), Brushes.Black, interligne * 2, interligne)
+        gr.DrawString(lblLatitude.Text & "     " & lblLongitude.Text & "     " & lblDéclinaison.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, interligne * 2)
         ' Exactly one of the next three tests is true. A non-zero longitude within the threshold
         ' prints universal time, and zero or a larger longitude prints local mean time.
         If Math.Abs(Longitude) <= 0.17453292519943278 And Longitude <> 0 Then
-            e.DrawString("Heures en temps universel.", New Font("Arial", 8), Brushes.DodgerBlue, interligne * 2, interligne * 3)
+            gr.DrawString("Heures en temps universel.", New Font("Arial", 8), Brushes.DodgerBlue, interligne * 2, interligne * 3)
         End If
         If Math.Abs(Longitude) <= 0.17453292519943278 And Longitude = 0 Then
-            e.DrawString("Heures moyennes locales.", New Font("Arial", 8), Brushes.DodgerBlue, interligne * 2, interligne * 3)
+            gr.DrawString("Heures moyennes locales.", New Font("Arial", 8), Brushes.DodgerBlue, interligne * 2, interligne * 3)
         End If
         If Math.Abs(Longitude) > 0.17453292519943278 Then
-            e.DrawString("Heures moyennes locales.", New Font("Arial", 8), Brushes.DodgerBlue, interligne * 2, interligne * 3)
+            gr.DrawString("Heures moyennes locales.", New Font("Arial", 8), Brushes.DodgerBlue, interligne * 2, interligne * 3)
         End If
         ' This footer sits four line heights above the bottom edge. Each label block below draws
         ' the same text again at the same place.
-        e.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
+        gr.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
 
         ''Dessine le tableau
         Dim p1, p2, p3, p4, p5, p6 As PointF
@@ -104,7 +104,7 @@ Partial Public Class frmDessinerInaccessible
             x2 = x2 * A4 + Ohp
             y2 = y2 * -A4 + OvP
             p2 = New PointF(x2, y2)
-            e.DrawLine(PNoir25, p1, p2)
+            gr.DrawLine(PNoir25, p1, p2)
         Next
         ''drawCadran
         If flagHTU_HTMCadre = True Then
@@ -120,7 +120,7 @@ Partial Public Class frmDessinerInaccessible
                 x2 = x2 * A4 + Ohp
                 y2 = y2 * -A4 + OvP
                 p4 = New PointF(x2, y2)
-                e.DrawLine(PGris05, p3, p4)
+                gr.DrawLine(PGris05, p3, p4)
             Next
         End If
         If flagHTU_HTMDroitesHoraires = True Then
@@ -149,8 +149,8 @@ Partial Public Class frmDessinerInaccessible
                 ' next statement without being reported. This applies to later blocks too, but
                 ' only when this block has run.
                 On Error Resume Next
-                e.DrawLine(PRouge1, p5, p6)
-                e.DrawString(HeureXY(i).Heure, New Font("Arial", 10), Brushes.Red, New PointF(HrX + Décal, HrY))
+                gr.DrawLine(PRouge1, p5, p6)
+                gr.DrawString(HeureXY(i).Heure, New Font("Arial", 10), Brushes.Red, New PointF(HrX + Décal, HrY))
             Next
         End If
         If flagHTU_HTMSolstices = True Then
@@ -169,7 +169,7 @@ Partial Public Class frmDessinerInaccessible
                 x2 = x2 * A4 + Ohp
                 y2 = y2 * -A4 + OvP
                 Dim a1 As New PointF(x2, y2)
-                e.DrawLine(H, a, a1)
+                gr.DrawLine(H, a, a1)
             Next
             For i As Integer = 1 To upTG - 1
                 x1 = TG(i - 1).X
@@ -182,7 +182,7 @@ Partial Public Class frmDessinerInaccessible
                 x2 = x2 * A4 + Ohp
                 y2 = y2 * -A4 + OvP
                 Dim g1 As New PointF(x2, y2)
-                e.DrawLine(H, g, g1)
+                gr.DrawLine(H, g, g1)
             Next
         End If
         ''Dessine les lignes horaires
@@ -210,7 +210,7 @@ Partial Public Class frmDessinerInaccessible
                         x2 = x2 * A4 + Ohp
                         y2 = y2 * -A4 + OvP
                         Dim PHi As New PointF(x2, y2)
-                        e.DrawLine(pinceau, PHih, PHi)
+                        gr.DrawLine(pinceau, PHih, PHi)
                     End If
                 Next i
             Next jm
@@ -233,7 +233,7 @@ Partial Public Class frmDessinerInaccessible
                         x2 = x2 * A4 + Ohp
                         y2 = y2 * -A4 + OvP
                         Dim PHi As New PointF(x2, y2)
-                        e.DrawLine(pinceau2, PHih, PHi)
+                        gr.DrawLine(pinceau2, PHih, PHi)
                     End If
                 Next i
             Next jm
@@ -254,7 +254,7 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(jm).y
                     HrX = HrX * A4 + Ohp
                     HrY = HrY * -A4 + OvP
-                    e.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
+                    gr.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
                 End If
                 ' Mornings in the north and evenings in the south share the 7-unit offset.
                 ' Evenings in the north and mornings in the south use the 3-unit offset.
@@ -265,7 +265,7 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(jm).y
                     HrX = HrX * A4 + Ohp
                     HrY = HrY * -A4 + OvP
-                    e.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
+                    gr.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
                 End If
                 If FlagHemiSud = True And flagSoir = True Then
                     Dim LgHSJ As Integer = Len(NHH(jm).Heure)
@@ -274,7 +274,7 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(jm).y
                     HrX = HrX * A4 + Ohp
                     HrY = HrY * -A4 + OvP
-                    e.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
+                    gr.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
                 End If
                 If FlagHemiNord = True And flagSoir = True Then
                     Dim LgHSJ As Integer = Len(NHH(jm).Heure)
@@ -283,7 +283,7 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(jm).y
                     HrX = HrX * A4 + Ohp
                     HrY = HrY * -A4 + OvP
-                    e.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
+                    gr.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
                 End If
                 If FlagHemiSud = True And flagMatin = True Then
                     Dim LgHSJ As Integer = Len(NHH(jm).Heure)
@@ -292,7 +292,7 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(jm).y
                     HrX = HrX * A4 + Ohp
                     HrY = HrY * -A4 + OvP
-                    e.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
+                    gr.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
                 End If
             Next jm
             ' Etiquette
@@ -309,22 +309,22 @@ Partial Public Class frmDessinerInaccessible
                 ' universel" has 25 characters, so cP is 12.5 and the text starts 72.5 units left
                 ' of x3.
                 cP = Len("Heures en temps universel") / 2
-                e.DrawString("Heures en temps universel", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
-                e.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
+                gr.DrawString("Heures en temps universel", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
+                gr.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
             End If
             If Math.Abs(Longitude) <= 0.17453292519943278 And Longitude = 0 Then
                 Dim cP As Single
                 cmt = 0
                 cP = Len("Heures moyennes locales") / 2
-                e.DrawString("Heures moyennes locales", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
-                e.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
+                gr.DrawString("Heures moyennes locales", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
+                gr.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
             End If
             If Math.Abs(Longitude) > 0.17453292519943278 Then
                 Dim cP As Single
                 cmt = 0
                 cP = Len("Heures moyennes locales") / 2
-                e.DrawString("Heures moyennes locales", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
-                e.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
+                gr.DrawString("Heures moyennes locales", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
+                gr.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
             End If
         End If
         ''DessineHiverPrintemps et DessineEtéAutomne
@@ -350,7 +350,7 @@ Partial Public Class frmDessinerInaccessible
                             x2 = x2 * A4 + Ohp
                             y2 = y2 * -A4 + OvP
                             Dim PHi As New PointF(x2, y2)
-                            e.DrawLine(pinceau, PHih, PHi)
+                            gr.DrawLine(pinceau, PHih, PHi)
                         End If
                     Next i
                 End If
@@ -372,7 +372,7 @@ Partial Public Class frmDessinerInaccessible
                             x2 = x2 * A4 + Ohp
                             y2 = y2 * -A4 + OvP
                             Dim PHi As New PointF(x2, y2)
-                            e.DrawLine(pinceau2, PHih, PHi)
+                            gr.DrawLine(pinceau2, PHih, PHi)
                         End If
                     Next i
                 End If
@@ -389,7 +389,7 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(jm).y
                     HrX = HrX * A4 + Ohp
                     HrY = HrY * -A4 + OvP
-                    e.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
+                    gr.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
                 End If
                 If FlagHemiNord = True And flagMatin = True Then
                     Dim LgHSJ As Integer = Len(NHH(jm).Heure)
@@ -398,7 +398,7 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(jm).y
                     HrX = HrX * A4 + Ohp
                     HrY = HrY * -A4 + OvP
-                    e.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
+                    gr.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
                 End If
                 If FlagHemiSud = True And flagSoir = True Then
                     Dim LgHSJ As Integer = Len(NHH(jm).Heure)
@@ -407,7 +407,7 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(jm).y
                     HrX = HrX * A4 + Ohp
                     HrY = HrY * -A4 + OvP
-                    e.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
+                    gr.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
                 End If
                 If FlagHemiNord = True And flagSoir = True Then
                     Dim LgHSJ As Integer = Len(NHH(jm).Heure)
@@ -416,7 +416,7 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(jm).y
                     HrX = HrX * A4 + Ohp
                     HrY = HrY * -A4 + OvP
-                    e.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
+                    gr.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
                 End If
                 If FlagHemiSud = True And flagMatin = True Then
                     Dim LgHSJ As Integer = Len(NHH(jm).Heure)
@@ -425,7 +425,7 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(jm).y
                     HrX = HrX * A4 + Ohp
                     HrY = HrY * -A4 + OvP
-                    e.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
+                    gr.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
                 End If
             Next jm
             ''Etiquette
@@ -437,22 +437,22 @@ Partial Public Class frmDessinerInaccessible
                 Dim cP As Single
                 cmt = 0
                 cP = Len("Hiver et printemps _ Heures en temps universel") / 2
-                e.DrawString("Hiver et printemps _ Heures en temps universel", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
-                e.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
+                gr.DrawString("Hiver et printemps _ Heures en temps universel", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
+                gr.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
             End If
             If Math.Abs(Longitude) <= 0.17453292519943278 And Longitude = 0 Then
                 Dim cP As Single
                 cmt = 0
                 cP = Len("Hiver et printemps _ Heures moyennes locales") / 2
-                e.DrawString("Hiver et printemps _ Heures moyennes locales", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
-                e.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
+                gr.DrawString("Hiver et printemps _ Heures moyennes locales", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
+                gr.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
             End If
             If Math.Abs(Longitude) > 0.17453292519943278 Then
                 Dim cP As Single
                 cmt = 0
                 cP = Len("Hiver et printemps _ Heures moyennes locales") / 2
-                e.DrawString("Hiver et printemps _ Heures moyennes locales", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
-                e.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
+                gr.DrawString("Hiver et printemps _ Heures moyennes locales", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
+                gr.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
             End If
         End If
         If flagHTU_HTMEtéAutomne = True Then
@@ -476,7 +476,7 @@ Partial Public Class frmDessinerInaccessible
                             x2 = x2 * A4 + Ohp
                             y2 = y2 * -A4 + OvP
                             Dim PHi As New PointF(x2, y2)
-                            e.DrawLine(pinceau, PHih, PHi)
+                            gr.DrawLine(pinceau, PHih, PHi)
                         End If
                     Next i
                 End If
@@ -497,7 +497,7 @@ Partial Public Class frmDessinerInaccessible
                             x2 = x2 * A4 + Ohp
                             y2 = y2 * -A4 + OvP
                             Dim PHi As New PointF(x2, y2)
-                            e.DrawLine(pinceau2, PHih, PHi)
+                            gr.DrawLine(pinceau2, PHih, PHi)
                         End If
                     Next i
                 End If
@@ -514,7 +514,7 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(jm).y
                     HrX = HrX * A4 + Ohp
                     HrY = HrY * -A4 + OvP
-                    e.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
+                    gr.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
                 End If
                 If FlagHemiNord = True And flagMatin = True Then
                     Dim LgHSJ As Integer = Len(NHH(jm).Heure)
@@ -523,7 +523,7 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(jm).y
                     HrX = HrX * A4 + Ohp
                     HrY = HrY * -A4 + OvP
-                    e.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
+                    gr.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
                 End If
                 If FlagHemiSud = True And flagSoir = True Then
                     Dim LgHSJ As Integer = Len(NHH(jm).Heure)
@@ -532,7 +532,7 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(jm).y
                     HrX = HrX * A4 + Ohp
                     HrY = HrY * -A4 + OvP
-                    e.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
+                    gr.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
                 End If
                 If FlagHemiNord = True And flagSoir = True Then
                     Dim LgHSJ As Integer = Len(NHH(jm).Heure)
@@ -541,7 +541,7 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(jm).y
                     HrX = HrX * A4 + Ohp
                     HrY = HrY * -A4 + OvP
-                    e.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
+                    gr.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
                 End If
                 If FlagHemiSud = True And flagMatin = True Then
                     Dim LgHSJ As Integer = Len(NHH(jm).Heure)
@@ -550,7 +550,7 @@ Partial Public Class frmDessinerInaccessible
                     HrY = NHH(jm).y
                     HrX = HrX * A4 + Ohp
                     HrY = HrY * -A4 + OvP
-                    e.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
+                    gr.DrawString(NHH(jm).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX + DécalSJ, HrY))
                 End If
             Next jm
             ''Etiquette
@@ -562,22 +562,22 @@ Partial Public Class frmDessinerInaccessible
                 Dim cP As Single
                 cmt = 0
                 cP = Len("Eté et automne _ Heures en temps universel") / 2
-                e.DrawString("Eté et automne _ Heures en temps universel", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
-                e.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
+                gr.DrawString("Eté et automne _ Heures en temps universel", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
+                gr.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
             End If
             If Math.Abs(Longitude) <= 0.17453292519943278 And Longitude = 0 Then
                 Dim cP As Single
                 cmt = 0
                 cP = Len("Eté et automne _ Heures moyennes locales") / 2
-                e.DrawString("Eté et automne _ Heures moyennes locales", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
-                e.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
+                gr.DrawString("Eté et automne _ Heures moyennes locales", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
+                gr.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
             End If
             If Math.Abs(Longitude) > 0.17453292519943278 Then
                 Dim cP As Single
                 cmt = 0
                 cP = Len("Eté et automne _ Heures moyennes locales") / 2
-                e.DrawString("Eté et automne _ Heures moyennes locales", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
-                e.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
+                gr.DrawString("Eté et automne _ Heures moyennes locales", New Font("Arial", 8), Brushes.Orange, x3 - cP * 5.8, y3 + interligne)
+                gr.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, interligne * 2, hPage - interligne * 4)
             End If
         End If
         ''Triangle et Symbole
@@ -591,19 +591,19 @@ Partial Public Class frmDessinerInaccessible
         x2 = x2 * A4 + Ohp
         y2 = y2 * -A4 + OvP
         Dim PHVSoirXY As New PointF(x2, y2)
-        e.DrawLine(PVert1, PHVSoirTy, PHVSoirXY)
+        gr.DrawLine(PVert1, PHVSoirTy, PHVSoirXY)
         ' SuXY
         x1 = DssSty(2).x1
         y1 = DssSty(2).y1
         x1 = x1 * A4 + Ohp
         y1 = y1 * -A4 + OvP
-        e.DrawString(DssSty(2).Su, New Font("Arial", 8), Brushes.Lime, New PointF(x1, y1))
+        gr.DrawString(DssSty(2).Su, New Font("Arial", 8), Brushes.Lime, New PointF(x1, y1))
         ' NoXY
         x2 = DssSty(3).x1
         y2 = DssSty(3).y1
         x2 = x2 * A4 + Ohp
         y2 = y2 * -A4 + OvP
-        e.DrawString(DssSty(3).No, New Font("Arial", 8), Brushes.Lime, New PointF(x2, y2))
+        gr.DrawString(DssSty(3).No, New Font("Arial", 8), Brushes.Lime, New PointF(x2, y2))
         ''Symbole
         Dim px As Single = CSng(XSdC)
         Dim py As Single = CSng(YSdC)
@@ -613,11 +613,11 @@ Partial Public Class frmDessinerInaccessible
         Dim Pc2 As New PointF(px + 8, py)
         Dim Pc3 As New PointF(px, py - 8)
         Dim Pc4 As New PointF(px, py + 8)
-        e.DrawLine(PNoir1, Pc1, Pc2)
-        e.DrawLine(PNoir1, Pc3, Pc4)
+        gr.DrawLine(PNoir1, Pc1, Pc2)
+        gr.DrawLine(PNoir1, Pc3, Pc4)
         ' Places the label 15 units above the cross centre so that it clears the vertical arm,
         ' which reaches 8 units up.
-        e.DrawString("SD", New Font("Arial", 8), Brushes.Black, New PointF(px, py - 15))
+        gr.DrawString("SD", New Font("Arial", 8), Brushes.Black, New PointF(px, py - 15))
         picHTU_HML.Focus()
         Me.BringToFront()
     End Sub

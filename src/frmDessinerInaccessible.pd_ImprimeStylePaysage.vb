@@ -4,7 +4,7 @@ Partial Public Class frmDessinerInaccessible
     'Impression Style Paysage
     Private Sub pd_ImprimeStylePaysage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
 
-        Dim e As Graphics = ev.Graphics
+        Dim gr As Graphics = ev.Graphics
 
         'mise en place des feuilles A4
         Dim ii As Integer
@@ -20,7 +20,7 @@ Partial Public Class frmDessinerInaccessible
         Dim myFont As New Font("Arial", 8)
         ' Line height of 8-point Arial on the printer. It is the unit for page margins and label
         ' offsets throughout.
-        Dim MyY As Single = myFont.GetHeight(e)
+        Dim MyY As Single = myFont.GetHeight(gr)
 
         Dim n, m As Single
         Dim largeurZoom, C8, C7 As Single   'largeurZoom représente la largeur (en cm) du dessin sur la feuille imprimée
@@ -76,19 +76,19 @@ Partial Public Class frmDessinerInaccessible
          }
 
         'Nom du lieu dit
-        e.DrawString(frmParamCadran.txtLieuDit.Text, New Font("Arial", 9), Brushes.Black, RightMargin - (MyY * 3), MyY * 2, strFormat)
+        gr.DrawString(frmParamCadran.txtLieuDit.Text, New Font("Arial", 9), Brushes.Black, RightMargin - (MyY * 3), MyY * 2, strFormat)
 
         'lbllatitude, lbllongitude, lbldeclinaison
-        e.DrawString(lblLatitude.Text & "     " & lblLongitude.Text & "     " & lblDéclinaison.Text, New Font("Arial", 8), Brushes.Black, RightMargin - (MyY * 4), MyY * 2, strFormat)
+        gr.DrawString(lblLatitude.Text & "     " & lblLongitude.Text & "     " & lblDéclinaison.Text, New Font("Arial", 8), Brushes.Black, RightMargin - (MyY * 4), MyY * 2, strFormat)
 
         ' Both captions go to the same spot, the third column from the right edge after the site
         ' name (3 line heights) and the coordinates (4).
         If flagStyleTronqué = True Then
-            e.DrawString("Cadran à centre inaccessible __ Style tronqué.", New Font("Arial", 8), Brushes.Black, RightMargin - (MyY * 5), MyY * 2, strFormat)
+            gr.DrawString("Cadran à centre inaccessible __ Style tronqué.", New Font("Arial", 8), Brushes.Black, RightMargin - (MyY * 5), MyY * 2, strFormat)
         End If
 
         If flagStyleGrandeLargeur Then
-            e.DrawString("Cadran à centre inaccessible __ Style de grande largeur.", New Font("Arial", 8), Brushes.Black, RightMargin - (MyY * 5), MyY * 2, strFormat)
+            gr.DrawString("Cadran à centre inaccessible __ Style de grande largeur.", New Font("Arial", 8), Brushes.Black, RightMargin - (MyY * 5), MyY * 2, strFormat)
         End If
 
         'Style tronqué
@@ -117,7 +117,7 @@ Partial Public Class frmDessinerInaccessible
             Dim p2 As New PointF(x2, y2)
             ' Entry 0 is the cut edge, drawn thick in red. Entries 1 to 4 are the outline
             ' segments.
-            e.DrawLine(Pen3, p1, p2)
+            gr.DrawLine(Pen3, p1, p2)
 
             For ii = 1 To 4
 
@@ -137,7 +137,7 @@ Partial Public Class frmDessinerInaccessible
                 y2 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
                 Dim p2b As New PointF(x2, y2)
 
-                e.DrawLine(PenN, p1b, p2b)
+                gr.DrawLine(PenN, p1b, p2b)
 
             Next
 
@@ -150,7 +150,7 @@ Partial Public Class frmDessinerInaccessible
             Y = y1 * -A4
             x1 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va
             y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
-            e.DrawString("Table", New Font("Arial", 8), Brushes.Red, x1, y1 + 5, strFormat)
+            gr.DrawString("Table", New Font("Arial", 8), Brushes.Red, x1, y1 + 5, strFormat)
 
             ' The side name printed for entry 6 flips with flagMatinSoir, and the pairing is
             ' mirrored between the two hemispheres.
@@ -167,11 +167,11 @@ Partial Public Class frmDessinerInaccessible
                 ' Rough text width used to right-align the label on its anchor: 18 characters *
                 ' 2.75 = 49.5 page units.
                 largeurZoom = Len("Côté nord = 0.0000") * 2.75
-                If flagMatinSoir = False Then e.DrawString("Côté nord = " & Format(StStSt(6).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
+                If flagMatinSoir = False Then gr.DrawString("Côté nord = " & Format(StStSt(6).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
 
                 'Côté sud
                 largeurZoom = Len("Côté sud = 0.0000") * 2.75
-                If flagMatinSoir = True Then e.DrawString("Côté sud = " & Format(StStSt(6).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
+                If flagMatinSoir = True Then gr.DrawString("Côté sud = " & Format(StStSt(6).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
 
                 'Style droit
                 x1 = StStSt(7).x1
@@ -192,12 +192,12 @@ Partial Public Class frmDessinerInaccessible
                 y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
                 largeurZoom = Len("Côté sud = 0.0000") * 2.75
 
-                If flagMatinSoir = False Then e.DrawString("Côté sud = " & Format(StStSt(6).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
+                If flagMatinSoir = False Then gr.DrawString("Côté sud = " & Format(StStSt(6).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
 
                 'Côté nord
                 largeurZoom = Len("Côté nord = 0.0000")
                 largeurZoom = Len("Côté nord = 0.0000") * 2.75
-                If flagMatinSoir = True Then e.DrawString("Côté nord = " & Format(StStSt(6).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
+                If flagMatinSoir = True Then gr.DrawString("Côté nord = " & Format(StStSt(6).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
 
                 'Style droit
                 x1 = StStSt(7).x1
@@ -212,7 +212,7 @@ Partial Public Class frmDessinerInaccessible
             ' x1 and y1 come from entry 7 in whichever hemisphere block ran. With neither flag set
             ' they still hold the Table anchor. The left shift is 20 characters * 2.75 = 55 units.
             largeurZoom = Len("SSSSSSSSSSSSSSSSSSSS") * 2.75
-            e.DrawString("Style droit = " & Format(StStSt(7).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
+            gr.DrawString("Style droit = " & Format(StStSt(7).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
 
             'Style
             x1 = StStSt(8).x1
@@ -223,7 +223,7 @@ Partial Public Class frmDessinerInaccessible
             y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
             ' The text is vertical, so this offset moves it up: 14 * 2.75 = 38.5 units.
             largeurZoom = Len("SSSSSSSSSSSSSS") * 2.75
-            e.DrawString("Style = " & Format(StStSt(8).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, x1, y1 - largeurZoom, strFormat)
+            gr.DrawString("Style = " & Format(StStSt(8).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, x1, y1 - largeurZoom, strFormat)
 
             'Sous stylaire
             x1 = StStSt(9).x1
@@ -233,7 +233,7 @@ Partial Public Class frmDessinerInaccessible
             x1 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va
             y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
             largeurZoom = Len("SSSSSSSSSSSSSSSSSSSSSS") * 2.75
-            e.DrawString("Sous stylaire = " & Format(StStSt(9).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, x1, y1 - largeurZoom, strFormat)
+            gr.DrawString("Sous stylaire = " & Format(StStSt(9).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, x1, y1 - largeurZoom, strFormat)
 
             'Pied du style
             x2 = StStSt(3).x2
@@ -249,14 +249,14 @@ Partial Public Class frmDessinerInaccessible
             Dim p6 As New PointF(x2 + 12, y2)
             Dim p7 As New PointF(x2, y2 - 12)
             Dim p8 As New PointF(x2, y2 + 12)
-            e.DrawLine(PenE, p5, p6)
-            e.DrawLine(PenE, p7, p8)
+            gr.DrawLine(PenE, p5, p6)
+            gr.DrawLine(PenE, p7, p8)
 
             'texte SD
-            e.DrawString("SD", New Font("Arial", 8), Brushes.Black, x2, y2 + 3, strFormat)
+            gr.DrawString("SD", New Font("Arial", 8), Brushes.Black, x2, y2 + 3, strFormat)
 
             'lbldistances
-            e.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, MyY, MyY * 2, strFormat)
+            gr.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, MyY, MyY * 2, strFormat)
 
         End If
 
@@ -281,7 +281,7 @@ Partial Public Class frmDessinerInaccessible
             x2 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va - 2
             y2 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
             Dim p2 As New PointF(x2, y2)
-            e.DrawLine(Pen3, p1, p2)
+            gr.DrawLine(Pen3, p1, p2)
 
             For ii = 1 To 4
 
@@ -302,7 +302,7 @@ Partial Public Class frmDessinerInaccessible
                 y2 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
                 Dim p2b As New PointF(x2, y2)
 
-                e.DrawLine(PenN, p1b, p2b)
+                gr.DrawLine(PenN, p1b, p2b)
 
             Next
 
@@ -323,7 +323,7 @@ Partial Public Class frmDessinerInaccessible
             x2 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va - 2
             y2 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
             Dim p2c As New PointF(x2, y2)
-            e.DrawLine(Pen5, p1c, p2c)
+            gr.DrawLine(Pen5, p1c, p2c)
 
             'Texte Table
             x1 = StStSt(5).x1
@@ -332,7 +332,7 @@ Partial Public Class frmDessinerInaccessible
             Y = y1 * -A4
             x1 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va
             y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
-            e.DrawString("Table", New Font("Arial", 8), Brushes.Red, x1, y1 + 5, strFormat)
+            gr.DrawString("Table", New Font("Arial", 8), Brushes.Red, x1, y1 + 5, strFormat)
 
             ' Entries 7 and 8 swap names with flagMatinSoir and again between hemispheres, so each
             ' of the four cases prints both sides.
@@ -346,7 +346,7 @@ Partial Public Class frmDessinerInaccessible
                     x1 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va
                     y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
                     largeurZoom = Len("Côté nord = 0.0000") * 2.75
-                    e.DrawString("Côté nord = " & Format(StStSt(7).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
+                    gr.DrawString("Côté nord = " & Format(StStSt(7).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
 
                     'Côté sud
                     x1 = StStSt(8).x1
@@ -356,7 +356,7 @@ Partial Public Class frmDessinerInaccessible
                     x1 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va
                     y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
                     largeurZoom = Len("Côté sud = 0.0000") * 2.75
-                    e.DrawString("Côté sud = " & Format(StStSt(8).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
+                    gr.DrawString("Côté sud = " & Format(StStSt(8).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
 
                 End If
 
@@ -369,7 +369,7 @@ Partial Public Class frmDessinerInaccessible
                     x1 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va
                     y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
                     largeurZoom = Len("Côté sud = 0.0000") * 2.75
-                    e.DrawString("Côté sud = " & Format(StStSt(7).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
+                    gr.DrawString("Côté sud = " & Format(StStSt(7).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
 
                     'Côté nord
                     x1 = StStSt(8).x1
@@ -379,7 +379,7 @@ Partial Public Class frmDessinerInaccessible
                     x1 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va
                     y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
                     largeurZoom = Len("Côté nord = 0.0000") * 2.75
-                    e.DrawString("Côté nord = " & Format(StStSt(8).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
+                    gr.DrawString("Côté nord = " & Format(StStSt(8).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
                 End If
 
             End If
@@ -395,7 +395,7 @@ Partial Public Class frmDessinerInaccessible
                     x1 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va
                     y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
                     largeurZoom = Len("Côté sud = 0.0000") * 2.75
-                    e.DrawString("Côté sud = " & Format(StStSt(7).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
+                    gr.DrawString("Côté sud = " & Format(StStSt(7).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
 
                     'Côté nord
                     x1 = StStSt(8).x1
@@ -405,7 +405,7 @@ Partial Public Class frmDessinerInaccessible
                     x1 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va
                     y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
                     largeurZoom = Len("Côté nord = 0.0000") * 2.75
-                    e.DrawString("Côté nord = " & Format(StStSt(8).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
+                    gr.DrawString("Côté nord = " & Format(StStSt(8).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
                 End If
 
                 If flagMatinSoir = True Then
@@ -417,7 +417,7 @@ Partial Public Class frmDessinerInaccessible
                     x1 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va
                     y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
                     largeurZoom = Len("Côté nord = 0.0000") * 2.75
-                    e.DrawString("Côté nord = " & Format(StStSt(7).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
+                    gr.DrawString("Côté nord = " & Format(StStSt(7).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
 
                     'Côté sud
                     x1 = StStSt(8).x1
@@ -427,7 +427,7 @@ Partial Public Class frmDessinerInaccessible
                     x1 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va
                     y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
                     largeurZoom = Len("Côté sud = 0.0000") * 2.75
-                    e.DrawString("Côté sud = " & Format(StStSt(8).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
+                    gr.DrawString("Côté sud = " & Format(StStSt(8).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, New PointF(x1 - largeurZoom, y1 - MyY))
                 End If
 
             End If
@@ -440,7 +440,7 @@ Partial Public Class frmDessinerInaccessible
             x1 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va
             y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
             largeurZoom = Len("SSSSSSSSSSSSSS") * 2.75
-            e.DrawString("Style = " & Format(StStSt(9).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, x1, y1 - largeurZoom, strFormat)
+            gr.DrawString("Style = " & Format(StStSt(9).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, x1, y1 - largeurZoom, strFormat)
 
             'Sous stylaire
             x1 = StStSt(10).x1
@@ -450,7 +450,7 @@ Partial Public Class frmDessinerInaccessible
             x1 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va
             y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
             largeurZoom = Len("SSSSSSSSSSSSSSSSSSSSSS") * 2.75
-            e.DrawString("Sous stylaire = " & Format(StStSt(10).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, x1, y1 - largeurZoom, strFormat)
+            gr.DrawString("Sous stylaire = " & Format(StStSt(10).x2, "0.0000"), New Font("Arial", 8), Brushes.Black, x1, y1 - largeurZoom, strFormat)
 
             'Style droit
             x1 = StStSt(11).x1
@@ -461,7 +461,7 @@ Partial Public Class frmDessinerInaccessible
             y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
             largeurZoom = Len("SSSSSSSSSSSSSSSSSSSS") * 2.75
             ' The Orange brush ties this label to the orange side line drawn with Pen5.
-            e.DrawString("Style droit = " & Format(StStSt(11).x2, "0.0000"), New Font("Arial", 8), Brushes.Orange, New PointF(x1 - largeurZoom, y1))
+            gr.DrawString("Style droit = " & Format(StStSt(11).x2, "0.0000"), New Font("Arial", 8), Brushes.Orange, New PointF(x1 - largeurZoom, y1))
 
             'x1-x2 vecteur horizontal SSSnord : gauche vers droite
             x1 = StStSt(12).x1
@@ -473,7 +473,7 @@ Partial Public Class frmDessinerInaccessible
             ' Only the character count, 6 units, is subtracted. MyY then moves the vertical text
             ' one line right.
             largeurZoom = Len("0.0000")
-            e.DrawString(Format(StStSt(12).x2, "0.0000"), New Font("Arial", 8), Brushes.Orange, x1 - largeurZoom + MyY, y1, strFormat)
+            gr.DrawString(Format(StStSt(12).x2, "0.0000"), New Font("Arial", 8), Brushes.Orange, x1 - largeurZoom + MyY, y1, strFormat)
 
             'Côté horizontal est 
             x1 = StStSt(13).x1
@@ -483,7 +483,7 @@ Partial Public Class frmDessinerInaccessible
             x1 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va
             y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
             largeurZoom = Len("0.0000")
-            e.DrawString(Format(StStSt(13).x2, "0.0000"), New Font("Arial", 8), Brushes.Orange, x1 - largeurZoom + MyY, y1 - MyY, strFormat)
+            gr.DrawString(Format(StStSt(13).x2, "0.0000"), New Font("Arial", 8), Brushes.Orange, x1 - largeurZoom + MyY, y1 - MyY, strFormat)
 
             'Côté horizontal ouest
             x1 = StStSt(14).x1
@@ -494,7 +494,7 @@ Partial Public Class frmDessinerInaccessible
             y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
             largeurZoom = Len("0.0000")
             ' The west side and the larger stylaire side move one line left instead of right.
-            e.DrawString(Format(StStSt(14).x2, "0.0000"), New Font("Arial", 8), Brushes.Orange, x1 - largeurZoom - MyY, y1 - MyY, strFormat)
+            gr.DrawString(Format(StStSt(14).x2, "0.0000"), New Font("Arial", 8), Brushes.Orange, x1 - largeurZoom - MyY, y1 - MyY, strFormat)
 
             'Côté du stylaire le plus grand soit x2-y2
             x1 = StStSt(15).x1
@@ -504,7 +504,7 @@ Partial Public Class frmDessinerInaccessible
             x1 = X * Math.Cos(-Math.PI / 2) + Y * Math.Sin(-Math.PI / 2) + Va
             y1 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
             largeurZoom = Len("0.0000")
-            e.DrawString(Format(StStSt(15).x2, "0.0000"), New Font("Arial", 8), Brushes.Orange, x1 - largeurZoom - MyY, y1 - MyY, strFormat)
+            gr.DrawString(Format(StStSt(15).x2, "0.0000"), New Font("Arial", 8), Brushes.Orange, x1 - largeurZoom - MyY, y1 - MyY, strFormat)
 
             'Colonnes des heures espacement 1cm
             For ii = 16 To 19
@@ -525,7 +525,7 @@ Partial Public Class frmDessinerInaccessible
                 y2 = -X * Math.Sin(-Math.PI / 2) + Y * Math.Cos(-Math.PI / 2) + Vb
                 Dim p2a As New PointF(x2, y2)
 
-                e.DrawLine(PenN, p1a, p2a)
+                gr.DrawLine(PenN, p1a, p2a)
             Next
 
             'Echancrure espacement 2 cm 
@@ -538,7 +538,7 @@ Partial Public Class frmDessinerInaccessible
             ' 10 characters * 6.2 = 62 units. This is a wider per-character estimate than the 2.75
             ' used for the other labels, because this text is horizontal.
             largeurZoom = Len("Echancrure") * 6.2
-            e.DrawString("Echancrure", New Font("Arial", 8), Brushes.Lime, x1 - largeurZoom, y1 - MyY)
+            gr.DrawString("Echancrure", New Font("Arial", 8), Brushes.Lime, x1 - largeurZoom, y1 - MyY)
 
             'SD
             x1 = StStSt(6).x1
@@ -551,13 +551,13 @@ Partial Public Class frmDessinerInaccessible
             Dim p10 As New PointF(x1 + 12, y1)
             Dim p11 As New PointF(x1, y1 - 12)
             Dim p12 As New PointF(x1, y1 + 12)
-            e.DrawLine(PenE, p9, p10)
-            e.DrawLine(PenE, p11, p12)
+            gr.DrawLine(PenE, p9, p10)
+            gr.DrawLine(PenE, p11, p12)
             ' Places the SD text 1.3 line heights left of the cross.
-            e.DrawString("SD", New Font("Arial", 8), Brushes.Black, x1 - (MyY * 1.3), y1 + 2, strFormat)
+            gr.DrawString("SD", New Font("Arial", 8), Brushes.Black, x1 - (MyY * 1.3), y1 + 2, strFormat)
 
             'lbldistances
-            e.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, MyY, MyY * 2, strFormat)
+            gr.DrawString(lblTable.Text & "               " & lblDistances.Text, New Font("Arial", 8), Brushes.Black, MyY, MyY * 2, strFormat)
 
         End If
 

@@ -93,11 +93,11 @@ Partial Public Class frmDessinerInaccessible
 
             ' Only the length of this template matters: 31 characters * 3 = 93 px raise, whatever
             ' value is actually printed.
-            Dim StrText3 As String = "Hauteur du style droit = 0.0000"
-            Dim strW = Len(StrText3)
+            Dim ModèleStyleDroit As String = "Hauteur du style droit = 0.0000"
+            Dim LgStyleDroit = Len(ModèleStyleDroit)
             TextX = dx + 68 * Coef
             textY = Ybi - (dy + 58 * Coef)
-            g.DrawString("Hauteur du style droit = " + Format(StyleDroitinac, "0.0000"), FontTexte, Brushes.Cyan, TextX, textY - strW * 3, StFormat)
+            g.DrawString("Hauteur du style droit = " + Format(StyleDroitinac, "0.0000"), FontTexte, Brushes.Cyan, TextX, textY - LgStyleDroit * 3, StFormat)
 
             TextX = dx + 7 * Coef
             textY = Ybi - (dy + 24 * Coef)
@@ -145,12 +145,12 @@ Partial Public Class frmDessinerInaccessible
             If (FlagHemiNord = True) Then
                 TextX = dx + StStSt(6).x1 * Coef + 5
                 textY = Ybi - (dy + StStSt(6).y1 * Coef)
-                Dim StrText1 As String = "Côté nord = 0.0000"
-                Dim strW3 = Len(StrText1)
-                If (flagMatinSoir = False) Then g.DrawString("Côté nord = " + Format(StStSt(6).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW3 * 3, StFormat)
-                Dim StrText2 As String = "Côté sud = 0.0000"
-                Dim strW4 = Len(StrText2)
-                If (flagMatinSoir = True) Then g.DrawString("Côté sud = " + Format(StStSt(6).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW4 * 3, StFormat)
+                Dim ModèleNord As String = "Côté nord = 0.0000"
+                Dim LgNord = Len(ModèleNord)
+                If (flagMatinSoir = False) Then g.DrawString("Côté nord = " + Format(StStSt(6).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - LgNord * 3, StFormat)
+                Dim ModèleSud As String = "Côté sud = 0.0000"
+                Dim LgSud = Len(ModèleSud)
+                If (flagMatinSoir = True) Then g.DrawString("Côté sud = " + Format(StStSt(6).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - LgSud * 3, StFormat)
                 ' Moves the anchor to entry 7 for the "Style droit" label below. If neither
                 ' hemisphere flag is set, that label keeps the table label's position.
                 TextX = dx + StStSt(7).x1 * Coef + 5
@@ -159,34 +159,34 @@ Partial Public Class frmDessinerInaccessible
             If (FlagHemiSud = True) Then
                 TextX = dx + StStSt(6).x1 * Coef + 5
                 textY = Ybi - (dy + StStSt(6).y1 * Coef)
-                Dim StrText1 As String = "Côté sud = 0.0000"
-                Dim strW3 = Len(StrText1)
-                If (flagMatinSoir = False) Then g.DrawString("Côté sud = " + Format(StStSt(6).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW3 * 3, StFormat)
-                Dim StrText2 As String = "Côté nord = 0.0000"
-                Dim strW4 = Len(StrText2)
-                If (flagMatinSoir = True) Then g.DrawString("Côté nord = " + Format(StStSt(6).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW4 * 3, StFormat)
+                Dim ModèleSud As String = "Côté sud = 0.0000"
+                Dim LgSud = Len(ModèleSud)
+                If (flagMatinSoir = False) Then g.DrawString("Côté sud = " + Format(StStSt(6).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - LgSud * 3, StFormat)
+                Dim ModèleNord As String = "Côté nord = 0.0000"
+                Dim LgNord = Len(ModèleNord)
+                If (flagMatinSoir = True) Then g.DrawString("Côté nord = " + Format(StStSt(6).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - LgNord * 3, StFormat)
                 TextX = dx + StStSt(7).x1 * Coef + 5
                 textY = Ybi - (dy + StStSt(7).y1 * Coef)
             End If
 
-            Dim StrText As String = "Style droit = 0.0000"
-            Dim strW = Len(StrText)
-            g.DrawString("Style droit = " + Format(StStSt(7).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW * 3, StFormat)
+            Dim ModèleStyleDroit As String = "Style droit = 0.0000"
+            Dim LgStyleDroit = Len(ModèleStyleDroit)
+            g.DrawString("Style droit = " + Format(StStSt(7).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - LgStyleDroit * 3, StFormat)
 
             TextX = dx + StStSt(8).x1 * Coef + 5
             textY = Ybi - (dy + StStSt(8).y1 * Coef - 5)
-            Dim StrText5 As String = "Style = 0.0000"
-            Dim strW2 = Len(StrText5)
+            Dim ModèleStyle As String = "Style = 0.0000"
+            Dim LgStyle = Len(ModèleStyle)
             ' A horizontal label, shifted left by 14 * 3 = 42 px from the template length.
-            g.DrawString("Style = " + Format(StStSt(8).x2, "0.0000"), FontTexte, Brushes.White, TextX - strW2 * 3, textY)
+            g.DrawString("Style = " + Format(StStSt(8).x2, "0.0000"), FontTexte, Brushes.White, TextX - LgStyle * 3, textY)
 
             TextX = dx + StStSt(9).x1 * Coef
-            Dim StrText4 As String = "Sous stylaire = 0.0000"
-            Dim strW5 = Len(StrText4)
+            Dim ModèleSousStylaire As String = "Sous stylaire = 0.0000"
+            Dim LgSousStylaire = Len(ModèleSousStylaire)
             ' The 17 px drop is in screen pixels, so the gap below entry 9 does not scale with
             ' Coef.
             textY = Ybi - (dy + StStSt(9).y1 * Coef + 17)
-            g.DrawString("Sous stylaire = " + Format(StStSt(9).x2, "0.0000"), FontTexte, Brushes.White, TextX - strW5 * 3, textY)
+            g.DrawString("Sous stylaire = " + Format(StStSt(9).x2, "0.0000"), FontTexte, Brushes.White, TextX - LgSousStylaire * 3, textY)
 
 
             Dim PenJNeClair As New Pen(Color.Yellow, 2)
@@ -237,28 +237,28 @@ Partial Public Class frmDessinerInaccessible
                 If flagMatinSoir = False Then
                     TextX = dx + StStSt(7).x1 * Coef + 5
                     textY = Ybi - (dy + StStSt(7).y1 * Coef)
-                    Dim StrText1 As String = "Côté nord = 0.0000"
-                    Dim strW3 = Len(StrText1)
-                    g.DrawString("Côté nord = " + Format(StStSt(7).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW3 * 3, StFormat)
+                    Dim ModèleNord As String = "Côté nord = 0.0000"
+                    Dim LgNord = Len(ModèleNord)
+                    g.DrawString("Côté nord = " + Format(StStSt(7).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - LgNord * 3, StFormat)
 
                     TextX = dx + StStSt(8).x1 * Coef + 5
                     textY = Ybi - (dy + StStSt(8).y1 * Coef)
-                    Dim StrText2 As String = "Côté sud = 0.0000"
-                    Dim strW4 = Len(StrText2)
-                    g.DrawString("Côté sud = " + Format(StStSt(8).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW4 * 3, StFormat)
+                    Dim ModèleSud As String = "Côté sud = 0.0000"
+                    Dim LgSud = Len(ModèleSud)
+                    g.DrawString("Côté sud = " + Format(StStSt(8).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - LgSud * 3, StFormat)
                 End If
                 If (flagMatinSoir = True) Then
                     TextX = dx + StStSt(7).x1 * Coef + 5
                     textY = Ybi - (dy + StStSt(7).y1 * Coef)
-                    Dim StrText1 As String = "Côté sud = 0.0000"
-                    Dim strW3 = Len(StrText1)
-                    g.DrawString("Côté sud = " + Format(StStSt(7).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW3 * 3, StFormat)
+                    Dim ModèleSud As String = "Côté sud = 0.0000"
+                    Dim LgSud = Len(ModèleSud)
+                    g.DrawString("Côté sud = " + Format(StStSt(7).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - LgSud * 3, StFormat)
 
                     TextX = dx + StStSt(8).x1 * Coef + 5
                     textY = Ybi - (dy + StStSt(8).y1 * Coef)
-                    Dim StrText2 As String = "Côté nord = 0.0000"
-                    Dim strW4 = Len(StrText2)
-                    g.DrawString("Côté nord = " + Format(StStSt(8).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW4 * 3, StFormat)
+                    Dim ModèleNord As String = "Côté nord = 0.0000"
+                    Dim LgNord = Len(ModèleNord)
+                    g.DrawString("Côté nord = " + Format(StStSt(8).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - LgNord * 3, StFormat)
                 End If
 
             End If
@@ -266,28 +266,28 @@ Partial Public Class frmDessinerInaccessible
                 If flagMatinSoir = False Then
                     TextX = dx + StStSt(7).x1 * Coef + 5
                     textY = Ybi - (dy + StStSt(7).y1 * Coef)
-                    Dim StrText1 As String = "Côté sud = 0.0000"
-                    Dim strW3 = Len(StrText1)
-                    g.DrawString("Côté sud = " + Format(StStSt(7).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW3 * 3, StFormat)
+                    Dim ModèleSud As String = "Côté sud = 0.0000"
+                    Dim LgSud = Len(ModèleSud)
+                    g.DrawString("Côté sud = " + Format(StStSt(7).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - LgSud * 3, StFormat)
 
                     TextX = dx + StStSt(8).x1 * Coef + 5
                     textY = Ybi - (dy + StStSt(8).y1 * Coef)
-                    Dim StrText2 As String = "Côté nord = 0.0000"
-                    Dim strW4 = Len(StrText2)
-                    g.DrawString("Côté nord = " + Format(StStSt(8).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW4 * 3, StFormat)
+                    Dim ModèleNord As String = "Côté nord = 0.0000"
+                    Dim LgNord = Len(ModèleNord)
+                    g.DrawString("Côté nord = " + Format(StStSt(8).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - LgNord * 3, StFormat)
                 End If
                 If (flagMatinSoir = True) Then
                     TextX = dx + StStSt(7).x1 * Coef + 5
                     textY = Ybi - (dy + StStSt(7).y1 * Coef)
-                    Dim StrText1 As String = "Côté nord = 0.0000"
-                    Dim strW3 = Len(StrText1)
-                    g.DrawString("Côté nord = " + Format(StStSt(7).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW3 * 3, StFormat)
+                    Dim ModèleNord As String = "Côté nord = 0.0000"
+                    Dim LgNord = Len(ModèleNord)
+                    g.DrawString("Côté nord = " + Format(StStSt(7).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - LgNord * 3, StFormat)
 
                     TextX = dx + StStSt(8).x1 * Coef + 5
                     textY = Ybi - (dy + StStSt(8).y1 * Coef)
-                    Dim StrText2 As String = "Côté sud = 0.0000"
-                    Dim strW4 = Len(StrText2)
-                    g.DrawString("Côté sud = " + Format(StStSt(8).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - strW4 * 3, StFormat)
+                    Dim ModèleSud As String = "Côté sud = 0.0000"
+                    Dim LgSud = Len(ModèleSud)
+                    g.DrawString("Côté sud = " + Format(StStSt(8).x2, "0.0000"), FontTexte, Brushes.White, TextX, textY - LgSud * 3, StFormat)
                 End If
 
             End If
@@ -300,38 +300,38 @@ Partial Public Class frmDessinerInaccessible
 
             TextX = dx + StStSt(10).x1 * Coef
             textY = Ybi - (dy + StStSt(10).y1 * Coef)
-            Dim StrText6 As String = "Sous stylaire = 0.0000"
-            Dim strW6 = Len(StrText6)
+            Dim ModèleSousStylaire As String = "Sous stylaire = 0.0000"
+            Dim LgSousStylaire = Len(ModèleSousStylaire)
             ' Raised 1.3 line heights so the text clears entry 10's anchor point, and shifted 22 *
             ' 3 = 66 px left.
-            g.DrawString("Sous stylaire = " + Format(StStSt(10).x2, "0.0000"), FontTexte, Brushes.White, TextX - strW6 * 3, textY - H * 1.3)
+            g.DrawString("Sous stylaire = " + Format(StStSt(10).x2, "0.0000"), FontTexte, Brushes.White, TextX - LgSousStylaire * 3, textY - H * 1.3)
 
             TextX = dx + StStSt(11).x1 * Coef + 5
             textY = Ybi - (dy + StStSt(11).y1 * Coef)
             ' The vertical raise uses the "Sous stylaire" template length: 22 * 3 = 66 px.
-            g.DrawString("Style droit = " + Format(StStSt(11).x2, "0.0000"), FontTexte, Brushes.Yellow, TextX, textY - strW6 * 3, StFormat)
+            g.DrawString("Style droit = " + Format(StStSt(11).x2, "0.0000"), FontTexte, Brushes.Yellow, TextX, textY - LgSousStylaire * 3, StFormat)
 
             TextX = dx + StStSt(12).x1 * Coef
             textY = Ybi - (dy + StStSt(12).y1 * Coef)
             ' Six characters * 3 = 18 px left shift. Entries 12 and 13 are raised 3 line heights,
             ' while entries 14 and 15 below are lowered 2.
-            Dim StrText = Len("0.0000")
-            g.DrawString(Format(StStSt(12).x2, "0.0000"), FontTexte, Brushes.Yellow, New PointF(TextX - StrText * 3, textY - H * 3))
+            Dim LgValeur = Len("0.0000")
+            g.DrawString(Format(StStSt(12).x2, "0.0000"), FontTexte, Brushes.Yellow, New PointF(TextX - LgValeur * 3, textY - H * 3))
 
             TextX = dx + StStSt(13).x1 * Coef
             textY = Ybi - (dy + StStSt(13).y1 * Coef)
-            StrText = Len("0.0000")
-            g.DrawString(Format(StStSt(13).x2, "0.0000"), FontTexte, Brushes.Yellow, New PointF(TextX - StrText * 3, textY - H * 3))
+            LgValeur = Len("0.0000")
+            g.DrawString(Format(StStSt(13).x2, "0.0000"), FontTexte, Brushes.Yellow, New PointF(TextX - LgValeur * 3, textY - H * 3))
 
             TextX = dx + StStSt(14).x1 * Coef
             textY = Ybi - (dy + StStSt(14).y1 * Coef)
-            StrText = Len("0.0000")
-            g.DrawString(Format(StStSt(14).x2, "0.0000"), FontTexte, Brushes.Yellow, New PointF(TextX - StrText * 3, textY + H * 2))
+            LgValeur = Len("0.0000")
+            g.DrawString(Format(StStSt(14).x2, "0.0000"), FontTexte, Brushes.Yellow, New PointF(TextX - LgValeur * 3, textY + H * 2))
 
             TextX = dx + StStSt(15).x1 * Coef
             textY = Ybi - (dy + StStSt(15).y1 * Coef)
-            StrText = Len("0.0000")
-            g.DrawString(Format(StStSt(15).x2, "0.0000"), FontTexte, Brushes.Yellow, New PointF(TextX - StrText * 3, textY + H * 2))
+            LgValeur = Len("0.0000")
+            g.DrawString(Format(StStSt(15).x2, "0.0000"), FontTexte, Brushes.Yellow, New PointF(TextX - LgValeur * 3, textY + H * 2))
 
             'Cercle avec segments
             For i = 16 To 19
