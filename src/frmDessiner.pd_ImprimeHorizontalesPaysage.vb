@@ -154,7 +154,7 @@ Partial Public Class frmDessiner
             lblTable.Text & "               " & lblDistances.Text, _
             New Font("Arial", 8), _
             Brushes.Black, _
-            CSng(AffTexte), _
+            AffTexte, _
             CSng(AffTexte * 2), drawFormat)
 
 
@@ -494,7 +494,7 @@ Partial Public Class frmDessiner
                 x1ps = X * Cos(-Math.PI / 2) + Y * Sin(-Math.PI / 2) + DecalH
                 y1ps = -X * Sin(-Math.PI / 2) + Y * Cos(-Math.PI / 2) + DecalV
 
-                gr.DrawString(TDAzi(V, 1).Titre, New Font("Arial", 8), Brushes.YellowGreen, New PointF(CSng(x1ps - 13), CSng(y1ps)), drawFormat)
+                gr.DrawString(TDAzi(V, 1).Titre, New Font("Arial", 8), Brushes.YellowGreen, New PointF(x1ps - 13, y1ps), drawFormat)
 
             Next V
 
@@ -543,7 +543,7 @@ Partial Public Class frmDessiner
                         x1ps = X * Cos(-Math.PI / 2) + Y * Sin(-Math.PI / 2) + DecalH
                         y1ps = -X * Sin(-Math.PI / 2) + Y * Cos(-Math.PI / 2) + DecalV
 
-                        gr.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(CSng(x1ps - 13), CSng(y1ps)), drawFormat)
+                        gr.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(x1ps - 13, y1ps), drawFormat)
 
                     Next i
                 End If
@@ -561,7 +561,7 @@ Partial Public Class frmDessiner
                         x1ps = X * Cos(-Math.PI / 2) + Y * Sin(-Math.PI / 2) + DecalH
                         y1ps = -X * Sin(-Math.PI / 2) + Y * Cos(-Math.PI / 2) + DecalV
 
-                        gr.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(CSng(x1ps - 13), CSng(y1ps)), drawFormat)
+                        gr.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(x1ps - 13, y1ps), drawFormat)
 
                         xjsp = TiDHaut(2, i).X + CHvDx + xCanevasTable
                         yjsp = TiDHaut(2, i).Y + CHvDy + yCanevasTable
@@ -571,7 +571,7 @@ Partial Public Class frmDessiner
                         x1ps = X * Cos(-Math.PI / 2) + Y * Sin(-Math.PI / 2) + DecalH
                         y1ps = -X * Sin(-Math.PI / 2) + Y * Cos(-Math.PI / 2) + DecalV
 
-                        gr.DrawString(TiDHaut(2, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(CSng(x1ps - 13), CSng(y1ps)), drawFormat)
+                        gr.DrawString(TiDHaut(2, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(x1ps - 13, y1ps), drawFormat)
 
 
                     Next i
@@ -595,7 +595,7 @@ Partial Public Class frmDessiner
                     x1ps = X * Cos(-Math.PI / 2) + Y * Sin(-Math.PI / 2) + DecalH
                     y1ps = -X * Sin(-Math.PI / 2) + Y * Cos(-Math.PI / 2) + DecalV
 
-                    gr.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(CSng(x1ps - 13), CSng(y1ps)), drawFormat)
+                    gr.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(x1ps - 13, y1ps), drawFormat)
 
                     xjsp = TiDHaut(2, i).X + CHvDx + xCanevasTable
                     yjsp = TiDHaut(2, i).Y + CHvDy + yCanevasTable
@@ -605,7 +605,7 @@ Partial Public Class frmDessiner
                     x1ps = X * Cos(-Math.PI / 2) + Y * Sin(-Math.PI / 2) + DecalH
                     y1ps = -X * Sin(-Math.PI / 2) + Y * Cos(-Math.PI / 2) + DecalV
 
-                    gr.DrawString(TiDHaut(2, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(CSng(x1ps - 13), CSng(y1ps)), drawFormat)
+                    gr.DrawString(TiDHaut(2, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(x1ps - 13, y1ps), drawFormat)
 
 
                     xjsp = TiDHaut(3, i).X + CHvDx + xCanevasTable
@@ -616,7 +616,7 @@ Partial Public Class frmDessiner
                     x1ps = X * Cos(-Math.PI / 2) + Y * Sin(-Math.PI / 2) + DecalH
                     y1ps = -X * Sin(-Math.PI / 2) + Y * Cos(-Math.PI / 2) + DecalV
 
-                    gr.DrawString(TiDHaut(3, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(CSng(x1ps - 13), CSng(y1ps)), drawFormat)
+                    gr.DrawString(TiDHaut(3, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(x1ps - 13, y1ps), drawFormat)
 
                 Next i
 
@@ -664,7 +664,7 @@ Partial Public Class frmDessiner
                 x1ps = X * Cos(-Math.PI / 2) + Y * Sin(-Math.PI / 2) + DecalH
                 y1ps = -X * Sin(-Math.PI / 2) + Y * Cos(-Math.PI / 2) + DecalV
 
-                gr.DrawString(TDAzi(V, 1).Titre, New Font("Arial", 8), Brushes.YellowGreen, New PointF(CSng(x1ps - 13), CSng(y1ps)), drawFormat)
+                gr.DrawString(TDAzi(V, 1).Titre, New Font("Arial", 8), Brushes.YellowGreen, New PointF(x1ps - 13, y1ps), drawFormat)
 
             Next V
 
@@ -713,7 +713,7 @@ Partial Public Class frmDessiner
                     x1ps = X * Cos(-Math.PI / 2) + Y * Sin(-Math.PI / 2) + DecalH
                     y1ps = -X * Sin(-Math.PI / 2) + Y * Cos(-Math.PI / 2) + DecalV
 
-                    gr.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(CSng(x1ps - 13), CSng(y1ps)), drawFormat)
+                    gr.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(x1ps - 13, y1ps), drawFormat)
 
                 End If
 
@@ -727,7 +727,7 @@ Partial Public Class frmDessiner
                     x1ps = X * Cos(-Math.PI / 2) + Y * Sin(-Math.PI / 2) + DecalH
                     y1ps = -X * Sin(-Math.PI / 2) + Y * Cos(-Math.PI / 2) + DecalV
 
-                    gr.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(CSng(x1ps - 13), CSng(y1ps)), drawFormat)
+                    gr.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(x1ps - 13, y1ps), drawFormat)
 
                     xjsp = TiDHaut(2, i).X + CHvDx + xCanevasTable
                     yjsp = TiDHaut(2, i).Y + CHvDy + yCanevasTable
@@ -737,7 +737,7 @@ Partial Public Class frmDessiner
                     x1ps = X * Cos(-Math.PI / 2) + Y * Sin(-Math.PI / 2) + DecalH
                     y1ps = -X * Sin(-Math.PI / 2) + Y * Cos(-Math.PI / 2) + DecalV
 
-                    gr.DrawString(TiDHaut(2, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(CSng(x1ps - 13), CSng(y1ps)), drawFormat)
+                    gr.DrawString(TiDHaut(2, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(x1ps - 13, y1ps), drawFormat)
 
                 End If
 
@@ -754,7 +754,7 @@ Partial Public Class frmDessiner
                     x1ps = X * Cos(-Math.PI / 2) + Y * Sin(-Math.PI / 2) + DecalH
                     y1ps = -X * Sin(-Math.PI / 2) + Y * Cos(-Math.PI / 2) + DecalV
 
-                    gr.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(CSng(x1ps - 13), CSng(y1ps)), drawFormat)
+                    gr.DrawString(TiDHaut(1, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(x1ps - 13, y1ps), drawFormat)
 
                     xjsp = TiDHaut(2, i).X + CHvDx + xCanevasTable
                     yjsp = TiDHaut(2, i).Y + CHvDy + yCanevasTable
@@ -764,7 +764,7 @@ Partial Public Class frmDessiner
                     x1ps = X * Cos(-Math.PI / 2) + Y * Sin(-Math.PI / 2) + DecalH
                     y1ps = -X * Sin(-Math.PI / 2) + Y * Cos(-Math.PI / 2) + DecalV
 
-                    gr.DrawString(TiDHaut(2, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(CSng(x1ps - 13), CSng(y1ps)), drawFormat)
+                    gr.DrawString(TiDHaut(2, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(x1ps - 13, y1ps), drawFormat)
 
 
                     xjsp = TiDHaut(3, i).X + CHvDx + xCanevasTable
@@ -775,7 +775,7 @@ Partial Public Class frmDessiner
                     x1ps = X * Cos(-Math.PI / 2) + Y * Sin(-Math.PI / 2) + DecalH
                     y1ps = -X * Sin(-Math.PI / 2) + Y * Cos(-Math.PI / 2) + DecalV
 
-                    gr.DrawString(TiDHaut(3, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(CSng(x1ps - 13), CSng(y1ps)), drawFormat)
+                    gr.DrawString(TiDHaut(3, i).Titre, New Font("Arial", 8), Brushes.Aqua, New PointF(x1ps - 13, y1ps), drawFormat)
 
                 Next i
             End If
@@ -843,15 +843,15 @@ Partial Public Class frmDessiner
             gr.DrawLine(P0, CepreS, SdepreS)
 
             ' Petite croix
-            Dim sgxp1 As PointF = New PointF(CSng(xisp - 5), CSng(yisp))
-            Dim sdxp1 As PointF = New PointF(CSng(xisp + 5), CSng(yisp))
-            Dim shxp1 As PointF = New PointF(CSng(xisp), CSng(yisp - 5))
-            Dim sbxp1 As PointF = New PointF(CSng(xisp), CSng(yisp + 5))
+            Dim sgxp1 As PointF = New PointF(xisp - 5, yisp)
+            Dim sdxp1 As PointF = New PointF(xisp + 5, yisp)
+            Dim shxp1 As PointF = New PointF(xisp, yisp - 5)
+            Dim sbxp1 As PointF = New PointF(xisp, yisp + 5)
 
-            Dim sgxp2 As PointF = New PointF(CSng(xfsp - 5), CSng(yfsp))
-            Dim sdxp2 As PointF = New PointF(CSng(xfsp + 5), CSng(yfsp))
-            Dim shxp2 As PointF = New PointF(CSng(xfsp), CSng(yfsp - 5))
-            Dim sbxp2 As PointF = New PointF(CSng(xfsp), CSng(yfsp + 5))
+            Dim sgxp2 As PointF = New PointF(xfsp - 5, yfsp)
+            Dim sdxp2 As PointF = New PointF(xfsp + 5, yfsp)
+            Dim shxp2 As PointF = New PointF(xfsp, yfsp - 5)
+            Dim sbxp2 As PointF = New PointF(xfsp, yfsp + 5)
 
             ' The cross arms reach 5 units each way, so each mark is 10 units (a tenth of an inch)
             ' across.
@@ -861,8 +861,8 @@ Partial Public Class frmDessiner
             gr.DrawLine(StyleNoir, shxp2, sbxp2)
 
             ' Inscriptions
-            gr.DrawString(DssSty(i).Ce, New Font("Arial", 8), Brushes.Black, CSng(xisp - 15), CSng(yisp), drawFormat)
-            gr.DrawString(DssSty(i).Sd, New Font("Arial", 8), Brushes.Black, CSng(xfsp), CSng(yfsp), drawFormat)
+            gr.DrawString(DssSty(i).Ce, New Font("Arial", 8), Brushes.Black, xisp - 15, yisp, drawFormat)
+            gr.DrawString(DssSty(i).Sd, New Font("Arial", 8), Brushes.Black, xfsp, yfsp, drawFormat)
 
 
         Next i

@@ -19,7 +19,7 @@ Partial Public Class frmDessinerInaccessible
         Dim pHautPage As Single = ev.PageSettings.PaperSize.Height
 
         Dim ar As New Font("Arial", 8)
-        Dim u2 As Single = CSng(ar.GetHeight(g))
+        Dim u2 As Single = ar.GetHeight(g)
         Dim LCadran As Single = HauteurTable / LargeurTable
         Dim Lpage As Single = pLargPage / pHautPage
         Dim Lpage0 = pHautPage / pLargPage  '= 1/Lpage
