@@ -403,10 +403,10 @@ Partial Public Class frmDessinerInaccessible
         x = CSng(realx * Math.Cos(-Math.PI / 2) + realy * Math.Sin(-Math.PI / 2)) + ajoutY
         ' x1 is reused as half the paper height. Starting 3 units up per character roughly centres
         ' the title, so 19 characters start 57 units above the middle. Nlength2 is taken from
-        ' textToPrintDistances, so keep that string equal to the printed literal.
+        ' textToPrintTitre, so keep that string equal to the printed literal.
         x1 = A4ImprY / 2
-        Dim textToPrintDistances As String = "Heures babyloniques"
-        Dim Nlength2 As Single = Len(textToPrintDistances)
+        Dim textToPrintTitre As String = "Heures babyloniques"
+        Dim Nlength2 As Single = Len(textToPrintTitre)
         toGraphic.DrawString("Heures babyloniques",
                              New Font("Arial", 8),
                              Brushes.Turquoise,
