@@ -211,35 +211,35 @@ Partial Public Class frmDessiner
                             If LgR = 8 Then H = LgR : X -= 4 : Y -= 4
                             If LgR = 12 Then H = LgR : X -= 6 : Y -= 6
                             If LgR = 16 Then H = LgR : X -= 8 : Y -= 8
-                            Dim PointXY1 As New RectangleF(X, Y, H, H)       'XYLgHt
-                            If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then g.DrawEllipse(PenPCadran, PointXY1)
+                            Dim RectXY1 As New RectangleF(X, Y, H, H)       'XYLgHt
+                            If flagHeuresTemporaires Or flagHeuresBabyloniques Or flagHeuresItaliques Then g.DrawEllipse(PenPCadran, RectXY1)
                             ' This condition is true only when no hour system is on, so the
                             ' coloured mark and the thin black outline are never both drawn.
                             If flagHeuresTemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
-                                If flagColorVar = False Then g.DrawEllipse(PenPolaris, PointXY1)
+                                If flagColorVar = False Then g.DrawEllipse(PenPolaris, RectXY1)
                                 If flagColorVar = True Then
                                     ' The north ramp runs blue at i = 2 to red at i = 8, matching
                                     ' the curve pens PenD to PenJ used for TA to TG. If both
                                     ' hemisphere flags are set, both colour sets are drawn.
                                     If flagHemiNord = True Then
-                                        If i = 2 Then g.DrawEllipse(PenD, PointXY1)
-                                        If i = 3 Then g.DrawEllipse(PenE, PointXY1)
-                                        If i = 4 Then g.DrawEllipse(PenF, PointXY1)
-                                        If i = 5 Then g.DrawEllipse(PenG, PointXY1)
-                                        If i = 6 Then g.DrawEllipse(PenH, PointXY1)
-                                        If i = 7 Then g.DrawEllipse(PenI, PointXY1)
-                                        If i = 8 Then g.DrawEllipse(PenJ, PointXY1)
+                                        If i = 2 Then g.DrawEllipse(PenD, RectXY1)
+                                        If i = 3 Then g.DrawEllipse(PenE, RectXY1)
+                                        If i = 4 Then g.DrawEllipse(PenF, RectXY1)
+                                        If i = 5 Then g.DrawEllipse(PenG, RectXY1)
+                                        If i = 6 Then g.DrawEllipse(PenH, RectXY1)
+                                        If i = 7 Then g.DrawEllipse(PenI, RectXY1)
+                                        If i = 8 Then g.DrawEllipse(PenJ, RectXY1)
                                     End If
                                     ' The south ramp is reversed, running red at i = 2 to blue at
                                     ' i = 8.
                                     If flagHemiSud = True Then
-                                        If i = 2 Then g.DrawEllipse(PenS, PointXY1)
-                                        If i = 3 Then g.DrawEllipse(PenE1, PointXY1)
-                                        If i = 4 Then g.DrawEllipse(PenF1, PointXY1)
-                                        If i = 5 Then g.DrawEllipse(PenG1, PointXY1)
-                                        If i = 6 Then g.DrawEllipse(PenH1, PointXY1)
-                                        If i = 7 Then g.DrawEllipse(PenI1, PointXY1)
-                                        If i = 8 Then g.DrawEllipse(PenJ1, PointXY1)
+                                        If i = 2 Then g.DrawEllipse(PenS, RectXY1)
+                                        If i = 3 Then g.DrawEllipse(PenE1, RectXY1)
+                                        If i = 4 Then g.DrawEllipse(PenF1, RectXY1)
+                                        If i = 5 Then g.DrawEllipse(PenG1, RectXY1)
+                                        If i = 6 Then g.DrawEllipse(PenH1, RectXY1)
+                                        If i = 7 Then g.DrawEllipse(PenI1, RectXY1)
+                                        If i = 8 Then g.DrawEllipse(PenJ1, RectXY1)
                                     End If
                                 End If
                             End If
