@@ -676,7 +676,7 @@ Partial Public Class frmDessiner
 
 			' Longitude is in radians: 10 * PI / 180 is about 0.1745, or 10 degrees. Between 0 and
 			' 10 degrees, excluding 0 itself, the legal-time entry is labelled Universal Time.
-			If Abs(Longitude) <= CDbl(10 * PI / 180) And Abs(Longitude) <> 0.0# Then
+			If Abs(Longitude) <= 10 * PI / 180 And Abs(Longitude) <> 0.0# Then
 				mnuDessinerLégale.Text = ("Dessiner l'heure en Temps Universel")
 				mnuDessinerLégale.Enabled = True
 				mnuFocusHeureLégale.Text = ("Focus sur l'heure en Temps Universel")
@@ -689,7 +689,7 @@ Partial Public Class frmDessiner
 			' A longitude of exactly zero, and any longitude beyond 10 degrees in the next block,
 			' gives the local mean time label. The other items are set the same way in all three
 			' cases.
-			If Abs(Longitude) <= CDbl(10 * PI / 180) And Abs(Longitude) = 0.0# Then
+			If Abs(Longitude) <= 10 * PI / 180 And Abs(Longitude) = 0.0# Then
 				mnuDessinerLégale.Text = ("Dessiner l'heure moyenne locale")
 				mnuDessinerLégale.Enabled = True
 				mnuFocusHeureLégale.Text = ("Focus sur l'heure moyenne locale")
@@ -700,7 +700,7 @@ Partial Public Class frmDessiner
 				mnuLégalEtéAutomne.Enabled = False
 			End If
 
-			If Abs(Longitude) > CDbl(10 * PI / 180) Then
+			If Abs(Longitude) > 10 * PI / 180 Then
 				mnuDessinerLégale.Text = ("Dessiner l'heure moyenne locale")
 				mnuDessinerLégale.Enabled = True
 				mnuFocusHeureLégale.Text = ("Focus sur l'heure moyenne locale")
