@@ -139,11 +139,11 @@ Partial Public Class frmDessiner
                 ' Every dial point goes through the same mapping. X is scaled and shifted, and Y
                 ' is negated because page Y grows downward. For example, with A4 = 5, PosX = 363.5
                 ' and PosY = 400, the dial point (0, 20) prints at (363.5, 300).
-                FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                 P1MéridY.X = FX : P1MéridY.Y = FY
                 fdx = 0
                 fdY = YcadMin
-                fdx = CSng(fdx * A4 + PosX) : fdY = CSng(fdY * (-A4) + PosY)
+                fdx = fdx * A4 + PosX : fdY = fdY * (-A4) + PosY
                 P2MéridY.X = fdx : P2MéridY.Y = fdY
                 g.DrawLine(pbBlue, P1MéridY, P2MéridY)
             End If
@@ -163,7 +163,7 @@ Partial Public Class frmDessiner
                             'equinoxes , cancer et capricorne)
                             If DcliXY(i, j).X = 0 Then GoTo ligTrace1gCer
                             FX = DcliXY(i, j).Xo : FY = DcliXY(i, j).Yo
-                            FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                            FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                             RayonX = DcliXY(i, 1).Ro : Rayony = DcliXY(i, 1).Ro
                             ' Only Ro values of exactly 8, 12 or 16 set the size, and each shifts
                             ' the point by half the size so the circle is centred on it: 8 gives a
@@ -219,7 +219,7 @@ ligTrace1gCer:
                         For j = 2 To 8    ' j = 2 donc 8 rayons par figure (1 figure pour chaque mois de l'année equinoxes , cancer et capricorne
                             If DcliXY(i, j).X = 0 Then GoTo ligTrace1gPast
                             FX = DcliXY(i, j).Xo : FY = DcliXY(i, j).Yo
-                            FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                            FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                             RayonFX = DcliXY(i, 1).Ro : RayonFY = DcliXY(i, 1).Ro
                             If RayonFX = 8.0! Then DiamCercle = RayonFX : FX = FX - 4 : FY = FY - 4
                             If RayonFX = 12.0! Then DiamCercle = RayonFX : FX = FX - 6 : FY = FY - 6
@@ -272,8 +272,8 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                         ' the same pattern.
                         Dx = TA(i - 1).X : Dy = TA(i - 1).Y
                         FX = TA(i).X : FY = TA(i).Y
-                        Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                        FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                        Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                        FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                         Dim P1h3 As New PointF()
                         Dim P2h3 As New PointF()
                         P1h3.X = Dx : P1h3.Y = Dy : P2h3.X = FX : P2h3.Y = FY
@@ -292,8 +292,8 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                     For i = 1 To upTB - 1
                         Dx = TB(i - 1).X : Dy = TB(i - 1).Y
                         FX = TB(i).X : FY = TB(i).Y
-                        Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                        FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                        Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                        FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                         Dim P1h3x1 As New PointF()
                         Dim P2h3x1 As New PointF()
                         P1h3x1.X = Dx : P1h3x1.Y = Dy : P2h3x1.X = FX : P2h3x1.Y = FY
@@ -309,8 +309,8 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                     For i = 1 To upTC - 1
                         Dx = TC(i - 1).X : Dy = TC(i - 1).Y
                         FX = TC(i).X : FY = TC(i).Y
-                        Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                        FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                        Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                        FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                         Dim P1h3x2 As New PointF()
                         Dim P2h3x2 As New PointF()
                         P1h3x2.X = Dx : P1h3x2.Y = Dy : P2h3x2.X = FX : P2h3x2.Y = FY
@@ -326,8 +326,8 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                     For i = 1 To upTD - 1
                         Dx = TD(i - 1).X : Dy = TD(i - 1).Y
                         FX = TD(i).X : FY = TD(i).Y
-                        Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                        FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                        Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                        FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                         Dim P1h3x3 As New PointF()
                         Dim P2h3x3 As New PointF()
                         P1h3x3.X = Dx : P1h3x3.Y = Dy : P2h3x3.X = FX : P2h3x3.Y = FY
@@ -343,8 +343,8 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                     For i = 1 To upTE - 1
                         Dx = TE(i - 1).X : Dy = TE(i - 1).Y
                         FX = TE(i).X : FY = TE(i).Y
-                        Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                        FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                        Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                        FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                         Dim P1h3x4 As New PointF()
                         Dim P2h3x4 As New PointF()
                         P1h3x4.X = Dx : P1h3x4.Y = Dy : P2h3x4.X = FX : P2h3x4.Y = FY
@@ -360,8 +360,8 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                     For i = 1 To upTF - 1
                         Dx = TF(i - 1).X : Dy = TF(i - 1).Y
                         FX = TF(i).X : FY = TF(i).Y
-                        Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                        FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                        Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                        FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                         Dim P1h3x5 As New PointF()
                         Dim P2h3x5 As New PointF()
                         P1h3x5.X = Dx : P1h3x5.Y = Dy : P2h3x5.X = FX : P2h3x5.Y = FY
@@ -377,8 +377,8 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                     For i = 1 To upTG - 1
                         Dx = TG(i - 1).X : Dy = TG(i - 1).Y
                         FX = TG(i).X : FY = TG(i).Y
-                        Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                        FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                        Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                        FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                         Dim P1h3x6 As New PointF()
                         Dim P2h3x6 As New PointF()
                         P1h3x6.X = Dx : P1h3x6.Y = Dy : P2h3x6.X = FX : P2h3x6.Y = FY
@@ -399,10 +399,10 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                     ' left. This keeps longer labels from running past the outer end of the line.
                     NbCar = Len(HeureXY(i).Heure) : DecalX = -7 * NbCar
                     Dx = HeureXY(i).x1 : Dy = HeureXY(i).y1 : FX = (HeureXY(i).x2) : FY = (HeureXY(i).y2)
-                    Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                    FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                    Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                    FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                     HrX = HeureXY(i).x2 : HrY = HeureXY(i).y2
-                    HrX = CSng(HrX * A4 + PosX) : HrY = CSng(HrY * (-A4) + PosY)
+                    HrX = HrX * A4 + PosX : HrY = HrY * (-A4) + PosY
                     ' XTro keeps the page X of the outer end of the "12" line. It is set only when
                     ' such a line is present.
                     If HeureXY(i).Heure = "12" Then XTro = HrX ' XTro sert à dessiner les labels heure plus loin
@@ -424,8 +424,8 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                 ' segment. It runs from the start of column 0 to the end of column 1.
                 For i = 0 To 12
                     Dx = HTempo(i, 0).x1 : Dy = HTempo(i, 0).y1 : FX = HTempo(i, 1).x2 : FY = HTempo(i, 1).y2
-                    Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                    FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                    Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                    FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                     Dim ObluePY As New PointF()
                     Dim bluePY As New PointF()
                     ObluePY.X = Dx : ObluePY.Y = Dy : bluePY.X = FX : bluePY.Y = FY
@@ -434,7 +434,7 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                 '********************************************************************
                 For i = 0 To 12
                     Dx = HTempo(i, 1).Nx : Dy = HTempo(i, 1).Ny
-                    Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
+                    Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
                     'attention: dessine une seule fois les heures temporaires dans ce passage puisque step SOit=1
                     g.DrawString(HTempo(i, 0).NH, New Font("Arial", 8), Brushes.Orange, New PointF(Dx, Dy))
                 Next i
@@ -450,8 +450,8 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                             ' drawn.
                             If HTempo(i, j).NH = Nothing Then Exit For
                             Dx = HTempo(i, j - 1).x1 : Dy = HTempo(i, j - 1).y1 : FX = HTempo(i, j).x1 : FY = HTempo(i, j).y1
-                            Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                            FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                            Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                            FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                             Dim ObluePY1v As New PointF()
                             Dim bluePY1v As New PointF()
                             ObluePY1v.X = Dx : ObluePY1v.Y = Dy : bluePY1v.X = FX : bluePY1v.Y = FY
@@ -467,8 +467,8 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                         For j = 1 To 187 Step 1
                             If HTempo(i, j).NH <> Nothing Then    'attention !!!!!!
                                 Dx = HTempo(i, j).x1 : Dy = HTempo(i, j).y1 : FX = HTempo(i, j + 1).x1 : FY = HTempo(i, j + 1).y1  ' dessine d'abord le soir
-                                Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                                FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                                Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                                FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                                 Dim PtDébut As New PointF()
                                 Dim PtFin As New PointF()
                                 PtDébut.X = Dx : PtDébut.Y = Dy : PtFin.X = FX : PtFin.Y = FY
@@ -484,8 +484,8 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                         For j = 1 To 187 Step 1
                             If HTempo(i, j).NH <> Nothing Then    'attention !!!!!!
                                 Dx = HTempo(i, j).x1 : Dy = HTempo(i, j).y1 : FX = HTempo(i, j + 1).x1 : FY = HTempo(i, j + 1).y1  ' dessine d'abord le soir
-                                Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                                FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                                Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                                FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                                 Dim PtDébut As New PointF()
                                 Dim PtFin As New PointF()
                                 PtDébut.X = Dx : PtDébut.Y = Dy : PtFin.X = FX : PtFin.Y = FY
@@ -499,7 +499,7 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                     ' Column 188 supplies one label per temporal line. That label is always drawn,
                     ' even if its NH is empty.
                     Dx = HTempo(i, 188).Nx : Dy = HTempo(i, 188).Ny
-                    Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
+                    Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
                     'attention: dessine une seule fois les heures temporaires dans ce passage puisque step SOit=1
                     g.DrawString(HTempo(i, 188).NH, New Font("Arial", 8), Brushes.Orange, New PointF(Dx, Dy))
                     For j = 1 To 187 Step 1
@@ -508,7 +508,7 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                         ' several runs gets one label per run.
                         If HTempo(i, j).NH <> Nothing And HTempo(i, j + 1).NH = Nothing Then
                             Dx = HTempo(i, j).Nx : Dy = HTempo(i, j).Ny 'attention: dessine une seule fois les heures temporaires dans ce passage puisque step SOit=1
-                            Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
+                            Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
                             g.DrawString(HTempo(i, j).NH, New Font("Arial", 8), Brushes.Orange, New PointF(Dx, Dy))
                         End If
                     Next j
@@ -521,8 +521,8 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
         If flagHeuresBabyloniques = True Then   'cochée
             For i = 0 To 25
                 Dx = HBabylo(i, 0).x1 : Dy = HBabylo(i, 0).y1 : FX = HBabylo(i, 1).x2 : FY = HBabylo(i, 1).y2
-                Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                 Dim ObluePYBAb As New PointF()
                 Dim bluePYBab As New PointF()
                 ObluePYBAb.X = Dx : ObluePYBAb.Y = Dy : bluePYBab.X = FX : bluePYBab.Y = FY
@@ -533,7 +533,7 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
             '********************************************************************
             For i = 0 To 24
                 Dx = HBabylo(i, 0).Nx : Dy = HBabylo(i, 0).Ny
-                Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
+                Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
                 'attention: dessine une seule fois les heures Babyloniennes dans ce passage puisque step SOit=1
                 g.DrawString(HBabylo(i, 0).NH, New Font("Arial", 8), Brushes.Turquoise, New PointF(Dx, Dy))
             Next i
@@ -544,8 +544,8 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
         If flagHeuresItaliques = True Then   'cochée
             For i = 0 To 25
                 Dx = HItaliq(i, 0).x1 : Dy = HItaliq(i, 0).y1 : FX = HItaliq(i, 1).x2 : FY = HItaliq(i, 1).y2
-                Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                 Dim ObluePYItali As New PointF()
                 Dim bluePYItali As New PointF()
                 ObluePYItali.X = Dx : ObluePYItali.Y = Dy : bluePYItali.X = FX : bluePYItali.Y = FY
@@ -554,7 +554,7 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
             '********************************************************************
             For i = 0 To 24
                 Dx = HItaliq(i, 0).Nx : Dy = HItaliq(i, 0).Ny
-                Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
+                Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
                 'attention: dessine une seule fois les heures Italiques dans ce passage puisque step SOit=1
                 g.DrawString(HItaliq(i, 0).NH, New Font("Arial", 8), Brushes.Magenta, New PointF(Dx, Dy))
             Next i
@@ -579,8 +579,8 @@ ligTrace1gPast:   'label où il n'y a rien est trouvé ( ligne horizontale)
                     ' so the table must hold byte-range values.
                     Dim PCHPH As New Pen(Color.FromArgb(R, V, B), 3)
                     Dx = LgHP(i).X : Dy = LgHP(i).Y : FX = LgHP(i + 1).X : FY = LgHP(i + 1).Y
-                    Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                    FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                    Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                    FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                     Dim ObluePY3 As New PointF()
                     Dim bluePY3 As New PointF()
                     ObluePY3.X = Dx : ObluePY3.Y = Dy : bluePY3.X = FX : bluePY3.Y = FY
@@ -593,8 +593,8 @@ FinligneHP:     Next i
                     R = lgEA(i).R : V = lgEA(i).V : B = lgEA(i).B
                     Dim PCEAH As New Pen(Color.FromArgb(R, V, B), 3)
                     Dx = lgEA(i).X : Dy = lgEA(i).Y : FX = lgEA(i + 1).X : FY = lgEA(i + 1).Y
-                    Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                    FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                    Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                    FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                     Dim ObluePY3EA As New PointF()
                     Dim bluePY3EA As New PointF()
                     ObluePY3EA.X = Dx : ObluePY3EA.Y = Dy : bluePY3EA.X = FX : bluePY3EA.Y = FY
@@ -604,14 +604,14 @@ FinligneEA:     Next i
                 'dessine les chaines de carateres Légales Sans License sur leur trace
                 For i = 1 To 6
                     FX = DCHlegHP(i).X : FY = DCHlegHP(i).Y
-                    FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                    FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                     If DCHlegHP(i).mp = 1 Then g.DrawString(DCHlegHP(i).D, New Font("Arial", 8), Brushes.Black, New PointF(FX, FY))
                     ' tt is 4, the length of "0/00". A label with mp = 2 is shifted 40 units left
                     ' so that it sits on the other side of its point. A label with mp = 1 starts
                     ' at the point. For any other mp no text is drawn, but the marker circle below
                     ' is still drawn.
                     If DCHlegHP(i).mp = 2 Then g.DrawString(DCHlegHP(i).D, New Font("Arial", 8), Brushes.Black, New PointF(FX - tt * 10, FY))
-                    Dx = DCHlegHP(i).X : Dy = DCHlegHP(i).Y : Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
+                    Dx = DCHlegHP(i).X : Dy = DCHlegHP(i).Y : Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
                     Dim DiamCercleg As Single
                     DiamCercleg = 4
                     ' The 4-unit circle has its top-left corner at the label point, so it sits
@@ -621,10 +621,10 @@ FinligneEA:     Next i
                 Next i ' fin de dessiner chaines légales
                 For i = 1 To 6
                     FX = DCHlegEA(i).X : FY = DCHlegEA(i).Y
-                    FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                    FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                     If DCHlegEA(i).mp = 1 Then g.DrawString(DCHlegEA(i).D, New Font("Arial", 8), Brushes.Black, New PointF(FX, FY))
                     If DCHlegEA(i).mp = 2 Then g.DrawString(DCHlegEA(i).D, New Font("Arial", 8), Brushes.Black, New PointF(FX - tt * 10, FY))
-                    Dx = DCHlegEA(i).X : Dy = DCHlegEA(i).Y : Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
+                    Dx = DCHlegEA(i).X : Dy = DCHlegEA(i).Y : Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
                     Dim DiamCercleg As Single
                     DiamCercleg = 4
                     g.DrawEllipse(pbBlack2, New System.Drawing.RectangleF(Dx, Dy, DiamCercleg, DiamCercleg))
@@ -649,8 +649,8 @@ FinligneEA:     Next i
                     R = LgHP(i).R : V = LgHP(i).V : B = LgHP(i).B
                     Dim PlgHP As New Pen(Color.FromArgb(R, V, B), 3)
                     Dx = LgHP(i).X : Dy = LgHP(i).Y : FX = LgHP(i + 1).X : FY = LgHP(i + 1).Y
-                    Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                    FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                    Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                    FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                     Dim PlgHPde As New PointF()
                     Dim PlgHParr As New PointF()
                     PlgHPde.X = Dx : PlgHPde.Y = Dy : PlgHParr.X = FX : PlgHParr.Y = FY
@@ -660,11 +660,11 @@ FinligneHPS:     Next i
                 'dessine les chaines de carateres Légales HP
                 For i = 1 To 6
                     FX = DCHlegHP(i).X : FY = DCHlegHP(i).Y
-                    FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                    FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                     'attention: dessine une seule fois les chaines légales dans ce passage puisque step Soit=1
                     g.DrawString(DCHlegHP(i).D, New Font("Arial", 8), Brushes.Black, New PointF(FX, FY))
                     'un cercle noir au point de chaque chaine
-                    Dx = DCHlegHP(i).X : Dy = DCHlegHP(i).Y : Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
+                    Dx = DCHlegHP(i).X : Dy = DCHlegHP(i).Y : Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
                     Dim DiamCercleg As Single
                     DiamCercleg = 4
                     g.DrawEllipse(pbBlack2, New System.Drawing.RectangleF(Dx, Dy, DiamCercleg, DiamCercleg))
@@ -687,8 +687,8 @@ FinligneHPS:     Next i
                     R = lgEA(i).R : V = lgEA(i).V : B = lgEA(i).B
                     Dim PlgEA As New Pen(Color.FromArgb(R, V, B), 3)
                     Dx = lgEA(i).X : Dy = lgEA(i).Y : FX = lgEA(i + 1).X : FY = lgEA(i + 1).Y
-                    Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
-                    FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                    Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
+                    FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                     Dim PlgEAde As New PointF()
                     Dim PlgEAarr As New PointF()
                     PlgEAde.X = Dx : PlgEAde.Y = Dy : PlgEAarr.X = FX : PlgEAarr.Y = FY
@@ -698,11 +698,11 @@ FinligneEAS:     Next i
                 'dessine les chaines de carateres Légales EA
                 For i = 1 To 6
                     FX = DCHlegEA(i).X : FY = DCHlegEA(i).Y
-                    FX = CSng(FX * A4 + PosX) : FY = CSng(FY * (-A4) + PosY)
+                    FX = FX * A4 + PosX : FY = FY * (-A4) + PosY
                     'attention: dessine une seule fois les chaines légales dans ce passage puisque step Soit=1
                     g.DrawString(DCHlegEA(i).D, New Font("Arial", 8), Brushes.Black, New PointF(FX, FY))
                     'un cercle noir au point de chaque chaine
-                    Dx = DCHlegEA(i).X : Dy = DCHlegEA(i).Y : Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
+                    Dx = DCHlegEA(i).X : Dy = DCHlegEA(i).Y : Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
                     Dim DiamCercleg As Single
                     DiamCercleg = 4
                     g.DrawEllipse(pbBlack2, New System.Drawing.RectangleF(Dx, Dy, DiamCercleg, DiamCercleg))
@@ -728,7 +728,7 @@ ExitLégal:
                 ' column 1 and the size from column 0.
                 If DCAni(i, 0).R = 0.0 Then Continue For
                 Dx = DCAni(i, 1).Xo : Dy = DCAni(i, 1).Yo
-                Dx = CSng(Dx * A4 + PosX) : Dy = CSng(Dy * (-A4) + PosY)
+                Dx = Dx * A4 + PosX : Dy = Dy * (-A4) + PosY
                 '*******************************************
                 RayonX = DCAni(i, 0).Ro : Rayony = DCAni(i, 0).Ro
                 If RayonX = 8.0! Then RayonCercle = RayonX : Dx = Dx - 4 : Dy = Dy - 4

@@ -98,14 +98,14 @@ Partial Public Class frmDessinerInaccessible
         For i = 0 To upDssTB ' Déssins de la table
             x = DssTB(i).x1
             y = DssTB(i).y1
-            x = CSng(x * A4 + x0)
+            x = x * A4 + x0
             ' Drawing Y points up and page Y points down, hence the negative scale.
-            y = CSng(y * -A4 + y0)
+            y = y * -A4 + y0
             pt0 = New PointF(x, y)
             zx = DssTB(i).x2
             zy = DssTB(i).y2
-            zx = CSng(zx * A4 + x0)
-            zy = CSng(zy * -A4 + y0)
+            zx = zx * A4 + x0
+            zy = zy * -A4 + y0
             pt1 = New PointF(zx, zy)
             gr.DrawLine(CrayonLimites, pt0, pt1)
         Next i
@@ -117,13 +117,13 @@ Partial Public Class frmDessinerInaccessible
                 Dim CrayonEqui5 As Pen = CrayonDetailInac
                 x = TAtab(i - 1).X
                 y = TAtab(i - 1).Y
-                x = CSng(x * A4 + x1)
-                y = CSng(y * -A4 + y1)
+                x = x * A4 + x1
+                y = y * -A4 + y1
                 pt0 = New PointF(x, y)
                 zx = TAtab(i).X
                 zy = TAtab(i).Y
-                zx = CSng(zx * A4 + x1)
-                zy = CSng(zy * -A4 + y1)
+                zx = zx * A4 + x1
+                zy = zy * -A4 + y1
                 pt1 = New PointF(zx, zy)
                 gr.DrawLine(CrayonEqui5, pt0, pt1)
             Next i
@@ -131,13 +131,13 @@ Partial Public Class frmDessinerInaccessible
                 Dim CrayonEqui5 As Pen = CrayonDetailInac
                 x = TGtab(i - 1).X
                 y = TGtab(i - 1).Y
-                x = CSng(x * A4 + x1)
-                y = CSng(y * -A4 + y1)
+                x = x * A4 + x1
+                y = y * -A4 + y1
                 pt0 = New PointF(x, y)
                 zx = TGtab(i).X
                 zy = TGtab(i).Y
-                zx = CSng(zx * A4 + x1)
-                zy = CSng(zy * -A4 + y1)
+                zx = zx * A4 + x1
+                zy = zy * -A4 + y1
                 pt1 = New PointF(zx, zy)
                 gr.DrawLine(CrayonEqui5, pt0, pt1)
             Next i
@@ -147,16 +147,16 @@ Partial Public Class frmDessinerInaccessible
             For i = 1 To NColAzi
                 x = TDAzi(i, 1).pAzX
                 y = TDAzi(i, 1).pAzY
-                x = CSng(x * A4 + x1)
-                y = CSng(y * -A4 + y1)
+                x = x * A4 + x1
+                y = y * -A4 + y1
                 gr.DrawString(TDAzi(i, 1).Titre, fontTitre, Brushes.YellowGreen, New PointF(x, y))
             Next i
             For j = 1 To upDAzi
                 For i = 1 To NColAzi
                     x = DAzi(i, j).X
                     y = DAzi(i, j).Y
-                    x = CSng(x * A4 + x1)
-                    y = CSng(y * -A4 + y1)
+                    x = x * A4 + x1
+                    y = y * -A4 + y1
                     ' Every column of row j uses the radius of column 1. The point is the
                     ' rectangle's top-left corner, so each dot extends R*A4 to the right of it and
                     ' below it.
@@ -172,8 +172,8 @@ Partial Public Class frmDessinerInaccessible
                 For i = 1 To upTiDHaut
                     x = TiDHaut(1, i).X
                     y = TiDHaut(1, i).Y
-                    x = CSng(x * A4 + x1)
-                    y = CSng(y * -A4 + y1)
+                    x = x * A4 + x1
+                    y = y * -A4 + y1
                     gr.DrawString(TiDHaut(1, i).Titre, fontTitre, Brushes.Aqua, New PointF(x, y))
                 Next i
             End If
@@ -182,8 +182,8 @@ Partial Public Class frmDessinerInaccessible
                 For i = 1 To NColHaut
                     x = DHaut(i, j).X
                     y = DHaut(i, j).Y
-                    x = CSng(x * A4 + x1)
-                    y = CSng(y * -A4 + y1)
+                    x = x * A4 + x1
+                    y = y * -A4 + y1
                     zx = DHaut(i, j).R * A4
                     zy = DHaut(i, j).R * A4
                     Dim rect4 As RectangleF = New RectangleF(x, y, zx, zy)
@@ -197,8 +197,8 @@ Partial Public Class frmDessinerInaccessible
             For i = 1 To NColAzi
                 x = TDAzi(i, 1).pAzX
                 y = TDAzi(i, 1).pAzY
-                x = CSng(x * A4 + x1)
-                y = CSng(y * -A4 + y1)
+                x = x * A4 + x1
+                y = y * -A4 + y1
                 gr.DrawString(TDAzi(i, 1).Titre, fontTitre, Brushes.YellowGreen, New PointF(x, y))
             Next i
             '*************************************************Droites d'azimut*********************************************
@@ -206,8 +206,8 @@ Partial Public Class frmDessinerInaccessible
                 For i = 1 To NColAzi
                     x = DAzi(i, j).X
                     y = DAzi(i, j).Y
-                    x = CSng(x * A4 + x1)
-                    y = CSng(y * -A4 + y1)
+                    x = x * A4 + x1
+                    y = y * -A4 + y1
                     zx = DAzi(1, j).R * A4
                     zy = DAzi(1, j).R * A4
                     Dim rect4 As RectangleF = New RectangleF(x, y, zx, zy)
@@ -223,16 +223,16 @@ Partial Public Class frmDessinerInaccessible
             For i = 1 To upTiDHaut
                 x = TiDHaut(1, i).X
                 y = TiDHaut(1, i).Y
-                x = CSng(x * A4 + x1)
-                y = CSng(y * -A4 + y1)
+                x = x * A4 + x1
+                y = y * -A4 + y1
                 gr.DrawString(TiDHaut(1, i).Titre, fontTitre, Brushes.Aqua, New PointF(x, y))
             Next i
             For j = 0 To upDHaut
                 For i = 1 To NColHaut
                     x = DHaut(i, j).X
                     y = DHaut(i, j).Y
-                    x = CSng(x * A4 + x1)
-                    y = CSng(y * -A4 + y1)
+                    x = x * A4 + x1
+                    y = y * -A4 + y1
                     zx = DHaut(i, j).R * A4
                     zy = DHaut(i, j).R * A4
                     Dim rect4 As RectangleF = New RectangleF(x, y, zx, zy)
@@ -248,23 +248,23 @@ Partial Public Class frmDessinerInaccessible
             ' CHSDx1.
             x = DssSty(1).x2
             y = DssTB(3).CHSDy1
-            x = CSng(x * A4 + x1)
-            y = CSng(y * -A4 + y1)
+            x = x * A4 + x1
+            y = y * -A4 + y1
             zx = DssSty(1).x2
             zy = DssTB(1).CHSDy1
-            zx = CSng(zx * A4 + x1)
-            zy = CSng(zy * -A4 + y1)
+            zx = zx * A4 + x1
+            zy = zy * -A4 + y1
             pt0 = New PointF(x, y)
             pt1 = New PointF(zx, zy)
             gr.DrawLine(CrayonBasDet3, pt0, pt1)
             x = DssTB(1).CHSDx1
             y = DssSty(1).y2
-            x = CSng(x * A4 + x1)
-            y = CSng(y * -A4 + y1)
+            x = x * A4 + x1
+            y = y * -A4 + y1
             zx = DssTB(3).CHSDx1
             zy = DssSty(1).y2
-            zx = CSng(zx * A4 + x1)
-            zy = CSng(zy * -A4 + y1)
+            zx = zx * A4 + x1
+            zy = zy * -A4 + y1
             pt0 = New PointF(x, y)
             pt1 = New PointF(zx, zy)
             gr.DrawLine(CrayonBasDet3, pt0, pt1)
@@ -273,27 +273,27 @@ Partial Public Class frmDessinerInaccessible
         '*************************************************Les deux styles*********************************************
         x = DssSty(0).x1 - XSdC
         y = DssSty(0).y1 - YSdC
-        x = CSng(x * A4 + x1)
-        y = CSng(y * -A4 + y1)
+        x = x * A4 + x1
+        y = y * -A4 + y1
         pt0 = New PointF(x, y)
 
         Dim zx1 As Single = DssSty(1).x1 - XSdC
         Dim zy1 As Single = DssSty(1).y1 - YSdC
-        zx1 = CSng(zx1 * A4 + x1)
-        zy1 = CSng(zy1 * -A4 + y1)
+        zx1 = zx1 * A4 + x1
+        zy1 = zy1 * -A4 + y1
         pt1 = New PointF(zx1, zy1)
         gr.DrawLine(CrayonCarEqui, pt0, pt1)
         '*************************************************Etiquettes Sols St Nord*********************************************
         x = DssSty(2).x1 - XSdC
         y = DssSty(2).y1 - YSdC
-        x = CSng(x * A4 + x1)
-        y = CSng(y * -A4 + y1)
+        x = x * A4 + x1
+        y = y * -A4 + y1
 
         gr.DrawString(DssSty(2).Su, fontTitre, Brushes.Lime, New PointF(x, y))
         zx = DssSty(3).x1 - XSdC
         zy = DssSty(3).y1 - YSdC
-        zx = CSng(zx * A4 + x1)
-        zy = CSng(zy * -A4 + y1)
+        zx = zx * A4 + x1
+        zy = zy * -A4 + y1
         gr.DrawString(DssSty(3).No, fontTitre, Brushes.Lime, New PointF(zx, zy))
 
         '*************************************************Etiquettes styles*********************************************
@@ -301,8 +301,8 @@ Partial Public Class frmDessinerInaccessible
         x = XSdC
         y = YSdC
 
-        x = CSng(x * A4 + x0)
-        y = CSng(y * -A4 + y0)
+        x = x * A4 + x0
+        y = y * -A4 + y0
         ' This draws a cross 16 units wide at SD, with the label 15 units above its centre.
         Dim ptL As PointF = New PointF(x - 8, y)
         Dim ptR As PointF = New PointF(x + 8, y)
@@ -317,7 +317,7 @@ Partial Public Class frmDessinerInaccessible
         x = nbPXW / 2
         ' Titles go one line below the page position of DssTB(0).y1.
         y = DssTB(0).y1
-        y = CSng(y * -A4 + y0)
+        y = y * -A4 + y0
         If flagAzimutHauteur Then
             texteTitre = "Coordonnées horizontales: droites d'azimuts et courbes de hauteurs. "
             longTitre = Len(texteTitre)

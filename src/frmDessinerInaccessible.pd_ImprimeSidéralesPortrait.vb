@@ -574,19 +574,19 @@ Partial Public Class frmDessinerInaccessible
             ' of mid-page.
             LenText = Len(ch)
             g.DrawString(ch, New Drawing.Font("Arial", 8.0!), Drawing.Brushes.DodgerBlue,
-                   CSng(x1 - LenText * 2.9), CSng(y1 + HaPolice))
+                   CSng(x1 - LenText * 2.9), y1 + HaPolice)
         End If
         If flagHSEpure2 = True Then
             ch = "Heures sidérales: été et automne."
             LenText = Len(ch)
             g.DrawString(ch, New Drawing.Font("Arial", 8.0!), Drawing.Brushes.DodgerBlue,
-             CSng(x1 - LenText * 2.9), CSng(y1 + HaPolice))
+             CSng(x1 - LenText * 2.9), y1 + HaPolice)
         End If
         If flagHSEpure3 = True Then
             ch = "Heures sidérales: année complète."
             LenText = Len(ch)
             g.DrawString(ch, New Drawing.Font("Arial", 8.0!), Drawing.Brushes.DodgerBlue,
-             CSng(x1 - LenText * 2.9), CSng(y1 + HaPolice))
+             CSng(x1 - LenText * 2.9), y1 + HaPolice)
         End If
 
         ' The footer sits four line heights above the bottom edge of the paper.
