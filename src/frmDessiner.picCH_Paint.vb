@@ -188,7 +188,7 @@ Partial Public Class frmDessiner
                 g.DrawString(TDAzi(i, 1).Titre, fontA8, Brushes.YellowGreen, New PointF(X1, Y1))
             Next
             For j = 1 To upDAzi
-                Dim penBlancD1 As New Pen(Color.Green, 1)
+                Dim penVertD1 As New Pen(Color.Green, 1)
                 For i = 1 To NColAzi
                     X1 = dx + (DAzi(i, j).X + CHvDx) * Coef
                     Y1 = Ybi - ((DAzi(i, j).Y + CHvDy) * Coef + dy)
@@ -200,9 +200,9 @@ Partial Public Class frmDessiner
                     ' of the box, not the centre of the circle. Width and height are both R*Coef,
                     ' which gives a circle of that diameter.
                     Dim MonRectangle As New RectangleF(X1, Y1, X2, Y2)
-                    g.DrawEllipse(penBlancD1, MonRectangle)
+                    g.DrawEllipse(penVertD1, MonRectangle)
                 Next
-                penBlancD1.Dispose()
+                penVertD1.Dispose()
             Next
 
             ' Rows of TiDHaut: one range shows row 1, or rows 1 and 2 when the curve is inverted.
@@ -245,7 +245,7 @@ Partial Public Class frmDessiner
             End If
 
             For j = 1 To upDHaut
-                Dim penBlanc1 As New Pen(Color.Aquamarine, 1)
+                Dim penAigueMarine1 As New Pen(Color.Aquamarine, 1)
                 For i = 1 To NColHaut
                     X1 = dx + (DHaut(i, j).X + CHvDx) * Coef
                     Y1 = Ybi - ((DHaut(i, j).Y + CHvDy) * Coef + dy)
@@ -253,9 +253,9 @@ Partial Public Class frmDessiner
                     X2 = DHaut(i, j).R * Coef
                     Y2 = DHaut(i, j).R * Coef
                     Dim MonRectangle As New RectangleF(X1, Y1, X2, Y2)
-                    g.DrawEllipse(penBlanc1, MonRectangle)
+                    g.DrawEllipse(penAigueMarine1, MonRectangle)
                 Next
-                penBlanc1.Dispose()
+                penAigueMarine1.Dispose()
             Next
         End If
 
@@ -266,16 +266,16 @@ Partial Public Class frmDessiner
                 g.DrawString(TDAzi(i, 1).Titre, fontA8, Brushes.YellowGreen, New PointF(X1, Y1))
             Next
             For j = 1 To upDAzi
-                Dim penBlancD As New Pen(Color.Green, 1)
+                Dim penVertD As New Pen(Color.Green, 1)
                 For i = 1 To NColAzi
                     X1 = dx + (DAzi(i, j).X + CHvDx) * Coef
                     Y1 = Ybi - ((DAzi(i, j).Y + CHvDy) * Coef + dy)
                     X2 = DAzi(1, j).R * Coef
                     Y2 = DAzi(1, j).R * Coef
                     Dim MonRectangle As New RectangleF(X1, Y1, X2, Y2)
-                    g.DrawEllipse(penBlancD, MonRectangle)
+                    g.DrawEllipse(penVertD, MonRectangle)
                 Next
-                penBlancD.Dispose()
+                penVertD.Dispose()
             Next
 
         End If
@@ -316,14 +316,14 @@ Partial Public Class frmDessiner
             End If
 
             For j = 1 To upDHaut
-                Dim penBlanc1 As New Pen(Color.Aquamarine, 1)
+                Dim penAigueMarine1 As New Pen(Color.Aquamarine, 1)
                 For i = 1 To NColHaut
                     X1 = dx + (DHaut(i, j).X + CHvDx) * Coef
                     Y1 = Ybi - ((DHaut(i, j).Y + CHvDy) * Coef + dy)
                     Dim MonRectangle As New RectangleF(X1, Y1, DHaut(i, j).R * Coef, DHaut(i, j).R * Coef)
-                    g.DrawEllipse(penBlanc1, MonRectangle)
+                    g.DrawEllipse(penAigueMarine1, MonRectangle)
                 Next
-                penBlanc1.Dispose()
+                penAigueMarine1.Dispose()
             Next
         End If
         '============================================================================================================================================

@@ -11,7 +11,7 @@ Partial Public Class frmDessiner
         Dim g As System.Drawing.Graphics = e.Graphics
         ' e permet d'accéder à Graphics.
         Dim Penblanc As New System.Drawing.Pen(Color.White, 1)
-        Dim PenOrange As New System.Drawing.Pen(Color.Yellow, 2)
+        Dim PenJaune As New System.Drawing.Pen(Color.Yellow, 2)
         Dim PenCyan As New System.Drawing.Pen(Color.Cyan, 1)
         Dim PenRougeV As New System.Drawing.Pen(Color.Red, 3)
 
@@ -43,8 +43,8 @@ Partial Public Class frmDessiner
         Croix2 = New PointF(dx + Xpt * Coef + 12, Ybi - (dy + Ypt * Coef))
         Croix3 = New PointF(dx + (Xpt * Coef), Ybi - (dy + Ypt * Coef) - 12)
         Croix4 = New PointF(dx + (Xpt * Coef), Ybi - (dy + Ypt * Coef) + 12)
-        g.DrawLine(PenOrange, Croix1, Croix2)
-        g.DrawLine(PenOrange, Croix3, Croix4)
+        g.DrawLine(PenJaune, Croix1, Croix2)
+        g.DrawLine(PenJaune, Croix3, Croix4)
         g.DrawString("C", New System.Drawing.Font("Arial", 10), Brushes.White, New PointF(dx + Xpt * Coef - 15, Ybi - (dy - 3 + Ypt * Coef)))
         ' Point SD
         Xpt = StStSt(1).x2
@@ -54,8 +54,8 @@ Partial Public Class frmDessiner
         Croix2b = New PointF(dx + Xpt * Coef + 12, Ybi - (dy + Ypt * Coef))
         Croix3b = New PointF(dx + (Xpt * Coef), Ybi - (dy + Ypt * Coef) - 12)
         Croix4b = New PointF(dx + (Xpt * Coef), Ybi - (dy + Ypt * Coef) + 12)
-        g.DrawLine(PenOrange, Croix1b, Croix2b)
-        g.DrawLine(PenOrange, Croix3b, Croix4b)
+        g.DrawLine(PenJaune, Croix1b, Croix2b)
+        g.DrawLine(PenJaune, Croix3b, Croix4b)
         g.DrawString("SD", New System.Drawing.Font("Arial", 10), Brushes.White, New PointF(dx + (Xpt * Coef), Ybi - (dy - 3 + Ypt * Coef)))
         Dim X, Y, decalx As Single
         ' pour "Table"
@@ -109,7 +109,7 @@ Partial Public Class frmDessiner
         Dim HauteurTexte As Single = LaFonte.GetHeight(g)
         ' e permet d'accéder à Graphics.
         Dim Penblanc As New System.Drawing.Pen(Color.White, 1)
-        Dim PenOrange As New System.Drawing.Pen(Color.Yellow, 1)
+        Dim PenJaune As New System.Drawing.Pen(Color.Yellow, 1)
         Dim PenCyan As New System.Drawing.Pen(Color.Cyan, 1)
         Dim PenRougeV As New System.Drawing.Pen(Color.Red, 3)
         Dim mystringFormat As New StringFormat()
@@ -140,19 +140,19 @@ Partial Public Class frmDessiner
         For i = 31 To 34
             pt1 = New PointF(dx + StC(i).x1 * Coef, Ybi - (dy + StC(i).y1 * Coef))
             pt2 = New PointF(dx + StC(i).x2 * Coef, Ybi - (dy + StC(i).y2 * Coef))
-            g.DrawLine(PenOrange, pt1, pt2)
+            g.DrawLine(PenJaune, pt1, pt2)
         Next i
         ' Méridienne
         For i = 35 To 38
             pt1 = New PointF(dx + StC(i).x1 * Coef, Ybi - (dy + StC(i).y1 * Coef))
             pt2 = New PointF(dx + StC(i).x2 * Coef, Ybi - (dy + StC(i).y2 * Coef))
-            g.DrawLine(PenOrange, pt1, pt2)
+            g.DrawLine(PenJaune, pt1, pt2)
         Next i
         ' Aube/ crépuscule
         For i = 39 To 43
             pt1 = New PointF(dx + StC(i).x1 * Coef, Ybi - (dy + StC(i).y1 * Coef))
             pt2 = New PointF(dx + StC(i).x2 * Coef, Ybi - (dy + StC(i).y2 * Coef))
-            g.DrawLine(PenOrange, pt1, pt2)
+            g.DrawLine(PenJaune, pt1, pt2)
         Next i
         'point table.
         Dim X, Y As Single

@@ -16,7 +16,7 @@ Partial Public Class frmDessiner
 
         ' Calendar lines are read from index 1 up to upDssTabH inclusive.
         If flagTablesTBI Then        'Calendrier
-            Dim BlueCalendrier As New Pen(Color.White, CSng(2.0))
+            Dim BlancCalendrier As New Pen(Color.White, CSng(2.0))
             For i = 1 To upDssTabH
                 Dim x1, y1, x2, y2 As Single
                 x1 = dx + DssTabH(i).x1 * Coef
@@ -25,7 +25,7 @@ Partial Public Class frmDessiner
                 y2 = Ybi - (dy + DssTabH(i).y2 * Coef)
                 Dim P1 As PointF = New PointF(x1, y1)
                 Dim P2 As PointF = New PointF(x2, y2)
-                g.DrawLine(BlueCalendrier, P1, P2)
+                g.DrawLine(BlancCalendrier, P1, P2)
             Next
         End If
 
@@ -274,7 +274,7 @@ Partial Public Class frmDessiner
         ' This is the same calendar layer as on the temporary dial, read from index 1 to
         ' upDssTabH.
         If flagTablesTBI Then        'Calendrier
-            Dim BlueCalendrier As New Pen(Color.White, CSng(2.0))
+            Dim BlancCalendrier As New Pen(Color.White, CSng(2.0))
             For i = 1 To upDssTabH
                 Dim x1, y1, x2, y2 As Single
                 x1 = dx + DssTabH(i).x1 * Coef
@@ -283,7 +283,7 @@ Partial Public Class frmDessiner
                 y2 = Ybi - (dy + DssTabH(i).y2 * Coef)
                 Dim P1 As PointF = New PointF(x1, y1)
                 Dim P2 As PointF = New PointF(x2, y2)
-                g.DrawLine(BlueCalendrier, P1, P2)
+                g.DrawLine(BlancCalendrier, P1, P2)
             Next
         End If
 

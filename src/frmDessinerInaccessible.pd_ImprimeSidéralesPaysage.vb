@@ -89,7 +89,7 @@ Partial Public Class frmDessinerInaccessible
         Dim StyloVertFin As New System.Drawing.Pen(Color.Lime, 0.5)
         Dim StyloBleuMoyen As New System.Drawing.Pen(Color.DodgerBlue, 1)
         Dim StyloOr As New System.Drawing.Pen(Color.Gold, 1)
-        Dim StyloMauve As New System.Drawing.Pen(Color.OrangeRed, 1)
+        Dim StyloRougeOrangé As New System.Drawing.Pen(Color.OrangeRed, 1)
 
         Dim Pf As New System.Drawing.StringFormat
         ' Text runs top to bottom, turned a quarter-turn to follow the rotated plan.
@@ -283,7 +283,7 @@ Partial Public Class frmDessinerInaccessible
                     x5 = CSng(dx * Math.Cos(-Math.PI / 2) + dy * Math.Sin(-Math.PI / 2)) + RepereX
                     y5 = CSng(-dx * Math.Sin(-Math.PI / 2) + dy * Math.Cos(-Math.PI / 2)) + RepereY
                     Dim Seuil4 As New PointF(x5, y5)
-                    g.DrawLine(StyloMauve, Seuil3, Seuil4)
+                    g.DrawLine(StyloRougeOrangé, Seuil3, Seuil4)
                     g.DrawString(DssS(i).Heure, New Drawing.Font("Arial", 8), Brushes.Black, New PointF(pHr.X - 15, pHr.Y), Pf)
 
                 Next i
@@ -352,7 +352,7 @@ Partial Public Class frmDessinerInaccessible
                     x5 = CSng(dx * Math.Cos(-Math.PI / 2) + dy * Math.Sin(-Math.PI / 2)) + RepereX
                     y5 = CSng(-dx * Math.Sin(-Math.PI / 2) + dy * Math.Cos(-Math.PI / 2)) + RepereY
                     Dim Seuil4 As New PointF(x5, y5)
-                    g.DrawLine(StyloMauve, Seuil3, Seuil4)
+                    g.DrawLine(StyloRougeOrangé, Seuil3, Seuil4)
                     g.DrawString(DssS(i).Heure, New Drawing.Font("Arial", 8), Brushes.Black, New PointF(pHr.X - 15, pHr.Y), Pf)
 
                 Next i
@@ -397,7 +397,7 @@ Partial Public Class frmDessinerInaccessible
                     x5 = CSng(dx * Math.Cos(-Math.PI / 2) + dy * Math.Sin(-Math.PI / 2)) + RepereX
                     y5 = CSng(-dx * Math.Sin(-Math.PI / 2) + dy * Math.Cos(-Math.PI / 2)) + RepereY
                     Dim Seuil4 As New PointF(x5, y5)
-                    g.DrawLine(StyloMauve, Seuil3, Seuil4)
+                    g.DrawLine(StyloRougeOrangé, Seuil3, Seuil4)
 
                     g.DrawString(DssS(i).Heure, New Drawing.Font("Arial", 8), Brushes.Black, New PointF(pHr.X - 15, pHr.Y), Pf)
 
@@ -509,7 +509,7 @@ Partial Public Class frmDessinerInaccessible
                     x5 = CSng(dx * Math.Cos(-Math.PI / 2) + dy * Math.Sin(-Math.PI / 2)) + RepereX
                     y5 = CSng(-dx * Math.Sin(-Math.PI / 2) + dy * Math.Cos(-Math.PI / 2)) + RepereY
                     Dim Seuil4 As New PointF(x5, y5)
-                    g.DrawLine(StyloMauve, Seuil3, Seuil4)
+                    g.DrawLine(StyloRougeOrangé, Seuil3, Seuil4)
                     g.DrawString(DssS(i).Heure, New Drawing.Font("Arial", 8), Brushes.Black, New PointF(pHr.X - 15, pHr.Y), Pf)
                 Next i
             End If

@@ -193,7 +193,7 @@ Partial Public Class frmDessinerInaccessible
         'Dessiner les CHORDES si demandées ,sans cercle ni pastille 
         'Tracer les TA - 1 
         If flagBaCercles = True Then
-            Dim PenNoirMin As New Pen(Color.Red, 1)
+            Dim PenRougeMin As New Pen(Color.Red, 1)
             Dim xa, ya, xb, yb As Single
             Dim ptTA1, ptTA2, ptTB1, ptTB2, ptTC1, ptTC2, ptTD1, ptTD2, ptTE1, ptTE2, ptTF1, ptTF2, ptTG1, ptTG2 As PointF
 
@@ -206,7 +206,7 @@ Partial Public Class frmDessinerInaccessible
                 yb = Ybi - (dy + TA(j).Y * Coef)
                 ptTA1 = New PointF(xa, ya)
                 ptTA2 = New PointF(xb, yb)
-                If flagColorVar = False Then g.DrawLine(PenNoirMin, ptTA1, ptTA2)
+                If flagColorVar = False Then g.DrawLine(PenRougeMin, ptTA1, ptTA2)
                 If FlagHemiNord = True And flagColorVar = True Then g.DrawLine(pJauneF, ptTA1, ptTA2)
                 If FlagHemiSud = True And flagColorVar = True Then g.DrawLine(PenRF, ptTA1, ptTA2)
             Next j
@@ -219,7 +219,7 @@ Partial Public Class frmDessinerInaccessible
                 yb = Ybi - (dy + TB(j).Y * Coef)
                 ptTB1 = New PointF(xa, ya)
                 ptTB2 = New PointF(xb, yb)
-                If flagColorVar = False Then g.DrawLine(PenNoirMin, ptTB1, ptTB2)
+                If flagColorVar = False Then g.DrawLine(PenRougeMin, ptTB1, ptTB2)
                 If FlagHemiNord = True And flagColorVar = True Then g.DrawLine(pJauneClairF, ptTB1, ptTB2)
                 If FlagHemiSud = True And flagColorVar = True Then g.DrawLine(PenFC, ptTB1, ptTB2)
             Next j
@@ -232,7 +232,7 @@ Partial Public Class frmDessinerInaccessible
                 yb = Ybi - (dy + TC(j).Y * Coef)
                 ptTC1 = New PointF(xa, ya)
                 ptTC2 = New PointF(xb, yb)
-                If flagColorVar = False Then g.DrawLine(PenNoirMin, ptTC1, ptTC2)
+                If flagColorVar = False Then g.DrawLine(PenRougeMin, ptTC1, ptTC2)
                 If FlagHemiNord = True And flagColorVar = True Then g.DrawLine(pTurquoiseF, ptTC1, ptTC2)
                 If FlagHemiSud = True And flagColorVar = True Then g.DrawLine(PenVF, ptTC1, ptTC2)
             Next j
@@ -245,7 +245,7 @@ Partial Public Class frmDessinerInaccessible
                 yb = Ybi - (dy + TD(j).Y * Coef)
                 ptTD1 = New PointF(xa, ya)
                 ptTD2 = New PointF(xb, yb)
-                If flagColorVar = False Then g.DrawLine(PenNoirMin, ptTD1, ptTD2)
+                If flagColorVar = False Then g.DrawLine(PenRougeMin, ptTD1, ptTD2)
                 If FlagHemiNord = True And flagColorVar = True Then g.DrawLine(pTurquoiseClairF, ptTD1, ptTD2)
                 If FlagHemiSud = True And flagColorVar = True Then g.DrawLine(PenTCF, ptTD1, ptTD2)
             Next j
@@ -258,7 +258,7 @@ Partial Public Class frmDessinerInaccessible
                 yb = Ybi - (dy + TE(j).Y * Coef)
                 ptTE1 = New PointF(xa, ya)
                 ptTE2 = New PointF(xb, yb)
-                If flagColorVar = False Then g.DrawLine(PenNoirMin, ptTE1, ptTE2)
+                If flagColorVar = False Then g.DrawLine(PenRougeMin, ptTE1, ptTE2)
                 If FlagHemiNord = True And flagColorVar = True Then g.DrawLine(pVertF, ptTE1, ptTE2)
                 If FlagHemiSud = True And flagColorVar = True Then g.DrawLine(PenTF, ptTE1, ptTE2)
             Next j
@@ -271,7 +271,7 @@ Partial Public Class frmDessinerInaccessible
                 yb = Ybi - (dy + TF(j).Y * Coef)
                 ptTF1 = New PointF(xa, ya)
                 ptTF2 = New PointF(xb, yb)
-                If flagColorVar = False Then g.DrawLine(PenNoirMin, ptTF1, ptTF2)
+                If flagColorVar = False Then g.DrawLine(PenRougeMin, ptTF1, ptTF2)
                 If FlagHemiNord = True And flagColorVar = True Then g.DrawLine(pViolacéFC, ptTF1, ptTF2)
                 If FlagHemiSud = True And flagColorVar = True Then g.DrawLine(PenJCF, ptTF1, ptTF2)
             Next j
@@ -284,7 +284,7 @@ Partial Public Class frmDessinerInaccessible
                 yb = Ybi - (dy + TG(j).Y * Coef)
                 ptTG1 = New PointF(xa, ya)
                 ptTG2 = New PointF(xb, yb)
-                If flagColorVar = False Then g.DrawLine(PenNoirMin, ptTG1, ptTG2)
+                If flagColorVar = False Then g.DrawLine(PenRougeMin, ptTG1, ptTG2)
                 If FlagHemiNord = True And flagColorVar = True Then g.DrawLine(pViolétRF, ptTG1, ptTG2)
                 If FlagHemiSud = True And flagColorVar = True Then g.DrawLine(PenJF, ptTG1, ptTG2)
             Next j
