@@ -416,28 +416,28 @@ Partial Public Class frmCooHorizontales
         ReDim TDAzi(19, 1)
         Angle = nG
 
-        Dim sA, sAA As String
+        Dim azLieu, azLieuCourt As String
         'calcul des valeurs de A
 
         For I = 1 To NColAzi
 
             ' Westerly angles are negative and are shown by their absolute value.
             If Angle > 0 Then
-                sA = "° Est" : sAA = "°E."
-                TBAzi(I, 1).Azi = Angle & sA
-                TDAzi(I, 1).Titre = Angle & sAA
+                azLieu = "° Est" : azLieuCourt = "°E."
+                TBAzi(I, 1).Azi = Angle & azLieu
+                TDAzi(I, 1).Titre = Angle & azLieuCourt
             End If
 
             If Angle < 0 Then
-                sA = "° Ouest" : sAA = "°O."
-                TBAzi(I, 1).Azi = -Angle & sA
-                TDAzi(I, 1).Titre = -Angle & sAA
+                azLieu = "° Ouest" : azLieuCourt = "°O."
+                TBAzi(I, 1).Azi = -Angle & azLieu
+                TDAzi(I, 1).Titre = -Angle & azLieuCourt
             End If
 
             If Angle = 0 Then
-                sA = "° Sud" : sAA = "°S."
-                TBAzi(I, 1).Azi = Angle & sA
-                TDAzi(I, 1).Titre = Angle & sAA
+                azLieu = "° Sud" : azLieuCourt = "°S."
+                TBAzi(I, 1).Azi = Angle & azLieu
+                TDAzi(I, 1).Titre = Angle & azLieuCourt
             End If
 
             'imprimé en mm

@@ -600,7 +600,7 @@ Partial Public Class frmCooHorizontales
         Dim xTAG As Double
 
         Dim NPAS2 As Integer
-        Dim SuT, SuT2 As String
+        Dim azLieu, azLieuCourt As String
         Dim fractÉquinoxe As Double
 
         ' CInt rounds halves to even. Example: azG = 47, azD = 12 gives 3.5, rounded to 4, so
@@ -622,12 +622,12 @@ Partial Public Class frmCooHorizontales
 
             TBAzi(I, 1).Aa = Angle
 
-            SuT = "° Est"
-            SuT2 = "°E."
+            azLieu = "° Est"
+            azLieuCourt = "°E."
 
-            TBAzi(I, 1).Azi = CStr(Angle) + SuT
+            TBAzi(I, 1).Azi = CStr(Angle) + azLieu
 
-            TDAzi(I, 1).Titre = CStr(Angle) + SuT2
+            TDAzi(I, 1).Titre = CStr(Angle) + azLieuCourt
 
             'STYLE DROIT
             'DISTANCE AUX ÉQUINOXES SUR ABSCISSES x= tan_a(angle)

@@ -16,12 +16,12 @@ Partial Public Class frmCooHorizontales
         Dim i As Integer
         Dim j As Integer
         Dim y As Double
-        Dim d1 As String
-        Dim d2 As String
+        Dim Ht As String
+        Dim Deg As String
 #End Region
 #Region "Initialisation"
-        d1 = "Ht. = "
-        d2 = "°"
+        Ht = "Ht. = "
+        Deg = "°"
         ' Number of one-degree azimuth steps: azG = 50 and azD = 40 give 91, and the loop below
         ' covers i = 0 to 90, that is 50° Est down to 40° Ouest.
         nD = CInt(azG + azD) + 1
@@ -38,27 +38,27 @@ Partial Public Class frmCooHorizontales
         For j = 1 To NColHaut
             ' The altitude captions are stored along row 1 by column index j: j = 1 is "Ht. = 0°",
             ' j = 2 is "Ht. = 10°".
-            TBHt(1, j).Hteur = d1 & (j - 1) * 10 & d2
+            TBHt(1, j).Hteur = Ht & (j - 1) * 10 & Deg
         Next j
 
         For i = 0 To upTBHt
             Angle = CInt(azG - i)
-            Dim d3 As String
+            Dim azLieu As String
             If Angle > 0 Then
-                d3 = "° Est"
-                TBHt(1, i).Azi = Angle & d3
+                azLieu = "° Est"
+                TBHt(1, i).Azi = Angle & azLieu
                 TBHt(1, i).Aa = Angle
             End If
             If Angle = 0 Then
-                d3 = "° Sud"
-                TBHt(1, i).Azi = Angle & d3
+                azLieu = "° Sud"
+                TBHt(1, i).Azi = Angle & azLieu
                 TBHt(1, i).Aa = Angle
             End If
             ' West azimuths are stored as positive numbers in Aa and in the label, so Aa alone
             ' does not tell east from west; the side comes from CooX.
             If Angle < 0 Then
-                d3 = "° Ouest"
-                TBHt(1, i).Azi = -Angle & d3
+                azLieu = "° Ouest"
+                TBHt(1, i).Azi = -Angle & azLieu
                 TBHt(1, i).Aa = -Angle
             End If
             Dim DltxHt As Double

@@ -160,21 +160,21 @@ Partial Public Class frmCooHorizontales
         Angle = nG
         For NC = 1 To NColAzi 'nombre de colonnes du tableau
             '-------------------------------------Donner la valeur des azimuths dans TBAzi(nC,1)
-            Dim ch1, ch2 As String
+            Dim azLieu, azLieuCourt As String
             If Angle > 0 Then
-                ch1 = "° Est" : ch2 = "°E."
-                TBAzi(NC, 1).Azi = CStr(Angle) + ch1
-                TDAzi(NC, 1).Titre = CStr(Angle) + ch2
+                azLieu = "° Est" : azLieuCourt = "°E."
+                TBAzi(NC, 1).Azi = CStr(Angle) + azLieu
+                TDAzi(NC, 1).Titre = CStr(Angle) + azLieuCourt
             End If
             If Angle < 0 Then
-                ch1 = "° Ouest" : ch2 = "°O."
-                TBAzi(NC, 1).Azi = CStr(-Angle) + ch1
-                TDAzi(NC, 1).Titre = CStr(-Angle) + ch2
+                azLieu = "° Ouest" : azLieuCourt = "°O."
+                TBAzi(NC, 1).Azi = CStr(-Angle) + azLieu
+                TDAzi(NC, 1).Titre = CStr(-Angle) + azLieuCourt
             End If
             If Angle = 0 Then
-                ch1 = "° Sud" : ch2 = "°S."
-                TBAzi(NC, 1).Azi = CStr(Angle) + ch1
-                TDAzi(NC, 1).Titre = CStr(Angle) + ch2
+                azLieu = "° Sud" : azLieuCourt = "°S."
+                TBAzi(NC, 1).Azi = CStr(Angle) + azLieu
+                TDAzi(NC, 1).Titre = CStr(Angle) + azLieuCourt
             End If
             '---------------------------------------Donner la valeur du coté de l'azimuth dans TBAzi(nC,3).Coté
             '-----------attention si Angle est# 0, le coté du triangle rectangle est donné par

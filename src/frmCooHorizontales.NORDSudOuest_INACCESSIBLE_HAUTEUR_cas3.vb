@@ -3,9 +3,9 @@ Partial Public Class frmCooHorizontales
 
     Private Sub NORDSudOuest_INACCESSIBLE_HAUTEUR_cas3()
         Dim I, J, Col As Integer
-        Dim x As String = "Ht. = "
-        Dim y As String = "°"
-        Dim Sa As String
+        Dim Ht As String = "Ht. = "
+        Dim Deg As String = "°"
+        Dim azLieu As String
 
 
         ' Columns run one degree apart from azG down to -azD, so there are nD of them (indices 0
@@ -22,7 +22,7 @@ Partial Public Class frmCooHorizontales
         ' per-azimuth data. This requires upTBHt >= NColHaut.
         ReDim TBHt(NColHaut + 1, upTBHt)
         For J = 1 To NColHaut
-            TBHt(1, J).Hteur = x & CStr((J - 1) * 10) & y
+            TBHt(1, J).Hteur = Ht & CStr((J - 1) * 10) & Deg
         Next J
 
         Dim X1 As Double
@@ -33,20 +33,20 @@ Partial Public Class frmCooHorizontales
             ' the magnitude.
             [Angle] = CInt(azG - I)
             If [Angle] > 0 Then
-                Sa = "° Est"
-                TBHt(1, I).Azi = [Angle] & Sa
+                azLieu = "° Est"
+                TBHt(1, I).Azi = [Angle] & azLieu
                 TBHt(1, I).Aa = [Angle]
             End If
 
             If [Angle] = 0 Then
-                Sa = "° Sud"
-                TBHt(1, I).Azi = [Angle] & Sa
+                azLieu = "° Sud"
+                TBHt(1, I).Azi = [Angle] & azLieu
                 TBHt(1, I).Aa = [Angle]
             End If
 
             If [Angle] < 0 Then
-                Sa = "° Ouest"
-                TBHt(1, I).Azi = -[Angle] & Sa
+                azLieu = "° Ouest"
+                TBHt(1, I).Azi = -[Angle] & azLieu
                 TBHt(1, I).Aa = -[Angle]
             End If
 
@@ -606,8 +606,8 @@ Sui2:
         Dim X1, Y1 As Double
         Dim ValT As Single
 
-        Dim x As String
-        Dim y As String
+        Dim azLieu As String
+        Dim azLieuCourt As String
 
         ' Columns start at azG rounded to a multiple of 10 and step by 10°. Example: azG = 23, azD
         ' = 67 give ValT = 4, so NColAzi = 5 with angles 20, 30, 40, 50 and 60.
@@ -626,10 +626,10 @@ Sui2:
         ' onward the CooY field holds altitude COL - 3.
         For J = 1 To NColAzi
             TBAzi(J, 1).Aa = [Angle]
-            x = "° Ouest"
-            y = "°O."
-            TBAzi(J, 1).Azi = [Angle] & x
-            TDAzi(J, 1).Titre = [Angle] & y
+            azLieu = "° Ouest"
+            azLieuCourt = "°O."
+            TBAzi(J, 1).Azi = [Angle] & azLieu
+            TDAzi(J, 1).Titre = [Angle] & azLieuCourt
 
             ' Compared with the other case, the declination and the sign are both reversed. Every
             ' column is labelled west.

@@ -9,7 +9,7 @@ Partial Public Class frmCooHorizontales
     ''' </summary>
     Private Sub NORDmatin_2Plages_AZIMUTH_cas9()
         Dim nbG As Integer, nbD As Integer, i As Integer, j As Integer, k As Integer
-        Dim plmmAzi As String, plmAzi As String
+        Dim azLieu As String, azLieuCourt As String
         Dim X As Double, Y As Double, Azi As Double
         ' These count the 10° steps in each period. Assigning a Double to an Integer rounds to
         ' nearest, with halves going to even. azG = 250 and azD = 100 give nbG = 15, hence 16
@@ -29,23 +29,23 @@ Partial Public Class frmCooHorizontales
         k = nbG + 1
         For i = 1 To k
             TBAzi(i, 1).Aa = nD
-            plmmAzi = "° Est"
-            plmAzi = "°E."
+            azLieu = "° Est"
+            azLieuCourt = "°E."
             Angle = nD
             Azi = Angle
             If Angle = 180 Then
-                plmmAzi = "° Nord"
-                plmAzi = "°N."
+                azLieu = "° Nord"
+                azLieuCourt = "°N."
                 Azi = Angle
             End If
             ' Angles above 180 are shown by their west value: 250 becomes "110° Ouest".
             If Angle > 180 Then
-                plmmAzi = "° Ouest"
-                plmAzi = "°O."
+                azLieu = "° Ouest"
+                azLieuCourt = "°O."
                 Azi = 360 - Angle
             End If
-            TBAzi(i, 1).Azi = Azi & plmmAzi
-            TDAzi(i, 1).Titre = Azi & plmAzi
+            TBAzi(i, 1).Azi = Azi & azLieu
+            TDAzi(i, 1).Titre = Azi & azLieuCourt
             ' The angle is converted from degrees to radians before the declination, already in
             ' radians, is added.
             X = -(Math.Tan(Angle * JP_DDR + angleDécli) * Sd)
@@ -89,15 +89,15 @@ Partial Public Class frmCooHorizontales
             ' With both second-period limits at 0 there is no second period, and these columns
             ' stay empty.
             If azG2 = 0 And azD2 = 0 Then Exit For
-            plmmAzi = "° Ouest"
-            plmAzi = "°O."
+            azLieu = "° Ouest"
+            azLieuCourt = "°O."
             Angle = nG
             If Angle = 180 Then
-                plmmAzi = "° Nord"
-                plmAzi = "°N."
+                azLieu = "° Nord"
+                azLieuCourt = "°N."
             End If
-            TBAzi(j, 1).Azi = Angle & plmmAzi
-            TDAzi(j, 1).Titre = Angle & plmAzi
+            TBAzi(j, 1).Azi = Angle & azLieu
+            TDAzi(j, 1).Titre = Angle & azLieuCourt
             X = -(Math.Tan((360 - Angle) * JP_DDR - Déclinaison) * Sd)
             If flagXYStyleDroit Then X = X
             If optXYCentre.Checked Then X = X + Dltx

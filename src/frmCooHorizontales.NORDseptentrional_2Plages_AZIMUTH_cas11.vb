@@ -437,32 +437,32 @@ Partial Public Class frmCooHorizontales
 		'Calcul des Limites Azimuts
 		'----------------------------------------------------------------
 		'Initialiser les variables
-		Dim text1, text2 As String
+		Dim azLieu, azLieuCourt As String
 		Dim Az As Double
 		Dim X_ombre As Double
 		'---------------------------------------------------------------------
 		For i = 1 To NColJuin
 			' TBAzi(1, 1).Aa is overwritten with 1 further down.
 			TBAzi(i, 1).Aa = nD
-			text1 = "° Est"
-			text2 = "°E."
+			azLieu = "° Est"
+			azLieuCourt = "°E."
 			'-------------------------------------------------------------------
 			Angle = nD
 			Az = Angle
 			If Angle = 180 Then
-				text1 = "° Nord"
-				text2 = "°N."
+				azLieu = "° Nord"
+				azLieuCourt = "°N."
 				Az = Angle
 			End If
 			'-------------------------------------------------------------------
 			If Angle > 180 Then
-				text1 = "° Ouest"
-				text2 = "°O."
+				azLieu = "° Ouest"
+				azLieuCourt = "°O."
 				Az = 360 - Angle
 			End If
 
-			TBAzi(i, 1).Azi = CStr(Az) & text1
-			TDAzi(i, 1).Titre = CStr(Az) & text2
+			TBAzi(i, 1).Azi = CStr(Az) & azLieu
+			TDAzi(i, 1).Titre = CStr(Az) & azLieuCourt
 			'-------------------------------------------------------------------
 			'Calcul de la position en abscisse du style
 			'-------------------------------------------------------------------
@@ -507,11 +507,11 @@ Partial Public Class frmCooHorizontales
 
 		For B = i + 1 To NColAzi
 			If azG2 = 0 And azD2 = 0 Then Exit For
-			text1 = "° Ouest"
-			text2 = "°O."
+			azLieu = "° Ouest"
+			azLieuCourt = "°O."
 			Angle = nG
-			TBAzi(B, 1).Azi = CStr(Angle) & text1
-			TDAzi(B, 1).Titre = CStr(Angle) & text2
+			TBAzi(B, 1).Azi = CStr(Angle) & azLieu
+			TDAzi(B, 1).Titre = CStr(Angle) & azLieuCourt
 			TgAn = (360 - Angle) * JP_DDR - Déclinaison
 			X_ombre = -(Math.Tan(TgAn) * Sd)
 			If optXYCentre.Checked = True Then

@@ -205,7 +205,7 @@ Partial Public Class frmCooHorizontales
         Dim Ht As String
         Dim télevision As Double
         Dim jp, jg As Integer
-        Dim Apos As String
+        Dim azLieu As String
         Dim Aangle As Double
         Dim CDist As Double
         '==========================================================================================
@@ -257,20 +257,20 @@ Partial Public Class frmCooHorizontales
             '## Choix de valeurs entières
             If Angle = 0 Then Exit For
             '##================================
-            Apos = "° Est"
+            azLieu = "° Est"
             Aangle = Angle
             '==========================================
             '## Choix de valeurs entières
             If Angle = 180 Then
-                Apos = "° Nord"
+                azLieu = "° Nord"
                 Aangle = Angle
             End If
             ' Example: 200 is labelled "160° Ouest".
             If Angle > 180 Then
-                Apos = "° Ouest"
+                azLieu = "° Ouest"
                 Aangle = 360 - Angle
             End If
-            TBHt(1, j).Azi = CStr(Aangle) + Apos
+            TBHt(1, j).Azi = CStr(Aangle) + azLieu
 
             '###########
             'Le double sert à stocker des valeurs entières de °
@@ -331,9 +331,9 @@ Partial Public Class frmCooHorizontales
         For jp = j + 1 To upTBHt
             If Dà2 = 0 And DàG2 = 0 Then Exit For
 
-            Apos = "° Ouest"
+            azLieu = "° Ouest"
             Angle = Dà2
-            TBHt(1, jp).Azi = CStr(Angle) + Apos
+            TBHt(1, jp).Azi = CStr(Angle) + azLieu
 
             '###########
             'Le double sert à stocker des valeurs entières de °

@@ -11,7 +11,7 @@ Partial Public Class frmCooHorizontales
         '--------------------------------------------------------------
 
         Dim Ch As String = "Ht. = ", Deg As String = "°"
-        Dim obj As String
+        Dim azLieu As String
         Dim i As Integer, j As Integer, k As Integer, d As Integer
         Dim f As Integer 'calcul
         Dim Y As Double, X As Double 'calcul
@@ -42,11 +42,11 @@ Partial Public Class frmCooHorizontales
         'Titre ligne
         For j = 0 To upTBHt
             Angle = CInt(Math.Abs(azG) + j)
-            obj = "° Ouest"
-            TBHt(1, j).Azi = Angle & obj
-            If Angle = 180 Then obj = "° Nord" : TBHt(1, j).Azi = (360 - Angle) & obj
+            azLieu = "° Ouest"
+            TBHt(1, j).Azi = Angle & azLieu
+            If Angle = 180 Then azLieu = "° Nord" : TBHt(1, j).Azi = (360 - Angle) & azLieu
             ' Values above 180 are shown as east angles, so 200 becomes "160° Est".
-            If Angle > 180 Then obj = "° Est" : TBHt(1, j).Azi = (360 - Angle) & obj
+            If Angle > 180 Then azLieu = "° Est" : TBHt(1, j).Azi = (360 - Angle) & azLieu
             TBHt(1, j).Aa = Angle
 
             ' Here 0.01745... is π/180. X is the offset along the table at distance Sd. Coté is

@@ -416,7 +416,7 @@ Partial Class frmCooHorizontales
         Dim PA As Integer
         Dim PB As Integer
         Dim CoordonneeY As Double
-        Dim SUD As String
+        Dim azLieu As String
 
         TEAB = "Ht. = "
         TEPB = "°"
@@ -440,18 +440,18 @@ Partial Class frmCooHorizontales
             Angle = CInt(azG - NColumns)
 
             If Angle > 0 Then
-                SUD = "° Ouest"
-                TBHt(1, NColumns).Azi = Angle & SUD                 'Stocke Azimut Réel 
+                azLieu = "° Ouest"
+                TBHt(1, NColumns).Azi = Angle & azLieu                 'Stocke Azimut Réel 
                 TBHt(1, NColumns).Aa = Angle
             End If
             If Angle = 0 Then
-                SUD = "° Nord"
-                TBHt(1, NColumns).Azi = Angle & SUD
+                azLieu = "° Nord"
+                TBHt(1, NColumns).Azi = Angle & azLieu
                 TBHt(1, NColumns).Aa = Angle
             End If
             If Angle < 0 Then
-                SUD = "° Est"
-                TBHt(1, NColumns).Azi = -Angle & SUD
+                azLieu = "° Est"
+                TBHt(1, NColumns).Azi = -Angle & azLieu
                 TBHt(1, NColumns).Aa = -Angle
             End If
 

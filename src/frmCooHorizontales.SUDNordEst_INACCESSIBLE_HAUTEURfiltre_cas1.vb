@@ -498,7 +498,7 @@ Partial Public Class frmCooHorizontales
         Dim ii, iia, is0 As Integer
         Dim nz As Integer
         Dim Z, zz As Double
-        Dim Tx1, Tx2 As String
+        Dim azLieu, azLieuCourt As String
 
         ' Assigning to Integer rounds to even instead of truncating. Example: azG = 20 and azD =
         ' 65 give 4.5 → 4, so NColAzi = 5 and the columns are 20, 30, 40, 50, 60.
@@ -519,10 +519,10 @@ Partial Public Class frmCooHorizontales
         Angle = nD
         For ii = 1 To NColAzi
             TBAzi(ii, 1).Aa = Angle
-            Tx1 = "° Est"
-            Tx2 = "°E."
-            TBAzi(ii, 1).Azi = Angle & Tx1
-            TDAzi(ii, 1).Titre = Angle & Tx2
+            azLieu = "° Est"
+            azLieuCourt = "°E."
+            TBAzi(ii, 1).Azi = Angle & azLieu
+            TDAzi(ii, 1).Titre = Angle & azLieuCourt
             ' Example: with an azimuth of 60°, a declination of 20° and StyleDroitinac = 10, Z =
             ' 10·tan 40° ≈ 8.391 and Coté = 10 / cos 40° ≈ 13.054.
             Z = Math.Tan(Angle * JP_DDR - angleDécli) * StyleDroitinac

@@ -9,7 +9,7 @@ Partial Public Class frmCooHorizontales
     ''' </summary>
     Private Sub SUDNordOuest_HAUTEUR_cas6()
         Dim CourbeHt As Integer, ez As Integer, ihauteur2 As Integer
-        Dim azi2 As String = "Ht. = ", hd4 As String = "°"
+        Dim Ht As String = "Ht. = ", Deg As String = "°"
         ' One azimuth per degree from azG west going east. With azG = 60 and azD = 40, nD is 100
         ' and the angles run from 60 to -40.
         nD = CInt(azG + azD) : ihauteur2 = 0
@@ -22,16 +22,16 @@ Partial Public Class frmCooHorizontales
         upTBHt = nD : ReDim TBHt(NColHaut + 1, upTBHt)
         For CourbeHt = 1 To NColHaut
             ' For CourbeHt = 3 the label reads "Ht. = 20°".
-            TBHt(1, CourbeHt).Hteur = azi2 & CStr((CourbeHt - 1) * 10) & hd4
+            TBHt(1, CourbeHt).Hteur = Ht & CStr((CourbeHt - 1) * 10) & Deg
         Next
         ' Calcul des coordonnées HY en fonction de la hauteur choisie
-        Dim az As String, sfY As Double, sfE As Double, courbe As Integer
+        Dim azLieu As String, sfY As Double, sfE As Double, courbe As Integer
         For courbe = 0 To nD
             Angle = CInt(azG - courbe)
-            If Angle > 0 Then az = "° Ouest" : TBHt(1, courbe).Azi = Angle & az : TBHt(1, courbe).Aa = Angle
-            If Angle = 0 Then az = "° Nord" : TBHt(1, courbe).Azi = Angle & az : TBHt(1, courbe).Aa = Angle
+            If Angle > 0 Then azLieu = "° Ouest" : TBHt(1, courbe).Azi = Angle & azLieu : TBHt(1, courbe).Aa = Angle
+            If Angle = 0 Then azLieu = "° Nord" : TBHt(1, courbe).Azi = Angle & azLieu : TBHt(1, courbe).Aa = Angle
             ' Aa keeps the angle without sign so that the mark sizes can be chosen from it.
-            If Angle < 0 Then az = "° Est" : TBHt(1, courbe).Azi = -Angle & az : TBHt(1, courbe).Aa = -Angle
+            If Angle < 0 Then azLieu = "° Est" : TBHt(1, courbe).Azi = -Angle & azLieu : TBHt(1, courbe).Aa = -Angle
             ' The angle in degrees is converted to radians and added to angleDécli, which is used
             ' as radians as it stands. With Sd = 100 and a total of 45°, x is -100 and Coté is
             ' about 141.42.

@@ -377,7 +377,7 @@ Partial Public Class frmCooHorizontales
     End Sub
     Private Sub SUDSudOuest_INACCESSIBLE_AZIMUTH_cas4()
         Dim j, i, NbAziTot, K As Integer
-        Dim txSui1, txSui2 As String
+        Dim azLieu, azLieuCourt As String
         Dim Dy As Double
         ' CInt and Math.Round round halves to even. Example: azD = 62 and azG = 108 give NbAziTot
         ' = CInt(4.6) = 5 and nD = 60, so six columns at 60, 70 ... 110° West.
@@ -387,8 +387,8 @@ Partial Public Class frmCooHorizontales
         ReDim TBAzi(19, upTBAzi) : ReDim TDAzi(19, 1)
         Angle = nD
         For j = 1 To NColAzi
-            TBAzi(j, 1).Aa = CSng(Angle) : txSui1 = "° Ouest" : txSui2 = "°O."
-            TBAzi(j, 1).Azi = CStr(Angle) & txSui1 : TDAzi(j, 1).Titre = CStr(Angle) & txSui2
+            TBAzi(j, 1).Aa = CSng(Angle) : azLieu = "° Ouest" : azLieuCourt = "°O."
+            TBAzi(j, 1).Azi = CStr(Angle) & azLieu : TDAzi(j, 1).Titre = CStr(Angle) & azLieuCourt
             ' Dy is the abscissa of the azimuth line at the style's distance, and Coté the slanted
             ' distance StyleDroitinac / cos. Both use the angle in radians plus angleDécli.
             Dy = -(Math.Tan(Angle * JP_DDR + angleDécli) * StyleDroitinac)

@@ -652,7 +652,7 @@ Partial Public Class frmCooHorizontales
 
         Dim co As Integer, coA As Integer, coL As Integer
         Dim NbAzi As Integer
-        Dim Tp As String, Tx As String
+        Dim azLieu As String, azLieuCourt As String
         Dim CoordY As Double, CoordYbis As Double
 
         ' CInt rounds halves to even. For example, azG 47 and azD 28 give 7.5, so 8 steps; nG
@@ -674,24 +674,24 @@ Partial Public Class frmCooHorizontales
             ' Positive angles are labelled West, negative ones East with the sign dropped, and
             ' zero is North.
             If Angle > 0 Then
-                Tp = "° Ouest"
-                Tx = "°O."
-                TBAzi(coL, 1).Azi = Angle & Tp
-                TDAzi(coL, 1).Titre = Angle & Tx
+                azLieu = "° Ouest"
+                azLieuCourt = "°O."
+                TBAzi(coL, 1).Azi = Angle & azLieu
+                TDAzi(coL, 1).Titre = Angle & azLieuCourt
             End If
 
             If Angle < 0 Then
-                Tp = "° Est"
-                Tx = "°E."
-                TBAzi(coL, 1).Azi = -Angle & Tp
-                TDAzi(coL, 1).Titre = -Angle & Tx
+                azLieu = "° Est"
+                azLieuCourt = "°E."
+                TBAzi(coL, 1).Azi = -Angle & azLieu
+                TDAzi(coL, 1).Titre = -Angle & azLieuCourt
             End If
 
             If Angle = 0 Then
-                Tp = "° Nord"
-                Tx = "°N."
-                TBAzi(coL, 1).Azi = Angle & Tp
-                TDAzi(coL, 1).Titre = Angle & Tx
+                azLieu = "° Nord"
+                azLieuCourt = "°N."
+                TBAzi(coL, 1).Azi = Angle & azLieu
+                TDAzi(coL, 1).Titre = Angle & azLieuCourt
             End If
 
 

@@ -17,7 +17,7 @@ Partial Public Class frmCooHorizontales
         Dim Q1, Q2, i, j As Integer
         Dim Diff1 As Integer = CInt((azD - azG) / 10)
         Dim Diff2 As Integer = CInt((azG2 - azD2) / 10)
-        Dim czN, sS As String
+        Dim azLieu, azLieuCourt As String
         Dim PDT, scs, lStAzi As Double
 
         ' Math.Round uses banker's rounding, so 24.5 becomes 24 and nD becomes 240.
@@ -37,17 +37,17 @@ Partial Public Class frmCooHorizontales
 
         For j = 1 To Diff1 + 1
             TBAzi(j, 1).Aa = nG
-            czN = "° Est"
-            sS = "°E."
+            azLieu = "° Est"
+            azLieuCourt = "°E."
             Angle = nG
             lStAzi = Angle
             If Angle = 180 Then
-                czN = "° Sud"
-                sS = "°S."
+                azLieu = "° Sud"
+                azLieuCourt = "°S."
                 lStAzi = Angle
             End If
-            TBAzi(j, 1).Azi = lStAzi & czN
-            TDAzi(j, 1).Titre = lStAzi & sS
+            TBAzi(j, 1).Azi = lStAzi & azLieu
+            TDAzi(j, 1).Titre = lStAzi & azLieuCourt
             ' 0.0174532925 is π/180. When angleDécli equals the azimut in radians, x = 0 and Coté
             ' = -Sd.
             PDT = -(Math.Tan(angleDécli - (Angle * JP_DDR)) * Sd)
@@ -79,24 +79,24 @@ Partial Public Class frmCooHorizontales
             ' When there is no second range, only the left range and the separator are filled.
             If azG2 = 0 And azD2 = 0 Then Exit For
 
-            czN = "° Ouest"
-            sS = "°O."
+            azLieu = "° Ouest"
+            azLieuCourt = "°O."
             Angle = nD
             lStAzi = Angle
             If Angle = 180 Then
-                czN = "° Sud"
-                sS = "°S."
+                azLieu = "° Sud"
+                azLieuCourt = "°S."
                 lStAzi = Angle
             End If
             ' Azimuths past 180 are labelled from the other side. For example, 200 becomes "160°
             ' Est".
             If Angle > 180 Then
-                czN = "° Est"
-                sS = "°E."
+                azLieu = "° Est"
+                azLieuCourt = "°E."
                 lStAzi = 360 - Angle
             End If
-            TBAzi(j, 1).Azi = lStAzi & czN
-            TDAzi(j, 1).Titre = lStAzi & sS
+            TBAzi(j, 1).Azi = lStAzi & azLieu
+            TDAzi(j, 1).Titre = lStAzi & azLieuCourt
             ' No minus sign here, unlike the left range, so x grows the opposite way.
             PDT = Math.Tan(angleDécli - (Angle * JP_DDR)) * Sd
             scs = -(Sd / Math.Cos(angleDécli - (Angle * JP_DDR)))

@@ -47,19 +47,19 @@ Partial Public Class frmCooHorizontales
         '_______Calcul des coötées X cas style au centre de la table__
         p = 0
         Do While p <= upTBHt
-            Dim Dz1 As String
+            Dim azLieu As String
             Angle = CInt(Math.Abs(azG) + p)
-            Dz1 = "° Est"
-            TBHt(1, p).Azi = CStr(Angle) + Dz1
+            azLieu = "° Est"
+            TBHt(1, p).Azi = CStr(Angle) + azLieu
             If Angle = 180 Then
-                Dz1 = "° Sud"
-                TBHt(1, p).Azi = CStr(360 - Angle) + Dz1
+                azLieu = "° Sud"
+                TBHt(1, p).Azi = CStr(360 - Angle) + azLieu
             End If
             If Angle > 180 Then
-                Dz1 = "° Ouest"
-                TBHt(1, p).Azi = CStr(360 - Angle) + Dz1
+                azLieu = "° Ouest"
+                TBHt(1, p).Azi = CStr(360 - Angle) + azLieu
             End If
-            If Angle < 180 Then TBHt(1, p).Azi = CStr(Angle) + Dz1
+            If Angle < 180 Then TBHt(1, p).Azi = CStr(Angle) + azLieu
             TBHt(1, p).Aa = Angle
 
             ' Angle is in degrees and angleDécli in radians, so only Angle is multiplied by

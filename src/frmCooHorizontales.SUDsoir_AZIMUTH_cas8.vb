@@ -28,17 +28,17 @@ Partial Public Class frmCooHorizontales
         ' numeric X.
         ReDim TBAzi(19, upTBAzi) : ReDim TDAzi(19, 1) : Angle = nD
 
-        Dim kNepAzi As String, lNepAzi As String 'définit normalement dans cette routine
+        Dim azLieu As String, azLieuCourt As String 'définit normalement dans cette routine
 
         For j = 1 To NColAzi
             TBAzi(j, 1).Aa = Angle
-            kNepAzi = "° Ouest" : lNepAzi = "°O."
-            TBAzi(j, 1).Azi = CStr(Angle) & kNepAzi
-            TDAzi(j, 1).Titre = CStr(Angle) & lNepAzi
+            azLieu = "° Ouest" : azLieuCourt = "°O."
+            TBAzi(j, 1).Azi = CStr(Angle) & azLieu
+            TDAzi(j, 1).Titre = CStr(Angle) & azLieuCourt
             ' Angles of 180 and above are labelled as 360 - Angle: 200 gives "160° Est" and 180
             ' gives "180° Sud".
-            If Angle = 180 Then kNepAzi = "° Sud" : lNepAzi = "°S." : TBAzi(j, 1).Azi = CStr(360 - Angle) & kNepAzi : TDAzi(j, 1).Titre = CStr(360 - Angle) & lNepAzi
-            If Angle > 180 Then kNepAzi = "° Est" : lNepAzi = "°E." : TBAzi(j, 1).Azi = CStr(360 - Angle) & kNepAzi : TDAzi(j, 1).Titre = CStr(360 - Angle) & lNepAzi
+            If Angle = 180 Then azLieu = "° Sud" : azLieuCourt = "°S." : TBAzi(j, 1).Azi = CStr(360 - Angle) & azLieu : TDAzi(j, 1).Titre = CStr(360 - Angle) & azLieuCourt
+            If Angle > 180 Then azLieu = "° Est" : azLieuCourt = "°E." : TBAzi(j, 1).Azi = CStr(360 - Angle) & azLieu : TDAzi(j, 1).Titre = CStr(360 - Angle) & azLieuCourt
 
             'on fait toutes les colonnes pour les 2 parties
             If optXYCentre.Checked Then X = X + Dltx
