@@ -59,12 +59,12 @@ Partial Public Class frmAnniversaire
             ' and noon gets azimuth 0.
             CotAnHo = 1 / Math.Tan(Kh * JP_DDR)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(CDbl(TanAtab)) * JP_RDD
+            Atab = Math.Atan(TanAtab) * JP_RDD
 
             ' Atan only returns -90 to +90, so a change of more than 90° between neighbours marks
             ' a sign change in the denominator. The first step compares with 0 and can never pass
             ' this test.
-            If Math.Abs(PrécédentAtab - CDbl(Atab)) > 90 Then
+            If Math.Abs(PrécédentAtab - Atab) > 90 Then
                 If i < Milieu Then
                     ' A jump found at 9125 follows the hour angle crossing 90°. Then 9000 is kept
                     ' as the first row and flagged, so it is later forced to azimuth -90.
@@ -258,7 +258,7 @@ Partial Public Class frmAnniversaire
                 Ani(inv).APosition = Tx1 & "°" & Tx2 & "'"
             ElseIf flagOptDegSex = False Then
                 ' Degrees times 10/9 give grads, so 90° shows as 100.00.
-                dp = CDbl(Gisement * (60 / 54))
+                dp = Gisement * (60 / 54)
                 Ani(inv).APosition = Format(dp, "#.00")
             End If
 
@@ -396,9 +396,9 @@ Partial Public Class frmAnniversaire
 
             CotAnHo = 1 / Math.Tan(Kh * JP_DDR)
             TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-            Atab = Math.Atan(CDbl(TanAtab)) * JP_RDD
+            Atab = Math.Atan(TanAtab) * JP_RDD
 
-            If Math.Abs(PrécédentAtab - CDbl(Atab)) > 90 Then
+            If Math.Abs(PrécédentAtab - Atab) > 90 Then
                 If i < Milieu Then
                     ' At 9125 the jump follows the hour angle crossing 90°. The row 9000 is kept
                     ' and forced to azimuth -90.
@@ -579,7 +579,7 @@ Partial Public Class frmAnniversaire
                 Ani(inv).APosition = Tx1 & "°" & Tx2 & "'"
             ElseIf flagOptDegSex = False Then
                 ' Degrees times 10/9 give grads, so 90° shows as 100.00.
-                dp = CDbl(Gisement * (60 / 54))
+                dp = Gisement * (60 / 54)
                 Ani(inv).APosition = Format(dp, "#.00")
             End If
 

@@ -633,7 +633,7 @@ Partial Public Class frmCooHorizontales
                 ' Ordinate = -Coté × tan(altitude): Coté 141.42 at 20° gives -51.47. Column 1 is
                 ' 0° and always gives 0, the same value as a blanked cell. It also overwrites
                 ' column 1's CooY, which shares its row with the azimuth fields.
-                YY = Module1.TBHt(1, Ligne).Coté * -Math.Tan(CInt((Col - 1) * 10) * JP_DDR)
+                YY = Module1.TBHt(1, Ligne).Coté * -Math.Tan((Col - 1) * 10 * JP_DDR)
 
                 Module1.TBHt(Col, Ligne).CooY = YY
                 Module1.TBHt(Col, Ligne).HtY = Format(YY, "#0.0000")

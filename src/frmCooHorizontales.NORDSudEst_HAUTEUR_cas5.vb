@@ -208,7 +208,7 @@ Partial Public Class frmCooHorizontales
                 TiDHaut(1, j).Titre = "+ " & ((j - 1) * 10) & "°"   '  "+10"   j_1 = "Min"
                 TiDHaut(1, j).X = TBHt(1, i).CooX
                 If Y < -LimiteHt Then Y *= 2
-                TiDHaut(1, j).Y = CSng(TBHt(j, i).CooY)
+                TiDHaut(1, j).Y = TBHt(j, i).CooY
             End If
             If jN <> 0 And djN <> 0 Then
                 ' Picks a point three quarters along the second run, for example jN = 10 and djN =
@@ -217,7 +217,7 @@ Partial Public Class frmCooHorizontales
                 TiDHaut(2, j).Titre = "+ " & ((j - 1) * 10) & "°"   '  "+10"   j_1 = "Min"
                 TiDHaut(2, j).X = TBHt(1, i).CooX
                 If Y < -LimiteHt Then Y *= 2
-                TiDHaut(2, j).Y = CSng(TBHt(j, i).CooY)
+                TiDHaut(2, j).Y = TBHt(j, i).CooY
             End If
         Next j
 

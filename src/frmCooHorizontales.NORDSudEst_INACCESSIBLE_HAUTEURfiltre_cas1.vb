@@ -456,7 +456,7 @@ Partial Public Class frmCooHorizontales
                     End If
 
                     'POINTS HORAIRES HEURES
-                    If CSng(TBHt(1, I).Aa) / 10 - Fix(CSng(TBHt(1, I).Aa) / 10) = 0 Then
+                    If TBHt(1, I).Aa / 10 - Fix(TBHt(1, I).Aa / 10) = 0 Then
                         DHaut(J, L).R = rayH
                         DHaut(J, L).X = TBHt(1, I).CooX - rayH / 2
                         DHaut(J, L).Y = TBHt(J, I).CooY + rayH / 2

@@ -96,7 +96,7 @@ Partial Public Class frmCooHorizontales
             End If
 
             ' Columns step 10° westward, so column 1 is the eastern limit nG.
-            Angle = CDbl(Angle - 10)
+            Angle = Angle - 10
         Next r
 
         '------------- Calcul des coordonnees Y par rapport a X et azimut-------------------

@@ -286,7 +286,7 @@ Serie0: 'angle plafond
                 Cy1 = TBHt(AA, BB).CooY
                 ' A zero Y is the blank marker, so that point gets no text.
                 If Cy1 = 0 Then TiDHaut(1, AA).Titre = Nothing
-                If CDbl(Cy1) < -LimiteHt Then Cy1 = Cy1 * 2
+                If Cy1 < -LimiteHt Then Cy1 = Cy1 * 2
                 TiDHaut(1, AA).Y = Cy1
             Next
 
@@ -312,7 +312,7 @@ Serie0: 'angle plafond
                 TiDHaut(3, AA).X = TBHt(1, BB).CooX
                 Cy1 = TBHt(AA, BB).CooY
                 If Cy1 = 0 Then TiDHaut(3, AA).Titre = Nothing
-                If CDbl(Cy1) < -LimiteHt Then Cy1 = Cy1 * 2
+                If Cy1 < -LimiteHt Then Cy1 = Cy1 * 2
                 TiDHaut(3, AA).Y = Cy1
             Next
         End If
@@ -362,7 +362,7 @@ Serie0: 'angle plafond
                 TiDHaut(1, AA).X = TBHt(1, BB).CooX
                 Cy1 = TBHt(AA, BB).CooY
                 If Cy1 = 0 Then TiDHaut(1, AA).Titre = Nothing
-                If CDbl(Cy1) < -LimiteHt Then Cy1 = Cy1 * 2
+                If Cy1 < -LimiteHt Then Cy1 = Cy1 * 2
                 TiDHaut(1, AA).Y = Cy1
 
                 For BB = Ecart + 1 To C Step -1
@@ -387,7 +387,7 @@ Serie0: 'angle plafond
                 TiDHaut(2, AA).X = TBHt(1, BB).CooX
                 Cy1 = TBHt(AA, BB).CooY
                 If Cy1 = 0 Then TiDHaut(2, AA).Titre = Nothing
-                If CDbl(Cy1) < -LimiteHt Then Cy1 = Cy1 * 2
+                If Cy1 < -LimiteHt Then Cy1 = Cy1 * 2
                 TiDHaut(2, AA).Y = Cy1
 
                 ' A one-column run, or a label on the same X as the first one, gets no second
@@ -416,7 +416,7 @@ Serie0: 'angle plafond
                 TiDHaut(3, AA).X = TBHt(1, BB).CooX
                 Cy1 = TBHt(AA, BB).CooY
                 If Cy1 = 0 Then TiDHaut(3, AA).Titre = Nothing
-                If CDbl(Cy1) < -LimiteHt Then Cy1 = Cy1 * 2
+                If Cy1 < -LimiteHt Then Cy1 = Cy1 * 2
                 TiDHaut(3, AA).Y = Cy1
             Next
         End If

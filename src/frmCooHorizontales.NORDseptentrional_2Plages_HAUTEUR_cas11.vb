@@ -101,7 +101,7 @@ Partial Public Class frmCooHorizontales
             For f = 1 To NColAzi
                 Somme = 0
                 For i = 3 To upDAzi
-                    Somme = Somme + CSng(TBAzi(f, i).CooY)
+                    Somme = Somme + TBAzi(f, i).CooY
                 Next i
                 ' Hidden points have CooY 0, so a zero sum treats the column as having no visible
                 ' point and clears its title.
@@ -169,7 +169,7 @@ Partial Public Class frmCooHorizontales
             For f = 1 To NColAzi
                 Somme = 0
                 For i = 3 To upDAzi
-                    Somme = Somme + CSng(TBAzi(f, i).CooY)
+                    Somme = Somme + TBAzi(f, i).CooY
                 Next i
                 If Somme = 0 Then
                     TDAzi(f, 1).Titre = vbNullString
@@ -455,7 +455,7 @@ Partial Public Class frmCooHorizontales
         '##################################################################
         If azD < azGbis Then
             azmax = CInt(azGbis - azD) + 1
-            azmin = CInt(DHt + 1)
+            azmin = DHt + 1
             For i = azmax To azmin
                 TBHt(1, i).HtY = "     --     "
             Next i

@@ -240,7 +240,7 @@ Partial Public Class frmCooHorizontales
             TBHt(1, L).Aa = CSng(Angle)
             ' angleDécli is added to a value already in radians. X is Sd * tan, and Coté is the
             ' slanted distance Sd / cos used later for the curve heights.
-            AngSoleil = CDbl(Tan((Angle * JP_DDR) + angleDécli) * ValBase)
+            AngSoleil = Tan((Angle * JP_DDR) + angleDécli) * ValBase
             TBHt(1, L).Coté = ValBase / Cos((Angle * JP_DDR) + angleDécli)
 
             If flagXYStyleDroit = True Then AngSoleil = AngSoleil
@@ -290,7 +290,7 @@ Partial Public Class frmCooHorizontales
             TBHt(1, R).Aa = CSng(Angle)
             ' The sign and the sign of angleDécli are both reversed from the east side, so west
             ' points fall on the other side of the axis.
-            AngSoleil = CDbl(-Tan((Angle * JP_DDR) - angleDécli) * ValBase)
+            AngSoleil = -Tan((Angle * JP_DDR) - angleDécli) * ValBase
             TBHt(1, R).Coté = ValBase / Cos((Angle * JP_DDR) - angleDécli)
 
             If flagXYStyleDroit = True Then AngSoleil = AngSoleil
