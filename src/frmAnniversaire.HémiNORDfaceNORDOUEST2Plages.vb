@@ -16,8 +16,7 @@ Partial Public Class frmAnniversaire
         Dim pt As Long
         Dim Aser, AzimSer, Ele, Heu, HeuG, Heu1, distS, Asst, ParaH, AngParaH As Double
         Dim AtabSex, AtabSec, Gisementsex, DeciValue As Double
-        Dim RécupLatRD As Double = RécupLat
-        Dim tglat = Tan(RécupLatRD)
+        Dim tglat = Tan(RécupLat)
         ' Sunrise hour angle counted from midnight, in degrees. RécupLat goes into Tan as radians,
         ' while DécliAni is converted from degrees. If the product passes ±1, Acos gives NaN,
         ' every comparison with rdelev is false, and no point is dropped for being before sunrise.

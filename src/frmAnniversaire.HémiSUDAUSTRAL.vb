@@ -23,8 +23,7 @@ Partial Public Class frmAnniversaire
         Dim a1 As Double : Dim b1 As Double : Dim a2 As Double : Dim b2 As Double : Dim aa As Double
         Dim ah As Double
         ' 
-        Dim Latitude As Double = Module1.RécupLat
-        Dim CoSDecAni As Double = -Math.Tan(Latitude)
+        Dim CoSDecAni As Double = -Math.Tan(Module1.RécupLat)
         aa = Math.Acos(CoSDecAni * Math.Tan(DécliAni * JP_DDR))
         aa *= JP_RDD
         '=======================================================================================

@@ -90,8 +90,7 @@ Partial Public Class frmCooHorizontales
             Y4GD = TA(a + 1).Y
             If X4GD = 0 And Y4GD = 0 Then Exit For
             If Y4GD > Y3GD Then
-                Dim Y4GD2 As Single = TA(a + 2).Y
-                If Y4GD2 > Y4GD Then
+                If TA(a + 2).Y > Y4GD Then
                     InversionETEx = TA(a).X
                     FlagCourbeInverse = True
                     Exit For
