@@ -14,12 +14,12 @@ Partial Public Class frmCooHorizontales
     Private Sub NORDSudEst_HAUTEUR_cas5()
 
         Dim i, j As Integer
-        Dim Lgn As String
-        Dim K As String
-        Dim Azi As String
+        Dim Ht As String
+        Dim Deg As String
+        Dim azLieu As String
 
-        Lgn = "Ht. = "
-        K = "°"
+        Ht = "Ht. = "
+        Deg = "°"
 
         ' Angle runs from azG down to azG - nD + 1 in whole degrees; for azG = 60 and azD = 40, nD
         ' = 101 and the last angle is -40.
@@ -38,25 +38,25 @@ Partial Public Class frmCooHorizontales
         ReDim TBHt(NColHaut + 1, upTBHt)
         Dim Y, X As Double
         For j = 1 To NColHaut
-            TBHt(1, j).Hteur = Lgn & ((j - 1) * 10) & K
+            TBHt(1, j).Hteur = Ht & ((j - 1) * 10) & Deg
         Next j
         For i = 0 To upTBHt
 
             '         Il faut remplir une feuille de 9  colonnes (1cà8 cà)
             Angle = CInt(azG - i)
             If Angle > 0 Then
-                Azi = "° Est"
-                TBHt(1, i).Azi = Angle & Azi
+                azLieu = "° Est"
+                TBHt(1, i).Azi = Angle & azLieu
                 TBHt(1, i).Aa = Angle
             End If
             If Angle = 0 Then
-                Azi = "° Sud"
-                TBHt(1, i).Azi = Angle & Azi
+                azLieu = "° Sud"
+                TBHt(1, i).Azi = Angle & azLieu
                 TBHt(1, i).Aa = Angle
             End If
             If Angle < 0 Then
-                Azi = "° Ouest"
-                TBHt(1, i).Azi = -Angle & Azi
+                azLieu = "° Ouest"
+                TBHt(1, i).Azi = -Angle & azLieu
                 TBHt(1, i).Aa = -Angle
             End If
 

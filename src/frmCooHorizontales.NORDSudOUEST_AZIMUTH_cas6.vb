@@ -10,8 +10,8 @@ Partial Public Class frmCooHorizontales
         Dim i As Integer
         Dim v As Integer
         Dim NbColAzi As Integer
-        Dim vAGeo As String
-        Dim vADeg As String
+        Dim azLieu As String
+        Dim azLieuCourt As String
         Dim x As Double
         Dim y As Double
 
@@ -39,22 +39,22 @@ Partial Public Class frmCooHorizontales
             ' Positive angles are east, negative angles are west (shown without their sign), and 0
             ' is south. Titre is the short form of the same label.
             If Angle > 0 Then
-                vAGeo = "° Est"
-                vADeg = "°E."                              'le vADeg va servir pour le stockage dans TDAzi
-                TBAzi(r, 1).Azi = CStr(Angle) & vAGeo
-                TDAzi(r, 1).Titre = CStr(Angle) & vADeg
+                azLieu = "° Est"
+                azLieuCourt = "°E."                              'le azLieuCourt va servir pour le stockage dans TDAzi
+                TBAzi(r, 1).Azi = CStr(Angle) & azLieu
+                TDAzi(r, 1).Titre = CStr(Angle) & azLieuCourt
             End If
             If Angle < 0 Then
-                vAGeo = "° Ouest"
-                vADeg = "°O."
-                TBAzi(r, 1).Azi = CStr(-Angle) & vAGeo
-                TDAzi(r, 1).Titre = CStr(-Angle) & vADeg
+                azLieu = "° Ouest"
+                azLieuCourt = "°O."
+                TBAzi(r, 1).Azi = CStr(-Angle) & azLieu
+                TDAzi(r, 1).Titre = CStr(-Angle) & azLieuCourt
             End If
             If Angle = 0 Then
-                vAGeo = "° Sud"
-                vADeg = "°S."
-                TBAzi(r, 1).Azi = CStr(Angle) & vAGeo
-                TDAzi(r, 1).Titre = CStr(Angle) & vADeg
+                azLieu = "° Sud"
+                azLieuCourt = "°S."
+                TBAzi(r, 1).Azi = CStr(Angle) & azLieu
+                TDAzi(r, 1).Titre = CStr(Angle) & azLieuCourt
             End If
             ' ---- calcule des coordonnee en X
 

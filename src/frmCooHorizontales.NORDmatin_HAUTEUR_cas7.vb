@@ -8,10 +8,10 @@ Partial Public Class frmCooHorizontales
         Dim booleen As Boolean
         Dim DeltaX, DeltaY As Double
         Dim ChantH, ChantV, CH1, CH2, CV1, CV2 As Single 'yHaut yBas (coo des courbes) xGche xDte
-        Dim TX14, TX34, TX54, AzStr As String
+        Dim Ht, Deg, TX54, azLieu As String
         Const TX90 As String = "     --     "
-        TX14 = "Ht. = "
-        TX34 = "°"
+        Ht = "Ht. = "
+        Deg = "°"
         ' One table entry per whole degree of azimuth, both ends included; azG = 250 and azD =
         ' 200 give nD = 51.
         nD = CInt(azG - azD) + 1
@@ -27,22 +27,22 @@ Partial Public Class frmCooHorizontales
         'les hT: la direction des radiales ne change pas selon antmerid ou aprmerid
         'colonne des titres de HAUTEUR
         For col = 1 To NColHaut
-            TBHt(1, col).Hteur = TX14 & CStr((col - 1) * 10) & TX34
+            TBHt(1, col).Hteur = Ht & CStr((col - 1) * 10) & Deg
         Next
         'DSD colonne des AZIMUTs + colonne des CoGauche et colonne des CoDroit(projections horizontales)
         For iT = 0 To upTBHt
             Angle = CInt(Math.Abs(azD) + iT)
-            AzStr = "° Est"
-            TBHt(1, iT).Azi = CStr(Angle) & AzStr
+            azLieu = "° Est"
+            TBHt(1, iT).Azi = CStr(Angle) & azLieu
             ' Below 180 the azimuth is labelled East as is; 180 shows as 180 North; above 180
             ' it shows 360 minus the angle as West, so 200 reads "160° Ouest".
             If Angle = 180 Then
-                AzStr = "° Nord"
-                TBHt(1, iT).Azi = CStr(360 - Angle) & AzStr
+                azLieu = "° Nord"
+                TBHt(1, iT).Azi = CStr(360 - Angle) & azLieu
             End If
             If Angle > 180 Then
-                AzStr = "° Ouest"
-                TBHt(1, iT).Azi = CStr(360 - Angle) & AzStr
+                azLieu = "° Ouest"
+                TBHt(1, iT).Azi = CStr(360 - Angle) & azLieu
             End If
             TBHt(1, iT).Aa = CSng(Angle)
             ' 0.0174532925... converts degrees to radians. With Sd = 10 and a total angle of 0

@@ -581,9 +581,9 @@ Partial Public Class frmCooHorizontales
         ' filters it, places up to two labels per altitude and starts the drawing.
         Dim pC As Integer
         Dim cl As Integer, cH As Integer
-        Dim Hteur As String = "Ht. = ", coté As String = "°"
+        Dim Hteur As String = "Ht. = ", Deg As String = "°"
         Dim x As Double, y As Double
-        Dim azimutPlaque As String
+        Dim azLieu As String
 
         'Nombre de colonnes
         nD = CInt(azG + azD) + 1
@@ -597,16 +597,16 @@ Partial Public Class frmCooHorizontales
         ReDim TBHt(NColHaut + 1, upTBHt)
 
         For cl = 1 To NColHaut
-            TBHt(1, cl).Hteur = Hteur & CType((cl - 1) * 10, String) & coté
+            TBHt(1, cl).Hteur = Hteur & CType((cl - 1) * 10, String) & Deg
         Next
 
         For cH = 0 To upTBHt
             Angle = CInt(azG - cH)
             ' West is a positive Angle and east a negative one. Aa always holds the magnitude, so
             ' 20° west and 20° east share Aa = 20.
-            If Angle > 0 Then azimutPlaque = "° Ouest" : TBHt(1, cH).Azi = CType(Angle, String) & azimutPlaque : TBHt(1, cH).Aa = CType(Angle, Single)
-            If Angle = 0 Then azimutPlaque = "° Nord" : TBHt(1, cH).Azi = CType(Angle, String) & azimutPlaque : TBHt(1, cH).Aa = CType(Angle, Single)
-            If Angle < 0 Then azimutPlaque = "° Est" : TBHt(1, cH).Azi = CType(-Angle, String) & azimutPlaque : TBHt(1, cH).Aa = CType(-Angle, Single)
+            If Angle > 0 Then azLieu = "° Ouest" : TBHt(1, cH).Azi = CType(Angle, String) & azLieu : TBHt(1, cH).Aa = CType(Angle, Single)
+            If Angle = 0 Then azLieu = "° Nord" : TBHt(1, cH).Azi = CType(Angle, String) & azLieu : TBHt(1, cH).Aa = CType(Angle, Single)
+            If Angle < 0 Then azLieu = "° Est" : TBHt(1, cH).Azi = CType(-Angle, String) & azLieu : TBHt(1, cH).Aa = CType(-Angle, Single)
             ' JP_DDR is π/180, so Angle is in degrees and angleDécli is already in
             ' radians. With Angle = 45, angleDécli = 0 and Sd = 100, x = -100 and Coté ≈ 141.42.
             x = -(Tan(Angle * JP_DDR + angleDécli) * Sd)

@@ -573,25 +573,25 @@ Partial Public Class frmCooHorizontales
         ReDim TBAzi(19, upTBAzi)
         ReDim TDAzi(19, 1)
         Angle = nG
-        Dim Txt, Txt2 As String
+        Dim azLieu, azLieuCourt As String
         For indexC = 1 To NColAzi
             If Angle > 0 Then
-                Txt = "° Ouest"
-                Txt2 = "°O."
-                TBAzi(indexC, 1).Azi = CStr(Angle) & Txt
-                TDAzi(indexC, 1).Titre = CStr(Angle) & Txt2
+                azLieu = "° Ouest"
+                azLieuCourt = "°O."
+                TBAzi(indexC, 1).Azi = CStr(Angle) & azLieu
+                TDAzi(indexC, 1).Titre = CStr(Angle) & azLieuCourt
             End If
             If Angle < 0 Then
-                Txt = "° Est"
-                Txt2 = "°E."
-                TBAzi(indexC, 1).Azi = CStr(-Angle) & Txt
-                TDAzi(indexC, 1).Titre = CStr(-Angle) & Txt2
+                azLieu = "° Est"
+                azLieuCourt = "°E."
+                TBAzi(indexC, 1).Azi = CStr(-Angle) & azLieu
+                TDAzi(indexC, 1).Titre = CStr(-Angle) & azLieuCourt
             End If
             If Angle = 0 Then
-                Txt = "° Nord"
-                Txt2 = "°N."
-                TBAzi(indexC, 1).Azi = CStr(Angle) & Txt
-                TDAzi(indexC, 1).Titre = CStr(Angle) & Txt2
+                azLieu = "° Nord"
+                azLieuCourt = "°N."
+                TBAzi(indexC, 1).Azi = CStr(Angle) & azLieu
+                TDAzi(indexC, 1).Titre = CStr(Angle) & azLieuCourt
             End If
             ' With Sd = 10 and Ang2 = 0, Xd = 0 and Coté = 10. Near ±90° both values grow without
             ' bound.

@@ -28,8 +28,8 @@ Partial Public Class frmCooHorizontales
         Dim y1 As Single
         Dim x2 As Single
         Dim y2 As Single
-        Dim xxx As Single
-        Dim yyy As Single
+        Dim xPoint As Single
+        Dim yPoint As Single
         Dim AngleLigne As Double
         Dim AngleDte As Double
         Dim dist As Double
@@ -52,32 +52,32 @@ Partial Public Class frmCooHorizontales
                         If optXYStyleDroit.Checked Then
                             ' Every row of a column takes its X from row 4, so the table must have
                             ' at least five rows and all rows of a column share one X.
-                            xxx = TBAzi(iX, 4).CooX + Dltx
-                            yyy = TBAzi(iX, iLig).CooY - Dlty
+                            xPoint = TBAzi(iX, 4).CooX + Dltx
+                            yPoint = TBAzi(iX, iLig).CooY - Dlty
                         End If
                         If optXYCentre.Checked Then
-                            xxx = TBAzi(iX, 4).CooX
-                            yyy = TBAzi(iX, iLig).CooY
+                            xPoint = TBAzi(iX, 4).CooX
+                            yPoint = TBAzi(iX, iLig).CooY
                         End If
 
                         '------------------------------
                         If xDécembre = 0 And DécembreX = 0 Then
-                            If xxx < XminPlage - St / 18 And flagMéridional = False Then
+                            If xPoint < XminPlage - St / 18 And flagMéridional = False Then
                                 TBAzi(iX, iLig).CooY = Nothing
                                 TBAzi(iX, iLig).AziY = "     --     "
                             End If
                         End If
                         ' Only columns at or right of JuinX are checked against the TG segments.
                         ' Columns further left are handled by the TA passes below.
-                        If xxx >= JuinX Then
+                        If xPoint >= JuinX Then
                             'sous ligne solstice d'hiver en cours
-                            If xxx <= x1 And xxx >= x2 Then
+                            If xPoint <= x1 And xPoint >= x2 Then
                                 If y1 <= y2 Then
-                                    If yyy > y2 Then
+                                    If yPoint > y2 Then
                                         TBAzi(iX, iLig).CooY = Nothing
                                         TBAzi(iX, iLig).AziY = "     --     "
                                     End If
-                                    If (yyy >= y1 And yyy <= y2) Then
+                                    If (yPoint >= y1 And yPoint <= y2) Then
                                         ' Both angles are measured from (x1, y1), so comparing
                                         ' them tells which side of the segment the point lies on.
                                         ' With (x1, y1) = (10, 0), (x2, y2) = (0, 10) and a point
@@ -85,11 +85,11 @@ Partial Public Class frmCooHorizontales
                                         ' Atan(6/5) ≈ 50.2°, so the point is above the segment and
                                         ' is cleared.
                                         AngleLigne = System.Math.Atan((y2 - y1) / (x1 - x2))
-                                        ' When xxx equals x1 the division yields an infinity, or
-                                        ' NaN when yyy also equals y1. Atan of an infinity is
+                                        ' When xPoint equals x1 the division yields an infinity, or
+                                        ' NaN when yPoint also equals y1. Atan of an infinity is
                                         ' ±90°, and a NaN fails every comparison, so that point is
                                         ' left as it is.
-                                        AngleDte = System.Math.Atan((yyy - y1) / (x1 - xxx))
+                                        AngleDte = System.Math.Atan((yPoint - y1) / (x1 - xPoint))
                                         If AngleDte > AngleLigne Then
                                             TBAzi(iX, iLig).CooY = Nothing
                                             TBAzi(iX, iLig).AziY = "     --     "
@@ -97,13 +97,13 @@ Partial Public Class frmCooHorizontales
                                     End If
                                 End If
                                 If y1 > y2 Then
-                                    If yyy > y2 Then
+                                    If yPoint > y2 Then
                                         TBAzi(iX, iLig).CooY = Nothing
                                         TBAzi(iX, iLig).AziY = "     --     "
                                     End If
-                                    If (yyy >= y1 And yyy <= y2) Then
+                                    If (yPoint >= y1 And yPoint <= y2) Then
                                         AngleLigne = System.Math.Atan((y2 - y1) / (x2 - x1))
-                                        AngleDte = System.Math.Atan((yyy - y1) / (xxx - x1))
+                                        AngleDte = System.Math.Atan((yPoint - y1) / (xPoint - x1))
                                         If AngleDte > AngleLigne Then
                                             TBAzi(iX, iLig).CooY = Nothing
                                             TBAzi(iX, iLig).AziY = "     --     "
@@ -117,20 +117,20 @@ Partial Public Class frmCooHorizontales
                 Next iX
                 'sous ligne solstice d'hiver en Y supérieur
                 For iX = 1 To NColAzi
-                    If optXYStyleDroit.Checked Then xxx = TBAzi(iX, 4).CooX + Dltx
-                    If optXYCentre.Checked Then xxx = TBAzi(iX, 4).CooX
+                    If optXYStyleDroit.Checked Then xPoint = TBAzi(iX, 4).CooX + Dltx
+                    If optXYCentre.Checked Then xPoint = TBAzi(iX, 4).CooX
                     ' For a column right of xJuin, every row above yJuin is cleared. Rows below
                     ' yJuin are also cleared only when yJuin lies lower than -3 St.
-                    If xxx > xJuin Then
+                    If xPoint > xJuin Then
                         For iLig = 0 To upTBAzi
-                            If optXYStyleDroit.Checked Then yyy = TBAzi(iX, iLig).CooY - Dlty
-                            If optXYCentre.Checked Then yyy = TBAzi(iX, iLig).CooY
-                            If yyy > yJuin Then
+                            If optXYStyleDroit.Checked Then yPoint = TBAzi(iX, iLig).CooY - Dlty
+                            If optXYCentre.Checked Then yPoint = TBAzi(iX, iLig).CooY
+                            If yPoint > yJuin Then
                                 TBAzi(iX, iLig).CooY = Nothing
                                 TBAzi(iX, iLig).AziY = "     --     "
                             End If
                             If yJuin < (-St * 3) Then
-                                If yyy < yJuin Then
+                                If yPoint < yJuin Then
                                     TBAzi(iX, iLig).CooY = Nothing
                                     TBAzi(iX, iLig).AziY = "     --     "
                                 End If
@@ -180,41 +180,41 @@ Partial Public Class frmCooHorizontales
                         For iX = 1 To NColAzi
                             For iLig = 0 To upTBAzi
                                 If optXYStyleDroit.Checked Then
-                                    xxx = TBAzi(iX, 4).CooX + Dltx
-                                    yyy = TBAzi(iX, iLig).CooY - Dlty
+                                    xPoint = TBAzi(iX, 4).CooX + Dltx
+                                    yPoint = TBAzi(iX, iLig).CooY - Dlty
                                 End If
                                 If optXYCentre.Checked Then
-                                    xxx = TBAzi(iX, 4).CooX
-                                    yyy = TBAzi(iX, iLig).CooY
+                                    xPoint = TBAzi(iX, 4).CooX
+                                    yPoint = TBAzi(iX, iLig).CooY
                                 End If
 
                                 'pas trop à gauche
-                                If xxx < DécembreX And flagMéridional = False Then
+                                If xPoint < DécembreX And flagMéridional = False Then
                                     TBAzi(iX, iLig).CooY = Nothing
                                     TBAzi(iX, iLig).AziY = "     --     "
                                 End If
                                 'ligne
-                                If xxx <= 0 Then
+                                If xPoint <= 0 Then
                                     'avec le Y de la nouvelle ligne
-                                    If xxx <= x1 And xxx >= x2 Then
+                                    If xPoint <= x1 And xPoint >= x2 Then
                                         'y valeurs
                                         '    Is hiver 1
                                         If y3 = 0 Then
-                                            If yyy < y2 Then
+                                            If yPoint < y2 Then
                                                 TBAzi(iX, iLig).CooY = Nothing
                                                 TBAzi(iX, iLig).AziY = "     --     "
                                             End If
-                                            If (yyy >= y1 And yyy <= y2) Then
+                                            If (yPoint >= y1 And yPoint <= y2) Then
                                                 AngleLigne = System.Math.Atan((y2 - y1) / (x1 - x2))
-                                                AngleDte = System.Math.Atan((yyy - y1) / (x1 - xxx))
+                                                AngleDte = System.Math.Atan((yPoint - y1) / (x1 - xPoint))
                                                 If AngleDte < AngleLigne Then
                                                     TBAzi(iX, iLig).CooY = Nothing
                                                     TBAzi(iX, iLig).AziY = "     --     "
                                                 End If
                                             End If
-                                            If (yyy <= y1 And yyy >= y2) Then
+                                            If (yPoint <= y1 And yPoint >= y2) Then
                                                 AngleLigne = System.Math.Atan((y1 - y2) / (x1 - x2))
-                                                AngleDte = System.Math.Atan((y1 - yyy) / (x1 - xxx))
+                                                AngleDte = System.Math.Atan((y1 - yPoint) / (x1 - xPoint))
                                                 If AngleDte > AngleLigne Then
                                                     TBAzi(iX, iLig).CooY = Nothing
                                                     TBAzi(iX, iLig).AziY = "     --     "
@@ -224,24 +224,24 @@ Partial Public Class frmCooHorizontales
                                         '  ---------------------------
                                         'au dessus d'un bord Y mais avant le limite du bord
                                         If Not y3 = 0 Then
-                                            If yyy > y3 Then
-                                                If yyy < y1 Then
+                                            If yPoint > y3 Then
+                                                If yPoint < y1 Then
                                                     TBAzi(iX, iLig).CooY = Nothing
                                                     TBAzi(iX, iLig).AziY = "     --     "
                                                 End If
-                                                If (yyy >= y1 And yyy <= y2) Then
+                                                If (yPoint >= y1 And yPoint <= y2) Then
                                                     AngleLigne = System.Math.Atan((y2 - y1) / (x1 - x2))
-                                                    AngleDte = System.Math.Atan((yyy - y1) / (x1 - xxx))
+                                                    AngleDte = System.Math.Atan((yPoint - y1) / (x1 - xPoint))
                                                     If AngleDte < AngleLigne Then
                                                         TBAzi(iX, iLig).CooY = Nothing
                                                         TBAzi(iX, iLig).AziY = "     --     "
                                                     End If
                                                 End If
                                             End If
-                                            If (yyy < y2 And yyy <= y3) Then
-                                                If (yyy >= y1 And yyy <= y2) Then
+                                            If (yPoint < y2 And yPoint <= y3) Then
+                                                If (yPoint >= y1 And yPoint <= y2) Then
                                                     AngleLigne = System.Math.Atan((y2 - y1) / (x1 - x2))
-                                                    AngleDte = System.Math.Atan((yyy - y1) / (x1 - xxx))
+                                                    AngleDte = System.Math.Atan((yPoint - y1) / (x1 - xPoint))
                                                     If AngleDte < AngleLigne Then
                                                         TBAzi(iX, iLig).CooY = Nothing
                                                         TBAzi(iX, iLig).AziY = "     --     "
@@ -253,18 +253,18 @@ Partial Public Class frmCooHorizontales
                                     End If
 
                                 End If
-                                'end if de xxx <= 0
+                                'end if de xPoint <= 0
                                 'avec les Y inférieur
-                                If xxx > 0 Then
-                                    If (xxx <= x1 And xxx >= x2) Then
+                                If xPoint > 0 Then
+                                    If (xPoint <= x1 And xPoint >= x2) Then
                                         If y3 = 0 Then
-                                            If yyy < y1 Then
+                                            If yPoint < y1 Then
                                                 TBAzi(iX, iLig).CooY = Nothing
                                                 TBAzi(iX, iLig).AziY = "     --     "
                                             End If
-                                            If (yyy >= y1 And yyy <= y2) Then
+                                            If (yPoint >= y1 And yPoint <= y2) Then
                                                 AngleLigne = System.Math.Atan((y2 - y1) / (x1 - x2))
-                                                AngleDte = System.Math.Atan((yyy - y1) / (x1 - xxx))
+                                                AngleDte = System.Math.Atan((yPoint - y1) / (x1 - xPoint))
                                                 If AngleDte < AngleLigne Then
                                                     TBAzi(iX, iLig).CooY = Nothing
                                                     TBAzi(iX, iLig).AziY = "     --     "
@@ -273,18 +273,18 @@ Partial Public Class frmCooHorizontales
                                         End If
                                     End If
                                 End If
-                                'end if de xxx > 0
+                                'end if de xPoint > 0
 
                                 'à droite , seulement en dessous de la ligne solstice d'hiver
                                 If y3 = 0 Then
-                                    If xxx > xDécembre Then
-                                        If yyy < yDécembre Then
+                                    If xPoint > xDécembre Then
+                                        If yPoint < yDécembre Then
                                             ' This uses the first TA segment from the December
                                             ' point, not the current segment A, so every pass
                                             ' tests the same edge. TA(1) exists here because the
                                             ' loop runs only when upTA is at least 1.
                                             AngleLigne = System.Math.Atan((TA(1).Y - yDécembre) / (xDécembre - TA(1).X))
-                                            AngleDte = System.Math.Atan((yDécembre - yyy) / (xxx - xDécembre))
+                                            AngleDte = System.Math.Atan((yDécembre - yPoint) / (xPoint - xDécembre))
                                             If AngleDte > AngleLigne Then
                                                 TBAzi(iX, iLig).CooY = Nothing
                                                 TBAzi(iX, iLig).AziY = "     --     "
@@ -301,28 +301,28 @@ Partial Public Class frmCooHorizontales
                         For iX = 1 To NColAzi
                             For iLig = 0 To upTBAzi
                                 If optXYStyleDroit.Checked Then
-                                    xxx = TBAzi(iX, 4).CooX + Dltx
-                                    yyy = TBAzi(iX, iLig).CooY - Dlty
+                                    xPoint = TBAzi(iX, 4).CooX + Dltx
+                                    yPoint = TBAzi(iX, iLig).CooY - Dlty
                                 End If
                                 If optXYCentre.Checked Then
-                                    xxx = TBAzi(iX, 4).CooX
-                                    yyy = TBAzi(iX, iLig).CooY
+                                    xPoint = TBAzi(iX, 4).CooX
+                                    yPoint = TBAzi(iX, iLig).CooY
                                 End If
                                 'Hiver 2
                                 'DATA dans la ligne qui va en partant de la gauche vers la droite
                                 'et au dessus de la ligne en partant de la droite vers la gauche
                                 'ajout au plus bas de la ligne dite ligne droite
-                                If xxx >= x1 And xxx <= x2 Then
+                                If xPoint >= x1 And xPoint <= x2 Then
                                     ' Inside this segment's X span, rows between y1 and y3 are
                                     ' cleared. When y3 is 0 and y1 is not negative, the span is
                                     ' empty and nothing is cleared.
-                                    If yyy > y1 And yyy < y3 Then
+                                    If yPoint > y1 And yPoint < y3 Then
                                         TBAzi(iX, iLig).CooY = Nothing
                                         TBAzi(iX, iLig).AziY = "     --     "
                                     End If
-                                    If yyy <= y1 Then
+                                    If yPoint <= y1 Then
                                         AngleLigne = System.Math.Atan((y1 - y2) / (x1 - x2))
-                                        AngleDte = System.Math.Atan((y1 - yyy) / (x1 - xxx))
+                                        AngleDte = System.Math.Atan((y1 - yPoint) / (x1 - xPoint))
                                         If AngleDte < AngleLigne Then
                                             TBAzi(iX, iLig).CooY = Nothing
                                             TBAzi(iX, iLig).AziY = "     --     "
@@ -331,11 +331,11 @@ Partial Public Class frmCooHorizontales
                                 End If
                                 '----------------------------
                                 'à gauche de la ligne de en Y
-                                If yyy <= y3 And xxx < xDécembre Then
+                                If yPoint <= y3 And xPoint < xDécembre Then
                                     TBAzi(iX, iLig).CooY = Nothing
                                     TBAzi(iX, iLig).AziY = "     --     "
                                 End If
-                                If xxx < xDécembre And yyy < yDécembre Then
+                                If xPoint < xDécembre And yPoint < yDécembre Then
                                     TBAzi(iX, iLig).CooY = Nothing
                                     TBAzi(iX, iLig).AziY = "     --     "
                                 End If
@@ -347,22 +347,22 @@ Partial Public Class frmCooHorizontales
                     For iX = 1 To NColAzi
                         For iLig = 0 To upTBAzi
                             If optXYStyleDroit.Checked Then
-                                xxx = TBAzi(iX, 4).CooX + Dltx
-                                yyy = TBAzi(iX, iLig).CooY - Dlty
+                                xPoint = TBAzi(iX, 4).CooX + Dltx
+                                yPoint = TBAzi(iX, iLig).CooY - Dlty
                             End If
                             If optXYCentre.Checked Then
-                                xxx = TBAzi(iX, 4).CooX
-                                yyy = TBAzi(iX, iLig).CooY
+                                xPoint = TBAzi(iX, 4).CooX
+                                yPoint = TBAzi(iX, iLig).CooY
                             End If
                             'à gauche de la nouvelle ligne de Table
-                            If xxx < DécembreX And yyy >= y3 Then
+                            If xPoint < DécembreX And yPoint >= y3 Then
                                 TBAzi(iX, iLig).CooY = Nothing
                                 TBAzi(iX, iLig).AziY = "     --     "
                             End If
                             ' With DécembreX right of xDécembre, every column left of xDécembre is
                             ' cleared whatever its Y. Only the segment rules below apply to the
                             ' rest.
-                            If xxx < xDécembre Then
+                            If xPoint < xDécembre Then
                                 TBAzi(iX, iLig).CooY = Nothing
                                 TBAzi(iX, iLig).AziY = "     --     "
                             End If
@@ -371,14 +371,14 @@ Partial Public Class frmCooHorizontales
                             'Ligne en partant de la droite vers la gauche
                             'sans le Y
                             If x1 <= x2 Then
-                                If xxx >= x1 And xxx <= x2 Then
-                                    If yyy > y2 And yyy <= y3 Then
+                                If xPoint >= x1 And xPoint <= x2 Then
+                                    If yPoint > y2 And yPoint <= y3 Then
                                         TBAzi(iX, iLig).CooY = Nothing
                                         TBAzi(iX, iLig).AziY = "     --     "
                                     End If
-                                    If (yyy >= y1 And yyy <= y2) Then
+                                    If (yPoint >= y1 And yPoint <= y2) Then
                                         AngleLigne = System.Math.Atan((y2 - y1) / (x2 - x1))
-                                        AngleDte = System.Math.Atan((yyy - y1) / (xxx - x1))
+                                        AngleDte = System.Math.Atan((yPoint - y1) / (xPoint - x1))
                                         If AngleDte > AngleLigne Then
                                             TBAzi(iX, iLig).CooY = Nothing
                                             TBAzi(iX, iLig).AziY = "     --     "
@@ -392,26 +392,26 @@ Partial Public Class frmCooHorizontales
                             'Ligne Ouest-nord-ouest en bas
                             If x1 > x2 Then
 
-                                If xxx <= x1 And xxx >= x2 Then
-                                    If yyy > y3 Then
-                                        If yyy < y1 Then
+                                If xPoint <= x1 And xPoint >= x2 Then
+                                    If yPoint > y3 Then
+                                        If yPoint < y1 Then
                                             TBAzi(iX, iLig).CooY = Nothing
                                             TBAzi(iX, iLig).AziY = "     --     "
                                         End If
-                                        If (yyy >= y1 And yyy <= y2) Then
+                                        If (yPoint >= y1 And yPoint <= y2) Then
                                             AngleLigne = System.Math.Atan((y2 - y1) / (x1 - x2))
-                                            AngleDte = System.Math.Atan((yyy - y1) / (x1 - xxx))
+                                            AngleDte = System.Math.Atan((yPoint - y1) / (x1 - xPoint))
                                             If AngleDte < AngleLigne Then
                                                 TBAzi(iX, iLig).CooY = Nothing
                                                 TBAzi(iX, iLig).AziY = "     --     "
                                             End If
                                         End If
                                     End If
-                                    If yyy < y2 Then
-                                        If yyy <= y3 Then
-                                            If (yyy >= y1 And yyy <= y2) Then
+                                    If yPoint < y2 Then
+                                        If yPoint <= y3 Then
+                                            If (yPoint >= y1 And yPoint <= y2) Then
                                                 AngleLigne = System.Math.Atan((y2 - y1) / (x1 - x2))
-                                                AngleDte = System.Math.Atan((yyy - y1) / (x1 - xxx))
+                                                AngleDte = System.Math.Atan((yPoint - y1) / (x1 - xPoint))
                                                 If AngleDte < AngleLigne Then
                                                     TBAzi(iX, iLig).CooY = Nothing
                                                     TBAzi(iX, iLig).AziY = "     --     "
@@ -422,14 +422,14 @@ Partial Public Class frmCooHorizontales
                                 End If
                                 '---------------------------------------------
                                 'avant le Bords en Y
-                                If xxx < x2 Then
-                                    If yyy < y3 And yyy >= y2 Then
+                                If xPoint < x2 Then
+                                    If yPoint < y3 And yPoint >= y2 Then
                                         TBAzi(iX, iLig).CooY = Nothing
                                         TBAzi(iX, iLig).AziY = "     --     "
                                     End If
                                 End If
                                 'pas en dessus de la ligne Y
-                                If xxx <= xDécembre And yyy <= y3 Then
+                                If xPoint <= xDécembre And yPoint <= y3 Then
                                     TBAzi(iX, iLig).CooY = Nothing
                                     TBAzi(iX, iLig).AziY = "     --     "
                                 End If
@@ -469,16 +469,16 @@ Partial Public Class frmCooHorizontales
         For iLig = 0 To upTBAzi
             For iX = 1 To NColAzi
                 If optXYStyleDroit.Checked Then
-                    xxx = TBAzi(iX, 4).CooX + Dltx
-                    yyy = TBAzi(iX, iLig).CooY - Dlty
+                    xPoint = TBAzi(iX, 4).CooX + Dltx
+                    yPoint = TBAzi(iX, iLig).CooY - Dlty
                 End If
                 If optXYCentre.Checked Then
-                    xxx = TBAzi(iX, 4).CooX
-                    yyy = TBAzi(iX, iLig).CooY
+                    xPoint = TBAzi(iX, 4).CooX
+                    yPoint = TBAzi(iX, iLig).CooY
                 End If
                 ' This runs after all other passes and clears anything farther than LimRDec from
                 ' the origin. A point already cleared is read with CooY as 0.
-                dist = System.Math.Sqrt(System.Math.Abs(xxx ^ 2) + System.Math.Abs(yyy ^ 2))
+                dist = System.Math.Sqrt(System.Math.Abs(xPoint ^ 2) + System.Math.Abs(yPoint ^ 2))
                 If dist > LimRDec Then
                     TBAzi(iX, iLig).CooY = Nothing
                     TBAzi(iX, iLig).AziY = "     --     "

@@ -11,8 +11,8 @@ Partial Public Class frmCooHorizontales
         'Ht Astronomique du soleil en degrés oct deS2P1 azG0=) à NOON (azD=180°)
         'décliNaison plus petit que la latitude
         Dim Hteur As String = "Ht. = "
-        Dim jAzi As String = "°"
-        Dim CoAzi As String
+        Dim Deg As String = "°"
+        Dim azLieu As String
         Dim HtRep As Double, azi As Double
         Dim LtRep As Double
         Dim i As Integer, j As Integer
@@ -39,7 +39,7 @@ Partial Public Class frmCooHorizontales
         ReDim TBHt(NColHaut + 1, upTBHt)
         'Remplissage TBHt des Hauteurs
         For j = 1 To NColHaut
-            TBHt(1, j).Hteur = Hteur & (j - 1) * 10 & jAzi
+            TBHt(1, j).Hteur = Hteur & (j - 1) * 10 & Deg
         Next j
 
         ' Alimenter les Valeurs
@@ -50,11 +50,11 @@ Partial Public Class frmCooHorizontales
         For j = 1 To NbLigne + 1
             ' An azG of 0 leaves the first range empty.
             If Angle = 0 Then Exit For
-            CoAzi = "° Est"
+            azLieu = "° Est"
             azi = Angle
-            If Angle = 180 Then CoAzi = "° Sud" : azi = Angle
-            If Angle > 180 Then CoAzi = "° Ouest" : azi = 360 - Angle
-            TBHt(1, j).Azi = azi & CoAzi
+            If Angle = 180 Then azLieu = "° Sud" : azi = Angle
+            If Angle > 180 Then azLieu = "° Ouest" : azi = 360 - Angle
+            TBHt(1, j).Azi = azi & azLieu
             TBHt(1, j).Aa = Angle
             'Azimuts Est : Calcul des Abscisses. angleDécli < 0
             LtRep = -(Math.Tan((angleDécli) - Angle * JP_DDR) * Sd)
@@ -73,12 +73,12 @@ Partial Public Class frmCooHorizontales
         'Azimuts Ouest : Calcul des Abscisses. angleDécli < 0
         For j = j + 1 To upTBHt
             If ia2 = 0 And ja2 = 0 Then Exit For
-            CoAzi = "° Ouest"
+            azLieu = "° Ouest"
             Angle = ia2
             azi = Angle
-            If Angle = 180 Then CoAzi = "° Sud" : azi = Angle
-            If Angle > 180 Then CoAzi = "° Est" : azi = 360 - Angle
-            TBHt(1, j).Azi = azi & CoAzi
+            If Angle = 180 Then azLieu = "° Sud" : azi = Angle
+            If Angle > 180 Then azLieu = "° Est" : azi = 360 - Angle
+            TBHt(1, j).Azi = azi & azLieu
             TBHt(1, j).Aa = Angle
             ' This uses the opposite sign to the first range, so west azimuths are placed on the
             ' other side of the style foot.
