@@ -109,14 +109,12 @@ Partial Public Class frmCooHorizontales
 
         '-------- ARRONDIS (modif. 04/2019) ---------------
         Dim Va As Double = St
-        Dim StS As String = Format(Va, "#0.0000")
         ' The value is appended to the label's current caption. For example, St = 42.5 adds
         ' "42.5000".
-        lblStyle.Text = lblStyle.Text & StS
+        lblStyle.Text = lblStyle.Text & Format(Va, "#0.0000")
 
         Va = Sst
-        Dim SsTxt As String = Format(Va, "#0.0000")
-        lblSousStylaire.Text = lblSousStylaire.Text & SsTxt
+        lblSousStylaire.Text = lblSousStylaire.Text & Format(Va, "#0.0000")
 
         Va = Sd
         Dim SdT As String = Format(Va, "#0.0000")
