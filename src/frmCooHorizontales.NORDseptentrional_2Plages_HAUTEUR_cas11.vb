@@ -203,7 +203,7 @@ Partial Public Class frmCooHorizontales
         Dim azmax As Integer, azmin As Integer, Ctx As Integer
         Dim pp As String
         Dim Ht As String
-        Dim télevision As Double
+        Dim YY As Double
         Dim jp, jg As Integer
         Dim azLieu As String
         Dim Aangle As Double
@@ -397,23 +397,23 @@ Partial Public Class frmCooHorizontales
                 ' i runs with Ctx, so the altitude is (Ctx - 1) * 10 degrees. Example: Coté -120
                 ' at 30° gives -120 * -0.577 = 69.3. At 0° every Y is 0, or -Dlty in centre mode.
                 ' A 0 can't be told apart from the hidden marker CooY = 0.
-                télevision = TBHt(1, j).Coté * -System.Math.Tan((CDbl(i * 10) * (JP_Pi / 180)))
+                YY = TBHt(1, j).Coté * -System.Math.Tan((CDbl(i * 10) * (JP_Pi / 180)))
 
                 If optXYCentre.Checked Then
                     '================================
                     'déplacer en haut
-                    télevision = télevision - Dlty
+                    YY = YY - Dlty
                 End If
 
-                TBHt(Ctx, j).CooY = CSng(télevision)
-                Lim = Lim + télevision
-                TBHt(Ctx, j).HtY = Format(télevision, "#0.0000")
+                TBHt(Ctx, j).CooY = CSng(YY)
+                Lim = Lim + YY
+                TBHt(Ctx, j).HtY = Format(YY, "#0.0000")
                 ' Only the text is hidden here. CooY keeps its value when the azimuth was cleared
                 ' at the edge test.
                 If TBHt(1, j).Azi = vbNullString Then
                     TBHt(Ctx, j).HtY = "     --     "
                 End If
-                If télevision < -LimiteHt Then
+                If YY < -LimiteHt Then
                     TBHt(Ctx, j).CooY = 0
                     TBHt(Ctx, j).HtY = "     --     "
                 End If
@@ -426,21 +426,21 @@ Partial Public Class frmCooHorizontales
             TBHt(Ctx, j).HtY = "   ***   "
 
             For jg = j + 1 To upTBHt
-                télevision = TBHt(1, jg).Coté * -System.Math.Tan((CDbl(i * 10) * (JP_Pi / 180)))
+                YY = TBHt(1, jg).Coté * -System.Math.Tan((CDbl(i * 10) * (JP_Pi / 180)))
 
                 If optXYCentre.Checked Then
                     '================================
                     'déplacer en haut
-                    télevision = télevision - Dlty
+                    YY = YY - Dlty
                 End If
 
-                TBHt(Ctx, jg).CooY = CSng(télevision)
-                Lim = Lim + télevision
-                TBHt(Ctx, jg).HtY = Format(télevision, "#0.0000")
+                TBHt(Ctx, jg).CooY = CSng(YY)
+                Lim = Lim + YY
+                TBHt(Ctx, jg).HtY = Format(YY, "#0.0000")
                 If TBHt(1, jg).Azi = vbNullString Then
                     TBHt(Ctx, jg).HtY = "     --     "
                 End If
-                If télevision < -LimiteHt Then
+                If YY < -LimiteHt Then
                     TBHt(Ctx, jg).CooY = 0
                     TBHt(Ctx, jg).HtY = "     --     "
                 End If
@@ -520,17 +520,17 @@ Partial Public Class frmCooHorizontales
             TiDHaut(1, Ctx).X = TBHt(1, j).CooX
 
             '### je recherche la 1ère valeur non nulle du Y de TBHT
-            télevision = TBHt(Ctx, j).CooY
-            If télevision = 0 Then
+            YY = TBHt(Ctx, j).CooY
+            If YY = 0 Then
                 TiDHaut(1, Ctx).Titre = vbNullString
             End If
 
             ' A point below the limit is pushed twice as far down, so its title lands off the
             ' face.
-            If télevision < -LimiteHt Then
-                télevision = télevision * 2
+            If YY < -LimiteHt Then
+                YY = YY * 2
             End If
-            TiDHaut(1, Ctx).Y = CSng(télevision)
+            TiDHaut(1, Ctx).Y = CSng(YY)
 
         Next Ctx
 
@@ -559,14 +559,14 @@ Partial Public Class frmCooHorizontales
             TiDHaut(3, Ctx).Titre = "+ " & CStr((Ctx - 1) * 10) & "°"
             TiDHaut(3, Ctx).X = TBHt(1, j).CooX
             '### je recherche la 1ère valeur non nulle du Y de TBHT
-            télevision = TBHt(Ctx, j).CooY
-            If télevision = 0 Then
+            YY = TBHt(Ctx, j).CooY
+            If YY = 0 Then
                 TiDHaut(3, Ctx).Titre = vbNullString
             End If
-            If télevision < -LimiteHt Then
-                télevision = télevision * 2
+            If YY < -LimiteHt Then
+                YY = YY * 2
             End If
-            TiDHaut(3, Ctx).Y = CSng(télevision)
+            TiDHaut(3, Ctx).Y = CSng(YY)
 
         Next Ctx
 
