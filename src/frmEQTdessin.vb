@@ -785,12 +785,12 @@ Public Class frmEQTdessin
         Dim NoirM2 As New Pen(Color.Black, 2.5)      ' ligne centrale
         '''''''''''''''''
         'Orientations vertical des textes
-        Dim test As StringFormat = New StringFormat
+        Dim sfVertical As StringFormat = New StringFormat
         ' DirectionVertical turns each string a quarter turn, so the text runs down the page
         ' alongside the rotated graph. Printed text does not go through the rotation: each
         ' position is a fixed page offset plus 10 × CoefX or 4 × CoefY, so it follows the screen
         ' size only through those terms.
-        test.FormatFlags = StringFormatFlags.DirectionVertical
+        sfVertical.FormatFlags = StringFormatFlags.DirectionVertical
 
         Dim n As Integer
         ' yy1 and xy2 hold the rotated y of the first and second end of each grid line; the curve
@@ -801,25 +801,25 @@ Public Class frmEQTdessin
         ' equal.
         If flagCalculerEqt And flagcalculerCorLong = False Then
             g.DrawString("VARIATION de l'EQUATION du TEMPS  à  12h.TU.", New Font("Arial", 10), _
-                         Brushes.Black, (10) * CoefX + (700), ((1.7) * CoefY), test)
+                         Brushes.Black, (10) * CoefX + (700), ((1.7) * CoefY), sfVertical)
             g.DrawString("Calculs avec option  <Heure solaire locale>:  dessiner ce graphique sur le cadran quand la valeur temps de la longitude dépasse (+)(-)15 mn.", New Font("arial", 8), _
-             Brushes.DodgerBlue, (10) * CoefX + (700), 400, test)
+             Brushes.DodgerBlue, (10) * CoefX + (700), 400, sfVertical)
             g.DrawString("Calculs avec option  <Heure solaire de Greenwich>:  dessiner ce graphique sur le cadran.", New Font("Arial", 8), _
-             Brushes.DodgerBlue, (10) * CoefX + (685), 400, test)
+             Brushes.DodgerBlue, (10) * CoefX + (685), 400, sfVertical)
             g.DrawString("Cadran à heures légales:  NE PAS DESSINER DE GRAPHIQUE.", New Font("Arial", 8), _
-             Brushes.DodgerBlue, (10) * CoefX + (670), 400, test)
+             Brushes.DodgerBlue, (10) * CoefX + (670), 400, sfVertical)
         End If
         If flagCalculerEqt = False And flagcalculerCorLong = True Then
             g.DrawString("VARIATION de l'EQUATION du TEMPS  à  12h.TU  avec valeur temps de la longitude ajoutée:  " & _
                          ChaineCorLong, New Font("Arial", 10), _
-                         Brushes.Black, (9) * CoefX + (700), ((1.7) * CoefY), test)
+                         Brushes.Black, (9) * CoefX + (700), ((1.7) * CoefY), sfVertical)
 
             g.DrawString("Calculs avec option  <Heure solaire locale>:  dessiner ce graphique sur le cadran quand la valeur temps de la longitude ne dépasse pas (+)(-)15 mn.", New Font("Arial", 8), _
-                         Brushes.DodgerBlue, (10) * CoefX + (670), 350, test)
+                         Brushes.DodgerBlue, (10) * CoefX + (670), 350, sfVertical)
             g.DrawString("Calculs avec option  <Heure solaire de Greenwich>:  utiliser l'autre graphique sans la correction de longitude ajoutée.", New Font("Arial", 8), _
-                         Brushes.DodgerBlue, (10) * CoefX + (655), 350, test)
+                         Brushes.DodgerBlue, (10) * CoefX + (655), 350, sfVertical)
             g.DrawString("Cadran à heures légales:  NE PAS DESSINER DE GRAPHIQUE.", New Font("Arial", 8), _
-                         Brushes.DodgerBlue, (10) * CoefX + (640), 350, test)
+                         Brushes.DodgerBlue, (10) * CoefX + (640), 350, sfVertical)
 
         End If
 
@@ -830,69 +830,69 @@ Public Class frmEQTdessin
             ' Nommer les mois civils____________________
             Dim TheBaseY As Single = (4) * CoefY
             g.DrawString("Janvier", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (21), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (21), sfVertical)
             g.DrawString("Février", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (108), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (108), sfVertical)
             g.DrawString("Mars", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (190), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (190), sfVertical)
             g.DrawString("Avril", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (276), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (276), sfVertical)
             g.DrawString("Mai", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (360), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (360), sfVertical)
             g.DrawString("Juin", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (445), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (445), sfVertical)
             g.DrawString("Juillet", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (522), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (522), sfVertical)
             g.DrawString("Août", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (612), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (612), sfVertical)
             g.DrawString("Septembre", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (681), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (681), sfVertical)
             g.DrawString("Octobre", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (770), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (770), sfVertical)
             g.DrawString("Novembre", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (851), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (851), sfVertical)
             g.DrawString("Décembre", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (932), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (932), sfVertical)
         End If
         If flagBissextile = True Then
             '________________________________________
             ' Nommer les mois civils____________________
             Dim TheBaseY As Single = (4) * CoefY
             g.DrawString("Janvier", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (21), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (21), sfVertical)
             g.DrawString("Février", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (108), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (108), sfVertical)
             g.DrawString("Mars", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (190), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (190), sfVertical)
             g.DrawString("Avril", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (276), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (276), sfVertical)
             g.DrawString("Mai", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (360), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (360), sfVertical)
             g.DrawString("Juin", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (445), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (445), sfVertical)
             g.DrawString("Juillet", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (522), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (522), sfVertical)
             g.DrawString("Août", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (612), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (612), sfVertical)
             g.DrawString("Septembre", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (681), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (681), sfVertical)
             g.DrawString("Octobre", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (770), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (770), sfVertical)
             g.DrawString("Novembre", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (851), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (851), sfVertical)
             g.DrawString("Décembre", New Font("arial", 8), _
-                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (932), test)
+                         Brushes.Black, (10) * CoefX + (600), (TheBaseY) + (932), sfVertical)
         End If
         ' The January day numbers go in one column at page x = 10 × CoefX + 55.
         Dim TheBase As Single = (4) * CoefY
         g.DrawString("0", New Font("arial", 8), _
-        Brushes.Black, (10) * CoefX + (55), (TheBase) - (2), test)
+        Brushes.Black, (10) * CoefX + (55), (TheBase) - (2), sfVertical)
         g.DrawString("10", New Font("arial", 8), _
-        Brushes.Black, (10) * CoefX + (55), (TheBase) + (19), test)
+        Brushes.Black, (10) * CoefX + (55), (TheBase) + (19), sfVertical)
         g.DrawString("20", New Font("arial", 8), _
-        Brushes.Black, (10) * CoefX + (55), (TheBase) + (47), test)
+        Brushes.Black, (10) * CoefX + (55), (TheBase) + (47), sfVertical)
         g.DrawString("31", New Font("arial", 8), _
-        Brushes.Black, (10) * CoefX + (55), (TheBase) + (76), test)
+        Brushes.Black, (10) * CoefX + (55), (TheBase) + (76), sfVertical)
         'DESSIN DES LIGNES VERTICALES pour les jours 'du mois'********
 
         For n = 0 To 36 ' donc 37 droites verticales pour une année non bissextile, c'est le
@@ -973,26 +973,26 @@ Public Class frmEQTdessin
             '___________________________________________
             'Description à gauche dans Graphique N O 0 : Max =+20mn MinI=-20mn
             g.DrawString("+20 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (593), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (593), 35), sfVertical)
             ' Printed scale labels stand in one row at page y = 35, one per 5 minutes and 66 units
             ' apart. They run from 10 × CoefX + 65 for the lowest value to + 593 for the highest,
             ' so higher values sit further right, matching the mirrored vertical axis.
             g.DrawString("+15 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (527), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (527), 35), sfVertical)
             g.DrawString("+10 mn.", New Font("arial", 9), _
-                      Brushes.Black, New PointF((10) * CoefX + (461), 35), test)
+                      Brushes.Black, New PointF((10) * CoefX + (461), 35), sfVertical)
             g.DrawString(" +5 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (395), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (395), 35), sfVertical)
             g.DrawString("  0 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (329), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (329), 35), sfVertical)
             g.DrawString(" -5 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (263), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (263), 35), sfVertical)
             g.DrawString("-10 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (197), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (197), 35), sfVertical)
             g.DrawString("-15 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (131), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (131), 35), sfVertical)
             g.DrawString("-20 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (65), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (65), 35), sfVertical)
             'Ligne 'centrale' 
             x1 = (Horizontales(20).x1) * CoefX * A4 : Y1 = ((Ybi - (Horizontales(20).y1) * CoefY) * A4)
             ' The centre row for scale 0 is Horizontales(20), scaled by A4 and rotated like the
@@ -1041,24 +1041,24 @@ Public Class frmEQTdessin
         If TestEQTP = 1 Then
             'Description à gauche dans Graphique N O 1 : Max =+20mn MinI=-20mn
             g.DrawString("+20 mn.", New Font("arial", 9), _
-                       Brushes.Black, New PointF((10) * CoefX + (593), 35), test)
+                       Brushes.Black, New PointF((10) * CoefX + (593), 35), sfVertical)
             ' Scale 1 prints exactly like scale 0.
             g.DrawString("+15 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (527), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (527), 35), sfVertical)
             g.DrawString("+10 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (461), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (461), 35), sfVertical)
             g.DrawString(" +5 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (395), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (395), 35), sfVertical)
             g.DrawString("  0 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (329), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (329), 35), sfVertical)
             g.DrawString(" -5 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (263), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (263), 35), sfVertical)
             g.DrawString("-10 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (197), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (197), 35), sfVertical)
             g.DrawString("-15 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (131), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (131), 35), sfVertical)
             g.DrawString("-20 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (65), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (65), 35), sfVertical)
 
             'Ligne 'centrale' 
             x1 = (Horizontales(20).x1) * CoefX * A4 : Y1 = ((Ybi - (Horizontales(20).y1) * CoefY) * A4)
@@ -1104,23 +1104,23 @@ Public Class frmEQTdessin
             'Facteur multiplication par 5 si LatJour-Lat < 55  = iplage 3.5 * 5 = 17.5 donc modulée/2. valeurs=+/-22.5.
             '(==== mais on veut ===PAS 22.5 mais 20 +5 +5). *******
             g.DrawString("+25 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (593), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (593), 35), sfVertical)
             g.DrawString("+20 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (527), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (527), 35), sfVertical)
             g.DrawString("+15 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (461), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (461), 35), sfVertical)
             g.DrawString("+10 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (395), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (395), 35), sfVertical)
             g.DrawString(" +5 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (329), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (329), 35), sfVertical)
             g.DrawString("  0 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (263), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (263), 35), sfVertical)
             g.DrawString(" -5 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (197), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (197), 35), sfVertical)
             g.DrawString("-10 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (131), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (131), 35), sfVertical)
             g.DrawString("-15 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (65), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (65), 35), sfVertical)
             'Ligne 'centrale' 
             x1 = (Horizontales(15).x1) * CoefX * A4 : Y1 = ((Ybi - (Horizontales(15).y1) * CoefY) * A4)
             xx1 = (x1 * Math.Cos(-Math.PI / 2) + (Y1 * Math.Sin(-Math.PI / 2))) + 710
@@ -1164,23 +1164,23 @@ Public Class frmEQTdessin
         If TestEQTP = 3 Then
             'Description à gauche dans Graphique N O 3: Max =+30mn MinI=-10mn
             g.DrawString("+30 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (593), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (593), 35), sfVertical)
             g.DrawString("+25 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (527), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (527), 35), sfVertical)
             g.DrawString("+20 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (461), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (461), 35), sfVertical)
             g.DrawString("+15 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (395), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (395), 35), sfVertical)
             g.DrawString("+10 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (329), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (329), 35), sfVertical)
             g.DrawString(" +5 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (263), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (263), 35), sfVertical)
             g.DrawString("  0 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (197), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (197), 35), sfVertical)
             g.DrawString(" -5 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (131), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (131), 35), sfVertical)
             g.DrawString("-10 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (65), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (65), 35), sfVertical)
             'Ligne 'centrale' 
             x1 = (Horizontales(10).x1) * CoefX * A4 : Y1 = ((Ybi - (Horizontales(10).y1) * CoefY) * A4)
             xx1 = (x1 * Math.Cos(-Math.PI / 2) + (Y1 * Math.Sin(-Math.PI / 2))) + 710
@@ -1221,23 +1221,23 @@ Public Class frmEQTdessin
         If TestEQTP = 4 Then
             'Description à gauche dans Graphique N O 4:
             g.DrawString("+35 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (593), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (593), 35), sfVertical)
             g.DrawString("+30 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (527), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (527), 35), sfVertical)
             g.DrawString("+25 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (461), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (461), 35), sfVertical)
             g.DrawString("+20 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (395), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (395), 35), sfVertical)
             g.DrawString("+15 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (329), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (329), 35), sfVertical)
             g.DrawString("+10 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (263), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (263), 35), sfVertical)
             g.DrawString(" +5 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (197), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (197), 35), sfVertical)
             g.DrawString("  0 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (131), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (131), 35), sfVertical)
             g.DrawString(" -5 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (65), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (65), 35), sfVertical)
             'Ligne 'centrale' 
             x1 = (Horizontales(5).x1) * CoefX * A4 : Y1 = ((Ybi - (Horizontales(5).y1) * CoefY) * A4)
             xx1 = (x1 * Math.Cos(-Math.PI / 2) + (Y1 * Math.Sin(-Math.PI / 2))) + 710
@@ -1277,23 +1277,23 @@ Public Class frmEQTdessin
         If TestEQTP = 5 Then
             'Description à gauche dans Graphique N O 5: 
             g.DrawString("+15 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (593), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (593), 35), sfVertical)
             g.DrawString("+10 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (527), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (527), 35), sfVertical)
             g.DrawString(" +5 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (461), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (461), 35), sfVertical)
             g.DrawString("  0 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (395), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (395), 35), sfVertical)
             g.DrawString(" -5 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (329), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (329), 35), sfVertical)
             g.DrawString("-10 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (263), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (263), 35), sfVertical)
             g.DrawString("-15 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (197), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (197), 35), sfVertical)
             g.DrawString("-20 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (131), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (131), 35), sfVertical)
             g.DrawString("-25 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (65), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (65), 35), sfVertical)
             'Ligne 'centrale' 
             x1 = (Horizontales(25).x1) * CoefX * A4 : Y1 = ((Ybi - (Horizontales(25).y1) * CoefY) * A4)
             xx1 = (x1 * Math.Cos(-Math.PI / 2) + (Y1 * Math.Sin(-Math.PI / 2))) + 710
@@ -1332,23 +1332,23 @@ Public Class frmEQTdessin
         If TestEQTP = 6 Then
             'Description à gauche dans Graphique N O 6: 
             g.DrawString("+10 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (593), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (593), 35), sfVertical)
             g.DrawString(" +5 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (527), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (527), 35), sfVertical)
             g.DrawString("  0 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (461), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (461), 35), sfVertical)
             g.DrawString(" -5 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (395), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (395), 35), sfVertical)
             g.DrawString("-10 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (329), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (329), 35), sfVertical)
             g.DrawString("-15 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (263), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (263), 35), sfVertical)
             g.DrawString("-20 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (197), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (197), 35), sfVertical)
             g.DrawString("-25 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (131), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (131), 35), sfVertical)
             g.DrawString("-30 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (65), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (65), 35), sfVertical)
             'Ligne 'centrale' 
             x1 = (Horizontales(30).x1) * CoefX * A4 : Y1 = ((Ybi - (Horizontales(30).y1) * CoefY) * A4)
             xx1 = (x1 * Math.Cos(-Math.PI / 2) + (Y1 * Math.Sin(-Math.PI / 2))) + 710
@@ -1388,23 +1388,23 @@ Public Class frmEQTdessin
         If TestEQTP = 7 Then
             'Description à gauche dans Graphique N O 7: 
             g.DrawString(" +5 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (593), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (593), 35), sfVertical)
             g.DrawString("  0 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (527), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (527), 35), sfVertical)
             g.DrawString(" -5 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (461), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (461), 35), sfVertical)
             g.DrawString("-10 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (395), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (395), 35), sfVertical)
             g.DrawString("-15 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (329), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (329), 35), sfVertical)
             g.DrawString("-20 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (263), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (263), 35), sfVertical)
             g.DrawString("-25 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (197), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (197), 35), sfVertical)
             g.DrawString("-30 mn.", New Font("arial", 9), _
-                          Brushes.Black, New PointF((10) * CoefX + (131), 35), test)
+                          Brushes.Black, New PointF((10) * CoefX + (131), 35), sfVertical)
             g.DrawString("-35 mn.", New Font("arial", 9), _
-                         Brushes.Black, New PointF((10) * CoefX + (65), 35), test)
+                         Brushes.Black, New PointF((10) * CoefX + (65), 35), sfVertical)
             'Ligne 'centrale' 
             x1 = (Horizontales(35).x1) * CoefX * A4 : Y1 = ((Ybi - (Horizontales(35).y1) * CoefY) * A4)
             xx1 = (x1 * Math.Cos(-Math.PI / 2) + (Y1 * Math.Sin(-Math.PI / 2))) + 710

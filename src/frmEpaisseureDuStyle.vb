@@ -687,10 +687,10 @@ Public Class frmEpaisseureDuStyle
         g.DrawString(Zénith, New Font("Arial", 8), Brushes.DodgerBlue, New PointF(d_xZé, d_yZé))
         g.DrawString(aZénith, New Font("Arial", 8), Brushes.DodgerBlue, New PointF(d_xaZé, d_yaZé))
 
-        Dim sfppp As New StringFormat()
-        sfppp.FormatFlags = StringFormatFlags.DirectionVertical
+        Dim sf As New StringFormat()
+        sf.FormatFlags = StringFormatFlags.DirectionVertical
         g.DrawString(MMéridienne, New Font("Arial", 8), Brushes.DodgerBlue, _
-        d_xMMé, d_yMMé, sfppp)
+        d_xMMé, d_yMMé, sf)
         'point C1
         Dim d_C1, d_A1, d_A2, d_A3, d_A4 As New PointF
 

@@ -10,8 +10,8 @@ Public Class frmEquationDuTemps
     ''' In minutes and set once at load; each Ajouter press adds or subtracts it.
     ''' </summary>
     Private LongitudeCorrection As Single
-    Private Tmp1 As Single
-    Private Tmp2 As Single
+    Private LongitudeMinutes As Single
+    Private LongitudeSecondes As Single
 
     Private Sub frmEquationDuTemps_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
@@ -44,20 +44,20 @@ Public Class frmEquationDuTemps
             If Tx2 <> "59" Then Tx2 = CStr(Int((Angle - Val(Tx1) * 15) * 4) + 1)
         End If
 
-        Tmp1 = Val(Tx2)
+        LongitudeMinutes = Val(Tx2)
         ' Seconds become a fraction of a minute: s × 1.6666 / 100 is close to s / 60, so 30 s
         ' gives 0.49998. This uses the unrounded seconds in Tx3, not the rounded Tx4.
-        Tmp2 = CSng(CSng(Val(Tx3)) * 1.6666) / 100
+        LongitudeSecondes = CSng(CSng(Val(Tx3)) * 1.6666) / 100
 
         If Longitude < 0.0 Then
             txtCorLat.Text = "- " & Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
             ' LongitudeCorrection is in minutes and holds only the minutes and the seconds
             ' fraction; the hours in Tx1 are not added. Its sign follows Longitude, not Angle.
-            LongitudeCorrection = -(Tmp1 + Tmp2)
+            LongitudeCorrection = -(LongitudeMinutes + LongitudeSecondes)
         End If
         If Longitude >= 0.0 Then
             txtCorLat.Text = "+ " & Tx1 & "h " & Tx2 & "m " & Tx4 & "s"
-            LongitudeCorrection = Tmp1 + Tmp2
+            LongitudeCorrection = LongitudeMinutes + LongitudeSecondes
         End If
 
         ' Keeps a copy of the displayed correction text in shared state.

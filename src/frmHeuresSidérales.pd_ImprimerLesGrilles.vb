@@ -91,7 +91,7 @@ Partial Public Class frmHeuresSidérales
         Dim sText As String = vbNullString
 
         Dim FontNormal8 As Font = New Font("Arial", 8)
-        Dim FontGras10 As Font = New Font("Arial", 8, FontStyle.Bold)
+        Dim FontGras8 As Font = New Font("Arial", 8, FontStyle.Bold)
         ' This height sets all the line spacing, so a different font size moves the whole layout.
         Dim lCharHeight As Single = FontNormal8.GetHeight(gdi)
         Dim FontTitre As Font = New Font("Arial", 11)
@@ -102,7 +102,7 @@ Partial Public Class frmHeuresSidérales
 
         Dim cpt, i As Integer
         Dim lLinesPerPage As Single = 0
-        Dim Texte4 As Single
+        Dim Ypos As Single
         Dim Texte1, Texte2, Texte3, Texte5 As String
 
         ' For example, a margin height of 900 with a line height of 12.5 gives 72 lines, which
@@ -132,7 +132,7 @@ Partial Public Class frmHeuresSidérales
         '---
         Texte1 = frmParamCadran.txtLieuDit.Text
         sText = Texte1
-        gdi.DrawString(sText, FontGras10, cBrush, lMargeGauche, lMargeHaute + 2 * lCharHeight, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, lMargeGauche, lMargeHaute + 2 * lCharHeight, New StringFormat())
         '---
         Texte1 = lblLatitude.Text
         Texte2 = lblLongitude.Text
@@ -184,85 +184,85 @@ Partial Public Class frmHeuresSidérales
         If FlagHemiNord Then Texte1 = "Hiver et Printemps."
         If FlagHemiSud Then Texte1 = "Eté et Automne."
         sText = Texte1
-        gdi.DrawString(sText, FontGras10, bBrush, (lMargeGauche + 60), lMargeHaute + 17 * lCharHeight, New StringFormat())
-        Texte4 = lMargeHaute + 18 * lCharHeight
+        gdi.DrawString(sText, FontGras8, bBrush, (lMargeGauche + 60), lMargeHaute + 17 * lCharHeight, New StringFormat())
+        Ypos = lMargeHaute + 18 * lCharHeight
         '---
         Texte1 = "Heure"
         sText = Texte1
         ' The column offsets here (+60, +120, +205, +303, +383, +457) must stay aligned with the
         ' frame-value row, the axis row and the body rows below, in both tables.
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 60), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 60), Ypos, New StringFormat())
         '---
         Texte1 = "Côté gauche"
         sText = Texte1
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 120), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 120), Ypos, New StringFormat())
         '---
         Texte1 = "Côté supérieur"
         sText = Texte1
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 205), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 205), Ypos, New StringFormat())
         '---
         Texte1 = "Méridienne"
         sText = Texte1
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 303), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 303), Ypos, New StringFormat())
         '---
         Texte1 = "Côté droit"
         sText = Texte1
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 383), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 383), Ypos, New StringFormat())
         '---
         Texte1 = "Côté inférieur"
         sText = Texte1
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 457), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 457), Ypos, New StringFormat())
         '---
-        Texte4 = lMargeHaute + 19 * lCharHeight
+        Ypos = lMargeHaute + 19 * lCharHeight
         '---
         Texte2 = "x= 0.0000"
         sText = Texte2
-        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 130), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 130), Ypos, New StringFormat())
         '---
         Texte2 = "y= " & Format(BBy, "#0.0000")
         sText = Texte2
-        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 217), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 217), Ypos, New StringFormat())
         '---
         Texte2 = "x= " & Format(CEx, "#0.0000")
         ' In print, the meridian column shows CEx as the frame's x of the meridian.
         sText = Texte2
-        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 308), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 308), Ypos, New StringFormat())
         '---
         Texte2 = "x= " & Format(CCx, "#0.0000")
         sText = Texte2
-        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 384), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 384), Ypos, New StringFormat())
         '---
         Texte2 = "y= " & Format(DDy, "#0.0000")
         sText = Texte2
-        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 466), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 466), Ypos, New StringFormat())
         '---
-        Texte4 = lMargeHaute + 20 * lCharHeight
+        Ypos = lMargeHaute + 20 * lCharHeight
         '---
         Texte3 = "*"
         sText = Texte3
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 72), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 72), Ypos, New StringFormat())
         '---
         Texte3 = "Y"
         sText = Texte3
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 150), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 150), Ypos, New StringFormat())
         '---
         Texte3 = "X"
         sText = Texte3
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 237), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 237), Ypos, New StringFormat())
         '---
         Texte3 = "Y"
         sText = Texte3
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 327), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 327), Ypos, New StringFormat())
         '---
         Texte3 = "Y"
         sText = Texte3
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 404), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 404), Ypos, New StringFormat())
         '---
         Texte3 = "X"
         sText = Texte3
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 486), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 486), Ypos, New StringFormat())
         '---Corps du tableau
-        Texte4 += 1 * lCharHeight
+        Ypos += 1 * lCharHeight
         ' The first printed table covers DS(12) up to upDS-1. The second one, further down, covers
         ' DS(0) to DS(11).
         For i = 12 To upDS - 1
@@ -285,24 +285,24 @@ Partial Public Class frmHeuresSidérales
             If cpt < lLinesPerPage - 16 Then
                 Texte5 = DS(i).Heure & " h."
                 sText = Texte5
-                gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 67), Texte4, New StringFormat())
+                gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 67), Ypos, New StringFormat())
                 '---
                 sText = GS
-                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 130), Texte4, New StringFormat())
+                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 130), Ypos, New StringFormat())
                 '---
                 sText = GI
-                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 217), Texte4, New StringFormat())
+                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 217), Ypos, New StringFormat())
                 '---
                 sText = Mer
-                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 307), Texte4, New StringFormat())
+                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 307), Ypos, New StringFormat())
                 '---
                 sText = ID
-                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 384), Texte4, New StringFormat())
+                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 384), Ypos, New StringFormat())
                 '---
                 sText = CI
-                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 466), Texte4, New StringFormat())
+                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 466), Ypos, New StringFormat())
                 '---
-                Texte4 += 1 * lCharHeight
+                Ypos += 1 * lCharHeight
                 cpt += 1
             Else
                 LigneTab = i
@@ -314,82 +314,82 @@ Partial Public Class frmHeuresSidérales
         If FlagHemiNord Then Texte1 = "Eté et Automne."
         If FlagHemiSud Then Texte1 = "Hiver et printemps."
         sText = Texte1
-        gdi.DrawString(sText, FontGras10, bBrush, (lMargeGauche + 60), lMargeHaute + 37 * lCharHeight, New StringFormat())
-        Texte4 = lMargeHaute + 38 * lCharHeight
+        gdi.DrawString(sText, FontGras8, bBrush, (lMargeGauche + 60), lMargeHaute + 37 * lCharHeight, New StringFormat())
+        Ypos = lMargeHaute + 38 * lCharHeight
         '---
         Texte1 = "Heure"
         sText = Texte1
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 60), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 60), Ypos, New StringFormat())
         '---
         Texte1 = "Côté gauche"
         sText = Texte1
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 120), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 120), Ypos, New StringFormat())
         '---
         Texte1 = "Côté supérieur"
         sText = Texte1
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 205), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 205), Ypos, New StringFormat())
         '---
         Texte1 = "Méridienne"
         sText = Texte1
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 303), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 303), Ypos, New StringFormat())
         '---
         Texte1 = "Côté droit"
         sText = Texte1
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 383), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 383), Ypos, New StringFormat())
         '---
         Texte1 = "Côté inférieur"
         sText = Texte1
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 457), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 457), Ypos, New StringFormat())
         '---
-        Texte4 = lMargeHaute + 39 * lCharHeight
+        Ypos = lMargeHaute + 39 * lCharHeight
         '---
         Texte2 = "x= 0.0000"
         sText = Texte2
-        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 130), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 130), Ypos, New StringFormat())
         '---
         Texte2 = "y= " & Format(BBy, "#0.0000")
         sText = Texte2
-        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 217), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 217), Ypos, New StringFormat())
         '---
         Texte2 = "x= " & Format(CEx, "#0.0000")
         sText = Texte2
-        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 308), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 308), Ypos, New StringFormat())
         '---
         Texte2 = "x= " & Format(CCx, "#0.0000")
         sText = Texte2
-        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 384), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 384), Ypos, New StringFormat())
         '---
         Texte2 = "y= " & Format(DDy, "#0.0000")
         sText = Texte2
-        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 466), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontNormal8, rBrush, (lMargeGauche + 466), Ypos, New StringFormat())
         '---
-        Texte4 = lMargeHaute + 40 * lCharHeight
+        Ypos = lMargeHaute + 40 * lCharHeight
         '---
         Texte3 = "*"
         sText = Texte3
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 72), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 72), Ypos, New StringFormat())
         '---
         Texte3 = "Y"
         sText = Texte3
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 150), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 150), Ypos, New StringFormat())
         '---
         Texte3 = "X"
         sText = Texte3
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 237), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 237), Ypos, New StringFormat())
         '---
         Texte3 = "Y"
         sText = Texte3
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 327), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 327), Ypos, New StringFormat())
         '---
         Texte3 = "Y"
         sText = Texte3
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 404), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 404), Ypos, New StringFormat())
         '---
         Texte3 = "X"
         sText = Texte3
-        gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 486), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 486), Ypos, New StringFormat())
         '---Corps du tableau
-        Texte4 += 1 * lCharHeight
+        Ypos += 1 * lCharHeight
         For i = 0 To 11
             GS = "      ---"
             GI = "      ---"
@@ -406,24 +406,24 @@ Partial Public Class frmHeuresSidérales
             If cpt < lLinesPerPage - 16 Then
                 Texte5 = DS(i).Heure & " h."
                 sText = Texte5
-                gdi.DrawString(sText, FontGras10, cBrush, (lMargeGauche + 67), Texte4, New StringFormat())
+                gdi.DrawString(sText, FontGras8, cBrush, (lMargeGauche + 67), Ypos, New StringFormat())
                 '---
                 sText = GS
-                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 130), Texte4, New StringFormat())
+                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 130), Ypos, New StringFormat())
                 '---
                 sText = GI
-                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 217), Texte4, New StringFormat())
+                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 217), Ypos, New StringFormat())
                 '---
                 sText = Mer
-                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 307), Texte4, New StringFormat())
+                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 307), Ypos, New StringFormat())
                 '---
                 sText = ID
-                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 384), Texte4, New StringFormat())
+                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 384), Ypos, New StringFormat())
                 '---
                 sText = CI
-                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 466), Texte4, New StringFormat())
+                gdi.DrawString(sText, FontNormal8, cBrush, (lMargeGauche + 466), Ypos, New StringFormat())
                 '---
-                Texte4 += 1 * lCharHeight
+                Ypos += 1 * lCharHeight
                 cpt += 1
             Else
                 LigneTab = i
@@ -431,33 +431,33 @@ Partial Public Class frmHeuresSidérales
             End If
         Next
         'Remarques---
-        Texte4 = lMargeHaute + 59 * lCharHeight
+        Ypos = lMargeHaute + 59 * lCharHeight
         Texte1 = "Les coordonnées rectangulaires sont calculées sur les bords d'un CADRE à l'intersection des droites sidérales."
         sText = Texte1
-        gdi.DrawString(sText, FontNormal8, bBrush, (lMargeGauche), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontNormal8, bBrush, (lMargeGauche), Ypos, New StringFormat())
         '---
         Texte2 = "Définition du CADRE: Le côté gauche, le côté inférieur et le côté droit sont parallèles à 2cm. au bord de la TABLE."
-        Texte4 += 1 * lCharHeight
+        Ypos += 1 * lCharHeight
         sText = Texte2
-        gdi.DrawString(sText, FontNormal8, bBrush, (lMargeGauche), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontNormal8, bBrush, (lMargeGauche), Ypos, New StringFormat())
         '---
         Texte3 = "                     Le côté supérieur est la projection de l'horizon et passe par le pied du STYLE DROIT."
-        Texte4 += 1 * lCharHeight
+        Ypos += 1 * lCharHeight
         sText = Texte3
-        gdi.DrawString(sText, FontNormal8, bBrush, (lMargeGauche + 44), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontNormal8, bBrush, (lMargeGauche + 44), Ypos, New StringFormat())
         '---
         Texte5 = "                     X=0, Y=0 sont les coordonnées de l'angle inférieur gauche du CADRE."
-        Texte4 += 1 * lCharHeight
+        Ypos += 1 * lCharHeight
         sText = Texte5
-        gdi.DrawString(sText, FontNormal8, bBrush, (lMargeGauche + 44), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontNormal8, bBrush, (lMargeGauche + 44), Ypos, New StringFormat())
         '---
         Dim Texte6 As String
         ' Read together with the 2 cm margin stated above, an offset of 0.02 for the table corner
         ' means the coordinates are in metres.
         Texte6 = "                     X= -0.02, Y= -0.02 sont les coordonnées de l'angle inférieur gauche de la TABLE."
-        Texte4 += 1 * lCharHeight
+        Ypos += 1 * lCharHeight
         sText = Texte6
-        gdi.DrawString(sText, FontNormal8, bBrush, (lMargeGauche + 44), Texte4, New StringFormat())
+        gdi.DrawString(sText, FontNormal8, bBrush, (lMargeGauche + 44), Ypos, New StringFormat())
         '---
         ev.HasMorePages = False         ' False tels QU'Excel <> Word <> Access, on modifie à True si cest pas fini!
         NbPages = 0
