@@ -594,7 +594,7 @@ Public Class frmEpaisseurDuStyle
         Dim nFormat As New StringFormat
         nFormat.FormatFlags = StringFormatFlags.DirectionVertical
         'avec StringFormat à cette hauteur on écrit à la verticale
-        gr.DrawString(Cadre2, New Font("Arial", 8), Brushes.Lime, CType(i_Cad2X + DécalX, Single), (i_Cad2Y * Coef) + DécalY, nFormat)
+        gr.DrawString(Cadre2, New Font("Arial", 8), Brushes.Lime, i_Cad2X + DécalX, (i_Cad2Y * Coef) + DécalY, nFormat)
 
         'imprime un texte des ajustements à faire:
         s = "Zoom sur l'angle inférieur gauche du cadre."

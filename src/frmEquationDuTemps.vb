@@ -424,7 +424,7 @@ Public Class frmEquationDuTemps
 
         For i = 0 To 30          'Le plus petit mois de l'année (Février) compte 29 jours au maximum car Février bissextile en début d'année.
 
-            yPos += CSng(1 * lineheight)
+            yPos += 1 * lineheight
             line = CoEqTp(i).mJCor
             pagePrint.DrawString(line, printFont, myBrush, leftMargin - 5, yPos, New StringFormat)
             line = CoEqTp(i + 31).mJCor
@@ -458,7 +458,7 @@ Public Class frmEquationDuTemps
 
         For i = 0 To 30          'Le plus petit mois de l'année (Février) compte 29 jours au maximum car Février bissextile en début d'année.
 
-            yPos += CSng(1 * lineheight)
+            yPos += 1 * lineheight
             line = CoEqTp(i + 186).mJCor
             pagePrint.DrawString(line, printFont, myBrush, leftMargin - 5, yPos, New StringFormat)
             line = CoEqTp(i + 217).mJCor
@@ -537,7 +537,7 @@ Public Class frmEquationDuTemps
 
         For i = 0 To 30          'Le plus petit mois de l'année (Février) compte 29 jours au maximum car Février bissextile en début d'année.
 
-            yPos += CSng(1 * lineheight)
+            yPos += 1 * lineheight
             line = CoEqTp(i).mJCorLong
             pagePrint.DrawString(line, printFont, myBrush, leftMargin - 5, yPos, New StringFormat)
             line = CoEqTp(i + 31).mJCorLong
@@ -570,7 +570,7 @@ Public Class frmEquationDuTemps
 
         For i = 0 To 30          'Le plus petit mois de l'année (Février) compte 29 jours au maximum car Février bissextile en début d'année.
 
-            yPos += CSng(1 * lineheight)
+            yPos += 1 * lineheight
             line = CoEqTp(i + 186).mJCorLong
             pagePrint.DrawString(line, printFont, myBrush, leftMargin - 5, yPos, New StringFormat)
             line = CoEqTp(i + 217).mJCorLong

@@ -91,7 +91,7 @@ Partial Public Class frmHeuresSidérales
             ' Hour J is stored at slot K = J - 6, wrapped into 0..23. J = 0 goes to slot 18, J
             ' = 6 to slot 0 and J = 23 to slot 17. Slot 24 is allocated by ReDim but never
             ' written.
-            K = CInt(i - 7)
+            K = i - 7
             If K < 0 Then K = 24 + K
             ' Labels run backwards here: J = 0 gives "24" and J = 23 gives "1".
             L = 24 - J
@@ -371,7 +371,7 @@ Partial Public Class frmHeuresSidérales
                 E0 = C0 - A0 : F0 = D0 - B0
             End If
             I0 = F0 / E0 : J0 = E0 / F0
-            K = CInt(i - 7)
+            K = i - 7
             If K < 0 Then K = 24 + K
             ' Unlike the other two routines, the label is J itself, from "0" to "23".
             Heure = CStr(J)
@@ -503,7 +503,7 @@ Partial Public Class frmHeuresSidérales
                 E0 = C0 - A0 : F0 = D0 - B0
             End If
             I0 = F0 / E0 : J0 = E0 / F0
-            K = CInt(i - 7)
+            K = i - 7
             If K < 0 Then K = 24 + K
             L = 24 - J
             Heure = CStr(L)

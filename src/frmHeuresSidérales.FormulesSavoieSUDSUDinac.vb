@@ -332,12 +332,12 @@ Partial Public Class frmHeuresSidérales
         ReDim TGtabInacSid(upTGtab)
         For i = 0 To upTA
             ' CSng narrows each Double to Single precision.
-            TAtabInacSid(i).X = CSng(TA(i).X)
-            TAtabInacSid(i).Y = CSng(TA(i).Y)
+            TAtabInacSid(i).X = TA(i).X
+            TAtabInacSid(i).Y = TA(i).Y
         Next
         For i = 0 To upTG
-            TGtabInacSid(i).X = CSng(TG(i).X)
-            TGtabInacSid(i).Y = CSng(TG(i).Y)
+            TGtabInacSid(i).X = TG(i).X
+            TGtabInacSid(i).Y = TG(i).Y
         Next
         xDécembre = TAtabInacSid(0).X
         yDécembre = TAtabInacSid(0).Y
