@@ -102,20 +102,14 @@ Partial Public Class frmHeuresSidérales
             cmdCalculerInac.Enabled = False : cmdCalculerInac.Visible = False
             '
             Dim a As Double
-            Dim b As String
-            Dim t1 As String
-            Dim t2 As String
             a = St
-            t1 = Format(a, "#0.0000")
             ' The value is appended to the caption already in the label.
-            lblStyle.Text = lblStyle.Text & t1
+            lblStyle.Text = lblStyle.Text & Format(a, "#0.0000")
             a = Sst
-            t2 = Format(a, "#0.0000")
-            lblSousStylaire.Text = lblSousStylaire.Text & t2
+            lblSousStylaire.Text = lblSousStylaire.Text & Format(a, "#0.0000")
 
             a = Sd
-            b = Format(a, "#0.0000")
-            lblStyleDroit.Text = lblStyleDroit.Text & b
+            lblStyleDroit.Text = lblStyleDroit.Text & Format(a, "#0.0000")
             ' The half-years swap between hemispheres, since the northern winter and spring fall
             ' in the southern summer and autumn.
             If FlagHemiNord = True Then
@@ -142,11 +136,7 @@ Partial Public Class frmHeuresSidérales
             cmdCalculerInac.Enabled = True : cmdCalculerInac.Visible = True
             lblStyle.Text = lblStyle.Text & "/"
             lblSousStylaire.Text = lblSousStylaire.Text & "/"
-            Dim b As Double
-            Dim t2 As String
-            b = StyleDroitinac
-            t2 = Format(b, "#0.0000")
-            lblStyleDroit.Text = lblStyleDroit.Text & t2
+            lblStyleDroit.Text = lblStyleDroit.Text & Format(StyleDroitinac, "#0.0000")
 
             If FlagHemiNord = True Then
                 lblSemestre1.Text = "Hiver et printemps." : lblSemestre2.Text = "Eté et automne."

@@ -28,9 +28,8 @@ Public Class frmProcédure
         Me.Left = Me.Right
     End Sub
     Private Sub cmdImprimeProcédure_Click(sender As Object, e As EventArgs) Handles cmdImprimeProcédure.Click
-        Dim curUnit As System.Drawing.Printing.PrinterUnit = System.Drawing.Printing.PrinterUnit.TenthsOfAMillimeter
         Dim x As Integer = System.Drawing.Printing.PrinterUnitConvert.Convert(100, _
-            curUnit, System.Drawing.Printing.PrinterUnit.Display)
+            System.Drawing.Printing.PrinterUnit.TenthsOfAMillimeter, System.Drawing.Printing.PrinterUnit.Display)
         Me.pdlImprim.UseEXDialog = True
         If Me.pdlImprim.ShowDialog() <> DialogResult.OK Then Exit Sub
         Dim pd As New System.Drawing.Printing.PrintDocument()
