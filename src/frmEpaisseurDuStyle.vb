@@ -69,7 +69,7 @@ Public Class frmEpaisseurDuStyle
     Private Sub miseEnPlaceOrigine()
         ' Degrees to radians. Every range test below assumes StyleGis lies between 0 and 2π. A
         ' value outside it matches neither summer range.
-        StyleGis = RécupPosStyle * (JP_Pi / 180)
+        StyleGis = RécupPosStyle * JP_DDR
         'Coordonnées X et Y de l'angle(1) et axes et cadre (1):
         a1x = 242 'vaut (pictureBox width)/2
         a1y = 363 'vaut (pictureBox height)- 45 (pour le cadre (343+20))
@@ -140,23 +140,23 @@ Public Class frmEpaisseurDuStyle
                         'en été
                         If flagSud Then
                             'style entre -180 et -90 donc entre 180 et 360 soit entre PI et 2*PI
-                            If StyleGis > (JP_Pi) And StyleGis <= (JP_Pi * 2) Then
+                            If StyleGis > (JP_Pi) And StyleGis <= jp_360 Then
                                 'calculs du angle(2) donc alpha
-                                Alpha = StyleGis + JP_Pi / 2
+                                Alpha = StyleGis + JP_90
                                 'coordonnées relatives du 2me angle:
-                                deltaX = Ep * Math.Sin(((JP_Pi * 2) - Alpha))
+                                deltaX = Ep * Math.Sin((jp_360 - Alpha))
                                 ' Worked example, StyleGis = 270° (3π/2): Alpha = 2π, so the angle
                                 ' used is 0. deltaX = 0 and deltaY = Ep. The screen corner moves
                                 ' 80 px straight up to (242, 283).
-                                deltaY = Ep * Math.Cos(((JP_Pi * 2) - Alpha))
+                                deltaY = Ep * Math.Cos((jp_360 - Alpha))
                                 ' The displayed sign is the fixed prefix followed by the formatted
                                 ' value.
                                 txtX.Text = "- " + Format(deltaX, "#0.0000")
                                 txtY.Text = "+ " + Format(deltaY, "#0.0000")
                                 ' The offset is always drawn 80 px long in the direction of the
                                 ' real one, whatever Ep is.
-                                a2x = 242 - (80 * Math.Sin(((JP_Pi * 2) - Alpha)))
-                                a2y = 363 - (80 * Math.Cos(((JP_Pi * 2) - Alpha)))
+                                a2x = 242 - (80 * Math.Sin((jp_360 - Alpha)))
+                                a2y = 363 - (80 * Math.Cos((jp_360 - Alpha)))
                                 a2HDx = 484
                                 a2HDy = a2y
                                 a2VSx = a2x
@@ -177,7 +177,7 @@ Public Class frmEpaisseurDuStyle
                             'STYLE = OU > 0 ET >= MAIS < STRICT 180
                             If StyleGis >= 0 And StyleGis < (JP_Pi) Then
                                 'calculs du angle(2) donc alpha
-                                Alpha = StyleGis - JP_Pi / 2
+                                Alpha = StyleGis - JP_90
                                 'coordonnées relatives du 2me angle:
                                 deltaX = Ep * Math.Sin(Alpha)
                                 ' Worked example, StyleGis = 135° (3π/4), Ep = 0.0100: Alpha =
@@ -208,17 +208,17 @@ Public Class frmEpaisseurDuStyle
                         'en hiver
                         If flagMatin Then
                             'CALCUL POUR MATIN
-                            Alpha = StyleGis + (3 * JP_Pi) / 2
+                            Alpha = StyleGis + jp_270
                             'coordonnées relatives du 2me angle:
-                            deltaX = Ep * Math.Sin(((JP_Pi * 2) - Alpha))
+                            deltaX = Ep * Math.Sin((jp_360 - Alpha))
                             ' In the northern hemisphere the flagSud, flagMatin and flagSoir
                             ' blocks are tested one after another. When more than one flag is set,
                             ' the last matching block decides every value.
-                            deltaY = Ep * Math.Cos(((JP_Pi * 2) - Alpha))
+                            deltaY = Ep * Math.Cos((jp_360 - Alpha))
                             txtX.Text = "- " + Format(deltaX, "#0.0000")
                             txtY.Text = "+ " + Format(deltaY, "#0.0000")
-                            a2x = 242 - (80 * Math.Sin(((JP_Pi * 2) - Alpha)))
-                            a2y = 363 - (80 * Math.Cos(((JP_Pi * 2) - Alpha)))
+                            a2x = 242 - (80 * Math.Sin((jp_360 - Alpha)))
+                            a2y = 363 - (80 * Math.Cos((jp_360 - Alpha)))
                             a2HDx = 484
                             a2HDy = a2y
                             a2VSx = a2x
@@ -236,7 +236,7 @@ Public Class frmEpaisseurDuStyle
                         End If
                         If flagSoir Then
                             'CALCUL POUR SOIR
-                            Alpha = StyleGis - (3 * JP_Pi) / 2
+                            Alpha = StyleGis - jp_270
                             'coordonnées relatives du 2me angle:
                             deltaX = Ep * Math.Sin(Alpha)
                             ' The evening case uses Alpha = StyleGis - 3π/2 with the same formulas
@@ -270,19 +270,19 @@ Public Class frmEpaisseurDuStyle
 
                         'en été
                         'style entre -180 et -90 donc entre 180 et 360 soit entre PI et 2*PI
-                        If StyleGis > (JP_Pi) And StyleGis <= (JP_Pi * 2) Then
+                        If StyleGis > (JP_Pi) And StyleGis <= jp_360 Then
                             'calculs du angle(2) donc alpha
-                            Alpha = StyleGis + JP_Pi / 2
+                            Alpha = StyleGis + JP_90
                             'coordonnées relatives du 2me angle:
-                            deltaX = Ep * Math.Sin(((JP_Pi * 2) - Alpha))
+                            deltaX = Ep * Math.Sin((jp_360 - Alpha))
                             ' In the southern hemisphere the summer ranges are tested without any
                             ' flag. One of them sets the values whenever StyleGis is in range, and
                             ' a set flagMatin or flagSoir then overwrites them.
-                            deltaY = Ep * Math.Cos(((JP_Pi * 2) - Alpha))
+                            deltaY = Ep * Math.Cos((jp_360 - Alpha))
                             txtX.Text = "- " + Format(deltaX, "#0.0000")
                             txtY.Text = "+ " + Format(deltaY, "#0.0000")
-                            a2x = 242 - (80 * Math.Sin(((JP_Pi * 2) - Alpha)))
-                            a2y = 363 - (80 * Math.Cos(((JP_Pi * 2) - Alpha)))
+                            a2x = 242 - (80 * Math.Sin((jp_360 - Alpha)))
+                            a2y = 363 - (80 * Math.Cos((jp_360 - Alpha)))
                             a2HDx = 484
                             a2HDy = a2y
                             a2VSx = a2x
@@ -300,7 +300,7 @@ Public Class frmEpaisseurDuStyle
                         'STYLE = OU > 0 ET >= MAIS < STRICT 180
                         If StyleGis >= 0 And StyleGis < (JP_Pi) Then
                             'calculs du angle(2) donc alpha
-                            Alpha = StyleGis - JP_Pi / 2
+                            Alpha = StyleGis - JP_90
                             'coordonnées relatives du 2me angle:
                             deltaX = Ep * Math.Sin(Alpha)
                             deltaY = Ep * Math.Cos(Alpha)
@@ -328,7 +328,7 @@ Public Class frmEpaisseurDuStyle
                         If flagMatin Then
                             ' Morning and evening swap formulas between hemispheres. Southern
                             ' morning uses the northern evening formula.
-                            Alpha = StyleGis - (3 * JP_Pi) / 2
+                            Alpha = StyleGis - jp_270
                             'coordonnées relatives du 2me angle:
                             deltaX = Ep * Math.Sin(Alpha)
                             deltaY = Ep * Math.Cos(Alpha)
@@ -353,14 +353,14 @@ Public Class frmEpaisseurDuStyle
                         'CALCUL POUR SOIR
                         If flagSoir Then
                             ' Southern evening uses the northern morning formula.
-                            Alpha = StyleGis + (3 * JP_Pi) / 2
+                            Alpha = StyleGis + jp_270
                             'coordonnées relatives du 2me angle:
-                            deltaX = Ep * Math.Sin(((JP_Pi * 2) - Alpha))
-                            deltaY = Ep * Math.Cos(((JP_Pi * 2) - Alpha))
+                            deltaX = Ep * Math.Sin((jp_360 - Alpha))
+                            deltaY = Ep * Math.Cos((jp_360 - Alpha))
                             txtX.Text = "- " + Format(deltaX, "#0.0000")
                             txtY.Text = "+ " + Format(deltaY, "#0.0000")
-                            a2x = 242 - (80 * Math.Sin(((JP_Pi * 2) - Alpha)))
-                            a2y = 363 - (80 * Math.Cos(((JP_Pi * 2) - Alpha)))
+                            a2x = 242 - (80 * Math.Sin((jp_360 - Alpha)))
+                            a2y = 363 - (80 * Math.Cos((jp_360 - Alpha)))
                             a2HDx = 484
                             a2HDy = a2y
                             a2VSx = a2x

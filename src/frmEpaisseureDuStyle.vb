@@ -64,7 +64,7 @@ Public Class frmEpaisseureDuStyle
     Private Sub MiseEnPlaceOrigine()
         ' RécupPosStyle is multiplied by Pi/180, so it is read as degrees; every later comparison
         ' is in radians.
-        StyleGis = RécupPosStyle * (Pi / 180)
+        StyleGis = RécupPosStyle * JP_DDR
         'dessin initial.
         'm1m2
         M1x = 242
@@ -135,9 +135,9 @@ Public Class frmEpaisseureDuStyle
         'limstyle1
         If StyleGis > GisA And StyleGis <= GisB Then
             LimStyle1x = 0
-            If StyleGis > (270 * Pi / 180) Then LimStyle1y = C1y - CSng(242 * Math.Tan(StyleGis - (270 * Pi / 180)))
-            If StyleGis = (270 * Pi / 180) Then LimStyle1y = C1y
-            If StyleGis < (270 * Pi / 180) Then LimStyle1y = C1y + CSng(242 * Math.Tan((270 * Pi / 180) - StyleGis))
+            If StyleGis > jp_270 Then LimStyle1y = C1y - CSng(242 * Math.Tan(StyleGis - jp_270))
+            If StyleGis = jp_270 Then LimStyle1y = C1y
+            If StyleGis < jp_270 Then LimStyle1y = C1y + CSng(242 * Math.Tan(jp_270 - StyleGis))
         End If
 
         ' Top border, right of C1; the offset from C1 is C1y·tan(StyleGis). With C1 at (242, 121)
@@ -156,26 +156,26 @@ Public Class frmEpaisseureDuStyle
         ' Top border, left of C1. This test and the one at 405 split the top edge around bearing
         ' 0.
         If StyleGis > GisB And StyleGis < 360 Then
-            LimStyle1x = C1x - CSng(C1y * Math.Tan((360 * Pi / 180) - StyleGis))
+            LimStyle1x = C1x - CSng(C1y * Math.Tan(jp_360 - StyleGis))
         End If
 
         ' Right border (x = 484); the distance from C1 to it is again 242.
         If StyleGis > GisC And StyleGis <= GisD Then
             LimStyle1x = 484
-            If StyleGis < (90 * Pi / 180) Then LimStyle1y = C1y - CSng(242 * Math.Tan((90 * Pi / 180) - StyleGis))
-            If StyleGis = (90 * Pi / 180) Then LimStyle1y = C1y
-            If StyleGis > (90 * Pi / 180) Then LimStyle1y = C1y + CSng(242 * Math.Tan(StyleGis - (90 * Pi / 180)))
+            If StyleGis < JP_90 Then LimStyle1y = C1y - CSng(242 * Math.Tan(JP_90 - StyleGis))
+            If StyleGis = JP_90 Then LimStyle1y = C1y
+            If StyleGis > JP_90 Then LimStyle1y = C1y + CSng(242 * Math.Tan(StyleGis - JP_90))
         End If
 
 
         ' Bottom border (y = 484); 484 − C1y is C1's distance to it.
         If StyleGis > GisD And StyleGis <= GisA Then
             LimStyle1y = 484
-            If StyleGis < (180 * Pi / 180) Then LimStyle1x = C1x + CSng((484 - C1y) * Math.Tan((180 * Pi / 180) - StyleGis))
+            If StyleGis < JP_Pi Then LimStyle1x = C1x + CSng((484 - C1y) * Math.Tan(JP_Pi - StyleGis))
             ' Méridional sends the line straight down, but the next line overwrites x when
             ' StyleGis is above 180°, so the order of these three lines matters.
             If flagMéridional = True Then LimStyle1x = 242
-            If StyleGis > (180 * Pi / 180) Then LimStyle1x = C1x - CSng((484 - C1y) * Math.Tan(StyleGis - (180 * Pi / 180)))
+            If StyleGis > JP_Pi Then LimStyle1x = C1x - CSng((484 - C1y) * Math.Tan(StyleGis - JP_Pi))
         End If
 
     End Sub
@@ -217,18 +217,18 @@ Public Class frmEpaisseureDuStyle
 
         'C2
         If StyleGis > GisA And StyleGis <= GisB Then
-            If StyleGis > (270 * Pi / 180) Then
-                Angle = StyleGis + (90 * Pi / 180)
-                C2x = CSng(C1x - 70 * Math.Cos(Angle - (270 * Pi / 180)))
-                C2y = CSng(C1y - 70 * Math.Sin(Angle - (270 * Pi / 180)))
+            If StyleGis > jp_270 Then
+                Angle = StyleGis + JP_90
+                C2x = CSng(C1x - 70 * Math.Cos(Angle - jp_270))
+                C2y = CSng(C1y - 70 * Math.Sin(Angle - jp_270))
                 'LimStyle2(point de tangence entre la gaine droite du style et la projection du cône)
                 LimStyle2x = 0
-                LimStyle2y = C2y + CSng(C2x * Math.Tan((270 * Pi / 180) - StyleGis))
+                LimStyle2y = C2y + CSng(C2x * Math.Tan(jp_270 - StyleGis))
                 ' The left-border point would lie above the picture, so the end point moves to the
                 ' top border instead.
                 If LimStyle2y < 0 Then
                     LimStyle2y = 0
-                    LimStyle2x = C2x - CSng(C2y * Math.Tan((360 * Pi / 180) - StyleGis))
+                    LimStyle2x = C2x - CSng(C2y * Math.Tan(jp_360 - StyleGis))
                 End If
                 'calculs.
                 Ex = e2 * Math.Sin(Angle)
@@ -237,7 +237,7 @@ Public Class frmEpaisseureDuStyle
                 txtY.Text = "+ " & Format(Ey, "#0.0000")
             End If
 
-            If StyleGis = (270 * Pi / 180) Then
+            If StyleGis = jp_270 Then
                 'C2
                 C2x = C1x - 70 : C2y = C1y
                 'LimStyle2(point de tangence entre la gaine droite du style et la projection du cône)
@@ -248,21 +248,21 @@ Public Class frmEpaisseureDuStyle
                 Ex = 0
                 ' Angle is not set in this branch and is still 0 from its declaration, so Ey =
                 ' e2·sin(−270°) = e2.
-                Ey = e2 * Math.Sin(Angle - (270 * Pi / 180))
+                Ey = e2 * Math.Sin(Angle - jp_270)
                 txtX.Text = Format(Ex, "#0.0000") & ""
                 txtY.Text = "+ " & Format(Ey, "#0.0000")
             End If
 
-            If StyleGis < (270 * Pi / 180) Then
-                Angle = StyleGis + (90 * Pi / 180)
-                C2x = CSng(C1x - 70 * Math.Cos(Angle - (270 * Pi / 180)))
-                C2y = CSng(C1y - 70 * Math.Sin(Angle - (270 * Pi / 180)))
+            If StyleGis < jp_270 Then
+                Angle = StyleGis + JP_90
+                C2x = CSng(C1x - 70 * Math.Cos(Angle - jp_270))
+                C2y = CSng(C1y - 70 * Math.Sin(Angle - jp_270))
                 'LimStyle2(point de tangence entre la gaine droite du style et la projection du cône)
                 LimStyle2x = 0
-                LimStyle2y = C2y + CSng(C2x * Math.Tan((270 * Pi / 180) - StyleGis))
+                LimStyle2y = C2y + CSng(C2x * Math.Tan(jp_270 - StyleGis))
                 'calculs.
-                Ex = e2 * Math.Cos(Angle - (270 * Pi / 180))
-                Ey = e2 * Math.Sin(Angle - (270 * Pi / 180))
+                Ex = e2 * Math.Cos(Angle - jp_270)
+                Ey = e2 * Math.Sin(Angle - jp_270)
                 txtX.Text = "- " & Format(Ex, "#0.0000")
                 txtY.Text = "+ " & Format(Ey, "#0.0000")
             End If
@@ -271,9 +271,9 @@ Public Class frmEpaisseureDuStyle
         ' Worked example with C1 at (242, 121), StyleGis = 30° and e2 = 0.02. C2 ≈ (181.4, 86.0)
         ' and LimStyle2 ≈ (231.0, 0). Ex ≈ 0.0173 and Ey = 0.0100, shown after "- " and "+ ".
         If StyleGis > 0 And StyleGis <= GisC Then
-            Angle = StyleGis + (270 * Pi / 180)
-            C2x = CSng(C1x - 70 * Math.Cos(Angle - (270 * Pi / 180)))
-            C2y = CSng(C1y - 70 * Math.Sin(Angle - (270 * Pi / 180)))
+            Angle = StyleGis + jp_270
+            C2x = CSng(C1x - 70 * Math.Cos(Angle - jp_270))
+            C2y = CSng(C1y - 70 * Math.Sin(Angle - jp_270))
             'implant(point de tangence entre la gaine droite du style et la projection du cône)
             LimStyle2x = C2x + CSng(C2y * Math.Tan(StyleGis))
             LimStyle2y = 0
@@ -300,27 +300,27 @@ Public Class frmEpaisseureDuStyle
         End If
 
         If StyleGis > GisB And StyleGis < 360 Then
-            Angle = StyleGis - (270 * Pi / 180)
-            C2x = CSng(C1x + 70 * Math.Cos((360 * Pi / 180) - StyleGis))
-            C2y = CSng(C1y - 70 * Math.Sin((360 * Pi / 180) - StyleGis))
+            Angle = StyleGis - jp_270
+            C2x = CSng(C1x + 70 * Math.Cos(jp_360 - StyleGis))
+            C2y = CSng(C1y - 70 * Math.Sin(jp_360 - StyleGis))
             'LimStyle2(point de tangence entre la gaine droite du style et la projection du cône)
-            LimStyle2x = C2x - CSng(C2y * Math.Tan((360 * Pi / 180) - StyleGis))
+            LimStyle2x = C2x - CSng(C2y * Math.Tan(jp_360 - StyleGis))
             LimStyle2y = 0
             'calculs.
-            Ex = e2 * Math.Cos((360 * Pi / 180) - StyleGis)
-            Ey = e2 * Math.Sin((360 * Pi / 180) - StyleGis)
+            Ex = e2 * Math.Cos(jp_360 - StyleGis)
+            Ey = e2 * Math.Sin(jp_360 - StyleGis)
             txtX.Text = "+ " & Format(Ex, "#0.0000")
             txtY.Text = "+ " & Format(Ey, "#0.0000")
         End If
 
         If StyleGis > GisC And StyleGis <= GisD Then 'GisD ne doit pas dépasser 90, dressage vers le haut
-            If StyleGis < (90 * Pi / 180) Then 'inclinaison vers le haut vers la droite donc angle aigu 
-                Angle = StyleGis - (90 * Pi / 180)
-                C2x = CSng(C1x + 70 * Math.Cos(Angle - (90 * Pi / 180)))
-                C2y = CSng(C1y + 70 * Math.Sin(Angle - (90 * Pi / 180)))
+            If StyleGis < JP_90 Then 'inclinaison vers le haut vers la droite donc angle aigu 
+                Angle = StyleGis - JP_90
+                C2x = CSng(C1x + 70 * Math.Cos(Angle - JP_90))
+                C2y = CSng(C1y + 70 * Math.Sin(Angle - JP_90))
                 'implant(point de tangence entre la gaine droite du style et la projection du cône)
                 LimStyle2x = 484
-                LimStyle2y = C2y + CSng((484 - C2x) * Math.Tan(StyleGis - (90 * Pi / 180)))
+                LimStyle2y = C2y + CSng((484 - C2x) * Math.Tan(StyleGis - JP_90))
                 ' Same fallback as on the left border: when the right-border point is above the
                 ' picture, the line ends on the top border.
                 If LimStyle2y < 0 Then
@@ -328,12 +328,12 @@ Public Class frmEpaisseureDuStyle
                     LimStyle2x = C2x + CSng(C2y * Math.Tan(StyleGis))
                 End If
                 'calculs.
-                Ex = Math.Abs(e2 * Math.Cos((90 * Pi / 180) - Angle))
-                Ey = e2 * Math.Sin((90 * Pi / 180) - Angle)
+                Ex = Math.Abs(e2 * Math.Cos(JP_90 - Angle))
+                Ey = e2 * Math.Sin(JP_90 - Angle)
                 txtX.Text = "- " & Format(Ex, "#0.0000")
                 txtY.Text = "+ " & Format(Ey, "#0.0000")
             End If
-            If StyleGis = (90 * Pi / 180) Then
+            If StyleGis = JP_90 Then
                 C2x = C1x + 70 : C2y = C1y
                 'LimStyle2(point de tangence entre la gaine droite du style et la projection du cône)
                 LimStyle2x = 484
@@ -341,38 +341,38 @@ Public Class frmEpaisseureDuStyle
                 'calculs.
                 Ex = 0
                 ' As in the 270° case, Angle is still 0 here, so Ey = e2.
-                Ey = e2 * Math.Sin(Angle - (270 * Pi / 180))
+                Ey = e2 * Math.Sin(Angle - jp_270)
                 txtX.Text = Format(Ex, "#0.0000") & ""
                 txtY.Text = "+ " & Format(Ey, "#0.0000")
             End If
-            If StyleGis > (90 * Pi / 180) Then 'inclinaison vers le haut vers la gauche donc angle aigu 
-                Angle = StyleGis - (90 * Pi / 180)
-                C2x = CSng(C1x + 70 * Math.Cos(Angle - (90 * Pi / 180)))
-                C2y = CSng(C1y + 70 * Math.Sin(Angle - (90 * Pi / 180)))
+            If StyleGis > JP_90 Then 'inclinaison vers le haut vers la gauche donc angle aigu 
+                Angle = StyleGis - JP_90
+                C2x = CSng(C1x + 70 * Math.Cos(Angle - JP_90))
+                C2y = CSng(C1y + 70 * Math.Sin(Angle - JP_90))
                 'LimStyle2(point de tangence entre la gaine droite du style et la projection du cône)
                 LimStyle2x = 484
-                LimStyle2y = C2y + CSng((484 - C2x) * Math.Tan(StyleGis - (90 * Pi / 180)))
+                LimStyle2y = C2y + CSng((484 - C2x) * Math.Tan(StyleGis - JP_90))
                 'calculs.
-                Ex = e2 * Math.Cos((90 * Pi / 180) - Angle)
-                Ey = e2 * Math.Sin((90 * Pi / 180) - Angle)
+                Ex = e2 * Math.Cos(JP_90 - Angle)
+                Ey = e2 * Math.Sin(JP_90 - Angle)
                 txtX.Text = "+ " & Format(Ex, "#0.0000")
                 txtY.Text = "+ " & Format(Ey, "#0.0000")
             End If
         End If
 
         If StyleGis > GisD And StyleGis <= GisA Then 'GisA ne doit pas dépasser 180, le dressage est vers la gauche 
-            If StyleGis < (180 * Pi / 180) Then  'inclinaison vers le haut droite donc angle aigu 
-                Angle = StyleGis - (90 * Pi / 180)
-                C2x = CSng(C1x + 70 * Math.Cos((90 * Pi / 180) - Angle))
-                C2y = CSng(C1y - 70 * Math.Sin((90 * Pi / 180) - Angle))
+            If StyleGis < JP_Pi Then  'inclinaison vers le haut droite donc angle aigu 
+                Angle = StyleGis - JP_90
+                C2x = CSng(C1x + 70 * Math.Cos(JP_90 - Angle))
+                C2y = CSng(C1y - 70 * Math.Sin(JP_90 - Angle))
                 'implant(point de tangence entre la gaine droite du style et la projection du cône)
                 LimStyle2y = 484
-                LimStyle2x = C2x + CSng((484 - C2y) * Math.Tan((180 * Pi / 180) - StyleGis))
+                LimStyle2x = C2x + CSng((484 - C2y) * Math.Tan(JP_Pi - StyleGis))
                 ' When the bottom-border point falls right of the picture, the line ends on the
                 ' right border instead. The test at 628 does the same for the left border.
                 If LimStyle2x > 484 Then
                     LimStyle2x = 484
-                    LimStyle2y = C2y - CSng((484 - C2x) * Math.Tan((90 * Pi / 180) - StyleGis))
+                    LimStyle2y = C2y - CSng((484 - C2x) * Math.Tan(JP_90 - StyleGis))
                 End If
                 'calculs.
                 Ex = e2 * Math.Sin(Angle)
@@ -396,19 +396,19 @@ Public Class frmEpaisseureDuStyle
                 txtY.Text = Format(Ey, "#0.0000") & ""
             End If
 
-            If StyleGis > (180 * Pi / 180) Then  'inclinaison 
-                Angle = StyleGis + (90 * Pi / 180)
-                C2x = CSng(C1x - 70 * Math.Cos(Angle - (270 * Pi / 180)))
-                C2y = CSng(C1y - 70 * Math.Sin(Angle - (270 * Pi / 180)))
+            If StyleGis > JP_Pi Then  'inclinaison 
+                Angle = StyleGis + JP_90
+                C2x = CSng(C1x - 70 * Math.Cos(Angle - jp_270))
+                C2y = CSng(C1y - 70 * Math.Sin(Angle - jp_270))
                 LimStyle2y = 484
-                LimStyle2x = C2x - CSng((484 - C2y) * Math.Tan(StyleGis - (180 * Pi / 180)))
+                LimStyle2x = C2x - CSng((484 - C2y) * Math.Tan(StyleGis - JP_Pi))
                 If LimStyle2x < 0 Then
                     LimStyle2x = 0
-                    LimStyle2y = C2y + CSng(C2x * Math.Tan((270 * Pi / 180) - StyleGis))
+                    LimStyle2y = C2y + CSng(C2x * Math.Tan(jp_270 - StyleGis))
                 End If
                 'calculs.
-                Ex = e2 * Math.Cos(Angle - (270 * Pi / 180))
-                Ey = e2 * Math.Sin(Angle - (270 * Pi / 180))
+                Ex = e2 * Math.Cos(Angle - jp_270)
+                Ey = e2 * Math.Sin(Angle - jp_270)
                 txtX.Text = "- " & Format(Ex, "#0.0000")
                 txtY.Text = "+ " & Format(Ey, "#0.0000")
             End If
@@ -463,19 +463,19 @@ Public Class frmEpaisseureDuStyle
         'calcul du gisement (en radians) d'un vecteur par ses cosinus directeurs.
         If dx >= 0 And dy >= 0 Then
             If dy >= dx Then Gisem = Math.Atan(dx / dy)
-            If dy < dx Then Gisem = (90 * Pi / 180) - Math.Atan(dy / dx)
+            If dy < dx Then Gisem = JP_90 - Math.Atan(dy / dx)
         End If
         If dx >= 0 And dy <= 0 Then
-            If Math.Abs(dy) <= dx Then Gisem = (90 * Pi / 180) - Math.Atan(dy / dx)
-            If Math.Abs(dy) > dx Then Gisem = (180 * Pi / 180) + Math.Atan(dx / dy)
+            If Math.Abs(dy) <= dx Then Gisem = JP_90 - Math.Atan(dy / dx)
+            If Math.Abs(dy) > dx Then Gisem = JP_Pi + Math.Atan(dx / dy)
         End If
         If dx <= 0 And dy <= 0 Then
-            If dy <= dx Then Gisem = (180 * Pi / 180) + Math.Atan(dx / dy)
-            If dy > dx Then Gisem = (270 * Pi / 180) - Math.Atan(dy / dx)
+            If dy <= dx Then Gisem = JP_Pi + Math.Atan(dx / dy)
+            If dy > dx Then Gisem = jp_270 - Math.Atan(dy / dx)
         End If
         If dx <= 0 And dy >= 0 Then
-            If dy <= -dx Then Gisem = (270 * Pi / 180) - Math.Atan(dy / dx)
-            If dy > -dx Then Gisem = (360 * Pi / 180) + Math.Atan(dx / dy)
+            If dy <= -dx Then Gisem = jp_270 - Math.Atan(dy / dx)
+            If dy > -dx Then Gisem = jp_360 + Math.Atan(dx / dy)
         End If
     End Sub
 
@@ -506,14 +506,14 @@ Public Class frmEpaisseureDuStyle
         grf.DrawLine(Apen, A3, A4)
         'affichage Centre1 
         If StyleGis >= Pi Then
-            If StyleGis <= (270 * Pi / 180) Then grf.DrawString(Centre1, f8, Brushes.White, New PointF(C1x + 10, C1y - 6))
-            If StyleGis > (270 * Pi / 180) Then grf.DrawString(Centre1, f8, Brushes.White, New PointF(C1x - 80, C1y - 6))
+            If StyleGis <= jp_270 Then grf.DrawString(Centre1, f8, Brushes.White, New PointF(C1x + 10, C1y - 6))
+            If StyleGis > jp_270 Then grf.DrawString(Centre1, f8, Brushes.White, New PointF(C1x - 80, C1y - 6))
 
         End If
 
         If StyleGis < Pi Then
-            If StyleGis <= (90 * Pi / 180) Then grf.DrawString(Centre1, f8, Brushes.White, New PointF(C1x + 10, C1y - 6))
-            If StyleGis > (90 * Pi / 180) Then grf.DrawString(Centre1, f8, Brushes.White, New PointF(C1x - 80, C1y - 6))
+            If StyleGis <= JP_90 Then grf.DrawString(Centre1, f8, Brushes.White, New PointF(C1x + 10, C1y - 6))
+            If StyleGis > JP_90 Then grf.DrawString(Centre1, f8, Brushes.White, New PointF(C1x - 80, C1y - 6))
         End If
         'tracé de Limite du style (trait) 
         If Sd / Sst < 50 Then
@@ -532,12 +532,12 @@ Public Class frmEpaisseureDuStyle
             grf.DrawLine(Apen, A7, A8)
             'affichage Centre2
             If StyleGis >= Pi Then
-                If StyleGis <= (270 * Pi / 180) Then grf.DrawString(Centre2, f8, Brushes.Lime, New PointF(C2x - 75, C2y - 15))
-                If StyleGis > (270 * Pi / 180) Then grf.DrawString(Centre2, f8, Brushes.Lime, New PointF(C2x + 5, C2y - 15))
+                If StyleGis <= jp_270 Then grf.DrawString(Centre2, f8, Brushes.Lime, New PointF(C2x - 75, C2y - 15))
+                If StyleGis > jp_270 Then grf.DrawString(Centre2, f8, Brushes.Lime, New PointF(C2x + 5, C2y - 15))
             End If
             If StyleGis < Pi Then
-                If StyleGis <= (90 * Pi / 180) Then grf.DrawString(Centre2, f8, Brushes.Lime, New PointF(C2x - 75, C2y - 15))
-                If StyleGis > (90 * Pi / 180) Then grf.DrawString(Centre2, f8, Brushes.Lime, New PointF(C2x + 5, C2y - 15))
+                If StyleGis <= JP_90 Then grf.DrawString(Centre2, f8, Brushes.Lime, New PointF(C2x - 75, C2y - 15))
+                If StyleGis > JP_90 Then grf.DrawString(Centre2, f8, Brushes.Lime, New PointF(C2x + 5, C2y - 15))
 
             End If
             'tracé de C1C2
@@ -702,13 +702,13 @@ Public Class frmEpaisseureDuStyle
         g.DrawLine(Grund, d_A1, d_A2)
         g.DrawLine(Grund, d_A3, d_A4)
         If StyleGis >= Pi Then
-            If StyleGis <= (270 * Pi / 180) Then g.DrawString(Centre1, New Font("Arial", 8), Brushes.Black, New PointF(d_C1x + 8, d_C1y - 5))
-            If StyleGis > (270 * Pi / 180) Then g.DrawString(Centre1, New Font("Arial", 8), Brushes.Black, New PointF(d_C1x - 80, d_C1y - 5))
+            If StyleGis <= jp_270 Then g.DrawString(Centre1, New Font("Arial", 8), Brushes.Black, New PointF(d_C1x + 8, d_C1y - 5))
+            If StyleGis > jp_270 Then g.DrawString(Centre1, New Font("Arial", 8), Brushes.Black, New PointF(d_C1x - 80, d_C1y - 5))
         End If
 
         If StyleGis < Pi Then
-            If StyleGis <= (90 * Pi / 180) Then g.DrawString(Centre1, New Font("Arial", 8), Brushes.Black, New PointF(d_C1x + 8, d_C1y - 5))
-            If StyleGis > (90 * Pi / 180) Then g.DrawString(Centre1, New Font("Arial", 8), Brushes.Black, New PointF(d_C1x - 80, d_C1y - 5))
+            If StyleGis <= JP_90 Then g.DrawString(Centre1, New Font("Arial", 8), Brushes.Black, New PointF(d_C1x + 8, d_C1y - 5))
+            If StyleGis > JP_90 Then g.DrawString(Centre1, New Font("Arial", 8), Brushes.Black, New PointF(d_C1x - 80, d_C1y - 5))
         End If
         'tracé de Limite du style (trait) 
         Dim d_LimStyle1 As New PointF(d_LimStyle1x, d_LimStyle1y)
@@ -724,12 +724,12 @@ Public Class frmEpaisseureDuStyle
         g.DrawLine(Grund, d_A5, d_A6)
         g.DrawLine(Grund, d_A7, d_A8)
         If StyleGis >= Pi Then
-            If StyleGis <= (270 * Pi / 180) Then g.DrawString(Centre2, New Font("Arial", 8), Brushes.Lime, New PointF(d_C2x - 75, d_C2y - 12))
-            If StyleGis > (270 * Pi / 180) Then g.DrawString(Centre2, New Font("Arial", 8), Brushes.Lime, New PointF(d_C2x + 4, d_C2y - 12))
+            If StyleGis <= jp_270 Then g.DrawString(Centre2, New Font("Arial", 8), Brushes.Lime, New PointF(d_C2x - 75, d_C2y - 12))
+            If StyleGis > jp_270 Then g.DrawString(Centre2, New Font("Arial", 8), Brushes.Lime, New PointF(d_C2x + 4, d_C2y - 12))
         End If
         If StyleGis < Pi Then
-            If StyleGis <= (90 * Pi / 180) Then g.DrawString(Centre2, New Font("Arial", 8), Brushes.Lime, New PointF(d_C2x - 75, d_C2y - 12))
-            If StyleGis > (90 * Pi / 180) Then g.DrawString(Centre2, New Font("Arial", 8), Brushes.Lime, New PointF(d_C2x + 4, d_C2y - 12))
+            If StyleGis <= JP_90 Then g.DrawString(Centre2, New Font("Arial", 8), Brushes.Lime, New PointF(d_C2x - 75, d_C2y - 12))
+            If StyleGis > JP_90 Then g.DrawString(Centre2, New Font("Arial", 8), Brushes.Lime, New PointF(d_C2x + 4, d_C2y - 12))
         End If
         'tracé de C1(origine)C2
         g.DrawLine(StyleCadran, d_C1, d_C2)

@@ -508,7 +508,7 @@ Partial Public Class frmHeuresSidérales
         Dim CxABd As Double, CyABd As Double
 
         'Seuleument cette FNC donne le tan genre normal de la BONNE Déclinaison, Jmoy et Jmin, Les autres sont par analogie et non formels (multiplions par 2).
-        CoJPJUIN = Math.Tan(JP_JUIN * (JP_Pi / 200))
+        CoJPJUIN = Math.Tan(JP_JUIN * JP_GR)
 
         ' CoJPJUIN, computed just above, takes JP_JUIN in grads (pi/200 per grad); 50 grads gives
         ' a tangent of 1.
@@ -523,7 +523,7 @@ Partial Public Class frmHeuresSidérales
         For A = 1 To upDS
             ' Dh counts whole hours from 0 at 15 degrees per hour, in radians. For example, Dh = 3
             ' gives 45 degrees = 0.7854 rad.
-            N = Dh * 15 * (JP_Pi / 180)
+            N = Dh * 15 * JP_DDR
 
 
             'La cure (-1-) n'intervient pas

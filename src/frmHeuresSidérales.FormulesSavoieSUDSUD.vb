@@ -61,12 +61,12 @@ Partial Public Class frmHeuresSidérales
         ' When neither flagMatin nor flagSoir applies with RécupDécli at least pi/2, and
         ' flagAustral is not set, AngAstre keeps its default 0.
         If flagMatin = True Then
-            If RécupDécli >= JP_Pi / 2.0# Then
+            If RécupDécli >= JP_90 Then
                 AngAstre = -(JP_Pi - RécupDécli)
             End If
         End If
         If (flagSoir = True) Then
-            If (RécupDécli >= JP_Pi / 2.0#) Then
+            If (RécupDécli >= JP_90) Then
                 AngAstre = JP_Pi - RécupDécli
             End If
         End If

@@ -70,7 +70,7 @@ Partial Public Class frmHeuresSidérales
         ReDim DssS(upDS)
         For j = 1 To upDS
             ' Each hour is 15°, so Hslat 5 gives 75°, or 1.3090 rad.
-            Hsch = Hslat * 15 * (Pi / 180)
+            Hsch = Hslat * 15 * JP_DDR
             Ls = SinDeclicad * Math.Sin(Hsch - tCh) + SinLat * CosDeclicad * Math.Cos(Hsch - tCh) - CosLat * CosDeclicad * TanDélat * Math.Sin(tCh)
             Lsm2 = CosDeclicad * Math.Sin(Hsch - tCh) - SinLat * SinDeclicad * Math.Cos(Hsch - tCh) + CosLat * SinDeclicad * TanDélat * Math.Sin(tCh)
             Bs = -CosLat * Math.Cos(Hsch - tCh) - SinLat * TanDélat * Math.Sin(tCh)

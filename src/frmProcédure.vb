@@ -184,7 +184,7 @@ Public Class frmProcédure
         If flagEstt = True Then
             Angle = (JP_Pi - ARad) + CorrectionDef
             If Angle <= 0 Then
-                Angle = (JP_Pi - ARad) + CorrectionDef + 2 * JP_Pi
+                Angle = (JP_Pi - ARad) + CorrectionDef + jp_360
             End If
         End If
         If flagOuestt = True Then

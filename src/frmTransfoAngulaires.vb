@@ -611,7 +611,7 @@ Public Class frmTransfoAngulaires
             End If
         ElseIf flagRa = True Then
             ' The limit is one full turn, 2π, which is about 6.2832.
-            If Val(txtA0.Text) > (2 * JP_Pi) Then
+            If Val(txtA0.Text) > jp_360 Then
                 MsgBox("La valeur en radians est trop grande ( >(2 x Pi)).", MsgBoxStyle.Critical, "Erreur de saisie")
                 flagTestvaleur = False
                 txtA0.Focus()
@@ -624,7 +624,7 @@ Public Class frmTransfoAngulaires
         If flagDms = True Then
             ' Example: 0.21834 rad is about 12.51°. Int gives 12°, Int(0.51 × 60 = 30.6) gives
             ' 30', and (30.6 - 30) × 60 gives 36''.
-            Angle = ARad * (180 / JP_Pi)
+            Angle = ARad * JP_RDD
             Tx1 = Int(Angle)
             ' Tx1 and Tx2 are read back through Val, so the arithmetic works on their numeric
             ' value whatever form they are held in.
@@ -647,7 +647,7 @@ Public Class frmTransfoAngulaires
             txtA1.Text = Tx2 & "'"
             txtA2.Text = Tx4 & "''"
         ElseIf flagDm = True Then
-            Angle = ARad * (180 / JP_Pi)
+            Angle = ARad * JP_RDD
             Tx1 = Int(Angle)
             ' Example: 12.51° gives "12°" and "30'.600000". The "#" in the format drops the
             ' leading zero of the fraction, so the decimals follow the minute sign.
@@ -659,7 +659,7 @@ Public Class frmTransfoAngulaires
         ElseIf flagDd = True Then
             ' Example: 12.51° shows as "12°.51000000", with the integer part, the degree sign and
             ' then the fractional digits.
-            Tx1 = ARad * (180 / JP_Pi)
+            Tx1 = ARad * JP_RDD
             Tx4 = Int(Tx1)
             tempo = Tx1 - Tx4
             txtA0.Text = Tx4 & "°" & Format(tempo, "#.00000000")
@@ -668,7 +668,7 @@ Public Class frmTransfoAngulaires
             ' "0.00000000" keeps the leading zero, so 0.5 grads shows as 0.50000000.
             txtA0.Text = Format(tempo, "0.00000000")
         ElseIf flagHms = True Then
-            Angle = ARad * (180 / JP_Pi)
+            Angle = ARad * JP_RDD
             ' Hours come from degrees at 15° per hour. Example: 22.5° gives Int(1.5) = 1 h, then
             ' (22.5 - 15) × 4 = 30 min, then ((7.5 × 60) - 30 × 15) × 4 = 0 s, so the text reads
             ' 1h. 30m. 0s.
@@ -707,19 +707,19 @@ Public Class frmTransfoAngulaires
     Public Sub TransfoRadians()
         If flagDms = True Then
             ARad = Val(txtA0.Text) + Val(txtA1.Text) / 60 + Val(txtA2.Text) / 3600
-            ARad = ARad * (JP_Pi / 180)
+            ARad = ARad * JP_DDR
         ElseIf flagDm = True Then
             ARad = Val(txtA0.Text) + Val(txtA1.Text) / 60
-            ARad = ARad * (JP_Pi / 180)
+            ARad = ARad * JP_DDR
         ElseIf flagDd = True Then
-            ARad = Val(txtA0.Text) * (JP_Pi / 180)
+            ARad = Val(txtA0.Text) * JP_DDR
         ElseIf flagGr = True Then
             ' A full turn is 400 grads, so 100 grads × π/200 gives π/2, about 1.5708 rad.
-            ARad = Val(txtA0.Text) * (JP_Pi / 200)
+            ARad = Val(txtA0.Text) * JP_GR
         ElseIf flagHms = True Then
-            Dim x As Double = Val(txtA0.Text) * 15 * (JP_Pi / 180)
-            Dim y As Double = Val(txtA1.Text) * 15 / 60 * (JP_Pi / 180)
-            Dim z As Double = Val(txtA2.Text) * 15 / 3600 * (JP_Pi / 180)
+            Dim x As Double = Val(txtA0.Text) * 15 * JP_DDR
+            Dim y As Double = Val(txtA1.Text) * 15 / 60 * JP_DDR
+            Dim z As Double = Val(txtA2.Text) * 15 / 3600 * JP_DDR
             ARad = x + y + z
         ElseIf flagRa = True Then
             ARad = Val(txtA0.Text)
