@@ -70,7 +70,7 @@ Partial Public Class frmHeuresSidérales
         ReDim DssS(upDS)
         For j = 1 To upDS
             ' Each hour is 15°, so Hslat 5 gives 75°, or 1.3090 rad.
-            Hsch = Hslat * 15 * (Pi / 180)
+            Hsch = Hslat * 15 * JP_DDR
             Ls = SinDeclicad * Math.Sin(Hsch - tCh) + SinLat * CosDeclicad * Math.Cos(Hsch - tCh) - CosLat * CosDeclicad * TanDélat * Math.Sin(tCh)
             Lsm2 = CosDeclicad * Math.Sin(Hsch - tCh) - SinLat * SinDeclicad * Math.Cos(Hsch - tCh) + CosLat * SinDeclicad * TanDélat * Math.Sin(tCh)
             Bs = -CosLat * Math.Cos(Hsch - tCh) - SinLat * TanDélat * Math.Sin(tCh)
@@ -332,12 +332,12 @@ Partial Public Class frmHeuresSidérales
         ReDim TGtabInacSid(upTGtab)
         For i = 0 To upTA
             ' CSng narrows each Double to Single precision.
-            TAtabInacSid(i).X = CSng(TA(i).X)
-            TAtabInacSid(i).Y = CSng(TA(i).Y)
+            TAtabInacSid(i).X = TA(i).X
+            TAtabInacSid(i).Y = TA(i).Y
         Next
         For i = 0 To upTG
-            TGtabInacSid(i).X = CSng(TG(i).X)
-            TGtabInacSid(i).Y = CSng(TG(i).Y)
+            TGtabInacSid(i).X = TG(i).X
+            TGtabInacSid(i).Y = TG(i).Y
         Next
         xDécembre = TAtabInacSid(0).X
         yDécembre = TAtabInacSid(0).Y

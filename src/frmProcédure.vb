@@ -28,9 +28,8 @@ Public Class frmProcédure
         Me.Left = Me.Right
     End Sub
     Private Sub cmdImprimeProcédure_Click(sender As Object, e As EventArgs) Handles cmdImprimeProcédure.Click
-        Dim curUnit As System.Drawing.Printing.PrinterUnit = System.Drawing.Printing.PrinterUnit.TenthsOfAMillimeter
         Dim x As Integer = System.Drawing.Printing.PrinterUnitConvert.Convert(100, _
-            curUnit, System.Drawing.Printing.PrinterUnit.Display)
+            System.Drawing.Printing.PrinterUnit.TenthsOfAMillimeter, System.Drawing.Printing.PrinterUnit.Display)
         Me.pdlImprim.UseEXDialog = True
         If Me.pdlImprim.ShowDialog() <> DialogResult.OK Then Exit Sub
         Dim pd As New System.Drawing.Printing.PrintDocument()
@@ -185,7 +184,7 @@ Public Class frmProcédure
         If flagEstt = True Then
             Angle = (JP_Pi - ARad) + CorrectionDef
             If Angle <= 0 Then
-                Angle = (JP_Pi - ARad) + CorrectionDef + 2 * JP_Pi
+                Angle = (JP_Pi - ARad) + CorrectionDef + jp_360
             End If
         End If
         If flagOuestt = True Then
