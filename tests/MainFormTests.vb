@@ -233,7 +233,7 @@ Public Class MainFormTests
                End Sub)
     End Sub
 
-    ' --- The legal hours of a southern wall, and the latitude check (frmParamCadran.4, .52, .53) ---
+    ' --- The legal hours of a southern wall, and the latitude check (frmParamCadran.cmdCalculer, .HeuresLégalesHémiSUDfaceSUDESThh, .HeuresLégalesHémiSUDfaceSUDOUESThh) ---
 
     ''' <summary>
     ''' A southern wall declining 100° east or west, computed, framed by a 0.6 x 0.4 m table with the
