@@ -22,16 +22,16 @@ Partial Public Class frmParamCadran
         EqtpRVBnord()
 
         ' Val reads an empty or non-numeric field as 0, so blank minutes or seconds add nothing.
-        Déclinaison = CDbl(Val(txtDécliDeg.Text)) + (CDbl(Val(txtDécliMin.Text)) / 60.0) + (CDbl(Val(txtDécliSec.Text)) / 3600.0)
+        Déclinaison = Val(txtDécliDeg.Text) + (Val(txtDécliMin.Text) / 60.0) + (Val(txtDécliSec.Text) / 3600.0)
         ' 04/11/2018
-        Dim tmp As Double = CDbl(Val(txtDécliDeg.Text)) + (CDbl(Val(txtDécliMin.Text)) / 60.0) + (CDbl(Val(txtDécliSec.Text)) / 3600.0)
+        Dim tmp As Double = Val(txtDécliDeg.Text) + (Val(txtDécliMin.Text) / 60.0) + (Val(txtDécliSec.Text) / 3600.0)
         ' Exactly 90° is pushed 10" past 90. At latitudes above 58°, values within 15" of 90° are
         ' pushed 10" further from it. This keeps the declination off exactly 90°, where the cosine
         ' used for Sd vanishes and TanDec grows without bound. The nudged values are read again
         ' from the text fields, not from tmp.
-        If tmp = 90 Then Déclinaison = CDbl(Val(txtDécliDeg.Text)) + (CDbl(Val(txtDécliMin.Text)) / 60.0) + ((CDbl(Val(txtDécliSec.Text)) + 10.0) / 3600.0)
-        If tmp >= 89.99583333 And tmp < 90 Then If CDbl(Val(txtLatDeg.Text)) > 58 Then Déclinaison = CDbl(Val(txtDécliDeg.Text)) + (CDbl(Val(txtDécliMin.Text)) / 60.0) + ((CDbl(Val(txtDécliSec.Text)) - 10.0) / 3600.0)
-        If tmp <= 90.00416667 And tmp > 90 Then If CDbl(Val(txtLatDeg.Text)) > 58 Then Déclinaison = CDbl(Val(txtDécliDeg.Text)) + (CDbl(Val(txtDécliMin.Text)) / 60.0) + ((CDbl(Val(txtDécliSec.Text)) + 10.0) / 3600.0)
+        If tmp = 90 Then Déclinaison = Val(txtDécliDeg.Text) + (Val(txtDécliMin.Text) / 60.0) + ((Val(txtDécliSec.Text) + 10.0) / 3600.0)
+        If tmp >= 89.99583333 And tmp < 90 Then If Val(txtLatDeg.Text) > 58 Then Déclinaison = Val(txtDécliDeg.Text) + (Val(txtDécliMin.Text) / 60.0) + ((Val(txtDécliSec.Text) - 10.0) / 3600.0)
+        If tmp <= 90.00416667 And tmp > 90 Then If Val(txtLatDeg.Text) > 58 Then Déclinaison = Val(txtDécliDeg.Text) + (Val(txtDécliMin.Text) / 60.0) + ((Val(txtDécliSec.Text) + 10.0) / 3600.0)
         ' FIN
         If Déclinaison > 180 Then
             MsgBox("la valeur de la déclinaison est trop grande ( >180° ).", MsgBoxStyle.Critical, "Saisie de la déclinaison à reprendre.")
@@ -104,10 +104,10 @@ Partial Public Class frmParamCadran
 
             'Conversion de la Latitude.
 
-            If CDbl(Val(txtLatDeg.Text)) + CDbl(Val(txtLatMin.Text)) + CDbl(Val(txtLatSec.Text)) = 0 Then
-                Latitude = CDbl(Val(txtLatDeg.Text)) + (CDbl(Val(txtLatMin.Text)) / 60.0) + (0.000002777777777777778#)
+            If Val(txtLatDeg.Text) + Val(txtLatMin.Text) + Val(txtLatSec.Text) = 0 Then
+                Latitude = Val(txtLatDeg.Text) + (Val(txtLatMin.Text) / 60.0) + (0.000002777777777777778#)
             Else
-                Latitude = CDbl(Val(txtLatDeg.Text)) + (CDbl(Val(txtLatMin.Text)) / 60.0) + (CDbl(Val(txtLatSec.Text)) / 3600.0)
+                Latitude = Val(txtLatDeg.Text) + (Val(txtLatMin.Text) / 60.0) + (Val(txtLatSec.Text) / 3600.0)
             End If
             ' RécupLat and RécupDécli keep the positive radians taken before the case-dependent
             ' sign flips.
@@ -124,7 +124,7 @@ Partial Public Class frmParamCadran
 
             LgCE = JP_Pi
             'Conversion de la Longitude.
-            Longitude = CDbl(Val(txtLongDeg.Text)) + (CDbl(Val(txtLongMin.Text)) / 60.0) + (CDbl(Val(txtLongSec.Text)) / 3600.0)
+            Longitude = Val(txtLongDeg.Text) + (Val(txtLongMin.Text) / 60.0) + (Val(txtLongSec.Text) / 3600.0)
             Longitude = (Longitude) * (JP_Pi / 180)
             RécupLong = Longitude
 
@@ -146,11 +146,11 @@ Partial Public Class frmParamCadran
                 End If
 
                 ' Diagonal of a square with side Report: 10 gives 14.1421.
-                Diago = CDbl(Val(txtReport.Text)) * Math.Sqrt(2.0#)
+                Diago = Val(txtReport.Text) * Math.Sqrt(2.0#)
                 DiagoString = Format(Diago, "#0.0000")
 
                 'Calcul du Style seul.
-                St = CDbl(Val(txtLgStyle.Text))
+                St = Val(txtLgStyle.Text)
                 LimRDec = St * OmbreCoef
 
                 ' Calcul du style sans fléchage.
@@ -171,9 +171,9 @@ Partial Public Class frmParamCadran
                 ' Int truncates each part with no rounding: 30.5125° shows as 30°30'45".
                 Angle = Math.Abs(AtSst * (180.0 / JP_Pi))
                 Tx1 = CType(Int(Math.Abs(Angle)), String)
-                Az = Int((Math.Abs(Angle) - CDbl(Val(Tx1))) * 60.0)
+                Az = Int((Math.Abs(Angle) - Val(Tx1)) * 60.0)
                 Tx2 = Format(Az, "00")
-                Az = Int((((Math.Abs(Angle) - CDbl(Val(Tx1))) * 60.0) - CDbl(Val(Tx2))) * 60.0)
+                Az = Int((((Math.Abs(Angle) - Val(Tx1)) * 60.0) - Val(Tx2)) * 60.0)
                 Tx3 = Format(Az, "00")
                 If AtSst < 0 Then
                     txtStyleAlpha.Text = "-" & Tx1 & "°" & Tx2 & "'" & Tx3 & "''"
@@ -291,9 +291,9 @@ Partial Public Class frmParamCadran
 
                 'Affichage sexagesimal.
                 Tx1 = CType(Int(Math.Abs(Gisement)), String)
-                Tst2 = Int((Math.Abs(Gisement) - CDbl(Val(Tx1))) * 60.0)
+                Tst2 = Int((Math.Abs(Gisement) - Val(Tx1)) * 60.0)
                 Tx2 = Format(Tst2, "00")
-                Tst2 = Int((((Math.Abs(Gisement) - CDbl(Val(Tx1))) * 60.0) - CDbl(Val(Tx2))) * 60.0)
+                Tst2 = Int((((Math.Abs(Gisement) - Val(Tx1)) * 60.0) - Val(Tx2)) * 60.0)
                 Tx3 = Format(Tst2, "00")
 
                 If flagOptDegSex Then
@@ -332,18 +332,18 @@ Partial Public Class frmParamCadran
                     '0<Alpha<90
                     If AtSst >= 0 Then
                         If Tst < 1 Then
-                            StyleReport = Math.Tan(AtSst) * CDbl(Val(txtReport.Text))
+                            StyleReport = Math.Tan(AtSst) * Val(txtReport.Text)
                         End If
                         If Tst > 1 Then
-                            StyleReport = -(1.0 / Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
+                            StyleReport = -(1.0 / Math.Tan(AtSst) * Val(txtReport.Text))
                         End If
                     End If
                     If AtSst < 0 Then
                         If Tst > -1 Then
-                            StyleReport = Math.Tan(AtSst) * CDbl(Val(txtReport.Text))
+                            StyleReport = Math.Tan(AtSst) * Val(txtReport.Text)
                         End If
                         If Tst < -1 Then
-                            StyleReport = (1.0 / Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
+                            StyleReport = (1.0 / Math.Tan(AtSst) * Val(txtReport.Text))
                         End If
                     End If
                 End If
@@ -354,36 +354,36 @@ Partial Public Class frmParamCadran
                 If flagMatinSoir Then
                     If Gisement >= 0 And Gisement <= 180 Then ' Modifié le 11/03/2020
                         If (AtSst * (180 / JP_Pi)) > 45 Then
-                            StyleReport = (1.0 / Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
+                            StyleReport = (1.0 / Math.Tan(AtSst) * Val(txtReport.Text))
                         End If
                         If (AtSst * (180 / JP_Pi)) < 45 And (AtSst * (180 / JP_Pi)) >= 0 Then
-                            StyleReport = (Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
+                            StyleReport = (Math.Tan(AtSst) * Val(txtReport.Text))
                         End If
                         If (AtSst * (180 / JP_Pi)) > -45 And (AtSst * (180 / JP_Pi)) < 0 Then
-                            StyleReport = (Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
+                            StyleReport = (Math.Tan(AtSst) * Val(txtReport.Text))
                         End If
                         If (AtSst * (180 / JP_Pi)) < -45 Then
-                            StyleReport = (1.0 / Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
+                            StyleReport = (1.0 / Math.Tan(AtSst) * Val(txtReport.Text))
                         End If
                     End If
                     If Gisement > 180 And Gisement < 360 Then ' Modifié le 11/03/2020
                         If (AtSst * (180 / JP_Pi)) > 45 Then
-                            StyleReport = -(1.0 / Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
+                            StyleReport = -(1.0 / Math.Tan(AtSst) * Val(txtReport.Text))
                         End If
                         If (AtSst * (180 / JP_Pi)) < 45 And (AtSst * (180 / JP_Pi)) >= 0 Then
-                            StyleReport = (Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
+                            StyleReport = (Math.Tan(AtSst) * Val(txtReport.Text))
                         End If
                         If (AtSst * (180 / JP_Pi)) > -45 And (AtSst * (180 / JP_Pi)) < 0 Then
-                            StyleReport = (Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
+                            StyleReport = (Math.Tan(AtSst) * Val(txtReport.Text))
                         End If
                         If (AtSst * (180 / JP_Pi)) < -45 Then
-                            StyleReport = -(1.0 / Math.Tan(AtSst) * CDbl(Val(txtReport.Text)))
+                            StyleReport = -(1.0 / Math.Tan(AtSst) * Val(txtReport.Text))
                         End If
                     End If
                 End If
                 txtStyleReport.Text = Format(StyleReport, "#0.0000")
 
-                Az = CDbl(Val(txtReport.Text))
+                Az = Val(txtReport.Text)
                 Tx1 = Format(Az, "#0.0000")
                 lblStyleRésultats7.Text = "Report pour:  " & Tx1
 
@@ -416,10 +416,10 @@ Partial Public Class frmParamCadran
                 ' 15° of longitude make one hour and 1° makes 4 minutes of time. For 7.3°: 0 h,
                 ' Int(29.2) = 29 m, then (438 - 435) * 4 = 12 s.
                 Tx1 = Int(Angle / 15.0)
-                Tx2 = Int((Angle - (CDbl(Val(Tx1)) * 15)) * 4.0)
+                Tx2 = Int((Angle - (Val(Tx1) * 15)) * 4.0)
                 ' Math.Round rounds halves to even, so the added 1e-8 lifts an exact half second
                 ' upward: 12.5 s shows as 13, not 12.
-                Tx3 = (((Angle - (CDbl(Val(Tx1)) * 15)) * 60.0) - (CDbl(Val(Tx2)) * 15)) * 4 + 0.00000001
+                Tx3 = (((Angle - (Val(Tx1) * 15)) * 60.0) - (Val(Tx2) * 15)) * 4 + 0.00000001
                 Az = Math.Round(CDbl(Tx3))
                 Tx4 = CType(Az, String)
                 ' A rounded 60 s carries into the minutes. If the minutes were 59, they roll over
@@ -431,7 +431,7 @@ Partial Public Class frmParamCadran
                         Tx1 = Int(Angle / 15.0) + 1.0
                     End If
                     If Tx2 <> "59" Then
-                        Tx2 = Int((Angle - (CDbl(Val(Tx1)) * 15)) * 4.0) + 1.0
+                        Tx2 = Int((Angle - (Val(Tx1) * 15)) * 4.0) + 1.0
                     End If
                 End If
                 If flagOuest Then

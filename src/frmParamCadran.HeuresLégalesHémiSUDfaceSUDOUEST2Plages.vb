@@ -30,9 +30,9 @@ Partial Public Class frmParamCadran
 
         ' Converts in place, so a second call without resetting HeureDemandée would scale it
         ' again.
-        HeureDemandée = HeureDemandée * CDbl(JP_RDD)
+        HeureDemandée = HeureDemandée * JP_RDD
         Dim LGgMin, dhg As Double, FlagLGgMin As Boolean, LGg As Double
-        Dim LgCorDeg As Double = LgCor * CDbl(JP_RDD)
+        Dim LgCorDeg As Double = LgCor * JP_RDD
         For i = 1 To upEqTpHL
             ' Only texts of 6 or 7 characters are parsed, with the sign inside the minutes field.
             ' For any other length, dehg and dechg keep the previous row's values.
@@ -100,7 +100,7 @@ Partial Public Class frmParamCadran
                 ' Formula from the header comment. When hg is a multiple of 180, Tan is 0, CotAnHo
                 ' becomes infinite and TanAtab becomes 0 without an exception.
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = -Atan(TanAtab) * CDbl(JP_RDD)
+                Atab = -Atan(TanAtab) * JP_RDD
 
                 ' Atan only returns -90..90, so Origine picks the quadrant. Example: hg 200 with
                 ' Atab -30 gives 150; hg 100 with Atab -30 gives 330.
@@ -187,9 +187,9 @@ Partial Public Class frmParamCadran
                 If hg <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
 
                 'gestion des positions < positions au Horizon 
-                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * CDbl(JP_DDR)))
+                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
 
-                HA = (AtSst - (Atab * CDbl(JP_DDR)))
+                HA = (AtSst - (Atab * JP_DDR))
                 Xs = (Sst * Sin(HA))
                 Ys = (Sst * Cos(HA))
                 S = Math.Sqrt(Xs ^ 2 + Sd ^ 2)
@@ -198,10 +198,10 @@ Partial Public Class frmParamCadran
                 AzS = Abs(Atan(S / Ys))
                 If (Abs(Gisement - RécupPosStyle) <= 270) Then
                     If (Abs(RécupPosStyle - Gisement) >= 90) Then
-                        AzS = (CDbl(pi) - AzS)
+                        AzS = (pi - AzS)
                     End If
                 End If
-                Alt = AzS + (LGp * CDbl(JP_DDR))
+                Alt = AzS + (LGp * JP_DDR)
                 Alt1 = ((S * Tan(Alt)) + Ys)
                 ' The order decides the mark: beyond LimRDec gives "x", negative gives "|", beyond
                 ' the horizon gives "o". S = 0 flags a line that is not drawn.
@@ -232,7 +232,7 @@ Partial Public Class frmParamCadran
                 CotAnHo = 1 / Tan(hg * JP_DDR)
                 If flagGreenwich Then CotAnHo = 1 / Tan(hg * JP_DDR + EpsiGrw)
                 TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat)
-                Atab = -Atan(TanAtab) * CDbl(JP_RDD)
+                Atab = -Atan(TanAtab) * JP_RDD
 
                 If hg <= 180 And Atab > 0 Then Origine = 180
                 If hg <= 180 And Atab <= 0 Then Origine = 360
@@ -302,17 +302,17 @@ Partial Public Class frmParamCadran
                 If hg <= 180 And Atab < 0 Then Atab = 90 + Atab + 90
 
                 'gestion des positions < positions au Horizon 
-                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * CDbl(JP_DDR)))
+                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab * JP_DDR))
 
-                HA = (AtSst - (Atab * CDbl(JP_DDR)))
+                HA = (AtSst - (Atab * JP_DDR))
                 Xs = (Sst * Sin(HA))
                 Ys = (Sst * Cos(HA))
                 S = Math.Sqrt(Xs ^ 2 + Sd ^ 2)
                 AzS = Abs(Atan(S / Ys))
                 If (Abs(RécupPosStyle - Gisement) >= 90) Then
-                    AzS = (CDbl(pi) - AzS)
+                    AzS = (pi - AzS)
                 End If
-                Alt = AzS + (LGp * CDbl(JP_DDR))
+                Alt = AzS + (LGp * JP_DDR)
                 Alt1 = ((S * Tan(Alt)) + Ys)
 
                 If Alt1 > LimRDec Then
@@ -327,7 +327,7 @@ Partial Public Class frmParamCadran
                     'intersection située au delà de limite d'horizon
                     EqTpHL(i).EqIntersection = "    o    "
                     EqTpHL(i).S = 0
-                ElseIf (Alt1 > LimiteHorizon) And (HLeg(i).P < (CDbl(pi) / 2)) Then
+                ElseIf (Alt1 > LimiteHorizon) And (HLeg(i).P < (pi / 2)) Then
                     'intersection située au delà de limite d'horizon
                     EqTpHL(i).EqIntersection = "    o    "
                     EqTpHL(i).S = 0

@@ -74,7 +74,7 @@ Partial Public Class frmParamCadran
         Tgrw = Int((tC - Int(tC / 15) * 15) * 4) * 0.25 + Int(tC / 15) * 15
         Tx1 = Int(tGrw / 15)
         Tx2 = Int((tGrw - Val(Tx1) * 15) * 4)
-        PremH = CDbl(Val(Tx1) * 60) + Val(Tx2)
+        PremH = Val(Tx1) * 60 + Val(Tx2)
         lblPremièreHeure.Text = "1ère plage hor:"
         msg = " de " & Tx1 & "h." & Tx2 & "m."
 
@@ -82,7 +82,7 @@ Partial Public Class frmParamCadran
         tGrw = Int((tC - Int(tC / 15) * 15) * 4) * 0.25 + Int(tC / 15) * 15
         Tx1 = Int(tGrw / 15)
         Tx2 = Int((tGrw - Val(Tx1) * 15) * 4)
-        DerH = CDbl(Val(Tx1) * 60) + Val(Tx2)
+        DerH = Val(Tx1) * 60 + Val(Tx2)
         msg = msg & " à " & Tx1 & "h." & Tx2 & "m."
         txtPremièreHeure.Text = msg
         PremH1 = PremH
@@ -466,7 +466,7 @@ Partial Public Class frmParamCadran
         Tgrw = Int((tC - Int(tC / 15) * 15) * 4) * 0.25 + Int(tC / 15) * 15
         Tx1 = Int(tGrw / 15)
         Tx2 = Int((tGrw - Val(Tx1) * 15) * 4)
-        PremH = CDbl(Val(Tx1) * 60) + Val(Tx2)
+        PremH = Val(Tx1) * 60 + Val(Tx2)
         lblDernièreHeure.Text = "2me plage hor:"
         msg = " de " & Tx1 & "h." & Tx2 & "m."
 
@@ -474,7 +474,7 @@ Partial Public Class frmParamCadran
         Tgrw = Int((tC - Int(tC / 15) * 15) * 4) * 0.25 + Int(tC / 15) * 15
         Tx1 = Int(tGrw / 15)
         Tx2 = Int((tGrw - Val(Tx1) * 15) * 4)
-        DerH = CDbl(Val(Tx1) * 60) + Val(Tx2)
+        DerH = Val(Tx1) * 60 + Val(Tx2)
         msg = msg & " à " & Tx1 & "h." & Tx2 & "m."
         txtDernièreHeure.Text = msg
 

@@ -27,7 +27,7 @@ Partial Public Class frmParamCadran
         Dim l As Integer = 0
         Dim t As Double
         t = Val(txtReport.Text)
-        Tx1 = Format(CDbl(t), "#0.0000")
+        Tx1 = Format(t, "#0.0000")
         lnLines = ev.MarginBounds.Height / FrHeight
         NbPages += 1
         Txt1 = "Heures temporaires, babyloniques et italiques."
@@ -304,11 +304,11 @@ Partial Public Class frmParamCadran
         t = Val(txtReport.Text)
         ' Tx1 is a shared field that Meeus also writes. It is reloaded here so the report value
         ' printed further down is current. For example, 1.5 becomes "1.5000".
-        Tx1 = Format(CDbl(t), "#0.0000")
+        Tx1 = Format(t, "#0.0000")
         t = Val(txtMLégales.Text)
         Dim mc As String
         ' Minutes are padded to two digits, so 5 gives "05" and the title reads like "14h.05mn.".
-        mc = Format(CDbl(t), "#00")
+        mc = Format(t, "#00")
         Dim hTU As String
         hTU = txtHLégale.Text + "h." + mc + "mn."
         lnLines = ev.MarginBounds.Height / FrHeight
