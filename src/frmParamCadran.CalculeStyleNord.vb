@@ -24,14 +24,14 @@ Partial Public Class frmParamCadran
         ' Val reads an empty or non-numeric field as 0, so blank minutes or seconds add nothing.
         Déclinaison = Val(txtDécliDeg.Text) + (Val(txtDécliMin.Text) / 60.0) + (Val(txtDécliSec.Text) / 3600.0)
         ' 04/11/2018
-        Dim tmp As Double = Val(txtDécliDeg.Text) + (Val(txtDécliMin.Text) / 60.0) + (Val(txtDécliSec.Text) / 3600.0)
+        Dim DéclinaisonSaisie As Double = Val(txtDécliDeg.Text) + (Val(txtDécliMin.Text) / 60.0) + (Val(txtDécliSec.Text) / 3600.0)
         ' Exactly 90° is pushed 10" past 90. At latitudes above 58°, values within 15" of 90° are
         ' pushed 10" further from it. This keeps the declination off exactly 90°, where the cosine
         ' used for Sd vanishes and TanDec grows without bound. The nudged values are read again
-        ' from the text fields, not from tmp.
-        If tmp = 90 Then Déclinaison = Val(txtDécliDeg.Text) + (Val(txtDécliMin.Text) / 60.0) + ((Val(txtDécliSec.Text) + 10.0) / 3600.0)
-        If tmp >= 89.99583333 And tmp < 90 Then If Val(txtLatDeg.Text) > 58 Then Déclinaison = Val(txtDécliDeg.Text) + (Val(txtDécliMin.Text) / 60.0) + ((Val(txtDécliSec.Text) - 10.0) / 3600.0)
-        If tmp <= 90.00416667 And tmp > 90 Then If Val(txtLatDeg.Text) > 58 Then Déclinaison = Val(txtDécliDeg.Text) + (Val(txtDécliMin.Text) / 60.0) + ((Val(txtDécliSec.Text) + 10.0) / 3600.0)
+        ' from the text fields, not from DéclinaisonSaisie.
+        If DéclinaisonSaisie = 90 Then Déclinaison = Val(txtDécliDeg.Text) + (Val(txtDécliMin.Text) / 60.0) + ((Val(txtDécliSec.Text) + 10.0) / 3600.0)
+        If DéclinaisonSaisie >= 89.99583333 And DéclinaisonSaisie < 90 Then If Val(txtLatDeg.Text) > 58 Then Déclinaison = Val(txtDécliDeg.Text) + (Val(txtDécliMin.Text) / 60.0) + ((Val(txtDécliSec.Text) - 10.0) / 3600.0)
+        If DéclinaisonSaisie <= 90.00416667 And DéclinaisonSaisie > 90 Then If Val(txtLatDeg.Text) > 58 Then Déclinaison = Val(txtDécliDeg.Text) + (Val(txtDécliMin.Text) / 60.0) + ((Val(txtDécliSec.Text) + 10.0) / 3600.0)
         ' FIN
         If Déclinaison > 180 Then
             MsgBox("la valeur de la déclinaison est trop grande ( >180° ).", MsgBoxStyle.Critical, "Saisie de la déclinaison à reprendre.")
@@ -186,11 +186,11 @@ Partial Public Class frmParamCadran
                 End If
 
                 'Calcul du style apparent tabulaire.
-                Dim Tst As Double = Math.Tan(AtSst)
-                If Abs(Tst) > 1 Then
+                Dim TanAtSst As Double = Math.Tan(AtSst)
+                If Abs(TanAtSst) > 1 Then
                     txtStyleATabulaire.Text = Format(1.0 / Math.Tan(AtSst), "#0.00000")
                 End If
-                If Abs(Tst) <= 1 Then
+                If Abs(TanAtSst) <= 1 Then
                     txtStyleATabulaire.Text = Format(Math.Tan(AtSst), "#0.00000")
                 End If
 
@@ -331,18 +331,18 @@ Partial Public Class frmParamCadran
                 If flagSud Then
                     '0<Alpha<90
                     If AtSst >= 0 Then
-                        If Tst < 1 Then
+                        If TanAtSst < 1 Then
                             StyleReport = Math.Tan(AtSst) * Val(txtReport.Text)
                         End If
-                        If Tst > 1 Then
+                        If TanAtSst > 1 Then
                             StyleReport = -(1.0 / Math.Tan(AtSst) * Val(txtReport.Text))
                         End If
                     End If
                     If AtSst < 0 Then
-                        If Tst > -1 Then
+                        If TanAtSst > -1 Then
                             StyleReport = Math.Tan(AtSst) * Val(txtReport.Text)
                         End If
-                        If Tst < -1 Then
+                        If TanAtSst < -1 Then
                             StyleReport = (1.0 / Math.Tan(AtSst) * Val(txtReport.Text))
                         End If
                     End If

@@ -27,21 +27,21 @@ Partial Public Class frmParamCadran
         Dim EqpOri As Double
         Dim LgCorOri As Double
 
-        Dim Test As Double
-        Test = Val(txtDécliDeg.Text) + Val(txtDécliMin.Text) / 60 + Val(txtDécliSec.Text) / 3600
+        Dim DéclinaisonSaisie As Double
+        DéclinaisonSaisie = Val(txtDécliDeg.Text) + Val(txtDécliMin.Text) / 60 + Val(txtDécliSec.Text) / 3600
 
         ' A declination of exactly 90° is moved 10 seconds past it. This keeps Cos(Déclinaison)
         ' from being zero and Tan(Déclinaison) from being undefined further down.
-        If Test = 90 Then
+        If DéclinaisonSaisie = 90 Then
             Déclinaison = Val(txtDécliDeg.Text) + Val(txtDécliMin.Text) / 60 + (Val(txtDécliSec.Text) + 10) / 3600
         End If
 
         ' Above latitude 58°, a declination within 15 seconds of 90° (89.99583333 = 90 - 15/3600)
         ' is pushed another 10 seconds away from 90°.
-        If Test >= 89.99583333 And Test < 90 Then
+        If DéclinaisonSaisie >= 89.99583333 And DéclinaisonSaisie < 90 Then
             If Val(txtLatDeg.Text) > 58 Then Déclinaison = Val(txtDécliDeg.Text) + Val(txtDécliMin.Text) / 60 + (Val(txtDécliSec.Text) - 10) / 3600
         End If
-        If Test <= 90.00416667 And Test > 90 Then
+        If DéclinaisonSaisie <= 90.00416667 And DéclinaisonSaisie > 90 Then
             If Val(txtLatDeg.Text) > 58 Then Déclinaison = Val(txtDécliDeg.Text) + Val(txtDécliMin.Text) / 60 + (Val(txtDécliSec.Text) + 10) / 3600
         End If
 

@@ -13,8 +13,8 @@ Partial Public Class frmParamCadran
         'Rem Quatre Quadrants - Premier Quadrant
         Dim Ixx As Integer
         Dim XT, Aa1, Bb1, PtoCx, PtoCy, Appoint1 As Double
-        Dim Pi As Double = JP_Pi / 4
-        ' Octant bounds in radians for 135°, 225° and 315°; Pi above holds 45° and Rec90 holds
+        Dim Rec45 As Double = JP_Pi / 4
+        ' Octant bounds in radians for 135°, 225° and 315°; Rec45 above holds 45° and Rec90 holds
         ' 90°.
         Dim Rec135 As Double = 2.3561944901923426
         Dim Rec225 As Double = 3.9269908169872374
@@ -46,8 +46,8 @@ Partial Public Class frmParamCadran
                 ' crossed by the x axis. The sign follows x for "H" and y for "V". With XT = 10,
                 ' 30° gives 5.7735 "H", 60° gives 5.7735 "V", and 100° gives -(10 × tan 10°) =
                 ' -1.7633 "V". At exactly 45° the offset equals XT.
-                If Gisem >= 0 And Gisem <= Pi Then Report = XT * Math.Tan(Gisem) : HBabylo(Ixx, 0).HouV1 = "H"
-                If Gisem > Pi And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : HBabylo(Ixx, 0).HouV1 = "V"
+                If Gisem >= 0 And Gisem <= Rec45 Then Report = XT * Math.Tan(Gisem) : HBabylo(Ixx, 0).HouV1 = "H"
+                If Gisem > Rec45 And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : HBabylo(Ixx, 0).HouV1 = "V"
                 If Gisem > Rec90 And Gisem <= Rec135 Then Report = -(XT * Math.Tan(Gisem - Rec90)) : HBabylo(Ixx, 0).HouV1 = "V"
                 If Gisem > Rec135 And Gisem <= JP_Pi Then Report = XT * Math.Tan(JP_Pi - Gisem) : HBabylo(Ixx, 0).HouV1 = "H"
                 If Gisem > JP_Pi And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - JP_Pi)) : HBabylo(Ixx, 0).HouV1 = "H"
@@ -73,8 +73,8 @@ Partial Public Class frmParamCadran
                 MadamZo(Aa1, Bb1)
                 PtoCy = Math.Sqrt(Math.Abs(Math.Pow(Aa1, 2)) + Math.Abs(Math.Pow(Bb1, 2)))
                 HBabylo(Ixx, 1).PtoC2 = Format(PtoCy, "#0.0000")
-                If Gisem >= 0 And Gisem <= Pi Then Report = XT * Math.Tan(Gisem) : HBabylo(Ixx, 1).HouV2 = "H"
-                If Gisem > Pi And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : HBabylo(Ixx, 1).HouV2 = "V"
+                If Gisem >= 0 And Gisem <= Rec45 Then Report = XT * Math.Tan(Gisem) : HBabylo(Ixx, 1).HouV2 = "H"
+                If Gisem > Rec45 And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : HBabylo(Ixx, 1).HouV2 = "V"
                 If Gisem > Rec90 And Gisem <= Rec135 Then Report = -(XT * Math.Tan(Gisem - Rec90)) : HBabylo(Ixx, 1).HouV2 = "V"
                 If Gisem > Rec135 And Gisem <= JP_Pi Then Report = XT * Math.Tan(JP_Pi - Gisem) : HBabylo(Ixx, 1).HouV2 = "H"
                 If Gisem > JP_Pi And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - JP_Pi)) : HBabylo(Ixx, 1).HouV2 = "H"
@@ -103,8 +103,8 @@ Partial Public Class frmParamCadran
                 MadamZo(Aa1, Bb1)
                 PtoCx = Math.Sqrt(Math.Abs(Math.Pow(Aa1, 2)) + Math.Abs(Math.Pow(Bb1, 2)))
                 TabBabylo(Ixx).PtoC1 = Format(PtoCx, "#0.0000")
-                If Gisem >= 0 And Gisem <= Pi Then Report = XT * Math.Tan(Gisem) : TabBabylo(Ixx).HouV1 = "H"
-                If Gisem > Pi And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : TabBabylo(Ixx).HouV1 = "V"
+                If Gisem >= 0 And Gisem <= Rec45 Then Report = XT * Math.Tan(Gisem) : TabBabylo(Ixx).HouV1 = "H"
+                If Gisem > Rec45 And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : TabBabylo(Ixx).HouV1 = "V"
                 If Gisem > Rec90 And Gisem <= Rec135 Then Report = -(XT * Math.Tan(Gisem - Rec90)) : TabBabylo(Ixx).HouV1 = "V"
                 If Gisem > Rec135 And Gisem <= JP_Pi Then Report = XT * Math.Tan(JP_Pi - Gisem) : TabBabylo(Ixx).HouV1 = "H"
                 If Gisem > JP_Pi And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - JP_Pi)) : TabBabylo(Ixx).HouV1 = "H"
@@ -128,8 +128,8 @@ Partial Public Class frmParamCadran
                 MadamZo(Aa1, Bb1)
                 PtoCy = Math.Sqrt(Math.Abs(Math.Pow(Aa1, 2)) + Math.Abs(Math.Pow(Bb1, 2)))
                 TabBabylo(Ixx).PtoC2 = Format(PtoCy, "#0.0000")
-                If Gisem >= 0 And Gisem <= Pi Then Report = XT * Math.Tan(Gisem) : TabBabylo(Ixx).HouV2 = "H"
-                If Gisem > Pi And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : TabBabylo(Ixx).HouV2 = "V"
+                If Gisem >= 0 And Gisem <= Rec45 Then Report = XT * Math.Tan(Gisem) : TabBabylo(Ixx).HouV2 = "H"
+                If Gisem > Rec45 And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : TabBabylo(Ixx).HouV2 = "V"
                 If Gisem > Rec90 And Gisem <= Rec135 Then Report = -(XT * Math.Tan(Gisem - Rec90)) : TabBabylo(Ixx).HouV2 = "V"
                 If Gisem > Rec135 And Gisem <= JP_Pi Then Report = XT * Math.Tan(JP_Pi - Gisem) : TabBabylo(Ixx).HouV2 = "H"
                 If Gisem > JP_Pi And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - JP_Pi)) : TabBabylo(Ixx).HouV2 = "H"
@@ -160,7 +160,7 @@ Partial Public Class frmParamCadran
         'Rem Quatre Quadrants - Premier Quadrant
         Dim Ixx As Integer
         Dim XT, Aa1, Bb1, PtoCx, PtoCy, Appoint1 As Double
-        Dim Pi As Double = JP_Pi / 4
+        Dim Rec45 As Double = JP_Pi / 4
         Dim Rec135 As Double = 2.3561944901923426
         Dim Rec225 As Double = 3.9269908169872374
         Dim Rec315 As Double = 5.497787143782133
@@ -177,8 +177,8 @@ Partial Public Class frmParamCadran
                 MadamZo(Aa1, Bb1)
                 PtoCx = Math.Sqrt(Math.Abs(Math.Pow(Aa1, 2)) + Math.Abs(Math.Pow(Bb1, 2)))
                 HItaliq(Ixx, 0).PtoC1 = Format(PtoCx, "#0.0000")
-                If Gisem >= 0 And Gisem <= Pi Then Report = XT * Math.Tan(Gisem) : HItaliq(Ixx, 0).HouV1 = "H"
-                If Gisem > Pi And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : HItaliq(Ixx, 0).HouV1 = "V"
+                If Gisem >= 0 And Gisem <= Rec45 Then Report = XT * Math.Tan(Gisem) : HItaliq(Ixx, 0).HouV1 = "H"
+                If Gisem > Rec45 And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : HItaliq(Ixx, 0).HouV1 = "V"
                 If Gisem > Rec90 And Gisem <= Rec135 Then Report = -(XT * Math.Tan(Gisem - Rec90)) : HItaliq(Ixx, 0).HouV1 = "V"
                 If Gisem > Rec135 And Gisem <= JP_Pi Then Report = XT * Math.Tan(JP_Pi - Gisem) : HItaliq(Ixx, 0).HouV1 = "H"
                 If Gisem > JP_Pi And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - JP_Pi)) : HItaliq(Ixx, 0).HouV1 = "H"
@@ -199,8 +199,8 @@ Partial Public Class frmParamCadran
                 MadamZo(Aa1, Bb1)
                 PtoCy = Math.Sqrt(Math.Abs(Math.Pow(Aa1, 2)) + Math.Abs(Math.Pow(Bb1, 2)))
                 HItaliq(Ixx, 1).PtoC2 = Format(PtoCy, "#0.0000")
-                If Gisem >= 0 And Gisem <= Pi Then Report = XT * Math.Tan(Gisem) : HItaliq(Ixx, 1).HouV2 = "H"
-                If Gisem > Pi And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : HItaliq(Ixx, 1).HouV2 = "V"
+                If Gisem >= 0 And Gisem <= Rec45 Then Report = XT * Math.Tan(Gisem) : HItaliq(Ixx, 1).HouV2 = "H"
+                If Gisem > Rec45 And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : HItaliq(Ixx, 1).HouV2 = "V"
                 If Gisem > Rec90 And Gisem <= Rec135 Then Report = -(XT * Math.Tan(Gisem - Rec90)) : HItaliq(Ixx, 1).HouV2 = "V"
                 If Gisem > Rec135 And Gisem <= JP_Pi Then Report = XT * Math.Tan(JP_Pi - Gisem) : HItaliq(Ixx, 1).HouV2 = "H"
                 If Gisem > JP_Pi And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - JP_Pi)) : HItaliq(Ixx, 1).HouV2 = "H"
@@ -225,8 +225,8 @@ Partial Public Class frmParamCadran
                 MadamZo(Aa1, Bb1)
                 PtoCx = Math.Sqrt(Math.Abs(Math.Pow(Aa1, 2)) + Math.Abs(Math.Pow(Bb1, 2)))
                 TabItali(Ixx).PtoC1 = Format(PtoCx, "#0.0000")
-                If Gisem >= 0 And Gisem <= Pi Then Report = XT * Math.Tan(Gisem) : TabItali(Ixx).HouV1 = "H"
-                If Gisem > Pi And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : TabItali(Ixx).HouV1 = "V"
+                If Gisem >= 0 And Gisem <= Rec45 Then Report = XT * Math.Tan(Gisem) : TabItali(Ixx).HouV1 = "H"
+                If Gisem > Rec45 And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : TabItali(Ixx).HouV1 = "V"
                 If Gisem > Rec90 And Gisem <= Rec135 Then Report = -(XT * Math.Tan(Gisem - Rec90)) : TabItali(Ixx).HouV1 = "V"
                 If Gisem > Rec135 And Gisem <= JP_Pi Then Report = XT * Math.Tan(JP_Pi - Gisem) : TabItali(Ixx).HouV1 = "H"
                 If Gisem > JP_Pi And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - JP_Pi)) : TabItali(Ixx).HouV1 = "H"
@@ -248,8 +248,8 @@ Partial Public Class frmParamCadran
                 MadamZo(Aa1, Bb1)
                 PtoCy = Math.Sqrt(Math.Abs(Math.Pow(Aa1, 2)) + Math.Abs(Math.Pow(Bb1, 2)))
                 TabItali(Ixx).PtoC2 = Format(PtoCy, "#0.0000")
-                If Gisem >= 0 And Gisem <= Pi Then Report = XT * Math.Tan(Gisem) : TabItali(Ixx).HouV2 = "H"
-                If Gisem > Pi And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : TabItali(Ixx).HouV2 = "V"
+                If Gisem >= 0 And Gisem <= Rec45 Then Report = XT * Math.Tan(Gisem) : TabItali(Ixx).HouV2 = "H"
+                If Gisem > Rec45 And Gisem <= Rec90 Then Report = XT * Math.Tan(Rec90 - Gisem) : TabItali(Ixx).HouV2 = "V"
                 If Gisem > Rec90 And Gisem <= Rec135 Then Report = -(XT * Math.Tan(Gisem - Rec90)) : TabItali(Ixx).HouV2 = "V"
                 If Gisem > Rec135 And Gisem <= JP_Pi Then Report = XT * Math.Tan(JP_Pi - Gisem) : TabItali(Ixx).HouV2 = "H"
                 If Gisem > JP_Pi And Gisem <= Rec225 Then Report = -(XT * Math.Tan(Gisem - JP_Pi)) : TabItali(Ixx).HouV2 = "H"

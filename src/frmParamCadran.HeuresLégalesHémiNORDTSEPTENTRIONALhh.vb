@@ -30,8 +30,8 @@ Partial Public Class frmParamCadran
         Dim flagHBnegForce As Boolean
         Dim T24 As Double
         Dim CorTemps As Double
-        Dim a1000 As Double
-        Dim a9000 As Double
+        Dim LimiteInférieureTronquée As Double
+        Dim LimiteSupérieureTronquée As Double
         Dim Xval As Double
         Dim Yval As Double
 
@@ -50,25 +50,25 @@ Partial Public Class frmParamCadran
         LimiteInférieureHT = LgMinTrans1
         LimiteSupérieureHT = LgMaxTrans1
 
-        a1000 = Math.Truncate(LimiteInférieureHT / 1500) * 1500
+        LimiteInférieureTronquée = Math.Truncate(LimiteInférieureHT / 1500) * 1500
 
         ' The lower limit rises to the next multiple of 1500 unless it already is one: 10200
         ' becomes 10500, and 10500 stays 10500.
-        If a1000 < LimiteInférieureHT Then
+        If LimiteInférieureTronquée < LimiteInférieureHT Then
             LimiteInférieureHT = Math.Truncate(LimiteInférieureHT / 1500) * 1500 + 1500
             NbHeures = (LimiteSupérieureHT - LimiteInférieureHT) / 1500 + 1
         End If
 
-        If (a1000 >= LimiteInférieureHT) Then
+        If (LimiteInférieureTronquée >= LimiteInférieureHT) Then
             LimiteInférieureHT = Math.Truncate(LimiteInférieureHT / 1500) * 1500
             NbHeures = (LimiteSupérieureHT - LimiteInférieureHT) / 1500 + 1
         End If
 
-        a9000 = Math.Truncate(LimiteSupérieureHT / 1500) * 1500
+        LimiteSupérieureTronquée = Math.Truncate(LimiteSupérieureHT / 1500) * 1500
 
         ' A value between whole hours is cut down to the hour below: 13800 becomes 13500, and
         ' NbHeures = (13500 - 10500) / 1500 + 1 = 3.
-        If a9000 < LimiteSupérieureHT Then
+        If LimiteSupérieureTronquée < LimiteSupérieureHT Then
             LimiteSupérieureHT = Math.Truncate(LimiteSupérieureHT / 1500) * 1500
             NbHeures = (LimiteSupérieureHT - LimiteInférieureHT) / 1500 + 1
         End If
@@ -77,7 +77,7 @@ Partial Public Class frmParamCadran
         ' NbHeures is not recomputed in this branch, so the hour loops keep the count worked out
         ' before. Example: lower 10500 and upper 13500 give NbHeures = 3, hours 105, 120 and 135
         ' degrees.
-        If a9000 >= LimiteSupérieureHT Then
+        If LimiteSupérieureTronquée >= LimiteSupérieureHT Then
             LimiteSupérieureHT = Math.Truncate(LimiteSupérieureHT / 1500) * 1500 + 1500
         End If
 
@@ -667,26 +667,26 @@ Partial Public Class frmParamCadran
         ' The same rounding for LgMinTrans2 and LgMaxTrans2, counted in NbHeures2, except that the
         ' lower limit always moves up a full hour: where this side starts at noon, the first side
         ' has already drawn that hour.
-        a1000 = Math.Truncate(LimiteInférieureHT / 1500) * 1500
+        LimiteInférieureTronquée = Math.Truncate(LimiteInférieureHT / 1500) * 1500
 
-        If a1000 < LimiteInférieureHT / 1500 Then
+        If LimiteInférieureTronquée < LimiteInférieureHT / 1500 Then
             LimiteInférieureHT = Math.Truncate(LimiteInférieureHT / 1500) * 1500 + 1500
             NbHeures2 = (LimiteSupérieureHT - LimiteInférieureHT) / 1500 + 1
         End If
 
-        If (a1000 >= LimiteInférieureHT / 1500) Then
+        If (LimiteInférieureTronquée >= LimiteInférieureHT / 1500) Then
             LimiteInférieureHT = Math.Truncate(LimiteInférieureHT / 1500) * 1500 + 1500
             NbHeures2 = (LimiteSupérieureHT - LimiteInférieureHT) / 1500 + 1
         End If
 
-        a9000 = Math.Truncate(LimiteSupérieureHT / 1500) * 1500
+        LimiteSupérieureTronquée = Math.Truncate(LimiteSupérieureHT / 1500) * 1500
 
-        If a9000 < LimiteSupérieureHT Then
+        If LimiteSupérieureTronquée < LimiteSupérieureHT Then
             LimiteSupérieureHT = Math.Truncate(LimiteSupérieureHT / 1500) * 1500
             NbHeures2 = (LimiteSupérieureHT - LimiteInférieureHT) / 1500 + 1
         End If
 
-        If a9000 >= LimiteSupérieureHT Then
+        If LimiteSupérieureTronquée >= LimiteSupérieureHT Then
             LimiteSupérieureHT = Math.Truncate(LimiteSupérieureHT / 1500) * 1500 + 1500
         End If
 
