@@ -205,7 +205,6 @@ Partial Public Class frmParamCadran
         Dim tx As Single = ev.MarginBounds.Left
         Dim ty As Single = ev.MarginBounds.Top
         Dim s As String = Nothing
-        Dim sup As String
         Dim f As New Font("Arial", 8) ' Crée une nouvelle police pour dessiner la chaîne.
         Dim fB As New Font("Arial", 8, FontStyle.Bold)
         Dim ht As Single = f.GetHeight(g) ' Obtient la hauteur de la police.
@@ -329,8 +328,7 @@ Partial Public Class frmParamCadran
 
                 ElseIf RTrim(TBi(i).TeDate) = "*" Then
 
-                    sup = " ="
-                    s = TBi(i).TeHeure & sup
+                    s = TBi(i).TeHeure & " ="
                     g.DrawString(s, f, bB, tx + 350, ligne, New StringFormat())
 
                     s = TBi(i).TeHTemp
