@@ -30,12 +30,12 @@ Partial Public Class frmParamCadran
         ' NH stores 24 - HeureItali, so row 0 is labelled 24 and row 24 is labelled 0.
         For HeureItali As Integer = 0 To 24
 
-            Dim flag, PointTrouve As Boolean
+            Dim DébutTrouvé, PointTrouve As Boolean
             Dim GisementGlobal As Double
             Dim IncrementEpsil As Double
             Dim Increm, NombreItalique As Integer
             Dim anglehoraire, angledepart, incrementangle, anglefin, PtSstY As Double
-            flag = False
+            DébutTrouvé = False
 
             For Increm = 0 To 188
 
@@ -106,7 +106,7 @@ Partial Public Class frmParamCadran
 
                     ' The start point is stored before the rejection tests so that any of them can
                     ' undo it in the same sample. The search then carries on with the next sample.
-                    If flag = False Then
+                    If DébutTrouvé = False Then
 
                         ' The 0.000001 margin keeps points lying on ySd from being lost to
                         ' rounding.
@@ -114,7 +114,7 @@ Partial Public Class frmParamCadran
                             HItaliq(HeureItali, 0).NH = 24 - HeureItali
                             HItaliq(HeureItali, 0).x1 = distancergyDBR * Math.Sin(Gisement)
                             HItaliq(HeureItali, 0).y1 = distancergyDBR * Math.Cos(Gisement)
-                            flag = True
+                            DébutTrouvé = True
                         End If
 
                         If distancergyDBR > LimRDec Then
@@ -123,35 +123,35 @@ Partial Public Class frmParamCadran
                             HItaliq(HeureItali, 0).NH = Nothing
                             HItaliq(HeureItali, 0).x1 = Nothing
                             HItaliq(HeureItali, 0).y1 = Nothing
-                            flag = False
+                            DébutTrouvé = False
                         End If
 
                         If distancergyDBR + BSSTy < 0 Then
                             HItaliq(HeureItali, 0).NH = Nothing
                             HItaliq(HeureItali, 0).x1 = Nothing
                             HItaliq(HeureItali, 0).y1 = Nothing
-                            flag = False
+                            DébutTrouvé = False
                         End If
 
                         If HeureItali > 12 And Gisement < JP_Pi Then
                             HItaliq(HeureItali, 0).NH = Nothing
                             HItaliq(HeureItali, 0).x1 = Nothing
                             HItaliq(HeureItali, 0).y1 = Nothing
-                            flag = False
+                            DébutTrouvé = False
                         End If
 
                         If HeureItali > NombreItalique Then
                             HItaliq(HeureItali, 0).NH = Nothing
                             HItaliq(HeureItali, 0).x1 = Nothing
                             HItaliq(HeureItali, 0).y1 = Nothing
-                            flag = False
+                            DébutTrouvé = False
                         End If
 
                     End If
 
                     ' Each accepted sample overwrites the end point and the midpoint, so the last
                     ' one before an exit wins. Midpoint example: x1 = 2 and x2 = 6 give Nx = 4.
-                    If flag = True Then
+                    If DébutTrouvé = True Then
 
                         ' Exit For leaves only the sample loop; the next hour still runs.
                         If HeureItali > NombreItalique Then
@@ -181,27 +181,27 @@ Partial Public Class frmParamCadran
 
                 If Déclinaison >= 0 Then
 
-                    If flag = False Then
+                    If DébutTrouvé = False Then
 
                         If PtSstY < ySd + 0.000001 Then
                             HItaliq(HeureItali, 0).NH = 24 - HeureItali
                             HItaliq(HeureItali, 0).x1 = distancergyDBR * Math.Sin(Gisement)
                             HItaliq(HeureItali, 0).y1 = distancergyDBR * Math.Cos(Gisement)
-                            flag = True
+                            DébutTrouvé = True
                         End If
 
                         If distancergyDBR > LimRDec Then
                             HItaliq(HeureItali, 0).NH = Nothing
                             HItaliq(HeureItali, 0).x1 = Nothing
                             HItaliq(HeureItali, 0).y1 = Nothing
-                            flag = False
+                            DébutTrouvé = False
                         End If
 
                         If distancergyDBR + BSSTy < 0 Then
                             HItaliq(HeureItali, 0).NH = Nothing
                             HItaliq(HeureItali, 0).x1 = Nothing
                             HItaliq(HeureItali, 0).y1 = Nothing
-                            flag = False
+                            DébutTrouvé = False
                         End If
 
                         If Increm > 6 And Gisement < JP_Pi Then
@@ -209,7 +209,7 @@ Partial Public Class frmParamCadran
                                 HItaliq(HeureItali, 0).NH = Nothing
                                 HItaliq(HeureItali, 0).x1 = Nothing
                                 HItaliq(HeureItali, 0).y1 = Nothing
-                                flag = False
+                                DébutTrouvé = False
                             End If
                         End If
 
@@ -217,12 +217,12 @@ Partial Public Class frmParamCadran
                             HItaliq(HeureItali, 0).NH = Nothing
                             HItaliq(HeureItali, 0).x1 = Nothing
                             HItaliq(HeureItali, 0).y1 = Nothing
-                            flag = False
+                            DébutTrouvé = False
                         End If
 
                     End If
 
-                    If flag = True Then
+                    If DébutTrouvé = True Then
 
                         If HeureItali > NombreItalique Then
                             Exit For
@@ -380,11 +380,11 @@ Partial Public Class frmParamCadran
 
         For HeureItali As Integer = 0 To 24
 
-            Dim flag, PointTrouve As Boolean
+            Dim DébutTrouvé, PointTrouve As Boolean
             Dim IncrementEpsil As Double
 
 
-            flag = False
+            DébutTrouvé = False
             Dim Increm, NombreItalique As Integer
             Dim anglehoraire, angledepart, incrementangle, anglefin, PtSstY As Double
 
@@ -443,12 +443,12 @@ Partial Public Class frmParamCadran
                 PtSstY = distancergyDBR * Math.Cos(Gisement)
 
 
-                If flag = False Then
+                If DébutTrouvé = False Then
                     If PtSstY < ySd + 0.000001 Then
                         HItaliq(HeureItali, 0).NH = 24 - HeureItali
                         HItaliq(HeureItali, 0).x1 = distancergyDBR * Math.Sin(Gisement)
                         HItaliq(HeureItali, 0).y1 = distancergyDBR * Math.Cos(Gisement)
-                        flag = True
+                        DébutTrouvé = True
                     End If
 
                     ' Samples whose anglefin lies outside LGminRad to LGmaxRad cannot start a
@@ -457,14 +457,14 @@ Partial Public Class frmParamCadran
                         HItaliq(HeureItali, 0).NH = Nothing
                         HItaliq(HeureItali, 0).x1 = Nothing
                         HItaliq(HeureItali, 0).y1 = Nothing
-                        flag = False
+                        DébutTrouvé = False
                     End If
 
                     If anglefin > LGmaxRad Then
                         HItaliq(HeureItali, 0).NH = Nothing
                         HItaliq(HeureItali, 0).x1 = Nothing
                         HItaliq(HeureItali, 0).y1 = Nothing
-                        flag = False
+                        DébutTrouvé = False
                     End If
 
 
@@ -472,19 +472,19 @@ Partial Public Class frmParamCadran
                         HItaliq(HeureItali, 0).NH = Nothing
                         HItaliq(HeureItali, 0).x1 = Nothing
                         HItaliq(HeureItali, 0).y1 = Nothing
-                        flag = False
+                        DébutTrouvé = False
                     End If
 
                     If distancergyDBR > LimRDec Then
                         HItaliq(HeureItali, 0).NH = Nothing
                         HItaliq(HeureItali, 0).x1 = Nothing
                         HItaliq(HeureItali, 0).y1 = Nothing
-                        flag = False
+                        DébutTrouvé = False
                     End If
 
                 End If
 
-                If flag = True Then
+                If DébutTrouvé = True Then
 
                     If distancergyDBR > LimRDec Then Exit For
                     If PtSstY < ySd + 0.000001 Then
@@ -548,10 +548,10 @@ Partial Public Class frmParamCadran
 
         For HeureItali As Integer = 0 To 24
 
-            Dim flag, PointTrouve As Boolean
+            Dim DébutTrouvé, PointTrouve As Boolean
             Dim GisementGlobal As Double
             Dim IncrementEpsil As Double
-            flag = False
+            DébutTrouvé = False
             Dim Increm, NombreItalique As Integer
             Dim anglehoraire, angledepart, incrementangle, anglefin, PtSstY As Double
 
@@ -635,27 +635,27 @@ Partial Public Class frmParamCadran
                 PtSstY = distancergyDBR * Math.Cos(Gisement)
 
 
-                If flag = False Then
+                If DébutTrouvé = False Then
 
                     If PtSstY < ySd + 0.000001 Then
                         HItaliq(HeureItali, 0).NH = 24 - HeureItali
                         HItaliq(HeureItali, 0).x1 = distancergyDBR * Math.Sin(Gisement)
                         HItaliq(HeureItali, 0).y1 = distancergyDBR * Math.Cos(Gisement)
-                        flag = True
+                        DébutTrouvé = True
                     End If
 
                     If (anglefin < LGminRad) Then
                         HItaliq(HeureItali, 0).NH = Nothing
                         HItaliq(HeureItali, 0).x1 = Nothing
                         HItaliq(HeureItali, 0).y1 = Nothing
-                        flag = False
+                        DébutTrouvé = False
                     End If
 
                     If anglefin > LGmaxRad Then
                         HItaliq(HeureItali, 0).NH = Nothing
                         HItaliq(HeureItali, 0).x1 = Nothing
                         HItaliq(HeureItali, 0).y1 = Nothing
-                        flag = False
+                        DébutTrouvé = False
                     End If
 
                     ' In this routine a negative distance also rejects the start point.
@@ -663,27 +663,27 @@ Partial Public Class frmParamCadran
                         HItaliq(HeureItali, 0).NH = Nothing
                         HItaliq(HeureItali, 0).x1 = Nothing
                         HItaliq(HeureItali, 0).y1 = Nothing
-                        flag = False
+                        DébutTrouvé = False
                     End If
 
                     If distancergyDBR > LimRDec Then
                         HItaliq(HeureItali, 0).NH = Nothing
                         HItaliq(HeureItali, 0).x1 = Nothing
                         HItaliq(HeureItali, 0).y1 = Nothing
-                        flag = False
+                        DébutTrouvé = False
                     End If
 
                     If distancergyDBR + BSSTy < 0 Then
                         HItaliq(HeureItali, 0).NH = Nothing
                         HItaliq(HeureItali, 0).x1 = Nothing
                         HItaliq(HeureItali, 0).y1 = Nothing
-                        flag = False
+                        DébutTrouvé = False
                     End If
 
 
                 End If
 
-                If flag = True Then
+                If DébutTrouvé = True Then
 
                     If distancergyDBR > LimRDec Then
                         Exit For

@@ -12,145 +12,145 @@ Partial Public Class frmParamCadran
         ' Val reads only the leading number, with a period as decimal separator whatever the
         ' culture, so "1,5" gives 1. Empty or non-numeric text gives 0, and every segment then
         ' collapses onto the origin.
-        Dim dim1 As Single = Val(txtReport.Text)
+        Dim thep As Single = Val(txtReport.Text)
 
-        ' Morning outline: a rectangle left of the origin, x from -dim1 to 0 and y from -dim1 to
-        ' dim1, plus a line along y = 0. With dim1 = 10 it spans (-10,-10) to (0,10). upDRap is
+        ' Morning outline: a rectangle left of the origin, x from -thep to 0 and y from -thep to
+        ' thep, plus a line along y = 0. With thep = 10 it spans (-10,-10) to (0,10). upDRap is
         ' the upper bound, so there are five segments, 0 to 4.
         If flagMatin And Not FlagRapporteurExtraM Then
             upDRap = 4
             ' ReDim without Preserve clears any earlier outline, so every entry up to upDRap has
             ' to be set below.
             ReDim DRap(upDRap)
-            DRap(0).x1 = -dim1
-            DRap(0).y1 = -dim1
-            DRap(0).x2 = -dim1
-            DRap(0).y2 = dim1
-            DRap(1).x1 = -dim1
-            DRap(1).y1 = dim1
+            DRap(0).x1 = -thep
+            DRap(0).y1 = -thep
+            DRap(0).x2 = -thep
+            DRap(0).y2 = thep
+            DRap(1).x1 = -thep
+            DRap(1).y1 = thep
             DRap(1).x2 = 0
-            DRap(1).y2 = dim1
+            DRap(1).y2 = thep
             DRap(2).x1 = 0
-            DRap(2).y1 = dim1
+            DRap(2).y1 = thep
             DRap(2).x2 = 0
-            DRap(2).y2 = -dim1
+            DRap(2).y2 = -thep
             DRap(3).x1 = 0
-            DRap(3).y1 = -dim1
-            DRap(3).x2 = -dim1
-            DRap(3).y2 = -dim1
+            DRap(3).y1 = -thep
+            DRap(3).x2 = -thep
+            DRap(3).y2 = -thep
             DRap(4).x1 = 0
             DRap(4).y1 = 0
-            DRap(4).x2 = -dim1
+            DRap(4).x2 = -thep
             DRap(4).y2 = 0
         End If
 
-        ' Same five segments as the plain morning outline. Segments 5 to 7 then add a dim1 by dim1
-        ' square below the axis on the right, x 0 to dim1, y -dim1 to 0. With dim1 = 10 the whole
+        ' Same five segments as the plain morning outline. Segments 5 to 7 then add a thep by thep
+        ' square below the axis on the right, x 0 to thep, y -thep to 0. With thep = 10 the whole
         ' outline spans (-10,-10) to (10,10).
         If flagMatin And FlagRapporteurExtraM Then
             upDRap = 8
             ReDim DRap(upDRap)
-            DRap(0).x1 = -dim1
-            DRap(0).y1 = -dim1
-            DRap(0).x2 = -dim1
-            DRap(0).y2 = dim1
-            DRap(1).x1 = -dim1
-            DRap(1).y1 = dim1
+            DRap(0).x1 = -thep
+            DRap(0).y1 = -thep
+            DRap(0).x2 = -thep
+            DRap(0).y2 = thep
+            DRap(1).x1 = -thep
+            DRap(1).y1 = thep
             DRap(1).x2 = 0
-            DRap(1).y2 = dim1
+            DRap(1).y2 = thep
             DRap(2).x1 = 0
-            DRap(2).y1 = dim1
+            DRap(2).y1 = thep
             DRap(2).x2 = 0
-            DRap(2).y2 = -dim1
+            DRap(2).y2 = -thep
             DRap(3).x1 = 0
-            DRap(3).y1 = -dim1
-            DRap(3).x2 = -dim1
-            DRap(3).y2 = -dim1
+            DRap(3).y1 = -thep
+            DRap(3).x2 = -thep
+            DRap(3).y2 = -thep
             DRap(4).x1 = 0
             DRap(4).y1 = 0
-            DRap(4).x2 = -dim1
+            DRap(4).x2 = -thep
             DRap(4).y2 = 0
 
             ' The extra square's left side is already the lower half of segment 2, so only three
             ' sides are added.
             DRap(5).x1 = 0
             DRap(5).y1 = 0
-            DRap(5).x2 = dim1
+            DRap(5).x2 = thep
             DRap(5).y2 = 0
-            DRap(6).x1 = dim1
+            DRap(6).x1 = thep
             DRap(6).y1 = 0
-            DRap(6).x2 = dim1
-            DRap(6).y2 = -dim1
-            DRap(7).x1 = dim1
-            DRap(7).y1 = -dim1
+            DRap(6).x2 = thep
+            DRap(6).y2 = -thep
+            DRap(7).x1 = thep
+            DRap(7).y1 = -thep
             DRap(7).x2 = 0
-            DRap(7).y2 = -dim1
+            DRap(7).y2 = -thep
         End If
 
-        ' Evening outline mirrors the morning one across the y axis: x from 0 to dim1, y from
-        ' -dim1 to dim1, with the y = 0 line drawn toward +dim1.
+        ' Evening outline mirrors the morning one across the y axis: x from 0 to thep, y from
+        ' -thep to thep, with the y = 0 line drawn toward +thep.
         If flagSoir And Not FlagRapporteurExtraS Then
             upDRap = 4
             ReDim DRap(upDRap)
             DRap(0).x1 = 0
-            DRap(0).y1 = -dim1
+            DRap(0).y1 = -thep
             DRap(0).x2 = 0
-            DRap(0).y2 = dim1
+            DRap(0).y2 = thep
             DRap(1).x1 = 0
-            DRap(1).y1 = dim1
-            DRap(1).x2 = dim1
-            DRap(1).y2 = dim1
-            DRap(2).x1 = dim1
-            DRap(2).y1 = dim1
-            DRap(2).x2 = dim1
-            DRap(2).y2 = -dim1
-            DRap(3).x1 = dim1
-            DRap(3).y1 = -dim1
+            DRap(1).y1 = thep
+            DRap(1).x2 = thep
+            DRap(1).y2 = thep
+            DRap(2).x1 = thep
+            DRap(2).y1 = thep
+            DRap(2).x2 = thep
+            DRap(2).y2 = -thep
+            DRap(3).x1 = thep
+            DRap(3).y1 = -thep
             DRap(3).x2 = 0
-            DRap(3).y2 = -dim1
+            DRap(3).y2 = -thep
             DRap(4).x1 = 0
             DRap(4).y1 = 0
-            DRap(4).x2 = dim1
+            DRap(4).x2 = thep
             DRap(4).y2 = 0
         End If
 
-        ' The extra evening square lies below the axis on the left, x -dim1 to 0, y -dim1 to 0. In
+        ' The extra evening square lies below the axis on the left, x -thep to 0, y -thep to 0. In
         ' both modes the extra quadrant is on the negative-y side.
         If flagSoir And FlagRapporteurExtraS Then
             upDRap = 8
             ReDim DRap(upDRap)
             DRap(0).x1 = 0
-            DRap(0).y1 = -dim1
+            DRap(0).y1 = -thep
             DRap(0).x2 = 0
-            DRap(0).y2 = dim1
+            DRap(0).y2 = thep
             DRap(1).x1 = 0
-            DRap(1).y1 = dim1
-            DRap(1).x2 = dim1
-            DRap(1).y2 = dim1
-            DRap(2).x1 = dim1
-            DRap(2).y1 = dim1
-            DRap(2).x2 = dim1
-            DRap(2).y2 = -dim1
-            DRap(3).x1 = dim1
-            DRap(3).y1 = -dim1
+            DRap(1).y1 = thep
+            DRap(1).x2 = thep
+            DRap(1).y2 = thep
+            DRap(2).x1 = thep
+            DRap(2).y1 = thep
+            DRap(2).x2 = thep
+            DRap(2).y2 = -thep
+            DRap(3).x1 = thep
+            DRap(3).y1 = -thep
             DRap(3).x2 = 0
-            DRap(3).y2 = -dim1
+            DRap(3).y2 = -thep
             DRap(4).x1 = 0
             DRap(4).y1 = 0
-            DRap(4).x2 = dim1
+            DRap(4).x2 = thep
             DRap(4).y2 = 0
 
             ' The square's right side is the lower half of segment 0, so only three sides are
             ' added.
             DRap(5).x1 = 0
-            DRap(5).y1 = -dim1
-            DRap(5).x2 = -dim1
-            DRap(5).y2 = -dim1
-            DRap(6).x1 = -dim1
-            DRap(6).y1 = -dim1
-            DRap(6).x2 = -dim1
+            DRap(5).y1 = -thep
+            DRap(5).x2 = -thep
+            DRap(5).y2 = -thep
+            DRap(6).x1 = -thep
+            DRap(6).y1 = -thep
+            DRap(6).x2 = -thep
             DRap(6).y2 = 0
-            DRap(7).x1 = -dim1
+            DRap(7).x1 = -thep
             DRap(7).y1 = 0
             DRap(7).x2 = 0
             DRap(7).y2 = 0
