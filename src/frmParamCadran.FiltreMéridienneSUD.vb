@@ -237,10 +237,10 @@ Partial Public Class frmParamCadran
             If X1 = 0 Then oo = "M"
             If X1 > 0 Then oo = "+" & X1 & "m"
             nMM(cn1).N = oo
-            XLt0 = CType(LgMinMer(i).x1, Single)
-            YLt0 = CType(LgMinMer(i).y1, Single)
-            XLt1 = CType(LgMinMer(i).x2, Single)
-            YLt1 = CType(LgMinMer(i).y2, Single)
+            XLt0 = LgMinMer(i).x1
+            YLt0 = LgMinMer(i).y1
+            XLt1 = LgMinMer(i).x2
+            YLt1 = LgMinMer(i).y2
             ' By default the label sits one tenth of the way from end 2 toward end 1.
             nMM(cn1).x = XLt1 + (XLt0 - XLt1) / 10
             nMM(cn1).y = YLt1 + (YLt0 - YLt1) / 10
