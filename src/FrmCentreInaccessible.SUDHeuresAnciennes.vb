@@ -8,15 +8,15 @@ Partial Public Class FrmCentreInaccessible
     ''' </summary>
     Private Sub SUDHeuresAnciennes()
         ' Declinations are given in grads; π/200 converts to radians, e.g. 100 grads gives π/2.
-        DecliDec = JP_DECE * CDbl(PI / 200)
-        DecliJanNov = JP_JAN_NOV * CDbl(PI / 200)
-        DecliFevOct = JP_FEV_OCT * CDbl(PI / 200)
-        DecliMarSep = JP_MAR_SEP * CDbl(PI / 200)
-        DecliAvrAou = JP_AVR_AOU * CDbl(PI / 200)
-        DecliMaiJuil = JP_MAI_JUIL * CDbl(PI / 200)
-        DecliJuin = JP_JUIN * CDbl(PI / 200)
+        DecliDec = JP_DECE * (PI / 200)
+        DecliJanNov = JP_JAN_NOV * (PI / 200)
+        DecliFevOct = JP_FEV_OCT * (PI / 200)
+        DecliMarSep = JP_MAR_SEP * (PI / 200)
+        DecliAvrAou = JP_AVR_AOU * (PI / 200)
+        DecliMaiJuil = JP_MAI_JUIL * (PI / 200)
+        DecliJuin = JP_JUIN * (PI / 200)
         Dim i, j As Integer
-        Dim LongiDegre As Double = Longitude * CDbl(180 / PI)
+        Dim LongiDegre As Double = Longitude * (180 / PI)
         Dim RLat As Double = RécupLat
         Dim TanLat As Double = Tan(RLat)
 
@@ -32,8 +32,8 @@ Partial Public Class FrmCentreInaccessible
         ' Angles are in degrees, 15° per hour. At the equinox CosAnho = 0, so sunrise is 90°,
         ' sunset 270°, and 180 / 12 gives a 15° temporary hour. Inside the polar circle |CosAnho|
         ' exceeds 1, ACos returns NaN, and NaN spreads to every value of the block.
-        HeureLever = ACos(CosAnho) * CDbl(180 / PI)
-        HeureCoucher = CDbl(360 - (ACos(CosAnho) * CDbl(180 / PI)))
+        HeureLever = ACos(CosAnho) * (180 / PI)
+        HeureCoucher = CDbl(360 - (ACos(CosAnho) * (180 / PI)))
         ' CooTbi runs in reverse of TBi: the December block fills slot 6 and the June block fills
         ' slot 0.
         CooTbi(6).LeverDEG = HeureLever
@@ -44,8 +44,8 @@ Partial Public Class FrmCentreInaccessible
         ' Lever and Coucher are taken before the Greenwich shift below, so they stay local hour
         ' angles in radians while only LeverDEG and CoucherDEG move with longitude; since sunset
         ' is 360° minus sunrise, Coucher always comes out as -Lever (equinox: π/2 and -π/2).
-        CooTbi(6).Lever = CDbl(PI - (HeureLever * CDbl(PI / 180)))
-        CooTbi(6).Coucher = -(HeureCoucher * CDbl(PI / 180) - PI)
+        CooTbi(6).Lever = CDbl(PI - (HeureLever * (PI / 180)))
+        CooTbi(6).Coucher = -(HeureCoucher * (PI / 180) - PI)
         If flagGreenwich Then
             ' Adding the longitude moves both times equally, so the twelve-way split below is
             ' unchanged and only the listed clock times shift.
@@ -77,13 +77,13 @@ Partial Public Class FrmCentreInaccessible
         TBi(14).TeDate = "21Jan./22Nov."
         TBi(14).TeDeclinaison = "-20°04'44''"
         CosAnho = -(TanLat * Tan(DecliJanNov))
-        HeureLever = ACos(CosAnho) * CDbl(180 / PI)
-        HeureCoucher = CDbl(360 - (ACos(CosAnho) * CDbl(180 / PI)))
+        HeureLever = ACos(CosAnho) * (180 / PI)
+        HeureCoucher = CDbl(360 - (ACos(CosAnho) * (180 / PI)))
         CooTbi(5).LeverDEG = HeureLever
         CooTbi(5).CoucherDEG = HeureCoucher
         CooTbi(1).Décli = -DecliMaiJuil
-        CooTbi(5).Lever = CDbl(PI - (HeureLever * CDbl(PI / 180)))
-        CooTbi(5).Coucher = -(HeureCoucher * CDbl(PI / 180) - PI)
+        CooTbi(5).Lever = CDbl(PI - (HeureLever * (PI / 180)))
+        CooTbi(5).Coucher = -(HeureCoucher * (PI / 180) - PI)
         If flagGreenwich Then
             HeureLever = HeureLever + LongiDegre
             HeureCoucher = HeureCoucher + LongiDegre
@@ -109,13 +109,13 @@ Partial Public Class FrmCentreInaccessible
         TBi(28).TeDate = "21Fev./21Oct."
         TBi(28).TeDeclinaison = "-10°48'16''"
         CosAnho = -(TanLat * Tan(DecliFevOct))
-        HeureLever = ACos(CosAnho) * CDbl(180 / PI)
-        HeureCoucher = CDbl(360 - (ACos(CosAnho) * CDbl(180 / PI)))
+        HeureLever = ACos(CosAnho) * (180 / PI)
+        HeureCoucher = CDbl(360 - (ACos(CosAnho) * (180 / PI)))
         CooTbi(4).LeverDEG = HeureLever
         CooTbi(4).CoucherDEG = HeureCoucher
         CooTbi(2).Décli = -DecliAvrAou
-        CooTbi(4).Lever = CDbl(PI - (HeureLever * CDbl(PI / 180)))
-        CooTbi(4).Coucher = -(HeureCoucher * CDbl(PI / 180) - PI)
+        CooTbi(4).Lever = CDbl(PI - (HeureLever * (PI / 180)))
+        CooTbi(4).Coucher = -(HeureCoucher * (PI / 180) - PI)
         If flagGreenwich Then
             HeureLever = HeureLever + LongiDegre
             HeureCoucher = HeureCoucher + LongiDegre
@@ -141,13 +141,13 @@ Partial Public Class FrmCentreInaccessible
         TBi(42).TeDate = "20Mars/22Sept."
         TBi(42).TeDeclinaison = "0°00'00''"
         CosAnho = -(TanLat * Tan(DecliMarSep))
-        HeureLever = ACos(CosAnho) * CDbl(180 / PI)
-        HeureCoucher = CDbl(360 - (ACos(CosAnho) * CDbl(180 / PI)))
+        HeureLever = ACos(CosAnho) * (180 / PI)
+        HeureCoucher = CDbl(360 - (ACos(CosAnho) * (180 / PI)))
         CooTbi(3).LeverDEG = HeureLever
         CooTbi(3).CoucherDEG = HeureCoucher
         CooTbi(3).Décli = -DecliMarSep
-        CooTbi(3).Lever = CDbl(PI - (HeureLever * CDbl(PI / 180)))
-        CooTbi(3).Coucher = -(HeureCoucher * CDbl(PI / 180) - PI)
+        CooTbi(3).Lever = CDbl(PI - (HeureLever * (PI / 180)))
+        CooTbi(3).Coucher = -(HeureCoucher * (PI / 180) - PI)
         If flagGreenwich Then
             HeureLever = HeureLever + LongiDegre
             HeureCoucher = HeureCoucher + LongiDegre
@@ -173,13 +173,13 @@ Partial Public Class FrmCentreInaccessible
         TBi(56).TeDate = "21Avr./22Août"
         TBi(56).TeDeclinaison = "+11°59'04''"
         CosAnho = -(TanLat * Tan(DecliAvrAou))
-        HeureLever = ACos(CosAnho) * CDbl(180 / PI)
-        HeureCoucher = CDbl(360 - (ACos(CosAnho) * CDbl(180 / PI)))
+        HeureLever = ACos(CosAnho) * (180 / PI)
+        HeureCoucher = CDbl(360 - (ACos(CosAnho) * (180 / PI)))
         CooTbi(2).LeverDEG = HeureLever
         CooTbi(2).CoucherDEG = HeureCoucher
         CooTbi(4).Décli = -DecliFevOct
-        CooTbi(2).Lever = CDbl(PI - (HeureLever * CDbl(PI / 180)))
-        CooTbi(2).Coucher = -(HeureCoucher * CDbl(PI / 180) - PI)
+        CooTbi(2).Lever = CDbl(PI - (HeureLever * (PI / 180)))
+        CooTbi(2).Coucher = -(HeureCoucher * (PI / 180) - PI)
         If flagGreenwich Then
             HeureLever = HeureLever + LongiDegre
             HeureCoucher = HeureCoucher + LongiDegre
@@ -205,13 +205,13 @@ Partial Public Class FrmCentreInaccessible
         TBi(70).TeDate = "21Mai/22Juil."
         TBi(70).TeDeclinaison = "+20°19'29''"
         CosAnho = -(TanLat * Tan(DecliMaiJuil))
-        HeureLever = ACos(CosAnho) * CDbl(180 / PI)
-        HeureCoucher = CDbl(360 - (ACos(CosAnho) * CDbl(180 / PI)))
+        HeureLever = ACos(CosAnho) * (180 / PI)
+        HeureCoucher = CDbl(360 - (ACos(CosAnho) * (180 / PI)))
         CooTbi(1).LeverDEG = HeureLever
         CooTbi(1).CoucherDEG = HeureCoucher
         CooTbi(5).Décli = -DecliJanNov
-        CooTbi(1).Lever = CDbl(PI - (HeureLever * CDbl(PI / 180)))
-        CooTbi(1).Coucher = -(HeureCoucher * CDbl(PI / 180) - PI)
+        CooTbi(1).Lever = CDbl(PI - (HeureLever * (PI / 180)))
+        CooTbi(1).Coucher = -(HeureCoucher * (PI / 180) - PI)
         If flagGreenwich Then
             HeureLever = HeureLever + LongiDegre
             HeureCoucher = HeureCoucher + LongiDegre
@@ -237,13 +237,13 @@ Partial Public Class FrmCentreInaccessible
         TBi(84).TeDate = "21Juin"
         TBi(84).TeDeclinaison = "+23°26'03''"
         CosAnho = -(TanLat * Tan(DecliJuin))
-        HeureLever = ACos(CosAnho) * CDbl(180 / PI)
-        HeureCoucher = CDbl(360 - (ACos(CosAnho) * CDbl(180 / PI)))
+        HeureLever = ACos(CosAnho) * (180 / PI)
+        HeureCoucher = CDbl(360 - (ACos(CosAnho) * (180 / PI)))
         CooTbi(0).LeverDEG = HeureLever
         CooTbi(0).CoucherDEG = HeureCoucher
         CooTbi(6).Décli = -DecliDec
-        CooTbi(0).Lever = CDbl(PI - (HeureLever * CDbl(PI / 180)))
-        CooTbi(0).Coucher = -(HeureCoucher * CDbl(PI / 180) - PI)
+        CooTbi(0).Lever = CDbl(PI - (HeureLever * (PI / 180)))
+        CooTbi(0).Coucher = -(HeureCoucher * (PI / 180) - PI)
         If flagGreenwich Then
             HeureLever = HeureLever + LongiDegre
             HeureCoucher = HeureCoucher + LongiDegre
@@ -307,7 +307,7 @@ Partial Public Class FrmCentreInaccessible
         ' written System.Math.Tan or Math.Tan; a bare Tan(...) would not reach the function.
         Dim Tan As Double = System.Math.Tan(RLat)
         ' Epsilon is in grads like the table declinations; the sweep starts at -Epsilon.
-        Dim Eps As Double = -Epsilon * CDbl(PI / 200)
+        Dim Eps As Double = -Epsilon * (PI / 200)
         Dim Eps2 As Double
         Dim DeltaCoucherLevHT As Double
         Dim ops As Double
@@ -331,18 +331,18 @@ Partial Public Class FrmCentreInaccessible
                 ' column 0.
                 flagHTfait = False
                 For i = 0 To 188
-                    Eps2 = Eps + 0.25 * CDbl(PI / 180) * i
+                    Eps2 = Eps + 0.25 * (PI / 180) * i
                     ' 188 quarter-degree steps span 47°; the last sample is pinned to +Epsilon so
                     ' the line always ends exactly on that declination.
-                    If i = 188 Then Eps2 = Epsilon * CDbl(PI / 200)
+                    If i = 188 Then Eps2 = Epsilon * (PI / 200)
                     CosAnho = Tan * System.Math.Tan(Eps2)
-                    Lev = ACos(CosAnho) * CDbl(180 / PI)
-                    Couch = CDbl(360 - (ACos(CosAnho) * CDbl(180 / PI)))
+                    Lev = ACos(CosAnho) * (180 / PI)
+                    Couch = CDbl(360 - (ACos(CosAnho) * (180 / PI)))
                     DeltaCoucherLevHT = (Math.Abs(Couch - Lev) / 12)
                     ' Hour angle of temporary hour HeurTemp at this declination: sunrise plus
                     ' HeurTemp twelfths of the day arc. With Lev = 90° and a 180° arc, hour 4
                     ' gives 90 + 4 × 15 = 150°.
-                    ops = ((Lev * CDbl(PI / 180)) + (DeltaCoucherLevHT * HeurTemp * CDbl(PI / 180)))
+                    ops = ((Lev * (PI / 180)) + (DeltaCoucherLevHT * HeurTemp * (PI / 180)))
                     ' Past LGmaxRad the remaining samples of this hour are skipped; whatever was
                     ' stored so far stands.
                     If ops > LGmaxRad Then
@@ -353,19 +353,19 @@ Partial Public Class FrmCentreInaccessible
                     Atab = System.Math.Atan(TanAtab)
                     ' Origine is in degrees: the offset is taken in degrees and only then turned
                     ' into radians.
-                    Gisement = Origine - (Atab * CDbl(180 / PI))
-                    Gisement = Gisement * CDbl(PI / 180)
+                    Gisement = Origine - (Atab * (180 / PI))
+                    Gisement = Gisement * (PI / 180)
                     ' Distance along the hour line at which it meets the horizon line DeltaHorizon
                     ' away, less 0.01 so points lying on it are kept; DeltaHorizon 10 and Atab 60°
                     ' give 20 - 0.01 = 19.99.
-                    LimiteHorizon = System.Math.Abs(DeltaHorizon / System.Math.Cos(Atab)) - CDbl(0.01)
+                    LimiteHorizon = System.Math.Abs(DeltaHorizon / System.Math.Cos(Atab)) - 0.01
                     'sous réserve================================================================
                     ANHO1 = AtSst - Atab
                     xz = SousStyleinac * System.Math.Sin(ANHO1)
                     Ra1 = SousStyleinac * System.Math.Cos(ANHO1)
                     RdT1 = Math.Sqrt(System.Math.Pow(System.Math.Abs(xz), 2) + System.Math.Pow(StyleDroitinac, 2))
                     PosXstyle = System.Math.Abs(System.Math.Atan(RdT1 / Ra1))
-                    If System.Math.Abs((RécupPosStyle * CDbl(PI / 180)) - Gisement) >= PI / 2 Then
+                    If System.Math.Abs((RécupPosStyle * (PI / 180)) - Gisement) >= PI / 2 Then
                         PosXstyle = PI - PosXstyle
                     End If
                     PosStyleCalc = PosXstyle + Eps2
@@ -447,31 +447,31 @@ premier_0:
             Do
                 flagHTfait = False
                 For i = 0 To 188
-                    Eps2 = Eps + 0.25 * CDbl(PI / 180) * i
-                    If i = 188 Then Eps2 = Epsilon * CDbl(PI / 200)
+                    Eps2 = Eps + 0.25 * (PI / 180) * i
+                    If i = 188 Then Eps2 = Epsilon * (PI / 200)
                     'sous réserve================================================================
 
                     CosAnho = Tan * System.Math.Tan(Eps2)
-                    Lev = ACos(CosAnho) * CDbl(180 / PI)
-                    Couch = CDbl(360 - (ACos(CosAnho) * CDbl(180 / PI)))
+                    Lev = ACos(CosAnho) * (180 / PI)
+                    Couch = CDbl(360 - (ACos(CosAnho) * (180 / PI)))
                     DeltaCoucherLevHT = (Math.Abs(Couch - Lev) / 12)
-                    ops = ((Lev * CDbl(PI / 180)) + (DeltaCoucherLevHT * HeurTemp * CDbl(PI / 180)))
+                    ops = ((Lev * (PI / 180)) + (DeltaCoucherLevHT * HeurTemp * (PI / 180)))
                     If ops > LGmaxRad Then
                         Exit For
                     End If
                     CotAnHo = 1 / System.Math.Tan(ops)
                     TanAtab = CosLat / (-CosDec * CotAnHo + -SinDec * SinLat)
                     Atab = System.Math.Atan(TanAtab)
-                    Gisement = Origine - (Atab * CDbl(180 / PI))
-                    Gisement = Gisement * CDbl(PI / 180)
-                    LimiteHorizon = System.Math.Abs(DeltaHorizon / System.Math.Cos(Atab)) - CDbl(0.01)
+                    Gisement = Origine - (Atab * (180 / PI))
+                    Gisement = Gisement * (PI / 180)
+                    LimiteHorizon = System.Math.Abs(DeltaHorizon / System.Math.Cos(Atab)) - 0.01
                     'sous réserve================================================================
                     ANHO1 = AtSst - Atab
                     xz = SousStyleinac * System.Math.Sin(ANHO1)
                     Ra1 = SousStyleinac * System.Math.Cos(ANHO1)
                     RdT1 = Math.Sqrt(System.Math.Pow(System.Math.Abs(xz), 2) + System.Math.Pow(StyleDroitinac, 2))
                     PosXstyle = System.Math.Abs(System.Math.Atan(RdT1 / Ra1))
-                    If System.Math.Abs((RécupPosStyle * CDbl(PI / 180)) - Gisement) >= PI / 2 Then
+                    If System.Math.Abs((RécupPosStyle * (PI / 180)) - Gisement) >= PI / 2 Then
                         PosXstyle = PI - PosXstyle
                     End If
                     PosStyleCalc = PosXstyle + Eps2
