@@ -381,7 +381,7 @@ Partial Public Class FrmCentreInaccessible
                     Atab = Math.Atan(TanAtab) 'E.E.8.
                     Gisement = (Origine - (Atab * JP_RDD)) * JP_DDR 'E.E.9.
                     ' The 0.01 margin keeps points lying exactly on the horizon limit.
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab)) - 0.01 'E.E.17.
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab)) - BordBas 'E.E.17.
                     AngGiso = AtSst - Atab
                     DGt = SousStyleinac * Math.Sin(AngGiso)
                     DHxt = SousStyleinac * Math.Cos(AngGiso)
@@ -415,7 +415,7 @@ Partial Public Class FrmCentreInaccessible
                             HTempo(j, 0).x1 = 0
                             HTempo(j, 0).y1 = 0
                         Else
-                            If XcoordHTempo <= -0.01 Or XcoordHTempo >= LargeurCadre + 0.01 Then
+                            If XcoordHTempo <= 0 - BordGauche Or XcoordHTempo >= LargeurCadre + BordDroitCadre Then
                                 HTempo(j, 0).NH = Nothing
                                 HTempo(j, 0).x1 = 0
                                 HTempo(j, 0).y1 = 0
@@ -457,7 +457,7 @@ Partial Public Class FrmCentreInaccessible
                         If pH < LimiteHorizon Then Exit For
 
                         'ligne trop décale
-                        If XcoordHTempo <= -0.01 Or XcoordHTempo >= LargeurCadre + 0.01 Then Exit For
+                        If XcoordHTempo <= 0 - BordGauche Or XcoordHTempo >= LargeurCadre + BordDroitCadre Then Exit For
 
                         'ligne sous X
                         If raza1 > CSng(YcentreINAC) Then Exit For
@@ -514,7 +514,7 @@ Partial Public Class FrmCentreInaccessible
                     TanAtab = CosLat / (CosDec * CotAnHo + SinDec * SinLat) 'E.E.7.
                     Atab = Math.Atan(TanAtab) 'E.E.8.
                     Gisement = (Origine - (Atab * JP_RDD)) * JP_DDR 'E.E.9.
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab)) - 0.01 'E.E.17.
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab)) - BordBas 'E.E.17.
                     AngGiso = AtSst - Atab
                     DGt = SousStyleinac * Math.Sin(AngGiso)
                     DHxt = SousStyleinac * Math.Cos(AngGiso)
@@ -558,13 +558,13 @@ Partial Public Class FrmCentreInaccessible
                         HTempo(j, i).y1 = 0
                     End If
 
-                    If XcoordHTempo <= -0.01 Or XcoordHTempo >= LargeurCadre + 0.01 Then
+                    If XcoordHTempo <= 0 - BordGauche Or XcoordHTempo >= LargeurCadre + BordDroitCadre Then
                         HTempo(j, i).x1 = 0
                         HTempo(j, i).y1 = 0
                     End If
                     ' For the sunrise line only, leaving the left edge ends the line: the previous
                     ' sample is repeated and becomes the label position.
-                    If j = 0 And i > 0 And XcoordHTempo <= -0.01 Then
+                    If j = 0 And i > 0 And XcoordHTempo <= 0 - BordGauche Then
                         HTempo(j, i).x1 = HTempo(j, i - 1).x1
                         HTempo(j, i).y1 = HTempo(j, i - 1).y1
                         HTempo(j, 188).Nx = HTempo(j, i).x1

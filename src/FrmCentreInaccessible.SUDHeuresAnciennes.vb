@@ -358,7 +358,7 @@ Partial Public Class FrmCentreInaccessible
                     ' Distance along the hour line at which it meets the horizon line DeltaHorizon
                     ' away, less 0.01 so points lying on it are kept; DeltaHorizon 10 and Atab 60°
                     ' give 20 - 0.01 = 19.99.
-                    LimiteHorizon = System.Math.Abs(DeltaHorizon / System.Math.Cos(Atab)) - 0.01
+                    LimiteHorizon = System.Math.Abs(DeltaHorizon / System.Math.Cos(Atab)) - BordBas
                     'sous réserve================================================================
                     ANHO1 = AtSst - Atab
                     xz = SousStyleinac * System.Math.Sin(ANHO1)
@@ -381,7 +381,7 @@ Partial Public Class FrmCentreInaccessible
                             GoTo premier_0
                         End If
                         'sous réserve===================================================
-                        If Xprovi <= -0.01 Or Xprovi >= LargeurCadre + 0.01 Then
+                        If Xprovi <= 0 - BordGauche Or Xprovi >= LargeurCadre + BordDroitCadre Then
                             HTempo(HeurTemp, 0).NH = Nothing
                             HTempo(HeurTemp, 0).x1 = 0
                             HTempo(HeurTemp, 0).y1 = 0
@@ -412,7 +412,7 @@ premier_0:
                     If flagHTfait = True Then
                         If ops > LGmaxRad Then Exit For
                         If RdT1d < LimiteHorizon Then Exit For
-                        If Xprovi <= -0.01 Or Xprovi >= LargeurCadre + 0.01 Then Exit For
+                        If Xprovi <= 0 - BordGauche Or Xprovi >= LargeurCadre + BordDroitCadre Then Exit For
                         If Valx > YcentreINAC Then Exit For
                         If RdT1d < 0 Then Exit For
                         HTempo(HeurTemp, 1).NH = CStr(HeurTemp)
@@ -464,7 +464,7 @@ premier_0:
                     Atab = System.Math.Atan(TanAtab)
                     Gisement = Origine - (Atab * (180 / PI))
                     Gisement = Gisement * (PI / 180)
-                    LimiteHorizon = System.Math.Abs(DeltaHorizon / System.Math.Cos(Atab)) - 0.01
+                    LimiteHorizon = System.Math.Abs(DeltaHorizon / System.Math.Cos(Atab)) - BordBas
                     'sous réserve================================================================
                     ANHO1 = AtSst - Atab
                     xz = SousStyleinac * System.Math.Sin(ANHO1)
@@ -503,7 +503,7 @@ premier_0:
                         HTempo(HeurTemp, i).x1 = 0
                         HTempo(HeurTemp, i).y1 = 0
                     End If
-                    If Xprovi <= -0.01 Or Xprovi >= LargeurCadre + 0.01 Then
+                    If Xprovi <= 0 - BordGauche Or Xprovi >= LargeurCadre + BordDroitCadre Then
                         HTempo(HeurTemp, i).x1 = 0
                         HTempo(HeurTemp, i).y1 = 0
                     End If

@@ -104,14 +104,14 @@ Partial Public Class FrmCentreInaccessible
                         If Fg = False Then Fg = True
                         ' Bounds are checked in Single with a 0.01 margin, so points on the edges
                         ' x = 0 and x = LargeurCadre are kept.
-                        If CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) <= -0.01 Or CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) >= LargeurCadre + 0.01 Then
+                        If CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) <= 0 - BordGauche Or CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) >= LargeurCadre + BordDroitCadre Then
                             HTempo(Grav, 0).NH = Nothing
                             HTempo(Grav, 0).x1 = 0
                             HTempo(Grav, 0).y1 = 0
                             Fg = False
                         End If
                         ' Only y below zero is rejected here; y has no upper bound.
-                        If CSng((LGs * Math.Cos(Gisement)) + YcentreINAC) < -0.01 Then
+                        If CSng((LGs * Math.Cos(Gisement)) + YcentreINAC) < 0 - BordBas Then
                             HTempo(Grav, 0).NH = Nothing
                             HTempo(Grav, 0).x1 = 0
                             HTempo(Grav, 0).y1 = 0
@@ -137,7 +137,7 @@ Partial Public Class FrmCentreInaccessible
                             Exit For              'car il n y a pas d'ombre portee le style est au bord
                         End If
 
-                        If CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) <= -0.01 Or CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) >= LargeurCadre + 0.01 Then
+                        If CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) <= 0 - BordGauche Or CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) >= LargeurCadre + BordDroitCadre Then
                             Exit For              'car il n y a pas d'ombre portee le style est au bord
                         End If
 
@@ -218,7 +218,7 @@ Partial Public Class FrmCentreInaccessible
                     HTempo(Grav, i).x1 = XcentreINAC - (LGs * Math.Sin(Gisement))
                     HTempo(Grav, i).y1 = (LGs * Math.Cos(Gisement)) + YcentreINAC
 
-                    If CSng((LGs * Math.Cos(Gisement)) + YcentreINAC) < -0.01 Then
+                    If CSng((LGs * Math.Cos(Gisement)) + YcentreINAC) < 0 - BordBas Then
                         HTempo(Grav, i).x1 = 0
                         HTempo(Grav, i).y1 = 0
                     End If
@@ -227,7 +227,7 @@ Partial Public Class FrmCentreInaccessible
                         HTempo(Grav, i).y1 = 0
                     End If
 
-                    If (xCST - CSng(LGs * Math.Sin(Gisement))) <= -0.01 Or CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) >= LargeurCadre + 0.01 Then
+                    If (xCST - CSng(LGs * Math.Sin(Gisement))) <= 0 - BordGauche Or CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) >= LargeurCadre + BordDroitCadre Then
                         HTempo(Grav, i).x1 = 0
                         HTempo(Grav, i).y1 = 0
                     End If
@@ -287,7 +287,7 @@ Partial Public Class FrmCentreInaccessible
                     ' LimiteHorizon is DeltaHorizon divided by |cos(Atab)|, less 0.01;
                     ' DeltaHorizon = 10 and Atab = 60° give 19.99. Samples with LGs below it are
                     ' dropped.
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab)) - 0.01
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab)) - BordBas
                     '*calcul des coordonnees d'un point A du point H (Equinoxes et Solstices)
                     beta = AtSst - Atab
                     sA = SousStyleinac * Math.Sin(beta)
@@ -312,7 +312,7 @@ Partial Public Class FrmCentreInaccessible
                             HTempo(Grav, 0).NH = Nothing
                             HTempo(Grav, 0).x1 = 0
                             HTempo(Grav, 0).y1 = 0
-                        ElseIf Gnon <= -0.01 Or Gnon >= LargeurCadre + 0.01 Then
+                        ElseIf Gnon <= 0 - BordGauche Or Gnon >= LargeurCadre + BordDroitCadre Then
                             HTempo(Grav, 0).NH = Nothing
                             HTempo(Grav, 0).x1 = 0
                             HTempo(Grav, 0).y1 = 0
@@ -338,7 +338,7 @@ Partial Public Class FrmCentreInaccessible
                             Exit For
                         ElseIf LGs < LimiteHorizon Then
                             Exit For
-                        ElseIf Gnon <= -0.01 Or Gnon >= LargeurCadre + 0.01 Then
+                        ElseIf Gnon <= 0 - BordGauche Or Gnon >= LargeurCadre + BordDroitCadre Then
                             Exit For
                         ElseIf gn > CSng(YcentreINAC) Then
                             Exit For
@@ -396,7 +396,7 @@ Partial Public Class FrmCentreInaccessible
                     Atab = Math.Atan(TanAtab)
 
                     Gisement = (Origine - (Atab * JP_RDD)) * JP_DDR                            'gisement de l'ombre partie
-                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab)) - 0.01
+                    LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab)) - BordBas
                     '*calcul des coordonnees d'un point A du point H (Equinoxes et Solstices)
                     beta = AtSst - Atab
                     sA = SousStyleinac * Math.Sin(beta)
@@ -431,13 +431,13 @@ Partial Public Class FrmCentreInaccessible
                         HTempo(Grav, i).x1 = 0
                         HTempo(Grav, i).y1 = 0
                     End If
-                    If Gnon <= -0.01 Or Gnon >= LargeurCadre + 0.01 Then
+                    If Gnon <= 0 - BordGauche Or Gnon >= LargeurCadre + BordDroitCadre Then
                         HTempo(Grav, i).x1 = 0
                         HTempo(Grav, i).y1 = 0
                     End If
                     ' For the closing line, the first sample left of the plate takes the previous
                     ' sample's point, which also becomes the node, and the line stops there.
-                    If Grav = 12 And Gnon <= -0.01 And i > 0 Then
+                    If Grav = 12 And Gnon <= 0 - BordGauche And i > 0 Then
                         HTempo(Grav, i).x1 = HTempo(Grav, i - 1).x1
                         HTempo(Grav, i).y1 = HTempo(Grav, i - 1).y1
                         HTempo(Grav, 188).Nx = HTempo(Grav, i).x1
@@ -533,11 +533,11 @@ Partial Public Class FrmCentreInaccessible
                             HTempo(Grav, 0).NH = Nothing
                             HTempo(Grav, 0).x1 = 0
                             HTempo(Grav, 0).y1 = 0
-                        ElseIf CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) <= -0.01 Or CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) >= LargeurCadre + 0.01 Then
+                        ElseIf CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) <= 0 - BordGauche Or CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) >= LargeurCadre + BordDroitCadre Then
                             HTempo(Grav, 0).NH = Nothing
                             HTempo(Grav, 0).x1 = 0
                             HTempo(Grav, 0).y1 = 0
-                        ElseIf CSng((LGs * Math.Cos(Gisement)) + YcentreINAC) < -0.01 Then
+                        ElseIf CSng((LGs * Math.Cos(Gisement)) + YcentreINAC) < 0 - BordBas Then
                             HTempo(Grav, 0).NH = Nothing
                             HTempo(Grav, 0).x1 = 0
                             HTempo(Grav, 0).y1 = 0
@@ -557,7 +557,7 @@ Partial Public Class FrmCentreInaccessible
                         '**Modif 35.7
                         If LGs < 0 Then
                             Exit For                                  'car il n y a pas d'ombre portee le style est au bord
-                        ElseIf CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) <= -0.01 Or CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) >= LargeurCadre + 0.01 Then
+                        ElseIf CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) <= 0 - BordGauche Or CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) >= LargeurCadre + BordDroitCadre Then
                             Exit For                                  'car il n y a pas d'ombre portee le style avance 01
                         Else
                             HTempo(Grav, 1).NH = Grav
@@ -637,7 +637,7 @@ Partial Public Class FrmCentreInaccessible
                     HTempo(Grav, i).x1 = XcentreINAC - (LGs * Math.Sin(Gisement))
                     HTempo(Grav, i).y1 = (LGs * Math.Cos(Gisement)) + YcentreINAC
                     '**modif 35.7
-                    If CSng((LGs * Math.Cos(Gisement)) + YcentreINAC) < -0.01 Then
+                    If CSng((LGs * Math.Cos(Gisement)) + YcentreINAC) < 0 - BordBas Then
                         HTempo(Grav, i).x1 = 0
                         HTempo(Grav, i).y1 = 0
                     End If
@@ -645,7 +645,7 @@ Partial Public Class FrmCentreInaccessible
                         HTempo(Grav, i).x1 = 0
                         HTempo(Grav, i).y1 = 0
                     End If
-                    If CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) <= -0.01 Or CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) >= LargeurCadre + 0.01 Then
+                    If CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) <= 0 - BordGauche Or CSng(XcentreINAC - (LGs * Math.Sin(Gisement))) >= LargeurCadre + BordDroitCadre Then
                         HTempo(Grav, i).x1 = 0
                         HTempo(Grav, i).y1 = 0
                     End If
