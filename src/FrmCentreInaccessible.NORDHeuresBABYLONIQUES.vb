@@ -66,7 +66,7 @@ Partial Public Class FrmCentreInaccessible
                 ' Origine is taken in degrees here, and the difference is converted to radians.
                 Gisement = (Origine - Atab * (180 / PI)) * (PI / 180)
                 ' The 0.01 margin lowers the limit, so samples lying on it are still accepted.
-                LimiteHorizon = Math.Abs(DeltaHorizon / (Math.Cos(Atab))) - 0.01
+                LimiteHorizon = Math.Abs(DeltaHorizon / (Math.Cos(Atab))) - BordBas
 
                 Dim DeltaAt As Double
                 Dim S0 As Double

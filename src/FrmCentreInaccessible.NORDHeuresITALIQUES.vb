@@ -57,7 +57,7 @@ Partial Public Class FrmCentreInaccessible
 
                 Gisement = (Origine - Atab * ConvRADdeg) * ConvdegRAD
                 ' The 0.01 margin lowers the limit slightly, so points right on it are kept.
-                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab)) - 0.01
+                LimiteHorizon = Math.Abs(DeltaHorizon / Math.Cos(Atab)) - BordBas
 
                 ' SmallV is the sub-style distance measured along this hour line, and GrandV is
                 ' the part across it. NewHypo adds StyleDroitinac to GrandV at a right angle.

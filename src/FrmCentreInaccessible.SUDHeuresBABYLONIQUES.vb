@@ -90,7 +90,7 @@ Partial Public Class FrmCentreInaccessible
                 ' The horizon distance is divided by Cos(Atab). As Atab nears ±PI/2 the limit
                 ' grows without bound and no sample passes the check below. Subtracting 0.01 lets
                 ' points just under the limit pass.
-                LimiteHorizon = (Math.Abs(DeltaHorizon / Math.Cos(Atab))) - 0.01
+                LimiteHorizon = (Math.Abs(DeltaHorizon / Math.Cos(Atab))) - BordBas
                 TAZ = DécalST - Atab
                 SinusB = SousStyleinac * Math.Sin(TAZ)
                 CosinusDH = SousStyleinac * Math.Cos(TAZ)

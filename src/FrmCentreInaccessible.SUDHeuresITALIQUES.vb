@@ -80,7 +80,7 @@ Partial Public Class FrmCentreInaccessible
                 Gisement = (Origine - Atab * JP_RDD) * JP_DDR
                 ' The 0.01 margin keeps a point lying exactly on the limit from being rejected.
                 ' Example: DeltaHorizon 20 at Atab = 60° gives 40 − 0.01 = 39.99.
-                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab)) - 0.01
+                LimiteHorizon = Abs(DeltaHorizon / Cos(Atab)) - BordBas
 
                 SdRad = SstRad - Atab
                 Ssd = SousStyleinac * Sin(SdRad)
