@@ -10,7 +10,7 @@ Partial Class FrmCentreInaccessible
 
         Dim i As Integer, compteurJours As Integer, iJournée As Integer, LgHPhiig As Long, LgHPligg As Long, DpHPhiigg As Long, DpHPligg As Long
         Dim DpHP As Double, DérèglementAnHo As Double, Atabs As Double, Sstyle As Double, xSt As Double, ySt As Double
-        Dim xHP As Double, yHP As Double, bar As Double, Line As Double, deg As Double, cdr As Double, ldr As Double, DistCentrexHP As Double, DistCentreSt As Double, Alpha As Double, AtSsth As Double, varTemp As Double
+        Dim xHP As Double, yHP As Double, AngleHoraireCorrigé As Double, Line As Double, deg As Double, cdr As Double, ldr As Double, DistCentrexHP As Double, DistCentreSt As Double, Alpha As Double, AtSsth As Double, DistCentreHP As Double
         Dim TxLu1 As String = "", TxLu2 As String = "", TxLu3 As String = ""
         Dim signehh As Boolean, signebr As Boolean, signehh1 As Boolean, signebr1 As Boolean, DpHPhh As Double, DpHPbr As Double, DpEAhh As Double, DpEAbr As Double
         ' The literal 1500 used for rounding and for HeureDemandée must stay equal to this step.
@@ -92,8 +92,8 @@ Partial Class FrmCentreInaccessible
                 ' Longitude is compared in radians. Within 10° the longitude correction DpHP is
                 ' added to the equation correction; beyond that only the correction is used.
                 If Math.Abs(Longitude) <= Pi / 18 Then 'Ou 10°
-                    bar = DpHPhh + DpHP
-                    deg = HeureDemandée - bar
+                    AngleHoraireCorrigé = DpHPhh + DpHP
+                    deg = HeureDemandée - AngleHoraireCorrigé
                 End If
 
                 If Math.Abs(Longitude) > Pi / 18 Then deg = HeureDemandée - DpHPhh
@@ -166,10 +166,10 @@ Partial Class FrmCentreInaccessible
 
                 AtSsth = Alpha - (DérèglementAnHo * (Pi / 180))
                 ' The hour point lies on the line from the centre in direction Atab, at signed
-                ' distance varTemp.
-                varTemp = (DistCentrexHP * Math.Tan(AtSsth)) + ySt
-                xHP = XcentreINAC + (varTemp * Math.Sin(Atab)) 'Les coordonnées de l'heure principale.
-                yHP = YcentreINAC + (varTemp * Math.Cos(Atab))
+                ' distance DistCentreHP.
+                DistCentreHP = (DistCentrexHP * Math.Tan(AtSsth)) + ySt
+                xHP = XcentreINAC + (DistCentreHP * Math.Sin(Atab)) 'Les coordonnées de l'heure principale.
+                yHP = YcentreINAC + (DistCentreHP * Math.Cos(Atab))
 
                 ' The frame width gets 0.02 of tolerance on each side. A NaN xHP fails both this
                 ' test and the next one, so the cell keeps whatever it held.
@@ -269,8 +269,8 @@ Partial Class FrmCentreInaccessible
 
 
                 If Math.Abs(Longitude) <= Pi / 18 Then 'Ou 10°
-                    bar = DpHPhh + DpHP
-                    deg = HeureDemandée - bar
+                    AngleHoraireCorrigé = DpHPhh + DpHP
+                    deg = HeureDemandée - AngleHoraireCorrigé
                 End If
 
                 If Math.Abs(Longitude) > Pi / 18 Then deg = HeureDemandée - DpHPhh
@@ -326,9 +326,9 @@ Partial Class FrmCentreInaccessible
                 DistCentreSt = Math.Sqrt((Math.Abs(XcentreINAC - xPA) ^ 2) + (Math.Abs(YcentreINAC - yPA) ^ 2)) 'sSh = distance entre le centre du cadran solaire et le sous-sttle.
 
                 AtSsth = Alpha - (DérèglementAnHo * (Pi / 180))
-                varTemp = (DistCentrexHP * Math.Tan(AtSsth)) + ySt
-                xHP = XcentreINAC + (varTemp * Math.Sin(Atab)) 'Les coordonnées de l'heure principale.
-                yHP = YcentreINAC + (varTemp * Math.Cos(Atab))
+                DistCentreHP = (DistCentrexHP * Math.Tan(AtSsth)) + ySt
+                xHP = XcentreINAC + (DistCentreHP * Math.Sin(Atab)) 'Les coordonnées de l'heure principale.
+                yHP = YcentreINAC + (DistCentreHP * Math.Cos(Atab))
 
                 If xHP <= -0.02 Or xHP >= (LargeurCadre + 0.02) Then
                     lgEAhh(compteurJours, iJournée).X = 0
@@ -405,8 +405,8 @@ Partial Class FrmCentreInaccessible
             If Math.Abs(Longitude) <= Pi / 18 Then 'Ou 10°
                 ' DpHPhh is not recomputed in this pass; it is the value left by record 96 in the
                 ' previous pass.
-                bar = DpHPhh + DpHP
-                deg = HeureDemandée - bar
+                AngleHoraireCorrigé = DpHPhh + DpHP
+                deg = HeureDemandée - AngleHoraireCorrigé
             End If
 
             If Math.Abs(Longitude) > Pi / 18 Then deg = HeureDemandée - DpHPhh
@@ -447,9 +447,9 @@ Partial Class FrmCentreInaccessible
             DistCentreSt = Math.Sqrt((Math.Abs(XcentreINAC - xPA) ^ 2) + (Math.Abs(YcentreINAC - yPA) ^ 2)) 'sSh = distance entre le centre du cadran solaire et le sous-sttle.
 
             AtSsth = Alpha - (DérèglementAnHo * (Pi / 180))
-            varTemp = (DistCentrexHP * Math.Tan(AtSsth)) + ySt
-            xHP = XcentreINAC + (varTemp * Math.Sin(Atab)) 'Les coordonnées de l'heure principale.
-            yHP = YcentreINAC + (varTemp * Math.Cos(Atab))
+            DistCentreHP = (DistCentrexHP * Math.Tan(AtSsth)) + ySt
+            xHP = XcentreINAC + (DistCentreHP * Math.Sin(Atab)) 'Les coordonnées de l'heure principale.
+            yHP = YcentreINAC + (DistCentreHP * Math.Cos(Atab))
 
 
             If xHP <= -0.02 Or xHP >= (LargeurCadre + 0.02) Then

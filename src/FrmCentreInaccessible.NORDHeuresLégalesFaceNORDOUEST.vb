@@ -28,11 +28,11 @@ Partial Public Class FrmCentreInaccessible
         ' degrees after this call.
         HeureDemandée = HeureDemandée * JP_RDD
 
-        Dim Path1 As Double
+        Dim LgCorDeg As Double
 
         Dim CorPostiveOu As Boolean
 
-        Path1 = LgCor * JP_RDD
+        LgCorDeg = LgCor * JP_RDD
 
         For ii = 1 To upEqTpHL
             ' EqCorrection is read as minutes then seconds. Length 6 puts the minutes in
@@ -82,7 +82,7 @@ Partial Public Class FrmCentreInaccessible
             '------------------------------------------------------------------------------
 
             If Math.Abs(Longitude) <= 0.17453292519943278 Then
-                AngleHoraire2Local = OubDetermin + Path1
+                AngleHoraire2Local = OubDetermin + LgCorDeg
                 AngleHoraire = HeureDemandée - AngleHoraire2Local
             End If
             If Math.Abs(Longitude) > 0.17453292519943278 Then

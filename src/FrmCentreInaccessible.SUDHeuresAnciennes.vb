@@ -310,7 +310,7 @@ Partial Public Class FrmCentreInaccessible
         Dim Eps As Double = -Epsilon * (PI / 200)
         Dim Eps2 As Double
         Dim DeltaCoucherLevHT As Double
-        Dim ops As Double
+        Dim AngleHoraire As Double
         Dim i, HeurTemp As Integer
         Dim RdT1d, Xprovi As Double
         'sous réserve============================================
@@ -342,13 +342,13 @@ Partial Public Class FrmCentreInaccessible
                     ' Hour angle of temporary hour HeurTemp at this declination: sunrise plus
                     ' HeurTemp twelfths of the day arc. With Lev = 90° and a 180° arc, hour 4
                     ' gives 90 + 4 × 15 = 150°.
-                    ops = ((Lev * (PI / 180)) + (DeltaCoucherLevHT * HeurTemp * (PI / 180)))
+                    AngleHoraire = ((Lev * (PI / 180)) + (DeltaCoucherLevHT * HeurTemp * (PI / 180)))
                     ' Past LGmaxRad the remaining samples of this hour are skipped; whatever was
                     ' stored so far stands.
-                    If ops > LGmaxRad Then
+                    If AngleHoraire > LGmaxRad Then
                         Exit For
                     End If
-                    CotAnHo = 1 / System.Math.Tan(ops)
+                    CotAnHo = 1 / System.Math.Tan(AngleHoraire)
                     TanAtab = CosLat / (-CosDec * CotAnHo + -SinDec * SinLat)
                     Atab = System.Math.Atan(TanAtab)
                     ' Origine is in degrees: the offset is taken in degrees and only then turned
@@ -410,7 +410,7 @@ premier_0:
                     ' the first failing sample ends the line, so each hour keeps one continuous
                     ' segment.
                     If flagHTfait = True Then
-                        If ops > LGmaxRad Then Exit For
+                        If AngleHoraire > LGmaxRad Then Exit For
                         If RdT1d < LimiteHorizon Then Exit For
                         If Xprovi <= 0 - BordGauche Or Xprovi >= LargeurCadre + BordDroitCadre Then Exit For
                         If Valx > YcentreINAC Then Exit For
@@ -455,11 +455,11 @@ premier_0:
                     Lev = ACos(CosAnho) * (180 / PI)
                     Couch = CDbl(360 - (ACos(CosAnho) * (180 / PI)))
                     DeltaCoucherLevHT = (Math.Abs(Couch - Lev) / 12)
-                    ops = ((Lev * (PI / 180)) + (DeltaCoucherLevHT * HeurTemp * (PI / 180)))
-                    If ops > LGmaxRad Then
+                    AngleHoraire = ((Lev * (PI / 180)) + (DeltaCoucherLevHT * HeurTemp * (PI / 180)))
+                    If AngleHoraire > LGmaxRad Then
                         Exit For
                     End If
-                    CotAnHo = 1 / System.Math.Tan(ops)
+                    CotAnHo = 1 / System.Math.Tan(AngleHoraire)
                     TanAtab = CosLat / (-CosDec * CotAnHo + -SinDec * SinLat)
                     Atab = System.Math.Atan(TanAtab)
                     Gisement = Origine - (Atab * (180 / PI))

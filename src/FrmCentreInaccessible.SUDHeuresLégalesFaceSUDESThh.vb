@@ -7,7 +7,7 @@ Partial Public Class FrmCentreInaccessible
     Private Sub SUDHeuresLégalesFaceSUDESThh()
         Dim f As Double
         Dim alpha As Double
-        Dim ultra As Double
+        Dim ProjSousStyle As Double
         Dim DistanceCentre As Double
         Dim Sinus As Double
         Dim gamma As Double
@@ -137,11 +137,11 @@ Partial Public Class FrmCentreInaccessible
                 If Atab < 0 Then Atab = Atab + pi
                 If ((f > 180) And (Atab > 0)) Then Atab = Atab + pi
                 alpha = AtSst - Atab
-                ultra = SousStyleinac * Sin(alpha)
+                ProjSousStyle = SousStyleinac * Sin(alpha)
                 Sinus = SousStyleinac * Cos(alpha)
                 ' This distance combines the sideways part of the sub-style and the straight style
                 ' length. When Sinus is 0, gamma is pi/2.
-                DistanceCentre = Sqrt((Abs(ultra) ^ 2) + (StyleDroitinac ^ 2))
+                DistanceCentre = Sqrt((Abs(ProjSousStyle) ^ 2) + (StyleDroitinac ^ 2))
                 gamma = Abs(Atan(DistanceCentre / Sinus))
                 ' When the sun azimuth is a quarter turn or more from the style position, the
                 ' shadow angle is taken from the other side.
@@ -289,9 +289,9 @@ Partial Public Class FrmCentreInaccessible
                 If ((f > 180) And (Atab > 0)) Then Atab = Atab + pi
                 alpha = AtSst - Atab 'azimut recalé sur saint style en radians
 
-                ultra = SousStyleinac * Sin(alpha) 'projection du sous style sur le 0 de la table modifié le 141122
+                ProjSousStyle = SousStyleinac * Sin(alpha) 'projection du sous style sur le 0 de la table modifié le 141122
                 Sinus = SousStyleinac * Cos(alpha)
-                DistanceCentre = Sqrt((Abs(ultra) ^ 2) + (StyleDroitinac ^ 2)) 'distance projetée du point d'impact de l'ombre du style,'projection du style sur l'axe du soleil
+                DistanceCentre = Sqrt((Abs(ProjSousStyle) ^ 2) + (StyleDroitinac ^ 2)) 'distance projetée du point d'impact de l'ombre du style,'projection du style sur l'axe du soleil
                 gamma = Abs(Atan(DistanceCentre / Sinus)) 'angle entre le sous style et la ligne d'ombre du soleil Point O en AutoCAD
 
                 If Abs(PosStyleRécup - Azimuth) >= (pi / 2) Then gamma = pi - gamma
@@ -395,9 +395,9 @@ Partial Public Class FrmCentreInaccessible
             If ((f > 180) And (Atab > 0)) Then Atab = Atab + pi
             alpha = AtSst - Atab
 
-            ultra = SousStyleinac * Sin(alpha) 'projection du sous style sur le 0 de la table modifié le 141122
+            ProjSousStyle = SousStyleinac * Sin(alpha) 'projection du sous style sur le 0 de la table modifié le 141122
             Sinus = SousStyleinac * Cos(alpha)
-            DistanceCentre = Sqrt((Abs(ultra) ^ 2) + (StyleDroitinac ^ 2)) 'distance projetée du point d'impact de l'ombre du style,'projection du style sur l'axe du soleil
+            DistanceCentre = Sqrt((Abs(ProjSousStyle) ^ 2) + (StyleDroitinac ^ 2)) 'distance projetée du point d'impact de l'ombre du style,'projection du style sur l'axe du soleil
             gamma = Abs(Atan(DistanceCentre / Sinus)) 'angle entre le sous style et la ligne d'ombre du soleil Point O en AutoCAD
 
 

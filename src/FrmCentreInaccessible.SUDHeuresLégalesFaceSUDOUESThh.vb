@@ -18,7 +18,7 @@ Partial Public Class FrmCentreInaccessible
         Dim Eh As Integer
         Dim n As Long 'Heure Minimale en entier
         Dim x As Long 'Heures Légales Maximale en entier
-        Dim Ortho As Boolean
+        Dim Valeurnégative As Boolean
         Dim zt As Double, Xlr As Double, Hypoth As Double, Ylr As Double, w As Double, AngleLat As Double
         Const delta As Double = 0.02
 
@@ -92,17 +92,17 @@ Partial Public Class FrmCentreInaccessible
                 End If
                 Tx2 = Texte2
                 Tx3 = Texte3
-                If Val(Tx2) >= 0 Then Ortho = False
-                If Val(Tx2) < 0 Then Ortho = True
+                If Val(Tx2) >= 0 Then Valeurnégative = False
+                If Val(Tx2) < 0 Then Valeurnégative = True
                 ' Val("-0") is 0, so the sign of a minus-zero minutes field would be lost. The
                 ' text test restores it, for example for minus 0 min 30 s.
-                If Tx2 = "-0" Then Ortho = True
+                If Tx2 = "-0" Then Valeurnégative = True
                 ' One minute of time is 0.25° and one second is 0.25/60°. For example, 14 min 15 s
-                ' gives 3.5 + 0.0625 = 3.5625°, which is negated afterwards when Ortho is set.
+                ' gives 3.5 + 0.0625 = 3.5625°, which is negated afterwards when Valeurnégative is set.
                 LegHl = Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs(Val(Tx3) / 60 * 15 / 60)
-                If Ortho = True Then
+                If Valeurnégative = True Then
                     LegHl = -LegHl
-                    Ortho = False
+                    Valeurnégative = False
                 End If
                 ' 0.17453292519943278 rad is 10°. Within ±10° of longitude the LgCor correction is
                 ' added to the equation of time; beyond that, only the equation of time is
@@ -269,13 +269,13 @@ Partial Public Class FrmCentreInaccessible
                 End If
                 Tx2 = Texte2
                 Tx3 = Texte3
-                If Val(Tx2) >= 0 Then Ortho = False
-                If Val(Tx2) < 0 Then Ortho = True
-                If Tx2 = "-0" Then Ortho = True
+                If Val(Tx2) >= 0 Then Valeurnégative = False
+                If Val(Tx2) < 0 Then Valeurnégative = True
+                If Tx2 = "-0" Then Valeurnégative = True
                 LegHl = Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs(Val(Tx3) / 60 * 15 / 60)
-                If Ortho = True Then
+                If Valeurnégative = True Then
                     LegHl = -LegHl
-                    Ortho = False
+                    Valeurnégative = False
                 End If
                 If Math.Abs(Longitude) <= 0.17453292519943278 Then
                     WMID = LegHl + LongitudeRad
