@@ -2,7 +2,7 @@ Partial Public Class FrmCentreInaccessible
     Inherits System.Windows.Forms.Form
 
     Private Sub FiltreINACHeuresBabyItal()
-        Dim Deuxsix, Millième, UpHBABY1, Cent As Integer
+        Dim iHeure, iDate, UpHBABY1, NbHeuresLigne As Integer
         Dim Lev, Cou, Hms As Double
 
         'Etablissement des heures babyloniennes -----------------------------------------------------
@@ -14,30 +14,30 @@ Partial Public Class FrmCentreInaccessible
             ReDim HBABY(7, upHBABY)
             upHITAL = UpHBABY1
             ReDim HITAL(7, upHITAL)
-            For Millième = 0 To 7
+            For iDate = 0 To 7
                 ' Each row's own count of whole hours between rising and setting; columns past it
                 ' show "/" instead of a time.
-                Cent = CInt(Fix((CooTbi(Millième).CoucherDEG - CooTbi(Millième).LeverDEG) / 15))  '2010.06.02
-                Lev = CooTbi(Millième).LeverDEG
-                For Deuxsix = 0 To UpHBABY1
+                NbHeuresLigne = CInt(Fix((CooTbi(iDate).CoucherDEG - CooTbi(iDate).LeverDEG) / 15))  '2010.06.02
+                Lev = CooTbi(iDate).LeverDEG
+                For iHeure = 0 To UpHBABY1
                     Hms = Lev
                     ' HeFo3 is read only after FormaterHMS has been given this hour's angle.
-                    FormaterHMS(Hms) : HBABY(Millième, Deuxsix).Heure = CStr(Deuxsix) : HBABY(Millième, Deuxsix).Hms = HeFo3
-                    If Deuxsix > Cent Then HBABY(Millième, Deuxsix).Hms = "          /          "
+                    FormaterHMS(Hms) : HBABY(iDate, iHeure).Heure = CStr(iHeure) : HBABY(iDate, iHeure).Hms = HeFo3
+                    If iHeure > NbHeuresLigne Then HBABY(iDate, iHeure).Hms = "          /          "
                     ' 15° of hour angle is one hour, so each column is one hour after sunrise.
                     Lev = Lev + 15.0#
-                Next Deuxsix
-                Cou = CooTbi(Millième).CoucherDEG
-                For Deuxsix = 0 To UpHBABY1
+                Next iHeure
+                Cou = CooTbi(iDate).CoucherDEG
+                For iHeure = 0 To UpHBABY1
                     Hms = Cou
                     ' Italian hours count back from sunset, so labels are 0, -1, -2, and so on.
-                    FormaterHMS(Hms) : HITAL(Millième, Deuxsix).Heure = CStr(-Deuxsix) : HITAL(Millième, Deuxsix).Hms = HeFo3
-                    If Deuxsix > Cent Then HITAL(Millième, Deuxsix).Hms = "          /          "
+                    FormaterHMS(Hms) : HITAL(iDate, iHeure).Heure = CStr(-iHeure) : HITAL(iDate, iHeure).Hms = HeFo3
+                    If iHeure > NbHeuresLigne Then HITAL(iDate, iHeure).Hms = "          /          "
                     Cou = Cou - 15.0#
                     ' Keeps the angle in 0 to 360 after stepping back past zero.
                     If Cou < 0.0# Then Cou = Cou + 360.0#
-                Next Deuxsix
-            Next Millième
+                Next iHeure
+            Next iDate
         End If
 
         If FlagHemiSud = True Then
@@ -46,24 +46,24 @@ Partial Public Class FrmCentreInaccessible
             ReDim HBABY(8, upHBABY)
             upHITAL = UpHBABY1
             ReDim HITAL(8, upHITAL)
-            For Millième = 0 To 7
-                Cent = CInt(Fix((CooTbi(Millième).CoucherDEG - CooTbi(Millième).LeverDEG) / 15))
-                Lev = CooTbi(Millième).LeverDEG
-                For Deuxsix = 0 To UpHBABY1
+            For iDate = 0 To 7
+                NbHeuresLigne = CInt(Fix((CooTbi(iDate).CoucherDEG - CooTbi(iDate).LeverDEG) / 15))
+                Lev = CooTbi(iDate).LeverDEG
+                For iHeure = 0 To UpHBABY1
                     Hms = Lev
-                    FormaterHMS(Hms) : HBABY(Millième, Deuxsix).Heure = CStr(Deuxsix) : HBABY(Millième, Deuxsix).Hms = HeFo3
-                    If Deuxsix > Cent Then HBABY(Millième, Deuxsix).Hms = "          /          "
+                    FormaterHMS(Hms) : HBABY(iDate, iHeure).Heure = CStr(iHeure) : HBABY(iDate, iHeure).Hms = HeFo3
+                    If iHeure > NbHeuresLigne Then HBABY(iDate, iHeure).Hms = "          /          "
                     Lev = Lev + 15.0#
-                Next Deuxsix
-                Cou = CooTbi(Millième).CoucherDEG
-                For Deuxsix = 0 To UpHBABY1
+                Next iHeure
+                Cou = CooTbi(iDate).CoucherDEG
+                For iHeure = 0 To UpHBABY1
                     Hms = Cou
-                    FormaterHMS(Hms) : HITAL(Millième, Deuxsix).Heure = CStr(-Deuxsix) : HITAL(Millième, Deuxsix).Hms = HeFo3
-                    If Deuxsix > Cent Then HITAL(Millième, Deuxsix).Hms = "          /          "
+                    FormaterHMS(Hms) : HITAL(iDate, iHeure).Heure = CStr(-iHeure) : HITAL(iDate, iHeure).Hms = HeFo3
+                    If iHeure > NbHeuresLigne Then HITAL(iDate, iHeure).Hms = "          /          "
                     Cou = Cou - 15.0#
                     If Cou < 0.0# Then Cou = Cou + 360.0#
-                Next Deuxsix
-            Next Millième
+                Next iHeure
+            Next iDate
         End If
 
     End Sub

@@ -18,7 +18,7 @@ Partial Public Class FrmCentreInaccessible
         Dim HA As Double
         Dim Ap As Double
         Dim h As Double
-        Dim Tet As Double
+        Dim LgCorDeg As Double
         Dim GA As Double
         Dim AngleOmbre As Double
         Dim Ax As Double
@@ -91,7 +91,7 @@ Partial Public Class FrmCentreInaccessible
             'heures situées avant le midi solaire(DECALAGE -LE)
 
             'Modification du 13-09-2011: ajout de la correction 'LgCor'
-            Tet = LgCor * (180 / JP_Pi)
+            LgCorDeg = LgCor * (180 / JP_Pi)
 
 
             For IndexEq = 1 To 48
@@ -127,7 +127,7 @@ Partial Public Class FrmCentreInaccessible
                 ' Longitude is in radians. When its size is 10 degrees or less, LgCor, converted
                 ' to degrees, is added to the correction; beyond that only Correct2 applies.
                 If Math.Abs(Longitude) <= (10 * (JP_Pi / 180)) Then
-                    Correct1 = Correct2 + Tet  'Modification du 13-09-2011: ajout de la correction'LgCor'
+                    Correct1 = Correct2 + LgCorDeg  'Modification du 13-09-2011: ajout de la correction'LgCor'
                     HA = (HeureDemandée - Correct1)
                 End If
                 If Math.Abs(Longitude) > (10 * (JP_Pi / 180)) Then
@@ -280,7 +280,7 @@ Partial Public Class FrmCentreInaccessible
             'heures situées avant le midi solaire(DECALAGE -LE)
 
             'Modification du 13-09-2011 : ajout de la correction 'LgCor'
-            Tet = LgCor * (180 / JP_Pi)
+            LgCorDeg = LgCor * (180 / JP_Pi)
 
             ' This range takes row 48 a second time and gives 49 rows. The column Ii therefore
             ' runs 1 to 49, which is why these tables are sized 49 and the first two 48.
@@ -307,7 +307,7 @@ Partial Public Class FrmCentreInaccessible
                     EstNeg = False
                 End If
                 If Math.Abs(Longitude) <= (10 * (JP_Pi / 180)) Then
-                    Correct1 = Correct2 + Tet  'Modification du 13-09-2011: ajout de la correction'LgCor'
+                    Correct1 = Correct2 + LgCorDeg  'Modification du 13-09-2011: ajout de la correction'LgCor'
                     HA = (HeureDemandée - Correct1)
                 End If
                 If Math.Abs(Longitude) > (10 * (JP_Pi / 180)) Then
@@ -447,12 +447,12 @@ Partial Public Class FrmCentreInaccessible
             'heures situées avant le midi solaire(LE)
 
             'Modification du 13-09-2011 : ajout de la correction 'LgCor'
-            Tet = LgCor * (180 / JP_Pi)
+            LgCorDeg = LgCor * (180 / JP_Pi)
             If Math.Abs(Longitude) <= (10 * (JP_Pi / 180)) Then
                 ' Correct2 here is whatever the last row of the loop above left, the row 96
                 ' correction. The hour-number positions use it with the single declination set
                 ' above, not a per-row value.
-                Correct1 = Correct2 + Tet
+                Correct1 = Correct2 + LgCorDeg
                 HA = (HeureDemandée - Correct1)
             End If
             If Math.Abs(Longitude) > (10 * (JP_Pi / 180)) Then

@@ -54,9 +54,9 @@ Partial Public Class FrmCentreInaccessible
         flagCalculRefusé = False
 
         ' Le style s'il est DROIT ou TRONQUÉ ou MAXI.
-        Dim UN As Double
-        Dim DEUX As Double
-        Dim TROIS As Double
+        Dim SDbG1 As Double
+        Dim SDbH1 As Double
+        Dim DistEquinoxe0 As Double
         Dim AngleStyleDroit As Double
         Dim UnQuartHauteurDuBas As Double
         Dim UneMoitieLargeurDuBas As Double
@@ -206,23 +206,24 @@ Partial Public Class FrmCentreInaccessible
                     Exit Sub
                 End If
 
-                ' UN and DEUX are distances from the upright foot to the two table corners on the
-                ' side opposite the top edge. Example: SDbG 0.3, SDbH 0.1 and a 0.8 by 0.6 table
-                ' give 0.583 and 0.707, so TROIS is 0.0707.
-                UN = Math.Sqrt((SDbG ^ 2) + ((HauteurTable - SDbH) ^ 2))
-                DEUX = Math.Sqrt(((LargeurTable - SDbG) ^ 2) + ((HauteurTable - SDbH) ^ 2))
+                ' SDbG1 and SDbH1 are distances from the upright foot to the two table corners on
+                ' the side opposite the top edge. Example: SDbG 0.3, SDbH 0.1 and a 0.8 by 0.6
+                ' table give 0.583 and 0.707, so DistEquinoxe0 is 0.0707.
+                SDbG1 = Math.Sqrt((SDbG ^ 2) + ((HauteurTable - SDbH) ^ 2))
+                SDbH1 = Math.Sqrt(((LargeurTable - SDbG) ^ 2) + ((HauteurTable - SDbH) ^ 2))
 
-                ' If UN or DEUX is NaN, neither test holds, TROIS stays 0 and no warning appears.
-                If UN >= DEUX Then TROIS = UN / 10
-                If UN < DEUX Then TROIS = DEUX / 10
+                ' If SDbG1 or SDbH1 is NaN, neither test holds, DistEquinoxe0 stays 0 and no warning
+                ' appears.
+                If SDbG1 >= SDbH1 Then DistEquinoxe0 = SDbG1 / 10
+                If SDbG1 < SDbH1 Then DistEquinoxe0 = SDbH1 / 10
 
                 ' This is only a warning: flagCalculRefusé stays False and the calculation goes
                 ' on.
-                If StyleDroitinac < TROIS Then
+                If StyleDroitinac < DistEquinoxe0 Then
                     Tx1 = "La hauteur du STYLE DROIT est un peu faible."
                     Tx2 = "le calcul peut continuer."
                     Tx3 = "La hauteur du STYLE DROIT devrait être plus"
-                    Tx4 = "grande que:  " & Format(TROIS, "0.0000")
+                    Tx4 = "grande que:  " & Format(DistEquinoxe0, "0.0000")
                     MsgBox(Tx1 & vbCrLf & Tx2 & vbCrLf & vbCrLf & Tx3 & vbCrLf & Tx4, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Information")
                 End If
 
@@ -342,17 +343,17 @@ Partial Public Class FrmCentreInaccessible
                     Exit Sub
                 End If
 
-                UN = Math.Sqrt(SDbG ^ 2 + (HauteurTable - SDbH) ^ 2)
-                DEUX = Math.Sqrt((LargeurTable - SDbG) ^ 2 + (HauteurTable - SDbH) ^ 2)
+                SDbG1 = Math.Sqrt(SDbG ^ 2 + (HauteurTable - SDbH) ^ 2)
+                SDbH1 = Math.Sqrt((LargeurTable - SDbG) ^ 2 + (HauteurTable - SDbH) ^ 2)
 
-                If UN >= DEUX Then TROIS = UN / 10
-                If UN < DEUX Then TROIS = DEUX / 10
+                If SDbG1 >= SDbH1 Then DistEquinoxe0 = SDbG1 / 10
+                If SDbG1 < SDbH1 Then DistEquinoxe0 = SDbH1 / 10
 
-                If StyleDroitinac < TROIS Then
+                If StyleDroitinac < DistEquinoxe0 Then
                     Tx1 = "La hauteur du STYLE DROIT est un peu faible."
                     Tx2 = "le calcul peut continuer."
                     Tx3 = "La hauteur du STYLE DROIT devrait être plus"
-                    Tx4 = "grande que:  " & Format(TROIS, "0.0000")
+                    Tx4 = "grande que:  " & Format(DistEquinoxe0, "0.0000")
                     MsgBox(Tx1 & vbCrLf & Tx2 & vbCrLf & vbCrLf & Tx3 & vbCrLf & Tx4, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Information")
                 End If
 
@@ -495,17 +496,17 @@ Partial Public Class FrmCentreInaccessible
                     Exit Sub
                 End If
 
-                UN = Math.Sqrt(SDbG ^ 2 + (HauteurTable - SDbH) ^ 2)
-                DEUX = Math.Sqrt((LargeurTable - SDbG) ^ 2 + (HauteurTable - SDbH) ^ 2)
+                SDbG1 = Math.Sqrt(SDbG ^ 2 + (HauteurTable - SDbH) ^ 2)
+                SDbH1 = Math.Sqrt((LargeurTable - SDbG) ^ 2 + (HauteurTable - SDbH) ^ 2)
 
-                If UN >= DEUX Then TROIS = UN / 10
-                If UN < DEUX Then TROIS = DEUX / 10
+                If SDbG1 >= SDbH1 Then DistEquinoxe0 = SDbG1 / 10
+                If SDbG1 < SDbH1 Then DistEquinoxe0 = SDbH1 / 10
 
-                If StyleDroitinac < TROIS Then
+                If StyleDroitinac < DistEquinoxe0 Then
                     Tx1 = "La hauteur du STYLE DROIT est un peu faible."
                     Tx2 = "le calcul peut continuer."
                     Tx3 = "La hauteur du STYLE DROIT devrait être plus"
-                    Tx4 = "grande que:  " & Format$(TROIS, "0.0000")
+                    Tx4 = "grande que:  " & Format$(DistEquinoxe0, "0.0000")
                     MsgBox(Tx1 & vbCrLf & Tx2 & vbCrLf & vbCrLf & Tx3 & vbCrLf & Tx4, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Information")
                 End If
 
@@ -621,17 +622,17 @@ Partial Public Class FrmCentreInaccessible
                     Exit Sub
                 End If
 
-                UN = Math.Sqrt(SDbG ^ 2 + (HauteurTable - SDbH) ^ 2)
-                DEUX = Math.Sqrt((LargeurTable - SDbG) ^ 2 + (HauteurTable - SDbH) ^ 2)
+                SDbG1 = Math.Sqrt(SDbG ^ 2 + (HauteurTable - SDbH) ^ 2)
+                SDbH1 = Math.Sqrt((LargeurTable - SDbG) ^ 2 + (HauteurTable - SDbH) ^ 2)
 
-                If UN >= DEUX Then TROIS = UN / 10
-                If UN < DEUX Then TROIS = DEUX / 10
+                If SDbG1 >= SDbH1 Then DistEquinoxe0 = SDbG1 / 10
+                If SDbG1 < SDbH1 Then DistEquinoxe0 = SDbH1 / 10
 
-                If StyleDroitinac < TROIS Then
+                If StyleDroitinac < DistEquinoxe0 Then
                     Tx1 = "La hauteur du STYLE DROIT est un peu faible."
                     Tx2 = "le calcul peut continuer."
                     Tx3 = "La hauteur du STYLE DROIT devrait être plus"
-                    Tx4 = "grande que:  " & Format$(TROIS, "0.0000")
+                    Tx4 = "grande que:  " & Format$(DistEquinoxe0, "0.0000")
                     MsgBox(Tx1 & vbCrLf & Tx2 & vbCrLf & vbCrLf & Tx3 & vbCrLf & Tx4, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Information")
                 End If
 
