@@ -18,7 +18,7 @@ Partial Public Class FrmCentreInaccessible
         ' Every vertical position on the page is a whole number of this 8-point line height. The
         ' 11-point title also sits on this grid.
         Dim lineheight As Single = af.GetHeight(g)
-        Dim text As New Font("Arial", 11)
+        Dim titleFont As New Font("Arial", 11)
 
         Dim brush_black As New SolidBrush(Color.Black)
         Dim brush_blue As New SolidBrush(Color.Blue)
@@ -32,7 +32,7 @@ Partial Public Class FrmCentreInaccessible
         NbPages = NbPages + 1
 
         out = "Heures temporaires, babyloniques et italiques."
-        g.DrawString(out, text, brush_black, xpos, ypos, New StringFormat)
+        g.DrawString(out, titleFont, brush_black, xpos, ypos, New StringFormat)
 
         out = frmParamCadran.txtLieuDit.Text
         g.DrawString(out, bf, brush_black, xpos, ypos + (2 * lineheight), New StringFormat)
