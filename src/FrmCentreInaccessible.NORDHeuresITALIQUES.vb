@@ -6,8 +6,7 @@ Partial Public Class FrmCentreInaccessible
         Dim ConvRADdeg As Double = 180 / JP_Pi 'Coefficient de conversion radians -> degrés
         Dim ConvdegRAD As Double = JP_Pi / 180 'Coefficient de conversion degrés -> radians
 
-        Dim AtfLat As Double = RécupLat
-        Dim TanFiLat As Double = Math.Tan(AtfLat)
+        Dim TanFiLat As Double = Math.Tan(RécupLat)
         ' PI / 200 reads Epsilon in grads, where 200 grads make PI radians. The sweep starts at
         ' -Epsilon.
         Dim Declinaison As Double = -Epsilon * (JP_Pi / 200)
@@ -160,8 +159,7 @@ Partial Public Class FrmCentreInaccessible
         Dim ConvRADdeg As Double = 180 / JP_Pi 'Coefficient de conversion radians -> degrés
         Dim ConvdegRAD As Double = JP_Pi / 180 'Coefficient de conversion degrés -> radians
 
-        Dim AtfLat As Double = RécupLat
-        Dim TanFiLat As Double = Math.Tan(AtfLat)
+        Dim TanFiLat As Double = Math.Tan(RécupLat)
         Dim Declinaison As Double = -Epsilon * (JP_Pi / 200)
         Dim DecReduite As Double
         Dim DTrav As Double
@@ -282,8 +280,7 @@ Partial Public Class FrmCentreInaccessible
         'HORIZON
         Dim ConvRADdeg As Double = 180 / JP_Pi 'Coefficient de conversion radians -> degrés
         Dim ConvdegRAD As Double = JP_Pi / 180 'Coefficient de conversion degrés -> radians
-        Dim AtfLat As Double = RécupLat
-        Dim TanFiLat As Double = Math.Tan(AtfLat)
+        Dim TanFiLat As Double = Math.Tan(RécupLat)
         Dim Declinaison As Double = Epsilon * (JP_Pi / 200)
         Dim DecReduite As Double = Declinaison
         Dim PasRad As Double = 0.25 * ConvdegRAD
@@ -431,8 +428,7 @@ Partial Public Class FrmCentreInaccessible
         'HORIZON
         Dim ConvRADdeg As Double = 180 / JP_Pi 'Coefficient de conversion radians -> degrés
         Dim ConvdegRAD As Double = JP_Pi / 180 'Coefficient de conversion degrés -> radians
-        Dim AtfLat As Double = RécupLat
-        Dim TanFiLat As Double = Math.Tan(AtfLat)
+        Dim TanFiLat As Double = Math.Tan(RécupLat)
         Dim Declinaison As Double = -Epsilon * (JP_Pi / 200)
         Dim DecReduite As Double
         Dim PasRad As Double = 0.25 * ConvdegRAD

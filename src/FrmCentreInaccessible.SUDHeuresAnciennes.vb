@@ -17,8 +17,7 @@ Partial Public Class FrmCentreInaccessible
         DecliJuin = JP_JUIN * (PI / 200)
         Dim i, j As Integer
         Dim LongiDegre As Double = Longitude * (180 / PI)
-        Dim RLat As Double = RécupLat
-        Dim TanLat As Double = Tan(RLat)
+        Dim TanLat As Double = Tan(RécupLat)
 
         upCooTbi = 7
         ReDim CooTbi(upCooTbi)
@@ -302,10 +301,9 @@ Partial Public Class FrmCentreInaccessible
     ''' </summary>
     Private Sub SUDestHeuresTEMPORAIRES()
         Dim Lev, Couch As Double
-        Dim RLat As Double = RécupLat
         ' This local shadows Math.Tan inside the method, so every tangent call below must be
         ' written System.Math.Tan or Math.Tan; a bare Tan(...) would not reach the function.
-        Dim Tan As Double = System.Math.Tan(RLat)
+        Dim Tan As Double = System.Math.Tan(RécupLat)
         ' Epsilon is in grads like the table declinations; the sweep starts at -Epsilon.
         Dim Eps As Double = -Epsilon * (PI / 200)
         Dim Eps2 As Double

@@ -26,8 +26,7 @@ Partial Public Class FrmCentreInaccessible
         linesPerPage = ev.MarginBounds.Height / linePrintFont
         ' The page number is counted before drawing, so the first page prints as 1.
         NbPages += 1
-        Dim numpage As String = CStr(NbPages)
-        textLine = "Heures temporaires, babyloniques et italiques.                                                    Page " & numpage
+        textLine = "Heures temporaires, babyloniques et italiques.                                                    Page " & CStr(NbPages)
         g.DrawString(textLine, titleFont, brush, leftMargin, topMargin, New StringFormat)
         textLine = frmParamCadran.txtLieuDit.Text
         g.DrawString(textLine, printFont2, brush, leftMargin, topMargin + (2 * linePrintFont), New StringFormat)
@@ -135,8 +134,7 @@ Partial Public Class FrmCentreInaccessible
                     n += 2
                 Else
                     If RTrim(TBi(i).TeDate) = "*" Then
-                        Dim point As String = " ="
-                        textLine = TBi(i).TeHeure & point
+                        textLine = TBi(i).TeHeure & " ="
                         ' The hour label sits under the "Heures temporaires" header. Its
                         ' temporary-hour value goes just to the right at offset 403.
                         g.DrawString(textLine, printFont, brush, leftMargin + 350, yPos, New StringFormat)
