@@ -58,8 +58,8 @@ Partial Public Class FrmCentreInaccessible
       ' The first field counts time minutes (0.25° each) and the second time seconds. For example,
       ' "-07" and "30" give -(1.75 + 0.125) = -1.875°; the sign covers both parts.
       CorrAngleHoraire = ((Math.Abs(Val(Tx2) / 60 * 15) + (Math.Abs(Val(Tx3) / 60 * 15 / 60)))) : If Valeurnégative = True Then CorrAngleHoraire = -CorrAngleHoraire : Valeurnégative = False
-      ' Beyond 10 * c180s the longitude offset Décalage is not applied and AngleHoraireCorrigé is
-      ' not assigned here.
+      ' Beyond 10 * JP_DDR (10°) the longitude offset Décalage is not applied and AngleHoraireCorrigé
+      ' is not assigned here.
       If Math.Abs(Longitude) <= 10 * JP_DDR Then AngleHoraireCorrigé = CorrAngleHoraire + Décalage : AngleHoraire = HeureDemandée - AngleHoraireCorrigé
       If Math.Abs(Longitude) > 10 * JP_DDR Then AngleHoraire = HeureDemandée - CorrAngleHoraire
       ' Splits degrees at 15° per hour, 4 minutes per degree and 4 seconds per arc-minute. For
