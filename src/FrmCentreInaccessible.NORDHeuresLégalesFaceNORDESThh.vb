@@ -13,7 +13,7 @@ Partial Class FrmCentreInaccessible
         Dim xHP As Double, yHP As Double, AngleHoraireCorrigé As Double, Line As Double, deg As Double, cdr As Double, ldr As Double, DistCentrexHP As Double, DistCentreSt As Double, Alpha As Double, AtSsth As Double, DistCentreHP As Double
         Dim TxLu1 As String = "", TxLu2 As String = "", TxLu3 As String = ""
         Dim signehh As Boolean, signebr As Boolean, signehh1 As Boolean, signebr1 As Boolean, DpHPhh As Double, DpHPbr As Double, DpEAhh As Double, DpEAbr As Double
-        ' The literal 1500 used for rounding and for HeureDemandée must stay equal to this step.
+        ' The literal 1500 in the HeureDemandée formula must stay equal to this step.
         Const IncrementCoord As Double = 1500
         Const Pi As Double = JP_Pi
         TableauHeuresLégales()
@@ -23,15 +23,15 @@ Partial Class FrmCentreInaccessible
         LGmax = LgMaxTrans 'ces valeurs min et max sont déja en minutes
 
         ' LGmin is rounded up to a multiple of 1500 (3700 gives 4500, while 3000 stays 3000).
-        Dim vdiff As Double = Math.Truncate(LGmin / 1500) * 1500
-        If vdiff < LGmin Then LGmin = Math.Truncate(LGmin / 1500) * 1500 + 1500
-        If vdiff >= LGmin Then LGmin = Math.Truncate(LGmin / 1500) * 1500 'les heures légales extrêmes par rapport à MEL
+        Dim vdiff As Double = Math.Truncate(LGmin / IncrementCoord) * IncrementCoord
+        If vdiff < LGmin Then LGmin = Math.Truncate(LGmin / IncrementCoord) * IncrementCoord + IncrementCoord
+        If vdiff >= LGmin Then LGmin = Math.Truncate(LGmin / IncrementCoord) * IncrementCoord 'les heures légales extrêmes par rapport à MEL
         ' The two LGmax tests run in order: the first drops a non-multiple to the multiple below,
         ' then the second adds 1500. So LGmax ends at the next multiple strictly above (10400
         ' gives 10500, and 9000 also gives 10500).
-        Dim vdiff2 As Double = Math.Truncate(LGmax / 1500) * 1500
-        If vdiff2 < LGmax Then LGmax = Math.Truncate(LGmax / 1500) * 1500
-        If vdiff2 >= LGmax Then LGmax = Math.Truncate(LGmax / 1500) * 1500 + 1500
+        Dim vdiff2 As Double = Math.Truncate(LGmax / IncrementCoord) * IncrementCoord
+        If vdiff2 < LGmax Then LGmax = Math.Truncate(LGmax / IncrementCoord) * IncrementCoord
+        If vdiff2 >= LGmax Then LGmax = Math.Truncate(LGmax / IncrementCoord) * IncrementCoord + IncrementCoord
 
 
         LgHPhiig = CLng(LGmin)
