@@ -12,7 +12,7 @@ Partial Public Class FrmCentreInaccessible
         'Tracés pour chaque heure légale
         Dim HeureSolaire As Double
         Dim Texte1 As String = "", Texte2 As String = "", Texte3 As String = ""
-        Dim LongitudeRad As Double
+        Dim LgCorDeg As Double
         Dim h As Integer
         Dim H1 As Integer
         Dim Eh As Integer
@@ -29,7 +29,7 @@ Partial Public Class FrmCentreInaccessible
         LGmax = LgMaxTrans
         Dim LegHl As Double
         Dim DéclinaisonJour As Double
-        Dim WMID As Double
+        Dim AngleHoraireCorrigé As Double
 
         'Renormalisation des hauteurs légales min et max par 15°
         'Le premier Rapaport correspond à une renormalisation de Lgmin entière en valeur Rapport
@@ -74,7 +74,7 @@ Partial Public Class FrmCentreInaccessible
             HeureDemandée = (n + 1500 * (h - 1)) / 1500 * 15
             'Correction en longitude
             'La connaissant, on détermine l'angle de correction en degrés
-            LongitudeRad = LgCor * JP_RDD
+            LgCorDeg = LgCor * JP_RDD
             'Boucle pour balayer les périodes de tracé sur les cadrans
             'Début de la boucle  paires : Heures légales horizontales
             For H1 = 1 To 48
@@ -108,10 +108,10 @@ Partial Public Class FrmCentreInaccessible
                 ' added to the equation of time; beyond that, only the equation of time is
                 ' applied.
                 If Math.Abs(Longitude) <= 0.17453292519943278 Then
-                    ' LgCor is scaled by 180/π, so LongitudeRad is in degrees, like LegHl and
+                    ' LgCor is scaled by 180/π, so LgCorDeg is in degrees, like LegHl and
                     ' HeureDemandée.
-                    WMID = LegHl + LongitudeRad
-                    HeureSolaire = (HeureDemandée - WMID)
+                    AngleHoraireCorrigé = LegHl + LgCorDeg
+                    HeureSolaire = (HeureDemandée - AngleHoraireCorrigé)
                 End If
                 If Math.Abs(Longitude) > 0.17453292519943278 Then
                     HeureSolaire = (HeureDemandée - LegHl)
@@ -254,7 +254,7 @@ Partial Public Class FrmCentreInaccessible
             HeureDemandée = (n + 1500 * (h - 1)) / 1500 * 15
             'Correction en longitude
             'La connaissant, on détermine l'angle de correction en degrés
-            LongitudeRad = LgCor * JP_RDD
+            LgCorDeg = LgCor * JP_RDD
             ' H1 = 48 is processed by both loops, so this series of 49 points starts where the
             ' first one ends, and EqTpHL must reach index 96. Eh maps H1 48 to 96 onto columns 1
             ' to 49.
@@ -278,8 +278,8 @@ Partial Public Class FrmCentreInaccessible
                     Valeurnégative = False
                 End If
                 If Math.Abs(Longitude) <= 0.17453292519943278 Then
-                    WMID = LegHl + LongitudeRad
-                    HeureSolaire = (HeureDemandée - WMID)
+                    AngleHoraireCorrigé = LegHl + LgCorDeg
+                    HeureSolaire = (HeureDemandée - AngleHoraireCorrigé)
                 End If
                 If Math.Abs(Longitude) > 0.17453292519943278 Then
                     HeureSolaire = (HeureDemandée - LegHl)
@@ -398,14 +398,14 @@ Partial Public Class FrmCentreInaccessible
             HeureDemandée = (n + 1500 * (h - 1)) / 1500 * 15
             'Correction en longitude
             'La connaissant, on détermine l'angle de correction en degrés
-            LongitudeRad = LgCor * JP_RDD
+            LgCorDeg = LgCor * JP_RDD
             'Hc = Hg - longitude(W) - Eq
             'Heure solaire
             If Math.Abs(Longitude) <= 0.17453292519943278 Then
                 ' LegHl is not parsed in this loop. It still holds the equation-of-time value read
                 ' for H1 = 96 in the loop above, so reordering the loops changes every numeral.
-                WMID = LegHl + LongitudeRad
-                HeureSolaire = (HeureDemandée - WMID)
+                AngleHoraireCorrigé = LegHl + LgCorDeg
+                HeureSolaire = (HeureDemandée - AngleHoraireCorrigé)
             End If
             If Math.Abs(Longitude) > 0.17453292519943278 Then
                 HeureSolaire = (HeureDemandée - LegHl)
