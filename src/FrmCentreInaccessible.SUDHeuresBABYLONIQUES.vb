@@ -25,7 +25,7 @@ Partial Public Class FrmCentreInaccessible
         Dim POP As Boolean
         Dim NoHeureS As Integer
         Dim STylStyleHeure As Double
-        Dim Landmarex As Single
+        Dim Landmark As Single
         Dim TestYHorizon As Boolean = False
         Dim DeclinSStart As Double
         Dim TanSAzT As Double
@@ -102,7 +102,7 @@ Partial Public Class FrmCentreInaccessible
                 If Math.Abs((RAZero * JP_DDR) - Gisement) >= JP_Pi / 2 Then DCosinus = JP_Pi - DCosinus
                 CosHangle = DCosinus + DeclinSState
                 DiffYH = ((Asinus * Math.Tan(CosHangle)) + CosinusDH)
-                Landmarex = DiffYH * Math.Cos(Gisement)
+                Landmark = DiffYH * Math.Cos(Gisement)
                 ' The start comes from the first sample that passes every test in turn. Each
                 ' failure leaves the entry cleared and TestYHorizon False, so the next declination
                 ' is tried.
@@ -112,7 +112,7 @@ Partial Public Class FrmCentreInaccessible
                         HBabylo(DeclBabylo, 0).x1 = Nothing
                         HBabylo(DeclBabylo, 0).y1 = Nothing
                     Else
-                        If Landmarex > Horizon + 0.001 Then
+                        If Landmark > Horizon + 0.001 Then
                             HBabylo(DeclBabylo, 0).NH = Nothing
                             HBabylo(DeclBabylo, 0).x1 = Nothing
                             HBabylo(DeclBabylo, 0).y1 = Nothing
@@ -152,7 +152,7 @@ Partial Public Class FrmCentreInaccessible
                 If TestYHorizon = True Then
                     If DeclBabylo > NoHeureS Then Exit For
                     If DiffYH < LimiteHorizon Then Exit For
-                    If Landmarex > Horizon + 0.001 Then Exit For
+                    If Landmark > Horizon + 0.001 Then Exit For
                     If DiffYH < 0 Then Exit For
                     HBabylo(DeclBabylo, 1).NH = DeclBabylo
                     HBabylo(DeclBabylo, 1).x2 = DiffYH * Math.Sin(Gisement)
@@ -534,7 +534,7 @@ Partial Public Class FrmCentreInaccessible
         Dim POP As Boolean
         Dim NoHeureS As Integer
         Dim STylStyleHeure As Double
-        Dim Landmarex As Single
+        Dim Landmark As Single
         Dim TestYHorizon As Boolean = False
         Dim DeclinSStart As Double
         Dim TanSAzT As Double
@@ -609,7 +609,7 @@ Partial Public Class FrmCentreInaccessible
                 CosHangle = DCosinus - DeclinSState
 
                 DiffYH = (Asinus * Math.Tan(CosHangle)) + CosinusDH
-                Landmarex = DiffYH * Math.Cos(Gisement)
+                Landmark = DiffYH * Math.Cos(Gisement)
 
                 If testpos = False Then
                     HBabylo(DeclBabylo, 0).NH = DeclBabylo
@@ -643,7 +643,7 @@ Partial Public Class FrmCentreInaccessible
                         HBabylo(DeclBabylo, 0).y1 = Nothing
                         testpos = False
                     End If
-                    If Landmarex > Horizon + 0.001 Then
+                    If Landmark > Horizon + 0.001 Then
                         HBabylo(DeclBabylo, 0).NH = Nothing
                         HBabylo(DeclBabylo, 0).x1 = Nothing
                         HBabylo(DeclBabylo, 0).y1 = Nothing
