@@ -36,7 +36,7 @@ Partial Public Class FrmCentreInaccessible
 
         Dim Heth As Double
         Dim Dcl As Double
-        Dim ModeHet As Boolean
+        Dim Valeurnégative As Boolean
         Dim Cor As Double
         Dim HeureLégDeg As Double
 
@@ -97,22 +97,22 @@ Partial Public Class FrmCentreInaccessible
                 Tx3 = TxMin
 
                 If Val(Tx2) >= 0 Then
-                    ModeHet = False
+                    Valeurnégative = False
                 End If
                 If Val(Tx2) < 0 Then
-                    ModeHet = True
+                    Valeurnégative = True
                 End If
 
                 ' Val("-0") is 0, so the sign tests above cannot see a negative first field below
                 ' one unit. This string test restores the sign.
-                If Tx2 = "-0" Then ModeHet = True
+                If Tx2 = "-0" Then Valeurnégative = True
                 ' Both fields are time units turned into degrees at 15 per hour. For example, 14
                 ' and 20 give 14/60*15 + 20/60*15/60 = 3.5 + 0.0833 = 3.5833. The sign is applied
-                ' afterwards from ModeHet.
+                ' afterwards from Valeurnégative.
                 Heth = Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs((Val(Tx3) / 60 * 15) / 60)
-                If ModeHet = True Then
+                If Valeurnégative = True Then
                     Heth = -Heth
-                    ModeHet = False
+                    Valeurnégative = False
                 End If
 
                 ' 0.17453292519943278 is 10 degrees in radians. Within 10 degrees of longitude the
@@ -312,19 +312,19 @@ Partial Public Class FrmCentreInaccessible
                 Tx3 = TxMin
 
                 If Val(Tx2) >= 0 Then
-                    ModeHet = False
+                    Valeurnégative = False
                 End If
 
                 If Val(Tx2) < 0 Then
-                    ModeHet = True
+                    Valeurnégative = True
                 End If
 
-                If Tx2 = "-0" Then ModeHet = True
+                If Tx2 = "-0" Then Valeurnégative = True
                 Heth = Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs((Val(Tx3) / 60 * 15) / 60)
 
-                If ModeHet = True Then
+                If Valeurnégative = True Then
                     Heth = -Heth
-                    ModeHet = False
+                    Valeurnégative = False
                 End If
 
                 If Math.Abs(Longitude) <= 0.17453292519943278 Then
