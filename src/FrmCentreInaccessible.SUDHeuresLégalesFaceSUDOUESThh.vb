@@ -12,13 +12,13 @@ Partial Public Class FrmCentreInaccessible
         'Tracés pour chaque heure légale
         Dim HeureSolaire As Double
         Dim Texte1 As String = "", Texte2 As String = "", Texte3 As String = ""
-        Dim LongitudeRad As Double
+        Dim LgCorDeg As Double
         Dim h As Integer
         Dim H1 As Integer
         Dim Eh As Integer
         Dim n As Long 'Heure Minimale en entier
         Dim x As Long 'Heures Légales Maximale en entier
-        Dim Ortho As Boolean
+        Dim Valeurnégative As Boolean
         Dim zt As Double, Xlr As Double, Hypoth As Double, Ylr As Double, w As Double, AngleLat As Double
         Const delta As Double = 0.02
 
@@ -29,7 +29,7 @@ Partial Public Class FrmCentreInaccessible
         LGmax = LgMaxTrans
         Dim LegHl As Double
         Dim DéclinaisonJour As Double
-        Dim WMID As Double
+        Dim AngleHoraireCorrigé As Double
 
         'Renormalisation des hauteurs légales min et max par 15°
         'Le premier Rapaport correspond à une renormalisation de Lgmin entière en valeur Rapport
@@ -74,7 +74,7 @@ Partial Public Class FrmCentreInaccessible
             HeureDemandée = (n + 1500 * (h - 1)) / 1500 * 15
             'Correction en longitude
             'La connaissant, on détermine l'angle de correction en degrés
-            LongitudeRad = LgCor * JP_RDD
+            LgCorDeg = LgCor * JP_RDD
             'Boucle pour balayer les périodes de tracé sur les cadrans
             'Début de la boucle  paires : Heures légales horizontales
             For H1 = 1 To 48
@@ -92,26 +92,26 @@ Partial Public Class FrmCentreInaccessible
                 End If
                 Tx2 = Texte2
                 Tx3 = Texte3
-                If Val(Tx2) >= 0 Then Ortho = False
-                If Val(Tx2) < 0 Then Ortho = True
+                If Val(Tx2) >= 0 Then Valeurnégative = False
+                If Val(Tx2) < 0 Then Valeurnégative = True
                 ' Val("-0") is 0, so the sign of a minus-zero minutes field would be lost. The
                 ' text test restores it, for example for minus 0 min 30 s.
-                If Tx2 = "-0" Then Ortho = True
+                If Tx2 = "-0" Then Valeurnégative = True
                 ' One minute of time is 0.25° and one second is 0.25/60°. For example, 14 min 15 s
-                ' gives 3.5 + 0.0625 = 3.5625°, which is negated afterwards when Ortho is set.
+                ' gives 3.5 + 0.0625 = 3.5625°, which is negated afterwards when Valeurnégative is set.
                 LegHl = Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs(Val(Tx3) / 60 * 15 / 60)
-                If Ortho = True Then
+                If Valeurnégative = True Then
                     LegHl = -LegHl
-                    Ortho = False
+                    Valeurnégative = False
                 End If
                 ' 0.17453292519943278 rad is 10°. Within ±10° of longitude the LgCor correction is
                 ' added to the equation of time; beyond that, only the equation of time is
                 ' applied.
                 If Math.Abs(Longitude) <= 0.17453292519943278 Then
-                    ' LgCor is scaled by 180/π, so LongitudeRad is in degrees, like LegHl and
+                    ' LgCor is scaled by 180/π, so LgCorDeg is in degrees, like LegHl and
                     ' HeureDemandée.
-                    WMID = LegHl + LongitudeRad
-                    HeureSolaire = (HeureDemandée - WMID)
+                    AngleHoraireCorrigé = LegHl + LgCorDeg
+                    HeureSolaire = (HeureDemandée - AngleHoraireCorrigé)
                 End If
                 If Math.Abs(Longitude) > 0.17453292519943278 Then
                     HeureSolaire = (HeureDemandée - LegHl)
@@ -254,7 +254,7 @@ Partial Public Class FrmCentreInaccessible
             HeureDemandée = (n + 1500 * (h - 1)) / 1500 * 15
             'Correction en longitude
             'La connaissant, on détermine l'angle de correction en degrés
-            LongitudeRad = LgCor * JP_RDD
+            LgCorDeg = LgCor * JP_RDD
             ' H1 = 48 is processed by both loops, so this series of 49 points starts where the
             ' first one ends, and EqTpHL must reach index 96. Eh maps H1 48 to 96 onto columns 1
             ' to 49.
@@ -269,17 +269,17 @@ Partial Public Class FrmCentreInaccessible
                 End If
                 Tx2 = Texte2
                 Tx3 = Texte3
-                If Val(Tx2) >= 0 Then Ortho = False
-                If Val(Tx2) < 0 Then Ortho = True
-                If Tx2 = "-0" Then Ortho = True
+                If Val(Tx2) >= 0 Then Valeurnégative = False
+                If Val(Tx2) < 0 Then Valeurnégative = True
+                If Tx2 = "-0" Then Valeurnégative = True
                 LegHl = Math.Abs(Val(Tx2) / 60 * 15) + Math.Abs(Val(Tx3) / 60 * 15 / 60)
-                If Ortho = True Then
+                If Valeurnégative = True Then
                     LegHl = -LegHl
-                    Ortho = False
+                    Valeurnégative = False
                 End If
                 If Math.Abs(Longitude) <= 0.17453292519943278 Then
-                    WMID = LegHl + LongitudeRad
-                    HeureSolaire = (HeureDemandée - WMID)
+                    AngleHoraireCorrigé = LegHl + LgCorDeg
+                    HeureSolaire = (HeureDemandée - AngleHoraireCorrigé)
                 End If
                 If Math.Abs(Longitude) > 0.17453292519943278 Then
                     HeureSolaire = (HeureDemandée - LegHl)
@@ -398,14 +398,14 @@ Partial Public Class FrmCentreInaccessible
             HeureDemandée = (n + 1500 * (h - 1)) / 1500 * 15
             'Correction en longitude
             'La connaissant, on détermine l'angle de correction en degrés
-            LongitudeRad = LgCor * JP_RDD
+            LgCorDeg = LgCor * JP_RDD
             'Hc = Hg - longitude(W) - Eq
             'Heure solaire
             If Math.Abs(Longitude) <= 0.17453292519943278 Then
                 ' LegHl is not parsed in this loop. It still holds the equation-of-time value read
                 ' for H1 = 96 in the loop above, so reordering the loops changes every numeral.
-                WMID = LegHl + LongitudeRad
-                HeureSolaire = (HeureDemandée - WMID)
+                AngleHoraireCorrigé = LegHl + LgCorDeg
+                HeureSolaire = (HeureDemandée - AngleHoraireCorrigé)
             End If
             If Math.Abs(Longitude) > 0.17453292519943278 Then
                 HeureSolaire = (HeureDemandée - LegHl)
