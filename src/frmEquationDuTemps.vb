@@ -37,6 +37,7 @@ Public Class frmEquationDuTemps
         ' the hours.
         If (Tx4 = "60") Then
             Tx4 = "0"
+            Tx3 = "0"
             If Tx2 = "59" Then
                 Tx2 = "0"
                 Tx1 = CStr(Int(Angle / 15) + 1)
@@ -46,7 +47,8 @@ Public Class frmEquationDuTemps
 
         LongitudeMinutes = Val(Tx2)
         ' Seconds become a fraction of a minute: s × 1.6666 / 100 is close to s / 60, so 30 s
-        ' gives 0.49998. This uses the unrounded seconds in Tx3, not the rounded Tx4.
+        ' gives 0.49998. This uses the unrounded seconds in Tx3 (0 once carried into the minutes),
+        ' not the rounded Tx4.
         LongitudeSecondes = CSng(CSng(Val(Tx3)) * 1.6666) / 100
 
         If Longitude < 0.0 Then

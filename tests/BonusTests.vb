@@ -122,6 +122,28 @@ Public Class BonusTests
     End Sub
 
     <Fact>
+    Public Sub LongitudeCorrectionWhoseSecondsRoundToAMinuteIsAddedOnce()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   RenbeFen.My.Forms.frmEquationDuTemps.Close()
+                   ' 2°14'59'' east: 8m59.93s, shown as 9m0s.
+                   f.txtLongMin.Text = "14" : f.txtLongSec.Text = "59"
+                   f.cmdCalculer.PerformClick()
+                   Dim u = RenbeFen.My.Forms.frmUtilitaires
+                   u.Show() : u.cmdEquationDuTemps.PerformClick()
+                   Dim q = RenbeFen.My.Forms.frmEquationDuTemps
+                   Dim texte = q.txtCorLat.Text
+                   q.cmdCalculer.PerformClick()
+                   Dim avant = RenbeFen.Module2.EQTAnnée(10).Co
+                   q.cmdAjouter.PerformClick()
+                   Dim après = RenbeFen.Module2.EQTAnnée(10).Co
+                   q.Close()
+                   Assert.Equal("- 0h 9m 0s", texte)
+                   Assert.InRange(avant - après, 8.99, 9.01)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub WallDeclinationFromTwoTrianglesAndMeridianTimeAndPrint()
         Imprimés(1, Sub()
                                   Calculé()
