@@ -343,11 +343,9 @@ Partial Public Class frmDessiner
                 ' flagHSEpure2 draws entries 0 to 11 in red. flagHSEpure3 draws both halves.
                 For n = 12 To upDS - 1
 
-                    ' Raising n here draws the next entry in place of a Flag 0 entry. The For step
-                    ' then moves past that next entry, so it is not visited again, and its own
-                    ' Flag is never tested.
+                    ' An entry with Flag 0 misses the table and is not drawn.
                     If DssS(n).Flag = 0 Then
-                        n = n + 1
+                        Continue For
                     End If
 
                     x1 = DssS(n).x1 - HSvDx + xCe
@@ -381,7 +379,7 @@ Partial Public Class frmDessiner
                 Dim q1, q2, m1, m2 As Single
                 For n = 0 To 11
                     If DssS(n).Flag = 0 Then
-                        n = n + 1
+                        Continue For
                     End If
                     x1 = DssS(n).x1 - HSvDx + xCe
                     y1 = DssS(n).y1 - HSvDy + yCe
@@ -412,7 +410,7 @@ Partial Public Class frmDessiner
                 Dim q1, q2, m1, m2 As Single
                 For n = 12 To upDS - 1
                     If DssS(n).Flag = 0 Then
-                        n = n + 1
+                        Continue For
                     End If
                     x1 = DssS(n).x1 - HSvDx + xCe
                     y1 = DssS(n).y1 - HSvDy + yCe
@@ -440,7 +438,7 @@ Partial Public Class frmDessiner
                 Next
                 For n = 0 To 11
                     If DssS(n).Flag = 0 Then
-                        n = n + 1
+                        Continue For
                     End If
                     x1 = DssS(n).x1 - HSvDx + xCe
                     y1 = DssS(n).y1 - HSvDy + yCe
@@ -483,7 +481,7 @@ Partial Public Class frmDessiner
                 For n = 0 To 11
 
                     If DssS(n).Flag = 0 Then
-                        n = n + 1
+                        Continue For
                     End If
 
                     x1 = DssS(n).x1 - HSvDx + xCe
@@ -517,7 +515,7 @@ Partial Public Class frmDessiner
                 Dim q1, q2, m1, m2 As Single
                 For n = 12 To upDS - 1
                     If DssS(n).Flag = 0 Then
-                        n = n + 1
+                        Continue For
                     End If
                     x1 = DssS(n).x1 - HSvDx + xCe
                     y1 = DssS(n).y1 - HSvDy + yCe
@@ -547,7 +545,7 @@ Partial Public Class frmDessiner
                 Dim q1, q2, m1, m2 As Single
                 For n = 12 To upDS - 1
                     If DssS(n).Flag = 0 Then
-                        n = n + 1
+                        Continue For
                     End If
                     x1 = DssS(n).x1 - HSvDx + xCe
                     y1 = DssS(n).y1 - HSvDy + yCe
@@ -574,7 +572,7 @@ Partial Public Class frmDessiner
                 Next
                 For n = 0 To 11
                     If DssS(n).Flag = 0 Then
-                        n = n + 1
+                        Continue For
                     End If
                     x1 = DssS(n).x1 - HSvDx + xCe
                     y1 = DssS(n).y1 - HSvDy + yCe

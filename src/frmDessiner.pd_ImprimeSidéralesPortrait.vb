@@ -246,9 +246,8 @@ Partial Public Class frmDessiner
         If FlagHemiNord Then
             If flagHSEpure1 Then
                 For j = 12 To upDS - 1
-                    ' A Flag of 0 skips that entry by advancing the loop counter. The next entry
-                    ' is drawn in its place, and the For step then moves past it.
-                    If DssS(j).Flag = 0 Then j = j + 1
+                    ' An entry with Flag 0 misses the table and is not drawn.
+                    If DssS(j).Flag = 0 Then Continue For
                     ' The hour text is anchored at the midpoint of the line, after the same HSvDx,
                     ' HSvDy shift as the line itself.
                     HrX = ((DssS(j).x1 - HSvDx + (DssS(j).x2 - HSvDx)) / 2)    '12 est le FlagHS pour afficher les heures en entier dans toutes les tables.
@@ -274,7 +273,7 @@ Partial Public Class frmDessiner
             End If
             If flagHSEpure2 Then
                 For j = 0 To 11
-                    If DssS(j).Flag = 0 Then j = j + 1
+                    If DssS(j).Flag = 0 Then Continue For
                     HrX = ((DssS(j).x1 - HSvDx + (DssS(j).x2 - HSvDx)) / 2)    '12 est le FlagHS pour afficher les heures en entier dans toutes les tables.
                     HrY = ((DssS(j).y1 - HSvDy + (DssS(j).y2 - HSvDy)) / 2)
                     HrX = (HrX * A4) + JustifX
@@ -298,7 +297,7 @@ Partial Public Class frmDessiner
             End If
             If flagHSEpure3 Then
                 For j = 12 To upDS - 1
-                    If DssS(j).Flag = 0 Then j = j + 1
+                    If DssS(j).Flag = 0 Then Continue For
                     HrX = ((DssS(j).x1 - HSvDx + (DssS(j).x2 - HSvDx)) / 2)    '12 est le FlagHS pour afficher les heures en entier dans toutes les tables.
                     HrY = ((DssS(j).y1 - HSvDy + (DssS(j).y2 - HSvDy)) / 2)
                     HrX = (HrX * A4) + JustifX
@@ -320,7 +319,7 @@ Partial Public Class frmDessiner
                     Graphique.DrawString(DssS(j).Heure, New Font("Arial", 8), Brushes.Black, New PointF(HrX, HrY))
                 Next j
                 For j = 0 To 11
-                    If DssS(j).Flag = 0 Then j = j + 1
+                    If DssS(j).Flag = 0 Then Continue For
                     HrX = ((DssS(j).x1 - HSvDx + (DssS(j).x2 - HSvDx)) / 2)    '12 est le FlagHS pour afficher les heures en entier dans toutes les tables.
                     HrY = ((DssS(j).y1 - HSvDy + (DssS(j).y2 - HSvDy)) / 2)
                     HrX = (HrX * A4) + JustifX
@@ -348,7 +347,7 @@ Partial Public Class frmDessiner
             'Heures sidérales 
             If flagHSEpure1 Then
                 For j = 0 To 11
-                    If DssS(j).Flag = 0 Then j = j + 1
+                    If DssS(j).Flag = 0 Then Continue For
                     HrX = ((DssS(j).x1 - HSvDx + (DssS(j).x2 - HSvDx)) / 2)    '12 est le FlagHS pour afficher les heures en entier dans toutes les tables.
                     HrY = ((DssS(j).y1 - HSvDy + (DssS(j).y2 - HSvDy)) / 2)
                     HrX = (HrX * A4) + JustifX
@@ -372,7 +371,7 @@ Partial Public Class frmDessiner
             End If
             If flagHSEpure2 Then
                 For j = 12 To upDS - 1
-                    If DssS(j).Flag = 0 Then j = j + 1
+                    If DssS(j).Flag = 0 Then Continue For
                     HrX = ((DssS(j).x1 - HSvDx + (DssS(j).x2 - HSvDx)) / 2)    '12 est le FlagHS pour afficher les heures en entier dans toutes les tables.
                     HrY = ((DssS(j).y1 - HSvDy + (DssS(j).y2 - HSvDy)) / 2)
                     HrX = (HrX * A4) + JustifX
@@ -396,7 +395,7 @@ Partial Public Class frmDessiner
             End If
             If flagHSEpure3 Then
                 For j = 12 To upDS - 1
-                    If DssS(j).Flag = 0 Then j = j + 1
+                    If DssS(j).Flag = 0 Then Continue For
                     HrX = ((DssS(j).x1 - HSvDx + (DssS(j).x2 - HSvDx)) / 2)    '12 est le FlagHS pour afficher les heures en entier dans toutes les tables.
                     HrY = ((DssS(j).y1 - HSvDy + (DssS(j).y2 - HSvDy)) / 2)
                     HrX = (HrX * A4) + JustifX
@@ -418,7 +417,7 @@ Partial Public Class frmDessiner
                     Graphique.DrawString(DssS(j).Heure, New Font("Arial", 8), Brushes.Black, New PointF(HrX, HrY))
                 Next j
                 For j = 0 To 11
-                    If DssS(j).Flag = 0 Then j = j + 1
+                    If DssS(j).Flag = 0 Then Continue For
                     HrX = ((DssS(j).x1 - HSvDx + (DssS(j).x2 - HSvDx)) / 2)    '12 est le FlagHS pour afficher les heures en entier dans toutes les tables.
                     HrY = ((DssS(j).y1 - HSvDy + (DssS(j).y2 - HSvDy)) / 2)
                     HrX = (HrX * A4) + JustifX

@@ -202,4 +202,41 @@ Public Class DessinerPrintTests
                       LignesEtTitrePaysage(b, Magenta)
                   End Sub)
     End Sub
+
+    ''' <summary>
+    ''' Summer and autumn print the sidereal entries 0 to 11 alone, winter and spring 12 to 23: at 48°N
+    ''' declining 30° west, entries 1 to 11 miss the table and 12 meets it.
+    ''' </summary>
+    <Fact>
+    Public Sub SiderealHoursOfSummerAndAutumnLeaveOutTheLinesOfWinterAndSpring()
+        For Each cas In {({"0.3", "0.2", "0.15", "0.1"}, "Paysage"), ({"0.2", "0.3", "0.03", "0.2"}, "Portrait")}
+            Ui.Run(Sub()
+                       Dim f = Ui.Principal()
+                       Ui.Saisir(f, "48", "2", "30")
+                       f.lblEstOuest.Text = "Ouest" : f.lblWE.Text = "Ouest"
+                       f.cmdCalculer.PerformClick()
+                       Dim t = RenbeFen.My.Forms.frmTableParamètres
+                       t.Show() : t.optCentre.PerformClick()
+                       t.txtLargeurTab.Text = cas.Item1(0) : t.txtHauteurTab.Text = cas.Item1(1)
+                       t.txtCentreBG.Text = cas.Item1(2) : t.txtCentreBH.Text = cas.Item1(3)
+                       t.CmdCalculer.PerformClick() : t.cmdQuitter.PerformClick()
+                       Dim s = RenbeFen.My.Forms.frmHeuresSidérales
+                       s.Show() : s.cmdCalculer.PerformClick() : s.Close()
+                       f.cmdEpure.PerformClick()
+                       Dim d = RenbeFen.My.Forms.frmDessiner
+                       Try
+                           Vue(d, d.mnuDonnéesBrutes, d.mnuAnnée, d.mnuHiverPrintemps)
+                           Dim hiver = Page(d, "pd_ImprimeSidérales" & cas.Item2)
+                           Vue(d, d.mnuEtéAutomne)
+                           Dim été = Page(d, "pd_ImprimeSidérales" & cas.Item2)
+                           ' Entry 0 is drawn in red, and no gold line of the winter page comes back in red.
+                           Assert.True(Teinte(été, New Rectangle(0, 0, été.Width, été.Height), Rouge) > 0)
+                           Assert.InRange(Enumerable.Range(0, été.Width).Sum(Function(x) Enumerable.Range(0, été.Height).Count(Function(y) Rouge(été.GetPixel(x, y)) AndAlso Doré(hiver.GetPixel(x, y)))), 0, 20)
+                       Finally
+                           d.Close()
+                           f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Est"
+                       End Try
+                   End Sub)
+        Next
+    End Sub
 End Class
