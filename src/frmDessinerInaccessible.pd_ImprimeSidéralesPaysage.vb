@@ -213,10 +213,8 @@ Partial Public Class frmDessinerInaccessible
                 ' Northern hemisphere, first option: entries from 12 onward, in gold. Gold always
                 ' marks this index range and OrangeRed always marks 0 to 11, in both hemispheres.
                 For i = 12 To upDS - 1
-                    ' Changing i inside a For loop also moves the loop counter. A Flag 0 entry is
-                    ' replaced by the next one, and the following pass starts two entries further
-                    ' on.
-                    If DssS(i).Flag = 0 Then i += 1
+                    ' An entry with Flag 0 is not drawn.
+                    If DssS(i).Flag = 0 Then Continue For
                     'Point pour heure
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
@@ -292,7 +290,7 @@ Partial Public Class frmDessinerInaccessible
             If flagHSEpure3 = True Then
                 'Traitement de l'hiver et du printemps
                 For i = 12 To upDS - 1
-                    If DssS(i).Flag = 0 Then i += 1
+                    If DssS(i).Flag = 0 Then Continue For
                     'Point pour heure
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
@@ -409,7 +407,7 @@ Partial Public Class frmDessinerInaccessible
 
                 'Traitement de l'hiver et du printemps
                 For i = 12 To upDS - 1
-                    If DssS(i).Flag = 0 Then i += 1
+                    If DssS(i).Flag = 0 Then Continue For
                     'Point pour heure
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
@@ -447,7 +445,7 @@ Partial Public Class frmDessinerInaccessible
             If flagHSEpure3 = True Then
                 'Traitement de l'hiver et du printemps
                 For i = 12 To upDS - 1
-                    If DssS(i).Flag = 0 Then i += 1
+                    If DssS(i).Flag = 0 Then Continue For
                     'Point pour heure
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2

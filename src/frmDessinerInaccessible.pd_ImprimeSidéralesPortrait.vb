@@ -195,10 +195,8 @@ Partial Public Class frmDessinerInaccessible
             If flagHSEpure1 = True Then
 
                 For I = 12 To upDS - 1
-                    ' Only one entry is skipped. The entry after it is drawn without its Flag
-                    ' being checked, and Next steps past it. A flagged last index reads
-                    ' DssS(upDS).
-                    If DssS(I).Flag = 0 Then I = I + 1
+                    ' An entry with Flag 0 is not drawn.
+                    If DssS(I).Flag = 0 Then Continue For
 
                     ' The hour label sits at the midpoint of its segment. Example: (0,0) to (10,4)
                     ' puts it at (5,2) before scaling.
@@ -275,7 +273,7 @@ Partial Public Class frmDessinerInaccessible
 
             If flagHSEpure3 = True Then
                 For I = 12 To upDS - 1
-                    If DssS(I).Flag = 0 Then I = I + 1
+                    If DssS(I).Flag = 0 Then Continue For
 
                     HrX = DssS(I).x1 + DssS(I).x2
                     HrX /= 2
@@ -384,7 +382,7 @@ Partial Public Class frmDessinerInaccessible
 
             If flagHSEpure2 = True Then
                 For I = 12 To upDS - 1
-                    If DssS(I).Flag = 0 Then I = I + 1
+                    If DssS(I).Flag = 0 Then Continue For
 
                     HrX = DssS(I).x1 + DssS(I).x2
                     HrX /= 2
@@ -421,7 +419,7 @@ Partial Public Class frmDessinerInaccessible
 
             If flagHSEpure3 = True Then
                 For I = 12 To upDS - 1
-                    If DssS(I).Flag = 0 Then I = I + 1
+                    If DssS(I).Flag = 0 Then Continue For
 
                     HrX = DssS(I).x1 + DssS(I).x2
                     HrX /= 2
