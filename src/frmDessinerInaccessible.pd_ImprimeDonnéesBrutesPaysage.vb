@@ -222,12 +222,9 @@ Partial Public Class frmDessinerInaccessible
                         xx2 = ((x2 * Math.Cos(-JP_Pi / 2) + y2 * Math.Sin(-JP_Pi / 2)))
                         yy2 = y2
                         Dim RectCercle As New RectangleF(xCor1, yCor1, xx2, yy2)
-                        ' The two tests do not exclude each other. Black alone comes out only when
-                        ' all three hour flags are True, and colour alone only when all three are
-                        ' False. With a mix of flags, black is drawn first and the colour ellipse
-                        ' over it.
+                        ' Black when any hour flag is True, colour only when all three are False.
                         If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawEllipse(CrNoir05, RectCercle)
-                        If flagHeurestemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeurestemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                             If flagColorVar = False Then
                                 g.DrawEllipse(CrRouge05, RectCercle)
                             End If
@@ -278,7 +275,7 @@ Partial Public Class frmDessinerInaccessible
                         If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then
                             g.FillEllipse(pbNoir, New RectangleF(xCor1, yCor1, xx2, yy2))
                         End If
-                        If flagHeurestemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                        If flagHeurestemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
 
                             If flagColorVar = False Then
                                 g.FillEllipse(pbRouge, New RectangleF(xCor1, yCor1, xx2, yy2))
@@ -326,10 +323,9 @@ Partial Public Class frmDessinerInaccessible
                 xCor2 = ((xx2 * Math.Cos(-JP_Pi / 2) + yy2 * Math.Sin(-JP_Pi / 2))) + DecalX
                 yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt2 As New PointF(xCor2, yCor2)
-                ' The same black-then-colour rule as for the rings applies: both tests can pass at
-                ' once.
+                ' The same black-or-colour rule as for the rings applies.
                 If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(CrNoir05, Pt1, Pt2)
-                If flagHeurestemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                If flagHeurestemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                     If flagColorVar = False Then g.DrawLine(CrRouge05, Pt1, Pt2)
                     If FlagHemiNord And flagColorVar Then g.DrawLine(Bleu07, Pt1, Pt2)
                     If FlagHemiSud And flagColorVar Then g.DrawLine(C1, Pt1, Pt2)
@@ -347,7 +343,7 @@ Partial Public Class frmDessinerInaccessible
                 yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt2 As New PointF(xCor2, yCor2)
                 If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(CrNoir05, Pt1, Pt2)
-                If flagHeurestemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                If flagHeurestemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                     If flagColorVar = False Then g.DrawLine(CrRouge05, Pt1, Pt2)
                     If FlagHemiNord And flagColorVar Then g.DrawLine(ind7Jaune07, Pt1, Pt2)
                     If FlagHemiSud And flagColorVar Then g.DrawLine(C2, Pt1, Pt2)
@@ -365,7 +361,7 @@ Partial Public Class frmDessinerInaccessible
                 yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt2 As New PointF(xCor2, yCor2)
                 If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(CrNoir05, Pt1, Pt2)
-                If flagHeurestemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                If flagHeurestemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                     If flagColorVar = False Then g.DrawLine(CrRouge05, Pt1, Pt2)
                     If FlagHemiNord And flagColorVar Then g.DrawLine(ind7Vert07, Pt1, Pt2)
                     If FlagHemiSud And flagColorVar Then g.DrawLine(C3, Pt1, Pt2)
@@ -382,7 +378,7 @@ Partial Public Class frmDessinerInaccessible
                 yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt2 As New PointF(xCor2, yCor2)
                 If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(CrNoir05, Pt1, Pt2)
-                If flagHeurestemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                If flagHeurestemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                     If flagColorVar = False Then g.DrawLine(CrRouge05, Pt1, Pt2)
                     If FlagHemiNord And flagColorVar Then g.DrawLine(ind7Rouge07, Pt1, Pt2)
                     If FlagHemiSud And flagColorVar Then g.DrawLine(C4, Pt1, Pt2)
@@ -399,7 +395,7 @@ Partial Public Class frmDessinerInaccessible
                 yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt2 As New PointF(xCor2, yCor2)
                 If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(CrNoir05, Pt1, Pt2)
-                If flagHeurestemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                If flagHeurestemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                     If flagColorVar = False Then g.DrawLine(CrRouge05, Pt1, Pt2)
                     If FlagHemiNord And flagColorVar Then g.DrawLine(ind7Rose07, Pt1, Pt2)
                     If FlagHemiSud And flagColorVar Then g.DrawLine(C5, Pt1, Pt2)
@@ -416,7 +412,7 @@ Partial Public Class frmDessinerInaccessible
                 yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt2 As New PointF(xCor2, yCor2)
                 If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(CrNoir05, Pt1, Pt2)
-                If flagHeurestemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                If flagHeurestemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                     If flagColorVar = False Then g.DrawLine(CrRouge05, Pt1, Pt2)
                     If FlagHemiNord And flagColorVar Then g.DrawLine(ind7MauveUn07, Pt1, Pt2)
                     If FlagHemiSud And flagColorVar Then g.DrawLine(C6, Pt1, Pt2)
@@ -433,7 +429,7 @@ Partial Public Class frmDessinerInaccessible
                 yCor2 = (-xx2 * Math.Sin(-JP_Pi / 2) + yy2 * Math.Cos(-JP_Pi / 2)) + DecalY
                 Dim Pt2 As New PointF(xCor2, yCor2)
                 If flagHeurestemporaires = True Or flagHeuresBabyloniques = True Or flagHeuresItaliques = True Then g.DrawLine(CrNoir05, Pt1, Pt2)
-                If flagHeurestemporaires = False Or flagHeuresBabyloniques = False Or flagHeuresItaliques = False Then
+                If flagHeurestemporaires = False And flagHeuresBabyloniques = False And flagHeuresItaliques = False Then
                     If flagColorVar = False Then g.DrawLine(CrRouge05, Pt1, Pt2)
                     If FlagHemiNord And flagColorVar Then g.DrawLine(MauveDeux7, Pt1, Pt2)
                     If FlagHemiSud And flagColorVar Then g.DrawLine(C7, Pt1, Pt2)

@@ -176,6 +176,25 @@ Public Class DessinerPrintTests
     End Sub
 
     <Fact>
+    Public Sub InaccessibleRawDialInLandscapeDrawsItsCirclesInBlackOnlyWithTheTemporaryHours()
+        Try
+            Ui.Run(Sub()
+                       Dim ci = Inaccessible.Cadran("88")
+                       ci.cmdTemBabIta.PerformClick()
+                       Dim d = Inaccessible.Epure(ci)
+                       d.mnuDessinerTemporairesInac.PerformClick()
+                       Inaccessible.Appeler(d, "ParamètresDuGraphique")
+                       Dim b = Inaccessible.Pages(d, "pd_ImprimeDonnéesBrutesPaysage").Single()
+                       Dim feuille = New Rectangle(0, 0, b.Width, b.Height)
+                       Assert.True(Teinte(b, feuille, Sombre) > 1000)
+                       Assert.Equal(0, Teinte(b, feuille, Rouge))
+                   End Sub)
+        Finally
+            Inaccessible.Ranger()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub BabylonianHoursPrintInPortrait()
         AvecÉpure(Sub(d)
                       Vue(d, d.mnuDessinerBabyloniques)
