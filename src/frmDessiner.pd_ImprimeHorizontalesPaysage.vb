@@ -395,7 +395,7 @@ Partial Public Class frmDessiner
 
                 '' Axe des Y
                 xjsp = DssTabH(1).x1 + xCanevasTable
-                yjsp = DssSty(1).x1 + yCanevasTable
+                yjsp = DssSty(1).y1 + yCanevasTable
                 X = xjsp * A4
                 Y = yjsp * -A4 ''inversion de l'axe 
 
@@ -405,7 +405,7 @@ Partial Public Class frmDessiner
                 pt1S = New PointF(x1ps, y1ps)
 
                 xjsp = DssTabH(3).x1 + xCanevasTable
-                yjsp = DssSty(1).x1 + yCanevasTable
+                yjsp = DssSty(1).y1 + yCanevasTable
                 X = xjsp * A4
                 Y = yjsp * -A4 ''inversion de l'axe 
 
