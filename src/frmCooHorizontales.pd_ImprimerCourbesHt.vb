@@ -261,7 +261,7 @@ Partial Public Class frmCooHorizontales
         PosVerticale = PosVerticale + 1 * linesPerInch
         '- - - -
         Dim Ligne As Integer
-        For Ligne = LigneTab To upTBHt - 1
+        For Ligne = LigneTab To upTBHt
             ' Sixteen lines of the page height are held back, which covers the fifteen header
             ' lines above the first data row. With NLigneMax at 75.7, iRow runs from 0 to 59,
             ' which gives 60 data rows per page.
@@ -331,10 +331,10 @@ Partial Public Class frmCooHorizontales
         Brush.Dispose()
         BrushB.Dispose()
 
-        ' A loop that runs to the end leaves Ligne at upTBHt, and the job stops. After Exit For,
-        ' Ligne is the first row not yet printed, and it is already saved in LigneTab for the next
-        ' call.
-        If Ligne <= upTBHt - 2 Then
+        ' A loop that runs to the end leaves Ligne at upTBHt + 1, and the job stops. After Exit
+        ' For, Ligne is the first row not yet printed, and it is already saved in LigneTab for the
+        ' next call.
+        If Ligne <= upTBHt Then
             ev.HasMorePages = True
         Else
             ev.HasMorePages = False

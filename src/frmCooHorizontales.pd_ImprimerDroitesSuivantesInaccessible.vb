@@ -493,7 +493,7 @@ Partial Public Class frmCooHorizontales
         yLine = yLine + LigneHeight
         ' The first index of TBHt selects one of the nine curves and the second selects the row.
         ' LigneTab is 0 on the first page, so printing starts at row 0.
-        For X1 = LigneTab To upTBHt - 1
+        For X1 = LigneTab To upTBHt
             ' This uses the same reserve of 16 lines as the azimuth report, since its data rows
             ' also start 14 lines below the top.
             If CompteurLig >= LCrlf - 16 Then
@@ -550,7 +550,7 @@ Partial Public Class frmCooHorizontales
         FonteAp11.Dispose()
         Noir.Dispose()
         Bleu.Dispose()
-        If X1 <= upTBHt - 1 Then
+        If X1 <= upTBHt Then
             ev.HasMorePages = True
             Exit Sub
         Else

@@ -54,6 +54,16 @@ Public Class BonusTests
         End Using
     End Function
 
+    ''' <summary>Checks that the last page of a height-curve print ends with the grid's last row (under its three title rows): rows are one line apart from the given line under the top margin, a page holding its 969 units in lines less 16.</summary>
+    Private Shared Sub DernièreLigneImprimée(c As RenbeFen.frmCooHorizontales, impression As String, première As Integer)
+        Dim pages = Inaccessible.Pages(c, impression), h As Single
+        Using g = Graphics.FromImage(pages(0)), f As New Font("Arial", 8)
+            h = f.GetHeight(g)
+        End Using
+        Dim ligne = première + c.dgAziHt.RowCount - 4 - (pages.Count - 1) * CInt(Math.Ceiling(969 / h - 16)), p = pages.Last()
+        Assert.True(Ui.PixelsDessinés(p.Clone(New RectangleF(100, 100 + ligne * h, 627, h), p.PixelFormat)) > 0)
+    End Sub
+
     ''' <summary>Frames the table from a frmBonus button: its warning, a 0.8 x 0.1 m table refused, then a 0.8 x 0.6 m one with the centre 0.3 m from the left and 0.05 m from the top, which places the style's foot.</summary>
     Private Shared Sub Table(bouton As Func(Of RenbeFen.frmBonus, Button))
         Calculé()
@@ -344,6 +354,14 @@ Public Class BonusTests
     End Sub
 
     <Fact>
+    Public Sub AltitudeCurvesPrintEndsWithTheLastAzimuthOfTheTable()
+        Ui.Run(Sub() AzimutsSud("Est", True, Sub(c)
+                                               c.cmdCalculHt.PerformClick()
+                                               DernièreLigneImprimée(c, "pd_ImprimerCourbesHt", 15)
+                                           End Sub))
+    End Sub
+
+    <Fact>
     Public Sub SouthernMorningAltitudeTableNamesAzimuthsPastTheSouthAsWest()
         ' 5° S, a wall declining 150° east: one morning range, from 74° east past the south (180°).
         Ui.Run(Sub() Azimuts("5", "Sud", "150", "Est", "0.45", "0.2", Sub(c)
@@ -477,6 +495,21 @@ Public Class BonusTests
                    ' One row a degree from 27° to 128° west, under the three title rows.
                    Assert.Equal(3 + 102, c.dgAziHt.RowCount)
                    Assert.Equal("128° Ouest", c.dgAziHt.Rows(c.dgAziHt.RowCount - 1).Cells(0).Value)
+                   Activer(ci) : ci.cmdQuitter.PerformClick()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub InaccessibleCentreAltitudeCurvesPrintEndsWithTheLastAzimuth()
+        Inaccessible.Ranger()
+        Ui.Run(Sub()
+                   Dim ci = Inaccessible.Cadran("100", bordGauche:="0.65", côté:="Ouest")
+                   ci.cmdBonus.PerformClick()
+                   RenbeFen.My.Forms.frmBonus.cmdHauteurAzimut.PerformClick()
+                   Dim c = RenbeFen.My.Forms.frmCooHorizontales
+                   c.cmdCalculAZi.PerformClick()
+                   c.cmdCalculHt.PerformClick()
+                   DernièreLigneImprimée(c, "pd_ImprimerCourbesHtInaccessible", 14)
                    Activer(ci) : ci.cmdQuitter.PerformClick()
                End Sub)
     End Sub
