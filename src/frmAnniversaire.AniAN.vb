@@ -435,7 +435,7 @@ Partial Public Class frmAnniversaire
         Tx1 = Format(AniReport, "#0.0000")
 
         ' Not rounded: a margin height of 900 with a line height of 12 gives 75, so at most 59
-        ' table rows fit (count < 75 - 16).
+        ' table lines fit (count < 75 - 16).
         lines_per_page = ev.MarginBounds.Height / Hfon2 'Compte de lignes d'impression
         ' Counted before the header is drawn. A print after a completed one starts at Page 1,
         ' since both counters are reset at the end of the last page.
@@ -527,15 +527,17 @@ Partial Public Class frmAnniversaire
                 '------------------------------------------------------------------------------
                 If Len(RTrim(Ani(y).Heure)) > 3 Then
 
-                    ' count counts table rows, not line heights. A "********" row, or an hour of
-                    ' three characters or fewer, advances two line heights.
+                    ' count counts line heights. A "********" row, or an hour of three characters
+                    ' or fewer, advances two line heights.
                     If Ani(y).Heure = "********" Then
                         yV2 += 2 * Hfon2
+                        count += 1
                     Else
                         yV2 += Hfon2
                     End If
                 Else ' Heure de 3 caractères au plus: une ligne vide insérée
                     yV2 += 2 * Hfon2
+                    count += 1
                 End If
 
                 '-------------------Impression de chaque colonne --------------------------

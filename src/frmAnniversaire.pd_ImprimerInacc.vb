@@ -121,7 +121,7 @@ Partial Public Class frmAnniversaire
         ' stops at upAni - 2.
         For i = LigneTab To (upAni - 2)
             ' The 16 lines taken by the header block are removed from the page capacity. The count
-            ' is in rows, whatever spacing each row gets.
+            ' is in lines: a row spaced by two lines counts twice.
             If ligneImprimées < upMP - 16 Then
                 'traitement des espaces intercalaires
 
@@ -129,9 +129,11 @@ Partial Public Class frmAnniversaire
 
                 If Len(RTrim(Ani(i).Heure)) <= 3 Then
                     p = p + (2 * lineheight)
+                    ligneImprimées = ligneImprimées + 1
                 Else
                     If Ani(i).Heure = "********" Then
                         p = p + (2 * lineheight)
+                        ligneImprimées = ligneImprimées + 1
                     Else
                         p = p + 1 * lineheight
                     End If

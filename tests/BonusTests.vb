@@ -422,6 +422,22 @@ Public Class BonusTests
     End Sub
 
     <Fact>
+    Public Sub AnniversaryPrintKeepsItsRowsAboveTheBottomMargin()
+        Ui.Run(Sub()
+                   Calculé()
+                   Dim b = RenbeFen.My.Forms.frmBonus
+                   b.Show() : b.cmdAnniversaire.PerformClick()
+                   Dim a = RenbeFen.My.Forms.frmAnniversaire
+                   a.cmbJours.Text = "14" : a.cmbMois.Text = "Juillet"
+                   a.cmdCalculer.PerformClick()
+                   ' Whole hours take two lines: no row may reach the one inch margin.
+                   For Each p In Inaccessible.Pages(a, "pd_Imprimer")
+                       Assert.Equal(0, Ui.PixelsDessinés(p.Clone(New Rectangle(0, p.Height - 100, p.Width, 100), p.PixelFormat)))
+                   Next
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AnniversaryReportOfANorthWestWallFollowsEachHourLine()
         Ui.Run(Sub()
                    Dim f = Calculé()
@@ -478,6 +494,23 @@ Public Class BonusTests
                                   e.cmdImprimer.PerformClick()
                                   Activer(ci) : ci.cmdQuitter.PerformClick()
                               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub InaccessibleCentreAnniversaryPrintKeepsItsRowsOffThePageEdge()
+        Ui.Run(Sub()
+                   Dim ci = Inaccessible.Cadran("88", tronqué:=True)
+                   ci.cmdBonus.PerformClick()
+                   RenbeFen.My.Forms.frmBonus.cmdAnniversaire.PerformClick()
+                   Dim a = RenbeFen.My.Forms.frmAnniversaire
+                   a.cmbJours.Text = "14" : a.cmbMois.Text = "Juillet"
+                   a.cmdCalculer.PerformClick()
+                   ' Whole hours take two lines: no row may reach the last half inch of the page.
+                   For Each p In Inaccessible.Pages(a, "pd_ImprimerInacc")
+                       Assert.Equal(0, Ui.PixelsDessinés(p.Clone(New Rectangle(0, p.Height - 50, p.Width, 50), p.PixelFormat)))
+                   Next
+                   Activer(ci) : ci.cmdQuitter.PerformClick()
+               End Sub)
     End Sub
 
     <Fact>
