@@ -108,9 +108,9 @@ Partial Public Class frmAnniversaire
 
             If flagSud = True And frmParamCadran.lblWE.Text = "Ouest" Then ' Solstice
                 If upCAni <= 1 Then Exit Sub
-                For i = 0 To upAni ' Recherche de >|x|<
+                For i = 0 To upAni - 1 ' Recherche de >|x|<
                     ' Here the search wants the row where the marker run ends: a marker at i and
-                    ' none at i + 1.
+                    ' none at i + 1. Stopping at upAni - 1 keeps i + 1 within Ani.
                     If Ani(i).PAni = "  >|x|<  " And Ani(i + 1).PAni <> "  >|x|<  " Then
                         flagcom = True ' Il y a courbe après midi 21.00h jusqu'à 24h
                         Exit For
@@ -195,7 +195,7 @@ Partial Public Class frmAnniversaire
 
             If flagSud = True And frmParamCadran.lblWE.Text = "Ouest" Then ' Solstice
                 If upCAni <= 1 Then Exit Sub
-                For i = 0 To upAni ' Recherche de >|x|<
+                For i = 0 To upAni - 1 ' Recherche de >|x|<
                     If Ani(i).PAni = "  >|x|<  " And Ani(i + 1).PAni <> "  >|x|<  " Then
                         flagcom = True ' Il y a courbe après midi 21.00h jusqu'à 24h
                         Exit For
