@@ -54,6 +54,16 @@ Public Class BonusTests
         End Using
     End Function
 
+    ''' <summary>Checks that the last page of a height-curve print ends with the grid's last row (under its three title rows): rows are one line apart from the given line under the top margin, a page holding its 969 units in lines less 16.</summary>
+    Private Shared Sub DernièreLigneImprimée(c As RenbeFen.frmCooHorizontales, impression As String, première As Integer)
+        Dim pages = Inaccessible.Pages(c, impression), h As Single
+        Using g = Graphics.FromImage(pages(0)), f As New Font("Arial", 8)
+            h = f.GetHeight(g)
+        End Using
+        Dim ligne = première + c.dgAziHt.RowCount - 4 - (pages.Count - 1) * CInt(Math.Ceiling(969 / h - 16)), p = pages.Last()
+        Assert.True(Ui.PixelsDessinés(p.Clone(New RectangleF(100, 100 + ligne * h, 627, h), p.PixelFormat)) > 0)
+    End Sub
+
     ''' <summary>Frames the table from a frmBonus button: its warning, a 0.8 x 0.1 m table refused, then a 0.8 x 0.6 m one with the centre 0.3 m from the left and 0.05 m from the top, which places the style's foot.</summary>
     Private Shared Sub Table(bouton As Func(Of RenbeFen.frmBonus, Button))
         Calculé()
@@ -366,6 +376,14 @@ Public Class BonusTests
     End Sub
 
     <Fact>
+    Public Sub AltitudeCurvesPrintEndsWithTheLastAzimuthOfTheTable()
+        Ui.Run(Sub() AzimutsSud("Est", True, Sub(c)
+                                               c.cmdCalculHt.PerformClick()
+                                               DernièreLigneImprimée(c, "pd_ImprimerCourbesHt", 15)
+                                           End Sub))
+    End Sub
+
+    <Fact>
     Public Sub SouthernMorningAltitudeTableNamesAzimuthsPastTheSouthAsWest()
         ' 5° S, a wall declining 150° east: one morning range, from 74° east past the south (180°).
         Ui.Run(Sub() Azimuts("5", "Sud", "150", "Est", "0.45", "0.2", Sub(c)
@@ -423,6 +441,22 @@ Public Class BonusTests
                                   Assert.Equal({"5h50m", "262°40'", "V"}, {r(0).Value, r(3).Value, r(5).Value})
                                   a.cmdImprimer.PerformClick()
                               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AnniversaryPrintKeepsItsRowsAboveTheBottomMargin()
+        Ui.Run(Sub()
+                   Calculé()
+                   Dim b = RenbeFen.My.Forms.frmBonus
+                   b.Show() : b.cmdAnniversaire.PerformClick()
+                   Dim a = RenbeFen.My.Forms.frmAnniversaire
+                   a.cmbJours.Text = "14" : a.cmbMois.Text = "Juillet"
+                   a.cmdCalculer.PerformClick()
+                   ' Whole hours take two lines: no row may reach the one inch margin.
+                   For Each p In Inaccessible.Pages(a, "pd_Imprimer")
+                       Assert.Equal(0, Ui.PixelsDessinés(p.Clone(New Rectangle(0, p.Height - 100, p.Width, 100), p.PixelFormat)))
+                   Next
+               End Sub)
     End Sub
 
     <Fact>
@@ -485,6 +519,23 @@ Public Class BonusTests
     End Sub
 
     <Fact>
+    Public Sub InaccessibleCentreAnniversaryPrintKeepsItsRowsOffThePageEdge()
+        Ui.Run(Sub()
+                   Dim ci = Inaccessible.Cadran("88", tronqué:=True)
+                   ci.cmdBonus.PerformClick()
+                   RenbeFen.My.Forms.frmBonus.cmdAnniversaire.PerformClick()
+                   Dim a = RenbeFen.My.Forms.frmAnniversaire
+                   a.cmbJours.Text = "14" : a.cmbMois.Text = "Juillet"
+                   a.cmdCalculer.PerformClick()
+                   ' Whole hours take two lines: no row may reach the last half inch of the page.
+                   For Each p In Inaccessible.Pages(a, "pd_ImprimerInacc")
+                       Assert.Equal(0, Ui.PixelsDessinés(p.Clone(New Rectangle(0, p.Height - 50, p.Width, 50), p.PixelFormat)))
+                   Next
+                   Activer(ci) : ci.cmdQuitter.PerformClick()
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub InaccessibleCentreAltitudeTableOfANorthWestWallEndsAtItsAzimuthLimit()
         ' Closes the forms an earlier test may have left open with other settings.
         Inaccessible.Ranger()
@@ -499,6 +550,21 @@ Public Class BonusTests
                    ' One row a degree from 27° to 128° west, under the three title rows.
                    Assert.Equal(3 + 102, c.dgAziHt.RowCount)
                    Assert.Equal("128° Ouest", c.dgAziHt.Rows(c.dgAziHt.RowCount - 1).Cells(0).Value)
+                   Activer(ci) : ci.cmdQuitter.PerformClick()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub InaccessibleCentreAltitudeCurvesPrintEndsWithTheLastAzimuth()
+        Inaccessible.Ranger()
+        Ui.Run(Sub()
+                   Dim ci = Inaccessible.Cadran("100", bordGauche:="0.65", côté:="Ouest")
+                   ci.cmdBonus.PerformClick()
+                   RenbeFen.My.Forms.frmBonus.cmdHauteurAzimut.PerformClick()
+                   Dim c = RenbeFen.My.Forms.frmCooHorizontales
+                   c.cmdCalculAZi.PerformClick()
+                   c.cmdCalculHt.PerformClick()
+                   DernièreLigneImprimée(c, "pd_ImprimerCourbesHtInaccessible", 14)
                    Activer(ci) : ci.cmdQuitter.PerformClick()
                End Sub)
     End Sub
