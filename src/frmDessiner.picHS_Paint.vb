@@ -124,9 +124,8 @@ Partial Public Class frmDessiner
             If flagHSEpure1 Then '  Heures 12 à 23
                 Dim PnHS As Pen = New Pen(Color.Gold, 1) ' On fixe le pinceau (objet Pen)
                 For i = 12 To upDS - 1
-                    ' An entry with Flag = 0 is not drawn itself; the index moves to the next
-                    ' entry and that entry is drawn in its place.
-                    If DssS(i).Flag = 0 Then i += 1 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
+                    ' An entry with Flag = 0 misses the table and is not drawn.
+                    If DssS(i).Flag = 0 Then Continue For 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
                     ' For a segment from (0, 0) to (2, 4) the label anchor is (1, 2), before
                     ' scaling.
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
@@ -146,7 +145,7 @@ Partial Public Class frmDessiner
             If flagHSEpure2 Then '  Heures 0 à 11 
                 Dim PnHS2 As Pen = New Pen(Color.OrangeRed, 1) ' On fixe le pinceau (objet Pen)
                 For i = 0 To 11
-                    If DssS(i).Flag = 0 Then i += 1 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
+                    If DssS(i).Flag = 0 Then Continue For 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
                     x1 = dx + (DssS(i).x1 - HSvDx) * Coef
@@ -165,7 +164,7 @@ Partial Public Class frmDessiner
             If flagHSEpure3 Then
                 Dim PnHS As Pen = New Pen(Color.Gold, 1) ' On fixe le pinceau (objet Pen)
                 For i = 12 To upDS - 1
-                    If DssS(i).Flag = 0 Then i += 1 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
+                    If DssS(i).Flag = 0 Then Continue For 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
                     x1 = dx + (DssS(i).x1 - HSvDx) * Coef
@@ -181,7 +180,7 @@ Partial Public Class frmDessiner
                 PnHS.Dispose()
                 Dim PnHS2 As Pen = New Pen(Color.OrangeRed, 1) ' On fixe le pinceau (objet Pen)
                 For i = 0 To 11
-                    If DssS(i).Flag = 0 Then i += 1 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
+                    If DssS(i).Flag = 0 Then Continue For 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
                     x1 = dx + (DssS(i).x1 - HSvDx) * Coef
@@ -204,7 +203,7 @@ Partial Public Class frmDessiner
             If flagHSEpure1 Then
                 Dim PnHS As Pen = New Pen(Color.OrangeRed, 1) ' On fixe le pinceau (objet Pen)
                 For i = 0 To 11
-                    If DssS(i).Flag = 0 Then i += 1 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
+                    If DssS(i).Flag = 0 Then Continue For 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
                     x1 = dx + (DssS(i).x1 - HSvDx) * Coef
@@ -222,7 +221,7 @@ Partial Public Class frmDessiner
             If flagHSEpure2 Then
                 Dim PnHS2 As Pen = New Pen(Color.Gold, 1) ' On fixe le pinceau (objet Pen)
                 For i = 12 To upDS - 1
-                    If DssS(i).Flag = 0 Then i += 1 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
+                    If DssS(i).Flag = 0 Then Continue For 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
                     x1 = dx + (DssS(i).x1 - HSvDx) * Coef
@@ -240,7 +239,7 @@ Partial Public Class frmDessiner
             If flagHSEpure3 Then
                 Dim PnHS As Pen = New Pen(Color.Gold, 1) ' On fixe le pinceau (objet Pen)
                 For i = 12 To upDS - 1
-                    If DssS(i).Flag = 0 Then i += 1 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
+                    If DssS(i).Flag = 0 Then Continue For 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
                     x1 = dx + (DssS(i).x1 - HSvDx) * Coef
@@ -256,7 +255,7 @@ Partial Public Class frmDessiner
                 PnHS.Dispose()
                 Dim PnHS2 As Pen = New Pen(Color.OrangeRed, 1) ' On fixe le pinceau (objet Pen)
                 For i = 0 To 11
-                    If DssS(i).Flag = 0 Then i += 1 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
+                    If DssS(i).Flag = 0 Then Continue For 'si flag égal à 0 saute la ligne du texte de l'heure sidérale
                     HrX = (DssS(i).x1 + DssS(i).x2) / 2
                     HrY = (DssS(i).y1 + DssS(i).y2) / 2
                     x1 = dx + (DssS(i).x1 - HSvDx) * Coef

@@ -114,6 +114,36 @@ Public Class DessinerPaintTests
                End Sub)
     End Sub
 
+    ''' <summary>
+    ''' At 48°N declining 30° west, sidereal entries 1 to 11 miss the table and 12 meets it: the
+    ''' summer and autumn view leaves out the gold line of winter entry 12.
+    ''' </summary>
+    <Fact>
+    Public Sub SiderealHoursOfSummerAndAutumnLeaveOutTheLinesOfWinterAndSpring()
+        Ui.Run(Sub()
+                   Dim d = Epure(Sub(f)
+                                     Ui.Saisir(f, "48", "2", "30")
+                                     f.lblEstOuest.Text = "Ouest" : f.lblWE.Text = "Ouest"
+                                     f.cmdCalculer.PerformClick()
+                                     Dim t = RenbeFen.My.Forms.frmTableParamètres
+                                     t.Show() : t.optCentre.PerformClick()
+                                     t.txtLargeurTab.Text = "0.3" : t.txtHauteurTab.Text = "0.2" : t.txtCentreBG.Text = "0.15" : t.txtCentreBH.Text = "0.1"
+                                     t.CmdCalculer.PerformClick() : t.cmdQuitter.PerformClick()
+                                     Dim s = RenbeFen.My.Forms.frmHeuresSidérales
+                                     s.Show() : s.cmdCalculer.PerformClick() : s.Close()
+                                     f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Est"
+                                 End Sub)
+                   d.mnuAnnée.PerformClick() : d.mnuHiverPrintemps.PerformClick()
+                   Dim hiver = Image(d, "picHS")
+                   d.mnuEtéAutomne.PerformClick()
+                   Dim été = Image(d, "picHS")
+                   ' Entry 0 is drawn in red, and no gold line of winter comes back in red.
+                   Dim rouge = Function(x As Integer, y As Integer) été.GetPixel(x, y).ToArgb() = Color.OrangeRed.ToArgb()
+                   Assert.True(Inaccessible.Contient(été, Color.OrangeRed))
+                   Assert.InRange((From x In Enumerable.Range(0, été.Width) From y In Enumerable.Range(0, été.Height) Where rouge(x, y) AndAlso hiver.GetPixel(x, y).ToArgb() = Color.Gold.ToArgb()).Count(), 0, 20)
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub TheMaximizedMenuBarShowsItsLastMenus()
         Ui.Run(Sub()
