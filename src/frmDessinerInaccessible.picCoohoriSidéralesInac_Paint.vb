@@ -308,7 +308,7 @@ Partial Public Class frmDessinerInaccessible
             If flagHSEpure1 Then
                 Dim CrayonDoreN01 As New Pen(Color.Gold, 1)
                 For j = 12 To upDS - 1
-                    If DssS(j).Flag = 0 Then j += 1
+                    If DssS(j).Flag = 0 Then Continue For
                     ' Each hour label sits at the segment midpoint, shifted 9 px left and 8 px up.
                     ' For ends x1=10 and x2=30, HrX is 20.
                     HrX = (DssS(j).x1 + DssS(j).x2) / 2
@@ -345,7 +345,7 @@ Partial Public Class frmDessinerInaccessible
             If flagHSEpure3 Then
                 Dim Crayon1 As New Pen(Color.Gold, 1)
                 For j = 12 To upDS - 1
-                    If DssS(j).Flag = 0 Then j += 1
+                    If DssS(j).Flag = 0 Then Continue For
                     HrX = (DssS(j).x1 + DssS(j).x2) / 2
                     HrY = (DssS(j).y1 + DssS(j).y2) / 2
                     x1 = DssS(j).x1 * Coef + dx
@@ -404,7 +404,7 @@ Partial Public Class frmDessinerInaccessible
             If flagHSEpure2 Then
                 Dim CrayonDoreN01 As New Pen(Color.Gold, 1)
                 For j = 12 To upDS - 1
-                    If DssS(j).Flag = 0 Then j += 1
+                    If DssS(j).Flag = 0 Then Continue For
                     HrX = (DssS(j).x1 + DssS(j).x2) / 2
                     HrY = (DssS(j).y1 + DssS(j).y2) / 2
                     x1 = DssS(j).x1 * Coef + dx
@@ -421,7 +421,7 @@ Partial Public Class frmDessinerInaccessible
             If flagHSEpure3 Then
                 Dim CrayonDoreN01 As New Pen(Color.Gold, 1)
                 For j = 12 To upDS - 1
-                    If DssS(j).Flag = 0 Then j += 1
+                    If DssS(j).Flag = 0 Then Continue For
                     HrX = (DssS(j).x1 + DssS(j).x2) / 2
                     HrY = (DssS(j).y1 + DssS(j).y2) / 2
                     x1 = DssS(j).x1 * Coef + dx
