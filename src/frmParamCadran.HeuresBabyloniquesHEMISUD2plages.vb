@@ -23,7 +23,7 @@ Partial Public Class frmParamCadran
 
         ' The sweep starts at −Epsilon × π/200 rad, and the last layer is forced to +Epsilon ×
         ' π/200.
-        EpsiloND = -Epsilon * JP_GR 'épsilon en radians
+        EpsiloND = -Module1.Epsilon * JP_GR 'épsilon en radians
 
         ' POSNH mirrors the style position, so 30 gives 330. It is converted with π/180 before
         ' being compared with Gisement.
@@ -46,7 +46,7 @@ Partial Public Class frmParamCadran
                 ' Layer n lies n × 0.25° (π/720 rad) above EpsiloND, so layer 100 is EpsiloND +
                 ' 25°.
                 EpsiloN = EpsiloND + 0.0043633231299858195 * ncouche
-                If ncouche = 188 Then EpsiloN = Epsilon * JP_GR  'POUR FORCER A 23,44 LE 189 ème PARALLELE CAR LE PAS ENTRAINE PARFOIS LE 23,26 !!!!
+                If ncouche = 188 Then EpsiloN = Module1.Epsilon * JP_GR  'POUR FORCER A 23,44 LE 189 ème PARALLELE CAR LE PAS ENTRAINE PARFOIS LE 23,26 !!!!
                 ' If the absolute value of TanLat times tan(EpsiloN) exceeds 1, Acos returns NaN.
                 ' Every comparison against NaN is false, so that layer neither starts, ends nor
                 ' rejects a line, and Trace keeps its value.
@@ -256,7 +256,7 @@ Partial Public Class frmParamCadran
 
         TanLat = Tan(RécupLatARAD)
 
-        EpsiloND = -Epsilon * JP_GR 'épsilon en radians
+        EpsiloND = -Module1.Epsilon * JP_GR 'épsilon en radians
 
         POSNH = 360.0# - RécupPosStyle 'Position du style
 
@@ -287,7 +287,7 @@ Partial Public Class frmParamCadran
             For ncouche = 0 To 188 'parcourt des cercles de déclinaison de l'écliptique
 
                 EpsiloN = EpsiloND + 0.0043633231299858195 * ncouche
-                If ncouche = 188 Then EpsiloN = Epsilon * JP_GR  'POUR FORCER A 23,44 LE 189 ème PARALLELE CAR LE PAS ENTRAINE PARFOIS LE 23,26 !!!!
+                If ncouche = 188 Then EpsiloN = Module1.Epsilon * JP_GR  'POUR FORCER A 23,44 LE 189 ème PARALLELE CAR LE PAS ENTRAINE PARFOIS LE 23,26 !!!!
                 CosAnho = TanLat * Tan(EpsiloN)
 
                 'Calcul de l'azimut des heures équaux NORMAL HEMISPHERE SUD HH
@@ -470,7 +470,7 @@ Partial Public Class frmParamCadran
 
         TanLat = Tan(RécupLatARAD)
 
-        EpsiloND = -Epsilon * JP_GR 'épsilon en radians
+        EpsiloND = -Module1.Epsilon * JP_GR 'épsilon en radians
 
         POSNH = 360.0# - RécupPosStyle 'Position du style
 
@@ -501,7 +501,7 @@ Partial Public Class frmParamCadran
             For ncouche = 0 To 188 'parcourt des cercles de déclinaison de l'écliptique
 
                 EpsiloN = EpsiloND + 0.0043633231299858195 * ncouche
-                If ncouche = 188 Then EpsiloN = Epsilon * JP_GR  'POUR FORCER A 23,44 LE 189 ème PARALLELE CAR LE PAS ENTRAINE PARFOIS LE 23,26 !!!!
+                If ncouche = 188 Then EpsiloN = Module1.Epsilon * JP_GR  'POUR FORCER A 23,44 LE 189 ème PARALLELE CAR LE PAS ENTRAINE PARFOIS LE 23,26 !!!!
                 CosAnho = TanLat * Tan(EpsiloN)
 
                 'Calcul de l'azimut des heures équaux NORMAL HEMISPHERE SUD HH
@@ -712,7 +712,7 @@ Partial Public Class frmParamCadran
 
         TanLat = Tan(RécupLatARAD)
 
-        EpsiloND = -Epsilon * JP_GR 'épsilon en radians
+        EpsiloND = -Module1.Epsilon * JP_GR 'épsilon en radians
 
         ' The sign of AtSst is reversed here, so Deltaataab is measured from −AtSst, unlike in the
         ' other variants.
@@ -736,7 +736,7 @@ Partial Public Class frmParamCadran
             For ncouche = 0 To 188 'parcourt des cercles de déclinaison de l'écliptique
 
                 EpsiloN = EpsiloND + 0.0043633231299858195 * ncouche
-                If ncouche = 188 Then EpsiloN = Epsilon * JP_GR  'POUR FORCER A 23,44 LE 189 ème PARALLELE CAR LE PAS ENTRAINE PARFOIS LE 23,26 !!!!
+                If ncouche = 188 Then EpsiloN = Module1.Epsilon * JP_GR  'POUR FORCER A 23,44 LE 189 ème PARALLELE CAR LE PAS ENTRAINE PARFOIS LE 23,26 !!!!
                 CosAnho = TanLat * Tan(EpsiloN)
 
                 'Calcul de l'azimut des heures équaux NORMAL HEMISPHERE SUD HH

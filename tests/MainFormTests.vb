@@ -69,6 +69,32 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub BabylonianHoursOfASouthernWallMirrorThoseOfTheNorthernOne()
+        Ui.Run(Sub()
+                   Dim f = Ui.Principal()
+                   Try
+                       ' Across the equator the sky is mirrored: a southern wall gets the lines of the northern one, x reversed.
+                       ' A wall facing the pole at 60° N and 60° S, then one declining 130° west at 40° N and 40° S.
+                       For Each d In {"60:180", "40:130"}
+                           Dim lignes As New List(Of String)
+                           For Each ns In {"Nord", "Sud"}
+                               Ui.Saisir(f, d.Split(":"c)(0), "2", d.Split(":"c)(1))
+                               f.lblNordSud.Text = ns : f.lblEstOuest.Text = "Est" : f.lblWE.Text = "Ouest"
+                               f.cmdCalculer.PerformClick()
+                               f.cmdTemBabIta.PerformClick()
+                               Dim s = If(ns = "Nord", 1, -1)
+                               lignes.Add(String.Join(" ", Enumerable.Range(0, 25).Select(Function(i) String.Join(";", {s * HBabylo(i, 0).x1, HBabylo(i, 0).y1, s * HBabylo(i, 1).x2, HBabylo(i, 1).y2}.Select(Function(v) Math.Round(v, 4) + 0)))))
+                           Next
+                           Assert.Equal(lignes(0), lignes(1))
+                           Assert.NotEqual(String.Join(" ", Enumerable.Repeat("0;0;0;0", 25)), lignes(0))
+                       Next
+                   Finally
+                       f.lblNordSud.Text = "Nord" : f.lblWE.Text = "Est"
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub HeureLégaleGivesTheLineOfTheHourAsked()
         Ui.Run(Sub()
                    Dim f = Calculé()
