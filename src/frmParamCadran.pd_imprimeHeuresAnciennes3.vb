@@ -425,10 +425,8 @@ Partial Public Class frmParamCadran
         m3 = 0.0000000028604007185462566
         m4 = 0.000000008789672038515868
         RDate = dtpDate.Value
-        ' The year is read as characters 7 to 10 of the date's text, which holds only when the
-        ' date renders as dd/MM/yyyy: "21/06/2024" gives "2024". Any other culture format yields a
-        ' wrong year or zero through Val.
-        Année = Mid(RDate, 7, 4)
+        ' The year is taken from the date itself, whatever the culture's date format.
+        Année = dtpDate.Value.Year
         Dim U As Double
         U = (Val(Année) - 2000) / 100
         ' Obliquity polynomial in radians with U in centuries from 2000, taken at whole-year

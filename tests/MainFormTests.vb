@@ -323,4 +323,23 @@ Public Class MainFormTests
                    Assert.Equal({"Saisie des valeurs de départ incomplète."}, Ui.Messages)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub ObliquityIsThatOfTheYearWhateverTheCultureWritesDatesIn()
+        Ui.Run(Sub()
+                   Dim f = Ui.Principal()
+                   Dim avant = Epsilon, lu As Double
+                   Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+                   Try
+                       ' The year first, as in 2026/12/17.
+                       Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ja-JP")
+                       Inaccessible.Appeler(f, "Meeus")
+                       lu = Epsilon
+                   Finally
+                       Threading.Thread.CurrentThread.CurrentCulture = culture
+                       Inaccessible.Appeler(f, "Meeus")
+                   End Try
+                   Assert.Equal(avant, lu)
+               End Sub)
+    End Sub
 End Class
