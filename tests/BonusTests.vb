@@ -439,24 +439,12 @@ Public Class BonusTests
                                   a.cmdCalculer.PerformClick()
                                   Dim r = a.dgvGrilleAn1.Rows(3).Cells
                                   Assert.Equal({"5h50m", "262°40'", "V"}, {r(0).Value, r(3).Value, r(5).Value})
+                                  ' Whole hours take two lines: no row may reach the one inch margin.
+                                  For Each p In Inaccessible.Pages(a, "pd_Imprimer")
+                                      Assert.Equal(0, Ui.PixelsDessinés(p.Clone(New Rectangle(0, p.Height - 100, p.Width, 100), p.PixelFormat)))
+                                  Next
                                   a.cmdImprimer.PerformClick()
                               End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub AnniversaryPrintKeepsItsRowsAboveTheBottomMargin()
-        Ui.Run(Sub()
-                   Calculé()
-                   Dim b = RenbeFen.My.Forms.frmBonus
-                   b.Show() : b.cmdAnniversaire.PerformClick()
-                   Dim a = RenbeFen.My.Forms.frmAnniversaire
-                   a.cmbJours.Text = "14" : a.cmbMois.Text = "Juillet"
-                   a.cmdCalculer.PerformClick()
-                   ' Whole hours take two lines: no row may reach the one inch margin.
-                   For Each p In Inaccessible.Pages(a, "pd_Imprimer")
-                       Assert.Equal(0, Ui.PixelsDessinés(p.Clone(New Rectangle(0, p.Height - 100, p.Width, 100), p.PixelFormat)))
-                   Next
-               End Sub)
     End Sub
 
     <Fact>
@@ -489,6 +477,10 @@ Public Class BonusTests
                                   a.cmbJours.Text = "14" : a.cmbMois.Text = "Juillet"
                                   a.cmdCalculer.PerformClick()
                                   Assert.True(a.dgvGrilleAn1.RowCount > 50)
+                                  ' Whole hours take two lines: no row may reach the last half inch of the page.
+                                  For Each p In Inaccessible.Pages(a, "pd_ImprimerInacc")
+                                      Assert.Equal(0, Ui.PixelsDessinés(p.Clone(New Rectangle(0, p.Height - 50, p.Width, 50), p.PixelFormat)))
+                                  Next
                                   a.cmdImprimer.PerformClick()
                                   ci.cmdBonus.PerformClick()
                                   RenbeFen.My.Forms.frmBonus.cmdHauteurAzimut.PerformClick()
@@ -516,23 +508,6 @@ Public Class BonusTests
                                   e.cmdImprimer.PerformClick()
                                   Activer(ci) : ci.cmdQuitter.PerformClick()
                               End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub InaccessibleCentreAnniversaryPrintKeepsItsRowsOffThePageEdge()
-        Ui.Run(Sub()
-                   Dim ci = Inaccessible.Cadran("88", tronqué:=True)
-                   ci.cmdBonus.PerformClick()
-                   RenbeFen.My.Forms.frmBonus.cmdAnniversaire.PerformClick()
-                   Dim a = RenbeFen.My.Forms.frmAnniversaire
-                   a.cmbJours.Text = "14" : a.cmbMois.Text = "Juillet"
-                   a.cmdCalculer.PerformClick()
-                   ' Whole hours take two lines: no row may reach the last half inch of the page.
-                   For Each p In Inaccessible.Pages(a, "pd_ImprimerInacc")
-                       Assert.Equal(0, Ui.PixelsDessinés(p.Clone(New Rectangle(0, p.Height - 50, p.Width, 50), p.PixelFormat)))
-                   Next
-                   Activer(ci) : ci.cmdQuitter.PerformClick()
-               End Sub)
     End Sub
 
     <Fact>
