@@ -150,9 +150,9 @@ Partial Public Class FrmCentreInaccessible
             Atab = Math.Atan(TanAtab)                       'Calcul de l'angle At du tableau (Atab), voir projection de la Latitude sur la table
             '      (longeur de l'horizon sous le centre du cadran)
             If Atab > 0 Then Atab = -(JP_Pi - Atab)  'passage de l'angle Atab au QUATRIEME qaudrant si Tangeante > 0 
-            If (HeureLg <= (JP_Pi)) And (Atab < 0) Then Atab = Atab + JP_Pi 'passage de l'angle Atab dans le PREMIER QUADRANT si AtSo aux premières et dernières HORAIRES
+            If (HeureLg <= 180) And (Atab < 0) Then Atab = Atab + JP_Pi 'passage de l'angle Atab dans le PREMIER QUADRANT si AtSo aux premières et dernières HORAIRES
 
-            If HeureLg = JP_Pi Then    'poursuite du basculement de l'angle Atab au TROISIEME quadrant de la Table si AtSol aux premières et dernières HORAIRES 
+            If HeureLg = 180 Then    'poursuite du basculement de l'angle Atab au TROISIEME quadrant de la Table si AtSol aux premières et dernières HORAIRES 
                 Atab = Atab + JP_Pi       'Atab > 0 et < Math.pi / 2 ou 90°
             End If
 
