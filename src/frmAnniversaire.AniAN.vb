@@ -56,7 +56,7 @@ Partial Public Class frmAnniversaire
         If FlagHemiNord = True Then ' FlagHemiNord
             '------------------------------------
             If flagSud = True And frmParamCadran.lblWE.Text = "Est" Then
-
+                If upCAni <= 1 Then Exit Sub
                 For i = 1 To upAni ' Recherche de >|x|<
                     ' Finds the first row where the ">|x|<" marker starts. If the row two before
                     ' it is "    o    ", the loop ends with flag still False.
