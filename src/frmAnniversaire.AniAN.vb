@@ -155,7 +155,7 @@ Partial Public Class frmAnniversaire
             ' Same steps as the northern hemisphere block above. A change there has to be made
             ' here too.
             If flagSud = True And frmParamCadran.lblWE.Text = "Est" Then
-
+                If upCAni <= 1 Then Exit Sub
                 For i = 1 To upAni ' Recherche de >|x|<
                     If Ani(i - 1).PAni <> "  >|x|<  " And Ani(i).PAni = "  >|x|<  " Then
                         iH = i - 2

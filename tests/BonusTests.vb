@@ -511,6 +511,34 @@ Public Class BonusTests
     End Sub
 
     <Fact>
+    Public Sub InaccessibleCentreAnniversaryWithASinglePointOnTheTable()
+        ' A wall declining 88° east on a 0.3 x 0.2 m table: near the summer solstice the day's curve
+        ' leaves one point on the table, at 48° N with the style's foot 0.05 m from the left edge, at
+        ' 48° S with it 0.25 m from the left edge. One point gives no direction to extend.
+        Inaccessible.Ranger()
+        Ui.Run(Sub()
+                   For Each c In {({"Nord", "0.05", "Juin"}), ({"Sud", "0.25", "Décembre"})}
+                       Dim f = Ui.Principal()
+                       f.lblNordSud.Text = c(0)
+                       Try
+                           Dim ci = Inaccessible.Cadran("88", tronqué:=True, bordGauche:=c(1), largeur:="0.3", hauteur:="0.2")
+                           ci.cmdBonus.PerformClick()
+                           RenbeFen.My.Forms.frmBonus.cmdAnniversaire.PerformClick()
+                           Dim a = RenbeFen.My.Forms.frmAnniversaire
+                           a.cmbJours.Text = "11" : a.cmbMois.Text = c(2)
+                           a.cmdCalculer.PerformClick()
+                           Dim points = a.dgvGrilleAn1.Rows.Cast(Of DataGridViewRow)().Skip(1).Select(Function(r) CStr(r.Cells(8).Value)).Where(Function(v) v IsNot Nothing AndAlso v.Trim() <> ">|x|<" AndAlso v.Trim() <> "o")
+                           Assert.Equal(1, points.Count())
+                           a.Close()
+                           Activer(ci) : ci.cmdQuitter.PerformClick()
+                       Finally
+                           f.lblNordSud.Text = "Nord"
+                       End Try
+                   Next
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub InaccessibleCentreAltitudeTableOfANorthWestWallEndsAtItsAzimuthLimit()
         ' Closes the forms an earlier test may have left open with other settings.
         Inaccessible.Ranger()
