@@ -665,7 +665,7 @@ Partial Public Class frmDessiner
                     m1 = x1 * A4 : m2 = y1 * -A4
                     HrX = (m1 * Math.Cos(-JP_90) + m2 * Math.Sin(-JP_90)) + B
                     HrY = (-m1 * Math.Sin(-JP_90) + m2 * Math.Cos(-JP_90)) + A
-                    g.DrawString(NHH2(L).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX, HrY))
+                    g.DrawString(NHH2(L).Heure, New Font("Arial", 10), Brushes.Black, New PointF(HrX - 15, HrY), Fmt)
                 Next L
                 If Math.Abs(Module1.Longitude) <= 0.17453292519943278 And Longitude <> 0 Then
                     m4 = Len("Hiver et printemps _ Heures en temps universel") / 2

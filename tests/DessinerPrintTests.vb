@@ -223,6 +223,43 @@ Public Class DessinerPrintTests
     End Sub
 
     ''' <summary>
+    ''' A wall facing due north at 48°N 2°E (declining 180°) has a second hour range: its mean time page
+    ''' in landscape, on a 0.6 x 0.4 m table, writes that range's hour numbers in winter and spring as
+    ''' in summer and autumn, turned with the page at the same place.
+    ''' </summary>
+    <Fact>
+    Public Sub SecondRangeHourNumbersOfWinterAndSpringAreWrittenAsThoseOfSummerAndAutumn()
+        Ui.Run(Sub()
+                   Dim f = Ui.Principal()
+                   Ui.Saisir(f, "48", "2", "180")
+                   f.cmdCalculer.PerformClick()
+                   f.cmdParamTable.PerformClick()
+                   Dim t = RenbeFen.My.Forms.frmTableParamètres
+                   t.optCentre.PerformClick()
+                   t.txtLargeurTab.Text = "0.6" : t.txtHauteurTab.Text = "0.4" : t.txtCentreBG.Text = "0.3" : t.txtCentreBH.Text = "0.1"
+                   t.CmdCalculer.PerformClick() : t.cmdQuitter.PerformClick()
+                   ' The hours form is closed first, so that it loads again as after its OK.
+                   RenbeFen.My.Forms.frmHTU_HTM.Close()
+                   f.cmdBonus.PerformClick()
+                   RenbeFen.My.Forms.frmBonus.cmdHTU_HTM.PerformClick()
+                   RenbeFen.My.Forms.frmHTU_HTM.cmdOK.PerformClick()
+                   f.cmdEpure.PerformClick()
+                   Dim d = RenbeFen.My.Forms.frmDessiner
+                   Try
+                       Assert.Equal("18", RenbeFen.Module2.NHH2(2).Heure)
+                       Vue(d, d.mnuDonnéesBrutes, d.mnuHTU_HTMAnnéeTable, d.mnuHTU_HTMHiverPrintempsTable)
+                       Dim hiver = Page(d, "pd_ImprimeHTU_HMLPaysage")
+                       Vue(d, d.mnuHTM_HTUEtéAutomneTable)
+                       Dim été = Page(d, "pd_ImprimeHTU_HMLPaysage")
+                       ' The frame, the grey date lines and the numbers are the dark ink of both pages.
+                       Assert.InRange(Enumerable.Range(0, été.Width).Sum(Function(x) Enumerable.Range(0, été.Height).Count(Function(y) Sombre(hiver.GetPixel(x, y)) AndAlso Not Sombre(été.GetPixel(x, y)))), 0, 20)
+                   Finally
+                       d.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Summer and autumn print the sidereal entries 0 to 11 alone, winter and spring 12 to 23: at 48°N
     ''' declining 30° west, entries 1 to 11 miss the table and 12 meets it.
     ''' </summary>
