@@ -215,14 +215,9 @@ Partial Public Class frmDessinerInaccessible
                         End If
 
                         If flagHTU_HTM Then
-
-
-                            If flagHeuresDiversesFait Then
-                                mnuDessinerTemporairesInac.Enabled = True
-                                mnuDessinerBaByloniquesInac.Enabled = True
-                                mnuDessinerItaliquesInac.Enabled = True
-                            End If
-
+                            mnuHTU_HTMAnnéeComplèteDB.Enabled = True
+                            mnuHTU_HTMHiverPrintempsDB.Enabled = True
+                            mnuHTU_HTMEtéAutomneDB.Enabled = True
                         End If
 
                         If flagMéridienneTMFait And flagFocusMéri Then

@@ -11,11 +11,11 @@ Friend NotInheritable Class Inaccessible
     ''' <summary>
     ''' Types the place and the wall on the main form and computes it, then sets the table and the
     ''' style on FrmCentreInaccessible and computes the dial there. The wall declines east unless
-    ''' côté says "Ouest".
+    ''' côté says "Ouest", and stands at 2° E unless longitude says otherwise.
     ''' </summary>
-    Public Shared Function Cadran(décli As String, Optional tronqué As Boolean = False, Optional bordGauche As String = "0.15", Optional largeur As String = "0.8", Optional hauteur As String = "0.6", Optional côté As String = "Est") As RenbeFen.FrmCentreInaccessible
+    Public Shared Function Cadran(décli As String, Optional tronqué As Boolean = False, Optional bordGauche As String = "0.15", Optional largeur As String = "0.8", Optional hauteur As String = "0.6", Optional côté As String = "Est", Optional longitude As String = "2") As RenbeFen.FrmCentreInaccessible
         Dim f = Ui.Principal()
-        Ui.Saisir(f, "48", "2", décli)
+        Ui.Saisir(f, "48", longitude, décli)
         f.lblEstOuest.Text = "Est" : f.lblWE.Text = côté
         f.txtLieuDit.Text = "Essai"
         f.cmdCalculer.PerformClick()
@@ -422,6 +422,34 @@ Public Class InaccessibleDrawingTests
                    Dim milieu = RenbeFen.Module2.LgHP(RenbeFen.Module2.upLgHP \ 2)
                    Assert.True(Inaccessible.Contient(b, Color.FromArgb(milieu.R, milieu.V, milieu.B)))
                    Assert.Equal("Focus sur l'heure en Temps Universel", d.lblCadranType.Text)
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' At 20° E the legal hour is the local mean time. With the mean time hours of the Bonus form and
+    ''' their raw data drawn for the whole year, leaving the focus on that hour offers the three raw
+    ''' data items again, as leaving the focus on the Universal Time hour does.
+    ''' </summary>
+    <Fact>
+    Public Sub LeavingTheLocalMeanTimeFocusOffersTheRawDataOfTheMeanTimeHoursAgain()
+        Ui.Run(Sub()
+                   Dim ci = Inaccessible.Cadran("88", longitude:="20")
+                   ci.txtHLégale.Text = "8" : ci.txtMLégales.Text = "30"
+                   ci.cmdHLégale.PerformClick()
+                   ' The hours form is closed first, so that it loads again as after its OK.
+                   RenbeFen.My.Forms.frmHTU_HTM.Close()
+                   ci.cmdBonus.PerformClick()
+                   RenbeFen.My.Forms.frmBonus.cmdHTU_HTM.PerformClick()
+                   RenbeFen.My.Forms.frmHTU_HTM.cmdOK.PerformClick()
+                   Dim d = Inaccessible.Epure(ci)
+                   d.mnuHTU_HTMAnnéeComplèteDB.PerformClick()
+                   d.mnuDessinerLégaleInac.PerformClick()
+                   d.mnuFocusHeureLégaleInac.PerformClick()
+                   Assert.Equal("Désactiver le focus sur l'heure moyenne locale", d.mnuFocusHeureLégaleInac.Text)
+                   Assert.False(d.mnuHTU_HTMAnnéeComplèteDB.Enabled)
+                   d.mnuFocusHeureLégaleInac.PerformClick()
+                   Assert.True(d.picBaseInaccessible.Visible)
+                   Assert.Equal({True, True, True}, {d.mnuHTU_HTMAnnéeComplèteDB.Enabled, d.mnuHTU_HTMHiverPrintempsDB.Enabled, d.mnuHTU_HTMEtéAutomneDB.Enabled})
                End Sub)
     End Sub
 
