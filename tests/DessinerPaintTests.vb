@@ -144,6 +144,55 @@ Public Class DessinerPaintTests
                End Sub)
     End Sub
 
+    ''' <summary>
+    ''' A wall at 48°N declining 10° east with a style of 0.3 m, on a table 0.2 m wide and 0.8 m
+    ''' high with the centre 0.1 m from its left and top edges, shown by the given menu: the pixels
+    ''' of the given colour painted outside the table's frame (2 pixels of slack).
+    ''' </summary>
+    Private Shared Function HorsDuCadreÉtroit(vue As Func(Of RenbeFen.frmDessiner, ToolStripMenuItem), nom As String, couleur As Color) As Integer
+        Dim d = Epure(Sub(f)
+                          Ui.Saisir(f, "48", "2", "10", "0.3")
+                          f.cmdCalculer.PerformClick()
+                          f.cmdTemBabIta.PerformClick()
+                      End Sub)
+        d.mnuTableParamètres.PerformClick()
+        Dim t = RenbeFen.My.Forms.frmTableParamètres
+        t.optCentre.PerformClick()
+        t.txtLargeurTab.Text = "0.2" : t.txtHauteurTab.Text = "0.8" : t.txtCentreBG.Text = "0.1" : t.txtCentreBH.Text = "0.1"
+        t.CmdCalculer.PerformClick()
+        t.cmdQuitter.PerformClick()
+        vue(d).PerformClick()
+        Dim b = Image(d, nom)
+        Dim champ = Function(n As String) CSng(GetType(RenbeFen.frmDessiner).GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d))
+        Dim cadre = RenbeFen.Module2.DssTabH
+        Dim gauche = champ("dx") + cadre(1).x1 * champ("Coef"), droite = champ("dx") + cadre(4).x1 * champ("Coef")
+        Dim haut = champ("Ybi") - (champ("dy") + cadre(1).y2 * champ("Coef")), bas = champ("Ybi") - (champ("dy") + cadre(1).y1 * champ("Coef"))
+        Return (From x In Enumerable.Range(0, b.Width) From y In Enumerable.Range(0, b.Height)
+                Where (x < gauche - 2 OrElse x > droite + 2 OrElse y < haut - 2 OrElse y > bas + 2) AndAlso b.GetPixel(x, y).ToArgb() = couleur.ToArgb()).Count()
+    End Function
+
+    ''' <summary>
+    ''' Babylonian hours 6 and 7 run from beyond the right edge of the narrow table to beyond its
+    ''' left edge: each is cut at both edges, so none of their turquoise shows outside the frame.
+    ''' </summary>
+    <Fact>
+    Public Sub BabylonianLinesCrossingBothSidesOfANarrowTableStayInsideItsFrame()
+        Ui.Run(Sub()
+                   Assert.Equal(0, HorsDuCadreÉtroit(Function(d) d.mnuDessinerBabyloniques, "picBabyloniques", Color.Turquoise))
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Italic hours 17 and 18 run from beyond the left edge of the same table to beyond its right
+    ''' edge: each is cut at both edges, so none of their magenta shows outside the frame.
+    ''' </summary>
+    <Fact>
+    Public Sub ItalicLinesCrossingBothSidesOfANarrowTableStayInsideItsFrame()
+        Ui.Run(Sub()
+                   Assert.Equal(0, HorsDuCadreÉtroit(Function(d) d.mnuDessinerItaliques, "picItaliques", Color.Magenta))
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub TheMaximizedMenuBarShowsItsLastMenus()
         Ui.Run(Sub()
