@@ -200,8 +200,8 @@ Partial Public Class FrmCentreInaccessible
         Dim Nbr3 As String
 
         ylines = ev.MarginBounds.Height / LineHeight
-        ' NbPages is incremented here but never reset in this method. Its value carries into
-        ' whatever uses it next.
+        ' NbPages is incremented here and set back to 0 at the end of this one-page job, so the
+        ' next table job starts at page 1.
         NbPages = NbPages + 1
         Nbr = NbPages
 
@@ -339,6 +339,7 @@ Partial Public Class FrmCentreInaccessible
         yNew = yNew + 2 * LineHeight
         line = "|o|_La droite sort du cadre."
         g.DrawString(line, Fonte, myBrushB, xLeft, yNew, New StringFormat)
+        NbPages = 0
 
 
     End Sub
@@ -540,6 +541,8 @@ Partial Public Class FrmCentreInaccessible
         ' This legend is drawn two lines below the last printed row.
         line = "|o|_La droite sort du cadre,    >|+|<_Le point calculé est en dehors de la table."
         g.DrawString(line, Fonte, myBrushB, xLeft, yNew, New StringFormat)
+        ' As on the first minute page, the count goes back to 0 for the next job.
+        NbPages = 0
 
     End Sub
 

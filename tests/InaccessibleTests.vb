@@ -189,6 +189,27 @@ Public Class InaccessibleCentreTests
     End Sub
 
     <Fact>
+    Public Sub MeridianPrintedAgainAfterItsMinutePagesStartsAtPageOne()
+        Ui.Run(Sub()
+                   Dim ci = Inaccessible.Cadran("80")
+                   ci.cmdMéridienne.PerformClick()
+                   ' Imprimer prints the table, then the two minute pages, each as its own job.
+                   Inaccessible.Pages(ci, "pd_ImprimeMéridienne")
+                   Dim premier = Inaccessible.Pages(ci, "pd_ImprimeMéridienne")
+                   Inaccessible.Pages(ci, "pd_ImprimeMinutesMéridienne1")
+                   Inaccessible.Pages(ci, "pd_ImprimeMinutesMéridienne2")
+                   Dim second = Inaccessible.Pages(ci, "pd_ImprimeMéridienne")
+                   ' The same pages, "Page 1" on the first one included.
+                   Assert.Equal(premier.Count, second.Count)
+                   For p = 0 To premier.Count - 1
+                       Dim a As New IO.MemoryStream, b As New IO.MemoryStream
+                       premier(p).Save(a, Imaging.ImageFormat.Png) : second(p).Save(b, Imaging.ImageFormat.Png)
+                       Assert.True(a.ToArray().SequenceEqual(b.ToArray()), "page " & (p + 1))
+                   Next
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub TemBabItaCyclesThroughItsThreeTables()
         Ui.Run(Sub()
                    Dim ci = Inaccessible.Cadran("88")
