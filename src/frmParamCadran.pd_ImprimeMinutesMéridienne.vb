@@ -189,6 +189,7 @@ Partial Public Class frmParamCadran
 
         Next i
 
+        NbPages = 0
 
     End Sub
 

@@ -39,6 +39,13 @@ Public Class MainFormTests
                    Assert.Equal("Midi", MinMer(21).MTMHeure)
                    Assert.Equal(Math.PI, MinMer(21).P, 6)
                    Assert.True(f.cmdImprimer.Enabled)
+                   ' Imprimer prints the table, then its minutes page: a second print of the table starts at "Page 1" again.
+                   Dim premier = Inaccessible.Pages(f, "pd_ImprimeMéridienne")
+                   Inaccessible.Pages(f, "pd_ImprimeMinutesMéridienne")
+                   Dim second = Inaccessible.Pages(f, "pd_ImprimeMéridienne")
+                   Dim a As New MemoryStream, b As New MemoryStream
+                   premier(0).Save(a, Imaging.ImageFormat.Png) : second(0).Save(b, Imaging.ImageFormat.Png)
+                   Assert.True(a.ToArray().SequenceEqual(b.ToArray()))
                End Sub)
     End Sub
 
