@@ -86,7 +86,9 @@ Partial Public Class frmParamCadran
         frmDessiner.mnuTableParamètres.Text = "Paramètrer la table du cadran"
 
         ' ON FERME TOUTES LES ANNEXES.
-        frmAnniversaire.Close() : frmHeuresSidérales.Close() : frmCooHorizontales.Close() : FrmCentreInaccessible.Close()
+        ' The two-range choice too: shown again below, it loads again and its Load clears flag2PlagesHr,
+        ' which a Show of the window left open would not do.
+        frmAnniversaire.Close() : frmHeuresSidérales.Close() : frmCooHorizontales.Close() : FrmCentreInaccessible.Close() : frmYesNo2plages.Close()
 
         ' The equation-of-time table is rebuilt on every click, before any check that could exit.
         TableauEquationDuTemps()

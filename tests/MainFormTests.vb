@@ -184,6 +184,43 @@ Public Class MainFormTests
                End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Types a wall as the user does (a click on the declination empties it), computes it and
+    ''' gives its hours and hour lines; the two-range choice window is left as it is.
+    ''' </summary>
+    Private Shared Function LignesDuMur(f As RenbeFen.frmParamCadran, lat As String, ns As String, décli As String, côté As String) As String
+        Lever(f.txtDécliDeg, "Click", EventArgs.Empty)
+        Ui.Saisir(f, lat.Split(":"c)(0), "2", décli)
+        f.txtLatMin.Text = lat.Split(":"c)(1)
+        f.lblNordSud.Text = ns : f.lblEstOuest.Text = "Est" : f.lblWE.Text = côté
+        f.cmdCalculer.PerformClick()
+        Return f.txtPremièreHeure.Text & " " & f.txtDernièreHeure.Text & " " & String.Join(",", lgHr.Take(upLgHr + 1).Select(Function(l) l.Heure))
+    End Function
+
+    <Fact>
+    Public Sub AWallComputedWhileTheTwoRangeChoiceIsOpenGetsTheLinesItGetsAlone()
+        Ui.Run(Sub()
+                   Dim f = Ui.Principal()
+                   Try
+                       ' Each wall offers the choice of two ranges; the user leaves the window open and computes the next wall, twice.
+                       For Each cas In {"58:30 Nord 160 Est 160 Ouest", "58:30 Nord 160 Est 165 Est", "59:0 Nord 150 Est 170 Est", "66:20 Sud 120 Est 110 Ouest"}
+                           Dim c = cas.Split(" "c)
+                           RenbeFen.My.Forms.frmYesNo2plages.Close()
+                           Dim seul = LignesDuMur(f, c(0), c(1), c(4), c(5))
+                           Assert.True(RenbeFen.My.Forms.frmYesNo2plages.Visible, cas)
+                           RenbeFen.My.Forms.frmYesNo2plages.Close()
+                           LignesDuMur(f, c(0), c(1), c(2), c(3))
+                           Assert.Equal(seul, LignesDuMur(f, c(0), c(1), c(4), c(5)))
+                           Assert.Equal(seul, LignesDuMur(f, c(0), c(1), c(4), c(5)))
+                       Next
+                       Assert.DoesNotContain("CADRAN AVEC 2 PLAGES HORAIRES.", Ui.Messages.Select(Function(m) m.Trim()))
+                   Finally
+                       RenbeFen.My.Forms.frmYesNo2plages.Close()
+                       f.lblNordSud.Text = "Nord" : f.lblWE.Text = "Est"
+                   End Try
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub DegreesLabelGivesThePositionAnglesInGrades()
         Ui.Run(Sub()
