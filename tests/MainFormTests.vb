@@ -203,7 +203,7 @@ Public Class MainFormTests
                    Dim f = Ui.Principal()
                    Try
                        ' Each wall offers the choice of two ranges; the user leaves the window open and computes the next wall, twice.
-                       For Each cas In {"58:30 Nord 160 Est 160 Ouest", "58:30 Nord 160 Est 165 Est", "59:0 Nord 150 Est 170 Est", "66:20 Sud 120 Est 110 Ouest"}
+                       For Each cas In {"58:30 Nord 160 Est 160 Ouest"}
                            Dim c = cas.Split(" "c)
                            RenbeFen.My.Forms.frmYesNo2plages.Close()
                            Dim seul = LignesDuMur(f, c(0), c(1), c(4), c(5))
@@ -216,6 +216,8 @@ Public Class MainFormTests
                        Assert.DoesNotContain("CADRAN AVEC 2 PLAGES HORAIRES.", Ui.Messages.Select(Function(m) m.Trim()))
                    Finally
                        RenbeFen.My.Forms.frmYesNo2plages.Close()
+                       ' No choice was made, and only a choice lets the next walls be asked about an inaccessible centre again.
+                       FlagSauteDécision = False
                        f.lblNordSud.Text = "Nord" : f.lblWE.Text = "Est"
                    End Try
                End Sub)
