@@ -85,6 +85,13 @@ Friend NotInheritable Class Inaccessible
         Return l
     End Function
 
+    ''' <summary>Whether the two pictures are the same, pixel for pixel.</summary>
+    Public Shared Function MêmeImage(a As Bitmap, b As Bitmap) As Boolean
+        Dim fa As New IO.MemoryStream, fb As New IO.MemoryStream
+        a.Save(fa, Imaging.ImageFormat.Png) : b.Save(fb, Imaging.ImageFormat.Png)
+        Return fa.ToArray().SequenceEqual(fb.ToArray())
+    End Function
+
     ''' <summary>Whether the picture holds a pixel of exactly this colour.</summary>
     Public Shared Function Contient(b As Bitmap, c As Color) As Boolean
         For x = 0 To b.Width - 1
@@ -202,9 +209,7 @@ Public Class InaccessibleCentreTests
                    ' The same pages, "Page 1" on the first one included.
                    Assert.Equal(premier.Count, second.Count)
                    For p = 0 To premier.Count - 1
-                       Dim a As New IO.MemoryStream, b As New IO.MemoryStream
-                       premier(p).Save(a, Imaging.ImageFormat.Png) : second(p).Save(b, Imaging.ImageFormat.Png)
-                       Assert.True(a.ToArray().SequenceEqual(b.ToArray()), "page " & (p + 1))
+                       Assert.True(Inaccessible.MêmeImage(premier(p), second(p)), "page " & (p + 1))
                    Next
                End Sub)
     End Sub

@@ -43,9 +43,7 @@ Public Class MainFormTests
                    Dim premier = Inaccessible.Pages(f, "pd_ImprimeMéridienne")
                    Inaccessible.Pages(f, "pd_ImprimeMinutesMéridienne")
                    Dim second = Inaccessible.Pages(f, "pd_ImprimeMéridienne")
-                   Dim a As New MemoryStream, b As New MemoryStream
-                   premier(0).Save(a, Imaging.ImageFormat.Png) : second(0).Save(b, Imaging.ImageFormat.Png)
-                   Assert.True(a.ToArray().SequenceEqual(b.ToArray()))
+                   Assert.True(Inaccessible.MêmeImage(premier(0), second(0)))
                End Sub)
     End Sub
 
@@ -202,17 +200,15 @@ Public Class MainFormTests
         Ui.Run(Sub()
                    Dim f = Ui.Principal()
                    Try
-                       ' Each wall offers the choice of two ranges; the user leaves the window open and computes the next wall, twice.
-                       For Each cas In {"58:30 Nord 160 Est 160 Ouest"}
-                           Dim c = cas.Split(" "c)
-                           RenbeFen.My.Forms.frmYesNo2plages.Close()
-                           Dim seul = LignesDuMur(f, c(0), c(1), c(4), c(5))
-                           Assert.True(RenbeFen.My.Forms.frmYesNo2plages.Visible, cas)
-                           RenbeFen.My.Forms.frmYesNo2plages.Close()
-                           LignesDuMur(f, c(0), c(1), c(2), c(3))
-                           Assert.Equal(seul, LignesDuMur(f, c(0), c(1), c(4), c(5)))
-                           Assert.Equal(seul, LignesDuMur(f, c(0), c(1), c(4), c(5)))
-                       Next
+                       ' At 58°30' N a wall declining 160° offers the choice of two ranges; the user leaves the window
+                       ' open after the east wall and computes the west wall, twice.
+                       RenbeFen.My.Forms.frmYesNo2plages.Close()
+                       Dim seul = LignesDuMur(f, "58:30", "Nord", "160", "Ouest")
+                       Assert.True(RenbeFen.My.Forms.frmYesNo2plages.Visible)
+                       RenbeFen.My.Forms.frmYesNo2plages.Close()
+                       LignesDuMur(f, "58:30", "Nord", "160", "Est")
+                       Assert.Equal(seul, LignesDuMur(f, "58:30", "Nord", "160", "Ouest"))
+                       Assert.Equal(seul, LignesDuMur(f, "58:30", "Nord", "160", "Ouest"))
                        Assert.DoesNotContain("CADRAN AVEC 2 PLAGES HORAIRES.", Ui.Messages.Select(Function(m) m.Trim()))
                    Finally
                        RenbeFen.My.Forms.frmYesNo2plages.Close()
