@@ -140,6 +140,8 @@ Public Class DessinerPrintTests
                       Vue(d, d.mnuTableDessiner, d.mnuTableFocus)
                       Dim b = Page(d, "pd_ImprimeFocusTablePaysage")
                       Dim échelle = A4(d)
+                      ' The Babylonian page is printed only from its own view.
+                      Vue(d, d.mnuDessinerBabyloniques)
                       Page(d, "pd_ImprimeBabyloniquesPaysage")
                       Assert.Equal(A4(d), échelle)
                       ' The header, turned with the page, runs down the right edge.
@@ -216,6 +218,8 @@ Public Class DessinerPrintTests
                       Vue(d, d.mnuDessinerItaliques)
                       Dim b = Page(d, "pd_ImprimeItaliquesPaysage")
                       Dim échelle = A4(d)
+                      ' The Babylonian page is printed only from its own view.
+                      Vue(d, d.mnuDessinerBabyloniques)
                       Page(d, "pd_ImprimeBabyloniquesPaysage")
                       Assert.Equal(A4(d), échelle)
                       LignesEtTitrePaysage(b, Magenta)
