@@ -84,12 +84,7 @@ Public Class DessinerPaintTests
         Ui.Run(Sub()
                    Dim d = Epure()
                    d.mnuDécliColor.PerformClick()
-                   d.mnuTableParamètres.PerformClick()
-                   Dim t = RenbeFen.My.Forms.frmTableParamètres
-                   t.optCentre.PerformClick()
-                   t.txtLargeurTab.Text = "0.3" : t.txtHauteurTab.Text = "0.2" : t.txtCentreBG.Text = "0.15" : t.txtCentreBH.Text = "0.02"
-                   t.CmdCalculer.PerformClick()
-                   t.cmdQuitter.PerformClick()
+                   Table(d, "0.3", "0.2", "0.15", "0.02")
                    d.mnuTableDessiner.PerformClick()
                    d.mnuTableFocus.PerformClick()
                    Dim b = Image(d, "picTable")
@@ -144,6 +139,16 @@ Public Class DessinerPaintTests
                End Sub)
     End Sub
 
+    ''' <summary>Sets the table from the épure's menu: its size, and its centre's distances from the left and top edges.</summary>
+    Private Shared Sub Table(d As RenbeFen.frmDessiner, largeur As String, hauteur As String, gauche As String, haut As String)
+        d.mnuTableParamètres.PerformClick()
+        Dim t = RenbeFen.My.Forms.frmTableParamètres
+        t.optCentre.PerformClick()
+        t.txtLargeurTab.Text = largeur : t.txtHauteurTab.Text = hauteur : t.txtCentreBG.Text = gauche : t.txtCentreBH.Text = haut
+        t.CmdCalculer.PerformClick()
+        t.cmdQuitter.PerformClick()
+    End Sub
+
     ''' <summary>
     ''' A wall at 48°N declining 10° east with a style of 0.3 m, on a table 0.2 m wide and 0.8 m
     ''' high with the centre 0.1 m from its left and top edges, shown by the given menu: the pixels
@@ -155,12 +160,7 @@ Public Class DessinerPaintTests
                           f.cmdCalculer.PerformClick()
                           f.cmdTemBabIta.PerformClick()
                       End Sub)
-        d.mnuTableParamètres.PerformClick()
-        Dim t = RenbeFen.My.Forms.frmTableParamètres
-        t.optCentre.PerformClick()
-        t.txtLargeurTab.Text = "0.2" : t.txtHauteurTab.Text = "0.8" : t.txtCentreBG.Text = "0.1" : t.txtCentreBH.Text = "0.1"
-        t.CmdCalculer.PerformClick()
-        t.cmdQuitter.PerformClick()
+        Table(d, "0.2", "0.8", "0.1", "0.1")
         vue(d).PerformClick()
         Dim b = Image(d, nom)
         Dim champ = Function(n As String) CSng(GetType(RenbeFen.frmDessiner).GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d))
