@@ -247,16 +247,18 @@ Partial Public Class frmParamCadran
         For i = (LigneTab + 0) To (upLgHr)
             ' nligne is how many 8-point lines fit in the margin height, and 16 of them are kept
             ' for the page header. With a margin height of 900 and ligneHeight 12.8, nligne is
-            ' 70.3, so rows print while nbLignes is below 54.3, which gives 55 rows. A
-            ' double-spaced row still counts as one.
+            ' 70.3, so rows print while nbLignes is below 54.3, which gives about 55 lines, a
+            ' double-spaced row counting as two.
             If nbLignes < nligne - 16 Then
                 ' An Heure value of three characters or fewer after trimming trailing spaces, or
                 ' the "********" value, starts a new group and gets a blank line above it. Every
                 ' other row follows directly.
                 If Len(RTrim(lgHr(i).Heure)) <= 3 Then
                     YPos += (2 * ligneHeight)
+                    nbLignes += 1
                 ElseIf lgHr(i).Heure = "********" Then
                     YPos += (2 * ligneHeight)
+                    nbLignes += 1
                 Else
                     YPos += (1 * ligneHeight)
                 End If

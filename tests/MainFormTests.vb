@@ -161,6 +161,17 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub PrintsTheHourLineTableAboveTheBottomMargin()
+        Ui.Run(Sub()
+                   Dim f = Calculé()
+                   ' A whole hour is set off by a blank line: no row may reach the one inch margin.
+                   For Each p In Inaccessible.Pages(f, "pd_ImprimeLigneDéclinaison")
+                       Assert.Equal(0, Ui.PixelsDessinés(p.Clone(New Rectangle(0, p.Height - 100, p.Width, 100), p.PixelFormat)))
+                   Next
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub WallSideLabelPutsTheDialOnTheOtherSide()
         Ui.Run(Sub()
                    Dim f = Calculé()
